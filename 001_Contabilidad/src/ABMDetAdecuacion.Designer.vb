@@ -1,0 +1,52 @@
+Partial Class ABMDetAdecuacion
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CmdNuevo1 As cmdNuevo.cmdNuevo
+    Friend WithEvents Borrar4 As System.Windows.Forms.PictureBox
+    Friend WithEvents Borrar3 As System.Windows.Forms.PictureBox
+    Friend WithEvents Copiar4 As System.Windows.Forms.PictureBox
+    Friend WithEvents Copiar3 As System.Windows.Forms.PictureBox
+    Friend WithEvents Volcar4 As System.Windows.Forms.PictureBox
+    Friend WithEvents Volcar3 As System.Windows.Forms.PictureBox
+    Friend WithEvents Zoom4 As System.Windows.Forms.PictureBox
+    Friend WithEvents Zoom3 As System.Windows.Forms.PictureBox
+    Friend WithEvents CmdGrabar1 As cmdGrabar.cmdGrabar
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Arriba2 As System.Windows.Forms.PictureBox
+    Friend WithEvents Arriba1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Abajo2 As System.Windows.Forms.PictureBox
+    Friend WithEvents Abajo1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Abajo4 As System.Windows.Forms.PictureBox
+    Friend WithEvents Abajo3 As System.Windows.Forms.PictureBox
+    Friend WithEvents Arriba4 As System.Windows.Forms.PictureBox
+    Friend WithEvents Arriba3 As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdMostrar1 As System.Windows.Forms.Button
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents RichTextBox1 As System.Windows.Forms.RichTextBox
+    Friend WithEvents CmdAbrir3 As cmdAbrir.cmdAbrir
+    Friend WithEvents CmdGrabar2 As cmdGrabar.cmdGrabar
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdPlan1 As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdPlan2 As System.Windows.Forms.PictureBox
+    Friend WithEvents ProgressBar2 As System.Windows.Forms.ProgressBar
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents dgTest As System.Windows.Forms.DataGrid
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TxtHasta3 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtDesde3 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtHasta2 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtDesde2 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtHasta1 As System.Windows.Forms.TextBox
+    Friend WithEvents txtDesde1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents txtMoneda1 As TxtMoneda.TxtMoneda
+    Friend WithEvents CheckBox1 As vbWindowsUI.FlatCheckBox
+End Class

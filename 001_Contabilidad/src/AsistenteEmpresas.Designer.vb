@@ -1,0 +1,51 @@
+Partial Class AsistenteEmpresas
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents empTextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents empTextBox9 As System.Windows.Forms.TextBox
+    Friend WithEvents empTextBox8 As System.Windows.Forms.TextBox
+    Friend WithEvents empTextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents empTextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents empTextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents empTextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents empTextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents empTextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents empTextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents empLabel10 As System.Windows.Forms.Label
+    Friend WithEvents empLabel9 As System.Windows.Forms.Label
+    Friend WithEvents empLabel8 As System.Windows.Forms.Label
+    Friend WithEvents empLabel7 As System.Windows.Forms.Label
+    Friend WithEvents empLabel6 As System.Windows.Forms.Label
+    Friend WithEvents empLabel5 As System.Windows.Forms.Label
+    Friend WithEvents empLabel4 As System.Windows.Forms.Label
+    Friend WithEvents empLabel3 As System.Windows.Forms.Label
+    Friend WithEvents empLabel2 As System.Windows.Forms.Label
+    Friend WithEvents empLabel1 As System.Windows.Forms.Label
+    Friend WithEvents Titulo As System.Windows.Forms.Label
+    Friend WithEvents sucTextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents sucTextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents sucTextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents sucTextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents sucLabel4 As System.Windows.Forms.Label
+    Friend WithEvents sucLabel3 As System.Windows.Forms.Label
+    Friend WithEvents sucLabel2 As System.Windows.Forms.Label
+    Friend WithEvents sucLabel1 As System.Windows.Forms.Label
+    Friend WithEvents geoTextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents geoTextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents geoLabel2 As System.Windows.Forms.Label
+    Friend WithEvents geoLabel1 As System.Windows.Forms.Label
+    Friend WithEvents geoTextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents geoLabel3 As System.Windows.Forms.Label
+    Friend WithEvents geoTextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents geoLabel4 As System.Windows.Forms.Label
+    Friend WithEvents geoTextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents geoLabel5 As System.Windows.Forms.Label
+    Friend WithEvents geoTextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents geoLabel6 As System.Windows.Forms.Label
+    Friend WithEvents geoTextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents geoLabel7 As System.Windows.Forms.Label
+    Friend WithEvents geoTextBox8 As System.Windows.Forms.TextBox
+    Friend WithEvents geoLabel8 As System.Windows.Forms.Label
+    Friend WithEvents mon1TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents mon1Label2 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,6 @@
+Partial Class DsInfLibroDiario
+    Partial Class DetalleDataTable
+
+    End Class
+
+End Class
