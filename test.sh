@@ -1,0 +1,17 @@
+#!/usr/bin/env bash
+# Builds the solution and runs every test (under Xvfb when there is no display),
+# then prints the runner's totals as one closing line.
+set -uo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build Contabilidad.sln -nologo -v q || exit 1
+run=(dotnet test Contabilidad.sln --no-build -nologo)
+if [ -z "${DISPLAY:-}" ] && command -v xvfb-run >/dev/null; then run=(xvfb-run -a "${run[@]}"); fi
+log=$(mktemp)
+"${run[@]}" 2>&1 | tee "$log"
+rc=${PIPESTATUS[0]}
+passed=$(grep -oE 'Passed: +[0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
+failed=$(grep -oE 'Failed: +[0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
+rm -f "$log"
+echo "tests: ${passed:-0} passed, ${failed:-0} failed"
+exit $rc
