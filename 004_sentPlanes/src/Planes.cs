@@ -123,11 +123,25 @@ namespace sentPlanes
 
         }
 
+        /// <summary>
+        /// Updates a model line without touching its link: the stored chart account is read and
+        /// passed on, so a linked line stays linked and an unlinked one stays NULL.
+        /// </summary>
+        public bool Modificar(long codcuenta, int codmodelo, string numplancuentamod, string desplancuentamod, int asentablemod, int nivelcuentamod, long subcuentamod, int usugra, string Descripcion_Sub_Cuenta)
+        {
+            cnn = ser.Abrir();
+            cmd = new SqlCommand("SELECT CODPLANCUENTA FROM PLANES WHERE CODPLANCUENTAMOD = @clave", cnn);
+            cmd.Parameters.AddWithValue("@clave", codcuenta);
+            object enlace = cmd.ExecuteScalar();
+            cnn.Close();
+            ser.Cerrar(ref cnn);
+            return Modificar(codcuenta, codmodelo, numplancuentamod, desplancuentamod, asentablemod, nivelcuentamod, subcuentamod, usugra, enlace == null || enlace is DBNull ? "" : Conversions.ToString(enlace), "", Descripcion_Sub_Cuenta);
+        }
+
         public bool Modificar(long codcuenta, int codmodelo, string numplancuentamod, string desplancuentamod, int asentablemod, int nivelcuentamod, long subcuentamod, int usugra, string codplancuenta, string numplancuenta, string Descripcion_Sub_Cuenta = "#LINEA")
         {
 
-            // An empty link becomes the literal text "NULL", passed as a string parameter rather
-            // than as a database null.
+            // An empty link is marked "NULL" and sent below as a database null.
             if (string.IsNullOrEmpty(codplancuenta))
                 codplancuenta = "NULL";
 
@@ -164,10 +178,10 @@ namespace sentPlanes
                 // off with RTRIM when reading.
                 cmd.Parameters.AddWithValue("@numplancuentamod", numplancuentamod + " ");
                 cmd.Parameters.AddWithValue("@desplancuentamod", desplancuentamod + " ");
-                cmd.Parameters.AddWithValue("@codplancuenta", codplancuenta + " ");
+                cmd.Parameters.AddWithValue("@codplancuenta", codplancuenta == "NULL" ? (object)DBNull.Value : codplancuenta + " ");
                 // Padded differently from @codplancuenta, so the subquery compares " X " against
                 // PLANCUENTAS; a match depends on the column's comparison rules for spaces.
-                cmd.Parameters.AddWithValue("@codplancuentasub", " " + codplancuenta + " ");
+                cmd.Parameters.AddWithValue("@codplancuentasub", codplancuenta == "NULL" ? (object)DBNull.Value : " " + codplancuenta + " ");
                 cmd.Parameters.AddWithValue("@dessubcuentamod", Descripcion_Sub_Cuenta ?? "");
                 cmd.ExecuteNonQuery();
 

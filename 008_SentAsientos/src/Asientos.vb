@@ -368,6 +368,23 @@ Public Class Asientos
         Return resultado
     End Function
 
+    ''' <summary>
+    ''' The entries form's modification: the same job as Modificar, called with GrabarAsiento's
+    ''' arguments and detail columns (CodCuenta instead of CODPLANCUENTA). Closing, generated and
+    ''' historic marks and NUMASIENTO are not changed by a modification, and Modificar archives the
+    ''' old entry with ELIMINADO 2 itself, so those arguments are not used.
+    ''' </summary>
+    Public Function ModificarAsiento(codigo_asiento As Long, codigo_moneda As Long, codigo_usuario As Long, codigo_centro As Long,
+                                     codigo_sucursal As Long, numero_asiento As Long, codigo_empresa As Long, fecha_asiento As Date,
+                                     cotizacion1 As Decimal, cotizacion2 As Decimal, marca_cierre As Integer, generado As Integer,
+                                     historico As Integer, eliminado As Integer, detalles As DataTable) As Boolean
+        Dim detalle As DataTable = detalles.Copy()
+        detalle.Columns("CodCuenta").ColumnName = "CODPLANCUENTA"
+        Return Modificar(codigo_asiento, numero_asiento, fecha_asiento.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture), codigo_centro, codigo_moneda,
+                         cotizacion1.ToString(System.Globalization.CultureInfo.InvariantCulture),
+                         cotizacion2.ToString(System.Globalization.CultureInfo.InvariantCulture), detalle, codigo_sucursal, codigo_usuario, codigo_empresa)
+    End Function
+
     Public Function Eliminar(ByVal codigo As Long,
                              ByVal numero As String,
                              ByVal fechaAsiento As String,

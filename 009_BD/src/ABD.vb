@@ -19,6 +19,11 @@ Public Class ABD
         Return cnn
     End Function
 
+    Public Sub Abrir(ByRef cnn As SqlConnection)
+        Leer()
+        If cnn.State = ConnectionState.Closed Then cnn.ConnectionString = Conect : cnn.Open()
+    End Sub
+
     Public Sub Cerrar(ByRef cnn As SqlConnection)
         cnn.Close()
     End Sub

@@ -368,6 +368,8 @@ Partial Public Class Hechauka
 
             da = New SqlDataAdapter(cmd)
             da.Fill(dt)
+            ' The 211 export reads the installment count as CANTCUOTAS.
+            dt.Columns("CUOTAS").ColumnName = "CANTCUOTAS"
 
             cnn.Close()
         Catch ex As Exception

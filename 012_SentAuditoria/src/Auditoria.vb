@@ -66,11 +66,12 @@ Public Class Auditoria
     Public Sub InsertarMovimiento(ByVal movimiento As String, ByVal sucursal As String, ByVal comprobante As String, ByVal numero As String, ByVal moneda As String, _
                                   ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal fechaMovimiento As String, ByVal fechaProceso As String, _
                                   ByVal observacion As String, ByVal importe As String, ByVal detalle As String, ByVal insertar As Byte, ByVal modificar As Byte, _
-                                  ByVal eliminar As Byte, ByVal codUsuario As Long, ByVal codEmpresa As Long)
+                                  ByVal eliminar As Byte, ByVal codUsuario As Long, ByVal codEmpresa As Long, Optional ByVal cmdLlamador As SqlCommand = Nothing)
+        ' cmdLlamador, when given, writes the row inside the caller's open transaction.
         Dim cmd As New SqlCommand
         Dim sqlc As New SqlConnection
         Dim ser As New BD.ABD
-        sqlc = ser.Abrir()
+        If cmdLlamador Is Nothing Then sqlc = ser.Abrir()
 
         usuario = funcion.Descripcion_Tabla("DESUSUARIO", "USUARIO", "CODUSUARIO", codUsuario, codEmpresa)
         Dim cuenta As String = funcion.Descripcion_Tabla("NIVELCUENTA", "USUARIO", "CODUSUARIO", codUsuario, codEmpresa)
@@ -84,7 +85,11 @@ Public Class Auditoria
 
         sql = ""
         Me.sql = "DECLARE @CODIGO AS NUMERIC(25) SET @CODIGO = (SELECT ISNULL(MAX(CODIGO), 0) + 1 FROM AUDITORIAMOVIMIENTOS) INSERT INTO AUDITORIAMOVIMIENTOS(CODIGO, EMPRESA, MOVIMIENTO, SUCURSAL, COMPROBANTE, NUMERO, MONEDA, COTIZACION1, COTIZACION2, FECHAMOVIMIENTO, FECHAPROCESO, OBSERVACION, IMPORTE, DETALLE, USUARIO, NIVEL, INSERTAR, MODIFICAR, ELIMINAR) VALUES(@CODIGO, " & codEmpresa & ", @MOVIMIENTO, @SUCURSAL, @COMPROBANTE, @NUMERO, @MONEDA, @COTIZACION1, @COTIZACION2, @FECHAMOVIMIENTO, @FECHAPROCESO, @OBSERVACION, @IMPORTE, @DETALLE, @USUARIO, @NIVEL, " & insertar & ", " & modificar & ", " & eliminar & ")"
-        cmd = New SqlCommand(sql, sqlc)
+        If cmdLlamador Is Nothing Then
+            cmd = New SqlCommand(sql, sqlc)
+        Else
+            cmd = cmdLlamador : cmd.CommandText = sql : cmd.Parameters.Clear()
+        End If
         cmd.Parameters.AddWithValue("@MOVIMIENTO", If(movimiento, ""))
         cmd.Parameters.AddWithValue("@SUCURSAL", If(sucursal, ""))
         cmd.Parameters.AddWithValue("@COMPROBANTE", If(comprobante, ""))
@@ -99,7 +104,12 @@ Public Class Auditoria
         cmd.Parameters.AddWithValue("@DETALLE", If(detalle, ""))
         cmd.Parameters.AddWithValue("@USUARIO", If(usuario, ""))
         cmd.Parameters.AddWithValue("@NIVEL", If(nivel, ""))
-        dr = cmd.ExecuteReader
+        If cmdLlamador Is Nothing Then
+            dr = cmd.ExecuteReader
+        Else
+            cmd.ExecuteNonQuery()
+            cmd.Parameters.Clear()
+        End If
     End Sub
 #End Region
 

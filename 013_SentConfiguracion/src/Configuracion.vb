@@ -354,6 +354,28 @@ Public Class Configuracion
     End Function
 
     ''' <summary>
+    ''' The company wizard's Insertar: the same arguments without Producto4 and Producto5, which
+    ''' are stored as NULL.
+    ''' </summary>
+    Public Function Insertar(ByVal codConfiguracion As Long, _
+    ByVal codigo_usuario As Integer, ByVal codigo_empresa As Long, ByVal canDecimalesImporte As String, ByVal canDecimalesCantidad As String, _
+    ByVal Moneda1 As String, ByVal Moneda2 As String, ByVal Producto1 As String, ByVal Producto2 As String, _
+    ByVal Producto3 As String, ByVal CalcIva As String, _
+    ByVal CalcDesc As String, ByVal PorcenDesc As String, ByVal ConCostopp As String, ByVal Costuc As String, _
+    ByVal Color1 As String, ByVal Color2 As String, ByVal Color3 As String, ByVal Color4 As String, ByVal Color5 As String, _
+    ByVal Color6 As String, ByVal Color7 As String, ByVal Color8 As String, ByVal Color9 As String, ByVal Color10 As String, _
+    ByVal Tamano1 As String, ByVal Tamano2 As String, ByVal Tamano3 As String, ByVal Tamano4 As String, ByVal Tamano5 As String, ByVal Tamano6 As String, ByVal FormatoFecha As String, _
+    ByVal ConCompras As String, ByVal ConVentas As String, ByVal ConCaja As String, ByVal ConCobros As String, ByVal ConPagos As String, ByVal ConBancos As String, _
+    ByVal ConDevo As String, ByVal ConTransfer As String, ByVal ConAjuste As String, ByVal ConTarje As String, ByVal ConDebito As String, ByVal ConCredito As String, _
+    ByVal ConRetenPro As String, ByVal ConRetenCli As String, ByVal CueDifCamPago As String, ByVal CueDifCamCobro As String) As Long
+        Return Insertar(codConfiguracion, codigo_usuario, codigo_empresa, canDecimalesImporte, canDecimalesCantidad, Moneda1, Moneda2, Producto1, Producto2, _
+            Producto3, "", "", CalcIva, CalcDesc, PorcenDesc, ConCostopp, Costuc, Color1, Color2, Color3, Color4, Color5, _
+            Color6, Color7, Color8, Color9, Color10, Tamano1, Tamano2, Tamano3, Tamano4, Tamano5, Tamano6, FormatoFecha, _
+            ConCompras, ConVentas, ConCaja, ConCobros, ConPagos, ConBancos, ConDevo, ConTransfer, ConAjuste, ConTarje, ConDebito, ConCredito, _
+            ConRetenPro, ConRetenCli, CueDifCamPago, CueDifCamCobro)
+    End Function
+
+    ''' <summary>
     ''' Deletes by configuration code after trimming it. Returns True even when no row matched;
     ''' returns False only when the command throws.
     ''' </summary>

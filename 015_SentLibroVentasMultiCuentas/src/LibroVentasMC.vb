@@ -1129,6 +1129,53 @@ NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "
         End Try
         Return True
     End Function
+    ''' <summary>
+    ''' The sales-book form's InsertarMIVA and ModificarMC: the first 28 arguments of the full
+    ''' versions and the discount total last. The fields that form does not hold get the values
+    ''' DsRecorrerDescripcionMCV shows for an empty column, and the discount is written to
+    ''' CONVENTAS.DESCUENTO once the voucher is saved.
+    ''' </summary>
+    Public Function InsertarMIVA(ByVal CodVentas As Long, ByVal codUsuario As Long, ByVal codEmpresa As Long, ByVal codComprobante As String, _
+                             ByVal codSucursal As String, ByVal codMoneda As String, ByVal codCliente As String, _
+                             ByVal cuentaH As String, ByVal cuentaD As String, ByVal numComprobante As String, _
+                             ByVal fecComprobante As String, ByVal tipoIva As String, ByVal importeExenta As String, ByVal importeRetencion As String, _
+                             ByVal importeGrabada As String, ByVal importeIva As String, ByVal Cotizacion1 As String, ByVal Cotizacion2 As String, ByVal importeBaseImpo As String, _
+                             ByVal codCentro As Long, ByVal DesdeTicket As String, ByVal HastaTicket As String, ByVal Anulado As Integer, ByVal Comentario_Debe As String, ByVal Comentario_Haber As String, _
+                             ByVal Generar As Integer, ByVal detalle_tabla_iva As DataTable, ByVal detalle_multicuentas As DataTable, ByVal descuento As String) As String()
+        Dim codigo() As String = InsertarMIVA(CodVentas, codUsuario, codEmpresa, codComprobante, codSucursal, codMoneda, codCliente, cuentaH, cuentaD, numComprobante, _
+                             fecComprobante, tipoIva, importeExenta, importeRetencion, importeGrabada, importeIva, Cotizacion1, Cotizacion2, importeBaseImpo, _
+                             codCentro, DesdeTicket, HastaTicket, Anulado, Comentario_Debe, Comentario_Haber, Generar, detalle_tabla_iva, detalle_multicuentas, _
+                             0, 1, 10, 1, 0, "NULL", 0, "NULL", "NULL", "NULL", "NULL", "", "")
+        If Val(codigo(0)) > 0 Then GrabarDescuento(codigo(0), descuento)
+        Return codigo
+    End Function
+    Public Function ModificarMC(ByVal Codigo_de_Ventas As Long, ByVal codUsuario As Long, ByVal codEmpresa As Long, ByVal codComprobante As String, _
+                             ByVal codSucursal As String, ByVal codMoneda As String, ByVal codCliente As String, _
+                             ByVal cuentaH As String, ByVal cuentaD As String, ByVal numComprobante As String, _
+                             ByVal fecComprobante As String, ByVal tipoIva As String, ByVal importeExenta As String, ByVal importeRetencion As String, _
+                             ByVal importeGrabada As String, ByVal importeIva As String, ByVal Cotizacion1 As String, _
+                             ByVal Cotizacion2 As String, ByVal importeBaseImpo As String, ByVal codCentro As Long, _
+                             ByVal DesdeTicket As String, ByVal HastaTicket As String, ByVal Anulado As Integer, _
+                             ByVal Comentario_Debe As String, ByVal Comentario_Haber As String, ByVal Generar As Integer, _
+                             ByVal detalle_tabla_iva As DataTable, ByVal detalle_Multicuenta As DataTable, ByVal descuento As String) As Boolean
+        If Not ModificarMC(Codigo_de_Ventas, codUsuario, codEmpresa, codComprobante, codSucursal, codMoneda, codCliente, cuentaH, cuentaD, numComprobante, _
+                             fecComprobante, tipoIva, importeExenta, importeRetencion, importeGrabada, importeIva, Cotizacion1, Cotizacion2, importeBaseImpo, _
+                             codCentro, DesdeTicket, HastaTicket, Anulado, Comentario_Debe, Comentario_Haber, Generar, detalle_tabla_iva, detalle_Multicuenta, _
+                             0, 1, 10, 1, 0, "NULL", 0, "NULL", "NULL", "NULL", "NULL", "", "") Then Return False
+        GrabarDescuento(Codigo_de_Ventas, descuento)
+        Return True
+    End Function
+    Private Sub GrabarDescuento(ByVal CodVentas As String, ByVal descuento As String)
+        cnn = ser.Abrir()
+        Try
+            cmd = New SqlClient.SqlCommand("UPDATE CONVENTAS SET DESCUENTO = @Descuento WHERE CODCONVENTAS = @CodVentas", cnn)
+            AgregarTexto(cmd, "@Descuento", Reemplazar(descuento, ",", "."))
+            AgregarTexto(cmd, "@CodVentas", CodVentas)
+            cmd.ExecuteNonQuery()
+        Finally
+            cnn.Close()
+        End Try
+    End Sub
     Public Function drDetalle(ByVal codigo_de_busqueda As Long, ByVal Codigo_Empresa As Long) As SqlClient.SqlDataReader
         ser = New ABD
         cnn = ser.Abrir()
@@ -1150,4 +1197,27 @@ NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "
     Private Shared Sub AgregarTexto(ByVal comando As SqlClient.SqlCommand, ByVal nombre As String, ByVal valor As String)
         comando.Parameters.AddWithValue(nombre, If(valor, ""))
     End Sub
+    ''' <summary>
+    ''' The VAT lines (MagicIVA) of one sale of the company, with their rate, coefficient and
+    ''' amount.
+    ''' </summary>
+    Public Function DsRecorrerDescripcionCMIVA(ByVal Codigo_ConVentas As Object, ByVal codigo_empresa As Long) As DataSet
+        cnn = ser.Abrir()
+        sql = " SELECT MagicIVA.codmagiciva, MagicIVA.codiva, RTRIM(IVA.NUMIVA) AS NUMIVA, RTRIM(IVA.DESIVA) AS DESIVA, IVA.PORCENTAJEIVA, " +
+              " IVA.COHEFICIENTE, MagicIVA.importe, MagicIVA.codconventas, MagicIVA.IMPUESTO " +
+              " FROM MagicIVA, IVA, CONVENTAS " +
+              " WHERE MagicIVA.codiva = IVA.CODIVA AND MagicIVA.CODCONVENTAS = CONVENTAS.CODCONVENTAS " +
+              " AND MagicIVA.CODCONVENTAS = @CODCONVENTAS AND CONVENTAS.CODEMPRESA = @CODEMPRESA "
+        Try
+            cmd = New SqlClient.SqlCommand(sql, cnn)
+            cmd.Parameters.AddWithValue("@CODCONVENTAS", Codigo_ConVentas)
+            cmd.Parameters.AddWithValue("@CODEMPRESA", codigo_empresa)
+            da = New SqlClient.SqlDataAdapter(cmd)
+            ds = New DataSet
+            da.Fill(ds)
+        Finally
+            cnn.Close()
+        End Try
+        Return ds
+    End Function
 End Class

@@ -132,7 +132,7 @@ namespace SentSucursal
             return Resul;
         }
 
-        public bool Eliminar(long codigo, string numcodigo, string descripcion, long codUsuario, long codEmpresa)
+        public bool Eliminar(long codigo, string numcodigo = "", string descripcion = "", long codUsuario = 0, long codEmpresa = 0)
         {
             bool Resul = false;
             ser.Abrir(ref sqlc);
@@ -224,6 +224,37 @@ namespace SentSucursal
                 ser.Cerrar(ref sqlc);
             }
             return this.dtDescripcion;
+        }
+
+        /// <summary>
+        /// The branch of the given company as a DataSet (table "Table"), with the zone number
+        /// NUMZONA besides CODZONA and DESZONA.
+        /// </summary>
+        public DataSet DsRecorrerDescripcion(long codigo, long codEmpresa)
+        {
+            ser.Abrir(ref sqlc);
+            sql = "SELECT RTRIM(S.NUMSUCURSAL) AS NUMSUCURSAL, RTRIM(S.DESSUCURSAL) AS DESSUCURSAL, ISNULL(S.CODZONA,0) AS CODZONA, ISNULL(RTRIM(Z.NUMZONA),' ') AS NUMZONA, ISNULL(RTRIM(Z.DESZONA),' ') AS DESZONA, RTRIM(S.DIRECCION) AS DIRECCION, RTRIM(S.TELEFONO) AS TELEFONO FROM SUCURSAL S LEFT OUTER JOIN ZONA Z ON S.CODZONA = Z.CODZONA WHERE S.CODSUCURSAL = @CODSUCURSAL AND S.CODEMPRESA = @CODEMPRESA";
+            ds = new DataSet();
+            try
+            {
+                cmd.Connection = sqlc;
+                cmd.CommandText = sql;
+                cmd.Parameters.Clear();
+                cmd.Parameters.AddWithValue("@CODSUCURSAL", codigo);
+                cmd.Parameters.AddWithValue("@CODEMPRESA", codEmpresa);
+                da = new SqlDataAdapter(cmd);
+                da.Fill(ds);
+            }
+            catch (Exception ex)
+            {
+                Interaction.MsgBox(ex.ToString(), MsgBoxStyle.OkOnly);
+            }
+            finally
+            {
+                cmd.Parameters.Clear();
+                ser.Cerrar(ref sqlc);
+            }
+            return ds;
         }
 
         public DataTable Zona(long codEmpresa)

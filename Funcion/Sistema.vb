@@ -1,0 +1,5 @@
+Public Class Sistema
+    Public Shared Function AppPath(Optional ByVal barra As Boolean = False) As String
+        Throw New NotImplementedException
+    End Function
+End Class
