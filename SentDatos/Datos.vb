@@ -79,14 +79,30 @@ Namespace SentDatos
         ''' </summary>
         Function Grabar(ByVal sql As String, ByVal parametros() As SqlParameter, ByVal tabla As String, ByVal numCodigo As String, _
                         ByVal descripcion As String, ByVal accion As Integer, ByVal codUsuario As Long, ByVal codEmpresa As Long) As Object
+            Return Grabar({New KeyValuePair(Of String, SqlParameter())(sql, parametros)}, tabla, numCodigo, descripcion, accion, codUsuario, codEmpresa)
+        End Function
+
+        ''' <summary>
+        ''' The same for several batches (SQL text and its parameters), run in order in one
+        ''' transaction; the value returned is the first batch's.
+        ''' </summary>
+        Function Grabar(ByVal lote As IEnumerable(Of KeyValuePair(Of String, SqlParameter())), ByVal tabla As String, ByVal numCodigo As String, _
+                        ByVal descripcion As String, ByVal accion As Integer, ByVal codUsuario As Long, ByVal codEmpresa As Long) As Object
             Dim ser As New BD.ABD
             Dim cnn As SqlConnection = ser.Abrir()
             Dim trans As SqlTransaction = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "Grabar" & tabla)
-            Dim cmd As New SqlCommand(sql, cnn, trans)
+            Dim cmd As New SqlCommand("", cnn, trans)
             Try
-                cmd.Parameters.AddRange(parametros)
-                Dim resultado As Object = cmd.ExecuteScalar()
-                cmd.Parameters.Clear()
+                Dim resultado As Object = Nothing
+                Dim primero As Boolean = True
+                For Each sentencia As KeyValuePair(Of String, SqlParameter()) In lote
+                    cmd.CommandText = sentencia.Key
+                    cmd.Parameters.AddRange(sentencia.Value)
+                    Dim valor As Object = cmd.ExecuteScalar()
+                    If primero Then resultado = valor
+                    primero = False
+                    cmd.Parameters.Clear()
+                Next
                 If tabla IsNot Nothing Then
                     Dim auditoria As New SentAuditoria.Auditoria
                     auditoria.InsertarTabla(tabla, If(numCodigo, ""), If(descripcion, ""), If(accion = 1, 1, 0), If(accion = 2, 1, 0), _

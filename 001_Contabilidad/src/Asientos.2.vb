@@ -43,7 +43,7 @@ Partial Public Class Asientos
         Me.Label4 = New System.Windows.Forms.Label
         Me.Label6 = New System.Windows.Forms.Label
         Me.Label8 = New System.Windows.Forms.Label
-        Me.TxtConta1 = New TxtConta.TxtConta
+        Me.TxtConta1 = New TextConta.TxtConta
         Me.Label9 = New System.Windows.Forms.Label
         Me.Label10 = New System.Windows.Forms.Label
         Me.TxtMoneda3 = New TxtMoneda.TxtMoneda(Me.components)

@@ -4,7 +4,7 @@ Partial Class Asientos
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents Label8 As System.Windows.Forms.Label
-    Friend WithEvents TxtConta1 As TxtConta.TxtConta
+    Friend WithEvents TxtConta1 As TextConta.TxtConta
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents TxtMoneda3 As TxtMoneda.TxtMoneda

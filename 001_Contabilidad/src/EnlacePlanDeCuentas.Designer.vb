@@ -12,7 +12,7 @@ Partial Class EnlacePlanDeCuentas
         End If
         MyBase.Dispose(disposing)
     End Sub
-    Friend WithEvents TxtConta2 As TxtConta.TxtConta
+    Friend WithEvents TxtConta2 As TextConta.TxtConta
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents comboModelo2 As System.Windows.Forms.ComboBox
     Friend WithEvents Label9 As System.Windows.Forms.Label
@@ -72,8 +72,8 @@ Partial Class EnlacePlanDeCuentas
         Me.ColorPicker1 = New LaMarvin.Windows.Forms.ColorPicker
         Me.Tool = New System.Windows.Forms.ToolTip(Me.components)
         Me.cmdReporte = New System.Windows.Forms.Button
-        Me.TxtConta1 = New TxtConta.TxtConta
-        Me.TxtConta2 = New TxtConta.TxtConta
+        Me.TxtConta1 = New TextConta.TxtConta
+        Me.TxtConta2 = New TextConta.TxtConta
         Me.Label8 = New System.Windows.Forms.Label
         Me.comboModelo2 = New System.Windows.Forms.ComboBox
         Me.Label9 = New System.Windows.Forms.Label
@@ -633,7 +633,7 @@ Partial Class EnlacePlanDeCuentas
     Friend WithEvents BottomRightColor As LaMarvin.Windows.Forms.ColorPicker
     Friend WithEvents ColorPicker1 As LaMarvin.Windows.Forms.ColorPicker
     Friend WithEvents Tool As System.Windows.Forms.ToolTip
-    Friend WithEvents TxtConta1 As TxtConta.TxtConta
+    Friend WithEvents TxtConta1 As TextConta.TxtConta
     Friend WithEvents cmdReporte As System.Windows.Forms.Button
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
 End Class

@@ -65,7 +65,7 @@ Partial Class Hechauka211NuevaVersion
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Hechauka211))
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Hechauka211NuevaVersion))
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.GroupBox3 = New System.Windows.Forms.GroupBox
         Me.TxtMoneda9 = New TxtMoneda.TxtMoneda(Me.components)

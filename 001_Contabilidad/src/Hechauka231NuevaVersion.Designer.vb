@@ -60,7 +60,7 @@ Partial Class Hechauka231NuevaVersion
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Hechauka231))
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Hechauka231NuevaVersion))
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.GroupBox3 = New System.Windows.Forms.GroupBox()
         Me.TxtMoneda9 = New TxtMoneda.TxtMoneda(Me.components)

@@ -9,7 +9,7 @@ Partial Public Class Informes
     ''' are shown in MonInforme, converted either with FactorCambio or with each sale's own rate.
     ''' </summary>
     Public Function InfSubDiarioVenta(ByVal Direccion As String, ByVal EmpCodigo As Long, ByVal EmpDescripcion As String, ByVal SucCodigo As Long, ByVal SucDescripcion As String, ByVal Criterio As Int16, ByVal Desde_Numero As Long, ByVal Hasta_Numero As Long, ByVal Desde_Fecha_Grabacion As String, ByVal Hasta_Fecha_Grabacion As String, ByVal Desde_Fecha_Comprobante As String, ByVal Hasta_Fecha_Comprobante As String, ByVal Codigo_De_Cliente As Long, ByVal Nulo As Integer, ByVal Ordenar As Integer, ByVal Desde_Centro_De_Costos As Long, ByVal Hasta_Centro_De_Costos As Long, ByVal Desde_Sucursal As Long, ByVal Hasta_Sucursal As Long, ByVal Tamano_Titulo As String, Optional ByVal FactorCambio As Integer = 0, Optional ByVal MonInforme As Integer = 1, Optional ByVal MonPrincipal As Integer = 0, Optional ByVal MonSecundaria As Integer = 0, Optional ByVal Redondeo As Integer = 0) As DataSet
-        Dim LibVentas As New SentLibroVentas.LibroVenta
+        Dim LibVentas As New SentLibroVentasMultiCuentas.LibroVentasMC
         Dim Funcion As New Funcion.Funcion
         Dim TempDataSet As DataSet
         Try

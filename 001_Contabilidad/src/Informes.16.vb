@@ -12,7 +12,7 @@ Partial Public Class Informes
                                Optional ByVal FactorCambio As Integer = 0, _
                                Optional ByVal MonInforme As Integer = 1, Optional ByVal MonPrincipal As Integer = 0, Optional ByVal MonSecundaria As Integer = 0) As DataSet
 
-        Dim LibroCompra As SentLibroCompra.LibroCompra = New SentLibroCompra.LibroCompra
+        Dim LibroCompra As SentLibroComprasMultiCuentas.LibroComprasMultiCuentas = New SentLibroComprasMultiCuentas.LibroComprasMultiCuentas
         Dim Funcion As New Funcion.Funcion
         Dim ds_Impuestos As DataSet
         Dim Fila_Datos As DataRow

@@ -13,7 +13,7 @@ Partial Public Class Informes
     ''' summary for each month. It then adds one Cabecera row and returns the class-level ds.
     ''' </summary>
     Function InfLibroCompra2MIVA(ByVal Direccion As String, ByVal EmpCodigo As Long, ByVal EmpDescripcion As String, ByVal SucCodigo As Long, ByVal SucDescripcion As String, ByVal Fecha_Desde As String, ByVal Fecha_Hasta As String, ByVal Nulo As Integer, ByVal Libro As String, ByVal Folio As String, ByVal NumeroDePagina As Boolean, ByVal Filtro_No_Generar As Integer, ByVal Mostrar_Marca_No_Generar As Boolean, ByVal Desde_Centro_De_Costos As Long, ByVal Hasta_Centro_De_Costos As Long, ByVal Desde_Sucursal As Long, ByVal Hasta_Sucursal As Long, ByVal Tamano_Titulo As String, Optional ByVal FactorCambio As Integer = 0, Optional ByVal MonInforme As Integer = 1, Optional ByVal MonPrincipal As Integer = 0, Optional ByVal MonSecundaria As Integer = 0) As DataSet
-        Dim CLibroCompra As New SentLibroCompra.LibroCompra
+        Dim CLibroCompra As New SentLibroComprasMultiCuentas.LibroComprasMultiCuentas
         Dim objFunciones As New Funcion.Funcion
         Dim DsMIVA As DataSet 'declaro un DataSet para el MIVA
         Dim MIVA5, MIVA10 As Decimal

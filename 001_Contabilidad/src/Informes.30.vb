@@ -23,7 +23,7 @@ Partial Public Class Informes
 
         ' The method fills Detalle with one row per sales voucher in the range, adds one Cabecera
         ' row, and returns the layout DataSet read from Direccion.
-        Dim p As New SentLibroVentas.LibroVenta
+        Dim p As New SentLibroVentasMultiCuentas.LibroVentasMC
         Dim f As New Funcion.Funcion
         Dim CodMoneda As Long
         Dim dato As DataSet

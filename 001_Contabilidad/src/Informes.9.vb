@@ -34,7 +34,7 @@ Partial Public Class Informes
                                            Optional ByVal MonSecundaria As Integer = 0, _
                                            Optional ByVal Redondeo As Integer = 0) As DataSet
 
-        Dim Configuración As SentLibroCompra.LibroCompra = New SentLibroCompra.LibroCompra
+        Dim Configuración As SentLibroComprasMultiCuentas.LibroComprasMultiCuentas = New SentLibroComprasMultiCuentas.LibroComprasMultiCuentas
         Dim Func As New Funcion.Funcion
 
         Try

@@ -5,7 +5,7 @@ Partial Class LibroCompra
 	Friend WithEvents Label4 As System.Windows.Forms.Label
 	Friend WithEvents Label6 As System.Windows.Forms.Label
 	Friend WithEvents Label8 As System.Windows.Forms.Label
-	Friend WithEvents TxtConta1 As TxtConta.TxtConta
+	Friend WithEvents TxtConta1 As TextConta.TxtConta
 	Friend WithEvents Label9 As System.Windows.Forms.Label
 	Friend WithEvents Label10 As System.Windows.Forms.Label
 	Friend WithEvents TxtMoneda3 As TxtMoneda.TxtMoneda

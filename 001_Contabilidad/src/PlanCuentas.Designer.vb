@@ -35,7 +35,7 @@ Partial Class PlanCuentas
 	Friend WithEvents Label2 As System.Windows.Forms.Label
 	Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
 	Friend WithEvents Label3 As System.Windows.Forms.Label
-	Friend WithEvents TxtConta1 As TxtConta.TxtConta
+	Friend WithEvents TxtConta1 As TextConta.TxtConta
 	Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
 	Friend WithEvents cmdArchivo As System.Windows.Forms.Button
 	Friend WithEvents RichTextBox1 As System.Windows.Forms.RichTextBox
@@ -66,7 +66,7 @@ Partial Class PlanCuentas
         Me.Label2 = New System.Windows.Forms.Label
         Me.TextBox3 = New System.Windows.Forms.TextBox
         Me.Label3 = New System.Windows.Forms.Label
-        Me.TxtConta1 = New TxtConta.TxtConta
+        Me.TxtConta1 = New TextConta.TxtConta
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
         Me.RichTextBox1 = New System.Windows.Forms.RichTextBox
         Me.GroupBox1.SuspendLayout()

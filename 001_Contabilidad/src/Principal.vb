@@ -17,6 +17,10 @@ Module Principal
     Public CodBuscarCuenta As String
     Public NumBuscarCuenta As Long
     Public MesDeTrabajo As Integer
+    Public INICIOPERIODOFISCAL, FINPERIODOFISCAL As String
+    Public funcion As New Funcion.Funcion
+    Public Ver As VerInformes
+    Public reporte As CrystalDecisions.CrystalReports.Engine.ReportDocument
 
     ''' <summary>
     ''' This is the separator that Format is expected to write for decimals, so the split below
@@ -129,6 +133,8 @@ Module Principal
                     ' If there is no row, MesDeTrabajo keeps its previous value, which starts at
                     ' 0. If there are several rows, the last one wins.
                     MesDeTrabajo = dr.Item("MES")
+                    INICIOPERIODOFISCAL = dr.Item("INICIO")
+                    FINPERIODOFISCAL = dr.Item("FIN")
                 Loop
             Catch ex As Exception
 
@@ -194,6 +200,57 @@ Module Principal
                 End If
             End If
         Next
+    End Sub
+    ''' <summary>
+    ''' Shows a non-empty message in the given form's popup, as the forms' own Mensaje does.
+    ''' </summary>
+    Public Sub Mensaje(ByVal mensaje_a_desplegar As String, ByVal popup As WinPopup.WinPopup)
+        If mensaje_a_desplegar Is Nothing OrElse mensaje_a_desplegar.Trim.Length = 0 Then Exit Sub
+        popup.BringToFront()
+        With popup
+            .WinPopupAutoShow = True
+            .WinPopupTitulo = "ElriVo"
+            .WinPopupMensaje = mensaje_a_desplegar
+            .WinPopupGosthSpeed = 25
+            .WinPopupGosth = True
+            .WinPopupAutoHide = True
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Fonts and colours of the configuration for the direct children of elControl, and Escape
+    ''' to close the form from any of them, as the forms' own AsignarEventos does.
+    ''' </summary>
+    Public Sub AsignarEventos(ByVal elControl As Control)
+        Dim letra1, letra2, letra3 As Single
+        letra1 = TAMANO1 + 0.25
+        letra2 = TAMANO2 + 0.25
+        letra3 = TAMANO3 + 0.25
+        Dim control As Control
+        For Each control In elControl.Controls
+            AddHandler control.KeyPress, AddressOf Salir
+            If control.GetType().Name = "TextBox" Or control.GetType().Name = "RadioButton" Or control.GetType().Name = "TxtConta" Or control.GetType().Name = "ComboBox" Then
+                control.Font = New Drawing.Font("Microsoft Sans Serif", letra1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                control.ForeColor = Drawing.Color.FromArgb(funcion.ColorRed(CONCOLOR1), funcion.ColorGreen(CONCOLOR1), funcion.ColorBlue(CONCOLOR1))
+            End If
+            If control.GetType().Name = "Label" Or control.GetType().Name = "GroupBox" Then
+                control.Font = New Drawing.Font("Microsoft Sans Serif", letra2, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                control.ForeColor = Drawing.Color.FromArgb(funcion.ColorRed(CONCOLOR2), funcion.ColorGreen(CONCOLOR2), funcion.ColorBlue(CONCOLOR2))
+            End If
+            If control.GetType().Name = "CheckBox" Then
+                control.Font = New Drawing.Font("Microsoft Sans Serif", letra1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                control.ForeColor = Drawing.Color.FromArgb(funcion.ColorRed(CONCOLOR4), funcion.ColorGreen(CONCOLOR4), funcion.ColorBlue(CONCOLOR4))
+            End If
+            If control.GetType().Name = "Button" Then
+                control.Font = New Drawing.Font("Microsoft Sans Serif", letra3, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                control.ForeColor = Drawing.Color.FromArgb(funcion.ColorRed(CONCOLOR3), funcion.ColorGreen(CONCOLOR3), funcion.ColorBlue(CONCOLOR3))
+            End If
+        Next
+    End Sub
+
+    Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        ' 27 is Escape.
+        If Asc(e.KeyChar) = 27 Then CType(sender, Control).FindForm().Close()
     End Sub
     Function NumerosEnPalabras(ByVal Number As String, ByVal Moneda As String) As String
         Dim PalabrasEnDecimal As String, EnteroEnPalabras As String, DecimalEnPalabras As String

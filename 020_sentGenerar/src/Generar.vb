@@ -13,8 +13,8 @@ Partial Public Class Generar
     Dim sentFuncion As New Funcion.Funcion
     Dim sentFuncion2 As New Funcion.Cadenas
     Dim sentAsientos As New SentAsientos.Asientos
-    Dim SentLibroCompra As New SentLibroCompra.LibroCompra
-    Dim SentLibroVenta As New SentLibroVentas.LibroVenta
+    Dim SentLibroCompra As New SentLibroComprasMultiCuentas.LibroComprasMultiCuentas
+    Dim SentLibroVenta As New SentLibroVentasMultiCuentas.LibroVentasMC
 
     Dim detAsiento, detAsiento2, detAsiento3 As DataTable
     Dim CanAsientos As Long

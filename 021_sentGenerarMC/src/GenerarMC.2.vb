@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-Imports sentFuncion
+Imports Funcion.Funcion
 Imports sentAsientos
 Imports sentLibroVentas
 Imports sentLibroCompra
@@ -879,7 +879,7 @@ Partial Public Class GenerarMC
 
                 CrearDataTable(c1, False, 0, 0, 0, 0, 0)
 
-                Dim numNuevoAsiento As Long = NuevoAsiento(EmpCodigo)
+                Dim numNuevoAsiento As Long = sentAsientos.NuevoAsiento(EmpCodigo)
 
                 ' ImporteDebe and ImporteHaber hold the entry's two rates; CDec parses them below
                 ' with the current culture.
@@ -893,7 +893,7 @@ Partial Public Class GenerarMC
                 ImporteHaber.Replace(",", ".")
 
                 'Funcion Para Generar Asientos
-                Resultado = GrabarAsiento(ArrayCodMoneda(c1),
+                Resultado = sentAsientos.GrabarAsiento(ArrayCodMoneda(c1),
                                              UsuCodigo,
                                              CLng(detAsiento3.Rows(c1 - 1).Item("Centro")),
                                              SucCodigo,

@@ -1,4 +1,5 @@
 Imports Funcion
+Imports Funcion.Cadenas
 Imports BD
 Imports System.Data.SqlClient
 Imports sentAsientos

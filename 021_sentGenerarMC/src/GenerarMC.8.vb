@@ -1,5 +1,5 @@
 Imports BD.ABD
-Imports Funcion.sentFuncion
+Imports Funcion.Funcion
 Imports SentAsientos.sentAsientos
 Imports SentLibroCompra.sentLibroCompras
 Imports SentLibroVentas.SentLibroVenta
@@ -231,7 +231,7 @@ Partial Public Class GenerarMC
                                 MakeDataSet3(DR2("CODCONVENTAS"), CanAsientos, DR2("CODMONEDA"), DR2("COTIZACION1"), DR2("COTIZACION2"), CentroCosto, "01/01/9999")
                             End If
                             'BUSCO EL DETALLE
-                            DSR = DsRecorrerDescripcionMIVAMC("", DR2("CODCONVENTAS"))
+                            DSR = SentLibroVenta.DsRecorrerDescripcionMIVAMC("", DR2("CODCONVENTAS"))
                             'INSERTO EL DETALLE 
                             Dim i As Decimal = 0
                             Dim j As Decimal = 0
@@ -408,7 +408,7 @@ Partial Public Class GenerarMC
                                     MakeDataSet3(DR2("CODCONVENTAS"), CanAsientos, DR2("CODMONEDA"), DR2("COTIZACION1"), DR2("COTIZACION2"), CentroCosto, "01/01/9999")
                                 End If
                                 'BUSCO EL DETALLE
-                                DSR = DsRecorrerDescripcionMIVAMC("", DR2("CODCONVENTAS"))
+                                DSR = SentLibroVenta.DsRecorrerDescripcionMIVAMC("", DR2("CODCONVENTAS"))
                                 'INSERTO EL DETALLE 
                                 Dim i As Decimal = 0
                                 Dim j As Decimal = 0
@@ -693,7 +693,7 @@ Partial Public Class GenerarMC
 
                 CrearDataTable(Contador, False, 0, 0, 0, 0, 0)
 
-                CodigoDeAsiento = NuevoAsiento(EmpCodigo)
+                CodigoDeAsiento = sentAsientos.NuevoAsiento(EmpCodigo)
 
                 monto = arCotizacion1(Contador)
                 monto2 = arCotizacion2(Contador)
@@ -706,7 +706,7 @@ Partial Public Class GenerarMC
 
                 ' detAsiento3 rows start at index 0 while entry numbers start at 1, hence
                 ' Contador - 1.
-                CodAsiento = GrabarAsiento(mon_codigo(Contador), UsuCodigo, detAsiento3.Rows(Contador - 1)("Centro"), SucCodigo, CodigoDeAsiento, EmpCodigo, Fecha_Asiento, monto, monto2, 0, 1, 0, detAsiento2)(0)
+                CodAsiento = sentAsientos.GrabarAsiento(mon_codigo(Contador), UsuCodigo, detAsiento3.Rows(Contador - 1)("Centro"), SucCodigo, CodigoDeAsiento, EmpCodigo, Fecha_Asiento, monto, monto2, 0, 1, 0, detAsiento2)(0)
                 '---------------------------------------------------
                 If CodAsiento = 0 Then 'si no se genero el registro OC
                     trans.Rollback("GenerarAsientosLibroVentas")

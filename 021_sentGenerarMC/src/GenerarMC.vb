@@ -26,8 +26,8 @@ Partial Public Class GenerarMC
     Dim sentFuncion As New Funcion.Funcion
     Dim sentFuncion2 As New Funcion.Cadenas
     Dim sentAsientos As New SentAsientos.Asientos
-    Dim SentLibroCompra As New SentLibroCompra.LibroCompra
-    Dim SentLibroVenta As New SentLibroVentas.LibroVenta
+    Dim SentLibroCompra As New SentLibroComprasMultiCuentas.LibroComprasMultiCuentas
+    Dim SentLibroVenta As New SentLibroVentasMultiCuentas.LibroVentasMC
 
     Dim detAsiento As DataTable
     Dim detAsiento2 As DataTable

@@ -19,9 +19,9 @@ Partial Public Class Informes
         ' which this method fills.
         _dataSet.ReadXml(Direccion)
 
-        _connectionManager = New ConnectionManager
-        _detailAccess = New ConnectionManager
-        _accountAccess = New ConnectionManager
+        _connectionManager = New BD.ABD
+        _detailAccess = New BD.ABD
+        _accountAccess = New BD.ABD
         ' Each of the three nested readers has its own connection, because a SqlConnection without
         ' multiple active result sets allows only one open reader at a time, and the month,
         ' expense type and voucher readers stay open together.

@@ -20,7 +20,7 @@ Partial Public Class Informes
                            Optional ByVal MonInforme As Integer = 1, Optional ByVal MonPrincipal As Integer = 0,
                            Optional ByVal MonSecundaria As Integer = 0) As DataSet
 
-        Dim consult As New SentLibroCompra.LibroCompra
+        Dim consult As New SentLibroComprasMultiCuentas.LibroComprasMultiCuentas
         Dim func As New Funcion.Funcion
         Dim dsiva As DataSet
         Try
@@ -42,9 +42,9 @@ Partial Public Class Informes
         ' The XML supplies the Detalle and Cabecera tables that every row below is added to; a
         ' file without them fails on the first NewRow.
         _dataSet.ReadXml(Direccion)
-        _connectionManager = New Database.ConnectionManager
-        _detailAccess = New Database.ConnectionManager
-        _accountAccess = New Database.ConnectionManager
+        _connectionManager = New BD.ABD
+        _detailAccess = New BD.ABD
+        _accountAccess = New BD.ABD
         ' Three connections are opened because the month, type and voucher readers stay open at
         ' the same time, nested; one SqlConnection cannot serve a second open reader without MARS.
         _connection = _connectionManager.Abrir

@@ -24,7 +24,7 @@ Partial Public Class Informes
         ' the exempt amount and Numero4 the total. FactorCambio 0 uses each voucher's own rates; a
         ' nonzero value divides by that one fixed rate. Math.Round on these values rounds half to
         ' even, so 0.125 at 2 decimals becomes 0.12.
-        Dim libro As New SentLibroVentas.LibroVenta
+        Dim libro As New SentLibroVentasMultiCuentas.LibroVentasMC
         Dim funciones As New Funcion.Funcion
         Dim dtsAuxiliar As DataSet
         Dim dr As DataRow
@@ -40,7 +40,7 @@ Partial Public Class Informes
         _dataSet = New DataSet
         _dataSet.ReadXml(Direccion)
         ' Creamos objetos de conexiones
-        _connectionManager = New Database.ConnectionManager
+        _connectionManager = New BD.ABD
         ' This connection carries the voucher reader through the whole loop and is closed only
         ' after the header query.
         _connection = _connectionManager.Abrir

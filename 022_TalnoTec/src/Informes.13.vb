@@ -27,7 +27,7 @@ Partial Public Class Informes
 
         _dataSet.ReadXml(Direccion)
 
-        _connectionManager = New Database.ConnectionManager
+        _connectionManager = New BD.ABD
         _connection = _connectionManager.Abrir
 
         Try
@@ -277,7 +277,7 @@ Partial Public Class Informes
     ''' </summary>
     Public Function FormularioDeComunicacion(ByVal Codigo_De_Empresa As Long) As SqlDataReader
 
-        _connectionManager = New Database.ConnectionManager
+        _connectionManager = New BD.ABD
         _connection = _connectionManager.Abrir
 
         sql = ""
@@ -409,7 +409,7 @@ Partial Public Class Informes
             ' empty.
             If _personalConnection.Database = "" Then
                 _personalConnection = New SqlConnection
-                _connectionManager = New Database.ConnectionManager
+                _connectionManager = New BD.ABD
                 _personalConnection = _connectionManager.Abrir
             End If
         Catch ex As Exception

@@ -380,7 +380,7 @@ Partial Public Class Informes
         Dim totalz As Decimal
         Dim PosTotal As Long
 
-        Dim cn As New Database.ConnectionManager
+        Dim cn As New BD.ABD
 
         cnnTemp = cn.Abrir
 

@@ -71,12 +71,12 @@ Partial Public Class Informes
         '--------------------------------------------------------------------------------------------------------------------------------
 
         Dim Function_26 As Integer
-        Dim co As New Database.ConnectionManager
+        Dim co As New BD.ABD
 
         ' There are two connections because _reader stays open on the first one while each
         ' account's detail query runs.
         _connection = co.Abrir
-        co = New Database.ConnectionManager
+        co = New BD.ABD
         _detailConnection = co.Abrir
 
         '--------------------------------------------------------------------------------------------------------------------------------

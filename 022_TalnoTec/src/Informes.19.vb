@@ -41,11 +41,11 @@ Partial Public Class Informes
         Dim sumOtraMaDeb, sumOtraMaHab As Decimal
         ' Each query gets its own connection because the outer account reader stays open while the
         ' per-account reader runs. Without MARS, a second open reader on one connection fails.
-        Dim ser As New ConnectionManager
+        Dim ser As New BD.ABD
         _connection = ser.Abrir()
-        ser = New ConnectionManager
+        ser = New BD.ABD
         _detailConnection = ser.Abrir()
-        ser = New ConnectionManager
+        ser = New BD.ABD
         _accountConnection = ser.Abrir()
         Try
             Dim dr As DataRow

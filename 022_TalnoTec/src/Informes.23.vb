@@ -19,7 +19,7 @@ Partial Public Class Informes
         ' The file at Direccion has to define the Detalle and Cabecera tables that are filled
         ' below.
         _dataSet.ReadXml(Direccion)
-        _connectionManager = New ConnectionManager
+        _connectionManager = New BD.ABD
         _connection = _connectionManager.Abrir
         'Creamos los select de las busquedas
         _currencyBox.TxtMonedaDecimales = candecimales

@@ -18,7 +18,7 @@ Partial Public Class Informes
                                     ByVal Hasta_Sucursal As Long, ByVal Tamano_Titulo As String, candecimales As Integer, _
                                     Optional ByVal FactorCambio As Integer = 0, Optional ByVal MonInforme As Integer = 1, Optional ByVal MonPrincipal As Integer = 0, Optional ByVal MonSecundaria As Integer = 0) As DataSet
 
-        Dim Libro_Venta As New SentLibroVentas.LibroVenta
+        Dim Libro_Venta As New SentLibroVentasMultiCuentas.LibroVentasMC
         Dim funcion As New Funcion.Funcion
         Dim dsRecorrerImpuesto As DataSet
         Try
@@ -36,7 +36,7 @@ Partial Public Class Informes
         _dataSet.Dispose()
         _dataSet = New DataSet
         _dataSet.ReadXml(Direccion)
-        _connectionManager = New Database.ConnectionManager
+        _connectionManager = New BD.ABD
         _connection = _connectionManager.Abrir()
 
         ' These totals live for the whole call and carry over between sales. Each branch resets or

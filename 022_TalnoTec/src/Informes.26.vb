@@ -44,7 +44,7 @@ Partial Public Class Informes
                                    As DataSet
 
         ' cls is used only to fetch the per-rate VAT lines of a voucher.
-        Dim cls As New LibroCompra
+        Dim cls As New SentLibroComprasMultiCuentas.LibroComprasMultiCuentas
         Dim fun As New Funcion.Funcion
         Dim ivaDataSet As DataSet
         Dim row As DataRow
@@ -66,7 +66,7 @@ Partial Public Class Informes
         _dataSet.ReadXml(Direccion)
         'llamamos al método lectura del archivo XSD
         'utilización de sentencias SQL: Database
-        _connectionManager = New Database.ConnectionManager()
+        _connectionManager = New BD.ABD()
         _connection = _connectionManager.Abrir()
 
         ' All three amount boxes get the same decimal count before any amount passes through them

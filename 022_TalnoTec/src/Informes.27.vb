@@ -79,7 +79,7 @@ Partial Public Class Informes
         ' _connection comes from the manager that was set before this call. The field is then
         ' replaced by a new manager for the detail connection.
         _connection = _connectionManager.Abrir
-        _connectionManager = New Database.ConnectionManager
+        _connectionManager = New BD.ABD
         _detailConnection = _connectionManager.Abrir
 
 

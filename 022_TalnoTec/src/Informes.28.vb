@@ -32,7 +32,7 @@ Partial Public Class Informes
         ' _connection is opened from the manager already held by the class, so _connectionManager
         ' must be set before the call. Only after this is it replaced to open _detailConnection.
         _connection = _connectionManager.Abrir()
-        _connectionManager = New ConnectionManager
+        _connectionManager = New BD.ABD
         _detailConnection = _connectionManager.Abrir()
 
         ' This loop runs exactly once and builds the single header row.

@@ -42,9 +42,9 @@ Partial Public Class Informes
         ' cleared below so only this run's rows remain.
         _dataSet.ReadXml(Direccion)
 
-        Dim ABD_conexion As New Database.ConnectionManager
+        Dim ABD_conexion As New BD.ABD
         _connection = ABD_conexion.Abrir
-        ABD_conexion = New Database.ConnectionManager
+        ABD_conexion = New BD.ABD
         ' A second connection is opened because the account reader stays open on the first while
         ' the detail queries run.
         _detailConnection = ABD_conexion.Abrir

@@ -24,8 +24,8 @@ Partial Public Class Informes
         Dim INSERT2 As String
         Dim Dr As DataRow
         Dim contador As Long
-        Dim Abd As Database.ConnectionManager
-        Abd = New Database.ConnectionManager
+        Dim Abd As BD.ABD
+        Abd = New BD.ABD
         _connection = Abd.Abrir
         sql = ""
         ' The dates reach SQL as parameters and are cast there. CDate also parses them in VB, so
@@ -261,7 +261,7 @@ Partial Public Class Informes
                 ' The updates run only after the reader is closed, on a second connection. A
                 ' connection with an open reader cannot run another command.
                 If update2 <> "" Then
-                    Dim Abd2 As New Database.ConnectionManager
+                    Dim Abd2 As New BD.ABD
                     _detailConnection = Abd2.Abrir
                     _detailCommand = New SqlClient.SqlCommand(update2, _detailConnection)
                     ' Every statement in the batch shares these two parameters.
@@ -290,8 +290,8 @@ Partial Public Class Informes
         Ds.ReadXml(Direccion)
         Dim Dr As DataRow
         Dim contador As Long
-        Dim Abd As Database.ConnectionManager
-        Abd = New Database.ConnectionManager
+        Dim Abd As BD.ABD
+        Abd = New BD.ABD
         _connection = Abd.Abrir
         sql = ""
         sql = " SELECT V.codVidaUtil, rtrim(V.DESVIDAUTIL) as desvidautil, V.CANTIDADANHO, RTRIM(V.FECGRA) AS FECGRA, RTRIM(U.DESUSUARIO) AS DESUSUARIO " _
@@ -352,8 +352,8 @@ Partial Public Class Informes
         Ds.ReadXml(Direccion)
         Dim Dr As DataRow
         Dim contador As Long
-        Dim Abd As Database.ConnectionManager
-        Abd = New Database.ConnectionManager
+        Dim Abd As BD.ABD
+        Abd = New BD.ABD
         _connection = Abd.Abrir
         sql = ""
         sql = " SELECT D.ANHODEPRE, D.MESDEPRE, D.TASADEPRE, RTRIM(D.FECGRA) AS FECGRA, RTRIM(U.DESUSUARIO) AS DESUSUARIO " _

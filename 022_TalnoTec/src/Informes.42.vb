@@ -31,9 +31,9 @@ Partial Public Class Informes
 
         ' Two connections are opened because the account reader stays open while each detail query
         ' runs. One connection cannot serve both readers without MARS.
-        Dim abd As New Database.ConnectionManager
+        Dim abd As New BD.ABD
         _connection = abd.Abrir
-        abd = New Database.ConnectionManager
+        abd = New BD.ABD
         _detailConnection = abd.Abrir
 
         Dim i As Integer = Nothing

@@ -68,9 +68,9 @@ Partial Public Class Informes
         ' This opens two connections because _reader stays open for the whole account loop while
         ' each account's detail query runs. A single connection without multiple active result
         ' sets cannot have both readers open at once.
-        Dim BD As New Database.ConnectionManager()
+        Dim BD As New BD.ABD()
         _connection = BD.Abrir()
-        BD = New Database.ConnectionManager()
+        BD = New BD.ABD()
         _detailConnection = BD.Abrir()
 
         Try

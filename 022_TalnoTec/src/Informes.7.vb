@@ -99,7 +99,7 @@ Partial Public Class Informes
         ' below.
         _dataSet.ReadXml(Direccion)
         Try
-            Dim obj As Database.ConnectionManager = New Database.ConnectionManager
+            Dim obj As BD.ABD = New BD.ABD
             _connection = obj.Abrir
             ' EmpCodigo is Int64, so only digits are joined into the query text. Each matching
             ' conparametro row adds one header row.

@@ -42,7 +42,7 @@ Partial Public Class Informes
         _dataSet.Dispose()
         _dataSet = New DataSet
         _dataSet.ReadXml(Direccion)
-        _connectionManager = New Database.ConnectionManager
+        _connectionManager = New BD.ABD
         _connection = _connectionManager.Abrir()
 
         Try

@@ -31,7 +31,7 @@ Partial Public Class Informes
     ''' </summary>
     Public Function InfLibroCompraMIVA(ByVal Direccion As String, ByVal EmpCodigo As Long, ByVal EmpDescripcion As String, ByVal SucCodigo As Long, ByVal SucDescripcion As String, ByVal Fecha_Desde As String, ByVal Fecha_Hasta As String, ByVal Nulo As Integer, ByVal MostrarCabecera As Boolean, ByVal Filtro_No_Generar As Integer, ByVal Mostrar_Marca_No_Generar As Boolean, ByVal Desde_Centro_De_Costos As Long, ByVal Hasta_Centro_De_Costos As Long, ByVal Desde_Sucursal As Long, ByVal Hasta_Sucursal As Long, ByVal Tamano_Titulo As String, ByVal candecimales As Integer, ByVal GeneranNo As Integer, Optional ByVal FactorCambio As Integer = 0, Optional ByVal MonInforme As Integer = 1, Optional ByVal MonPrincipal As Integer = 0, Optional ByVal MonSecundaria As Integer = 0) As DataSet
 
-        Dim siva As New SentLibroCompra.LibroCompra
+        Dim siva As New SentLibroComprasMultiCuentas.LibroComprasMultiCuentas
         Dim Func As New Funcion.Funcion
 
         Dim ds2 As DataSet
@@ -49,7 +49,7 @@ Partial Public Class Informes
         _dataSet = New DataSet
         _dataSet.ReadXml(Direccion)
 
-        _connectionManager = New Database.ConnectionManager
+        _connectionManager = New BD.ABD
 
         ' The same connection serves the voucher query and the header query.
         _connection = _connectionManager.Abrir

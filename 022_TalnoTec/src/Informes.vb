@@ -5,9 +5,9 @@ Partial Public Class Informes
     Dim _detailReader As SqlDataReader
     Dim _accountReader As SqlDataReader
     Dim darTemp As SqlDataReader
-    Dim _connectionManager As New Database.ConnectionManager
-    Dim _detailAccess As New Database.ConnectionManager
-    Dim _accountAccess As New Database.ConnectionManager
+    Dim _connectionManager As New BD.ABD
+    Dim _detailAccess As New BD.ABD
+    Dim _accountAccess As New BD.ABD
     Dim _connection As New SqlClient.SqlConnection
     Dim _detailConnection As New SqlClient.SqlConnection
     Dim _accountConnection As New SqlClient.SqlConnection
@@ -162,7 +162,7 @@ Partial Public Class Informes
 
 
         _dataSet.ReadXml(Direccion)
-        Dim ser As New Database.ConnectionManager
+        Dim ser As New BD.ABD
         _connection = ser.Abrir
         sql = ""
 
