@@ -1,10 +1,11 @@
 #!/usr/bin/env bash
-# Builds the solution and runs every test (under Xvfb when there is no display),
+# Builds the solution, starts the SQL Server stand-in (stubs/SqlServer/start.sh) and runs every test (under Xvfb when there is no display),
 # then prints the runner's totals as one closing line.
 set -uo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build Contabilidad.sln -nologo -v q || exit 1
+bash stubs/SqlServer/start.sh || exit 1
 run=(dotnet test Contabilidad.sln --no-build -nologo)
 if [ -z "${DISPLAY:-}" ] && command -v xvfb-run >/dev/null; then run=(xvfb-run -a "${run[@]}"); fi
 log=$(mktemp)
