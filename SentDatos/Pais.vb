@@ -21,6 +21,27 @@ Namespace SentPais
                 "Pais", numPais, desPais, 1, codUsuario, codEmpresa))
         End Function
 
+        Public Function Modificar(ByVal codigo As String, ByVal codUsuario As Long, ByVal codEmpresa As Long, ByVal numPais As String, _
+                                  ByVal desPais As String) As Boolean
+            Dim sql As String = "UPDATE PAIS SET NUMPAIS = @NUMPAIS, DESPAIS = @DESPAIS, CODUSUARIO = @CODUSUARIO, FECGRA = GETDATE() " & _
+                "WHERE CODPAIS = @CODPAIS AND CODEMPRESA = @CODEMPRESA"
+            Return Grabar(sql, {T("@NUMPAIS", numPais), T("@DESPAIS", desPais), P("@CODUSUARIO", codUsuario), P("@CODPAIS", codigo), _
+                P("@CODEMPRESA", codEmpresa)}, "Pais", numPais, desPais, 2, codUsuario, codEmpresa) IsNot Nothing
+        End Function
+
+        Public Function Eliminar(ByVal codigo As String) As Boolean
+            Return Grabar("DELETE FROM PAIS WHERE CODPAIS = @CODPAIS", {P("@CODPAIS", codigo)}, Nothing, Nothing, Nothing, 3, 0, 0) IsNot Nothing
+        End Function
+
+        Public Function DsRecorrerCodigo(ByVal codEmpresa As Long) As DataSet
+            Return Consultar("SELECT CODPAIS FROM PAIS WHERE CODEMPRESA = @CODEMPRESA ORDER BY CODPAIS", P("@CODEMPRESA", codEmpresa))
+        End Function
+
+        Public Function DsRecorrerDescripcion(ByVal codigo As Double, ByVal codEmpresa As Long) As DataSet
+            Return Consultar("SELECT CODPAIS, RTRIM(NUMPAIS) AS NUMPAIS, RTRIM(DESPAIS) AS DESPAIS FROM PAIS " & _
+                "WHERE CODPAIS = @CODPAIS AND CODEMPRESA = @CODEMPRESA", P("@CODPAIS", codigo), P("@CODEMPRESA", codEmpresa))
+        End Function
+
         ''' <summary>
         ''' The countries of a company, for a combo box.
         ''' </summary>
