@@ -110,17 +110,17 @@ Public Class EnlacePlanDeCuentas
 #Region " METODOS"
     Public Sub Buscar()
 
-        Funcion.MdBuscador.Buscar_Tabla("PLANCUENTAS", "DESPLANCUENTA", "CODPLANCUENTA", "RTRIM(NUMPLANCUENTA)", "Buscar Cuenta Actual", "", "", "", _
+        MdBuscador.Buscar_Tabla("PLANCUENTAS", "DESPLANCUENTA", "CODPLANCUENTA", "RTRIM(NUMPLANCUENTA)", "Buscar Cuenta Actual", "", "", "", _
         "", "", "", "", "", "", "", "", "")
 
-        If (Funcion.MdBuscador.Campo_clave_tablas <> 0) Then
+        If (MdBuscador.Campo_clave_tablas <> 0) Then
 
             ' A nonzero key is treated as a chosen row. It feeds the current-account detail first,
             ' then the link lookup.
-            Me.TxtConta1.Tag = Funcion.MdBuscador.Campo_clave_tablas
-            Me.TextBox2.Text = Funcion.MdBuscador.Campo_clave_tablas
-            Me.AsignarDataBindsBuscar(CLng(Funcion.MdBuscador.Campo_clave_tablas))
-            Me.AsignarDataBindsPlanNuevo(Funcion.MdBuscador.Campo_clave_tablas)
+            Me.TxtConta1.Tag = MdBuscador.Campo_clave_tablas
+            Me.TextBox2.Text = MdBuscador.Campo_clave_tablas
+            Me.AsignarDataBindsBuscar(CLng(MdBuscador.Campo_clave_tablas))
+            Me.AsignarDataBindsPlanNuevo(MdBuscador.Campo_clave_tablas)
 
         End If
 
@@ -1042,13 +1042,13 @@ Public Class EnlacePlanDeCuentas
 
         If ascii = 42 Then
 
-            Funcion.MdBuscador.Buscar_Tabla("PLANCUENTAS", "DESPLANCUENTA", "CODPLANCUENTA", "RTRIM(NUMPLANCUENTA)", "Buscar Cuenta Actual", "", "", "", _
+            MdBuscador.Buscar_Tabla("PLANCUENTAS", "DESPLANCUENTA", "CODPLANCUENTA", "RTRIM(NUMPLANCUENTA)", "Buscar Cuenta Actual", "", "", "", _
            "", "", "", "", "", "", "", "", "")
 
-            If (Funcion.MdBuscador.Campo_clave_tablas <> 0) Then
-                Me.TxtConta1.Tag = Funcion.MdBuscador.Campo_clave_tablas
+            If (MdBuscador.Campo_clave_tablas <> 0) Then
+                Me.TxtConta1.Tag = MdBuscador.Campo_clave_tablas
 
-                Me.AsignarDataBindsBuscar(CLng(Funcion.MdBuscador.Campo_clave_tablas))
+                Me.AsignarDataBindsBuscar(CLng(MdBuscador.Campo_clave_tablas))
             End If
 
 
@@ -1214,7 +1214,7 @@ Public Class EnlacePlanDeCuentas
 
 
         Dim ss As New Funcion.Sistema
-        Dim ds As New TalnoTec.Informes
+        Dim ds As New Informes
 
         Dim xx As New VerInformes
         Dim rutaEXE As String = Nothing

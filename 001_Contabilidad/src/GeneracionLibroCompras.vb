@@ -985,7 +985,7 @@ Public Class GeneracionLibroCompras
         Dim band As Boolean = True
 
 
-        Dim procesos As New sentProcesos.Procesos()
+        Dim procesos As New sentGenerar.Generar()
 
         If Me.generarUNO.Checked Then
             ' Both generators receive the same arguments. The Tags carry the codes returned by

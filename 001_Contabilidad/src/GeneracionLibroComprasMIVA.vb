@@ -836,7 +836,7 @@ Public Class GeneracionLibroComprasMIVA
         Dim hay As Boolean = True
 
         Dim textoMensaje As String
-      Dim ProcesosGeneral As New sentProcesos.Procesos
+      Dim ProcesosGeneral As New sentGenerar.Generar
 
 
       If generarUNO.Checked Then

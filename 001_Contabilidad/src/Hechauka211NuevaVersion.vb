@@ -481,7 +481,7 @@ Public Class Hechauka211NuevaVersion
             dtDatos.Rows.Clear()
             Me.Cursor = Cursors.WaitCursor
 
-            dtDatos = Exportacion.CargarLibroCompras211COPIA(EmpCodigo, TipoReporte, TextBox1.Text, TextBox2.Text, COMPROBANTES, PROVEEDORES)
+            dtDatos = Exportacion.CargarLibroCompras211(EmpCodigo, TipoReporte, TextBox1.Text, TextBox2.Text, COMPROBANTES, PROVEEDORES)
 
             ' Copy followed by Rows.Clear leaves dt with dtDatos' columns and no rows, ready to
             ' receive the merged rows.

@@ -424,9 +424,9 @@ Partial Public Class LibroCompra
             Else
                 'Fecha del Mes del Periodo de Trabajo
                 Dim wFecha As Date = CDate(Fecha1.FechaCadena)
-                ' Only the month number is compared with MESTRABAJO, and only when CheckBox3 is
-                ' checked. A date in month 3 with MESTRABAJO 4 triggers the warning.
-                If (wFecha.Month <> MESTRABAJO) And CheckBox3.Checked Then
+                ' Only the month number is compared with MesDeTrabajo, and only when CheckBox3 is
+                ' checked. A date in month 3 with MesDeTrabajo 4 triggers the warning.
+                If (wFecha.Month <> MesDeTrabajo) And CheckBox3.Checked Then
                     Mensaje("La Fecha no corresponde al Mes de Trabajo", WinPopup1)
                 End If
             End If

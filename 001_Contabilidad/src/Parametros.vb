@@ -19,6 +19,7 @@ Public Class Parametros
     ''' Stays Nothing until a caller assigns a table; this class never creates one.
     ''' </summary>
     Public MagicIVATable As DataTable
+    Public TipoOperacionIVATable As DataTable
     Public CodigoBuscar As String
     Public NumeroBuscar As String
     Public DescripcionBuscar As String

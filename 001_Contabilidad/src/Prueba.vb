@@ -164,7 +164,7 @@ Partial Public Class Prueba
     End Sub
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
-        DataGrid1.DataSource = talnoTec.InfLibroConInventario(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, TAMANO4, True)
+        DataGrid1.DataSource = New Informes().InfLibroConInventario(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, TAMANO4, True)
 
     End Sub
 

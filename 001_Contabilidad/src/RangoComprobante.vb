@@ -397,8 +397,8 @@ Public Class RangoComprobante
         ' only as current as the last lookup or validation.
         reporte.SetDataSource(informe.infRangoComprobante((Label2.Text), (Label4.Text), (Label6.Text), (Label8.Text), condicion))
         ' The viewer is shown non-modally, so this form stays usable while the report is open.
-        Ver.MyCrystalReportViewer1.DisplayGroupTree = False
-        Ver.MyCrystalReportViewer1.ReportSource = reporte
+        Ver.CrystalReportViewer1.DisplayGroupTree = False
+        Ver.CrystalReportViewer1.ReportSource = reporte
         Ver.WindowState = FormWindowState.Maximized
         Ver.Show()
     End Sub

@@ -1348,7 +1348,7 @@ Public Class RangoLibroDiario
 
 
             'Carga los datos del informe
-            rpDoc.SetDataSource(objetoInformes.InfLibroDiario(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, 1, Desde, Hasta, ComboDCC.SelectedValue, ComboHCC.SelectedValue, ComboDS.SelectedValue, ComboHS.SelectedValue, TAMANO4, TextBox3.Text, TextBox4.Text, CheckBox1.Checked, CInt(Me.TxtMoneda1.Text), CInt(TextBox5.Tag), Mon1, Mon2, CantDecimales))
+            rpDoc.SetDataSource(New Informes().InfLibroDiario(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, 1, Desde, Hasta, ComboDCC.SelectedValue, ComboHCC.SelectedValue, ComboDS.SelectedValue, ComboHS.SelectedValue, TAMANO4, TextBox3.Text, TextBox4.Text, CheckBox1.Checked, CInt(Me.TxtMoneda1.Text), CInt(TextBox5.Tag), Mon1, Mon2, CantDecimales))
 
             '''''''''''''''''''''''''''''''''''''''''''''''''''
             Me.PrintDialog1.AllowSomePages = True
@@ -1445,7 +1445,7 @@ Public Class RangoLibroDiario
 
 
             'Carga los datos del informe
-            rpDoc.SetDataSource(objetoInformes.InfLibroDiario(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, 2, Desde, Hasta, ComboDCC.SelectedValue, ComboHCC.SelectedValue, ComboDS.SelectedValue, ComboHS.SelectedValue, TAMANO4, "", "", CheckBox1.Checked, CInt(Me.TxtMoneda1.Text), CInt(TextBox5.Tag), Mon1, Mon2, CantDecimales))
+            rpDoc.SetDataSource(New Informes().InfLibroDiario(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, 2, Desde, Hasta, ComboDCC.SelectedValue, ComboHCC.SelectedValue, ComboDS.SelectedValue, ComboHS.SelectedValue, TAMANO4, "", "", CheckBox1.Checked, CInt(Me.TxtMoneda1.Text), CInt(TextBox5.Tag), Mon1, Mon2, CantDecimales))
 
             '''''''''''''''''''''''''''''''''''''''''''''''''''
             Me.PrintDialog1.AllowSomePages = True
@@ -1537,7 +1537,7 @@ Public Class RangoLibroDiario
 
 
             'Carga los datos del informe
-            rpDoc.SetDataSource(objetoInformes.InfLibroDiario(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, 3, Desde, Hasta, ComboDCC.SelectedValue, ComboHCC.SelectedValue, ComboDS.SelectedValue, ComboHS.SelectedValue, TAMANO4, "", "", CheckBox1.Checked, CInt(Me.TxtMoneda1.Text), CInt(TextBox5.Tag), Mon1, Mon2, CantDecimales))
+            rpDoc.SetDataSource(New Informes().InfLibroDiario(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, 3, Desde, Hasta, ComboDCC.SelectedValue, ComboHCC.SelectedValue, ComboDS.SelectedValue, ComboHS.SelectedValue, TAMANO4, "", "", CheckBox1.Checked, CInt(Me.TxtMoneda1.Text), CInt(TextBox5.Tag), Mon1, Mon2, CantDecimales))
 
             '''''''''''''''''''''''''''''''''''''''''''''''''''
             Me.PrintDialog1.AllowSomePages = True

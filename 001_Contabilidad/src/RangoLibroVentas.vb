@@ -888,7 +888,7 @@ Public Class RangoLibroVentas
     End Sub
     Private Sub cmdMatricial_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMatricial.Click
         frm = New VerInformes
-        Dim reporte As CrystalDecisions.CrystalReports.Engine.ReportDocument = New InfLibroVentasMatri
+        Dim reporte As CrystalDecisions.CrystalReports.Engine.ReportDocument = New Reportes.InfLibroVentasMatri
         frm.Show()
     End Sub
     ''' <summary>

@@ -872,13 +872,13 @@ Partial Public Class RangoLibroVentasNotaCredito
             ' previous viewer is no longer referenced there.
             Principal.Ver = New VerInformes
             Principal.reporte = New infLibroVentasMIVA_2
-            Principal.reporte.SetDataSource(talnoTec.InfLibroVentasMIVA_2(Me.Direccion, Principal.EmpCodigo, _
+            Principal.reporte.SetDataSource(talnoTec.InfLibroVentasMIVA(Me.Direccion, Principal.EmpCodigo, _
                                           Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, _
                                           Me.Fecha1.Text.Trim, Me.Fecha2.Text.Trim, Me.ComboBox1.SelectedIndex, Me.CheckBox3.Checked, (Me.ComboBox3.SelectedIndex + 1), Me.CheckBox4.Checked, _
                                           CLng(Me.ComboDCC.SelectedValue), CLng(Me.ComboHCC.SelectedValue), CLng(Me.ComboDS.SelectedValue), CLng(Me.ComboHS.SelectedValue), Principal.TAMANO4, CanDecimales, CInt(Me.TxtMoneda1.Text), CInt(TextBox10.Tag), Mon1, Mon2))
 
-            Principal.Ver.MyCrystalReportViewer1.DisplayGroupTree = False
-            Principal.Ver.MyCrystalReportViewer1.ReportSource = Principal.reporte
+            Principal.Ver.CrystalReportViewer1.DisplayGroupTree = False
+            Principal.Ver.CrystalReportViewer1.ReportSource = Principal.reporte
             Principal.Ver.WindowState = FormWindowState.Maximized
             Principal.Ver.Show()
         End If
@@ -935,7 +935,7 @@ Partial Public Class RangoLibroVentasNotaCredito
         frm = New VerInformes
         Dim reporte As ReportDocument = New InfLibroVentasMatri_2
         frm.CrystalReportViewer1.DisplayGroupTree = frm.CrystalReportViewer1.DisplayGroupTree
-        reporte.SetDataSource(talnoTec.InfLibroVenta(Me.Direccion, Principal.EmpCodigo, _
+        reporte.SetDataSource(New Informes().InfLibroVenta(Me.Direccion, Principal.EmpCodigo, _
                                           Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, _
                                           Me.Fecha1.Text.Trim, Me.Fecha2.Text.Trim, Me.ComboBox1.SelectedIndex, Me.CheckBox3.Checked, (Me.ComboBox3.SelectedIndex + 1), Me.CheckBox4.Checked, _
                                           CLng(Me.ComboDCC.SelectedValue), CLng(Me.ComboHCC.SelectedValue), CLng(Me.ComboDS.SelectedValue), CLng(Me.ComboHS.SelectedValue), Principal.TAMANO4, 0, 1, 0, 0, 0))

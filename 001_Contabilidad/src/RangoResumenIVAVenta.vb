@@ -870,8 +870,8 @@ Public Class RangoResumenIVAVenta
         ' Label texts reach the report as captions and TextBox7.Tag as the currency code.
         ' Fecha1.Text and Fecha2.Text are captions too; the date filter itself is in condiciones.
         reporte.SetDataSource(Me.TalnoTec.infResumenVentasIVATIENDAS(Direccion, EmpCodigo, EmpDescripcion, Me.Label6.Text, Me.Label5.Text, Me.Label7.Text, Me.Label17.Text, Me.Fecha1.Text, Me.Fecha2.Text, Me.Label21.Text, Me.Label23.Text, Me.TextBox7.Tag, Me.TextBox7.Text, Me.Label15.Text, TxtMoneda1.Text, canDecimales, condiciones, Me.Label10.Text, Me.Label13.Text, mventa))
-        Ver.MyCrystalReportViewer1.DisplayGroupTree = False
-        Ver.MyCrystalReportViewer1.ReportSource = reporte
+        Ver.CrystalReportViewer1.DisplayGroupTree = False
+        Ver.CrystalReportViewer1.ReportSource = reporte
         Ver.WindowState = FormWindowState.Maximized
         Ver.Show()
     End Sub

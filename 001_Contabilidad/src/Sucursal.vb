@@ -228,7 +228,7 @@ Public Class Sucursal
     Sub VerificarDatos()
         If CargarDatos Then
             ds.Clear()
-            ds = sentSucursal.DsRecorrerCodigo(EmpCodigo)
+            ds = sentSucursal.ComBoSucursal(EmpCodigo)
             AsignarDataBinds(ds)
             CargarDatos = False
         End If
@@ -326,7 +326,7 @@ Public Class Sucursal
         ' Nuevo, or "&Grabar Mod." set in Modificar. Changing either caption string in one place
         ' without the others breaks this choice.
         If cmdGrabar.Text = "&Grabar" Then
-            If sentSucursal.Insertar(TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Tag, TextBox6.Text, UsuCodigo, EmpCodigo) > 0 Then
+            If sentSucursal.Insertar(TextBox2.Text, TextBox3.Text, TextBox5.Tag, TextBox4.Text, TextBox6.Text, UsuCodigo, EmpCodigo) > 0 Then
                 Mensaje("Registro guardado correctamente")
             Else
                 Mensaje("El registro no se ha grabado")
@@ -334,7 +334,7 @@ Public Class Sucursal
         End If
 
         If cmdGrabar.Text = "&Grabar Mod." Then
-            If sentSucursal.Modificar(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Tag, TextBox6.Text, UsuCodigo, EmpCodigo) Then
+            If sentSucursal.Modificar(TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox5.Tag, TextBox4.Text, TextBox6.Text, UsuCodigo, EmpCodigo) Then
                 Mensaje("Registro Modificado")
             Else
                 Mensaje("Registro no se ha modificado")
