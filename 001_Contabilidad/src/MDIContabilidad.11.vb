@@ -139,7 +139,7 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub MenuItem37_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem37.Click
-        Dim form As New Hechauka211
+        Dim form As New Hechauka211NuevaVersion
         Dim ok As Boolean
         IsMdiContainer = True
         form.MdiParent = Me
@@ -177,7 +177,7 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub MenuItem39_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem39.Click
-        Dim form As New Hechauka231
+        Dim form As New Hechauka231NuevaVersion
         Dim ok As Boolean
         IsMdiContainer = True
         form.MdiParent = Me

@@ -290,7 +290,7 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub MenuFrmCompras_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuFrmCompras.Click
-        Dim frmLC As New frmLibroCompra
+        Dim frmLC As New LibroCompra
         Me.IsMdiContainer = True
         frmLC.MdiParent = Me
         ModuloCodigo = "LibroCompraEstado"

@@ -130,7 +130,7 @@ Partial Public Class MDIContabilidad2
 
     End Sub
     Private Sub LibroDeComprasToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim obj As New Hechauka211
+        Dim obj As New Hechauka211NuevaVersion
         Me.IsMdiContainer = True
         obj.MdiParent = Me
         Principal.ModuloCodigo = "Hechauka 211"
@@ -163,7 +163,7 @@ Partial Public Class MDIContabilidad2
 
     End Sub
     Private Sub RetencionesEnLaFuenteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim obj As New Hechauka231
+        Dim obj As New Hechauka231NuevaVersion
         Me.IsMdiContainer = True
         obj.MdiParent = Me
         Principal.ModuloCodigo = "Hechauka 231"
