@@ -932,10 +932,10 @@ Public Class RangoResumenIVAVenta
         Else
             ruta_archivo = TextBox8.Text.Trim & "\" & "LIBRO_VENTA_" & Me.FechaExportacion & ".xlsx"
         End If
-        Dim xlapp As New Microsoft.Office.Interop.Excel.ApplicationClass
+        Dim xlapp As Object = CreateObject("Excel.Application")
         Dim xlcolumn As Integer
-        Dim xlWb As Microsoft.Office.Interop.Excel.Workbook = xlapp.Workbooks.Add
-        Dim xlWs As Microsoft.Office.Interop.Excel.Worksheet = xlWb.ActiveSheet
+        Dim xlWb As Object = xlapp.Workbooks.Add
+        Dim xlWs As Object = xlWb.ActiveSheet
 
         xlcolumn = 0
         Dim xlfila As Integer = 0

@@ -1,0 +1,345 @@
+Public Class RangoLibroVentasIvaCOPIA
+    Private sentFuncion As New Funcion.Funcion
+    Private sentSistema As New Funcion.Sistema
+    Private talnoTec As New TalnoTec.Informes
+    Private Direccion As String
+    Private Color1 As String
+    Private Color2 As String
+    Private Mon1 As Integer
+    Private Mon2 As Integer
+
+    Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
+        Me.Refresh()
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
+    End Sub
+
+    Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
+        Dim b As Brush
+        Try
+            b = New Drawing2D.LinearGradientBrush( _
+              Me.ClientRectangle, TopLeftColor.Color, _
+              BottomRightColor.Color, _
+              Drawing2D.LinearGradientMode.ForwardDiagonal)
+            e.Graphics.FillRectangle(b, Me.ClientRectangle)
+        Catch
+        Finally
+            If b IsNot Nothing Then
+                b.Dispose()
+            End If
+        End Try
+    End Sub
+
+    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+        Me.Refresh()
+    End Sub
+
+    Private Sub AsignarEventos(ByVal elControl As Control)
+        Dim oFunc As New Funcion.Funcion
+        Dim fuente1, fuente2, fuente3 As Single
+        fuente1 = CDbl(TAMANO1) + 0.25
+        fuente2 = CDbl(TAMANO2) + 0.25
+        fuente3 = CDbl(TAMANO3) + 0.25
+        For Each Control As Control In elControl.Controls
+            If Control.GetType.Name = "TextBox" Or Control.GetType.Name = "RadioButton" Or Control.GetType.Name = "ComboBox" Then
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente1, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR1), oFunc.ColorGreen(CONCOLOR1), oFunc.ColorBlue(CONCOLOR1))
+            End If
+            If Control.GetType.Name = "Label" Or Control.GetType.Name = "GroupBox" Then
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente2, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR2), oFunc.ColorGreen(CONCOLOR2), oFunc.ColorBlue(CONCOLOR2))
+            End If
+            If Control.GetType.Name = "CheckBox" Then
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente1, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR4), oFunc.ColorGreen(CONCOLOR4), oFunc.ColorBlue(CONCOLOR4))
+            End If
+            If Control.GetType.Name = "Button" Then
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente3, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR3), oFunc.ColorGreen(CONCOLOR3), oFunc.ColorBlue(CONCOLOR3))
+            End If
+            AddHandler Control.KeyPress, AddressOf Salir
+        Next
+    End Sub
+
+    Private Sub Configuraciones()
+        Dim path As String
+        Dim ayudar As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
+        path = ayudar.Location
+        Dim my As String = path
+        my = System.IO.Path.GetDirectoryName(path)
+        Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
+        Dim xmlDocument As New System.Xml.XmlDocument
+        xmlDocument.Load(fileXML.FullName)
+        For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
+            If xNode.Name = "add" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                    Me.TopLeftColor.Color = Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                End If
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                    Me.BottomRightColor.Color = Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                End If
+            End If
+        Next
+    End Sub
+
+    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        Dim path As String
+        Dim ayudar As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
+        path = ayudar.Location
+        Dim my As String = path
+        my = System.IO.Path.GetDirectoryName(path)
+        Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
+        Dim xmlDocument As New System.Xml.XmlDocument
+        xmlDocument.Load(fileXML.FullName)
+        For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
+            If xNode.Name = "add" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                    xNode.Attributes.GetNamedItem("value").Value = Color1
+                End If
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                    xNode.Attributes.GetNamedItem("value").Value = Color2
+                End If
+            End If
+        Next
+        xmlDocument.Save(fileXML.FullName)
+    End Sub
+
+    Private Sub Salir(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim KeyAscii As Int16 = CShort(Asc(e.KeyChar))
+        If KeyAscii = 27 Then Me.Close()
+    End Sub
+
+    Public Sub Mensaje(ByVal mensaje_desplegar As String)
+        If mensaje_desplegar <> "0" Then
+            WinPopup1.WinPopupTitulo = "ElriVo"
+            WinPopup1.WinPopupMensaje = mensaje_desplegar
+            WinPopup1.WinPopupAutoHide = True
+            WinPopup1.WinPopupGosthSpeed = 25
+            WinPopup1.WinPopupAutoShow = True
+            WinPopup1.WinPopupGosth = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Loads the report's data into reporte and shows it in a new maximized viewer, as the other
+    ''' Rango* forms do.
+    ''' </summary>
+    Private Sub Mostrar(ByVal rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument, ByVal datos As DataSet)
+        Ver = New VerInformes
+        reporte = rpt
+        reporte.SetDataSource(datos)
+        Ver.CrystalReportViewer1.DisplayGroupTree = False
+        Ver.CrystalReportViewer1.ReportSource = reporte
+        Ver.WindowState = FormWindowState.Maximized
+        Ver.Show()
+    End Sub
+
+    Private Function funFecha() As String
+        Return Format(Now(), "dd") & "/" & Format(Now(), "MM") & "/" & Format(Now(), "yyyy")
+    End Function
+
+    ''' <summary>
+    ''' Date boxes: digits and "/" only, the slashes of dd/MM/yyyy are added while typing, Enter
+    ''' moves on and "*" loads today's date.
+    ''' </summary>
+    Private Sub Fecha_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress, TextBox2.KeyPress
+        Dim caja As TextBox = CType(sender, TextBox)
+        Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
+        If InStr("0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*", Chr(KeyAscii)) = 0 Then
+            e.Handled = True
+        Else
+            If KeyAscii <> 8 And KeyAscii <> 13 And KeyAscii <> 42 And (caja.Text.Length = 2 Or caja.Text.Length = 5) Then
+                caja.AppendText("/")
+            End If
+            If KeyAscii = 13 Then Me.SelectNextControl(caja, True, True, True, True)
+            If KeyAscii = 42 Then
+                caja.Text = funFecha()
+                Me.Mensaje("Fecha de hoy cargada")
+                e.Handled = True
+            End If
+        End If
+    End Sub
+
+    Private Sub Fecha_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated, TextBox2.Validated
+        Dim caja As TextBox = CType(sender, TextBox)
+        If caja.Text.Trim() <> "" Then
+            If Not IsDate(caja.Text) Then
+                Me.Mensaje("No ha ingresado una fecha correcta")
+                caja.Focus()
+            End If
+        End If
+    End Sub
+
+    Private Function ValidarFechas(ByVal desde As TextBox, ByVal hasta As TextBox) As Boolean
+        If Not IsDate(desde.Text) Then
+            Mensaje("El campo Desde no es una fecha válida")
+            desde.Focus()
+            Return False
+        End If
+        If Not IsDate(hasta.Text) Then
+            Mensaje("El campo Hasta no es una fecha válida")
+            hasta.Focus()
+            Return False
+        End If
+        If CDate(desde.Text) > CDate(hasta.Text) Then
+            Mensaje("El Hasta no puede ser menor al desde. Favor Verifique....")
+            hasta.Focus()
+            Return False
+        End If
+        Return True
+    End Function
+
+    Public Sub SubCargarCentroDeCostos()
+        Dim sentCentroCosto As New SentCentroCostos.CentroCostos
+        Dim RegistroFinal As DataSet = sentCentroCosto.ComBoCentroDeCostos(CInt(EmpCodigo))
+        Dim NewRegistro As DataRow = RegistroFinal.Tables("Table").NewRow
+        NewRegistro("DESCENTRO") = "-- TODOS --"
+        NewRegistro("CODCENTRO") = "0"
+        RegistroFinal.Tables("Table").Rows.Add(NewRegistro)
+        ComboDCC.DataSource = RegistroFinal
+        ComboDCC.DisplayMember = "Table.DESCENTRO"
+        ComboDCC.ValueMember = "Table.CODCENTRO"
+        ComboDCC.SelectedIndex = ComboDCC.Items.Count - 1
+        ' Each combo gets its own copy, or both would share one binding position.
+        ComboHCC.DataSource = RegistroFinal.Copy()
+        ComboHCC.DisplayMember = "Table.DESCENTRO"
+        ComboHCC.ValueMember = "Table.CODCENTRO"
+        ComboHCC.SelectedIndex = ComboHCC.Items.Count - 1
+    End Sub
+
+    Public Sub SubCargarSucursal()
+        Dim sentSucursal As New SentSucursal.Sucursal
+        Dim RegistroFinal As DataSet = sentSucursal.ComBoSucursal(CInt(EmpCodigo))
+        Dim NewRegistro As DataRow = RegistroFinal.Tables("Table").NewRow
+        NewRegistro("DESSUCURSAL") = "-- TODOS --"
+        NewRegistro("CODSUCURSAL") = "0"
+        RegistroFinal.Tables("Table").Rows.Add(NewRegistro)
+        ComboDS.DataSource = RegistroFinal
+        ComboDS.DisplayMember = "Table.DESSUCURSAL"
+        ComboDS.ValueMember = "Table.CODSUCURSAL"
+        ComboDS.SelectedIndex = ComboDS.Items.Count - 1
+        ComboHS.DataSource = RegistroFinal.Copy()
+        ComboHS.DisplayMember = "Table.DESSUCURSAL"
+        ComboHS.ValueMember = "Table.CODSUCURSAL"
+        ComboHS.SelectedIndex = ComboHS.Items.Count - 1
+    End Sub
+
+    ''' <summary>
+    ''' The report currency starts as the company's main currency with factor 0.
+    ''' </summary>
+    Private Sub CargaMoneda()
+        Mon1 = CInt(sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo))
+        Mon2 = CInt(sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA2, EmpCodigo))
+        TextBoxMon.Tag = Mon1
+        TextBoxMon.Text = sentFuncion.Descripcion_Tabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Mon1), EmpCodigo)
+        LabelMon.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", CStr(Mon1), EmpCodigo)
+        TextBoxFactor.Text = "0"
+    End Sub
+
+    Private Sub TextBoxMon_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxMon.Validated
+        If TextBoxMon.Text.Trim.Length = 0 Then Exit Sub
+        LabelMon.Text = ""
+        TextBoxMon.Tag = sentFuncion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", TextBoxMon.Text.Trim.Replace("'", "''"), CStr(EmpCodigo))
+        If TextBoxMon.Tag = 0 Then
+            Me.Mensaje("El Código de Moneda no existe...Verifique!!!")
+            TextBoxMon.Focus()
+        Else
+            LabelMon.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", CStr(TextBoxMon.Tag), EmpCodigo)
+            TextBoxFactor.Text = "0"
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A factor of 0 is accepted only for the two system currencies.
+    ''' </summary>
+    Private Function ValidarMoneda() As Boolean
+        If TextBoxFactor.Text.Trim = "" Or Not IsNumeric(TextBoxFactor.Text) Then TextBoxFactor.Text = "0"
+        If TextBoxMon.Tag Is Nothing OrElse CLng(TextBoxMon.Tag) = 0 Then
+            Mensaje("Debe ingresar un tipo de moneda..")
+            TextBoxMon.Focus()
+            Return False
+        End If
+        If CDec(TextBoxFactor.Text) = 0 And CLng(TextBoxMon.Tag) <> Mon1 And CLng(TextBoxMon.Tag) <> Mon2 Then
+            Mensaje("Debe ingresar un Factor de Cotizacion para este tipo de moneda...")
+            TextBoxFactor.Focus()
+            Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The report routines read their layout from DsBalance.xsd beside the program, as in the
+    ''' other Rango* forms.
+    ''' </summary>
+    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Direccion = sentSistema.AppPath(False)
+        If Direccion.Length >= 3 AndAlso Direccion.Substring(Direccion.Length - 3, 3) = "bin" Then
+            Direccion = Direccion.Substring(0, Direccion.Length - 4)
+        End If
+        Direccion &= "\DsBalance.xsd"
+        AsignarEventos(Me)
+        Limpiar()
+        Texto()
+        SubCargarSucursal()
+        SubCargarCentroDeCostos()
+        CargaMoneda()
+        Configuraciones()
+    End Sub
+
+    Private Sub cmdRango_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRango.Click
+        If Validaciones() Then
+            Informe()
+        End If
+    End Sub
+
+    Private Sub cmdLimpiar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLimpiar.Click
+        Limpiar()
+        CargaMoneda()
+    End Sub
+
+    Private Sub Texto()
+        cmdRango.Text = "&Mostrar"
+        cmdLimpiar.Text = "&Limpiar"
+        Tool1.SetToolTip(cmdRango, "Muestra el informe")
+        Tool1.SetToolTip(cmdLimpiar, "Limpia los criterios del informe")
+    End Sub
+
+    Private Sub Limpiar()
+        TextBox1.Text = ""
+        TextBox2.Text = ""
+        CheckBox1.Checked = True
+    End Sub
+
+    Public Function Validaciones() As Boolean
+        If Not ValidarFechas(TextBox1, TextBox2) Then Return False
+        If Not ValidarMoneda() Then Return False
+        Return True
+    End Function
+
+    Private Function RucEmpresa() As String
+        Return sentFuncion.Descripcion_Tabla("RUCCONTRIBUYENTE", "EMPRESA", "CODEMPRESA", CStr(EmpCodigo), CStr(EmpCodigo))
+    End Function
+
+    ''' <summary>
+    ''' The report routines take their filter as a WHERE fragment starting with " AND ". Only the
+    ''' validated dates and the numeric codes chosen in the combos go into it; a range applies when
+    ''' both of its ends are chosen.
+    ''' </summary>
+    Private Function Condicion(ByVal campoFecha As String, ByVal conCentro As Boolean) As String
+        Dim c As String = " AND " & campoFecha & " BETWEEN CAST('" & Format(CDate(TextBox1.Text), "dd/MM/yyyy") & "' AS DATETIME) AND CAST('" & Format(CDate(TextBox2.Text), "dd/MM/yyyy") & "' AS DATETIME) "
+        If CLng(ComboDS.SelectedValue) <> 0 And CLng(ComboHS.SelectedValue) <> 0 Then
+            c &= " AND SU.CODSUCURSAL BETWEEN " & CLng(ComboDS.SelectedValue) & " AND " & CLng(ComboHS.SelectedValue) & " "
+        End If
+        If conCentro And CLng(ComboDCC.SelectedValue) <> 0 And CLng(ComboHCC.SelectedValue) <> 0 Then
+            c &= " AND CC.CODCENTRO BETWEEN " & CLng(ComboDCC.SelectedValue) & " AND " & CLng(ComboHCC.SelectedValue) & " "
+        End If
+        Return c
+    End Function
+
+    Private Sub Informe()
+        Mostrar(New infRangoLibroVentaCopia, talnoTec.InfRangoLibroVentasIvaCOPIAHechauka(Direccion, EmpCodigo, EmpDescripcion, RucEmpresa(), _
+                     Condicion("V.FECCOMPROBANTE", True), Condicion("DV.FECHADEVOLUCION", False), CInt(CANDECIMALESIMPORTE), _
+                     CLng(TextBoxMon.Tag), CDec(TextBoxFactor.Text), CheckBox1.Checked))
+    End Sub
+
+End Class
