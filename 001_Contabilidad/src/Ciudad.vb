@@ -185,7 +185,7 @@ Public Class Ciudad
         ' passed alongside it to Buscar_Tabla.
         strWhereRTRIM = "C.CODDEPARTAMENTO = D.CODDEPARTAMENTO AND D.CODPAIS = P.CODPAIS AND  C.CODEMPRESA = "
 
-        frm.Cargar_Datos(sentFuncion.Buscar_Tabla("C.CODCIUDAD", "C.NUMCIUDAD", strSelectRTRIM, strFromRTRIM, strWhereRTRIM, Principal.EmpCodigo, 1))
+        frm.Cargar_Datos(sentFuncion.Buscar_Where("C.CODCIUDAD", "C.NUMCIUDAD", strSelectRTRIM, strFromRTRIM, strWhereRTRIM, Principal.EmpCodigo, 1))
 
         frm.ShowDialog()
         If frm.DialogResult = DialogResult.OK Then
@@ -260,7 +260,7 @@ Public Class Ciudad
         Dim frm As New Contabilidad.Buscar
         Dim sentFuncion As New Funcion.Funcion
         frm.Text = nombre_tabla
-        frm.Cargar_Datos(sentFuncion.Buscar_Tabla(nombre_campo_codigo, nombre_campo_numcodigo, strSelectRTRIM, nombre_tabla, sentencia_where, Principal.EmpCodigo, 1))
+        frm.Cargar_Datos(sentFuncion.Buscar_Where(nombre_campo_codigo, nombre_campo_numcodigo, strSelectRTRIM, nombre_tabla, sentencia_where, Principal.EmpCodigo, 1))
 
         frm.ShowDialog()
         If frm.DialogResult = DialogResult.OK Then

@@ -228,7 +228,7 @@ Partial Public Class ConAsientos
         End If
     End Sub
 
-    Private Sub txtFecha_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtFecha_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtFecha.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii <> 8 Then
             ' The slash is appended before the typed character goes in. With "01" in the box,
@@ -252,7 +252,7 @@ Partial Public Class ConAsientos
         End If
     End Sub
 
-    Private Sub txtNumAsiento_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtNumAsiento_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNumAsiento.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         ' An asterisk loads the next entry number proposed for the company.
         If KeyAscii = 42 Then
@@ -283,7 +283,7 @@ Partial Public Class ConAsientos
         End If
     End Sub
 
-    Private Sub txtAsiento5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtAsiento5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtAsiento5.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
                 txtAsiento4.Focus()
@@ -375,14 +375,14 @@ Partial Public Class ConAsientos
 
     End Sub
 
-    Private Sub txtAsiento1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtAsiento1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAsiento1.GotFocus
 
 
         MoverLinea(sender, True)
 
     End Sub
 
-    Private Sub txtAsiento2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtAsiento2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAsiento2.GotFocus
         MoverLinea(sender, True)
     End Sub
 
@@ -394,16 +394,16 @@ Partial Public Class ConAsientos
         MoverLinea(sender, True)
     End Sub
 
-    Private Sub txtAsiento5_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtAsiento5_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAsiento5.GotFocus
 
         MoverLinea(sender, True)
     End Sub
 
-    Private Sub txtAsiento1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtAsiento1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAsiento1.LostFocus
         MoverLinea(sender, False)
     End Sub
 
-    Private Sub txtAsiento2_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtAsiento2_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAsiento2.LostFocus
         MoverLinea(sender, False)
     End Sub
 
@@ -415,7 +415,7 @@ Partial Public Class ConAsientos
         MoverLinea(sender, False)
     End Sub
 
-    Private Sub txtAsiento5_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtAsiento5_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAsiento5.LostFocus
         MoverLinea(sender, False)
     End Sub
 
@@ -553,7 +553,7 @@ Partial Public Class ConAsientos
     ''' The asterisk is always swallowed, but the currency search opens only while saving is
     ''' enabled.
     ''' </summary>
-    Private Sub txtMoneda_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtMoneda_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMoneda.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             If cmdGrabar.Enabled = True Then
@@ -572,7 +572,7 @@ Partial Public Class ConAsientos
         End If
     End Sub
 
-    Private Sub txtMoneda_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtMoneda_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtMoneda.KeyDown
         ' F9 loads the default currency, and only while saving is enabled.
         If e.KeyCode = Keys.F9 Then
             If cmdGrabar.Enabled = True Then
@@ -586,7 +586,7 @@ Partial Public Class ConAsientos
         txtFocus.Focus()
     End Sub
 
-    Private Sub txtFocus_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtFocus_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFocus.GotFocus
         ' Commands run only while saving is enabled.
         If cmdGrabar.Enabled = True Then
 
@@ -632,7 +632,7 @@ Partial Public Class ConAsientos
         End If
 
     End Sub
-    Private Sub txtAsiento1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtAsiento1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtAsiento1.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
                 txtAsiento5.Focus()
@@ -641,7 +641,7 @@ Partial Public Class ConAsientos
         End Select
     End Sub
 
-    Private Sub txtAsiento2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtAsiento2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtAsiento2.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
                 txtAsiento1.Focus()
@@ -650,7 +650,7 @@ Partial Public Class ConAsientos
         End Select
     End Sub
 
-    Private Sub rbCotizacion1Compra_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub rbCotizacion1Compra_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbCotizacion1Compra.CheckedChanged
         ' The selected option's Tag is passed to txtCotizacion1.TextoSQL.
         txtCotizacion1.TextoSQL(rbCotizacion1Compra.Tag)
     End Sub

@@ -34,24 +34,25 @@ Imports sentRevaluo
 Imports sentGenerar
 Imports sentGenerarMC
 Imports Funcion
+Imports Funcion.Funcion
 
 Partial Public Class ConAsientos
     Inherits System.Windows.Forms.Form
 
     Private Sub rbCotizacion1Venta_CheckedChanged(ByVal sender As System.Object, _
-                ByVal e As System.EventArgs)
+                ByVal e As System.EventArgs) Handles rbCotizacion1Venta.CheckedChanged
 
         txtCotizacion1.TextoSQL(rbCotizacion1Venta.Tag)
     End Sub
 
     Private Sub rbCotizacion2Compra_CheckedChanged(ByVal sender As System.Object, _
-               ByVal e As System.EventArgs)
+               ByVal e As System.EventArgs) Handles rbCotizacion2Compra.CheckedChanged
 
         txtCotizacion2.TextoSQL(rbCotizacion2Compra.Tag)
     End Sub
 
     Private Sub rbCotizacion2Venta_CheckedChanged(ByVal sender As System.Object, _
-                ByVal e As System.EventArgs)
+                ByVal e As System.EventArgs) Handles rbCotizacion2Venta.CheckedChanged
 
         txtCotizacion2.TextoSQL(rbCotizacion2Venta.Tag)
     End Sub
@@ -107,7 +108,7 @@ Partial Public Class ConAsientos
     End Sub
 
     Private Sub txtNumAsiento_Validating(ByVal sender As Object, ByVal e As _
-            System.ComponentModel.CancelEventArgs)
+            System.ComponentModel.CancelEventArgs) Handles txtNumAsiento.Validating
 
         Dim ValDato As Long
         Dim fecha_1 As String
@@ -142,7 +143,7 @@ Partial Public Class ConAsientos
         End If
     End Sub
 
-    Private Sub txtCentroCosto_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtCentroCosto_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtCentroCosto.KeyPress
 
         Dim KeyAscii As Short = Asc(e.KeyChar)
         Dim frmBuscar As Buscar
@@ -179,7 +180,7 @@ Partial Public Class ConAsientos
 
     End Sub
 
-    Private Sub txtCentroCosto_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtCentroCosto_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtCentroCosto.KeyDown
         ' F9 loads the default cost centre, again only while cmdGrabar is enabled.
         If e.KeyCode = Keys.F9 Then
             If Me.cmdGrabar.Enabled = True Then
@@ -219,7 +220,7 @@ Partial Public Class ConAsientos
     ''' <summary>
     ''' The label is only ever shown here, never hidden.
     ''' </summary>
-    Private Sub lblDesCentro_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lblDesCentro_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblDesCentro.TextChanged
         If lblDesCentro.Text <> "" Then
             lblDesCentro.Visible = True
         End If
@@ -286,7 +287,7 @@ Partial Public Class ConAsientos
         End If
     End Sub
 
-    Private Sub txtCotizacion1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtCotizacion1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtCotizacion1.KeyPress
 
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = Keys.Enter Then
@@ -298,7 +299,7 @@ Partial Public Class ConAsientos
 
     End Sub
 
-    Private Sub dgAsiento_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub dgAsiento_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgAsiento.MouseUp
         Dim x As DataGrid
         Dim hti As DataGrid.HitTestInfo
         Try
@@ -333,7 +334,7 @@ Partial Public Class ConAsientos
         EstadoDetalle = 2
     End Sub
 
-    Private Sub dgAsiento_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dgAsiento_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgAsiento.KeyDown
         If e.KeyCode = Keys.Delete Then
             Dim result As MsgBoxResult = MsgBox("Desea eliminar la linea del asiento?", MsgBoxStyle.YesNo)
             If result = MsgBoxResult.Yes Then
@@ -342,25 +343,25 @@ Partial Public Class ConAsientos
         End If
     End Sub
 
-    Private Sub cmdPrimero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdPrimero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrimero.Click
 
         Primero()
 
     End Sub
 
-    Private Sub cmdAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAnterior_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAnterior.Click
 
         Anterior()
 
     End Sub
 
-    Private Sub cmdSiguiente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdSiguiente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSiguiente.Click
 
         Siguiente()
 
     End Sub
 
-    Private Sub cmdUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdUltimo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUltimo.Click
 
         Ultimo()
 
@@ -588,7 +589,7 @@ Partial Public Class ConAsientos
 
     End Sub
 
-    Private Sub cmdEliminar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdEliminar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEliminar.Click
 
         Eliminar()
 
@@ -646,7 +647,7 @@ Partial Public Class ConAsientos
 
 
     End Sub
-    Private Sub cmdModificar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdModificar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdModificar.Click
 
         Modificar()
 
@@ -732,7 +733,7 @@ Partial Public Class ConAsientos
 
     End Sub
 
-    Private Sub cmdGrabar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdGrabar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGrabar.Click
 
         Grabar()
 
@@ -755,21 +756,21 @@ Partial Public Class ConAsientos
     ''' Focus is handed straight to cmdGrabar, so these flag boxes cannot keep keyboard focus.
     ''' </summary>
     Private Sub cbHistorico_GotFocus(ByVal sender As Object, _
-           ByVal e As System.EventArgs)
+           ByVal e As System.EventArgs) Handles cbHistorico.GotFocus
 
         Me.cmdGrabar.Focus()
 
     End Sub
 
     Private Sub cbGenerado_GotFocus(ByVal sender As Object, _
-               ByVal e As System.EventArgs)
+               ByVal e As System.EventArgs) Handles cbGenerado.GotFocus
 
         Me.cmdGrabar.Focus()
 
     End Sub
 
     Private Sub cbCerrado_GotFocus(ByVal sender As Object, _
-               ByVal e As System.EventArgs)
+               ByVal e As System.EventArgs) Handles cbCerrado.GotFocus
 
         Me.cmdGrabar.Focus()
 

@@ -38,7 +38,7 @@ Partial Public Class ConAsientos
         End Try
     End Sub
 
-    Private Sub txtFecha_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtFecha_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFecha.Validated
         If IsDate(txtFecha.Text) Then
             ' Rewrites the text in the current culture's date format, so later checks see one
             ' consistent form.
@@ -65,7 +65,7 @@ Partial Public Class ConAsientos
         End If
     End Sub
 
-    Private Sub txtCentroCosto_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtCentroCosto_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCentroCosto.Validated
         If cmdGrabar.Enabled = False Then Exit Sub
 
         If txtCentroCosto.Text.Length = 0 Then Exit Sub
@@ -87,7 +87,7 @@ Partial Public Class ConAsientos
 
     End Sub
 
-    Private Sub cmdEliminar_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub cmdEliminar_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmdEliminar.KeyDown
         If e.Control = True Then
             ' Holds the Ctrl state until a KeyUp without Ctrl resets it.
             Control = True
@@ -95,7 +95,7 @@ Partial Public Class ConAsientos
         End If
     End Sub
 
-    Private Sub cmdEliminar_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub cmdEliminar_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmdEliminar.KeyUp
         If e.Control = False Then
             Control = False
             e.Handled = True

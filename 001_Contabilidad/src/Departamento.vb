@@ -186,7 +186,7 @@ Partial Public Class Departamento
         Dim frmB As New Buscar
         Dim fun As New Funcion.Funcion
         frmB.Text = "Departamento"
-        frmB.Cargar_Datos(fun.Buscar_Tabla("D.CODDEPARTAMENTO", "D.NUMDEPARTAMENTO", Sql, "DEPARTAMENTO D, PAIS P", Restric, EmpCodigo, 1))
+        frmB.Cargar_Datos(fun.Buscar_Where("D.CODDEPARTAMENTO", "D.NUMDEPARTAMENTO", Sql, "DEPARTAMENTO D, PAIS P", Restric, EmpCodigo, 1))
         frmB.ShowDialog()
 
         ' Only the displayed record changes. The browse position in ds stays where it was, so

@@ -1,3 +1,4 @@
+Imports Funcion.Funcion
 Partial Public Class LibroVentasMulticuentas
     Inherits System.Windows.Forms.Form
 
@@ -349,7 +350,7 @@ Partial Public Class LibroVentasMulticuentas
                 If TextBox3.Text.Length > 0 Then
                     If cmdGrabar.Enabled Then
                         If cmdGrabar.Text = "&Grabar" Then
-                            If Existe_Comprobante(TextBox2.Tag, TextBox3.Text, EmpCodigo) > 0 Then
+                            If LibroVentasMC.Existe_Comprobante(TextBox2.Tag, TextBox3.Text, EmpCodigo) > 0 Then
                                 Mensaje("Comprobante de Venta ya Existe")
                                 TextBox3.Focus()
                             End If

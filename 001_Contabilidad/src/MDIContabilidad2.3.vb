@@ -16,7 +16,7 @@ Partial Public Class MDIContabilidad2
     ''' Every handler follows the same order: create the child, attach it to this MDI parent, check
     ''' entry rights, show it, then restrict its buttons.
     ''' </summary>
-    Private Sub VendedorToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub VendedorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VendedorToolStripMenuItem.Click
         ' A new instance is created on each click, so repeated clicks open several windows of the
         ' same screen.
         Dim vendedor As New Vendedor
@@ -43,7 +43,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    Private Sub OrdenDeCuentasToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub OrdenDeCuentasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OrdenDeCuentasToolStripMenuItem.Click
         Dim ordenCuentas As New OrdenCuentas
         IsMdiContainer = True
         ordenCuentas.MdiParent = Me
@@ -61,7 +61,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    Private Sub ImportarPlanComoModeloToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ImportarPlanComoModeloToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImportarPlanComoModeloToolStripMenuItem.Click
         Dim sentImportador As New Importador
         IsMdiContainer = True
         sentImportador.MdiParent = Me
@@ -84,7 +84,7 @@ Partial Public Class MDIContabilidad2
 
 #Region "Libros"
 
-    Private Sub LibroMayorToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LibroMayorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LibroMayorToolStripMenuItem.Click
         Dim libro_Mayor As New RangoLibroMayor
         IsMdiContainer = True
         libro_Mayor.MdiParent = Me
@@ -101,7 +101,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    Private Sub LibroDiarioToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LibroDiarioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LibroDiarioToolStripMenuItem.Click
         Dim libro_diario As New RangoLibroDiario
         IsMdiContainer = True
         libro_diario.MdiParent = Me
@@ -122,7 +122,7 @@ Partial Public Class MDIContabilidad2
     ''' This handler presets the entry-control form before showing it: first option checked and
     ''' selected, and both text boxes empty.
     ''' </summary>
-    Private Sub ControlDeAsientosToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ControlDeAsientosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ControlDeAsientosToolStripMenuItem.Click
         Dim control_de_asientos As New RangoControlDeAsientos
         IsMdiContainer = True
         control_de_asientos.MdiParent = Me
@@ -150,7 +150,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    Private Sub LibroDeComprasToolStripMenuItem3_Click(sender As Object, e As EventArgs)
+    Private Sub LibroDeComprasToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles LibroDeComprasToolStripMenuItem3.Click
         Dim LibroComprasIva As New RangoLibroComprasIva
         IsMdiContainer = True
         LibroComprasIva.MdiParent = Me
@@ -170,7 +170,7 @@ Partial Public Class MDIContabilidad2
 
     End Sub
 
-    Private Sub LibroComprasMultiIVAToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LibroComprasMultiIVAToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LibroComprasMultiIVAToolStripMenuItem.Click
 
         Dim LibroCompras As New RangoLibroCompras
         IsMdiContainer = True
@@ -191,7 +191,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    Private Sub LibroComprasTipoDeGastoToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LibroComprasTipoDeGastoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LibroComprasTipoDeGastoToolStripMenuItem.Click
         Dim LibroCompras As New RangoLibroCompras
         IsMdiContainer = True
         LibroCompras.MdiParent = Me
@@ -209,7 +209,7 @@ Partial Public Class MDIContabilidad2
 
     End Sub
 
-    Private Sub LibroDeComprasTipoDeGastoToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LibroDeComprasTipoDeGastoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LibroDeComprasTipoDeGastoToolStripMenuItem.Click
         Dim LibroCompras As New RangoLibroCompras
         IsMdiContainer = True
         LibroCompras.MdiParent = Me
@@ -227,7 +227,7 @@ Partial Public Class MDIContabilidad2
 
     End Sub
 
-    Private Sub SubDiarioLibroDeComprasToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub SubDiarioLibroDeComprasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SubDiarioLibroDeComprasToolStripMenuItem.Click
         Dim LibroSubDiario As New RangoSubDiarioCompra
         IsMdiContainer = True
         LibroSubDiario.MdiParent = Me
@@ -245,7 +245,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    Private Sub ControlDeCargaLibroDeComprasToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ControlDeCargaLibroDeComprasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ControlDeCargaLibroDeComprasToolStripMenuItem.Click
 
         Dim LibroCompras As New RangoLibroCompras
         IsMdiContainer = True
@@ -263,7 +263,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    Private Sub LibroCompraMayorCompendioToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LibroCompraMayorCompendioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LibroCompraMayorCompendioToolStripMenuItem.Click
         Dim LibroCompras As New RangoLibroCompras
         IsMdiContainer = True
         LibroCompras.MdiParent = Me
@@ -280,7 +280,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    Private Sub LibroDeVentasToolStripMenuItem3_Click(sender As Object, e As EventArgs)
+    Private Sub LibroDeVentasToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles LibroDeVentasToolStripMenuItem3.Click
         Dim LibroVentasIva As New RangoLibroVentasIva
         IsMdiContainer = True
         LibroVentasIva.MdiParent = Me
@@ -299,7 +299,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    Private Sub LibroVentasMultiIVAToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LibroVentasMultiIVAToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LibroVentasMultiIVAToolStripMenuItem.Click
         Dim LibroVentas As New RangoLibroVentas
         IsMdiContainer = True
         LibroVentas.MdiParent = Me
@@ -316,7 +316,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    Private Sub SubDiarioLibroVentasToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub SubDiarioLibroVentasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SubDiarioLibroVentasToolStripMenuItem.Click
         Dim LibroSubDiario As New RangoSubDiarioVenta
         IsMdiContainer = True
         LibroSubDiario.MdiParent = Me
@@ -334,7 +334,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    Private Sub LibroInventarioToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LibroInventarioToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LibroInventarioToolStripMenuItem.Click
         Dim LibroInve As New RangoConInventario
         IsMdiContainer = True
         LibroInve.MdiParent = Me
@@ -353,7 +353,7 @@ Partial Public Class MDIContabilidad2
 #End Region
 
 #Region "Balances"
-    Private Sub BalancesToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub BalancesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BalancesToolStripMenuItem.Click
         Dim balance As New RangoBalances
         IsMdiContainer = True
         balance.MdiParent = Me

@@ -4,7 +4,7 @@ Imports MetroFramework
 Partial Public Class MDIContabilidad2
     Inherits System.Windows.Forms.Form
 
-    Private Sub COAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub COAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COAToolStripMenuItem.Click
         Dim obj As New frmCOA
         Me.IsMdiContainer = True
         obj.MdiParent = Me
@@ -19,18 +19,18 @@ Partial Public Class MDIContabilidad2
         End If
 
     End Sub
-    Private Sub TiposDeComprobanteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TiposDeComprobanteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TiposDeComprobanteToolStripMenuItem.Click
         Dim obj As New RangoTipoComprobante()
         obj.Show()
     End Sub
-    Private Sub ResumenDeComprasMayoresYMenoresToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ResumenDeComprasMayoresYMenoresToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResumenDeComprasMayoresYMenoresToolStripMenuItem.Click
 
         Dim obj As New VentasContabilidad
         Me.IsMdiContainer = True
         obj.MdiParent = Me
         obj.Show()
     End Sub
-    Private Sub TiposDeGastosToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TiposDeGastosToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TiposDeGastosToolStripMenuItem.Click
         Dim obj As New RangoTipoGasto
         Me.IsMdiContainer = True
         obj.MdiParent = Me
@@ -46,7 +46,7 @@ Partial Public Class MDIContabilidad2
 
 
     End Sub
-    Private Sub VerificarActualizacionesToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub VerificarActualizacionesToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles VerificarActualizacionesToolStripMenuItem.Click
         If Principal.UsuNivel = 1 Then
             Dim request As Net.HttpWebRequest
             Dim URLDownload As String = ""
@@ -115,7 +115,7 @@ Partial Public Class MDIContabilidad2
             End Try
         End If
     End Sub
-    Private Sub SubDiarioDeLibroDeVentasYCobranzasToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SubDiarioDeLibroDeVentasYCobranzasToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubDiarioDeLibroDeVentasYCobranzasToolStripMenuItem.Click
         Dim obj As New RangoSubDiarioVentasCobranzas
         Me.IsMdiContainer = True
         obj.MdiParent = Me
@@ -129,7 +129,7 @@ Partial Public Class MDIContabilidad2
         End If
 
     End Sub
-    Private Sub LibroDeComprasToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LibroDeComprasToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LibroDeComprasToolStripMenuItem2.Click
         Dim obj As New Hechauka211NuevaVersion
         Me.IsMdiContainer = True
         obj.MdiParent = Me
@@ -145,7 +145,7 @@ Partial Public Class MDIContabilidad2
 
         End If
     End Sub
-    Private Sub LibroDeVentasToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LibroDeVentasToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LibroDeVentasToolStripMenuItem2.Click
         Dim obj As New Hechauka221
         Me.IsMdiContainer = True
         obj.MdiParent = Me
@@ -162,7 +162,7 @@ Partial Public Class MDIContabilidad2
         End If
 
     End Sub
-    Private Sub RetencionesEnLaFuenteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RetencionesEnLaFuenteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RetencionesEnLaFuenteToolStripMenuItem.Click
         Dim obj As New Hechauka231NuevaVersion
         Me.IsMdiContainer = True
         obj.MdiParent = Me
@@ -179,7 +179,7 @@ Partial Public Class MDIContabilidad2
         End If
 
     End Sub
-    Private Sub LibroDeComprasHechaukaToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LibroDeComprasHechaukaToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LibroDeComprasHechaukaToolStripMenuItem.Click
         Dim obj As New RangoLibroComprasIvaCOPIA
         Me.IsMdiContainer = True
         obj.MdiParent = Me
@@ -194,7 +194,7 @@ Partial Public Class MDIContabilidad2
         End If
 
     End Sub
-    Private Sub LibroDeVentasHechaukaToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LibroDeVentasHechaukaToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LibroDeVentasHechaukaToolStripMenuItem.Click
         Dim obj As New RangoLibroVentasIvaCOPIA
         Me.IsMdiContainer = True
         obj.MdiParent = Me
@@ -212,7 +212,7 @@ Partial Public Class MDIContabilidad2
 
     End Sub
 
-    Private Sub OtrosMovimToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OtrosMovimToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OtrosMovimToolStripMenuItem.Click
         Dim obj As New Verificacion()
         Me.IsMdiContainer = True
         obj.MdiParent = Me
@@ -226,7 +226,7 @@ Partial Public Class MDIContabilidad2
 
         End If
     End Sub
-    Private Sub VentasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub VentasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VentasToolStripMenuItem.Click
         Dim obj As New Verificacionventas()
         Me.IsMdiContainer = True
         obj.MdiParent = Me
@@ -240,7 +240,7 @@ Partial Public Class MDIContabilidad2
 
         End If
     End Sub
-    Private Sub ComprasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComprasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComprasToolStripMenuItem.Click
         Dim obj As New VerificacionCompras()
         Me.IsMdiContainer = True
         obj.MdiParent = Me

@@ -328,9 +328,8 @@ Public Class NombreContacto2
                 Mensaje("El registro no se ha modificado")
             End If
             cmdGrabar.Text = "&Grabar"
-        End If
 
-        If cmdGrabar.Text = "&Grabar" Then
+        ElseIf cmdGrabar.Text = "&Grabar" Then
             ' Insertar returns the new key; a value of 0 or less is taken as failure.
             TextBox1.Text = sentContacto.Insertar(TextBox2.Text.Trim, TextBox3.Text.Trim, _
                                UsuCodigo, EmpCodigo, TextBox4.Tag, TextBox5.Tag)

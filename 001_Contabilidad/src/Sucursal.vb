@@ -326,7 +326,7 @@ Public Class Sucursal
         ' Nuevo, or "&Grabar Mod." set in Modificar. Changing either caption string in one place
         ' without the others breaks this choice.
         If cmdGrabar.Text = "&Grabar" Then
-            If sentSucursal.Insertar(TextBox2.Text, TextBox3.Text, TextBox5.Tag, TextBox4.Text, TextBox6.Text, UsuCodigo, EmpCodigo) > 0 Then
+            If sentSucursal.Insertar(TextBox2.Text, TextBox3.Text, TextBox5.Tag, TextBox4.Text, TextBox6.Text, UsuCodigo, EmpCodigo) Then
                 Mensaje("Registro guardado correctamente")
             Else
                 Mensaje("El registro no se ha grabado")
@@ -583,7 +583,7 @@ Public Class Sucursal
                 Dim frmB = New Buscar
                 Dim Funcion As New Funcion.Funcion
                 frmB.Text = "Zona"
-                frmB.Cargar_Datos(Funcion.Buscar_Tabla("Z.CODZONA", "Z.NUMZONA", Campos, "ZONA Z, PAIS P, DEPARTAMENTO D, CIUDAD C", Condicion, EmpCodigo, 1))
+                frmB.Cargar_Datos(Funcion.Buscar_Where("Z.CODZONA", "Z.NUMZONA", Campos, "ZONA Z, PAIS P, DEPARTAMENTO D, CIUDAD C", Condicion, EmpCodigo, 1))
                 frmB.ShowDialog()
                 If frmB.DialogResult = Windows.Forms.DialogResult.OK Then
                     Dim S = frmB.ResultadoBusqueda
