@@ -316,7 +316,7 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub MenuPlanCuentas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuPlanCuentas.Click
-        Dim Principal As New ConPlan
+        Dim Principal As New PlanCuentas
         Me.IsMdiContainer = True
         Principal.MdiParent = Me
         ModuloCodigo = "ConPlan"

@@ -875,7 +875,7 @@ Partial Public Class MDIContabilidad2
 
     ' Contabilidad > Plan de Cuentas > Plan de Cuentas: as MenuPlanCuentas_Click (MDIContabilidad.4.vb).
     Private Sub PlanDeCuentasToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlanDeCuentasToolStripMenuItem1.Click
-        Dim Principal As New ConPlan
+        Dim Principal As New PlanCuentas
         Me.IsMdiContainer = True
         Principal.MdiParent = Me
         ModuloCodigo = "ConPlan"
