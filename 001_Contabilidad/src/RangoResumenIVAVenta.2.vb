@@ -1,0 +1,5 @@
+Partial Public Class RangoResumenIVAVenta
+
+    Private informe As New Informes
+
+End Class
