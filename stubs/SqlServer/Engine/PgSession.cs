@@ -38,6 +38,7 @@ namespace SqlServerStandIn
         readonly Dictionary<string, Cursor> cursors = new Dictionary<string, Cursor>(StringComparer.OrdinalIgnoreCase);
         readonly List<string> tempTables = new List<string>();
         int fetchStatus = -1, tranCount, tempCounter;
+        string tranName = "";
         long rowCount;
         Flow flow;
         volatile bool cancelled;
@@ -59,7 +60,7 @@ namespace SqlServerStandIn
 
         void Raw(string sql) { using var c = new NpgsqlCommand(sql, conn); c.ExecuteNonQuery(); }
 
-        public void BeginTransaction(string name) { if (tranCount++ == 0) Raw("BEGIN"); }
+        public void BeginTransaction(string name) { if (tranCount++ == 0) { Raw("BEGIN"); tranName = name ?? ""; } }
         public void CommitTransaction(string name)
         {
             if (tranCount == 0) throw new SqlServerException(3902, "The COMMIT TRANSACTION request has no corresponding BEGIN TRANSACTION.");
@@ -68,6 +69,9 @@ namespace SqlServerStandIn
         public void RollbackTransaction(string name)
         {
             if (tranCount == 0) throw new SqlServerException(3903, "The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.");
+            // Only the outermost transaction's name (case-sensitive) rolls back; any other leaves the transaction open.
+            if (!string.IsNullOrEmpty(name) && name != tranName)
+                throw new SqlServerException(6401, $"Cannot roll back {name}. No transaction or savepoint of that name was found.");
             tranCount = 0;
             Raw("ROLLBACK");
         }
@@ -454,9 +458,9 @@ namespace SqlServerStandIn
                     }
                 case CloseCursorStatement cc: CursorOf(cc.Cursor).Rows = null; break;
                 case DeallocateCursorStatement dc: cursors.Remove(dc.Cursor.Name.Value); break;
-                case BeginTransactionStatement: BeginTransaction(""); break;
+                case BeginTransactionStatement bt: BeginTransaction(Name(bt.Name) ?? ""); break;
                 case CommitTransactionStatement: CommitTransaction(""); break;
-                case RollbackTransactionStatement: RollbackTransaction(""); break;
+                case RollbackTransactionStatement rt: RollbackTransaction(Name(rt.Name) ?? ""); break;
                 case SaveTransactionStatement: throw new UntranslatableException("SAVE TRANSACTION");
                 case CreateTableStatement ct:
                     NonQuery("CREATE TABLE " + NewTranslator(null).TableName(ct.SchemaObjectName) + " " + NewTranslator(new Bound()).TableDefinition(ct.Definition), null);
@@ -520,7 +524,7 @@ namespace SqlServerStandIn
 
         Bound NoVariables() => null;
 
-        static string Name(IdentifierOrValueExpression n) => n.Value ?? n.Identifier?.Value;
+        static string Name(IdentifierOrValueExpression n) => n?.Value ?? n?.Identifier?.Value;
 
         string Device(IList<DeviceInfo> devices)
         {

@@ -91,6 +91,13 @@ namespace SqlServerStandIn
                         string decl = t.ToString().ToLowerInvariant() + "(" + (chars < 0 ? "max" : chars.ToString(CultureInfo.InvariantCulture)) + ")";
                         return P(bytes == null ? null : (unicode ? Encoding.Unicode : TdsWriter.Ansi).GetString(bytes), decl, t, chars);
                     }
+                case 0x63: case 0x23: // NTEXT/TEXT (SqlClient's form for a statement of over 4000 characters): max, collation, 4-byte length
+                    {
+                        Int(); Bytes(5);
+                        int len = Int();
+                        string s = len == -1 ? null : (type == 0x63 ? Encoding.Unicode : TdsWriter.Ansi).GetString(Bytes(len));
+                        return type == 0x63 ? P(s, "nvarchar(max)", SqlColumnType.NVarChar, -1) : P(s, "varchar(max)", SqlColumnType.VarChar, -1);
+                    }
                 case 0xA5:
                     {
                         int max = UShort();
