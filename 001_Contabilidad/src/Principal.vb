@@ -202,10 +202,15 @@ Module Principal
         Next
     End Sub
     ''' <summary>
-    ''' Shows a non-empty message in the given form's popup, as the forms' own Mensaje does.
+    ''' Shows a non-empty message in the given form's popup, as the forms' own Mensaje does; a
+    ''' form with no popup (Nothing) gets it in a message box.
     ''' </summary>
     Public Sub Mensaje(ByVal mensaje_a_desplegar As String, ByVal popup As WinPopup.WinPopup)
         If mensaje_a_desplegar Is Nothing OrElse mensaje_a_desplegar.Trim.Length = 0 Then Exit Sub
+        If popup Is Nothing Then
+            MsgBox(mensaje_a_desplegar, MsgBoxStyle.Information, "ElriVo")
+            Exit Sub
+        End If
         popup.BringToFront()
         With popup
             .WinPopupAutoShow = True

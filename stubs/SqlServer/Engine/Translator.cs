@@ -5,6 +5,7 @@ using System.Collections.Generic;
 using System.Globalization;
 using System.Linq;
 using System.Text;
+using System.Text.RegularExpressions;
 using Microsoft.SqlServer.TransactSql.ScriptDom;
 
 namespace SqlServerStandIn
@@ -201,7 +202,8 @@ namespace SqlServerStandIn
                 case NumericLiteral n: return n.Value;
                 case RealLiteral r: return "(" + r.Value + ")::double precision";
                 case MoneyLiteral m: return m.Value.TrimStart('$');
-                case StringLiteral s: return Lit(s.Value);
+                // A time the es-PY culture wrote ("1:38:59 a. m.") is read as AM/PM, as tsql_datetime reads it.
+                case StringLiteral s: return Lit(Regex.Replace(s.Value, @"^(\d{1,2}/\d{1,2}/\d{4} \d{1,2}:\d{2}(?::\d{2})?) ?([ap])\. ?m\.$", t => t.Groups[1].Value + " " + t.Groups[2].Value.ToUpperInvariant() + "M"));
                 case NullLiteral: return "NULL";
                 case DefaultLiteral: return "DEFAULT";
                 case BinaryLiteral b: return "'\\x" + b.Value.Substring(2) + "'::bytea";
