@@ -438,15 +438,15 @@ Public Class RangoLibroDiario
         ds2.Tables("Table").Rows(i - 1).Item("CODCENTRO") = "0"
         ' DisplayMember and ValueMember go through the DataSet. The returned table must therefore
         ' be named "Table" and carry DESCENTRO and CODCENTRO columns.
-        ComboDCC.DataSource = ds2
-        ComboDCC.DisplayMember = "Table.DESCENTRO"
-        ComboDCC.ValueMember = "Table.CODCENTRO"
+        ComboDCC.DataSource = ds2.Tables("Table")
+        ComboDCC.DisplayMember = "DESCENTRO"
+        ComboDCC.ValueMember = "CODCENTRO"
         ComboDCC.SelectedIndex = ComboDCC.Items.Count - 1
         '------------------------------------------------------------------
         Dim ds4 As DataSet = ds2.Copy
-        ComboHCC.DataSource = ds4
-        ComboHCC.DisplayMember = "Table.DESCENTRO"
-        ComboHCC.ValueMember = "Table.CODCENTRO"
+        ComboHCC.DataSource = ds4.Tables("Table")
+        ComboHCC.DisplayMember = "DESCENTRO"
+        ComboHCC.ValueMember = "CODCENTRO"
         ComboHCC.SelectedIndex = ComboHCC.Items.Count - 1
     End Sub
 
@@ -468,17 +468,17 @@ Public Class RangoLibroDiario
         ds.Tables("Table").Rows.Add(fila)
         ds.Tables("Table").Rows(i - 1).Item("DESSUCURSAL") = "-- TODOS --"
         ds.Tables("Table").Rows(i - 1).Item("CODSUCURSAL") = "0"
-        ComboDS.DataSource = ds
-        ComboDS.DisplayMember = "Table.DESSUCURSAL"
-        ComboDS.ValueMember = "Table.CODSUCURSAL"
+        ComboDS.DataSource = ds.Tables("Table")
+        ComboDS.DisplayMember = "DESSUCURSAL"
+        ComboDS.ValueMember = "CODSUCURSAL"
         ComboDS.SelectedIndex = ComboDS.Items.Count - 1
 
         ' Copied for the same reason as the cost centre lists, so the two ends of the branch range
         ' select independently.
         Dim ds2 As DataSet = ds.Copy
-        ComboHS.DataSource = ds2
-        ComboHS.DisplayMember = "Table.DESSUCURSAL"
-        ComboHS.ValueMember = "Table.CODSUCURSAL"
+        ComboHS.DataSource = ds2.Tables("Table")
+        ComboHS.DisplayMember = "DESSUCURSAL"
+        ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
 
     End Sub

@@ -402,17 +402,17 @@ Public Class RangoLibroVentas
         RegistroFinal.Tables("Table").Rows.Add(NewRegistro)
         RegistroFinal.Tables("Table").Rows(NumRegistro - 1)("DESCENTRO") = "-- TODOS --"
         RegistroFinal.Tables("Table").Rows(NumRegistro - 1)("CODCENTRO") = "0"
-        ComboDCC.DataSource = RegistroFinal
-        ComboDCC.DisplayMember = "Table.DESCENTRO"
-        ComboDCC.ValueMember = "Table.CODCENTRO"
+        ComboDCC.DataSource = RegistroFinal.Tables("Table")
+        ComboDCC.DisplayMember = "DESCENTRO"
+        ComboDCC.ValueMember = "CODCENTRO"
         ComboDCC.SelectedIndex = ComboDCC.Items.Count - 1
         ' The "Hasta" combo gets its own copy of the data set. Two combos bound to the same source
         ' on one form share a binding position, so picking a "Desde" centre would also move the
         ' "Hasta" one.
         Dim RegistroFinal1 As DataSet = RegistroFinal.Copy()
-        ComboHCC.DataSource = RegistroFinal1
-        ComboHCC.DisplayMember = "Table.DESCENTRO"
-        ComboHCC.ValueMember = "Table.CODCENTRO"
+        ComboHCC.DataSource = RegistroFinal1.Tables("Table")
+        ComboHCC.DisplayMember = "DESCENTRO"
+        ComboHCC.ValueMember = "CODCENTRO"
         ComboHCC.SelectedIndex = ComboHCC.Items.Count - 1
     End Sub
     ''' <summary>
@@ -429,16 +429,16 @@ Public Class RangoLibroVentas
         RegistroFinal.Tables("Table").Rows.Add(NewRegistro)
         RegistroFinal.Tables("Table").Rows(NumRegistro - 1)("DESSUCURSAL") = "-- TODOS --"
         RegistroFinal.Tables("Table").Rows(NumRegistro - 1)("CODSUCURSAL") = "0"
-        ComboDS.DataSource = RegistroFinal
-        ComboDS.DisplayMember = "Table.DESSUCURSAL"
-        ComboDS.ValueMember = "Table.CODSUCURSAL"
+        ComboDS.DataSource = RegistroFinal.Tables("Table")
+        ComboDS.DisplayMember = "DESSUCURSAL"
+        ComboDS.ValueMember = "CODSUCURSAL"
         ComboDS.SelectedIndex = ComboDS.Items.Count - 1
         ' Copied for the same reason as the cost-centre combos: a shared source would keep the
         ' "Desde" and "Hasta" branch selections locked together.
         Dim RegistroFinal1 As DataSet = RegistroFinal.Copy()
-        ComboHS.DataSource = RegistroFinal1
-        ComboHS.DisplayMember = "Table.DESSUCURSAL"
-        ComboHS.ValueMember = "Table.CODSUCURSAL"
+        ComboHS.DataSource = RegistroFinal1.Tables("Table")
+        ComboHS.DisplayMember = "DESSUCURSAL"
+        ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
     End Sub
 

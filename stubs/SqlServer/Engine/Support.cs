@@ -41,6 +41,8 @@ CREATE OR REPLACE FUNCTION tsql_isnull(double precision, double precision) RETUR
 CREATE OR REPLACE FUNCTION tsql_isnull(boolean, boolean) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2)';
 CREATE OR REPLACE FUNCTION tsql_isnull(timestamp, timestamp) RETURNS timestamp(3) LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2)';
 CREATE OR REPLACE FUNCTION tsql_isnull(timestamp, text) RETURNS timestamp(3) LANGUAGE sql STABLE AS 'SELECT COALESCE($1, tsql_datetime($2))';
+CREATE OR REPLACE FUNCTION tsql_isnull(timestamp, integer) RETURNS timestamp(3) LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, tsql_datetime($2::numeric))';
+CREATE OR REPLACE FUNCTION tsql_isnull(timestamp, numeric) RETURNS timestamp(3) LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, tsql_datetime($2))';
 CREATE OR REPLACE FUNCTION tsql_isnull(numeric, text) RETURNS numeric LANGUAGE sql IMMUTABLE
   AS 'SELECT COALESCE($1, CASE WHEN btrim($2) = '''' THEN 0 ELSE $2::numeric END)';
 CREATE OR REPLACE FUNCTION tsql_isnull(integer, text) RETURNS integer LANGUAGE sql IMMUTABLE

@@ -58,6 +58,7 @@ namespace SqlServerStandIn
                     top = spec.TopRowFilter;
                     break;
                 case BinaryQueryExpression b:
+                    MarkUnionLiterals(b);
                     string op = b.BinaryQueryExpressionType switch
                     {
                         BinaryQueryExpressionType.Union => "UNION",
@@ -80,6 +81,32 @@ namespace SqlServerStandIn
                 body += " LIMIT " + Expr(top.Expression);
             }
             return body;
+        }
+
+        /// <summary>
+        /// Number literals set beside a non-literal column of another branch (0 AS NUMVENTA under a
+        /// varchar column): SQL Server converts the branches to one type, PostgreSQL refuses to mix
+        /// categories, so these literals are sent untyped and take the other branches' type.
+        /// </summary>
+        readonly HashSet<ScalarExpression> untypedLiterals = new HashSet<ScalarExpression>();
+
+        void MarkUnionLiterals(BinaryQueryExpression b)
+        {
+            var specs = new List<QuerySpecification>();
+            void Collect(QueryExpression q)
+            {
+                if (q is BinaryQueryExpression x) { Collect(x.FirstQueryExpression); Collect(x.SecondQueryExpression); }
+                else if (q is QueryParenthesisExpression p) Collect(p.QueryExpression);
+                else if (q is QuerySpecification s) specs.Add(s);
+            }
+            Collect(b);
+            static bool Number(ScalarExpression e) => e is IntegerLiteral || e is NumericLiteral;
+            for (int i = 0; i < specs.Max(s => s.SelectElements.Count); i++)
+            {
+                var column = specs.Select(s => i < s.SelectElements.Count ? (s.SelectElements[i] as SelectScalarExpression)?.Expression : null).ToList();
+                if (column.Any(e => e != null && !Number(e)))
+                    untypedLiterals.UnionWith(column.Where(Number));
+            }
         }
 
         string Wrap(QueryExpression q, List<string> names)
@@ -198,8 +225,8 @@ namespace SqlServerStandIn
             switch (e)
             {
                 case null: return "NULL";
-                case IntegerLiteral i: return i.Value;
-                case NumericLiteral n: return n.Value;
+                case IntegerLiteral i: return untypedLiterals.Contains(i) ? Lit(i.Value) : i.Value;
+                case NumericLiteral n: return untypedLiterals.Contains(n) ? Lit(n.Value) : n.Value;
                 case RealLiteral r: return "(" + r.Value + ")::double precision";
                 case MoneyLiteral m: return m.Value.TrimStart('$');
                 // A time the es-PY culture wrote ("1:38:59 a. m.") is read as AM/PM, as tsql_datetime reads it.

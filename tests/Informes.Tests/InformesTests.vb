@@ -1,0 +1,120 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Issue 10: the accounting reports run from their Rango forms on entries of a company made here:
+''' cash 1010101, suppliers 2010101 and sales 4010101; entry 1 (02/01) cash 1000 / sales 1000,
+''' entry 2 (15/01) cash 400 / suppliers 400, entry 3 (10/02) suppliers 250 / cash 250.
+''' </summary>
+Public Class InformesContablesTests
+    Inherits PruebaInforme
+
+    Private caja, proveedores, ventas As Long
+
+    Public Sub New()
+        caja = Cuenta("1010101", "CAJA") : proveedores = Cuenta("2010101", "PROVEEDORES") : ventas = Cuenta("4010101", "VENTAS")
+        Asiento(1, #1/2/2024#, caja, 1000D, 0D, ventas, 0D, 1000D)
+        Asiento(2, #1/15/2024#, caja, 400D, 0D, proveedores, 0D, 400D)
+        Asiento(3, #2/10/2024#, proveedores, 250D, 0D, caja, 0D, 250D)
+        Sesion()
+    End Sub
+
+    Private Shared Function Fila(ByVal t As DataTable, ByVal cuenta As String) As DataRow
+        Return t.Rows.Cast(Of DataRow).Single(Function(r) CStr(r("Campo1")) = cuenta)
+    End Function
+
+    <Fact>
+    Public Sub LibroMayor_arrastra_el_saldo_anterior_al_rango()
+        Dim frm As Contabilidad.RangoLibroMayor = Abrir(Of Contabilidad.RangoLibroMayor)()
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/02/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "29/02/2024"
+        Control(Of TextBox)(frm, "TextBox3").Text = "1"
+        Control(Of TextBox)(frm, "TextBox4").Text = "5"
+        Control(Of Button)(frm, "cmdMostrar").PerformClick()
+        Dim detalle As DataTable = Mostrado()(1)
+        frm.Close()
+
+        Dim c As DataRow = Fila(detalle, "1010101")
+        Assert.Equal({"CAJA", "ASIENTO 3"}, {CStr(c("Campo2")), CStr(c("Campo4"))})
+        Assert.Equal(#2/10/2024#, CDate(c("Campo3")))
+        Assert.Equal({250D, 1400D, 1150D}, {Dec(c("Numero4")), Dec(c("Numero9")), Dec(c("Numero5"))})
+        Dim p As DataRow = Fila(detalle, "2010101")
+        Assert.Equal({250D, 150D}, {Dec(p("Numero3")), Dec(p("Numero6"))})
+        ' Sales had no entry in February: listed with its name only.
+        Dim v As DataRow = Fila(detalle, "4010101")
+        Assert.Equal("", CStr(v("Campo3")))
+        Assert.Equal(0D, Dec(v("Numero3")) + Dec(v("Numero4")))
+    End Sub
+
+    <Fact>
+    Public Sub LibroMayor_rechaza_el_rango_de_fechas_invertido()
+        Dim frm As Contabilidad.RangoLibroMayor = Abrir(Of Contabilidad.RangoLibroMayor)()
+        Control(Of TextBox)(frm, "TextBox1").Text = "29/02/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "01/02/2024"
+        Control(Of TextBox)(frm, "TextBox3").Text = "1"
+        Control(Of TextBox)(frm, "TextBox4").Text = "5"
+        Control(Of Button)(frm, "cmdMostrar").PerformClick()
+        Assert.Equal("El Hasta no puede ser menor al desde. Favor Verifique....", Aviso(frm))
+        Assert.Null(Leer("reporte"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BalanceDeSumasYSaldos_suma_cada_cuenta_en_el_rango()
+        Dim frm As Contabilidad.RangoBalances = Abrir(Of Contabilidad.RangoBalances)()
+        Control(Of ComboBox)(frm, "ComboBox1").SelectedIndex = 1
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/01/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/01/2024"
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim detalle As DataTable = Mostrado()(1)
+        frm.Close()
+
+        Dim filas = detalle.Rows.Cast(Of DataRow).ToDictionary(Function(r) CStr(r("Campo2")))
+        Assert.Equal({"1010101", "2010101", "4010101"}, filas.Keys.ToArray())
+        Assert.Equal({1400D, 0D, 1400D, 0D}, {Dec(filas("1010101")("Numero3")), Dec(filas("1010101")("Numero4")), Dec(filas("1010101")("Numero5")), Dec(filas("1010101")("Numero6"))})
+        Assert.Equal({0D, 400D, 400D}, {Dec(filas("2010101")("Numero3")), Dec(filas("2010101")("Numero4")), Dec(filas("2010101")("Numero6"))})
+        Assert.Equal({1000D, 1000D}, {Dec(filas("4010101")("Numero4")), Dec(filas("4010101")("Numero6"))})
+        ' Debits and credits of the period balance.
+        Assert.Equal(detalle.Rows.Cast(Of DataRow).Sum(Function(r) Dec(r("Numero3"))), detalle.Rows.Cast(Of DataRow).Sum(Function(r) Dec(r("Numero4"))))
+    End Sub
+
+    <Fact>
+    Public Sub LibroDiario_por_fecha_lista_los_asientos_del_rango()
+        Ejecutar("UPDATE CONFIGURACION SET MONEDA1 = '1', MONEDA2 = '1' WHERE CODEMPRESA = @p0", e.Codigo)
+        Sesion()
+        Dim frm As Contabilidad.RangoLibroDiario = Abrir(Of Contabilidad.RangoLibroDiario)()
+        Dim lista As CheckedListBox = Control(Of CheckedListBox)(frm, "CheckedListBox1")
+        lista.SelectedIndex = 1
+        Application.DoEvents()
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/01/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/01/2024"
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim tablas As IList(Of DataTable) = Mostrado()
+        frm.Close()
+
+        Dim detalle() As DataRow = tablas(1).Rows.Cast(Of DataRow).ToArray()
+        ' Entries 1 and 2 only, two lines each; entry 3 (February) is outside the range.
+        Assert.Equal({"1", "1", "2", "2"}, detalle.Select(Function(r) CStr(r("NroAsiento")).Trim).ToArray())
+        Assert.Equal(1400D, detalle.Sum(Function(r) Dec(r("Debito"))))
+        Assert.Equal(1400D, detalle.Sum(Function(r) Dec(r("Haber"))))
+    End Sub
+
+    <Fact>
+    Public Sub PlanDeCuentas_lista_las_cuentas_de_la_empresa()
+        Ejecutar("INSERT INTO PLANCUENTAS (CODPLANCUENTA, CODEMPRESA, NUMPLANCUENTA, DESPLANCUENTA, ASENTABLE, NIVELCUENTA) VALUES (@p0, @p1, 1, 'ACTIVO', 0, 1)", Siguiente("CODPLANCUENTA", "PLANCUENTAS"), e.Codigo)
+        Dim sistema As Long = Siguiente("CODSISTEMAS", "SISTEMAS"), modulo As Long = Siguiente("CODMODULO", "MODULOS")
+        Ejecutar("INSERT INTO SISTEMAS (CODSISTEMAS, CODEMPRESA, NUMSISTEMAS, DESSISTEMAS) VALUES (@p0, @p1, '1', 'CONTABILIDAD')", sistema, e.Codigo)
+        Ejecutar("INSERT INTO MODULOS (CODMODULO, CODEMPRESA, CODSISTEMAS, DESMODULO) VALUES (@p0, @p1, @p2, 'ConPlan')", modulo, e.Codigo, sistema)
+        Ejecutar("INSERT INTO MODULOUSUARIO (CODUSUARIO, CODMODULO, CODEMPRESA, [SELECT], [PRINT]) VALUES (@p0, @p1, @p2, 1, 1)", e.Usuario, modulo, e.Codigo)
+        ' Informes > Plan de Cuentas of the main window.
+        Dim mdi As New Contabilidad.MDIContabilidad
+        GetType(Contabilidad.MDIContabilidad).GetMethod("MenuInformesPlanDeCuentas_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(mdi, {mdi, EventArgs.Empty})
+        Dim detalle As DataTable = Mostrado()(1)
+        mdi.Dispose()
+
+        ' The parent account first, then its postable children in account order.
+        Assert.Equal({"1", "1010101", "2010101", "4010101"}, detalle.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CodCuenta")).Trim).ToArray())
+        Assert.Equal({"ACTIVO", "No"}, {CStr(detalle.Rows(0)("DesCuenta")), CStr(detalle.Rows(0)("Imputable")).Trim})
+        Assert.Equal({"CAJA", "Sí"}, {CStr(detalle.Rows(1)("DesCuenta")).Trim, CStr(detalle.Rows(1)("Imputable")).Trim})
+    End Sub
+End Class

@@ -1,0 +1,94 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Issue 10: the sales and purchase books with their VAT columns, from RangoLibroVentasIva and
+''' RangoLibroComprasIva, in the company's main currency. Each book gets, in March 2024, one voucher
+''' with 10% VAT (110000 with tax), 5% VAT (21000 with tax) and 5000 exempt, one annulled (sales
+''' only), and one voucher in April outside the range.
+''' </summary>
+Public Class LibrosIvaTests
+    Inherits PruebaInforme
+
+    Private iva10, iva5, comprobante As Long
+
+    Public Sub New()
+        Ejecutar("UPDATE CONFIGURACION SET MONEDA1 = '1', MONEDA2 = '1', CANDECIMALESIMPORTE = 0 WHERE CODEMPRESA = @p0", e.Codigo)
+        iva10 = Siguiente("CODIVA", "IVA")
+        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE) VALUES (@p0, @p1, '10', 'IVA 10%', 10, 1.1)", iva10, e.Codigo)
+        iva5 = Siguiente("CODIVA", "IVA")
+        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE) VALUES (@p0, @p1, '5', 'IVA 5%', 5, 1.05)", iva5, e.Codigo)
+        comprobante = Siguiente("CODCOMPROBANTE", "TIPOCOMPROBANTE")
+        Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, CODEMPRESA, NUMTIPOCOMPRO, DESCOMPROBANTE, OTROS) VALUES (@p0, @p1, 'FC', 'FACTURA CONTADO', 0)", comprobante, e.Codigo)
+        Sesion()
+    End Sub
+
+    ''' <summary>The tax split of a voucher in MAGICIVA: 100000 + 10% and 20000 + 5%.</summary>
+    Private Sub Impuestos(ByVal columna As String, ByVal codigo As Long)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, " & columna & ", CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 110000, 10000)", Siguiente("CODMAGICIVA", "MAGICIVA"), codigo, iva10)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, " & columna & ", CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 21000, 1000)", Siguiente("CODMAGICIVA", "MAGICIVA"), codigo, iva5)
+    End Sub
+
+    Private Function Mostrar(Of T As {Form, New})(ByVal desde As String, ByVal hasta As String) As DataRow()
+        Dim frm As T = Abrir(Of T)()
+        Control(Of TextBox)(frm, "TextBox1").Text = desde
+        Control(Of TextBox)(frm, "TextBox2").Text = hasta
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim detalle As DataTable = Mostrado()(1)
+        frm.Close()
+        Return detalle.Rows.Cast(Of DataRow).ToArray()
+    End Function
+
+    ''' <summary>Total, taxed 10%, VAT 10%, taxed 5%, VAT 5%, exempt of a row.</summary>
+    Private Shared Function Columnas(ByVal r As DataRow) As Decimal()
+        Return {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero7")), Dec(r("Numero3")), Dec(r("Numero4")), Dec(r("Numero6"))}
+    End Function
+
+    <Fact>
+    Public Sub LibroVentas_separa_gravadas_e_impuestos_por_tasa()
+        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        For Each v In {New With {.Num = "001-001-0000001", .Fecha = #3/5/2024#, .Anulado = 0}, New With {.Num = "001-001-0000002", .Fecha = #3/6/2024#, .Anulado = 1},
+                       New With {.Num = "001-001-0000003", .Fecha = #4/2/2024#, .Anulado = 0}}
+            Dim cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+            Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                     "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                     "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, @p7, @p8, 1, 1, @p9, 0, 5000, 131000, 11000, 120000)",
+                     cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, v.Num, v.Fecha, v.Anulado)
+            Impuestos("CODCONVENTAS", cv)
+        Next
+
+        Dim filas() As DataRow = Mostrar(Of Contabilidad.RangoLibroVentasIva)("01/03/2024", "31/03/2024")
+
+        Assert.Equal({"001-001-0000001", "001-001-0000002"}, filas.Select(Function(r) CStr(r("Campo7"))).ToArray())
+        Assert.Equal({136000D, 100000D, 10000D, 20000D, 1000D, 5000D}, Columnas(filas(0)))
+        Assert.Equal({"80012345-1", "05/03/2024"}, {CStr(filas(0)("Campo4")), CStr(filas(0)("Campo3"))})
+        ' The annulled sale is listed as such, with no amounts.
+        Assert.Equal("80012345-1 (Anulado)", CStr(filas(1)("Campo4")))
+        Assert.Equal(New Decimal(5) {}, Columnas(filas(1)))
+    End Sub
+
+    <Fact>
+    Public Sub LibroCompras_separa_gravadas_e_impuestos_por_tasa()
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        For Each c In {New With {.Num = "002-001-0000010", .Fecha = #3/12/2024#}, New With {.Num = "002-001-0000011", .Fecha = #4/1/2024#}}
+            Dim cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+            Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                     "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                     "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, @p7, @p8, 1, 1, 0, 5000, 131000, 11000, 120000)",
+                     cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, c.Num, c.Fecha)
+            Impuestos("CODCONCOMPRA", cc)
+        Next
+
+        Dim filas() As DataRow = Mostrar(Of Contabilidad.RangoLibroComprasIva)("01/03/2024", "31/03/2024")
+
+        Assert.Equal({"002-001-0000010"}, filas.Select(Function(r) CStr(r("Campo7"))).ToArray())
+        Assert.Equal({136000D, 100000D, 10000D, 20000D, 1000D, 5000D}, Columnas(filas(0)))
+        Assert.Equal({"80099999-2", "DISTRIBUIDORA SA", "12/03/2024"}, {CStr(filas(0)("Campo4")).Trim, CStr(filas(0)("Campo5")), CStr(filas(0)("Campo3")).Trim})
+    End Sub
+End Class

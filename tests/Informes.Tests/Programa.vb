@@ -1,0 +1,118 @@
+Imports System.Reflection
+Imports Xunit
+Imports System.Windows.Forms
+
+''' <summary>
+''' Reaches what the report forms use and leave: the module Principal (session globals, the report
+''' last shown) and the forms' Friend WithEvents controls; makes the accounts and entries a report reads.
+''' </summary>
+Public MustInherit Class PruebaInforme
+    Inherits PruebaBD
+
+    Private Shared ReadOnly Principal As Type = GetType(Contabilidad.VerInformes).Assembly.GetType("Contabilidad.Principal", True)
+    Private Const Todo As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+
+    Protected e As Empresa = NuevaEmpresa()
+
+    Protected Shared Function Leer(ByVal nombre As String) As Object
+        Return Principal.GetField(nombre, Todo).GetValue(Nothing)
+    End Function
+
+    Protected Shared Sub Poner(ByVal nombre As String, ByVal valor As Object)
+        Dim campo As FieldInfo = Principal.GetField(nombre, Todo)
+        campo.SetValue(Nothing, If(valor Is Nothing OrElse campo.FieldType Is GetType(Object), valor, Convert.ChangeType(valor, campo.FieldType)))
+    End Sub
+
+    ''' <summary>The session of the company's user, its settings and the account order 1..6 that MDIContabilidad2.CargarOrden loads.</summary>
+    Protected Sub Sesion()
+        Poner("EmpCodigo", e.Codigo) : Poner("EmpDescripcion", "EMPRESA " & e.Codigo)
+        Poner("SucCodigo", e.Sucursal) : Poner("SucDescripcion", "CASA CENTRAL")
+        Poner("UsuCodigo", e.Usuario) : Poner("UsuNivel", 1)
+        Principal.GetMethod("CargarConfiguraciones", Todo).Invoke(Nothing, Nothing)
+        Dim orden() As String = {"Activo", "Pasivo", "Patrimonio", "Ingresos", "Egresos", "Resultados"}
+        For i As Integer = 0 To orden.Length - 1
+            Poner(orden(i), i + 1)
+        Next
+        Poner("reporte", Nothing)
+    End Sub
+
+    Protected Shared Function Control(Of T)(ByVal formulario As Object, ByVal nombre As String) As T
+        Return CType(formulario.GetType().GetProperty(nombre, Todo).GetValue(formulario, Nothing), T)
+    End Function
+
+    ''' <summary>The form shown, as the menu shows it, with its Load run.</summary>
+    Protected Shared Function Abrir(Of T As {Form, New})() As T
+        Dim f As New T
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>The tables of the report the last click showed in VerInformes; the viewer is closed.</summary>
+    Protected Shared Function Mostrado() As IList(Of DataTable)
+        Application.DoEvents()
+        Dim ver As Form = CType(Leer("Ver"), Form)
+        Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = CType(Leer("reporte"), CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        Assert.NotNull(rpt)
+        Assert.True(ver.Visible)
+        ver.Close()
+        Return rpt.Tables
+    End Function
+
+    Protected Shared Function Aviso(ByVal formulario As Form) As String
+        Return Control(Of WinPopup.WinPopup)(formulario, "WinPopup1").WinPopupMensaje
+    End Function
+
+    ''' <summary>A postable account numbered as the chart of accounts numbers them (1, 101, 10101, 1010101...).</summary>
+    Protected Function Cuenta(ByVal numero As String, ByVal nombre As String) As Long
+        Dim c As Long = Siguiente("CODPLANCUENTA", "PLANCUENTAS")
+        Ejecutar("INSERT INTO PLANCUENTAS (CODPLANCUENTA, CODEMPRESA, NUMPLANCUENTA, DESPLANCUENTA, ASENTABLE, NIVELCUENTA) VALUES (@p0, @p1, @p2, @p3, 1, @p4)",
+                 c, e.Codigo, numero, nombre, (numero.Length + 1) \ 2)
+        Return c
+    End Function
+
+    ''' <summary>An entry in currency 1 (the currency the report routines take by default) at rate 1; lineas: account, debit, credit, ...</summary>
+    Protected Function Asiento(ByVal numero As Integer, ByVal fecha As Date, ByVal ParamArray lineas() As Object) As Long
+        Dim cod As Long = Siguiente("CODASIENTO", "ASIENTOS")
+        Ejecutar("INSERT INTO ASIENTOS (CODASIENTO, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODMONEDA, CODUSUARIO, NUMASIENTO, FECHAASIENTO, COTIZACION1, COTIZACION2, GENERADO, ELIMINADO, FECGRA) " &
+                 "VALUES (@p0, @p1, @p2, @p3, 1, @p4, @p5, @p6, 1, 1, 0, 0, @p6)", cod, e.Codigo, e.Sucursal, e.Centro, e.Usuario, numero, fecha)
+        For i As Integer = 0 To lineas.Length - 1 Step 3
+            Ejecutar("INSERT INTO DETASIENTO (CODASIENTO, CODDETASIENTO, CODPLANCUENTA, COMENTARIO, IMPORTED, IMPORTEH, ELIMINADO) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0)",
+                     cod, i \ 3 + 1, lineas(i), "ASIENTO " & numero, lineas(i + 1), lineas(i + 2))
+        Next
+        Return cod
+    End Function
+
+    Protected Shared Function Dec(ByVal valor As Object) As Decimal
+        Return If(IsDBNull(valor), 0D, CDec(valor))
+    End Function
+End Class
+
+''' <summary>
+''' Answers the message boxes shown while it lives: a timer finds the open MessageBoxForm, records
+''' its text and closes it.
+''' </summary>
+Friend Class Mensajes
+    Implements IDisposable
+
+    Public ReadOnly Textos As New List(Of String)
+    Private WithEvents Reloj As New Timer With {.Interval = 200}
+
+    Public Sub New()
+        Reloj.Start()
+    End Sub
+
+    Private Sub Reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Reloj.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If f.GetType().Name = "MessageBoxForm" Then
+                Textos.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Reloj.Stop()
+        Reloj.Dispose()
+    End Sub
+End Class
