@@ -1,12 +1,13 @@
 #!/usr/bin/env bash
 # Builds the solution, starts the SQL Server stand-in (stubs/SqlServer/start.sh) and runs every test (under Xvfb when there is no display),
-# then prints the runner's totals as one closing line.
+# then prints the runner's totals as one closing line. The test projects share the database, so they
+# run one after another (-m:1).
 set -uo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build Contabilidad.sln -nologo -v q || exit 1
 bash stubs/SqlServer/start.sh || exit 1
-run=(dotnet test Contabilidad.sln --no-build -nologo)
+run=(dotnet test Contabilidad.sln --no-build -nologo -m:1)
 if [ -z "${DISPLAY:-}" ] && command -v xvfb-run >/dev/null; then run=(xvfb-run -a "${run[@]}"); fi
 log=$(mktemp)
 "${run[@]}" 2>&1 | tee "$log"

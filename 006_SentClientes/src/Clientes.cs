@@ -77,6 +77,9 @@ namespace SentClientes
             // The next code is read on the open connection before BeginTransaction, so that read
             // is not part of the insert's transaction.
             cod = sentFuncion.MaximoMas1("codcliente", "Clientes", cnn);
+            // An empty table gives 0; the first customer is 1, as in the other data classes.
+            if (cod == 0)
+                cod = 1;
 
             // This conversion runs before the try block, so an empty or non-numeric account code
             // throws to the caller instead of returning 0. A value of 0 means "no account" and is
