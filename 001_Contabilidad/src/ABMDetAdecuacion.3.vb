@@ -400,17 +400,17 @@ Partial Public Class ABMDetAdecuacion
     ''' </summary>
     Public Sub CargarAdecuacion()
 
-        ComboBox1.DataSource = Me.sentAdecuacion.ComBoBoxAdecuacion(EmpCodigo)
+        ComboBox1.DataSource = Me.sentAdecuacion.ComBoBoxAdecuacion(EmpCodigo).Tables("Table")
 
-        ComboBox1.DisplayMember = "Table.DesAdecuacion"
+        ComboBox1.DisplayMember = "DesAdecuacion"
 
-        ComboBox1.ValueMember = "Table.CodAdecuacion"
+        ComboBox1.ValueMember = "CodAdecuacion"
 
-        ComboBox3.DataSource = Me.sentAdecuacion.ComBoBoxAdecuacion(EmpCodigo)
+        ComboBox3.DataSource = Me.sentAdecuacion.ComBoBoxAdecuacion(EmpCodigo).Tables("Table")
 
-        ComboBox3.DisplayMember = "Table.DesAdecuacion"
+        ComboBox3.DisplayMember = "DesAdecuacion"
 
-        ComboBox3.ValueMember = "Table.COLADECUACION"
+        ComboBox3.ValueMember = "COLADECUACION"
 
         ComboBox3.Visible = False
 
@@ -440,11 +440,11 @@ Partial Public Class ABMDetAdecuacion
 
         DsCentroCostos.Tables("Table").Rows((cantidadel) - 1).Item("CODCENTRO") = "0"
 
-        ComboDCC.DataSource = DsCentroCostos
+        ComboDCC.DataSource = DsCentroCostos.Tables("Table")
 
-        ComboDCC.DisplayMember = "Table.DESCENTRO"
+        ComboDCC.DisplayMember = "DESCENTRO"
 
-        ComboDCC.ValueMember = "Table.CODCENTRO"
+        ComboDCC.ValueMember = "CODCENTRO"
 
         ComboDCC.SelectedIndex = (ComboDCC.Items.Count) - 1
 
@@ -452,11 +452,11 @@ Partial Public Class ABMDetAdecuacion
         ' and choosing in one would move the other.
         Dim DsCentroCostos1 As DataSet = DsCentroCostos.Copy
 
-        ComboHCC.DataSource = DsCentroCostos1
+        ComboHCC.DataSource = DsCentroCostos1.Tables("Table")
 
-        ComboHCC.DisplayMember = "Table.DESCENTRO"
+        ComboHCC.DisplayMember = "DESCENTRO"
 
-        ComboHCC.ValueMember = "Table.CODCENTRO"
+        ComboHCC.ValueMember = "CODCENTRO"
 
         ComboHCC.SelectedIndex = (ComboHCC.Items.Count) - 1
 
@@ -484,21 +484,21 @@ Partial Public Class ABMDetAdecuacion
 
         Dssucursales.Tables("Table").Rows((cantidadel) - 1).Item("CODSUCURSAL") = "0"
 
-        ComboDS.DataSource = Dssucursales
+        ComboDS.DataSource = Dssucursales.Tables("Table")
 
-        ComboDS.DisplayMember = "Table.DESSUCURSAL"
+        ComboDS.DisplayMember = "DESSUCURSAL"
 
-        ComboDS.ValueMember = "Table.CODSUCURSAL"
+        ComboDS.ValueMember = "CODSUCURSAL"
 
         ComboDS.SelectedIndex = (ComboDS.Items.Count) - 1
 
         Dim Dssucursales1 As DataSet = Dssucursales.Copy
 
-        ComboHS.DataSource = Dssucursales1
+        ComboHS.DataSource = Dssucursales1.Tables("Table")
 
-        ComboHS.DisplayMember = "Table.DESSUCURSAL"
+        ComboHS.DisplayMember = "DESSUCURSAL"
 
-        ComboHS.ValueMember = "Table.CODSUCURSAL"
+        ComboHS.ValueMember = "CODSUCURSAL"
 
         ComboHS.SelectedIndex = (ComboHS.Items.Count) - 1
 

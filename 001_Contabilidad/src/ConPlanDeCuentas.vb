@@ -269,9 +269,9 @@ Public Class ConPlanDeCuentas
     ''' Setting DataSource raises SelectedIndexChanged, which flags ds for reload.
     ''' </summary>
     Public Sub cargarModelo()
-        comboModelo.DataSource = sentPlanes.ComBoBoxModelo
-        comboModelo.DisplayMember = "Table.DESMODELO"
-        comboModelo.ValueMember = "Table.CODMODELO"
+        comboModelo.DataSource = sentPlanes.ComBoBoxModelo.Tables("Table")
+        comboModelo.DisplayMember = "DESMODELO"
+        comboModelo.ValueMember = "CODMODELO"
     End Sub
 
     ''' <summary>

@@ -237,11 +237,10 @@ Partial Public Class ConProcesos
 
     Sub cargarModelo()
         'se carga el combo modelo
-        comboModelo.DataSource = sentPlanes.ComBoBoxModelo()
-        ' The DataSource is a DataSet, so the member paths name the table first and then the
-        ' column.
-        comboModelo.DisplayMember = "Table.DESMODELO"
-        comboModelo.ValueMember = "Table.CODMODELO"
+        comboModelo.DataSource = sentPlanes.ComBoBoxModelo().Tables("Table")
+        ' The DataSource is the DataSet's table "Table", so the members are plain column names.
+        comboModelo.DisplayMember = "DESMODELO"
+        comboModelo.ValueMember = "CODMODELO"
     End Sub
 
     Private Sub AsignarEventos(ByVal elControl As Control)

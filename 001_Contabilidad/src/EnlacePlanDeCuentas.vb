@@ -402,14 +402,14 @@ Public Class EnlacePlanDeCuentas
     End Sub
     Public Sub cargarModelo()
 
-        Me.comboModelo.DataSource = Me.sentPlanes.ComBoBoxModelo
-        Me.comboModelo.DisplayMember = "Table.DESMODELO"
-        Me.comboModelo.ValueMember = "Table.CODMODELO"
+        Me.comboModelo.DataSource = Me.sentPlanes.ComBoBoxModelo.Tables("Table")
+        Me.comboModelo.DisplayMember = "DESMODELO"
+        Me.comboModelo.ValueMember = "CODMODELO"
 
 
-        Me.comboModelo2.DataSource = Me.sentPlanes.ComBoBoxModelo
-        Me.comboModelo2.DisplayMember = "Table.DESMODELO"
-        Me.comboModelo2.ValueMember = "Table.CODMODELO"
+        Me.comboModelo2.DataSource = Me.sentPlanes.ComBoBoxModelo.Tables("Table")
+        Me.comboModelo2.DisplayMember = "DESMODELO"
+        Me.comboModelo2.ValueMember = "CODMODELO"
 
     End Sub
     Public Sub Limpiar()

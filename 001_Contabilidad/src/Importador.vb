@@ -294,9 +294,9 @@ Public Class Importador
         xdoc.Save(config.FullName)
     End Sub
     Public Sub cargarModelo()
-        comboModelo.DataSource = sentPlanes.ComBoBoxModelo()
-        comboModelo.DisplayMember = "Table.DESMODELO"
-        comboModelo.ValueMember = "Table.CODMODELO"
+        comboModelo.DataSource = sentPlanes.ComBoBoxModelo().Tables("Table")
+        comboModelo.DisplayMember = "DESMODELO"
+        comboModelo.ValueMember = "CODMODELO"
     End Sub
     Private Sub AsignarEventos(ByVal elControl As System.Windows.Forms.Control)
         Dim objFun As New Funcion.Funcion

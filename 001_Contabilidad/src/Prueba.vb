@@ -27,10 +27,10 @@ Partial Public Class Prueba
 
     Public Sub CargarAdecuacion()
         Dim Adecuacion As New sentAdecuacion.Adecuacion
-        ComboBox1.DataSource = Adecuacion.ComBoBoxAdecuacion(EmpCodigo)
-        ' With a DataSet as source, members must be qualified by table name, here "Table".
-        ComboBox1.DisplayMember = "Table.DesAdecuacion"
-        ComboBox1.ValueMember = "Table.CodAdecuacion"
+        ComboBox1.DataSource = Adecuacion.ComBoBoxAdecuacion(EmpCodigo).Tables("Table")
+        ' The source is the DataSet's table "Table", so members are plain column names.
+        ComboBox1.DisplayMember = "DesAdecuacion"
+        ComboBox1.ValueMember = "CodAdecuacion"
     End Sub
 
 
@@ -51,16 +51,16 @@ Partial Public Class Prueba
         mds.Tables("Table").Rows.Add(newrow)
         mds.Tables("Table").Rows(pos - 1).Item("DESCENTRO") = "-- TODOS --"
         mds.Tables("Table").Rows(pos - 1).Item("CODCENTRO") = "0"
-        ComboDCC.DataSource = mds
-        ComboDCC.DisplayMember = "Table.DESCENTRO"
-        ComboDCC.ValueMember = "Table.CODCENTRO"
+        ComboDCC.DataSource = mds.Tables("Table")
+        ComboDCC.DisplayMember = "DESCENTRO"
+        ComboDCC.ValueMember = "CODCENTRO"
         ComboDCC.SelectedIndex = ComboDCC.Items.Count - 1
         ' The second combo gets its own copy because two combos bound to the same DataSet share
         ' one position, and moving one would move the other.
         mds_aux = mds.Copy
-        ComboHCC.DataSource = mds_aux
-        ComboHCC.DisplayMember = "Table.DESCENTRO"
-        ComboHCC.ValueMember = "Table.CODCENTRO"
+        ComboHCC.DataSource = mds_aux.Tables("Table")
+        ComboHCC.DisplayMember = "DESCENTRO"
+        ComboHCC.ValueMember = "CODCENTRO"
         ComboHCC.SelectedIndex = ComboHCC.Items.Count - 1
     End Sub
 
@@ -82,14 +82,14 @@ Partial Public Class Prueba
         mds.Tables("Table").Rows.Add(newrow)
         mds.Tables("Table").Rows(pos - 1).Item("DESSUCURSAL") = "-- TODOS --"
         mds.Tables("Table").Rows(pos - 1).Item("CODSUCURSAL") = "0"
-        ComboDS.DataSource = mds
-        ComboDS.DisplayMember = "Table.DESSUCURSAL"
-        ComboDS.ValueMember = "Table.CODSUCURSAL"
+        ComboDS.DataSource = mds.Tables("Table")
+        ComboDS.DisplayMember = "DESSUCURSAL"
+        ComboDS.ValueMember = "CODSUCURSAL"
         ComboDS.SelectedIndex = ComboDS.Items.Count - 1
         mds_aux = mds.Copy
-        ComboHS.DataSource = mds_aux
-        ComboHS.DisplayMember = "Table.DESSUCURSAL"
-        ComboHS.ValueMember = "Table.CODSUCURSAL"
+        ComboHS.DataSource = mds_aux.Tables("Table")
+        ComboHS.DisplayMember = "DESSUCURSAL"
+        ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
 
 

@@ -203,14 +203,14 @@ Public Class RangoActivoFijo
         NewRegistro("DESCENTRO") = "-- TODOS --"
         NewRegistro("CODCENTRO") = "0"
         RegistroFinal.Tables("Table").Rows.Add(NewRegistro)
-        ComboDCC.DataSource = RegistroFinal
-        ComboDCC.DisplayMember = "Table.DESCENTRO"
-        ComboDCC.ValueMember = "Table.CODCENTRO"
+        ComboDCC.DataSource = RegistroFinal.Tables("Table")
+        ComboDCC.DisplayMember = "DESCENTRO"
+        ComboDCC.ValueMember = "CODCENTRO"
         ComboDCC.SelectedIndex = ComboDCC.Items.Count - 1
         ' Each combo gets its own copy, or both would share one binding position.
-        ComboHCC.DataSource = RegistroFinal.Copy()
-        ComboHCC.DisplayMember = "Table.DESCENTRO"
-        ComboHCC.ValueMember = "Table.CODCENTRO"
+        ComboHCC.DataSource = RegistroFinal.Copy().Tables("Table")
+        ComboHCC.DisplayMember = "DESCENTRO"
+        ComboHCC.ValueMember = "CODCENTRO"
         ComboHCC.SelectedIndex = ComboHCC.Items.Count - 1
     End Sub
 
@@ -221,13 +221,13 @@ Public Class RangoActivoFijo
         NewRegistro("DESSUCURSAL") = "-- TODOS --"
         NewRegistro("CODSUCURSAL") = "0"
         RegistroFinal.Tables("Table").Rows.Add(NewRegistro)
-        ComboDS.DataSource = RegistroFinal
-        ComboDS.DisplayMember = "Table.DESSUCURSAL"
-        ComboDS.ValueMember = "Table.CODSUCURSAL"
+        ComboDS.DataSource = RegistroFinal.Tables("Table")
+        ComboDS.DisplayMember = "DESSUCURSAL"
+        ComboDS.ValueMember = "CODSUCURSAL"
         ComboDS.SelectedIndex = ComboDS.Items.Count - 1
-        ComboHS.DataSource = RegistroFinal.Copy()
-        ComboHS.DisplayMember = "Table.DESSUCURSAL"
-        ComboHS.ValueMember = "Table.CODSUCURSAL"
+        ComboHS.DataSource = RegistroFinal.Copy().Tables("Table")
+        ComboHS.DisplayMember = "DESSUCURSAL"
+        ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
     End Sub
 

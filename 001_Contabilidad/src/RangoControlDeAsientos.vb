@@ -355,18 +355,18 @@ Public Class RangoControlDeAsientos
         dsCCHD.Tables("Table").Rows(i - 1)("DESCENTRO") = "-- TODOS --"
         dsCCHD.Tables("Table").Rows(i - 1)("CODCENTRO") = "0"
 
-        ComboDCC.DataSource = dsCCHD
-        ComboDCC.DisplayMember = "Table.DESCENTRO"
-        ComboDCC.ValueMember = "Table.CODCENTRO"
+        ComboDCC.DataSource = dsCCHD.Tables("Table")
+        ComboDCC.DisplayMember = "DESCENTRO"
+        ComboDCC.ValueMember = "CODCENTRO"
         ComboDCC.SelectedIndex = ComboDCC.Items.Count - 1
 
         ' The second combo gets a copy because two combos bound to the same DataSet share one
         ' position through the form's BindingContext. Choosing in one would then move the other.
         Dim DsCopiaCC As DataSet = dsCCHD.Copy()
 
-        ComboHCC.DataSource = DsCopiaCC
-        ComboHCC.DisplayMember = "Table.DESCENTRO"
-        ComboHCC.ValueMember = "Table.CODCENTRO"
+        ComboHCC.DataSource = DsCopiaCC.Tables("Table")
+        ComboHCC.DisplayMember = "DESCENTRO"
+        ComboHCC.ValueMember = "CODCENTRO"
         ComboHCC.SelectedIndex = ComboHCC.Items.Count - 1
 
     End Sub
@@ -383,18 +383,18 @@ Public Class RangoControlDeAsientos
         dsSDHH.Tables("Table").Rows(i - 1)("DESSUCURSAL") = "-- TODOS --"
         dsSDHH.Tables("Table").Rows(i - 1)("CODSUCURSAL") = "0"
 
-        ComboDS.DataSource = dsSDHH
-        ComboDS.DisplayMember = "Table.DESSUCURSAL"
-        ComboDS.ValueMember = "Table.CODSUCURSAL"
+        ComboDS.DataSource = dsSDHH.Tables("Table")
+        ComboDS.DisplayMember = "DESSUCURSAL"
+        ComboDS.ValueMember = "CODSUCURSAL"
         ComboDS.SelectedIndex = ComboDS.Items.Count - 1
 
         ' The copy gives the Hasta combo its own position, separate from the Desde combo, for the
         ' same reason as with the cost centres.
         Dim DsCopia As DataSet = dsSDHH.Copy()
 
-        ComboHS.DataSource = DsCopia
-        ComboHS.DisplayMember = "Table.DESSUCURSAL"
-        ComboHS.ValueMember = "Table.CODSUCURSAL"
+        ComboHS.DataSource = DsCopia.Tables("Table")
+        ComboHS.DisplayMember = "DESSUCURSAL"
+        ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
 
     End Sub

@@ -462,10 +462,10 @@ Public Class RangoGeografia
 
         ' This throws if the country list is empty. Setting SelectedIndex from code does not raise
         ' SelectionChangeCommitted, so departments are not loaded until the user picks a country.
-        ComboBox1.DataSource = sentPais.CargarPais(Principal.EmpCodigo)
-        ' The "Table." prefix assumes the returned source holds a table named Table.
-        ComboBox1.DisplayMember = "Table.DESPAIS"
-        ComboBox1.ValueMember = "Table.CODPAIS"
+        ComboBox1.DataSource = sentPais.CargarPais(Principal.EmpCodigo).Tables("Table")
+        ' Binding to .Tables("Table") assumes the returned DataSet holds a table named Table.
+        ComboBox1.DisplayMember = "DESPAIS"
+        ComboBox1.ValueMember = "CODPAIS"
         ComboBox1.SelectedIndex = 0
 
     End Sub
@@ -474,9 +474,9 @@ Public Class RangoGeografia
         ComboBox2.DataBindings.Clear()
 
         ' SelectedValue is the CODPAIS of the chosen country.
-        ComboBox2.DataSource = sentDepartamento.CargarDepartamento(Principal.EmpCodigo, ComboBox1.SelectedValue)
-        ComboBox2.DisplayMember = "Table.DESDEPARTAMENTO"
-        ComboBox2.ValueMember = "Table.CODDEPARTAMENTO"
+        ComboBox2.DataSource = sentDepartamento.CargarDepartamento(Principal.EmpCodigo, ComboBox1.SelectedValue).Tables("Table")
+        ComboBox2.DisplayMember = "DESDEPARTAMENTO"
+        ComboBox2.ValueMember = "CODDEPARTAMENTO"
 
         ' An index below zero after binding means the list came back empty.
         If ComboBox2.SelectedIndex < 0 Then
@@ -489,9 +489,9 @@ Public Class RangoGeografia
         ComboBox3.DataBindings.Clear()
 
         ' Uses the codes of the chosen country and department.
-        ComboBox3.DataSource = sentCiudad.CargarCiudad(Principal.EmpCodigo, ComboBox1.SelectedValue, ComboBox2.SelectedValue)
-        ComboBox3.DisplayMember = "Table.DESCIUDAD"
-        ComboBox3.ValueMember = "Table.CODCIUDAD"
+        ComboBox3.DataSource = sentCiudad.CargarCiudad(Principal.EmpCodigo, ComboBox1.SelectedValue, ComboBox2.SelectedValue).Tables("Table")
+        ComboBox3.DisplayMember = "DESCIUDAD"
+        ComboBox3.ValueMember = "CODCIUDAD"
 
         If ComboBox3.SelectedIndex < 0 Then
             Mensaje("No existen ciudades cargadas para este departamento")

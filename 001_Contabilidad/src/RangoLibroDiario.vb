@@ -436,7 +436,7 @@ Public Class RangoLibroDiario
         ds2.Tables("Table").Rows.Add(fila)
         ds2.Tables("Table").Rows(i - 1).Item("DESCENTRO") = "-- TODOS --"
         ds2.Tables("Table").Rows(i - 1).Item("CODCENTRO") = "0"
-        ' DisplayMember and ValueMember go through the DataSet. The returned table must therefore
+        ' DisplayMember and ValueMember name columns of the returned table, which must therefore
         ' be named "Table" and carry DESCENTRO and CODCENTRO columns.
         ComboDCC.DataSource = ds2.Tables("Table")
         ComboDCC.DisplayMember = "DESCENTRO"

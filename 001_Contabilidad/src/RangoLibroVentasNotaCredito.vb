@@ -440,17 +440,17 @@ Partial Public Class RangoLibroVentasNotaCredito
         dataDescent.Tables("Table").Rows(Ultimo - 1)("DESCENTRO") = "-- TODOS --"
         dataDescent.Tables("Table").Rows(Ultimo - 1)("CODCENTRO") = "0"
 
-        Me.ComboDCC.DataSource = dataDescent
-        Me.ComboDCC.DisplayMember = "Table.DESCENTRO"
-        Me.ComboDCC.ValueMember = "Table.CODCENTRO"
+        Me.ComboDCC.DataSource = dataDescent.Tables("Table")
+        Me.ComboDCC.DisplayMember = "DESCENTRO"
+        Me.ComboDCC.ValueMember = "CODCENTRO"
         Me.ComboDCC.SelectedIndex = Me.ComboDCC.Items.Count - 1
         ' The "to" combo gets its own copy. Two combos bound to the same DataSet share one
         ' position in the form's BindingContext and would always show the same selection.
         dataHsent = dataDescent.Copy
 
-        Me.ComboHCC.DataSource = dataHsent
-        Me.ComboHCC.DisplayMember = "Table.DESCENTRO"
-        Me.ComboHCC.ValueMember = "Table.CODCENTRO"
+        Me.ComboHCC.DataSource = dataHsent.Tables("Table")
+        Me.ComboHCC.DisplayMember = "DESCENTRO"
+        Me.ComboHCC.ValueMember = "CODCENTRO"
         Me.ComboHCC.SelectedIndex = Me.ComboHCC.Items.Count - 1
 
     End Sub
@@ -469,15 +469,15 @@ Partial Public Class RangoLibroVentasNotaCredito
         dataDssent.Tables("Table").Rows(Ultimo - 1)("DESSUCURSAL") = "-- TODOS --"
         dataDssent.Tables("Table").Rows(Ultimo - 1)("CODSUCURSAL") = "0"
 
-        Me.ComboDS.DataSource = dataDssent
-        Me.ComboDS.DisplayMember = "Table.DESSUCURSAL"
-        Me.ComboDS.ValueMember = "Table.CODSUCURSAL"
+        Me.ComboDS.DataSource = dataDssent.Tables("Table")
+        Me.ComboDS.DisplayMember = "DESSUCURSAL"
+        Me.ComboDS.ValueMember = "CODSUCURSAL"
         Me.ComboDS.SelectedIndex = Me.ComboDS.Items.Count - 1
         dataHsent = dataDssent.Copy
 
-        Me.ComboHS.DataSource = dataHsent
-        Me.ComboHS.DisplayMember = "Table.DESSUCURSAL"
-        Me.ComboHS.ValueMember = "Table.CODSUCURSAL"
+        Me.ComboHS.DataSource = dataHsent.Tables("Table")
+        Me.ComboHS.DisplayMember = "DESSUCURSAL"
+        Me.ComboHS.ValueMember = "CODSUCURSAL"
         Me.ComboHS.SelectedIndex = Me.ComboHS.Items.Count - 1
 
     End Sub

@@ -335,18 +335,18 @@ Public Class RangoMoneda
         ' Code "0" marks the "all currencies" row. ArmarCondicion and Validaciones treat a
         ' selected value of 0 as no limit on that side.
         RsCarga.Tables("Table").Rows(total - 1).Item("CODMONEDA") = "0"
-        FCMONDESDE.DataSource = RsCarga
-        FCMONDESDE.DisplayMember = "Table.DESMONEDA"
-        FCMONDESDE.ValueMember = "Table.CODMONEDA"
+        FCMONDESDE.DataSource = RsCarga.Tables("Table")
+        FCMONDESDE.DisplayMember = "DESMONEDA"
+        FCMONDESDE.ValueMember = "CODMONEDA"
         FCMONDESDE.SelectedIndex = FCMONDESDE.Items.Count - 1
 
         ' The currency list is copied so each combo gets its own data source. Two combos bound to
         ' the same DataSet share one position in the form's BindingContext, and picking a currency
         ' in one would move the other.
         Dim Rscargah As DataSet = RsCarga.Copy
-        FCMONHASTA.DataSource = Rscargah
-        FCMONHASTA.DisplayMember = "Table.DESMONEDA"
-        FCMONHASTA.ValueMember = "Table.CODMONEDA"
+        FCMONHASTA.DataSource = Rscargah.Tables("Table")
+        FCMONHASTA.DisplayMember = "DESMONEDA"
+        FCMONHASTA.ValueMember = "CODMONEDA"
         FCMONHASTA.SelectedIndex = FCMONHASTA.Items.Count - 1
     End Sub
 #End Region

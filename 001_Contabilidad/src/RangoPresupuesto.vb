@@ -417,18 +417,18 @@ Public Class RangoPresupuesto
 
         '-----------------------------------------------------------------------
 
-        ComboDCC.DataSource = dsCentroDeCostos
-        ComboDCC.DisplayMember = "Table.DESCENTRO"
-        ComboDCC.ValueMember = "Table.CODCENTRO"
+        ComboDCC.DataSource = dsCentroDeCostos.Tables("Table")
+        ComboDCC.DisplayMember = "DESCENTRO"
+        ComboDCC.ValueMember = "CODCENTRO"
         ComboDCC.SelectedIndex = ComboDCC.Items.Count - 1
 
         ' The second combo gets its own copy. Two combos bound to the same DataSet share one
         ' position in the form's BindingContext, so choosing a "to" value would also move the
         ' "from" value.
         Dim ds As DataSet = dsCentroDeCostos.Copy
-        ComboHCC.DataSource = ds
-        ComboHCC.DisplayMember = "Table.DESCENTRO"
-        ComboHCC.ValueMember = "Table.CODCENTRO"
+        ComboHCC.DataSource = ds.Tables("Table")
+        ComboHCC.DisplayMember = "DESCENTRO"
+        ComboHCC.ValueMember = "CODCENTRO"
         ComboHCC.SelectedIndex = ComboHCC.Items.Count - 1
 
     End Sub
@@ -452,15 +452,15 @@ Public Class RangoPresupuesto
 
         '-----------------------------------------------------------------------
 
-        ComboDS.DataSource = dsSucursal
-        ComboDS.DisplayMember = "Table.DESSUCURSAL"
-        ComboDS.ValueMember = "Table.CODSUCURSAL"
+        ComboDS.DataSource = dsSucursal.Tables("Table")
+        ComboDS.DisplayMember = "DESSUCURSAL"
+        ComboDS.ValueMember = "CODSUCURSAL"
         ComboDS.SelectedIndex = ComboDS.Items.Count - 1
 
         Dim ds As DataSet = dsSucursal.Copy
-        ComboHS.DataSource = ds
-        ComboHS.DisplayMember = "Table.DESSUCURSAL"
-        ComboHS.ValueMember = "Table.CODSUCURSAL"
+        ComboHS.DataSource = ds.Tables("Table")
+        ComboHS.DisplayMember = "DESSUCURSAL"
+        ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
 
     End Sub

@@ -370,18 +370,18 @@ Public Class RangoSubDiarioCompra
         Ds.Tables("Table").Rows(ind - 1).Item("DESCENTRO") = "-- TODOS --"
         Ds.Tables("Table").Rows(ind - 1).Item("CODCENTRO") = "0"
 
-        ComboDCC.DataSource = Ds
-        ComboDCC.DisplayMember = "Table.DESCENTRO"
-        ComboDCC.ValueMember = "Table.CODCENTRO"
+        ComboDCC.DataSource = Ds.Tables("Table")
+        ComboDCC.DisplayMember = "DESCENTRO"
+        ComboDCC.ValueMember = "CODCENTRO"
         ComboDCC.SelectedIndex = ComboDCC.Items.Count - 1
 
         ' The second combo gets a copy because two controls bound to the same DataSet share one
         ' currency manager and would move together.
         Dim DS2 As DataSet = Ds.Copy
 
-        ComboHCC.DataSource = DS2
-        ComboHCC.DisplayMember = "Table.DESCENTRO"
-        ComboHCC.ValueMember = "Table.CODCENTRO"
+        ComboHCC.DataSource = DS2.Tables("Table")
+        ComboHCC.DisplayMember = "DESCENTRO"
+        ComboHCC.ValueMember = "CODCENTRO"
         ComboHCC.SelectedIndex = ComboHCC.Items.Count - 1
     End Sub
     Sub SubCargarSucursal()
@@ -396,16 +396,16 @@ Public Class RangoSubDiarioCompra
         Ds.Tables("Table").Rows(ind - 1).Item("DESSUCURSAL") = "-- TODOS --"
         Ds.Tables("Table").Rows(ind - 1).Item("CODSUCURSAL") = "0"
 
-        ComboDS.DataSource = Ds
-        ComboDS.DisplayMember = "Table.DESSUCURSAL"
-        ComboDS.ValueMember = "Table.CODSUCURSAL"
+        ComboDS.DataSource = Ds.Tables("Table")
+        ComboDS.DisplayMember = "DESSUCURSAL"
+        ComboDS.ValueMember = "CODSUCURSAL"
         ComboDS.SelectedIndex = ComboDS.Items.Count - 1
 
         Dim DS2 As DataSet = Ds.Copy
 
-        ComboHS.DataSource = DS2
-        ComboHS.DisplayMember = "Table.DESSUCURSAL"
-        ComboHS.ValueMember = "Table.CODSUCURSAL"
+        ComboHS.DataSource = DS2.Tables("Table")
+        ComboHS.DisplayMember = "DESSUCURSAL"
+        ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
     End Sub
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

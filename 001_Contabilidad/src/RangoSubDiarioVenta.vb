@@ -422,9 +422,9 @@ Partial Public Class RangoSubDiarioVenta
         dscentro.Tables("Table").Rows(i - 1)("DESCENTRO") = "-- TODOS --"
         dscentro.Tables("Table").Rows(i - 1)("CODCENTRO") = "0"
 
-        ComboDCC.DataSource = dscentro
-        ComboDCC.DisplayMember = "Table.DESCENTRO"
-        ComboDCC.ValueMember = "Table.CODCENTRO"
+        ComboDCC.DataSource = dscentro.Tables("Table")
+        ComboDCC.DisplayMember = "DESCENTRO"
+        ComboDCC.ValueMember = "CODCENTRO"
         ComboDCC.SelectedIndex = ComboDCC.Items.Count - 1
 
         ' Copy gives the second combo its own DataSet. If both combos were bound to the same
@@ -432,9 +432,9 @@ Partial Public Class RangoSubDiarioVenta
         ' other.
         Dim dscentro2 As DataSet = dscentro.Copy
 
-        ComboHCC.DataSource = dscentro2
-        ComboHCC.DisplayMember = "Table.DESCENTRO"
-        ComboHCC.ValueMember = "Table.CODCENTRO"
+        ComboHCC.DataSource = dscentro2.Tables("Table")
+        ComboHCC.DisplayMember = "DESCENTRO"
+        ComboHCC.ValueMember = "CODCENTRO"
         ComboHCC.SelectedIndex = ComboHCC.Items.Count - 1
     End Sub
     Public Sub SubCargarSucursal()
@@ -450,18 +450,18 @@ Partial Public Class RangoSubDiarioVenta
         dscentro.Tables("Table").Rows(i - 1)("DESSUCURSAL") = "-- TODOS --"
         dscentro.Tables("Table").Rows(i - 1)("CODSUCURSAL") = "0"
 
-        ComboDS.DataSource = dscentro
-        ComboDS.DisplayMember = "Table.DESSUCURSAL"
-        ComboDS.ValueMember = "Table.CODSUCURSAL"
+        ComboDS.DataSource = dscentro.Tables("Table")
+        ComboDS.DisplayMember = "DESSUCURSAL"
+        ComboDS.ValueMember = "CODSUCURSAL"
         ComboDS.SelectedIndex = ComboDS.Items.Count - 1
 
         ' Same reason as in SubCargarCentroDeCostos: the copy keeps the Desde and Hasta branch
         ' combos from sharing a CurrencyManager and moving together.
         Dim dscentro2 As DataSet = dscentro.Copy
 
-        ComboHS.DataSource = dscentro2
-        ComboHS.DisplayMember = "Table.DESSUCURSAL"
-        ComboHS.ValueMember = "Table.CODSUCURSAL"
+        ComboHS.DataSource = dscentro2.Tables("Table")
+        ComboHS.DisplayMember = "DESSUCURSAL"
+        ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
     End Sub
 
