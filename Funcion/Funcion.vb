@@ -89,13 +89,14 @@ Public Class Funcion
 #Region "Búsquedas en tablas"
     ''' <summary>
     ''' SELECT RTRIM(campo) AS descripcion FROM tabla WHERE col = 'valor' AND CODEMPRESA = emp.
-    ''' Callers pass SQL pieces in every argument, so all are concatenated. "0" when there is no
+    ''' Callers pass SQL pieces in every argument, so all are concatenated; the value is read by
+    ''' its alias, as a field "''), SUM(IMPORTED" puts a column before it. "0" when there is no
     ''' row or the value is NULL.
     ''' </summary>
     Public Shared Function Descripcion_Tabla(ByVal nombre_campo As String, ByVal nombre_tabla As String, ByVal campo_buscado As String, ByVal variable_ingresada As String, ByVal codigo_empresa As String) As String
-        Dim r As Object = Escalar("SELECT RTRIM(" & nombre_campo & ") AS descripcion FROM " & nombre_tabla & " WHERE " & campo_buscado & " = '" & variable_ingresada & "' AND CODEMPRESA = " & codigo_empresa)
-        If Nulo(r) Then Return "0"
-        Return CStr(r)
+        Dim t As DataTable = Tabla("SELECT RTRIM(" & nombre_campo & ") AS descripcion FROM " & nombre_tabla & " WHERE " & campo_buscado & " = '" & variable_ingresada & "' AND CODEMPRESA = " & codigo_empresa).Tables(0)
+        If t.Rows.Count = 0 OrElse Nulo(t.Rows(0)("descripcion")) Then Return "0"
+        Return CStr(t.Rows(0)("descripcion"))
     End Function
 
     ''' <summary>Value of campo for the row found (usually its code), 0 when there is none.</summary>
