@@ -341,7 +341,7 @@ Public Class BuscarPresupuesto
         Ruta_OndaNet = System.IO.Path.GetDirectoryName(fileName)
 
         Dim fi As System.IO.FileInfo = _
-       New System.IO.FileInfo(Ruta_OndaNet & "\OndaNet.xml")
+       New System.IO.FileInfo(Ruta_OndaNet & "\ElriVo.xml")
         Dim doc As New System.Xml.XmlDocument()
         doc.Load(fi.FullName)
 
@@ -367,7 +367,7 @@ Public Class BuscarPresupuesto
         Else
             Me.DialogResult = DialogResult.Cancel
         End If
-        ' OndaNet.xml beside the executing assembly is rewritten on every close. Only existing add
+        ' ElriVo.xml beside the executing assembly is rewritten on every close. Only existing add
         ' entries under configuration/Usuario with the two colour keys are updated; none are
         ' created. A missing or malformed file makes Load throw from this handler.
         Dim miAssembly As Reflection.Assembly
@@ -380,7 +380,7 @@ Public Class BuscarPresupuesto
         Ruta_OndaNet = System.IO.Path.GetDirectoryName(fileName)
 
         Dim fi As System.IO.FileInfo = _
-       New System.IO.FileInfo(Ruta_OndaNet & "\OndaNet.xml")
+       New System.IO.FileInfo(Ruta_OndaNet & "\ElriVo.xml")
         Dim doc As New System.Xml.XmlDocument()
         doc.Load(fi.FullName)
 

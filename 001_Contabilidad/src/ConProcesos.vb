@@ -11,6 +11,14 @@ Partial Public Class ConProcesos
     Friend WithEvents WinPopupParam As WinPopup.WinPopup
     Friend WithEvents BottomRightColor As LaMarvin.Windows.Forms.ColorPicker
     Friend WithEvents TopLeftColor As LaMarvin.Windows.Forms.ColorPicker
+
+    Public Sub New()
+        MyBase.New()
+
+        'El Diseñador de Windows Forms requiere esta llamada.
+        InitializeComponent()
+
+    End Sub
 #End Region
 
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)

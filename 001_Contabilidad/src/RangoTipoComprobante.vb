@@ -279,15 +279,15 @@ Public Class RangoTipoComprobante
         Dim Ruta = path
         Ruta = System.IO.Path.GetDirectoryName(path)
 
-        'Lee el Archivo OndaNet.xml para saber la ultima conformación del escritorio
-        Dim FInfo As System.IO.FileInfo = New System.IO.FileInfo(Ruta & "\OndaNet.xml")
+        'Lee el Archivo ElriVo.xml para saber la ultima conformación del escritorio
+        Dim FInfo As System.IO.FileInfo = New System.IO.FileInfo(Ruta & "\ElriVo.xml")
 
         Dim xmlDoc As System.Xml.XmlDocument = New System.Xml.XmlDocument()
         xmlDoc.Load(FInfo.FullName)
 
         Dim xNode As System.Xml.XmlNode
         ' This throws if the configuration or Usuario element is missing, or if an add element has
-        ' no key attribute. Load also throws if OndaNet.xml is not found beside the assembly.
+        ' no key attribute. Load also throws if ElriVo.xml is not found beside the assembly.
         For Each xNode In xmlDoc("configuration")("Usuario")
 
             If xNode.Name = "add" Then
@@ -321,7 +321,7 @@ Public Class RangoTipoComprobante
         Dim Ruta = path
         Ruta = System.IO.Path.GetDirectoryName(path)
 
-        Dim FInfo As System.IO.FileInfo = New System.IO.FileInfo(Ruta & "\OndaNet.xml")
+        Dim FInfo As System.IO.FileInfo = New System.IO.FileInfo(Ruta & "\ElriVo.xml")
 
         Dim xmlDoc As System.Xml.XmlDocument = New System.Xml.XmlDocument()
         xmlDoc.Load(FInfo.FullName)
