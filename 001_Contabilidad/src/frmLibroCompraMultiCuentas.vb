@@ -366,7 +366,8 @@ Public Class frmLibroCompraMultiCuentas
             End If
         Next
 
-        ' The lines are numbered 1..n; debit and credit must balance, exempt and taxed apart.
+        ' The lines are numbered 1..n; debit and credit must balance, exempt and taxed apart, the VAT
+        ' (debited by the entry generation) on the debit side.
         Dim exentaD, exentaH, gravadaD, gravadaH, baseImponible, iva As Decimal
         Dim lin As Integer = 0
         For Each fila As DataRow In detCuenta.Rows
@@ -391,11 +392,6 @@ Public Class frmLibroCompraMultiCuentas
             dgCuentas.Focus()
             Exit Sub
         End If
-        If exentaD <> exentaH Or gravadaD <> gravadaH Then
-            Mensaje("Existen diferencias a completar en las cuentas...verifique")
-            dgCuentas.Focus()
-            Exit Sub
-        End If
         For Each fila As DataRow In mIVA.Rows
             If fila.RowState = DataRowState.Deleted Then Continue For
             If Val("" & fila("Codigo")) = 0 Then
@@ -406,6 +402,11 @@ Public Class frmLibroCompraMultiCuentas
             baseImponible += Monto(fila("Importe"))
             iva += Monto(fila("Impuesto"))
         Next
+        If exentaD <> exentaH Or gravadaD + iva <> gravadaH Then
+            Mensaje("Existen diferencias a completar en las cuentas...verifique")
+            dgCuentas.Focus()
+            Exit Sub
+        End If
         Dim lineas As DataTable = detCuenta.Copy
         lineas.AcceptChanges()
         Dim ivas As DataTable = mIVA.Copy

@@ -130,4 +130,14 @@ public class EngineTests : IClassFixture<Database>
         Assert.Null(rs.Rows.Single()[0]);
         Assert.Null(Query("SELECT dbo.fnNumeroFacturaVenta(0)").Rows.Single()[0]);
     }
+
+    [Fact]
+    public void AnEsPyNowLiteralIsADateAndAParenthesizedColumnKeepsItsName()
+    {
+        Run(@"DELETE FROM ASIENTOS WHERE CODASIENTO = 950
+              INSERT INTO ASIENTOS (CODASIENTO, CODEMPRESA, FECHAASIENTO, FECGRA) VALUES (950, 1, '31/3/2024', '15/12/2025 2:18:39 p. m.')");
+        var rs = Query("SELECT DISTINCT(A.CODASIENTO), A.FECGRA FROM ASIENTOS A WHERE A.CODASIENTO = 950");
+        Assert.Equal("CODASIENTO", rs.Columns[0].Name);
+        Assert.Equal(new DateTime(2025, 12, 15, 14, 18, 39), rs.Rows.Single()[1]);
+    }
 }

@@ -134,12 +134,14 @@ namespace SqlServerStandIn
                         break;
                     case SelectScalarExpression sc:
                         string e = Expr(sc.Expression);
+                        var bare = sc.Expression; // a column in parentheses keeps its name: DISTINCT(C.CODASIENTO)
+                        while (bare is ParenthesisExpression pe) bare = pe.Expression;
                         if (sc.ColumnName != null)
                         {
                             items.Add(e + " AS " + Id(sc.ColumnName.Value));
                             names?.Add(sc.ColumnName.Value);
                         }
-                        else if (sc.Expression is ColumnReferenceExpression cr && cr.MultiPartIdentifier != null)
+                        else if (bare is ColumnReferenceExpression cr && cr.MultiPartIdentifier != null)
                         {
                             items.Add(e);
                             names?.Add(cr.MultiPartIdentifier.Identifiers.Last().Value);
