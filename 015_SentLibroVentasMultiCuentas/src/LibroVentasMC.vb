@@ -565,6 +565,13 @@ Public Class LibroVentasMC
         da = New SqlClient.SqlDataAdapter(sql, cnn)
         ds = New DataSet
         da.Fill(ds)
+        ' The form also shows the discount that the 29-argument InsertarMIVA/ModificarMC save.
+        ds.Tables(0).Columns.Add("DESCUENTO", GetType(String))
+        For Each fila As DataRow In ds.Tables(0).Rows
+            cmd = New SqlClient.SqlCommand("SELECT ISNULL(DESCUENTO, '0') FROM CONVENTAS WHERE CODCONVENTAS = @CodVentas", cnn)
+            cmd.Parameters.AddWithValue("@CodVentas", fila("CODCONVENTAS"))
+            fila("DESCUENTO") = cmd.ExecuteScalar()
+        Next
         cnn.Close()
         Return ds
     End Function 'Nuevo de mc
