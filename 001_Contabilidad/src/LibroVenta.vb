@@ -165,8 +165,8 @@ Public Class LibroVenta
     ''' </summary>
     Private Sub Calcular()
         Dim gravada As Decimal = Monto(TextBox22.Text)
-        Dim coeficiente As Decimal = Monto(FuncionBD.Descripcion_Tabla("COHEFICIENTE", "IVA", "CODIVA", TextBox9.Tag, EmpCodigo))
-        Dim porcentaje As Decimal = Monto(FuncionBD.Descripcion_Tabla("PORCENTAJEIVA", "IVA", "CODIVA", TextBox9.Tag, EmpCodigo))
+        Dim coeficiente As Decimal = CDec(Val(FuncionBD.Descripcion_Tabla("COHEFICIENTE", "IVA", "CODIVA", TextBox9.Tag, EmpCodigo)))
+        Dim porcentaje As Decimal = CDec(Val(FuncionBD.Descripcion_Tabla("PORCENTAJEIVA", "IVA", "CODIVA", TextBox9.Tag, EmpCodigo)))
         Dim baseImponible As Decimal = gravada
         Dim iva As Decimal = 0
         If coeficiente <> 0 Then
@@ -323,8 +323,8 @@ Public Class LibroVenta
         End If
 
         Dim cuentaI As String = CStr(FuncionBD.Validar_Tabla("CUENTAIVAHABER", "CONPARAMETRO", "CODEMPRESA", EmpCodigo, EmpCodigo))
-        Dim porcentaje As String = Texto(Monto(FuncionBD.Descripcion_Tabla("PORCENTAJEIVA", "IVA", "CODIVA", TextBox9.Tag, EmpCodigo)))
-        Dim coeficiente As String = Texto(Monto(FuncionBD.Descripcion_Tabla("COHEFICIENTE", "IVA", "CODIVA", TextBox9.Tag, EmpCodigo)))
+        Dim porcentaje As String = Texto(CDec(Val(FuncionBD.Descripcion_Tabla("PORCENTAJEIVA", "IVA", "CODIVA", TextBox9.Tag, EmpCodigo))))
+        Dim coeficiente As String = Texto(CDec(Val(FuncionBD.Descripcion_Tabla("COHEFICIENTE", "IVA", "CODIVA", TextBox9.Tag, EmpCodigo))))
 
         If Modificando Then
             If LibroVentasMC.Modificar(CLng(TextBox1.Text), UsuCodigo, EmpCodigo, CStr(TextBox2.Tag), CStr(SucCodigo), CStr(TextBox7.Tag), CStr(TextBox4.Tag), _

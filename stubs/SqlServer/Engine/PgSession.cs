@@ -175,7 +175,14 @@ namespace SqlServerStandIn
         Translator NewTranslator(Bound b) => new Translator
         {
             Variable = name => Param(b, name),
-            TableVariable = name => Lookup(name).Table ?? throw new SqlServerException(1087, $"Must declare the table variable \"{name}\".")
+            TableVariable = name => Lookup(name).Table ?? throw new SqlServerException(1087, $"Must declare the table variable \"{name}\"."),
+            ColumnTypeOf = (table, column) =>
+            {
+                using var c = new NpgsqlCommand("SELECT data_type FROM information_schema.columns WHERE table_name = $1 AND column_name = $2 LIMIT 1", conn);
+                c.Parameters.Add(new NpgsqlParameter { Value = table.ToLowerInvariant() });
+                c.Parameters.Add(new NpgsqlParameter { Value = column.ToLowerInvariant() });
+                return c.ExecuteScalar() as string;
+            }
         };
 
         Var Lookup(string name) =>

@@ -22,6 +22,8 @@ namespace SqlServerStandIn
         public Func<string, string> Variable;
         /// <summary>PostgreSQL table name of a table variable.</summary>
         public Func<string, string> TableVariable;
+        /// <summary>PostgreSQL type of a table's column (data_type; null when there is none).</summary>
+        public Func<string, string, string> ColumnTypeOf;
 
         public static string Id(string name) => "\"" + name.ToLowerInvariant().Replace("\"", "\"\"") + "\"";
         public static string Lit(string s) => "'" + s.Replace("'", "''") + "'";
@@ -523,13 +525,19 @@ namespace SqlServerStandIn
             {
                 case ValuesInsertSource v when v.IsDefaultValues: sb.Append(" DEFAULT VALUES"); break;
                 case ValuesInsertSource v:
-                    sb.Append(" VALUES ").Append(string.Join(", ", v.RowValues.Select(r => "(" + string.Join(", ", r.ColumnValues.Select(Expr)) + ")")));
+                    sb.Append(" VALUES ").Append(string.Join(", ", v.RowValues.Select(r => "(" + string.Join(", ", r.ColumnValues.Select((e, k) => Value(s, k, e))) + ")")));
                     break;
                 case SelectInsertSource sel: sb.Append(" ").Append(Query(sel.Select, null)); break;
                 default: throw No("INSERT ... EXECUTE");
             }
             return sb.ToString();
         }
+
+        // A string put in a datetime column is read as T-SQL reads it ('' is 1 January 1900).
+        string Value(InsertSpecification s, int k, ScalarExpression e) =>
+            e is StringLiteral && k < s.Columns.Count && s.Target is NamedTableReference n
+            && ColumnTypeOf?.Invoke(n.SchemaObject.BaseIdentifier.Value, s.Columns[k].MultiPartIdentifier.Identifiers.Last().Value) == "timestamp without time zone"
+                ? "tsql_datetime(" + Expr(e) + ")" : Expr(e);
 
         string Target(TableReference t, out string name)
         {

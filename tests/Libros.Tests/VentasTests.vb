@@ -1,0 +1,113 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>Issue 9: the single-VAT sales book, its journal entries and the check of unbalanced sales entries, through the forms.</summary>
+Public Class VentasTests
+    Inherits PruebaFormulario
+
+    Private clientes, ventas, ivaDebito, codCliente, codIva As Long
+
+    Public Sub New()
+        clientes = NuevaCuenta(e, "CLIENTES") : ventas = NuevaCuenta(e, "VENTAS") : ivaDebito = NuevaCuenta(e, "IVA DEBITO")
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVAHABER = @p0 WHERE CODEMPRESA = @p1", ivaDebito, e.Codigo)
+        Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, CODEMPRESA, NUMTIPOCOMPRO, DESCOMPROBANTE, CONVENTAS) VALUES (@p0, @p1, '1', 'FACTURA', 1)", Siguiente("CODCOMPROBANTE", "TIPOCOMPROBANTE"), e.Codigo)
+        codCliente = Siguiente("CODCLIENTE", "CLIENTES")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, NUMCLIENTE, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'C1', 'PEREZ', 'LUIS', '900456-7')", codCliente, e.Codigo)
+        codIva = Siguiente("CODIVA", "IVA")
+        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE) VALUES (@p0, @p1, '10', 'IVA 10%', 10, 1.1)", codIva, e.Codigo)
+    End Sub
+
+    ''' <summary>Enters a sale of 110.000 taxed at 10% (customers debited, sales credited) in LibroVenta and saves it; returns the form.</summary>
+    Private Function CargarVenta(ByVal fecha As String) As Form
+        Dim f As Form = Abrir(Of Contabilidad.LibroVenta)()
+        Ctl(Of Button)(f, "cmdNuevo").PerformClick()
+        Escribir(f, "TextBox2", "1")
+        Ctl(Of TextBox)(f, "TextBox3").Text = "001-001-0000001"
+        Escribir(f, "TextBox4", "C1")
+        Ctl(Of TextBox)(f, "TextBox6").Text = fecha
+        Escribir(f, "TextBox7", "1")
+        Escribir(f, "TextBox17", "1")
+        Escribir(f, "TextBox9", "10")
+        Escribir(f, "TextBox12", CStr(clientes))
+        Escribir(f, "TextBox13", CStr(ventas))
+        Escribir(f, "TextBox22", "110000")
+        Ctl(Of Button)(f, "cmdGrabar").PerformClick()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub UnaVentaSeGrabaConSuBaseYSuIva()
+        Dim f As Form = CargarVenta("15/03/2024")
+        Assert.StartsWith("Registro guardado correctamente", Aviso(f))
+        Dim c As DataTable = Filas("SELECT CODCLIENTE, CODIVA, CUENTAD, CUENTAH, CUENTAI, FECCOMPROBANTE, IMPORTEGRABADA, IMPORTEBASEIMPO, IMPORTEIVA, ACCION, CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Assert.Equal(1, c.Rows.Count)
+        Dim r As DataRow = c.Rows(0)
+        Assert.Equal({codCliente, codIva, clientes, ventas, ivaDebito}, {CLng(r("CODCLIENTE")), CLng(r("CODIVA")), CLng(r("CUENTAD")), CLng(r("CUENTAH")), CLng(r("CUENTAI"))})
+        Assert.Equal(#3/15/2024#, CDate(r("FECCOMPROBANTE")))
+        Assert.Equal({110000D, 100000D, 10000D}, {CDec(r("IMPORTEGRABADA")), CDec(r("IMPORTEBASEIMPO")), CDec(r("IMPORTEIVA"))})
+        Assert.True(CInt(r("ACCION")) = 0 AndAlso IsDBNull(r("CODASIENTO")))
+        Assert.Equal("PEREZ, LUIS", Ctl(Of Label)(f, "lblTextBox4").Text)
+    End Sub
+
+    ''' <summary>Fills the generation form for the given range (entry dated 31/03/2024) and clicks Generar (answering Yes); returns its notice.</summary>
+    Private Function Generar(ByVal desde As String, ByVal hasta As String) As String
+        Dim f As Form = Abrir(Of Contabilidad.GeneracionLibroVentas)()
+        Ctl(Of TextBox)(f, "TextBox1").Text = desde
+        Ctl(Of TextBox)(f, "TextBox2").Text = hasta
+        Escribir(f, "TextBox4", "31/03/2024")
+        Ctl(Of TextBox)(f, "TextBox5").Text = "VENTAS DE MARZO"
+        ConDialogos(Sub() Llamar(f, "cmdGenerar_Click", f, EventArgs.Empty))
+        Return Aviso(f)
+    End Function
+
+    <Fact>
+    Public Sub LaGeneracionDejaUnAsientoBalanceadoYMarcaLaVenta()
+        CargarVenta("15/03/2024")
+        Assert.StartsWith("Asientos Generados", Generar("01/03/2024", "31/03/2024"))
+        Dim codAsiento As Object = Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Assert.False(IsDBNull(codAsiento))
+        Assert.Equal(#3/31/2024#, CDate(Valor("SELECT FECHAASIENTO FROM ASIENTOS WHERE CODASIENTO = @p0", codAsiento)))
+        Dim lineas As DataTable = Filas("SELECT CODPLANCUENTA, IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0", codAsiento)
+        Assert.Equal(110000D, CDec(lineas.Compute("SUM(IMPORTED)", "")))
+        Assert.Equal(110000D, CDec(lineas.Compute("SUM(IMPORTEH)", "")))
+        Assert.Equal(110000D, CDec(lineas.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & clientes)))
+        Assert.Equal(10000D, CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ivaDebito)))
+        Assert.Equal(100000D, CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ventas)))
+    End Sub
+
+    <Fact>
+    Public Sub LaGeneracionDeUnRangoSinVentasNoGeneraNada()
+        CargarVenta("15/03/2024")
+        Assert.Equal("No hay Asientos para Generar", Generar("01/04/2024", "30/04/2024"))
+        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    ''' <summary>A journal entry of a sale (VENTAS, CONVENTAS) with the given debit and credit, commented with its company and amounts.</summary>
+    Private Function AsientoDeVenta(ByVal debe As Decimal, ByVal haber As Decimal) As String
+        Dim codAsiento As Long = Siguiente("CODASIENTO", "ASIENTOS"), codVenta As Long = Siguiente("CODVENTA", "VENTAS")
+        Dim comentario As String = "VENTA " & e.Codigo & " " & debe & "/" & haber
+        Ejecutar("INSERT INTO ASIENTOS (CODASIENTO, CODEMPRESA, NUMASIENTO, FECHAASIENTO) VALUES (@p0, @p1, @p0, @p2)", codAsiento, e.Codigo, #3/20/2024#)
+        Ejecutar("INSERT INTO DETASIENTO (CODASIENTO, CODDETASIENTO, CODPLANCUENTA, COMENTARIO, IMPORTED, IMPORTEH) VALUES (@p0, 1, @p1, @p2, @p3, 0)", codAsiento, clientes, comentario, debe)
+        Ejecutar("INSERT INTO DETASIENTO (CODASIENTO, CODDETASIENTO, CODPLANCUENTA, COMENTARIO, IMPORTED, IMPORTEH) VALUES (@p0, 2, @p1, @p2, 0, @p3)", codAsiento, ventas, comentario, haber)
+        Ejecutar("INSERT INTO VENTAS (CODVENTA, CODEMPRESA, CODCLIENTE) VALUES (@p0, @p1, @p2)", codVenta, e.Codigo, codCliente)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODVENTA, CODASIENTO) VALUES (@p0, @p1, @p2, @p3)", Siguiente("CODCONVENTAS", "CONVENTAS"), e.Codigo, codVenta, codAsiento)
+        Return comentario
+    End Function
+
+    <Fact>
+    Public Sub LaVerificacionDeVentasListaElAsientoDesbalanceado()
+        Dim desbalanceado As String = AsientoDeVenta(110000D, 100000D), balanceado As String = AsientoDeVenta(50000D, 50000D)
+        Dim f As Form = Abrir(Of Contabilidad.Verificacionventas)()
+        Escribir(f, "TextBox1", "01/03/2024")
+        Escribir(f, "TextBox2", "31/03/2024")
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdConsulta").PerformClick())
+        Assert.Empty(Dialogos)
+        Assert.StartsWith("Asientos con diferencias entre Debe y Haber: ", CType(f.GetType().GetProperty("WinPopup1", Todo).GetValue(f), WinPopup.WinPopup).WinPopupMensaje)
+        Dim dt As DataTable = CType(Ctl(Of DataGridView)(f, "DataGridView1").DataSource, DataTable)
+        Dim filas() As DataRow = dt.Select("DESCRIPCION = '" & desbalanceado & "'")
+        Assert.Equal(1, filas.Length)
+        Assert.Equal({110000D, 100000D, -10000D}, {CDec(filas(0)("SUMADEBE")), CDec(filas(0)("SUMAHABER")), CDec(filas(0)("DIFERENCIA"))})
+        Assert.Empty(dt.Select("DESCRIPCION = '" & balanceado & "'"))
+    End Sub
+End Class
