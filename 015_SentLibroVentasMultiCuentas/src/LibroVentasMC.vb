@@ -39,6 +39,8 @@ Public Class LibroVentasMC
         cnn = ser.Abrir()
 
 
+        b = Date.Parse(Now, formato)
+        strFecha = b
         CodVentas = sentFuncion.MaximoMas1("CODCONVENTAS", "CONVENTAS", cnn)
 
         If (CodVentas = 0) Then
