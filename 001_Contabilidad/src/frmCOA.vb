@@ -102,25 +102,38 @@ Public Class frmCOA
         Try
             FileOpen(archivo, SaveFileDialog1.FileName, OpenMode.Output, OpenAccess.Write)
             Me.Cursor = Cursors.WaitCursor
+            ' As the 211 export: the header's total is the sum of the detail lines (10%, 5% and exempt).
+            Dim total As Decimal = 0
+            For Each fila As DataRow In compras.Select("TIPO <> 1")
+                total += CDec(fila("TOTALCOMPRA10")) + CDec(fila("TOTALCOMPRA5")) + CDec(fila("IMPORTEEXENTA"))
+            Next
             For Each fila As DataRow In compras.Rows
+                If Val(fila("TIPO")) = 1 Then fila("MONTOTOTAL") = total
                 PrintLine(archivo, Linea(fila, If(Val(fila("TIPO")) = 1, CabeceraCompras, DetalleCompras)))
                 lineas += 1
             Next
+            ' As the 221 export: amounts rounded to units, a negative exempt amount written as 0, the
+            ' line total last; lines whose amounts are all zero are left out. The header's total is
+            ' the sum of the lines' totals.
+            Dim importesVenta As New Dictionary(Of DataRow, List(Of Decimal))
+            For Each fila As DataRow In ventas.Rows
+                If Val(fila("TIPO")) = 1 Then Continue For
+                Dim importes As New List(Of Decimal)
+                For Each columna As String In ImportesVentas
+                    importes.Add(Math.Round(CDec(fila(columna)), 0))
+                Next
+                If importes.Sum() = 0 Then Continue For
+                If importes(4) < 0 Then importes(4) = 0
+                importes.Add(importes.Sum())
+                importesVenta.Add(fila, importes)
+            Next
             For Each fila As DataRow In ventas.Rows
                 If Val(fila("TIPO")) = 1 Then
+                    fila("MONTOTOTAL") = importesVenta.Values.Sum(Function(x) x(5))
                     PrintLine(archivo, Linea(fila, CabeceraVentas))
                     lineas += 1
-                Else
-                    ' As the 221 export: amounts rounded to units, a negative exempt amount
-                    ' written as 0, the line total last; lines whose amounts are all zero are left out.
-                    Dim importes As New List(Of Decimal)
-                    For Each columna As String In ImportesVentas
-                        importes.Add(Math.Round(CDec(fila(columna)), 0))
-                    Next
-                    If importes.Sum() = 0 Then Continue For
-                    If importes(4) < 0 Then importes(4) = 0
-                    importes.Add(importes.Sum())
-                    PrintLine(archivo, Linea(fila, DetalleVentas) & Chr(9) & String.Join(Chr(9), importes))
+                ElseIf importesVenta.ContainsKey(fila) Then
+                    PrintLine(archivo, Linea(fila, DetalleVentas) & Chr(9) & String.Join(Chr(9), importesVenta(fila)))
                     lineas += 1
                 End If
             Next

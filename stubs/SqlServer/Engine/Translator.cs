@@ -91,6 +91,8 @@ namespace SqlServerStandIn
         /// categories, so these literals are sent untyped and take the other branches' type.
         /// </summary>
         readonly HashSet<ScalarExpression> untypedLiterals = new HashSet<ScalarExpression>();
+        /// <summary>Text columns of a branch set beside a number column of another: read as numbers, as SQL Server does.</summary>
+        readonly HashSet<ScalarExpression> textAsNumber = new HashSet<ScalarExpression>();
 
         void MarkUnionLiterals(BinaryQueryExpression b)
         {
@@ -108,6 +110,8 @@ namespace SqlServerStandIn
                 var column = specs.Select(s => i < s.SelectElements.Count ? (s.SelectElements[i] as SelectScalarExpression)?.Expression : null).ToList();
                 if (column.Any(e => e != null && !Number(e)))
                     untypedLiterals.UnionWith(column.Where(Number));
+                if (column.Any(e => e != null && !Number(e) && Kind(e) == 2))
+                    textAsNumber.UnionWith(column.Where(e => e != null && !(e is StringLiteral) && Kind(e) == 1));
             }
         }
 
@@ -135,7 +139,7 @@ namespace SqlServerStandIn
                         names?.Add(null);
                         break;
                     case SelectScalarExpression sc:
-                        string e = Expr(sc.Expression);
+                        string e = textAsNumber.Contains(sc.Expression) ? "tsql_text_num(" + Expr(sc.Expression) + ")" : Expr(sc.Expression);
                         var bare = sc.Expression; // a column in parentheses keeps its name: DISTINCT(C.CODASIENTO)
                         while (bare is ParenthesisExpression pe) bare = pe.Expression;
                         if (sc.ColumnName != null)
@@ -280,11 +284,17 @@ namespace SqlServerStandIn
                 case RightFunctionCall r: return "right(tsql_text(" + Expr(r.Parameters[0]) + "), " + Expr(r.Parameters[1]) + ")";
                 case FunctionCall f: return Function(f);
                 case SearchedCaseExpression sc:
-                    return "CASE" + string.Concat(sc.WhenClauses.Select(w => " WHEN " + Bool(w.WhenExpression) + " THEN " + Expr(w.ThenExpression)))
-                        + (sc.ElseExpression != null ? " ELSE " + Expr(sc.ElseExpression) : "") + " END";
+                {
+                    var then = CaseResults(sc.WhenClauses.Select(w => w.ThenExpression).Append(sc.ElseExpression));
+                    return "CASE" + string.Concat(sc.WhenClauses.Select(w => " WHEN " + Bool(w.WhenExpression) + " THEN " + then(w.ThenExpression)))
+                        + (sc.ElseExpression != null ? " ELSE " + then(sc.ElseExpression) : "") + " END";
+                }
                 case SimpleCaseExpression ce:
-                    return "CASE " + Expr(ce.InputExpression) + string.Concat(ce.WhenClauses.Select(w => " WHEN " + Expr(w.WhenExpression) + " THEN " + Expr(w.ThenExpression)))
-                        + (ce.ElseExpression != null ? " ELSE " + Expr(ce.ElseExpression) : "") + " END";
+                {
+                    var then = CaseResults(ce.WhenClauses.Select(w => w.ThenExpression).Append(ce.ElseExpression));
+                    return "CASE " + Expr(ce.InputExpression) + string.Concat(ce.WhenClauses.Select(w => " WHEN " + Expr(w.WhenExpression) + " THEN " + then(w.ThenExpression)))
+                        + (ce.ElseExpression != null ? " ELSE " + then(ce.ElseExpression) : "") + " END";
+                }
                 case CoalesceExpression co: return "COALESCE(" + string.Join(", ", co.Expressions.Select(Expr)) + ")";
                 case NullIfExpression ni: return "NULLIF(" + Expr(ni.FirstExpression) + ", " + Expr(ni.SecondExpression) + ")";
                 case IIfCall ii: return "CASE WHEN " + Bool(ii.Predicate) + " THEN " + Expr(ii.ThenExpression) + " ELSE " + Expr(ii.ElseExpression) + " END";
@@ -309,6 +319,42 @@ namespace SqlServerStandIn
                 return "tsql_convert(" + x + ", " + Expr(cv.Style) + ")" + (len == null ? "" : "::" + (name.Contains("CHAR") && !name.Contains("VAR") ? "char" : "varchar") + "(" + len + ")");
             }
             return Cast(x, cv.DataType);
+        }
+
+        /// <summary>
+        /// A CASE has the type of highest precedence among its results: where one result is plainly
+        /// text and another plainly a number, the text ones are read as numbers.
+        /// </summary>
+        Func<ScalarExpression, string> CaseResults(IEnumerable<ScalarExpression> results)
+        {
+            var kinds = results.Where(r => r != null).Select(Kind).ToList();
+            bool mixed = kinds.Contains(1) && kinds.Contains(2);
+            return r => mixed && Kind(r) == 1 ? "tsql_text_num(" + Expr(r) + ")" : Expr(r);
+        }
+
+        /// <summary>1 text, 2 number, 0 not plain from the syntax.</summary>
+        static int Kind(ScalarExpression e) => e switch
+        {
+            StringLiteral => 1,
+            IntegerLiteral or NumericLiteral => 2,
+            ParenthesisExpression p => Kind(p.Expression),
+            ScalarSubquery { QueryExpression: QuerySpecification { SelectElements: [SelectScalarExpression s] } } => Kind(s.Expression),
+            BinaryExpression b => b.BinaryExpressionType == BinaryExpressionType.Add ? 0 : 2,
+            CaseExpression c => CaseKind(c is SearchedCaseExpression sc ? sc.WhenClauses.Select(w => w.ThenExpression) : ((SimpleCaseExpression)c).WhenClauses.Select(w => w.ThenExpression), c.ElseExpression),
+            FunctionCall f => f.FunctionName.Value.ToUpperInvariant() switch
+            {
+                "LTRIM" or "RTRIM" or "STR" or "SUBSTRING" or "REPLACE" or "REPLICATE" or "UPPER" or "LOWER" => 1,
+                "SUM" or "COUNT" or "ROUND" or "ABS" => 2,
+                "ISNULL" => Kind(f.Parameters[0]),
+                _ => 0
+            },
+            _ => 0
+        };
+
+        static int CaseKind(IEnumerable<ScalarExpression> then, ScalarExpression other)
+        {
+            var kinds = then.Append(other).Where(r => r != null).Select(Kind).ToList();
+            return kinds.Contains(2) ? 2 : kinds.All(k => k == 1) ? 1 : 0;
         }
 
         static string TypeName(DataTypeReference t) => t.Name.BaseIdentifier.Value.ToUpperInvariant();
