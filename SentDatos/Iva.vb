@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports System.Globalization
 Imports SentDatos
 
 Namespace SentIva
@@ -17,6 +18,14 @@ Namespace SentIva
             "LEFT OUTER JOIN PLANCUENTAS D ON I.CUENTADEBE = D.CODPLANCUENTA WHERE I.CODIVA = @CODIVA"
 
         ''' <summary>
+        ''' A percentage or coefficient as the form shows it ("10,00") or as SQL takes it ("1.1"): a point or a
+        ''' comma is the decimal separator.
+        ''' </summary>
+        Private Shared Function Tasa(ByVal valor As String) As Decimal
+            Return Decimal.Parse(valor.Replace(",", "."), NumberStyles.Number, CultureInfo.InvariantCulture)
+        End Function
+
+        ''' <summary>
         ''' Returns the new CODIVA, or 0 when nothing was saved. An account given as "NULL" or empty
         ''' is stored as NULL.
         ''' </summary>
@@ -29,7 +38,7 @@ Namespace SentIva
                 "SELECT @CODIGO"
             If prioridad = 1 Then sql = "UPDATE IVA SET PRIORIDAD = 0 WHERE CODEMPRESA = @CODEMPRESA " & sql
             Return NuevoCodigo(Grabar(sql, {P("@CODUSUARIO", codUsuario), P("@CODEMPRESA", codEmpresa), T("@NUMIVA", numIva), T("@DESIVA", desIva), _
-                P("@PORCENTAJEIVA", porcentaje), P("@COHEFICIENTE", coeficiente), P("@PRIORIDAD", prioridad), P("@CUENTADEBE", cuentaDebe), _
+                P("@PORCENTAJEIVA", Tasa(porcentaje)), P("@COHEFICIENTE", Tasa(coeficiente)), P("@PRIORIDAD", prioridad), P("@CUENTADEBE", cuentaDebe), _
                 P("@CUENTAHABER", cuentaHaber)}, "Iva", numIva, desIva, 1, codUsuario, codEmpresa))
         End Function
 
@@ -40,7 +49,7 @@ Namespace SentIva
                 "PRIORIDAD = @PRIORIDAD, CUENTADEBE = @CUENTADEBE, CUENTAHABER = @CUENTAHABER, CODUSUARIO = @CODUSUARIO, FECGRA = GETDATE() " & _
                 "WHERE CODIVA = @CODIVA AND CODEMPRESA = @CODEMPRESA"
             If prioridad = 1 Then sql = "UPDATE IVA SET PRIORIDAD = 0 WHERE CODEMPRESA = @CODEMPRESA " & sql
-            Return Grabar(sql, {T("@NUMIVA", numIva), T("@DESIVA", desIva), P("@PORCENTAJEIVA", porcentaje), P("@COHEFICIENTE", coeficiente), _
+            Return Grabar(sql, {T("@NUMIVA", numIva), T("@DESIVA", desIva), P("@PORCENTAJEIVA", Tasa(porcentaje)), P("@COHEFICIENTE", Tasa(coeficiente)), _
                 P("@PRIORIDAD", prioridad), P("@CUENTADEBE", cuentaDebe), P("@CUENTAHABER", cuentaHaber), P("@CODUSUARIO", codUsuario), _
                 P("@CODIVA", codigo), P("@CODEMPRESA", codEmpresa)}, "Iva", numIva, desIva, 2, codUsuario, codEmpresa) IsNot Nothing
         End Function

@@ -39,6 +39,7 @@ CREATE OR REPLACE FUNCTION tsql_isnull(integer, integer) RETURNS integer LANGUAG
 CREATE OR REPLACE FUNCTION tsql_isnull(bigint, bigint) RETURNS bigint LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2)';
 CREATE OR REPLACE FUNCTION tsql_isnull(double precision, double precision) RETURNS double precision LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2)';
 CREATE OR REPLACE FUNCTION tsql_isnull(boolean, boolean) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2)';
+CREATE OR REPLACE FUNCTION tsql_isnull(boolean, integer) RETURNS boolean LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2 <> 0)';
 CREATE OR REPLACE FUNCTION tsql_isnull(timestamp, timestamp) RETURNS timestamp(3) LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, $2)';
 CREATE OR REPLACE FUNCTION tsql_isnull(timestamp, text) RETURNS timestamp(3) LANGUAGE sql STABLE AS 'SELECT COALESCE($1, tsql_datetime($2))';
 CREATE OR REPLACE FUNCTION tsql_isnull(timestamp, integer) RETURNS timestamp(3) LANGUAGE sql IMMUTABLE AS 'SELECT COALESCE($1, tsql_datetime($2::numeric))';
@@ -92,6 +93,8 @@ CREATE OR REPLACE FUNCTION tsql_add(numeric, text) RETURNS numeric LANGUAGE sql 
 CREATE OR REPLACE FUNCTION tsql_add(timestamp, numeric) RETURNS timestamp(3) LANGUAGE sql IMMUTABLE AS 'SELECT $1 + $2 * interval ''1 day''';
 CREATE OR REPLACE FUNCTION tsql_sub(timestamp, numeric) RETURNS timestamp(3) LANGUAGE sql IMMUTABLE AS 'SELECT $1 - $2 * interval ''1 day''';
 CREATE OR REPLACE FUNCTION tsql_bool_int(boolean) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT $1::integer';
+-- A number stored in a bit column is 1 for any value but 0, as in T-SQL.
+UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND casttarget = 'boolean'::regtype;
 
 DO $$ BEGIN
   CREATE OPERATOR + (LEFTARG = text, RIGHTARG = text, FUNCTION = tsql_add);
