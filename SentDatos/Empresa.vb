@@ -73,7 +73,7 @@ Namespace SentEmpresa
         ''' until the caller closes the reader.
         ''' </summary>
         Public Function TodosLasEmpresas() As SqlDataReader
-            Return Lector("SELECT CODEMPRESA AS Codigo, RTRIM(NOMFANTASIA) AS Descripcion FROM EMPRESA ORDER BY CODEMPRESA")
+            Return Lector("SELECT CODEMPRESA AS Codigo, RTRIM(ISNULL(NOMFANTASIA, '')) AS Descripcion FROM EMPRESA ORDER BY CODEMPRESA")
         End Function
 
     End Class

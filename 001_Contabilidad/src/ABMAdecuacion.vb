@@ -104,7 +104,7 @@ Public Class ABMAdecuacion
     Sub HabilitarBotones()
 
         Me.cmdNuevo.Enabled = True
-        cmdModificar.Enabled = False
+        cmdModificar.Enabled = True
         Me.cmdGrabar.Enabled = False
         cmdCancelar.Enabled = False
         cmdEliminar.Enabled = True

@@ -400,17 +400,17 @@ Partial Public Class ABMDetAdecuacion
     ''' </summary>
     Public Sub CargarAdecuacion()
 
-        ComboBox1.DataSource = Me.sentAdecuacion.ComBoBoxAdecuacion(EmpCodigo).Tables("Table")
-
-        ComboBox1.DisplayMember = "DesAdecuacion"
-
-        ComboBox1.ValueMember = "CodAdecuacion"
-
         ComboBox3.DataSource = Me.sentAdecuacion.ComBoBoxAdecuacion(EmpCodigo).Tables("Table")
 
         ComboBox3.DisplayMember = "DesAdecuacion"
 
         ComboBox3.ValueMember = "COLADECUACION"
+
+        ComboBox1.DisplayMember = "DesAdecuacion"
+
+        ComboBox1.ValueMember = "CodAdecuacion"
+
+        ComboBox1.DataSource = Me.sentAdecuacion.ComBoBoxAdecuacion(EmpCodigo).Tables("Table")
 
         ComboBox3.Visible = False
 
@@ -591,6 +591,8 @@ Partial Public Class ABMDetAdecuacion
 
         txtFocus2.SendToBack()
 
+        MakeTableDetalle()
+
         Call CargarAdecuacion()
 
         Call AsignarEventos(Me)
@@ -602,8 +604,6 @@ Partial Public Class ABMDetAdecuacion
         Call Configuraciones()
 
         Me.Refresh()
-
-        MakeTableDetalle()
 
         Periodo_Inicio = sentFuncion.Periodo_Fecha_Inicio(EmpCodigo)
 

@@ -120,7 +120,7 @@ Partial Public Class AsistenteEmpresas
         Dim codigoZona As Long = zonadsent.Insertar(1, codigoUsuario, codigoEmpresa, geoTextBox7.Text.Trim, geoTextBox8.Text.Trim, codigoCiudad)
         ProgressBar1.PerformStep()
         ProgressBar1.PerformStep()
-        Dim codigoSucursal As Long = sucursalobj.Insertar(sucTextBox1.Text.Trim, sucTextBox2.Text.Trim, sucTextBox3.Text.Trim, codigoZona, sucTextBox4.Text.Trim, codigoUsuario, codigoEmpresa)
+        Dim codigoSucursal As Long = If(sucursalobj.Insertar(sucTextBox1.Text.Trim, sucTextBox2.Text.Trim, codigoZona, sucTextBox3.Text.Trim, sucTextBox4.Text.Trim, codigoUsuario, codigoEmpresa), funcionsent.Validar_Tabla("CODSUCURSAL", "SUCURSAL", "NUMSUCURSAL", sucTextBox1.Text.Trim, codigoEmpresa), 0)
         ProgressBar1.PerformStep()
         ProgressBar1.PerformStep()
         Dim codigoMoneda As Long = monedasent.Insertar(1, codigoUsuario, codigoEmpresa, mon1TextBox1.Text.Trim, mon1TextBox2.Text.Trim, 1, 2, mon1TextBox3.Text.Trim)
@@ -269,21 +269,21 @@ Partial Public Class AsistenteEmpresas
 
         ' Eight payment document types, each with the same flags and only the code and description
         ' changed.
-        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "EFE", "EFECTIVO", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", "NULL")
+        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "EFE", "EFECTIVO", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", 0)
         ProgressBar1.PerformStep()
-        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "CHE", "CHEQUE", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", "NULL")
+        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "CHE", "CHEQUE", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", 0)
         ProgressBar1.PerformStep()
-        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "TAR", "TARJETA", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", "NULL")
+        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "TAR", "TARJETA", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", 0)
         ProgressBar1.PerformStep()
-        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "NC", "NOTA CREDITO", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", "NULL")
+        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "NC", "NOTA CREDITO", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", 0)
         ProgressBar1.PerformStep()
-        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "RET", "RETENCION", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", "NULL")
+        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "RET", "RETENCION", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", 0)
         ProgressBar1.PerformStep()
-        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "DES", "DESCUENTOS CONCEDIDOS", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", "NULL")
+        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "DES", "DESCUENTOS CONCEDIDOS", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", 0)
         ProgressBar1.PerformStep()
-        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "CON", "CONTADO", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", "NULL")
+        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "CON", "CONTADO", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", 0)
         ProgressBar1.PerformStep()
-        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "CRE", "CREDITO", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", "NULL")
+        comprobantesent.Insertar(codigoUsuario, codigoEmpresa, "CRE", "CREDITO", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, "NULL", "NULL", 0)
         ProgressBar1.PerformStep()
         'TipoGasto
         Dim tgSent As New sentTipoGasto.TipoGasto
