@@ -463,6 +463,9 @@ namespace SentParametros
                 cmd.Parameters.AddWithValue("@IRE_COMPRAS", ire_compras);
                 cmd.Parameters.AddWithValue("@IRP_RSP_COMPRAS", irp_rsp_compras);
                 cmd.Parameters.AddWithValue("@NOIMPUTA_COMPRAS", noimputa_compras);
+                // Callers (the company wizard) pass the text NULL for what they leave empty.
+                foreach (SqlParameter p in cmd.Parameters)
+                    if ("NULL".Equals(p.Value)) p.Value = DBNull.Value;
                 cmd.ExecuteNonQuery();
 
                
