@@ -143,7 +143,8 @@ Partial Public Class LibroVentasMulticuentas
         End If
     End Sub
     ''' <summary>
-    ''' Caps the amount in the gravada box by TxtMoneda8 and the exenta box by TxtMoneda3, first
+    ''' Caps the amount in the gravada box by the side's total as TxtMoneda13_Validated does
+    ''' (debit TxtMoneda4, credit TxtMoneda8, plus TxtMoneda9) and the exenta box by TxtMoneda3, first
     ''' alone and then summed with the rows of the same codTipo. Returns False on the first check
     ''' that fails.
     ''' </summary>
@@ -159,7 +160,7 @@ Partial Public Class LibroVentasMulticuentas
         Dim TxtGravada As Decimal = CDec(CType(gravada, TextBox).Text)
         Dim TxtExenta As Decimal = CDec(CType(exenta, TextBox).Text)
         Dim IvaGravada As Decimal = CDec(CType(TxtMoneda3, TextBox).Text)
-        Dim IvaExenta As Decimal = CDec(CType(TxtMoneda8, TextBox).Text)
+        Dim IvaExenta As Decimal = CDec(CType(If(tipo = 0, TxtMoneda4, TxtMoneda8), TextBox).Text) + CDec(CType(TxtMoneda9, TextBox).Text)
         Dim total As Decimal = 0
         Dim AuxI As Integer
         ' modifica is cleared only when every check passes, because each failing check returns

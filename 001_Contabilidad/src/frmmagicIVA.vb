@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Breakdown of one voucher's amount by VAT rate. The caller hands the breakdown table in mIva
-''' (columns of Funcion.MakeTableMIVA: Codigo, NumIVA, Descripcion, Importe, Impuesto; Nothing on
-''' the first opening) and, optionally, the number of decimals in Tag. With OK, ImporteTotal holds
+''' (columns of Funcion.MakeTableMIVA: Codigo, NumIVA, Descripcion, Importe, Impuesto; Nothing or a
+''' table without columns on the first opening) and, optionally, the number of decimals in Tag. With OK, ImporteTotal holds
 ''' the summed Importe and Impuesto and the edited table.
 ''' </summary>
 Public Class frmmagicIVA
@@ -40,7 +40,7 @@ Public Class frmmagicIVA
     End Property
 
     Private Sub frmmagicIVA_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If mIva Is Nothing Then mIva = Global.Funcion.Funcion.MakeTableMIVA(New DataTable)
+        If mIva Is Nothing OrElse mIva.Columns.Count = 0 Then mIva = Global.Funcion.Funcion.MakeTableMIVA(New DataTable)
         dgIVA.DataSource = mIva
     End Sub
 
