@@ -347,9 +347,9 @@ Partial Public Class LibroCompra
         i = ds1.Tables("Table").Rows.Count + 1
         ' The combo shows NUMIVA and holds CODIVA as its value. MakeDatasetDetalle writes both of
         ' these into each line.
-        FlatComboBox2.DataSource = ds1
-        FlatComboBox2.DisplayMember = ("Table.NUMIVA")
-        FlatComboBox2.ValueMember = ("Table.CODIVA")
+        FlatComboBox2.DataSource = ds1.Tables("Table")
+        FlatComboBox2.DisplayMember = ("NUMIVA")
+        FlatComboBox2.ValueMember = ("CODIVA")
         FlatComboBox2.SelectedIndex = 0
     End Sub
 

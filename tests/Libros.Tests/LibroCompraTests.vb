@@ -1,0 +1,47 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>Issue 9: a purchase entered in the form LibroCompra (its rows are those GeneracionLibroComprasMIvaMCuenta reads: CODIVA NULL, lines, MAGICIVA).</summary>
+Public Class LibroCompraTests
+    Inherits PruebaFormulario
+
+    Private mercaderias, proveedores, ivaCredito As Long
+
+    Public Sub New()
+        mercaderias = NuevaCuenta(e, "MERCADERIAS") : proveedores = NuevaCuenta(e, "PROVEEDORES") : ivaCredito = NuevaCuenta(e, "IVA CREDITO")
+        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, CUENTADEBE, CUENTAHABER) VALUES (@p0, @p1, '0', 'EXENTO', 0, 0, @p2, @p2)", Siguiente("CODIVA", "IVA"), e.Codigo, ivaCredito)
+        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, CUENTADEBE, CUENTAHABER) VALUES (@p0, @p1, '10', 'IVA 10%', 10, 11, @p2, @p2)", Siguiente("CODIVA", "IVA"), e.Codigo, ivaCredito)
+        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, '1', 'MERCADERIAS')", Siguiente("CODTIPOGASTODET", "TIPOGASTODET"), e.Codigo)
+    End Sub
+
+    ''' <summary>Adds a line: account, VAT combo index, exempt or taxed amount (with its VAT), movement (0 debit, 1 credit).</summary>
+    Private Shared Sub Linea(ByVal f As Form, ByVal cuenta As Long, ByVal iva As Integer, ByVal exenta As String, ByVal gravada As String, ByVal impuesto As String, ByVal movimiento As Integer)
+        Escribir(f, "TxtConta1", CStr(Valor("SELECT RTRIM(NUMPLANCUENTA) FROM PLANCUENTAS WHERE CODPLANCUENTA = @p0", cuenta)))
+        Ctl(Of ComboBox)(f, "FlatComboBox2").SelectedIndex = iva
+        Ctl(Of Control)(f, "TxtMoneda3").Text = exenta
+        Ctl(Of Control)(f, "TxtMoneda4").Text = gravada
+        Ctl(Of Control)(f, "TxtMoneda12").Text = impuesto
+        Ctl(Of ComboBox)(f, "FlatComboBox1").SelectedIndex = movimiento
+        If movimiento = 0 Then Escribir(f, "TextBox9", "1")
+        Ctl(Of TextBox)(f, "TextBox3").Text = "COMPRA DE MERCADERIAS"
+        Llamar(f, "AgregarDetalle")
+    End Sub
+
+    <Fact>
+    Public Sub UnaCompraSeGrabaConSusLineasYSuIvaYSeMuestra()
+        Dim f As Form = Abrir(Of Contabilidad.LibroCompra)()
+        Ctl(Of Button)(f, "cmdNuevo").PerformClick()
+        Ctl(Of Control)(f, "Fecha1").Text = "15/03/2024"
+        Linea(f, mercaderias, 1, "0", "110000", "10000", 0)
+        Linea(f, proveedores, 0, "110000", "0", "0", 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Assert.StartsWith("Registro guardado correctamente", Aviso(f))
+        Dim c As DataTable = Filas("SELECT CODCONCOMPRA, NUMCOMPRA, FECCOMPROBANTE, IMPORTEGRABADA, IMPORTEIVA, CODIVA, CODASIENTO FROM CONCOMPRAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Assert.Equal(1, c.Rows.Count)
+        Assert.Equal(#3/15/2024#, CDate(c.Rows(0)("FECCOMPROBANTE")))
+        Assert.Equal(10000D, CDec(Valor("SELECT SUM(IMPUESTO) FROM MAGICIVA WHERE CODCONCOMPRA = @p0", c.Rows(0)(0))))
+        ' Found again: the form shows the saved purchase (last one after saving).
+        Assert.Equal("1", Ctl(Of Label)(f, "Label1").Text)
+        Assert.Empty(Dialogos)
+    End Sub
+End Class
