@@ -35,8 +35,9 @@ Namespace SentLibroCompra
                 Dim tipo As Integer = CInt(Val("" & fila("TIPOMOVIMIENTO")))
                 sql.Append(" INSERT INTO CONCOMPRASDETALLE(CODCONCOMPRA, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO, COMENTARIO)" & _
                     String.Format(" VALUES(@CODIGO, {0}, @CUENTA{0}, @EXENTA{0}, @GRAVADA{0}, @TIPO{0}, @COMENTARIO{0})", linea))
+                ' A debit line keeps its taxed amount net of its VAT, which goes to MAGICIVA, as the entry generation debits them apart.
                 parametros.AddRange({P("@CUENTA" & linea, fila("CODPLANCUENTA")), P("@EXENTA" & linea, Importe(fila("EXENTA"))), _
-                    P("@GRAVADA" & linea, Importe(fila("GRAVADA"))), P("@TIPO" & linea, tipo), T("@COMENTARIO" & linea, "" & fila("COMENTARIO"))})
+                    P("@GRAVADA" & linea, Importe(fila("GRAVADA")) - If(tipo = 0, Importe(fila("IVA")), 0)), P("@TIPO" & linea, tipo), T("@COMENTARIO" & linea, "" & fila("COMENTARIO"))})
                 If tipo = 0 Then
                     exenta += Importe(fila("EXENTA"))
                     gravada += Importe(fila("GRAVADA"))
@@ -58,19 +59,21 @@ Namespace SentLibroCompra
         ''' </summary>
         Public Function Insertar(ByVal numero As String, ByVal fecha As String, ByVal codCentro As Long, ByVal codMoneda As String, _
                                  ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal detalleCompra As DataTable, ByVal inicioPeriodo As String, _
-                                 ByVal finPeriodo As String, ByVal codSucursal As Long, ByVal codUsuario As Long, ByVal codEmpresa As Long) As Boolean
+                                 ByVal finPeriodo As String, ByVal codSucursal As Long, ByVal codUsuario As Long, ByVal codEmpresa As Long, _
+                                 Optional ByVal codComprobante As Long = 0, Optional ByVal codProveedor As Long = 0) As Boolean
             Dim parametros As New List(Of SqlParameter) From {P("@NUMERO", CLng(Val(numero))), T("@INICIO", inicioPeriodo), T("@FIN", finPeriodo), _
                 P("@CODEMPRESA", codEmpresa), T("@FECHA", fecha), P("@CODCENTRO", codCentro), P("@CODMONEDA", codMoneda), _
-                P("@COTIZACION1", cotizacion1), P("@COTIZACION2", cotizacion2), P("@CODSUCURSAL", codSucursal), P("@CODUSUARIO", codUsuario)}
+                P("@COTIZACION1", cotizacion1), P("@COTIZACION2", cotizacion2), P("@CODSUCURSAL", codSucursal), P("@CODUSUARIO", codUsuario), _
+                P("@CODCOMPROBANTE", codComprobante), P("@CODPROVEEDOR", codProveedor)}
             Dim lineas As String = Detalle(detalleCompra, parametros)
             Dim sql As String = "DECLARE @CODIGO AS NUMERIC(25), @NUMCOMPRA AS NUMERIC(25) " & _
                 "SET @CODIGO = (SELECT ISNULL(MAX(CODCONCOMPRA), 0) + 1 FROM CONCOMPRAS) SET @NUMCOMPRA = @NUMERO " & _
                 "WHILE EXISTS(SELECT CODCONCOMPRA FROM CONCOMPRAS WHERE RTRIM(NUMCOMPRA) = CAST(@NUMCOMPRA AS VARCHAR(25)) AND " & Periodo & ") " & _
                 "SET @NUMCOMPRA = @NUMCOMPRA + 1 " & _
                 "INSERT INTO CONCOMPRAS(CODCONCOMPRA, NUMCOMPRA, FECCOMPROBANTE, CODCENTRO, CODMONEDA, COTIZACION1, COTIZACION2, CODSUCURSAL, " & _
-                "CODUSUARIO, CODEMPRESA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, ACCION, FECGRA) " & _
+                "CODUSUARIO, CODEMPRESA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, ACCION, FECGRA, CODCOMPROBANTE, CODPROVEEDOR) " & _
                 "VALUES(@CODIGO, CAST(@NUMCOMPRA AS VARCHAR(25)), CONVERT(DATETIME, @FECHA, 103), @CODCENTRO, @CODMONEDA, @COTIZACION1, @COTIZACION2, " & _
-                "@CODSUCURSAL, @CODUSUARIO, @CODEMPRESA, @IMPORTEEXENTA, @IMPORTEGRABADA, @IMPORTEIVA, @IMPORTEBASEIMPO, 0, GETDATE())" & lineas & _
+                "@CODSUCURSAL, @CODUSUARIO, @CODEMPRESA, @IMPORTEEXENTA, @IMPORTEGRABADA, @IMPORTEIVA, @IMPORTEBASEIMPO, 0, GETDATE(), NULLIF(@CODCOMPROBANTE, 0), NULLIF(@CODPROVEEDOR, 0))" & lineas & _
                 " SELECT @CODIGO"
             Return Grabar(sql, parametros.ToArray(), "LibroCompra", numero, fecha, 1, codUsuario, codEmpresa) IsNot Nothing
         End Function
@@ -80,15 +83,15 @@ Namespace SentLibroCompra
         ''' </summary>
         Public Function Modificar(ByVal codigo As Long, ByVal numero As String, ByVal fecha As String, ByVal codCentro As Long, ByVal codMoneda As String, _
                                   ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal detalleCompra As DataTable, ByVal codSucursal As Long, _
-                                  ByVal codUsuario As Long, ByVal codEmpresa As Long) As Boolean
+                                  ByVal codUsuario As Long, ByVal codEmpresa As Long, Optional ByVal codComprobante As Long = 0, Optional ByVal codProveedor As Long = 0) As Boolean
             Dim parametros As New List(Of SqlParameter) From {P("@CODIGO", codigo), P("@CODEMPRESA", codEmpresa), T("@FECHA", fecha), _
                 P("@CODCENTRO", codCentro), P("@CODMONEDA", codMoneda), P("@COTIZACION1", cotizacion1), P("@COTIZACION2", cotizacion2), _
-                P("@CODSUCURSAL", codSucursal), P("@CODUSUARIO", codUsuario)}
+                P("@CODSUCURSAL", codSucursal), P("@CODUSUARIO", codUsuario), P("@CODCOMPROBANTE", codComprobante), P("@CODPROVEEDOR", codProveedor)}
             Dim lineas As String = Detalle(detalleCompra, parametros)
             Dim sql As String = "UPDATE CONCOMPRAS SET FECCOMPROBANTE = CONVERT(DATETIME, @FECHA, 103), CODCENTRO = @CODCENTRO, CODMONEDA = @CODMONEDA, " & _
                 "COTIZACION1 = @COTIZACION1, COTIZACION2 = @COTIZACION2, CODSUCURSAL = @CODSUCURSAL, CODUSUARIO = @CODUSUARIO, " & _
                 "IMPORTEEXENTA = @IMPORTEEXENTA, IMPORTEGRABADA = @IMPORTEGRABADA, IMPORTEIVA = @IMPORTEIVA, IMPORTEBASEIMPO = @IMPORTEBASEIMPO, " & _
-                "FECGRA = GETDATE() WHERE CODCONCOMPRA = @CODIGO AND CODEMPRESA = @CODEMPRESA " & _
+                "CODCOMPROBANTE = NULLIF(@CODCOMPROBANTE, 0), CODPROVEEDOR = NULLIF(@CODPROVEEDOR, 0), FECGRA = GETDATE() WHERE CODCONCOMPRA = @CODIGO AND CODEMPRESA = @CODEMPRESA " & _
                 "DELETE FROM MAGICIVA WHERE CODCONCOMPRA = @CODIGO DELETE FROM CONCOMPRASDETALLE WHERE CODCONCOMPRA = @CODIGO" & lineas
             Return Grabar(sql, parametros.ToArray(), "LibroCompra", numero, fecha, 2, codUsuario, codEmpresa) IsNot Nothing
         End Function

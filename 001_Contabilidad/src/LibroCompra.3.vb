@@ -481,7 +481,7 @@ Partial Public Class LibroCompra
         Else
             Dim result As Boolean
             If cmdGrabar.Text = "&Grabar" Then
-                result = SentLibroCompra.Insertar(Label1.Text, Fecha1.FechaCadena, Val(TextBox1.Tag), Val(TextBox2.Tag), TxtMoneda1.TxtMonedaBase, TxtMoneda8.TxtMonedaBase, dtDetalle, Principal.INICIOPERIODOFISCAL, Principal.FINPERIODOFISCAL, Principal.SucCodigo, Principal.UsuCodigo, Principal.EmpCodigo)
+                result = SentLibroCompra.Insertar(Label1.Text, Fecha1.FechaCadena, Val(TextBox1.Tag), Val(TextBox2.Tag), TxtMoneda1.TxtMonedaBase, TxtMoneda8.TxtMonedaBase, dtDetalle, Principal.INICIOPERIODOFISCAL, Principal.FINPERIODOFISCAL, Principal.SucCodigo, Principal.UsuCodigo, Principal.EmpCodigo, Val(TextBox6.Tag), Val(TextBox5.Tag))
                 If result = True Then
                     Principal.Mensaje("Registro guardado correctamente", WinPopup1)
                 Else
@@ -490,7 +490,7 @@ Partial Public Class LibroCompra
                     Exit Sub
                 End If
             Else
-                result = SentLibroCompra.Modificar(Val(Label1.Tag), Label1.Text, Fecha1.FechaCadena, Val(TextBox1.Tag), Val(TextBox2.Tag), TxtMoneda1.TxtMonedaBase, TxtMoneda8.TxtMonedaBase, dtDetalle, Principal.SucCodigo, Principal.UsuCodigo, Principal.EmpCodigo)
+                result = SentLibroCompra.Modificar(Val(Label1.Tag), Label1.Text, Fecha1.FechaCadena, Val(TextBox1.Tag), Val(TextBox2.Tag), TxtMoneda1.TxtMonedaBase, TxtMoneda8.TxtMonedaBase, dtDetalle, Principal.SucCodigo, Principal.UsuCodigo, Principal.EmpCodigo, Val(TextBox6.Tag), Val(TextBox5.Tag))
                 If result = True Then
                     Principal.Mensaje("Registro Modificado", WinPopup1)
                 Else
