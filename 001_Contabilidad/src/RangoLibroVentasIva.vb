@@ -1,8 +1,8 @@
 Public Class RangoLibroVentasIva
     Private sentFuncion As New Funcion.Funcion
     Private sentSistema As New Funcion.Sistema
-    Private talnoTec As New TalnoTec.Informes
-    Private Direccion As String
+    Protected talnoTec As New TalnoTec.Informes
+    Protected Direccion As String
     Private Color1 As String
     Private Color2 As String
     Private Mon1 As Integer
@@ -124,7 +124,7 @@ Public Class RangoLibroVentasIva
     ''' Loads the report's data into reporte and shows it in a new maximized viewer, as the other
     ''' Rango* forms do.
     ''' </summary>
-    Private Sub Mostrar(ByVal rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument, ByVal datos As DataSet)
+    Protected Sub Mostrar(ByVal rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument, ByVal datos As DataSet)
         Ver = New VerInformes
         reporte = rpt
         reporte.SetDataSource(datos)
@@ -304,7 +304,7 @@ Public Class RangoLibroVentasIva
         Tool1.SetToolTip(cmdLimpiar, "Limpia los criterios del informe")
     End Sub
 
-    Private Sub Limpiar()
+    Protected Overridable Sub Limpiar()
         TextBox1.Text = ""
         TextBox2.Text = ""
     End Sub
@@ -315,7 +315,7 @@ Public Class RangoLibroVentasIva
         Return True
     End Function
 
-    Private Function RucEmpresa() As String
+    Protected Function RucEmpresa() As String
         Return sentFuncion.Descripcion_Tabla("RUCCONTRIBUYENTE", "EMPRESA", "CODEMPRESA", CStr(EmpCodigo), CStr(EmpCodigo))
     End Function
 
@@ -324,7 +324,7 @@ Public Class RangoLibroVentasIva
     ''' validated dates and the numeric codes chosen in the combos go into it; a range applies when
     ''' both of its ends are chosen.
     ''' </summary>
-    Private Function Condicion(ByVal campoFecha As String, ByVal conCentro As Boolean) As String
+    Protected Function Condicion(ByVal campoFecha As String, ByVal conCentro As Boolean) As String
         Dim c As String = " AND " & campoFecha & " BETWEEN CAST('" & Format(CDate(TextBox1.Text), "dd/MM/yyyy") & "' AS DATETIME) AND CAST('" & Format(CDate(TextBox2.Text), "dd/MM/yyyy") & "' AS DATETIME) "
         If CLng(ComboDS.SelectedValue) <> 0 And CLng(ComboHS.SelectedValue) <> 0 Then
             c &= " AND SU.CODSUCURSAL BETWEEN " & CLng(ComboDS.SelectedValue) & " AND " & CLng(ComboHS.SelectedValue) & " "
@@ -335,7 +335,7 @@ Public Class RangoLibroVentasIva
         Return c
     End Function
 
-    Private Sub Informe()
+    Protected Overridable Sub Informe()
         Mostrar(New infRangoLibroVentasIva, talnoTec.InfRangoLibroVentasIva(Direccion, EmpCodigo, EmpDescripcion, RucEmpresa(), _
                      Condicion("V.FECCOMPROBANTE", True), Condicion("DV.FECHADEVOLUCION", False), CInt(CANDECIMALESIMPORTE), _
                      CLng(TextBoxMon.Tag), CDec(TextBoxFactor.Text)))
