@@ -568,9 +568,9 @@ Public Class LibroVentasMC
         ds = New DataSet
         da.Fill(ds)
         ' The form also shows the discount that the 29-argument InsertarMIVA/ModificarMC save.
-        ds.Tables(0).Columns.Add("DESCUENTO", GetType(String))
+        ds.Tables(0).Columns.Add("DESCUENTO", GetType(Decimal))
         For Each fila As DataRow In ds.Tables(0).Rows
-            cmd = New SqlClient.SqlCommand("SELECT ISNULL(DESCUENTO, '0') FROM CONVENTAS WHERE CODCONVENTAS = @CodVentas", cnn)
+            cmd = New SqlClient.SqlCommand("SELECT ISNULL(DESCUENTO, 0) FROM CONVENTAS WHERE CODCONVENTAS = @CodVentas", cnn)
             cmd.Parameters.AddWithValue("@CodVentas", fila("CODCONVENTAS"))
             fila("DESCUENTO") = cmd.ExecuteScalar()
         Next
@@ -1178,7 +1178,7 @@ NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "
         cnn = ser.Abrir()
         Try
             cmd = New SqlClient.SqlCommand("UPDATE CONVENTAS SET DESCUENTO = @Descuento WHERE CODCONVENTAS = @CodVentas", cnn)
-            AgregarTexto(cmd, "@Descuento", Reemplazar(descuento, ",", "."))
+            AgregarTexto(cmd, "@Descuento", Reemplazar(If(String.IsNullOrEmpty(descuento), "0", descuento), ",", "."))
             AgregarTexto(cmd, "@CodVentas", CodVentas)
             cmd.ExecuteNonQuery()
         Finally
