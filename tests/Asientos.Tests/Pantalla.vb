@@ -99,6 +99,17 @@ Public MustInherit Class PruebaForma
         Clic(f, "Volcar2")
     End Sub
 
+    ''' <summary>Sets a box's text and leaves it, as tabbing out of it does (the forms that check a box on Leave).</summary>
+    Protected Shared Sub Dejar(ByVal f As Form, ByVal caja As String, ByVal texto As String)
+        Dim control As Control = CType(C(f, caja), Control)
+        control.Text = texto
+        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
+    End Sub
+
+    Protected Shared Function Textos(ByVal f As Form, ByVal ParamArray cajas() As String) As String()
+        Return cajas.Select(Function(n) CStr(C(f, n).Text)).ToArray()
+    End Function
+
     ''' <summary>The notice the form's WinPopup1 shows.</summary>
     Protected Shared Function Aviso(ByVal f As Form) As String
         Return C(f, "WinPopup1").WinPopupMensaje

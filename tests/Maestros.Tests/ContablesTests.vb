@@ -13,7 +13,7 @@ Public Class ContablesTests
     Inherits PruebaForma
 
     ''' <summary>Leaves a box as the user does: Validating, then Validated and Leave.</summary>
-    Private Shared Sub Dejar(ByVal f As Form, ByVal caja As String, ByVal texto As String)
+    Private Shared Sub Validar(ByVal f As Form, ByVal caja As String, ByVal texto As String)
         Dim control As Control = CType(C(f, caja), Control)
         control.Focus()
         control.Text = texto
@@ -86,14 +86,14 @@ Public Class ContablesTests
         Dim haber As Long = NuevaCuenta(E, "IVA DEBITO FISCAL")
         Dim f = Abrir(Of Contabilidad.Iva)("IVAToolStripMenuItem", "IvaEstado")
         Clic(f, "cmdNuevo")
-        Dejar(f, "TextBox2", "i10")
+        Validar(f, "TextBox2", "i10")
         Assert.Equal("Codigo Nuevo", Aviso(f))
-        Dejar(f, "TxtMoneda1", "10")
+        Validar(f, "TxtMoneda1", "10")
         Clic(f, "cmdGrabar")
         Assert.Equal("Debe cargar una Descripción", Aviso(f))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM IVA WHERE CODEMPRESA = @p0", E.Codigo)))
 
-        Dejar(f, "TextBox3", "iva 10")
+        Validar(f, "TextBox3", "iva 10")
         Escribir(f, "TxtConta1", CStr(haber))
         Escribir(f, "TxtConta2", CStr(debe))
         Assert.Equal("IVA CREDITO FISCAL", C(f, "Label9").Text)
@@ -106,7 +106,7 @@ Public Class ContablesTests
         Assert.Equal({"I10", "IVA 10", "IVA DEBITO FISCAL", "IVA CREDITO FISCAL"}, {C(f, "TextBox2").Text, C(f, "TextBox3").Text, C(f, "Label8").Text, C(f, "Label9").Text})
 
         Clic(f, "cmdModificar")
-        Dejar(f, "TextBox3", "iva diez")
+        Validar(f, "TextBox3", "iva diez")
         Clic(f, "cmdGrabar")
         Assert.Equal("Registro Modificado", Aviso(f))
         Assert.Equal("IVA DIEZ", Valor("SELECT RTRIM(DESIVA) FROM IVA WHERE CODIVA = @p0", fila("CODIVA")))

@@ -24,17 +24,6 @@ Public Class GeografiaTests
         Ejecutar("INSERT INTO CIUDAD (CODCIUDAD, CODEMPRESA, CODDEPARTAMENTO, NUMCIUDAD, DESCIUDAD) VALUES (@p0, @p1, @p2, 'ASU', 'ASUNCION')", codCiudad, E.Codigo, codDep)
     End Sub
 
-    ''' <summary>Types into a box and leaves it, as the forms that check a box on Leave expect.</summary>
-    Private Shared Sub Dejar(ByVal f As Form, ByVal caja As String, ByVal texto As String)
-        Dim control As Control = CType(C(f, caja), Control)
-        control.Text = texto
-        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
-    End Sub
-
-    Private Shared Function Textos(ByVal f As Form, ByVal ParamArray cajas() As String) As String()
-        Return cajas.Select(Function(n) CStr(C(f, n).Text)).ToArray()
-    End Function
-
     <Fact>
     Public Sub Departamento()
         Lugares(1)

@@ -34,13 +34,6 @@ Public Class PersonasTests
         MyBase.Dispose()
     End Sub
 
-    ''' <summary>Sets a box's text and leaves it, as tabbing out of it does.</summary>
-    Private Shared Sub Dejar(ByVal f As Form, ByVal caja As String, ByVal texto As String)
-        Dim control As Control = CType(C(f, caja), Control)
-        control.Text = texto
-        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>Clicks Grabar with the mouse, which takes the focus from the box being typed in first.</summary>
     Private Shared Sub Grabar(ByVal f As Form)
         CType(C(f, "cmdGrabar"), Control).Focus()
@@ -53,10 +46,6 @@ Public Class PersonasTests
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C(f, caja), {New KeyPressEventArgs("*"c)})
         Application.DoEvents()
     End Sub
-
-    Private Shared Function Textos(ByVal f As Form, ByVal ParamArray cajas() As String) As String()
-        Return cajas.Select(Function(c) CStr(PruebaForma.C(f, c).Text)).ToArray()
-    End Function
 
     <Fact>
     Public Sub Cobrador()
