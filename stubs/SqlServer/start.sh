@@ -6,15 +6,15 @@
 # Settings (environment): SQLSERVER_PG_HOST (127.0.0.1), SQLSERVER_PG_PORT (the cluster's port),
 # SQLSERVER_PG_USER / SQLSERVER_PG_PASSWORD (the role the stand-in uses, made if missing: sqlstandin),
 # or SQLSERVER_PG (a whole Npgsql connection string; then no role is made).
-# Pid and log: /tmp/sqlserver-standin.pid, /tmp/sqlserver-standin.log
+# Pid and log: /tmp/sqlserver-standin-PORT.pid, /tmp/sqlserver-standin-PORT.log
 set -euo pipefail
 
 here="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 port="${1:-${SQLSERVER_PORT:-1433}}"
 database="${2:-Contabilidad}"
 schema="$here/../../009_BD/sql/schema.sql"
-pidfile=/tmp/sqlserver-standin.pid
-logfile=/tmp/sqlserver-standin.log
+pidfile=/tmp/sqlserver-standin-$port.pid
+logfile=/tmp/sqlserver-standin-$port.log
 
 answers() { (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null; }
 
