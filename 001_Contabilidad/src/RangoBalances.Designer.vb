@@ -41,6 +41,11 @@ Partial Class RangoBalances
         Me.ComboDS = New System.Windows.Forms.ComboBox()
         Me.LabelHS = New System.Windows.Forms.Label()
         Me.ComboHS = New System.Windows.Forms.ComboBox()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.TextBoxMon = New System.Windows.Forms.TextBox()
+        Me.LabelMon = New System.Windows.Forms.Label()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.TextBoxFactor = New System.Windows.Forms.TextBox()
         Me.cmdRango = New System.Windows.Forms.Button()
         Me.cmdLimpiar = New System.Windows.Forms.Button()
         Me.TopLeftColor = New LaMarvin.Windows.Forms.ColorPicker()
@@ -218,6 +223,55 @@ Partial Class RangoBalances
         Me.ComboHS.Size = New System.Drawing.Size(200, 21)
         Me.ComboHS.TabIndex = 28
         '
+        'Label6
+        '
+        Me.Label6.BackColor = System.Drawing.Color.Transparent
+        Me.Label6.Location = New System.Drawing.Point(8, 240)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(150, 20)
+        Me.Label6.TabIndex = 29
+        Me.Label6.Text = "Moneda"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBoxMon
+        '
+        Me.TextBoxMon.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBoxMon.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBoxMon.Location = New System.Drawing.Point(160, 240)
+        Me.TextBoxMon.MaxLength = 5
+        Me.TextBoxMon.Name = "TextBoxMon"
+        Me.TextBoxMon.Size = New System.Drawing.Size(60, 20)
+        Me.TextBoxMon.TabIndex = 30
+        '
+        'LabelMon
+        '
+        Me.LabelMon.BackColor = System.Drawing.Color.Transparent
+        Me.LabelMon.Location = New System.Drawing.Point(224, 240)
+        Me.LabelMon.Name = "LabelMon"
+        Me.LabelMon.Size = New System.Drawing.Size(150, 20)
+        Me.LabelMon.TabIndex = 31
+        Me.LabelMon.Text = ""
+        Me.LabelMon.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label7
+        '
+        Me.Label7.BackColor = System.Drawing.Color.Transparent
+        Me.Label7.Location = New System.Drawing.Point(8, 264)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(150, 20)
+        Me.Label7.TabIndex = 32
+        Me.Label7.Text = "Factor"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBoxFactor
+        '
+        Me.TextBoxFactor.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBoxFactor.Location = New System.Drawing.Point(160, 264)
+        Me.TextBoxFactor.MaxLength = 15
+        Me.TextBoxFactor.Name = "TextBoxFactor"
+        Me.TextBoxFactor.Size = New System.Drawing.Size(100, 20)
+        Me.TextBoxFactor.TabIndex = 33
+        '
         'cmdRango
         '
         Me.cmdRango.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
@@ -227,7 +281,7 @@ Partial Class RangoBalances
         Me.cmdRango.Location = New System.Drawing.Point(510, 24)
         Me.cmdRango.Name = "cmdRango"
         Me.cmdRango.Size = New System.Drawing.Size(96, 23)
-        Me.cmdRango.TabIndex = 29
+        Me.cmdRango.TabIndex = 34
         Me.cmdRango.Text = "&Mostrar"
         '
         'cmdLimpiar
@@ -239,17 +293,17 @@ Partial Class RangoBalances
         Me.cmdLimpiar.Location = New System.Drawing.Point(510, 48)
         Me.cmdLimpiar.Name = "cmdLimpiar"
         Me.cmdLimpiar.Size = New System.Drawing.Size(96, 23)
-        Me.cmdLimpiar.TabIndex = 30
+        Me.cmdLimpiar.TabIndex = 35
         Me.cmdLimpiar.Text = "&Limpiar"
         '
         'BottomRightColor
         '
         Me.BottomRightColor.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.BottomRightColor.Color = System.Drawing.SystemColors.Control
-        Me.BottomRightColor.Location = New System.Drawing.Point(607, 267)
+        Me.BottomRightColor.Location = New System.Drawing.Point(607, 291)
         Me.BottomRightColor.Name = "BottomRightColor"
         Me.BottomRightColor.Size = New System.Drawing.Size(12, 12)
-        Me.BottomRightColor.TabIndex = 31
+        Me.BottomRightColor.TabIndex = 36
         Me.BottomRightColor.Text = "ColorPicker1"
         Me.BottomRightColor.TextDisplayed = False
         '
@@ -259,7 +313,7 @@ Partial Class RangoBalances
         Me.TopLeftColor.Location = New System.Drawing.Point(0, 0)
         Me.TopLeftColor.Name = "TopLeftColor"
         Me.TopLeftColor.Size = New System.Drawing.Size(12, 12)
-        Me.TopLeftColor.TabIndex = 32
+        Me.TopLeftColor.TabIndex = 37
         Me.TopLeftColor.Text = "ColorPicker1"
         Me.TopLeftColor.TextDisplayed = False
         '
@@ -267,10 +321,10 @@ Partial Class RangoBalances
         '
         Me.WinPopup1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.WinPopup1.BackColor = System.Drawing.SystemColors.ActiveCaption
-        Me.WinPopup1.Location = New System.Drawing.Point(380, 168)
+        Me.WinPopup1.Location = New System.Drawing.Point(380, 192)
         Me.WinPopup1.Name = "WinPopup1"
         Me.WinPopup1.Size = New System.Drawing.Size(224, 96)
-        Me.WinPopup1.TabIndex = 33
+        Me.WinPopup1.TabIndex = 38
         Me.WinPopup1.Visible = False
         Me.WinPopup1.WinPopupAutoHide = False
         Me.WinPopup1.WinPopupAutoShow = False
@@ -280,7 +334,7 @@ Partial Class RangoBalances
         'RangoBalances
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(620, 280)
+        Me.ClientSize = New System.Drawing.Size(620, 304)
         Me.Controls.Add(Me.WinPopup1)
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.ComboBox1)
@@ -300,6 +354,11 @@ Partial Class RangoBalances
         Me.Controls.Add(Me.ComboDS)
         Me.Controls.Add(Me.LabelHS)
         Me.Controls.Add(Me.ComboHS)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.TextBoxMon)
+        Me.Controls.Add(Me.LabelMon)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.TextBoxFactor)
         Me.Controls.Add(Me.cmdRango)
         Me.Controls.Add(Me.cmdLimpiar)
         Me.Controls.Add(Me.BottomRightColor)
@@ -330,6 +389,11 @@ Partial Class RangoBalances
     Friend WithEvents ComboDS As System.Windows.Forms.ComboBox
     Friend WithEvents LabelHS As System.Windows.Forms.Label
     Friend WithEvents ComboHS As System.Windows.Forms.ComboBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxMon As System.Windows.Forms.TextBox
+    Friend WithEvents LabelMon As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxFactor As System.Windows.Forms.TextBox
     Friend WithEvents cmdRango As System.Windows.Forms.Button
     Friend WithEvents cmdLimpiar As System.Windows.Forms.Button
     Friend WithEvents TopLeftColor As LaMarvin.Windows.Forms.ColorPicker

@@ -5,6 +5,8 @@ Public Class RangoBalances
     Private Direccion As String
     Private Color1 As String
     Private Color2 As String
+    Private Mon1 As Integer
+    Private Mon2 As Integer
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
@@ -232,6 +234,59 @@ Public Class RangoBalances
     End Sub
 
     ''' <summary>
+    ''' The report currency starts as the company's main currency. The routines divide every amount
+    ''' (already times the entry's rate) by the factor, so it starts as the currency's buying rate
+    ''' of the day, as ABMDetAdecuacion loads it.
+    ''' </summary>
+    Private Sub CargaMoneda()
+        Mon1 = CInt(sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo))
+        Mon2 = CInt(sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA2, EmpCodigo))
+        TextBoxMon.Tag = Mon1
+        TextBoxMon.Text = sentFuncion.Descripcion_Tabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Mon1), EmpCodigo)
+        LabelMon.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", CStr(Mon1), EmpCodigo)
+        MonedaCotizacion()
+    End Sub
+
+    Private Sub MonedaCotizacion()
+        TextBoxFactor.Text = sentFuncion.Moneda_Cotizacion(EmpCodigo, TextBoxMon.Tag, Date.Today).Tables("Table").Rows(0)("Cotizacion1Compra")
+        If CDec(TextBoxFactor.Text) = 0 Then
+            Me.Mensaje("No existe una cotización cargada para la fecha " & funFecha() & " , por favor ingrese una")
+        End If
+    End Sub
+
+    Private Sub TextBoxMon_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxMon.Validated
+        If TextBoxMon.Text.Trim.Length = 0 Then Exit Sub
+        LabelMon.Text = ""
+        TextBoxMon.Tag = sentFuncion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", TextBoxMon.Text.Trim.Replace("'", "''"), CStr(EmpCodigo))
+        If TextBoxMon.Tag = 0 Then
+            Me.Mensaje("El Código de Moneda no existe...Verifique!!!")
+            TextBoxMon.Focus()
+        Else
+            LabelMon.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", CStr(TextBoxMon.Tag), EmpCodigo)
+            MonedaCotizacion()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The general balance divides by the factor, so it takes none of 0; the balance of sums and
+    ''' balances reads a factor of 0 as each entry's own rate, for the two system currencies.
+    ''' </summary>
+    Private Function ValidarMoneda() As Boolean
+        If TextBoxFactor.Text.Trim = "" Or Not IsNumeric(TextBoxFactor.Text) Then TextBoxFactor.Text = "0"
+        If TextBoxMon.Tag Is Nothing OrElse CLng(TextBoxMon.Tag) = 0 Then
+            Mensaje("Debe ingresar un tipo de moneda..")
+            TextBoxMon.Focus()
+            Return False
+        End If
+        If CDec(TextBoxFactor.Text) = 0 And (ComboBox1.SelectedIndex = 0 Or (CLng(TextBoxMon.Tag) <> Mon1 And CLng(TextBoxMon.Tag) <> Mon2)) Then
+            Mensaje("Debe ingresar un Factor de Cotizacion para este tipo de moneda...")
+            TextBoxFactor.Focus()
+            Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
     ''' The report routines read their layout from DsBalance.xsd beside the program, as in the
     ''' other Rango* forms.
     ''' </summary>
@@ -246,6 +301,7 @@ Public Class RangoBalances
         Texto()
         SubCargarSucursal()
         SubCargarCentroDeCostos()
+        CargaMoneda()
         Configuraciones()
     End Sub
 
@@ -257,6 +313,7 @@ Public Class RangoBalances
 
     Private Sub cmdLimpiar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLimpiar.Click
         Limpiar()
+        CargaMoneda()
     End Sub
 
     Private Sub Texto()
@@ -276,6 +333,7 @@ Public Class RangoBalances
 
     Public Function Validaciones() As Boolean
         If Not ValidarFechas(TextBox1, TextBox2) Then Return False
+        If Not ValidarMoneda() Then Return False
         If ComboBox1.SelectedIndex = 0 Then
             If Not IsNumeric(TextBox3.Text) Or Not IsNumeric(TextBox4.Text) Then
                 Mensaje("Debe ingresar el rango de niveles")
@@ -298,15 +356,18 @@ Public Class RangoBalances
     End Sub
 
     Private Sub Informe()
+        Dim factor As Integer = CInt(CDec(TextBoxFactor.Text))
         If ComboBox1.SelectedIndex = 0 Then
             Mostrar(NuevoReporte("InfBalanceDeSituacion.rpt"), talnoTec.InfBalandeDeSituacion(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, _
                          TextBox1.Text.Trim, TextBox2.Text.Trim, CStr(Activo), CStr(Pasivo), CStr(Ingresos), CStr(Egresos), _
                          CStr(Resultados), CStr(Patrimonio), CStr(Futuro1), CStr(Futuro2), TextBox3.Text.Trim, TextBox4.Text.Trim, _
-                         CLng(ComboDCC.SelectedValue), CLng(ComboHCC.SelectedValue), CLng(ComboDS.SelectedValue), CLng(ComboHS.SelectedValue), TAMANO4))
+                         CLng(ComboDCC.SelectedValue), CLng(ComboHCC.SelectedValue), CLng(ComboDS.SelectedValue), CLng(ComboHS.SelectedValue), TAMANO4, _
+                         factor, CInt(TextBoxMon.Tag), Mon1, Mon2, CInt(CANDECIMALESIMPORTE)))
         Else
             Mostrar(NuevoReporte("InfBalanceSumasSaldo.rpt"), talnoTec.InfBalanceSumasSaldo(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, _
                          TextBox1.Text.Trim, TextBox2.Text.Trim, CStr(Activo), CStr(Pasivo), CStr(Ingresos), CStr(Egresos), _
-                         CStr(Resultados), CStr(Patrimonio), CLng(ComboDCC.SelectedValue), CLng(ComboHCC.SelectedValue), CLng(ComboDS.SelectedValue), CLng(ComboHS.SelectedValue), TAMANO4))
+                         CStr(Resultados), CStr(Patrimonio), CLng(ComboDCC.SelectedValue), CLng(ComboHCC.SelectedValue), CLng(ComboDS.SelectedValue), CLng(ComboHS.SelectedValue), TAMANO4, _
+                         factor, CInt(TextBoxMon.Tag), Mon1, Mon2, CInt(CANDECIMALESIMPORTE)))
         End If
     End Sub
 

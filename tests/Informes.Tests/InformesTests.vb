@@ -12,6 +12,8 @@ Public Class InformesContablesTests
     Private caja, proveedores, ventas As Long
 
     Public Sub New()
+        ' MONEDA1/MONEDA2 hold the number of the company's currency, as the settings form saves them.
+        Ejecutar("UPDATE CONFIGURACION SET MONEDA1 = '1', MONEDA2 = '1' WHERE CODEMPRESA = @p0", e.Codigo)
         caja = Cuenta("1010101", "CAJA") : proveedores = Cuenta("2010101", "PROVEEDORES") : ventas = Cuenta("4010101", "VENTAS")
         Asiento(1, #1/2/2024#, caja, 1000D, 0D, ventas, 0D, 1000D)
         Asiento(2, #1/15/2024#, caja, 400D, 0D, proveedores, 0D, 400D)
@@ -79,9 +81,22 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub BalanceGeneral_muestra_los_saldos_a_la_cotizacion_del_dia()
+        CotizacionDeHoy(1)
+        Dim frm As Contabilidad.RangoBalances = Abrir(Of Contabilidad.RangoBalances)()
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/01/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/01/2024"
+        Assert.Equal("1", Control(Of TextBox)(frm, "TextBoxFactor").Text)
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim detalle As DataTable = Mostrado()(1)
+        frm.Close()
+
+        ' Assets debit minus credit, liabilities credit minus debit; sales are not in the balance.
+        Assert.Equal({"1010101 1400", "2010101 400"}, detalle.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub LibroDiario_por_fecha_lista_los_asientos_del_rango()
-        Ejecutar("UPDATE CONFIGURACION SET MONEDA1 = '1', MONEDA2 = '1' WHERE CODEMPRESA = @p0", e.Codigo)
-        Sesion()
         Dim frm As Contabilidad.RangoLibroDiario = Abrir(Of Contabilidad.RangoLibroDiario)()
         Dim lista As CheckedListBox = Control(Of CheckedListBox)(frm, "CheckedListBox1")
         lista.SelectedIndex = 1

@@ -71,17 +71,23 @@ Public MustInherit Class PruebaInforme
         Return c
     End Function
 
-    ''' <summary>An entry in currency 1 (the currency the report routines take by default) at rate 1; lineas: account, debit, credit, ...</summary>
+    ''' <summary>An entry in the company's currency at rate 1; lineas: account, debit, credit, ...</summary>
     Protected Function Asiento(ByVal numero As Integer, ByVal fecha As Date, ByVal ParamArray lineas() As Object) As Long
         Dim cod As Long = Siguiente("CODASIENTO", "ASIENTOS")
-        Ejecutar("INSERT INTO ASIENTOS (CODASIENTO, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODMONEDA, CODUSUARIO, NUMASIENTO, FECHAASIENTO, COTIZACION1, COTIZACION2, GENERADO, ELIMINADO, FECGRA) " &
-                 "VALUES (@p0, @p1, @p2, @p3, 1, @p4, @p5, @p6, 1, 1, 0, 0, @p6)", cod, e.Codigo, e.Sucursal, e.Centro, e.Usuario, numero, fecha)
+        Ejecutar("INSERT INTO ASIENTOS (CODASIENTO, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODMONEDA, CODUSUARIO, NUMASIENTO, FECHAASIENTO, COTIZACION1, COTIZACION2, MARCACIERRE, GENERADO, ELIMINADO, FECGRA) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p7, @p4, @p5, @p6, 1, 1, 0, 0, 0, @p6)", cod, e.Codigo, e.Sucursal, e.Centro, e.Usuario, numero, fecha, e.Moneda)
         For i As Integer = 0 To lineas.Length - 1 Step 3
             Ejecutar("INSERT INTO DETASIENTO (CODASIENTO, CODDETASIENTO, CODPLANCUENTA, COMENTARIO, IMPORTED, IMPORTEH, ELIMINADO) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0)",
                      cod, i \ 3 + 1, lineas(i), "ASIENTO " & numero, lineas(i + 1), lineas(i + 2))
         Next
         Return cod
     End Function
+
+    ''' <summary>The day's buying and selling rate of the company's currency, which the report forms load as their factor.</summary>
+    Protected Sub CotizacionDeHoy(ByVal factor As Decimal)
+        Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, CODUSUARIO, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, @p2, @p3, @p3, @p4)",
+                 e.Codigo, e.Moneda, e.Usuario, factor, Today)
+    End Sub
 
     Protected Shared Function Dec(ByVal valor As Object) As Decimal
         Return If(IsDBNull(valor), 0D, CDec(valor))
