@@ -53,6 +53,11 @@ Partial Class RangoFlujo
         Me.ComboHS = New System.Windows.Forms.ComboBox()
         Me.CheckBox1 = New System.Windows.Forms.CheckBox()
         Me.CheckBox2 = New System.Windows.Forms.CheckBox()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.TextBoxMon = New System.Windows.Forms.TextBox()
+        Me.LabelMon = New System.Windows.Forms.Label()
+        Me.Label12 = New System.Windows.Forms.Label()
+        Me.TextBoxFactor = New System.Windows.Forms.TextBox()
         Me.cmdRango = New System.Windows.Forms.Button()
         Me.cmdLimpiar = New System.Windows.Forms.Button()
         Me.TopLeftColor = New LaMarvin.Windows.Forms.ColorPicker()
@@ -343,6 +348,55 @@ Partial Class RangoFlujo
         Me.CheckBox2.TabIndex = 40
         Me.CheckBox2.Text = "Con Columna de Totales"
         '
+        'Label11
+        '
+        Me.Label11.BackColor = System.Drawing.Color.Transparent
+        Me.Label11.Location = New System.Drawing.Point(8, 408)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(150, 20)
+        Me.Label11.TabIndex = 41
+        Me.Label11.Text = "Moneda"
+        Me.Label11.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBoxMon
+        '
+        Me.TextBoxMon.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBoxMon.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBoxMon.Location = New System.Drawing.Point(160, 408)
+        Me.TextBoxMon.MaxLength = 5
+        Me.TextBoxMon.Name = "TextBoxMon"
+        Me.TextBoxMon.Size = New System.Drawing.Size(60, 20)
+        Me.TextBoxMon.TabIndex = 42
+        '
+        'LabelMon
+        '
+        Me.LabelMon.BackColor = System.Drawing.Color.Transparent
+        Me.LabelMon.Location = New System.Drawing.Point(224, 408)
+        Me.LabelMon.Name = "LabelMon"
+        Me.LabelMon.Size = New System.Drawing.Size(150, 20)
+        Me.LabelMon.TabIndex = 43
+        Me.LabelMon.Text = ""
+        Me.LabelMon.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label12
+        '
+        Me.Label12.BackColor = System.Drawing.Color.Transparent
+        Me.Label12.Location = New System.Drawing.Point(8, 432)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(150, 20)
+        Me.Label12.TabIndex = 44
+        Me.Label12.Text = "Factor"
+        Me.Label12.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBoxFactor
+        '
+        Me.TextBoxFactor.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBoxFactor.Location = New System.Drawing.Point(160, 432)
+        Me.TextBoxFactor.MaxLength = 15
+        Me.TextBoxFactor.Name = "TextBoxFactor"
+        Me.TextBoxFactor.Size = New System.Drawing.Size(100, 20)
+        Me.TextBoxFactor.TabIndex = 45
+        '
         'cmdRango
         '
         Me.cmdRango.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
@@ -352,7 +406,7 @@ Partial Class RangoFlujo
         Me.cmdRango.Location = New System.Drawing.Point(510, 24)
         Me.cmdRango.Name = "cmdRango"
         Me.cmdRango.Size = New System.Drawing.Size(96, 23)
-        Me.cmdRango.TabIndex = 41
+        Me.cmdRango.TabIndex = 46
         Me.cmdRango.Text = "&Mostrar"
         '
         'cmdLimpiar
@@ -364,17 +418,17 @@ Partial Class RangoFlujo
         Me.cmdLimpiar.Location = New System.Drawing.Point(510, 48)
         Me.cmdLimpiar.Name = "cmdLimpiar"
         Me.cmdLimpiar.Size = New System.Drawing.Size(96, 23)
-        Me.cmdLimpiar.TabIndex = 42
+        Me.cmdLimpiar.TabIndex = 47
         Me.cmdLimpiar.Text = "&Limpiar"
         '
         'BottomRightColor
         '
         Me.BottomRightColor.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.BottomRightColor.Color = System.Drawing.SystemColors.Control
-        Me.BottomRightColor.Location = New System.Drawing.Point(607, 435)
+        Me.BottomRightColor.Location = New System.Drawing.Point(607, 483)
         Me.BottomRightColor.Name = "BottomRightColor"
         Me.BottomRightColor.Size = New System.Drawing.Size(12, 12)
-        Me.BottomRightColor.TabIndex = 43
+        Me.BottomRightColor.TabIndex = 48
         Me.BottomRightColor.Text = "ColorPicker1"
         Me.BottomRightColor.TextDisplayed = False
         '
@@ -384,7 +438,7 @@ Partial Class RangoFlujo
         Me.TopLeftColor.Location = New System.Drawing.Point(0, 0)
         Me.TopLeftColor.Name = "TopLeftColor"
         Me.TopLeftColor.Size = New System.Drawing.Size(12, 12)
-        Me.TopLeftColor.TabIndex = 44
+        Me.TopLeftColor.TabIndex = 49
         Me.TopLeftColor.Text = "ColorPicker1"
         Me.TopLeftColor.TextDisplayed = False
         '
@@ -392,10 +446,10 @@ Partial Class RangoFlujo
         '
         Me.WinPopup1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.WinPopup1.BackColor = System.Drawing.SystemColors.ActiveCaption
-        Me.WinPopup1.Location = New System.Drawing.Point(380, 336)
+        Me.WinPopup1.Location = New System.Drawing.Point(380, 384)
         Me.WinPopup1.Name = "WinPopup1"
         Me.WinPopup1.Size = New System.Drawing.Size(224, 96)
-        Me.WinPopup1.TabIndex = 45
+        Me.WinPopup1.TabIndex = 50
         Me.WinPopup1.Visible = False
         Me.WinPopup1.WinPopupAutoHide = False
         Me.WinPopup1.WinPopupAutoShow = False
@@ -405,7 +459,7 @@ Partial Class RangoFlujo
         'RangoFlujo
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(620, 448)
+        Me.ClientSize = New System.Drawing.Size(620, 496)
         Me.Controls.Add(Me.WinPopup1)
         Me.Controls.Add(Me.Label10)
         Me.Controls.Add(Me.ComboBox1)
@@ -437,6 +491,11 @@ Partial Class RangoFlujo
         Me.Controls.Add(Me.ComboHS)
         Me.Controls.Add(Me.CheckBox1)
         Me.Controls.Add(Me.CheckBox2)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.TextBoxMon)
+        Me.Controls.Add(Me.LabelMon)
+        Me.Controls.Add(Me.Label12)
+        Me.Controls.Add(Me.TextBoxFactor)
         Me.Controls.Add(Me.cmdRango)
         Me.Controls.Add(Me.cmdLimpiar)
         Me.Controls.Add(Me.BottomRightColor)
@@ -479,6 +538,11 @@ Partial Class RangoFlujo
     Friend WithEvents ComboHS As System.Windows.Forms.ComboBox
     Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
     Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxMon As System.Windows.Forms.TextBox
+    Friend WithEvents LabelMon As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxFactor As System.Windows.Forms.TextBox
     Friend WithEvents cmdRango As System.Windows.Forms.Button
     Friend WithEvents cmdLimpiar As System.Windows.Forms.Button
     Friend WithEvents TopLeftColor As LaMarvin.Windows.Forms.ColorPicker

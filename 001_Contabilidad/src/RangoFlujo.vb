@@ -6,6 +6,8 @@ Public Class RangoFlujo
     Private Color1 As String
     Private Color2 As String
     Private sentAdecuacion As New sentAdecuacion.Adecuacion
+    Private Mon1 As Integer
+    Private Mon2 As Integer
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
@@ -233,6 +235,58 @@ Public Class RangoFlujo
     End Sub
 
     ''' <summary>
+    ''' The report currency starts as the company's main currency. The statements divide every
+    ''' amount (already times the entry's rate) by the factor, so it starts as the currency's buying
+    ''' rate of the day, as ABMDetAdecuacion loads it for the same account balances.
+    ''' </summary>
+    Private Sub CargaMoneda()
+        Mon1 = CInt(sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo))
+        Mon2 = CInt(sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA2, EmpCodigo))
+        TextBoxMon.Tag = Mon1
+        TextBoxMon.Text = sentFuncion.Descripcion_Tabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Mon1), EmpCodigo)
+        LabelMon.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", CStr(Mon1), EmpCodigo)
+        MonedaCotizacion()
+    End Sub
+
+    Private Sub MonedaCotizacion()
+        TextBoxFactor.Text = sentFuncion.Moneda_Cotizacion(EmpCodigo, TextBoxMon.Tag, Date.Today).Tables("Table").Rows(0)("Cotizacion1Compra")
+        If CDec(TextBoxFactor.Text) = 0 Then
+            Me.Mensaje("No existe una cotización cargada para la fecha " & funFecha() & " , por favor ingrese una")
+        End If
+    End Sub
+
+    Private Sub TextBoxMon_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxMon.Validated
+        If TextBoxMon.Text.Trim.Length = 0 Then Exit Sub
+        LabelMon.Text = ""
+        TextBoxMon.Tag = sentFuncion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", TextBoxMon.Text.Trim.Replace("'", "''"), CStr(EmpCodigo))
+        If TextBoxMon.Tag = 0 Then
+            Me.Mensaje("El Código de Moneda no existe...Verifique!!!")
+            TextBoxMon.Focus()
+        Else
+            LabelMon.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", CStr(TextBoxMon.Tag), EmpCodigo)
+            MonedaCotizacion()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Both statements divide by the factor, so it must not be 0.
+    ''' </summary>
+    Private Function ValidarMoneda() As Boolean
+        If TextBoxFactor.Text.Trim = "" Or Not IsNumeric(TextBoxFactor.Text) Then TextBoxFactor.Text = "0"
+        If TextBoxMon.Tag Is Nothing OrElse CLng(TextBoxMon.Tag) = 0 Then
+            Mensaje("Debe ingresar un tipo de moneda..")
+            TextBoxMon.Focus()
+            Return False
+        End If
+        If CDec(TextBoxFactor.Text) = 0 Then
+            Mensaje("Debe ingresar un Factor de Cotizacion para este tipo de moneda...")
+            TextBoxFactor.Focus()
+            Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
     ''' The report routines read their layout from DsBalance.xsd beside the program, as in the
     ''' other Rango* forms.
     ''' </summary>
@@ -248,6 +302,7 @@ Public Class RangoFlujo
         CargarAdecuacion()
         SubCargarSucursal()
         SubCargarCentroDeCostos()
+        CargaMoneda()
         Configuraciones()
     End Sub
 
@@ -259,6 +314,7 @@ Public Class RangoFlujo
 
     Private Sub cmdLimpiar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLimpiar.Click
         Limpiar()
+        CargaMoneda()
     End Sub
 
     Private Sub Texto()
@@ -291,6 +347,7 @@ Public Class RangoFlujo
         If Not ValidarFechas(TextBox1, TextBox2) Then Return False
         If Not ValidarFechas(TextBox3, TextBox4) Then Return False
         If Not ValidarFechas(TextBox5, TextBox6) Then Return False
+        If Not ValidarMoneda() Then Return False
         Return True
     End Function
 
@@ -305,16 +362,19 @@ Public Class RangoFlujo
     ''' periods instead of the balances.
     ''' </summary>
     Private Sub Informe()
+        Dim factor As Integer = CInt(CDec(TextBoxFactor.Text))
         If CheckBox1.Checked Then
             Mostrar(NuevoReporte("FlujoEfectivoVariacion.rpt"), talnoTec.FlujoEfectivoVariacion(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, UsuCodigo, _
                          TextBox1.Text.Trim, TextBox2.Text.Trim, TextBox3.Text.Trim, TextBox4.Text.Trim, TextBox5.Text.Trim, TextBox6.Text.Trim, _
                          CLng(ComboBox1.SelectedValue), CStr(Activo), CStr(Pasivo), CStr(Ingresos), CStr(Egresos), CStr(Resultados), CStr(Patrimonio), _
-                         TextBox7.Text.Trim, TextBox8.Text.Trim, TextBox9.Text.Trim, CLng(ComboDCC.SelectedValue), CLng(ComboHCC.SelectedValue), CLng(ComboDS.SelectedValue), CLng(ComboHS.SelectedValue), TAMANO4, True, CheckBox2.Checked))
+                         TextBox7.Text.Trim, TextBox8.Text.Trim, TextBox9.Text.Trim, CLng(ComboDCC.SelectedValue), CLng(ComboHCC.SelectedValue), CLng(ComboDS.SelectedValue), CLng(ComboHS.SelectedValue), TAMANO4, True, CheckBox2.Checked, _
+                         factor, CInt(TextBoxMon.Tag), Mon1, Mon2, CInt(CANDECIMALESIMPORTE)))
         Else
             Mostrar(NuevoReporte("FlujoEfectivo.rpt"), talnoTec.FlujoEfectivo(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, UsuCodigo, _
                          TextBox1.Text.Trim, TextBox2.Text.Trim, TextBox3.Text.Trim, TextBox4.Text.Trim, TextBox5.Text.Trim, TextBox6.Text.Trim, _
                          CLng(ComboBox1.SelectedValue), CStr(Activo), CStr(Pasivo), CStr(Ingresos), CStr(Egresos), CStr(Resultados), CStr(Patrimonio), _
-                         TextBox7.Text.Trim, TextBox8.Text.Trim, TextBox9.Text.Trim, CLng(ComboDCC.SelectedValue), CLng(ComboHCC.SelectedValue), CLng(ComboDS.SelectedValue), CLng(ComboHS.SelectedValue), TAMANO4, False, CheckBox2.Checked))
+                         TextBox7.Text.Trim, TextBox8.Text.Trim, TextBox9.Text.Trim, CLng(ComboDCC.SelectedValue), CLng(ComboHCC.SelectedValue), CLng(ComboDS.SelectedValue), CLng(ComboHS.SelectedValue), TAMANO4, False, CheckBox2.Checked, _
+                         factor, CInt(TextBoxMon.Tag), Mon1, Mon2, CInt(CANDECIMALESIMPORTE)))
         End If
     End Sub
 

@@ -96,6 +96,30 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub Resolucion173_muestra_el_saldo_de_cada_linea_en_dos_periodos()
+        CotizacionDeHoy(1)
+        Dim modelo As Long = New sentAdecuacion.Adecuacion().Insertar("SITUACION", 1, e.Usuario, e.Codigo)
+        Ejecutar("INSERT INTO COLUMNASADECUACION (CODADECUACION, COLUMNA, DESCRIPCION) VALUES (@p0, 1, 'IMPORTE')", modelo)
+        For Each l In {New With {.Linea = 1, .Nombre = "CAJA", .Cuenta = 1010101}, New With {.Linea = 2, .Nombre = "PROVEEDORES", .Cuenta = 2010101}}
+            Ejecutar("INSERT INTO DETADECUACION (CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) VALUES (@p0, @p1, 1, @p2, '+')", modelo, l.Linea, l.Nombre)
+            Ejecutar("INSERT INTO DET2ADECUACION (CODADECUACION, LINEA, SUBLINEA, COLADECUACION, CUENTA, DESCRIPCION, ACCION, SIMBOLO) VALUES (@p0, @p1, @p1, 1, @p2, @p3, 'Actual', '+')",
+                     modelo, l.Linea, l.Cuenta, l.Nombre)
+        Next
+        Dim frm As Contabilidad.RangoFlujo = Abrir(Of Contabilidad.RangoFlujo)()
+        Dim fechas() As String = {"01/01/2024", "10/01/2024", "01/01/2024", "31/01/2024", "01/02/2024", "29/02/2024"}
+        For i As Integer = 0 To 5
+            Control(Of TextBox)(frm, "TextBox" & (i + 1)).Text = fechas(i)
+        Next
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim detalle As DataTable = Mostrado().Single(Function(t) t.TableName = "Detalle")
+        frm.Close()
+
+        ' Each line: its balance to 10/01 (entry 1 only) and to 31/01 (entries 1 and 2).
+        Assert.Equal({"CAJA 1000 1400", "PROVEEDORES 0 400"},
+                     detalle.Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", CStr(r("Campo1")), Dec(r("Numero1")).ToString("0"), Dec(r("Numero2")).ToString("0"))).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub LibroDiario_por_fecha_lista_los_asientos_del_rango()
         Dim frm As Contabilidad.RangoLibroDiario = Abrir(Of Contabilidad.RangoLibroDiario)()
         Dim lista As CheckedListBox = Control(Of CheckedListBox)(frm, "CheckedListBox1")
