@@ -234,7 +234,8 @@ Public Class RangoLibroCompras
     End Sub
 
     ''' <summary>
-    ''' The report currency starts as the company's main currency with factor 0.
+    ''' The report currency starts as the company's main currency and the factor as its buying rate
+    ''' of the day, as ABMDetAdecuacion loads it.
     ''' </summary>
     Private Sub CargaMoneda()
         Mon1 = CInt(sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo))
@@ -242,7 +243,14 @@ Public Class RangoLibroCompras
         TextBoxMon.Tag = Mon1
         TextBoxMon.Text = sentFuncion.Descripcion_Tabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Mon1), EmpCodigo)
         LabelMon.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", CStr(Mon1), EmpCodigo)
-        TextBoxFactor.Text = "0"
+        MonedaCotizacion()
+    End Sub
+
+    Private Sub MonedaCotizacion()
+        TextBoxFactor.Text = sentFuncion.Moneda_Cotizacion(EmpCodigo, TextBoxMon.Tag, Date.Today).Tables("Table").Rows(0)("Cotizacion1Compra")
+        If CDec(TextBoxFactor.Text) = 0 Then
+            Me.Mensaje("No existe una cotización cargada para la fecha " & funFecha() & " , por favor ingrese una")
+        End If
     End Sub
 
     Private Sub TextBoxMon_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxMon.Validated
@@ -254,12 +262,13 @@ Public Class RangoLibroCompras
             TextBoxMon.Focus()
         Else
             LabelMon.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", CStr(TextBoxMon.Tag), EmpCodigo)
-            TextBoxFactor.Text = "0"
+            MonedaCotizacion()
         End If
     End Sub
 
     ''' <summary>
-    ''' A factor of 0 is accepted only for the two system currencies.
+    ''' A factor of 0 is accepted only for the two system currencies, where the routine reads it as
+    ''' each voucher's own rate; the book by expense type divides by the factor, so it takes none of 0.
     ''' </summary>
     Private Function ValidarMoneda() As Boolean
         If TextBoxFactor.Text.Trim = "" Or Not IsNumeric(TextBoxFactor.Text) Then TextBoxFactor.Text = "0"
@@ -268,7 +277,7 @@ Public Class RangoLibroCompras
             TextBoxMon.Focus()
             Return False
         End If
-        If CDec(TextBoxFactor.Text) = 0 And CLng(TextBoxMon.Tag) <> Mon1 And CLng(TextBoxMon.Tag) <> Mon2 Then
+        If CDec(TextBoxFactor.Text) = 0 And (Me.Text = "Libro de Compras - Tipo de Gasto" Or (CLng(TextBoxMon.Tag) <> Mon1 And CLng(TextBoxMon.Tag) <> Mon2)) Then
             Mensaje("Debe ingresar un Factor de Cotizacion para este tipo de moneda...")
             TextBoxFactor.Focus()
             Return False

@@ -120,6 +120,23 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub Sin_cotizacion_del_dia_los_informes_que_dividen_por_el_factor_lo_piden()
+        Call New sentAdecuacion.Adecuacion().Insertar("SITUACION", 1, e.Usuario, e.Codigo)
+        Dim formularios() As Form = {Abrir(Of Contabilidad.RangoBalances)(), Abrir(Of Contabilidad.RangoFlujo)(), Abrir(Of Contabilidad.RangoLibroCompras)("Libro de Compras - Tipo de Gasto")}
+        For Each frm As Form In formularios
+            For i As Integer = 1 To If(TypeOf frm Is Contabilidad.RangoFlujo, 5, 1) Step 2
+                Control(Of TextBox)(frm, "TextBox" & i).Text = "01/01/2024"
+                Control(Of TextBox)(frm, "TextBox" & (i + 1)).Text = "31/01/2024"
+            Next
+            Assert.Equal("0", Control(Of TextBox)(frm, "TextBoxFactor").Text)
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Assert.Equal("Debe ingresar un Factor de Cotizacion para este tipo de moneda...", Aviso(frm))
+            frm.Close()
+        Next
+        Assert.Null(Leer("reporte"))
+    End Sub
+
+    <Fact>
     Public Sub LibroDiario_por_fecha_lista_los_asientos_del_rango()
         Dim frm As Contabilidad.RangoLibroDiario = Abrir(Of Contabilidad.RangoLibroDiario)()
         Dim lista As CheckedListBox = Control(Of CheckedListBox)(frm, "CheckedListBox1")

@@ -29,8 +29,8 @@ Public Class LibrosIvaTests
         Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, " & columna & ", CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 21000, 1000)", Siguiente("CODMAGICIVA", "MAGICIVA"), codigo, iva5)
     End Sub
 
-    Private Function Mostrar(Of T As {Form, New})(ByVal desde As String, ByVal hasta As String) As DataRow()
-        Dim frm As T = Abrir(Of T)()
+    Private Function Mostrar(Of T As {Form, New})(ByVal desde As String, ByVal hasta As String, Optional ByVal titulo As String = Nothing) As DataRow()
+        Dim frm As T = Abrir(Of T)(titulo)
         Control(Of TextBox)(frm, "TextBox1").Text = desde
         Control(Of TextBox)(frm, "TextBox2").Text = hasta
         Using m As New Mensajes
@@ -90,5 +90,36 @@ Public Class LibrosIvaTests
         Assert.Equal({"002-001-0000010"}, filas.Select(Function(r) CStr(r("Campo7"))).ToArray())
         Assert.Equal({136000D, 100000D, 10000D, 20000D, 1000D, 5000D}, Columnas(filas(0)))
         Assert.Equal({"80099999-2", "DISTRIBUIDORA SA", "12/03/2024"}, {CStr(filas(0)("Campo4")).Trim, CStr(filas(0)("Campo5")), CStr(filas(0)("Campo3")).Trim})
+    End Sub
+
+    ''' <summary>
+    ''' Issue 17: the purchase book by expense type divides every amount by the factor, which the
+    ''' form loads as the day's rate of the currency: two rent vouchers and one stationery voucher.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroComprasTipoDeGasto_resume_el_mes_por_tipo_de_gasto()
+        CotizacionDeHoy(1)
+        Dim tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO"), alquiler As Long = Siguiente("CODTIPOGASTODET", "TIPOGASTODET")
+        Ejecutar("INSERT INTO TIPOGASTO (CODTIPOGASTO, CODEMPRESA, NUMTIPOGASTO, DESTIPOGASTO) VALUES (@p0, @p1, '1', 'ADMINISTRATIVOS')", tipo, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '1', 'ALQUILERES')", alquiler, e.Codigo, tipo)
+        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '2', 'PAPELERIA')", alquiler + 1, e.Codigo, tipo)
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'INMOBILIARIA', 'SUR', '80000001-1')", proveedor, e.Codigo)
+        For Each c In {New With {.Fecha = #3/5/2024#, .Gasto = alquiler, .Base = 1000000D, .Iva = 100000D, .Exenta = 0D},
+                       New With {.Fecha = #3/20/2024#, .Gasto = alquiler + 1, .Base = 200000D, .Iva = 20000D, .Exenta = 50000D},
+                       New With {.Fecha = #3/25/2024#, .Gasto = alquiler, .Base = 500000D, .Iva = 50000D, .Exenta = 0D}}
+            Dim cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+            Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODTIPOGASTODET, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                     "COTIZACION1, COTIZACION2, ACCION, IMPORTEBASEIMPO, IMPORTEIVA, IMPORTEEXENTA) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, @p0, @p7, 1, 1, 0, @p8, @p9, @p10)",
+                     cc, e.Codigo, e.Sucursal, e.Centro, proveedor, c.Gasto, e.Moneda, c.Fecha, c.Base, c.Iva, c.Exenta)
+        Next
+
+        Dim filas() As DataRow = Mostrar(Of Contabilidad.RangoLibroCompras)("01/03/2024", "31/03/2024", "Libro de Compras - Tipo de Gasto")
+
+        ' Taxed, VAT, exempt and total: the three vouchers by expense type, then the month by expense type.
+        Dim importes = filas.Where(Function(r) Not IsDBNull(r("Numero4"))).Select(Function(r) String.Join(" ", If(IsDBNull(r("Campo10")), CStr(r("Campo3")), CStr(r("Campo10"))),
+                                   Dec(r("Numero1")).ToString("0"), Dec(r("Numero2")).ToString("0"), Dec(r("Numero3")).ToString("0"), Dec(r("Numero4")).ToString("0")))
+        Assert.Equal({"ALQUILERES 1000000 100000 0 1100000", "ALQUILERES 500000 50000 0 550000", "PAPELERIA 200000 20000 50000 270000",
+                      "ALQUILERES 1500000 150000 0 1650000", "PAPELERIA 200000 20000 50000 270000"}, importes.ToArray())
     End Sub
 End Class

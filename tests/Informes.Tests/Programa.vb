@@ -40,9 +40,10 @@ Public MustInherit Class PruebaInforme
         Return CType(formulario.GetType().GetProperty(nombre, Todo).GetValue(formulario, Nothing), T)
     End Function
 
-    ''' <summary>The form shown, as the menu shows it, with its Load run.</summary>
-    Protected Shared Function Abrir(Of T As {Form, New})() As T
+    ''' <summary>The form shown, as the menu shows it (with the caption the menu gives, where it gives one), with its Load run.</summary>
+    Protected Shared Function Abrir(Of T As {Form, New})(Optional ByVal titulo As String = Nothing) As T
         Dim f As New T
+        If titulo IsNot Nothing Then f.Text = titulo
         f.Show()
         Application.DoEvents()
         Return f
