@@ -174,3 +174,29 @@ Public Class InformesContablesTests
         Assert.Equal({"CAJA", "Sí"}, {CStr(detalle.Rows(1)("DesCuenta")).Trim, CStr(detalle.Rows(1)("Imputable")).Trim})
     End Sub
 End Class
+
+''' <summary>
+''' Issue 17: the inventory book from the rows of CONINVENTARIO, and the fixed-asset revaluation
+''' worksheet of a fiscal year with the date check of its form.
+''' </summary>
+Public Class LibroInventarioYRevaluoTests
+    Inherits PruebaInforme
+
+    Public Sub New()
+        Sesion()
+    End Sub
+
+    <Fact>
+    Public Sub LibroInventario_lista_las_filas_de_la_empresa()
+        Ejecutar("INSERT INTO CONINVENTARIO (CODEMPRESA, DESCONINVENTARIO, NUMERO1, NUMERO2, NUMERO3) VALUES (@p0, 'MERCADERIAS', 150, 12000, 1800000)", e.Codigo)
+        Ejecutar("INSERT INTO CONINVENTARIO (CODEMPRESA, DESCONINVENTARIO, NUMERO1, NUMERO2, NUMERO3) VALUES (@p0, 'UTILES DE OFICINA', 20, 5000, 100000)", e.Codigo)
+        Ejecutar("INSERT INTO CONINVENTARIO (CODEMPRESA, DESCONINVENTARIO, NUMERO1, NUMERO2, NUMERO3) VALUES (@p0, 'DE OTRA EMPRESA', 1, 1, 1)", e.Codigo + 1)
+        Dim frm As Contabilidad.RangoConInventario = Abrir(Of Contabilidad.RangoConInventario)()
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim detalle As DataTable = Mostrado()(1)
+        frm.Close()
+
+        Assert.Equal({"MERCADERIAS 150 12000 1800000", "UTILES DE OFICINA 20 5000 100000"},
+                     detalle.Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", CStr(r("Campo1")), Dec(r("Numero1")).ToString("0"), Dec(r("Numero2")).ToString("0"), Dec(r("Numero3")).ToString("0"))).OrderBy(Function(t) t).ToArray())
+    End Sub
+End Class
