@@ -177,13 +177,17 @@ Public Class RangoRevaluo
         End If
     End Sub
 
+    ''' <summary>
+    ''' IsDate takes a day and month without a year ("31/12") as a date of this year, but the
+    ''' worksheet sends the text as typed and the server refuses it, so a year is required.
+    ''' </summary>
     Private Function ValidarFechas(ByVal desde As TextBox, ByVal hasta As TextBox) As Boolean
-        If Not IsDate(desde.Text) Then
+        If Not IsDate(desde.Text) OrElse desde.Text.Split("/"c).Length <> 3 Then
             Mensaje("El campo Desde no es una fecha válida")
             desde.Focus()
             Return False
         End If
-        If Not IsDate(hasta.Text) Then
+        If Not IsDate(hasta.Text) OrElse hasta.Text.Split("/"c).Length <> 3 Then
             Mensaje("El campo Hasta no es una fecha válida")
             hasta.Focus()
             Return False

@@ -199,4 +199,40 @@ Public Class LibroInventarioYRevaluoTests
         Assert.Equal({"MERCADERIAS 150 12000 1800000", "UTILES DE OFICINA 20 5000 100000"},
                      detalle.Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", CStr(r("Campo1")), Dec(r("Numero1")).ToString("0"), Dec(r("Numero2")).ToString("0"), Dec(r("Numero3")).ToString("0"))).OrderBy(Function(t) t).ToArray())
     End Sub
+
+    ''' <summary>
+    ''' A vehicle bought 15/04/2022, 5 years of life, carried at 1000000 with 200000 depreciated,
+    ''' revalued for 2024 at its coefficient 1.05.
+    ''' </summary>
+    <Fact>
+    Public Sub HojaDeTrabajo_revalua_y_deprecia_el_activo_del_ejercicio()
+        Dim vida As Long = Siguiente("CODVIDAUTIL", "VIDAUTIL"), activo As Long = Siguiente("CODACTIVO", "ACTIVOFIJO")
+        Ejecutar("INSERT INTO VIDAUTIL (CODVIDAUTIL, CODEMPRESA, CODUSUARIO, DESVIDAUTIL, CANTIDADANHO) VALUES (@p0, @p1, @p2, 'CINCO AÑOS', 5)", vida, e.Codigo, e.Usuario)
+        Ejecutar("INSERT INTO ACTIVOFIJO (CODACTIVO, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODUSUARIO, CODVIDAUTIL, NUMACTIVO, DESACTIVO, COSTO, FECADQUISICION, CUENTAACTIVO, COHEFIACTUAL) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, '1', 'CAMIONETA', 1000000, @p6, @p7, 1.05)", activo, e.Codigo, e.Sucursal, e.Centro, e.Usuario, vida, #4/15/2022#, Cuenta("1020101", "RODADOS"))
+        Ejecutar("INSERT INTO REVALUO (CODREVALUO, CODEMPRESA, CODSUCURSAL, CODUSUARIO, CODACTIVO, INICIO, FIN, RAVALUOANTERIOR, DEPRECIAACUMULADA) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, 1000000, 200000)",
+                 Siguiente("CODREVALUO", "REVALUO"), e.Codigo, e.Sucursal, e.Usuario, activo, #1/1/2024#, #12/31/2024#)
+        Dim frm As Contabilidad.RangoRevaluo = Abrir(Of Contabilidad.RangoRevaluo)("Hoja de Trabajo")
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/01/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/12/2024"
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim fila As DataRow = Mostrado()(1).Rows.Cast(Of DataRow).Single()
+        frm.Close()
+
+        ' Revalued 1050000 (+50000), depreciation 210000 a year, accumulated 210000 / 5 + 210000, net 1050000 - 252000.
+        Assert.Equal("CAMIONETA RODADOS", CStr(fila("Campo1")) & " " & CStr(fila("Campo2")))
+        Assert.Equal({1050000D, 50000D, 210000D, 252000D, 798000D}, {Dec(fila("Numero9")), Dec(fila("Numero10")), Dec(fila("Numero13")), Dec(fila("Numero14")), Dec(fila("Numero16"))})
+        Assert.Equal(798000D, CDec(Valor("SELECT NETO FROM REVALUO WHERE CODACTIVO = @p0", activo)))
+    End Sub
+
+    <Fact>
+    Public Sub Revaluo_rechaza_una_fecha_sin_anio()
+        Dim frm As Contabilidad.RangoRevaluo = Abrir(Of Contabilidad.RangoRevaluo)("Revaluo Impositivo")
+        Control(Of TextBox)(frm, "TextBox1").Text = "31/12"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/12/2024"
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Assert.Equal("El campo Desde no es una fecha válida", Aviso(frm))
+        Assert.Null(Leer("reporte"))
+        frm.Close()
+    End Sub
 End Class
