@@ -90,13 +90,21 @@ namespace CrystalDecisions.Windows.Forms
             }
         }
 
+        /// <summary>A printing error (no printer installed, say) is told in a message; the viewer stays open.</summary>
         private void Imprimir_Click(object sender, EventArgs e)
         {
-            using (var dialogo = new PrintDialog { UseEXDialog = true })
+            try
             {
-                if (dialogo.ShowDialog(this) != DialogResult.OK) return;
-                reporte.PrintOptions.PrinterName = dialogo.PrinterSettings.PrinterName;
-                reporte.PrintToPrinter(1, false, 0, 0);
+                using (var dialogo = new PrintDialog { UseEXDialog = true })
+                {
+                    if (dialogo.ShowDialog(this) != DialogResult.OK) return;
+                    reporte.PrintOptions.PrinterName = dialogo.PrinterSettings.PrinterName;
+                    reporte.PrintToPrinter(1, false, 0, 0);
+                }
+            }
+            catch (Exception ex)
+            {
+                MessageBox.Show(this, ex.Message, "Imprimir", MessageBoxButtons.OK, MessageBoxIcon.Error);
             }
         }
 
