@@ -406,7 +406,9 @@ Public Class Funcion
     ''' <summary>
     ''' One row with the buying and selling rates on fecha of the given currency (Cotizacion1Compra,
     ''' Cotizacion1Venta) and of the company's second currency CONFIGURACION.MONEDA2 (Cotizacion2*),
-    ''' as text in the current culture; "0" where no rate is loaded for that date.
+    ''' as text in the current culture without thousands separator ("7300", "7250,5", as CStr gives
+    ''' a number, which TxtMoneda.TextoSQL and the callers' Replace read); "0" where no rate is
+    ''' loaded for that date.
     ''' </summary>
     Public Shared Function Moneda_Cotizacion(ByVal codigo_empresa As Long, ByVal codigo_moneda As Object, ByVal fecha As String) As DataSet
         Dim ds As New DataSet
@@ -434,7 +436,7 @@ Public Class Funcion
 
     Private Shared Function Factor(ByVal ds As DataSet, ByVal columna As String) As String
         If ds Is Nothing OrElse ds.Tables(0).Rows.Count = 0 OrElse IsDBNull(ds.Tables(0).Rows(0)(columna)) Then Return "0"
-        Return CDec(ds.Tables(0).Rows(0)(columna)).ToString("#,##0.#####", CultureInfo.CurrentCulture)
+        Return CDec(ds.Tables(0).Rows(0)(columna)).ToString("0.#####", CultureInfo.CurrentCulture)
     End Function
 #End Region
 
