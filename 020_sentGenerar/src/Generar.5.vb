@@ -89,7 +89,7 @@ Partial Public Class Generar
                     Else
                         CentroDeCostos = Codigo_Centro_De_Costos
                         CuentaDeprecia = dr.Item("CUENTADEPRECIA")
-                        TotalDebe = TotalDebe + TotalCuentaDebe
+                        TotalDebe = TotalDebe + dr1.Item("CUOTADEPRE")
                     End If
                     If agruparCC Then
                         CentroDeCostos = dr.Item("CODCENTRO")
