@@ -17,6 +17,27 @@ Namespace TxtMoneda
 
         Public Sub New()
             MyBase.New()
+            AddHandler DataBindings.CollectionChanged, AddressOf Enlazado
+        End Sub
+
+        ''' <summary>
+        ''' A binding reads the box back as the amount it shows ("1.000.000,00" as 1000000, blank as
+        ''' 0). Under Mono a binding keeps reading the box after DataBindings.Clear, and its own parse
+        ''' refuses thousands separators, which kept the cursor in the box.
+        ''' </summary>
+        Private Sub Enlazado(ByVal sender As Object, ByVal e As CollectionChangeEventArgs)
+            Dim enlace As Binding = TryCast(e.Element, Binding)
+            If e.Action <> CollectionChangeAction.Add OrElse enlace Is Nothing Then Exit Sub
+            RemoveHandler enlace.Parse, AddressOf Leer
+            AddHandler enlace.Parse, AddressOf Leer
+        End Sub
+
+        Private Sub Leer(ByVal sender As Object, ByVal e As ConvertEventArgs)
+            Dim importe As Decimal
+            Dim numero As Boolean = Type.GetTypeCode(e.DesiredType) >= TypeCode.SByte AndAlso Type.GetTypeCode(e.DesiredType) <= TypeCode.Decimal
+            If numero AndAlso TypeOf e.Value Is String AndAlso (CStr(e.Value).Trim = "" OrElse LeerTexto(CStr(e.Value), importe)) Then
+                e.Value = Convert.ChangeType(importe, e.DesiredType, CultureInfo.InvariantCulture)
+            End If
         End Sub
 
         Public Sub New(ByVal container As IContainer)
