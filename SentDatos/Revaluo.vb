@@ -11,8 +11,10 @@ Namespace SentRevaluo
     Public Class Revaluo
 
         ''' <summary>
-        ''' True when the row was saved. The form passes its currency code twice; REVALUO holds one
-        ''' currency, so the second is not used. accion True marks the row as an opening balance.
+        ''' True when the statement ran. A code that is no asset of the company writes no row (the
+        ''' form, comparing this with CBool of the code, then says it did not save). The form passes
+        ''' its currency code twice; REVALUO holds one currency, so the second is not used. accion
+        ''' True marks the row as an opening balance.
         ''' </summary>
         Public Function InsertarSaldoActivo(ByVal codUsuario As Long, ByVal codEmpresa As Long, ByVal codSucursal As Long, ByVal inicio As String, _
                                             ByVal fin As String, ByVal codMoneda As Object, ByVal codMonedaRevaluo As Object, ByVal accion As Boolean, _
@@ -21,8 +23,9 @@ Namespace SentRevaluo
             Dim sql As String = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODREVALUO), 0) + 1 FROM REVALUO) " & _
                 "INSERT INTO REVALUO(CODREVALUO, ACCION, ANO, CODACTIVO, CODEMPRESA, CODMONEDA, CODSUCURSAL, CODUSUARIO, INICIO, FIN, " & _
                 "RAVALUOANTERIOR, DEPRECIAACUMULADA, CUOTADEPRE, FECGRA) " & _
-                "VALUES(@CODIGO, @ACCION, YEAR(CONVERT(DATETIME, @INICIO, 103)), @CODACTIVO, @CODEMPRESA, @CODMONEDA, @CODSUCURSAL, @CODUSUARIO, " & _
-                "CONVERT(DATETIME, @INICIO, 103), CONVERT(DATETIME, @FIN, 103), @REVALUOANTERIOR, @DEPRECIAACUMULADA, @CUOTADEPRE, GETDATE()) SELECT @CODIGO"
+                "SELECT @CODIGO, @ACCION, YEAR(CONVERT(DATETIME, @INICIO, 103)), @CODACTIVO, @CODEMPRESA, @CODMONEDA, @CODSUCURSAL, @CODUSUARIO, " & _
+                "CONVERT(DATETIME, @INICIO, 103), CONVERT(DATETIME, @FIN, 103), @REVALUOANTERIOR, @DEPRECIAACUMULADA, @CUOTADEPRE, GETDATE() " & _
+                "WHERE EXISTS(SELECT CODACTIVO FROM ACTIVOFIJO WHERE CODACTIVO = @CODACTIVO AND CODEMPRESA = @CODEMPRESA) SELECT @CODIGO"
             Return NuevoCodigo(Grabar(sql, {P("@ACCION", If(accion, 1, 0)), T("@INICIO", inicio), P("@CODACTIVO", codActivo), P("@CODEMPRESA", codEmpresa), _
                 P("@CODMONEDA", codMoneda), P("@CODSUCURSAL", codSucursal), P("@CODUSUARIO", codUsuario), T("@FIN", fin), _
                 P("@REVALUOANTERIOR", revaluoAnterior), P("@DEPRECIAACUMULADA", depreciaAcumulada), P("@CUOTADEPRE", cuotaDepre)}, _

@@ -226,8 +226,10 @@ Public Class ActivoFijo
 
     ''' <summary>
     ''' Enter moves to the next box; '*' opens the lookup of the period, account and centre boxes.
+    ''' The number takes digits and "/" only, what frmSaldoActivo's code box lets the user type.
     ''' </summary>
     Private Sub Campos_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress, TextBox3.KeyPress, TextBox4.KeyPress, TextBox5.KeyPress, TextBox6.KeyPress, TextBox7.KeyPress, TextBox8.KeyPress, TextBox9.KeyPress, TextBox10.KeyPress, TextBox11.KeyPress
+        If sender Is TextBox2 And Not Char.IsControl(e.KeyChar) And InStr("0123456789/", e.KeyChar) = 0 Then e.Handled = True
         If Asc(e.KeyChar) = 13 Then
             If sender Is TextBox11 Then
                 Me.cmdGrabar.Focus()
