@@ -188,7 +188,13 @@ Public Class CatalogosTests
         Dim deprecia As Long = NuevaCuenta(E, "DEPRECIACION RODADOS")
         Dim f = Abrir(Of ActivoFijo)("ActivoFijoToolStripMenuItem", "ActivoFijo")
         Clic(f, "cmdNuevo")
-        Escribir(f, "TextBox2", "AF1")
+        ' The number takes what Carga de Saldo Activo Fijo can find it by: digits and "/".
+        Dim teclas = {New KeyPressEventArgs("A"c), New KeyPressEventArgs("1"c)}
+        For Each tecla In teclas
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C(f, "TextBox2"), {tecla})
+        Next
+        Assert.Equal({True, False}, teclas.Select(Function(t) t.Handled))
+        Escribir(f, "TextBox2", "101")
         C(f, "TextBox3").Text = "CAMIONETA"
         C(f, "TextBox4").Text = "31/02/2024"
         C(f, "TextBox5").Text = "1000000"
@@ -205,7 +211,7 @@ Public Class CatalogosTests
         Clic(f, "cmdGrabar")
         Assert.Equal("Registro guardado correctamente", Aviso(f))
         Dim fila As DataRow = Filas("SELECT * FROM ACTIVOFIJO WHERE CODEMPRESA = @p0", E.Codigo).Rows(0)
-        Assert.Equal({CObj("AF1"), #3/15/2024#, 1000000D, vida, activo, deprecia, E.Centro},
+        Assert.Equal({CObj("101"), #3/15/2024#, 1000000D, vida, activo, deprecia, E.Centro},
                      {fila("NUMACTIVO"), fila("FECADQUISICION"), CDec(fila("COSTO")), CLng(fila("CODVIDAUTIL")), CLng(fila("CUENTAACTIVO")), CLng(fila("CUENTADEPRECIA")), CLng(fila("CODCENTRO"))})
 
         f = Abrir(Of ActivoFijo)("ActivoFijoToolStripMenuItem", "ActivoFijo")

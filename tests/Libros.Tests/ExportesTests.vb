@@ -1,8 +1,9 @@
+Imports System.ComponentModel
 Imports System.IO
 Imports System.Windows.Forms
 Imports Xunit
 
-''' <summary>Issue 9: the Hechauka 211 and C.O.A export files of a period's purchases, and the revaluation process and its annulment, through the forms.</summary>
+''' <summary>Issue 9: the Hechauka 211 and C.O.A export files of a period's purchases, and the revaluation process and its annulment, through the forms; issue 17: the Hechauka 221 export, the opening balances of the fixed assets and the depreciation entry.</summary>
 Public Class ExportesTests
     Inherits PruebaFormulario
 
@@ -112,9 +113,9 @@ Public Class ExportesTests
     Private Sub Activos()
         activoNuevo = Siguiente("CODACTIVO", "ACTIVOFIJO") : activoConSaldo = activoNuevo + 1
         Dim sql As String = "INSERT INTO ACTIVOFIJO (CODACTIVO, CODEMPRESA, CODSUCURSAL, CODMONEDA, NUMACTIVO, DESACTIVO, COSTO, COHEFIACTUAL, FECADQUISICION) VALUES (@p0, @p1, @p2, @p3, @p4, 'ACTIVO', @p5, 1.1, @p6)"
-        Ejecutar(sql, activoNuevo, e.Codigo, e.Sucursal, e.Moneda, "A1", 1000000, #6/1/2023#)
-        Ejecutar(sql, activoConSaldo, e.Codigo, e.Sucursal, e.Moneda, "A2", 800000, #1/1/2020#)
-        Ejecutar(sql, activoNuevo + 2, e.Codigo, e.Sucursal, e.Moneda, "A3", 300000, #2/1/2025#)
+        Ejecutar(sql, activoNuevo, e.Codigo, e.Sucursal, e.Moneda, "1", 1000000, #6/1/2023#)
+        Ejecutar(sql, activoConSaldo, e.Codigo, e.Sucursal, e.Moneda, "2", 800000, #1/1/2020#)
+        Ejecutar(sql, activoNuevo + 2, e.Codigo, e.Sucursal, e.Moneda, "3", 300000, #2/1/2025#)
         Assert.True(New Global.SentRevaluo.Revaluo().InsertarSaldoActivo(e.Usuario, e.Codigo, e.Sucursal, "01/01/2023", "31/12/2023", e.Moneda, e.Moneda, True, activoConSaldo, "500000", "50000", "0"))
     End Sub
 
@@ -163,5 +164,129 @@ Public Class ExportesTests
         Assert.Equal("El Revaluo del periodo ya tiene asientos generados, Imposible anular", Revaluo("Anulación de Revaluo"))
         Assert.Empty(Dialogos)
         Assert.Equal(2, Procesados().Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ElHechauka221ExportaLasVentasDelPeriodoConSusTotales()
+        Compra()
+        Venta()
+        Global_("OPCIONHECHAUKA", "2")
+        ' A second sale: 100.000 taxed at 10% (10.000 VAT) and 50.000 exempt, the exempt amount the loader gives as text.
+        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), segunda As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, NUMCLIENTE, APELLIDO, NOMBRE, RUC, CLIENTEEXENTO) VALUES (@p0, @p1, 'C2', 'GOMEZ', 'ANA', '800123-4', 0)", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, CODCLIENTE, CODMONEDA, FECCOMPROBANTE, NUMVENTA, NUMCOMPROBANTE, TIPODOCUMENTO, " &
+                 "IMPORTEGRABADA, IMPORTEEXENTA, IMPORTEIVA, IMPORTERETENCION, COTIZACION1, ANULADO, EXPORTACION, ACCION) " &
+                 "VALUES (@p0, @p1, @p2, (SELECT MAX(CODCOMPROBANTE) FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p1), @p3, @p4, @p5, '11', '001-001-0000011', 1, 100000, 50000, 10000, 0, 1, 0, 0, 0)",
+                 segunda, e.Codigo, e.Sucursal, cliente, e.Moneda, #3/25/2024#)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p0, (SELECT MAX(CODIVA) FROM IVA WHERE CODEMPRESA = @p1), 110000, 10000)", segunda, e.Codigo)
+        Dim f As Form = Abrir(Of Contabilidad.Hechauka221)()
+        Escribir(f, "TextBox1", "01/03/2024")
+        Escribir(f, "TextBox2", "31/03/2024")
+        Llamar(Ctl(Of Control)(f, "cmdCargar"), "OnClick", EventArgs.Empty)
+        Assert.Equal("Se han cargado 2 registros para exportar", Aviso(f))
+        Ctl(Of TextBox)(f, "TextBox3").Text = carpeta
+        ConDialogos(Sub() Llamar(Ctl(Of Control)(f, "cmdExportar"), "OnClick", EventArgs.Empty))
+        Assert.Empty(Dialogos)
+        Assert.Equal("Se han exportado los 2 Registros cargados ", Aviso(f))
+        Dim lineas() As String = File.ReadAllLines(Path.Combine(carpeta, "Ventas_" & Format(Now, "yyyyMM") & "_80012345-6.txt"))
+        Assert.Equal(String.Join(vbTab, "1", "202403", "1", "921", "221", "80012345", "6", "CONTRIBUYENTE SA", "456789", "1", "LUIS PAEZ", "2", "380000", "2", "0", "0"), lineas(0))
+        Assert.Equal({String.Join(vbTab, "2", "1234567", "8", "LOPEZ JUAN", "1", "001-001-0000010", "20/03/2024", "200000", "20000", "0", "0", "0", "220000", "1", "0", ""),
+                      String.Join(vbTab, "2", "800123", "4", "GOMEZ ANA", "1", "001-001-0000011", "25/03/2024", "100000", "10000", "0", "0", "50000", "160000", "1", "0", "")},
+                     lineas.Skip(1).OrderBy(Function(l) l))
+    End Sub
+
+    ''' <summary>
+    ''' Two assets depreciated over 10 years, each credited to its own account: one bought on
+    ''' 15/03/2020 at 1.200.000 (80.000 for 2024), one on 10/06/2021 at 600.000 (25.000); the
+    ''' period's depreciation debits the account of CONPARAMETRO. The second may be in another cost
+    ''' centre. Returns {depreciation, credit 1, credit 2}.
+    ''' </summary>
+    Private Function ActivosQueSeDeprecian(Optional ByVal centroDelSegundo As Long = 0) As Long()
+        Dim cuentas() As Long = {NuevaCuenta(e, "DEPRECIACION DEL EJERCICIO"), NuevaCuenta(e, "DEPRECIACION ACUM. RODADOS"), NuevaCuenta(e, "DEPRECIACION ACUM. MUEBLES")}
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTADEPRECIACION = @p0 WHERE CODEMPRESA = @p1", cuentas(0), e.Codigo)
+        Dim vida As Long = Siguiente("CODVIDAUTIL", "VIDAUTIL")
+        Ejecutar("INSERT INTO VIDAUTIL (CODVIDAUTIL, CODEMPRESA, DESVIDAUTIL, CANTIDADANHO) VALUES (@p0, @p1, 'DIEZ AÑOS', 10)", vida, e.Codigo)
+        Dim sql As String = "INSERT INTO ACTIVOFIJO (CODACTIVO, CODEMPRESA, CODSUCURSAL, CODMONEDA, CODCENTRO, CODVIDAUTIL, CUENTADEPRECIA, NUMACTIVO, DESACTIVO, COSTO, COHEFIACTUAL, FECADQUISICION) " &
+                            "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, 'ACTIVO', @p7, 1, @p8)"
+        Ejecutar(sql, Siguiente("CODACTIVO", "ACTIVOFIJO"), e.Codigo, e.Sucursal, e.Moneda, e.Centro, vida, cuentas(1), 1200000, #3/15/2020#)
+        Ejecutar(sql, Siguiente("CODACTIVO", "ACTIVOFIJO"), e.Codigo, e.Sucursal, e.Moneda, If(centroDelSegundo = 0, e.Centro, centroDelSegundo), vida, cuentas(2), 600000, #6/10/2021#)
+        Return cuentas
+    End Function
+
+    ''' <summary>
+    ''' Runs the period's revaluation process, then Asiento de Depreciación as the menu opens it, grouped
+    ''' by cost centre or not; returns the lines written, each as entry number, centre, account, debit, credit.
+    ''' </summary>
+    Private Function Depreciar(ByVal agrupar As Boolean) As Decimal()
+        Assert.Equal("Revaluo generado: 2 Activos", Revaluo("Proceso de Revaluo"))
+        Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, 1, 1, @p2)", e.Codigo, e.Moneda, Today)
+        Dim f As New Contabilidad.GeneracionRevaluo With {.Text = "Generación Asiento Depreciación"}
+        Abiertos.Add(f)
+        f.Show()
+        Application.DoEvents()
+        Ctl(Of CheckBox)(f, "agruparCC").Checked = agrupar
+        Ctl(Of TextBox)(f, "TextBox4").Text = "31/12/2024"
+        Ctl(Of TextBox)(f, "TextBox5").Text = "DEPRECIACION 2024"
+        ConDialogos(Sub() Llamar(Ctl(Of Control)(f, "cmdGenerar"), "OnClick", EventArgs.Empty))
+        Assert.Equal({"Desea Generar el Asiento?"}, Dialogos)
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM REVALUO WHERE CODEMPRESA = @p0 AND CODASIDEP IS NULL", e.Codigo)))
+        Return Filas("SELECT A.NUMASIENTO, A.CODCENTRO, D.CODPLANCUENTA, D.IMPORTED, D.IMPORTEH FROM DETASIENTO D INNER JOIN ASIENTOS A ON A.CODASIENTO = D.CODASIENTO " &
+                     "WHERE A.CODEMPRESA = @p0 ORDER BY A.NUMASIENTO, D.CODDETASIENTO", e.Codigo).Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray.Select(Function(v) CDec(v))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ElAsientoDeDepreciacionSinAgruparDebitaLoQueAcreditaCadaCuenta()
+        Dim cuentas() As Long = ActivosQueSeDeprecian()
+        Assert.Equal({1D, e.Centro, cuentas(0), 105000D, 0D, 1D, e.Centro, cuentas(1), 0D, 80000D, 1D, e.Centro, cuentas(2), 0D, 25000D}, Depreciar(False))
+    End Sub
+
+    <Fact>
+    Public Sub ElAsientoDeDepreciacionAgrupadoDaUnAsientoBalanceadoPorCentro()
+        Dim centro As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO, PRIORIDAD) VALUES (@p0, @p1, '2', 'ADMINISTRACION', 0)", centro, e.Codigo)
+        Dim cuentas() As Long = ActivosQueSeDeprecian(centro)
+        Assert.Equal({1D, e.Centro, cuentas(0), 80000D, 0D, 1D, e.Centro, cuentas(1), 0D, 80000D, 2D, centro, cuentas(0), 25000D, 0D, 2D, centro, cuentas(2), 0D, 25000D}, Depreciar(True))
+    End Sub
+
+    ''' <summary>Sets a box's text and leaves it (Validating, then Validated); False when the box keeps the cursor.</summary>
+    Private Shared Function Dejar(ByVal f As Form, ByVal caja As String, ByVal texto As String) As Boolean
+        Dim c As Control = Ctl(Of Control)(f, caja)
+        c.Text = texto
+        Dim salida As New CancelEventArgs
+        GetType(Control).GetMethod("OnValidating", Todo).Invoke(c, {salida})
+        If Not salida.Cancel Then GetType(Control).GetMethod("OnValidated", Todo).Invoke(c, {EventArgs.Empty})
+        Return Not salida.Cancel
+    End Function
+
+    <Fact>
+    Public Sub LaCargaDeSaldoGrabaUnActivoNuevoTrasElQueMuestra()
+        Activos()
+        Dim f As Form = Abrir(Of Contabilidad.frmSaldoActivo)()
+        Assert.Equal("2", Ctl(Of TextBox)(f, "TextBox2").Text)
+        Ctl(Of Button)(f, "cmdNuevo").PerformClick()
+        Escribir(f, "TextBox2", "1")
+        Ctl(Of TextBox)(f, "TextBox3").Text = "2023"
+        Assert.True(Dejar(f, "TxtMoneda1", "1.000.000"))
+        Assert.True(Dejar(f, "TxtMoneda2", "100.000"))
+        Assert.True(Dejar(f, "TxtMoneda3", "100.000"))
+        Ctl(Of Button)(f, "cmdGrabar").PerformClick()
+        Assert.Equal("Registro grabado correctamente", Aviso(f))
+        Dim fila As DataRow = Filas("SELECT ANO, RAVALUOANTERIOR, DEPRECIAACUMULADA, CUOTADEPRE, INICIO, FIN FROM REVALUO WHERE CODACTIVO = @p0 AND ACCION = 1", activoNuevo).Rows(0)
+        Assert.Equal({2023D, 1000000D, 100000D, 100000D}, {CDec(fila(0)), CDec(fila(1)), CDec(fila(2)), CDec(fila(3))})
+        Assert.Equal({#1/1/2023#, #12/31/2023#}, {CDate(fila(4)), CDate(fila(5))})
+    End Sub
+
+    <Fact>
+    Public Sub LaCargaDeSaldoNoGrabaUnCodigoQueNoEsUnActivo()
+        Activos()
+        Dim f As Form = Abrir(Of Contabilidad.frmSaldoActivo)()
+        Ctl(Of Button)(f, "cmdNuevo").PerformClick()
+        Escribir(f, "TextBox2", "99")
+        Assert.Equal("El Código no existe", Aviso(f))
+        Ctl(Of TextBox)(f, "TextBox3").Text = "2023"
+        Assert.True(Dejar(f, "TxtMoneda1", "500.000"))
+        Ctl(Of Button)(f, "cmdGrabar").PerformClick()
+        Assert.Equal("El registro no se ha grabado", Aviso(f))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM REVALUO WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 End Class

@@ -12,16 +12,18 @@ Imports Xunit
 Public Class ContablesTests
     Inherits PruebaForma
 
-    ''' <summary>Leaves a box as the user does: Validating, then Validated and Leave.</summary>
-    Private Shared Sub Validar(ByVal f As Form, ByVal caja As String, ByVal texto As String)
+    ''' <summary>Leaves a box as the user does: Validating, then Validated and Leave; False when Validating keeps the cursor in it.</summary>
+    Private Shared Function Validar(ByVal f As Form, ByVal caja As String, ByVal texto As String) As Boolean
         Dim control As Control = CType(C(f, caja), Control)
         control.Focus()
         control.Text = texto
         Dim tipo As Type = GetType(Control)
-        tipo.GetMethod("OnValidating", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {New CancelEventArgs})
+        Dim salida As New CancelEventArgs
+        tipo.GetMethod("OnValidating", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {salida})
         tipo.GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
         tipo.GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
-    End Sub
+        Return Not salida.Cancel
+    End Function
 
     <Fact>
     Public Sub MonedaYCotizaciones()
@@ -235,5 +237,50 @@ Public Class ContablesTests
         Assert.Equal("Esta seguro de eliminar SUELDOS del año 2024?", Avisos.Single())
         Assert.Equal("Registro Eliminado", Aviso(f))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PRESUPUESTO WHERE CODPRESUPUESTO = @p0", cuenta)))
+    End Sub
+
+    ''' <summary>
+    ''' A budget in dollars, entered after a budget in guaraníes is shown: the rates of the day come
+    ''' in as 7.300 (buying) and 7.350 (selling), the selling one is chosen and saved as it is.
+    ''' </summary>
+    <Fact>
+    Public Sub PresupuestoEnMonedaExtranjera()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, 'USD', 'DOLAR', 'US$', 1, 0)", dolar, E.Codigo)
+        Dim tasa As String = "INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, CODUSUARIO, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)"
+        Ejecutar(tasa, E.Codigo, dolar, E.Usuario, 7300, 7350, Today)
+        Ejecutar(tasa, E.Codigo, E.Moneda, E.Usuario, 1, 1, Today)
+        Dim sueldos As Long = NuevaCuenta(E, "SUELDOS"), alquileres As Long = NuevaCuenta(E, "ALQUILERES")
+        Dim f = Abrir(Of Contabilidad.Presupuesto)("PresupuestoToolStripMenuItem", "Presupuesto")
+        Clic(f, "cmdNuevo")
+        Escribir(f, "TxtConta1", CStr(sueldos))
+        C(f, "TxtMoneda1").Text = "1.000.000"
+        Clic(f, "cmdGrabar")
+        Clic(f, "cmdPrimero")
+        Assert.Equal("SUELDOS", C(f, "Label18").Text)
+
+        Clic(f, "cmdNuevo")
+        Escribir(f, "TxtConta1", CStr(alquileres))
+        Escribir(f, "TextBox3", "USD")
+        Assert.Equal({"DOLAR", "7.300"}, {C(f, "Label19").Text, C(f, "TxtMoneda13").Text})
+        C(f, "rbcotizacion1venta").Checked = True
+        Assert.True(Validar(f, "TxtMoneda13", C(f, "TxtMoneda13").Text))
+        Assert.True(Validar(f, "TxtMoneda1", "2.000.000"))
+        Clic(f, "cmdGrabar")
+        Assert.Equal("Registro guardado correctamente", Aviso(f))
+        Dim fila As DataRow = Filas("SELECT CODMONEDA, COTIZACION1, COTIZACION2, MES1 FROM PRESUPUESTO WHERE CODPRESUPUESTO = @p0 AND CODANHO = 2024", alquileres).Rows(0)
+        Assert.Equal({CDec(dolar), 7350D, 1D, 2000000D}, {CDec(fila(0)), CDec(fila(1)), CDec(fila(2)), CDec(fila(3))})
+    End Sub
+
+    <Fact>
+    Public Sub PresupuestoSinCotizacionDelDia()
+        Dim euro As Long = Siguiente("CODMONEDA", "MONEDA")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, 'EUR', 'EURO', 'E', 1, 0)", euro, E.Codigo)
+        Dim f = Abrir(Of Contabilidad.Presupuesto)("PresupuestoToolStripMenuItem", "Presupuesto")
+        Clic(f, "cmdNuevo")
+        Escribir(f, "TxtConta1", CStr(NuevaCuenta(E, "VIATICOS")))
+        Escribir(f, "TextBox3", "EUR")
+        Assert.Equal("No existe una cotización cargada para la fecha " & C(f, "TextBox1").Text & " , por favor ingrese una", Aviso(f))
+        Assert.Equal({"0", "0"}, Textos(f, "TxtMoneda13", "TxtMoneda14"))
     End Sub
 End Class
