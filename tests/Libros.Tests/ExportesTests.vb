@@ -32,14 +32,19 @@ Public Class ExportesTests
     ''' <summary>A sale of 20/03/2024 to LOPEZ JUAN, RUC 1234567-8: 200.000 taxed at 10% (20.000 VAT), in the sales the C.O.A reads as the 221 export (OpcionHechauka 1).</summary>
     Private Sub Venta()
         Global_("OPCIONHECHAUKA", "1") : Global_("IMPORTEMINIMO", "0") : Global_("COMPROBANTESVENTAS", " AND TC.CODEMPRESA = " & e.Codigo)
-        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), venta As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
         Ejecutar("INSERT INTO VENTASCONFIG (CODCONFIG, CODEMPRESA, CLIENTE, RANGOTICKET) VALUES (@p0, @p1, 0, 0)", Siguiente("CODCONFIG", "VENTASCONFIG"), e.Codigo)
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, NUMCLIENTE, APELLIDO, NOMBRE, RUC, CLIENTEEXENTO) VALUES (@p0, @p1, 'C1', 'LOPEZ', 'JUAN', '1234567-8', 0)", cliente, e.Codigo)
+        Vender("10", #3/20/2024#, "LOPEZ", "JUAN", "1234567-8", 200000, 0)
+    End Sub
+
+    ''' <summary>A sale numbered 001-001-(numero) to a new client: neto taxed at 10% (the VAT on top) and exenta exempt.</summary>
+    Private Sub Vender(ByVal numero As String, ByVal fecha As Date, ByVal apellido As String, ByVal nombre As String, ByVal ruc As String, ByVal neto As Decimal, ByVal exenta As Decimal)
+        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), venta As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, NUMCLIENTE, APELLIDO, NOMBRE, RUC, CLIENTEEXENTO) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0)", cliente, e.Codigo, "C" & numero, apellido, nombre, ruc)
         Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, CODCLIENTE, CODMONEDA, FECCOMPROBANTE, NUMVENTA, NUMCOMPROBANTE, TIPODOCUMENTO, " &
                  "IMPORTEGRABADA, IMPORTEEXENTA, IMPORTEIVA, IMPORTERETENCION, COTIZACION1, ANULADO, EXPORTACION, ACCION) " &
-                 "VALUES (@p0, @p1, @p2, (SELECT MAX(CODCOMPROBANTE) FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p1), @p3, @p4, @p5, '10', '001-001-0000010', 1, 200000, 0, 20000, 0, 1, 0, 0, 0)",
-                 venta, e.Codigo, e.Sucursal, cliente, e.Moneda, #3/20/2024#)
-        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p0, (SELECT MAX(CODIVA) FROM IVA WHERE CODEMPRESA = @p1), 220000, 20000)", venta, e.Codigo)
+                 "VALUES (@p0, @p1, @p2, (SELECT MAX(CODCOMPROBANTE) FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p1), @p3, @p4, @p5, @p6, @p7, 1, @p8, @p9, @p10, 0, 1, 0, 0, 0)",
+                 venta, e.Codigo, e.Sucursal, cliente, e.Moneda, fecha, numero, "001-001-" & numero.PadLeft(7, "0"c), neto, exenta, neto / 10)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p0, (SELECT MAX(CODIVA) FROM IVA WHERE CODEMPRESA = @p1), @p2, @p3)", venta, e.Codigo, neto * 1.1D, neto / 10)
     End Sub
 
     Private Const Detalle As String = "2" & vbTab & "800123" & vbTab & "4" & vbTab & "GOMEZ ANA" & vbTab & "12345678" & vbTab & "1" & vbTab & "001-001-0000001" & vbTab & "15/03/2024" & vbTab &
@@ -171,14 +176,8 @@ Public Class ExportesTests
         Compra()
         Venta()
         Global_("OPCIONHECHAUKA", "2")
-        ' A second sale: 100.000 taxed at 10% (10.000 VAT) and 50.000 exempt, the exempt amount the loader gives as text.
-        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), segunda As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, NUMCLIENTE, APELLIDO, NOMBRE, RUC, CLIENTEEXENTO) VALUES (@p0, @p1, 'C2', 'GOMEZ', 'ANA', '800123-4', 0)", cliente, e.Codigo)
-        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, CODCLIENTE, CODMONEDA, FECCOMPROBANTE, NUMVENTA, NUMCOMPROBANTE, TIPODOCUMENTO, " &
-                 "IMPORTEGRABADA, IMPORTEEXENTA, IMPORTEIVA, IMPORTERETENCION, COTIZACION1, ANULADO, EXPORTACION, ACCION) " &
-                 "VALUES (@p0, @p1, @p2, (SELECT MAX(CODCOMPROBANTE) FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p1), @p3, @p4, @p5, '11', '001-001-0000011', 1, 100000, 50000, 10000, 0, 1, 0, 0, 0)",
-                 segunda, e.Codigo, e.Sucursal, cliente, e.Moneda, #3/25/2024#)
-        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p0, (SELECT MAX(CODIVA) FROM IVA WHERE CODEMPRESA = @p1), 110000, 10000)", segunda, e.Codigo)
+        ' A second sale with an exempt amount, which the loader gives as text.
+        Vender("11", #3/25/2024#, "GOMEZ", "ANA", "800123-4", 100000, 50000)
         Dim f As Form = Abrir(Of Contabilidad.Hechauka221)()
         Escribir(f, "TextBox1", "01/03/2024")
         Escribir(f, "TextBox2", "31/03/2024")
