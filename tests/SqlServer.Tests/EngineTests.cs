@@ -90,6 +90,32 @@ public class EngineTests : IClassFixture<Database>
     }
 
     [Fact]
+    public void UnionColumnsTakeTheTypeOfHighestPrecedence()
+    {
+        const string batch = @"
+            DECLARE @T TABLE (CUENTA NUMERIC(25), NUMERO VARCHAR(20))
+            INSERT INTO @T VALUES (1110101, @NUMERO)
+            SELECT '0' AS ORDEN, 'Cuenta' AS ORIGEN, CUENTA AS NUMERO FROM @T
+            UNION ALL SELECT '1', 'Numero', RTRIM(MAX(NUMERO)) FROM @T
+            UNION ALL SELECT COUNT(*) + 1, 'Cero', '0' FROM @T
+            ORDER BY ORDEN";
+        var rs = Query(batch, Text("@NUMERO", "2110101 "));
+        Assert.Equal(new[] { SqlColumnType.Int, SqlColumnType.NVarChar, SqlColumnType.Decimal }, rs.Columns.Select(c => c.Type));
+        Assert.Equal(new object[] { 1110101m, 2110101m, 0m }, rs.Rows.Select(r => r[2]));
+        Assert.Equal(8114, Error(batch, Text("@NUMERO", "211-01")));
+    }
+
+    [Fact]
+    public void ArithmeticConvertsTextToTheNumberType()
+    {
+        var rs = Query("SELECT CAST(1.5 AS FLOAT) + LTRIM(STR(2.25, 10, 2)) AS F, CODEMPRESA * RTRIM('3 ') AS N, RTRIM('7') / 2 AS I FROM EMPRESA WHERE CODEMPRESA = 1");
+        Assert.Equal(new[] { SqlColumnType.Float, SqlColumnType.Decimal, SqlColumnType.Int }, rs.Columns.Select(c => c.Type));
+        Assert.Equal(new object[] { 3.75d, 3m, 3 }, rs.Rows.Single());
+        Assert.Equal(8114, Error("SELECT CAST(1 AS FLOAT) - RTRIM('1,5')"));
+        Assert.Equal(245, Error("SELECT 1 + RTRIM('X')"));
+    }
+
+    [Fact]
     public void ViewsAreCreatedAndDroppedAtRunTime()
     {
         Run("CREATE VIEW FICHAPRUEBA AS SELECT CODEMPRESA AS CODIGO FROM EMPRESA");

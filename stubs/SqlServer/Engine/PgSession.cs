@@ -175,6 +175,7 @@ namespace SqlServerStandIn
         Translator NewTranslator(Bound b) => new Translator
         {
             Variable = name => Param(b, name),
+            QueryTypes = sql => QueryTypes(sql, b),
             TableVariable = name => Lookup(name).Table ?? throw new SqlServerException(1087, $"Must declare the table variable \"{name}\"."),
             ColumnTypeOf = (table, column) =>
             {
@@ -184,6 +185,22 @@ namespace SqlServerStandIn
                 return c.ExecuteScalar() as string;
             }
         };
+
+        /// <summary>PostgreSQL's description of a query's column types (pg_type names), without running it; null when it fails.</summary>
+        IReadOnlyList<string> QueryTypes(string sql, Bound b)
+        {
+            var copy = new Bound();
+            if (b != null) copy.Parameters.AddRange(b.Parameters.Select(p => p.Clone()));
+            try
+            {
+                return Pg(sql, copy, cmd =>
+                {
+                    using var r = cmd.ExecuteReader(System.Data.CommandBehavior.SchemaOnly);
+                    return r.GetColumnSchema().Select(c => c.PostgresType.InternalName).ToList();
+                });
+            }
+            catch (SqlServerException) { return null; }
+        }
 
         Var Lookup(string name) =>
             vars.TryGetValue(name, out var v) ? v : throw new SqlServerException(137, $"Must declare the scalar variable \"{name}\".");

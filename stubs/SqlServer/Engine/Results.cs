@@ -94,6 +94,7 @@ namespace SqlServerStandIn
                         string type = Regex.Match(m, @"type (\w+( \w+)?)").Groups[1].Value;
                         string value = Quoted(m);
                         if (type.StartsWith("numeric")) return new SqlServerException(8114, "Error converting data type varchar to numeric.");
+                        if (type.StartsWith("double") || type.StartsWith("real")) return new SqlServerException(8114, "Error converting data type varchar to float.");
                         if (type.StartsWith("integer") || type.StartsWith("bigint") || type.StartsWith("smallint"))
                             return new SqlServerException(245, $"Conversion failed when converting the varchar value '{value}' to data type int.");
                         if (type.StartsWith("timestamp") || type.StartsWith("date"))

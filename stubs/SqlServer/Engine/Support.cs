@@ -4,8 +4,9 @@ namespace SqlServerStandIn
 {
     static class Support
     {
-        /// <summary>Name of a function whose presence says the script below has run in a database.</summary>
-        public const string Marker = "tsql_text";
+        /// <summary>Name of a function whose presence says the script below has run in a database (one of
+        /// its newest, so that a database made before them gets the script again).</summary>
+        public const string Marker = "tsql_text_float8";
 
         public const string Script = @"
 DO $$ BEGIN
@@ -86,10 +87,7 @@ CREATE OR REPLACE FUNCTION tsql_datediff(text, timestamp, timestamp) RETURNS int
     END
 $f$;
 
-CREATE OR REPLACE FUNCTION tsql_text_num(text) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT $1::numeric';
 CREATE OR REPLACE FUNCTION tsql_add(text, text) RETURNS text LANGUAGE sql IMMUTABLE AS 'SELECT $1 || $2';
-CREATE OR REPLACE FUNCTION tsql_add(text, numeric) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT $1::numeric + $2';
-CREATE OR REPLACE FUNCTION tsql_add(numeric, text) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT $1 + $2::numeric';
 CREATE OR REPLACE FUNCTION tsql_add(timestamp, numeric) RETURNS timestamp(3) LANGUAGE sql IMMUTABLE AS 'SELECT $1 + $2 * interval ''1 day''';
 CREATE OR REPLACE FUNCTION tsql_sub(timestamp, numeric) RETURNS timestamp(3) LANGUAGE sql IMMUTABLE AS 'SELECT $1 - $2 * interval ''1 day''';
 CREATE OR REPLACE FUNCTION tsql_bool_int(boolean) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT $1::integer';
@@ -98,11 +96,35 @@ UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND c
 
 DO $$ BEGIN
   CREATE OPERATOR + (LEFTARG = text, RIGHTARG = text, FUNCTION = tsql_add);
-  CREATE OPERATOR + (LEFTARG = text, RIGHTARG = numeric, FUNCTION = tsql_add);
-  CREATE OPERATOR + (LEFTARG = numeric, RIGHTARG = text, FUNCTION = tsql_add);
   CREATE OPERATOR + (LEFTARG = timestamp, RIGHTARG = numeric, FUNCTION = tsql_add);
   CREATE OPERATOR - (LEFTARG = timestamp, RIGHTARG = numeric, FUNCTION = tsql_sub);
 EXCEPTION WHEN duplicate_function THEN NULL;
+END $$;
+
+-- Text beside a number takes the number's type (SQL Server's data-type precedence): in arithmetic
+-- through these operators, in the columns of a UNION through tsql_text_<type> (see Translator).
+-- '' is 0 for the integer and float types and an error for numeric; a value that does not convert fails.
+DO $$
+DECLARE t text; n text; op text; fn text;
+BEGIN
+  FOREACH t IN ARRAY ARRAY['smallint', 'integer', 'bigint', 'numeric', 'real', 'double precision'] LOOP
+    n := (SELECT typname FROM pg_type WHERE oid = t::regtype);
+    EXECUTE format('CREATE OR REPLACE FUNCTION %I(text) RETURNS %s LANGUAGE sql IMMUTABLE AS %L', 'tsql_text_' || n, t,
+      CASE WHEN t = 'numeric' THEN 'SELECT $1::numeric' ELSE format('SELECT CASE WHEN btrim($1) = '''' THEN 0 ELSE $1::%s END', t) END);
+    FOREACH op IN ARRAY ARRAY['+', '-', '*', '/'] LOOP
+      fn := 'tsql_' || CASE op WHEN '+' THEN 'add' WHEN '-' THEN 'sub' WHEN '*' THEN 'mul' ELSE 'div' END;
+      EXECUTE format('CREATE OR REPLACE FUNCTION %I(%s, text) RETURNS %s LANGUAGE sql IMMUTABLE AS %L', fn, t, t, format('SELECT $1 %s tsql_text_%s($2)', op, n));
+      EXECUTE format('CREATE OR REPLACE FUNCTION %I(text, %s) RETURNS %s LANGUAGE sql IMMUTABLE AS %L', fn, t, t, format('SELECT tsql_text_%s($1) %s $2', n, op));
+      BEGIN
+        EXECUTE format('CREATE OPERATOR %s (LEFTARG = %s, RIGHTARG = text, FUNCTION = %I)', op, t, fn);
+      EXCEPTION WHEN duplicate_function THEN NULL;
+      END;
+      BEGIN
+        EXECUTE format('CREATE OPERATOR %s (LEFTARG = text, RIGHTARG = %s, FUNCTION = %I)', op, t, fn);
+      EXCEPTION WHEN duplicate_function THEN NULL;
+      END;
+    END LOOP;
+  END LOOP;
 END $$;
 
 DO $$

@@ -24,6 +24,8 @@ namespace SqlServerStandIn
         public Func<string, string> TableVariable;
         /// <summary>PostgreSQL type of a table's column (data_type; null when there is none).</summary>
         public Func<string, string, string> ColumnTypeOf;
+        /// <summary>PostgreSQL types (pg_type names) of the columns of a translated query; null when it cannot be described alone.</summary>
+        public Func<string, IReadOnlyList<string>> QueryTypes;
 
         public static string Id(string name) => "\"" + name.ToLowerInvariant().Replace("\"", "\"\"") + "\"";
         public static string Lit(string s) => "'" + s.Replace("'", "''") + "'";
@@ -60,7 +62,7 @@ namespace SqlServerStandIn
                     top = spec.TopRowFilter;
                     break;
                 case BinaryQueryExpression b:
-                    MarkUnionLiterals(b);
+                    ConvertUnionColumns(b);
                     string op = b.BinaryQueryExpressionType switch
                     {
                         BinaryQueryExpressionType.Union => "UNION",
@@ -86,33 +88,66 @@ namespace SqlServerStandIn
         }
 
         /// <summary>
-        /// Number literals set beside a non-literal column of another branch (0 AS NUMVENTA under a
-        /// varchar column): SQL Server converts the branches to one type, PostgreSQL refuses to mix
-        /// categories, so these literals are sent untyped and take the other branches' type.
+        /// The branches of a UNION (EXCEPT, INTERSECT) are converted to one type per column, as SQL Server
+        /// does by its data-type precedence: datetime over numbers, numbers over text. PostgreSQL refuses
+        /// to mix categories, so each branch's column types are asked of PostgreSQL and a column of
+        /// lower precedence is converted explicitly (a value that does not convert fails as in T-SQL).
         /// </summary>
-        readonly HashSet<ScalarExpression> untypedLiterals = new HashSet<ScalarExpression>();
-        /// <summary>Text columns of a branch set beside a number column of another: read as numbers, as SQL Server does.</summary>
-        readonly HashSet<ScalarExpression> textAsNumber = new HashSet<ScalarExpression>();
+        readonly Dictionary<ScalarExpression, string> unionConversions = new Dictionary<ScalarExpression, string>();
+        readonly HashSet<BinaryQueryExpression> unionTyped = new HashSet<BinaryQueryExpression>();
 
-        void MarkUnionLiterals(BinaryQueryExpression b)
+        void ConvertUnionColumns(BinaryQueryExpression b)
         {
+            if (QueryTypes == null || unionTyped.Contains(b)) return;
             var specs = new List<QuerySpecification>();
             void Collect(QueryExpression q)
             {
-                if (q is BinaryQueryExpression x) { Collect(x.FirstQueryExpression); Collect(x.SecondQueryExpression); }
+                if (q is BinaryQueryExpression x) { unionTyped.Add(x); Collect(x.FirstQueryExpression); Collect(x.SecondQueryExpression); }
                 else if (q is QueryParenthesisExpression p) Collect(p.QueryExpression);
                 else if (q is QuerySpecification s) specs.Add(s);
             }
             Collect(b);
-            static bool Number(ScalarExpression e) => e is IntegerLiteral || e is NumericLiteral;
-            for (int i = 0; i < specs.Max(s => s.SelectElements.Count); i++)
+            if (specs.Any(s => s.SelectElements.Any(e => e is not SelectScalarExpression))) return;
+            var types = new List<IReadOnlyList<string>>();
+            foreach (var s in specs)
             {
-                var column = specs.Select(s => i < s.SelectElements.Count ? (s.SelectElements[i] as SelectScalarExpression)?.Expression : null).ToList();
-                if (column.Any(e => e != null && !Number(e)))
-                    untypedLiterals.UnionWith(column.Where(Number));
-                if (column.Any(e => e != null && !Number(e) && Kind(e) == 2))
-                    textAsNumber.UnionWith(column.Where(e => e != null && !(e is StringLiteral) && Kind(e) == 1));
+                var t = QueryTypes(Spec(s, null));
+                if (t == null || t.Count != s.SelectElements.Count) return;
+                types.Add(t);
             }
+            for (int i = 0; i < specs.Min(s => s.SelectElements.Count); i++)
+            {
+                string target = types.Select(t => t[i]).OrderByDescending(Precedence).First();
+                for (int k = 0; k < specs.Count; k++)
+                {
+                    string conversion = Conversion(types[k][i], target);
+                    if (conversion != null) unionConversions[((SelectScalarExpression)specs[k].SelectElements[i]).Expression] = conversion;
+                }
+            }
+        }
+
+        /// <summary>SQL Server's data-type precedence of a PostgreSQL type: datetime, float, real, decimal, bigint, int, smallint, bit, text.</summary>
+        static int Precedence(string pgType) => pgType switch
+        {
+            "timestamp" or "date" => 9,
+            "float8" => 8,
+            "float4" => 7,
+            "numeric" => 6,
+            "int8" => 5,
+            "int4" => 4,
+            "int2" => 3,
+            "bool" => 2,
+            "text" or "varchar" or "bpchar" => 1,
+            _ => 0
+        };
+
+        /// <summary>The function that converts a value of one type to another of higher precedence (null: none needed).</summary>
+        static string Conversion(string from, string to)
+        {
+            int f = Precedence(from), t = Precedence(to);
+            if (t == 9) return f == 1 || f >= 3 && f < 9 ? "tsql_datetime" : null;
+            if (t >= 3) return f == 1 ? "tsql_text_" + to : f == 2 ? "tsql_bool_int" : null;
+            return null;
         }
 
         string Wrap(QueryExpression q, List<string> names)
@@ -139,7 +174,7 @@ namespace SqlServerStandIn
                         names?.Add(null);
                         break;
                     case SelectScalarExpression sc:
-                        string e = textAsNumber.Contains(sc.Expression) ? "tsql_text_num(" + Expr(sc.Expression) + ")" : Expr(sc.Expression);
+                        string e = unionConversions.TryGetValue(sc.Expression, out var conversion) ? conversion + "(" + Expr(sc.Expression) + ")" : Expr(sc.Expression);
                         var bare = sc.Expression; // a column in parentheses keeps its name: DISTINCT(C.CODASIENTO)
                         while (bare is ParenthesisExpression pe) bare = pe.Expression;
                         if (sc.ColumnName != null)
@@ -233,8 +268,8 @@ namespace SqlServerStandIn
             switch (e)
             {
                 case null: return "NULL";
-                case IntegerLiteral i: return untypedLiterals.Contains(i) ? Lit(i.Value) : i.Value;
-                case NumericLiteral n: return untypedLiterals.Contains(n) ? Lit(n.Value) : n.Value;
+                case IntegerLiteral i: return i.Value;
+                case NumericLiteral n: return n.Value;
                 case RealLiteral r: return "(" + r.Value + ")::double precision";
                 case MoneyLiteral m: return m.Value.TrimStart('$');
                 // A time the es-PY culture wrote ("1:38:59 a. m.") is read as AM/PM, as tsql_datetime reads it.
@@ -329,7 +364,7 @@ namespace SqlServerStandIn
         {
             var kinds = results.Where(r => r != null).Select(Kind).ToList();
             bool mixed = kinds.Contains(1) && kinds.Contains(2);
-            return r => mixed && Kind(r) == 1 ? "tsql_text_num(" + Expr(r) + ")" : Expr(r);
+            return r => mixed && Kind(r) == 1 ? "tsql_text_numeric(" + Expr(r) + ")" : Expr(r);
         }
 
         /// <summary>1 text, 2 number, 0 not plain from the syntax.</summary>
