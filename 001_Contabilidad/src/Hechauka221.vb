@@ -201,12 +201,12 @@ Public Class Hechauka221
                                 temp18 = Math.Round(dt.Rows(i).Item("TOTALIVA10"), 0)
                                 temp19 = Math.Round(dt.Rows(i).Item("TOTALVENTA5"), 0)
                                 temp20 = Math.Round(dt.Rows(i).Item("TOTALIVA5"), 0)
-                                temp21 = Math.Round(CDec(dt.Rows(i).Item("IMPORTEEXENTA")), 0)
+                                temp21 = Math.Round(dt.Rows(i).Item("IMPORTEEXENTA"), 0)
                                 acum2 = acum2 + Math.Round(dt.Rows(i).Item("TOTALVENTA10"), 0)
                                 acum3 = acum3 + Math.Round(dt.Rows(i).Item("TOTALVENTA5"), 0)
                                 AcumIva10 = AcumIva10 + Math.Round(dt.Rows(i).Item("TOTALIVA10"), 0)
                                 AcumIva5 = AcumIva5 + Math.Round(dt.Rows(i).Item("TOTALIVA5"), 0)
-                                AcumExenta = AcumExenta + Math.Round(CDec(dt.Rows(i).Item("IMPORTEEXENTA")), 0)
+                                AcumExenta = AcumExenta + Math.Round(dt.Rows(i).Item("IMPORTEEXENTA"), 0)
                             End If
                             ' Only the field written out is clamped to zero; AcumExenta has
                             ' already added the negative value.
