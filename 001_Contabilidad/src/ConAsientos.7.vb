@@ -254,18 +254,23 @@ Partial Public Class ConAsientos
 
 #Region "Detalle"
     ''' <summary>
-    ''' A new detAsiento in myDataSet; any lines held before are dropped.
+    ''' detAsiento emptied and put in myDataSet; any lines held before are dropped. It stays the
+    ''' one table of the form (its columns made the first time): the grid, bound to it entry after
+    ''' entry, follows it under Mono too, where it does not follow a new table.
     ''' </summary>
     Private Sub MakeTable()
-        detAsiento = New DataTable("detAsiento")
-        detAsiento.Columns.Add("Lin", GetType(System.Int64))
-        detAsiento.Columns.Add("Cuenta", GetType(System.String))
-        detAsiento.Columns.Add("Descripcion", GetType(System.String))
-        detAsiento.Columns.Add("Debe", GetType(System.String))
-        detAsiento.Columns.Add("Haber", GetType(System.String))
-        detAsiento.Columns.Add("Comentario", GetType(System.String))
-        detAsiento.Columns.Add("CodCuenta", GetType(System.Int64))
-        If myDataSet.Tables.Contains("detAsiento") Then myDataSet.Tables.Remove("detAsiento")
+        If detAsiento.Columns.Count = 0 Then
+            detAsiento.Columns.Add("Lin", GetType(System.Int64))
+            detAsiento.Columns.Add("Cuenta", GetType(System.String))
+            detAsiento.Columns.Add("Descripcion", GetType(System.String))
+            detAsiento.Columns.Add("Debe", GetType(System.String))
+            detAsiento.Columns.Add("Haber", GetType(System.String))
+            detAsiento.Columns.Add("Comentario", GetType(System.String))
+            detAsiento.Columns.Add("CodCuenta", GetType(System.Int64))
+        End If
+        detAsiento.Clear()
+        ' CargarDetalle and Eliminar give the form a new DataSet.
+        If detAsiento.DataSet IsNot Nothing Then detAsiento.DataSet.Tables.Remove(detAsiento)
         myDataSet.Tables.Add(detAsiento)
         TablesAlreadyAdded = True
         Diferencia = 0

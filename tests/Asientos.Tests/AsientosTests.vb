@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Contabilidad
 Imports Xunit
@@ -64,6 +65,40 @@ Public Class AsientosTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODASIENTO = @p0", codigo)) + CInt(Valor("SELECT COUNT(*) FROM DETASIENTO WHERE CODASIENTO = @p0", codigo)))
         Assert.Equal(5, CInt(Valor("SELECT COUNT(*) FROM DETASIENTOELI D INNER JOIN ASIENTOSELI A ON A.CODASIENTOELI = D.CODASIENTOELI WHERE A.CODASIENTO = @p0 AND A.ELIMINADO = 1 AND A.USUELIMINADO = @p1 AND A.CODEMPRESA = @p2", codigo, E.Usuario, E.Codigo)))
         Assert.Equal("", C(f, "txtNumAsiento").Text)
+    End Sub
+
+    ''' <summary>The lines the grid itself holds (its own list, not the form's table), as "cuenta debe haber".</summary>
+    Private Shared Function Vista(ByVal f As ConAsientos) As String()
+        Dim g As DataGrid = CType(C(f, "dgAsiento"), DataGrid)
+        Dim lista As CurrencyManager = CType(GetType(DataGrid).GetProperty("ListManager", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(g, Nothing), CurrencyManager)
+        Return Enumerable.Range(0, lista.Count).Select(Function(i) String.Format("{0} {1} {2}", g(i, 1), g(i, 3), g(i, 4))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub TresAsientosEnUnaVentanaUnoEliminadoYLaNavegacionSigue()
+        Dim caja As Long = NuevaCuenta(E, "CAJA"), ventas As Long = NuevaCuenta(E, "VENTAS")
+        Dim f = Abrir(Of ConAsientos)("AsientosToolStripMenuItem", "ConAsientosEstado")
+        ' The picture that starts a new line keeps the designer's size with its placeholder image.
+        Assert.Equal(New Drawing.Size(25, 25), CType(C(f, "Nuevo1"), Control).Size)
+        For Each importe As String In {"100", "200", "300"}
+            Clic(f, "cmdNuevo")
+            Escribir(f, "txtFecha", "15/03/2024")
+            Linea(f, caja, importe, "")
+            Linea(f, ventas, "", importe)
+            Assert.Equal({caja & " " & importe & " 0", ventas & " 0 " & importe}, Vista(f))
+            Clic(f, "cmdGrabar")
+        Next
+        Assert.Equal({"1 100", "2 200", "3 300"}, Filas("SELECT A.NUMASIENTO, SUM(D.IMPORTED) FROM ASIENTOS A INNER JOIN DETASIENTO D ON D.CODASIENTO = A.CODASIENTO WHERE A.CODEMPRESA = @p0 GROUP BY A.NUMASIENTO ORDER BY A.NUMASIENTO", E.Codigo).
+                     Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0:0} {1:0}", r(0), r(1))))
+
+        Clic(f, "cmdPrimero")
+        Clic(f, "cmdSiguiente")
+        Clic(f, "cmdEliminar")
+        Assert.Equal("Registro eliminado correctamente", Aviso(f))
+        Clic(f, "cmdPrimero")
+        Assert.Equal({"1", caja & " 100 0", ventas & " 0 100"}, {C(f, "txtNumAsiento").Text}.Concat(Vista(f)))
+        Clic(f, "cmdSiguiente")
+        Assert.Equal({"3", caja & " 300 0", ventas & " 0 300"}, {C(f, "txtNumAsiento").Text}.Concat(Vista(f)))
     End Sub
 
     <Fact>
