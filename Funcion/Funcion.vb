@@ -99,8 +99,12 @@ Public Class Funcion
         Return CStr(t.Rows(0)("descripcion"))
     End Function
 
-    ''' <summary>Value of campo for the row found (usually its code), 0 when there is none.</summary>
+    ''' <summary>
+    ''' Value of campo for the row found (usually its code), 0 when there is none. An empty value
+    ''' names no row and is not asked for: '' against a numeric column is a conversion error.
+    ''' </summary>
     Public Shared Function Validar_Tabla(ByVal nombre_campo As String, ByVal nombre_tabla As String, ByVal campo_buscado As String, ByVal variable_ingresada As String, ByVal codigo_empresa As String) As Long
+        If Trim(variable_ingresada) = "" Then Return 0
         Dim r As Object = Escalar("SELECT " & nombre_campo & " FROM " & nombre_tabla & " WHERE " & campo_buscado & " = '" & variable_ingresada & "' AND CODEMPRESA = " & codigo_empresa)
         If Nulo(r) Then Return 0
         Return CLng(r)

@@ -50,13 +50,20 @@ Public Class CatalogosTests
 
     <Fact>
     Public Sub PlanDeCuentas()
-        Ejecutar("INSERT INTO PLANCUENTAS (CODPLANCUENTA, CODEMPRESA, NUMPLANCUENTA, DESPLANCUENTA, NIVELCUENTA, ASENTABLE) VALUES (@p0, @p1, 91, 'DISPONIBILIDADES', 1, 0)",
-                 Siguiente("CODPLANCUENTA", "PLANCUENTAS"), E.Codigo)
         Dim f = Abrir(Of PlanCuentas)("PlanDeCuentasToolStripMenuItem1", "ConPlan")
         Dim cuenta As Object = C(f, "TxtConta1")
+        ' A top-level account: it has no parent code to look up.
         Clic(f, "cmdNuevo")
         Escribir(f, "TxtConta1", "91")
-        Assert.Equal("La cuenta contable ya existe...", Avisos.Single())
+        Assert.Equal("1", C(f, "TextBox3").Text)
+        C(f, "TextBox2").Text = "DISPONIBILIDADES"
+        Clic(f, "cmdGrabar")
+        Assert.Equal("Registro guardado correctamente", Avisos.Single())
+        Assert.Equal(1L, CLng(Valor("SELECT NIVELCUENTA FROM PLANCUENTAS WHERE CODEMPRESA = @p0 AND NUMPLANCUENTA = 91", E.Codigo)))
+
+        Clic(f, "cmdNuevo")
+        Escribir(f, "TxtConta1", "91")
+        Assert.Equal("La cuenta contable ya existe...", Avisos.Last())
         Assert.Equal("0", cuenta.Cuenta)
 
         Escribir(f, "TxtConta1", "9101")
