@@ -373,10 +373,11 @@ Public Class Importador
 
 
         i = Len(TextBox1.Text.Trim)
-        ' This scans back to the last "\" and keeps the text before it. For example,
-        ' "C:\datos\CTA010.DBF" becomes "C:\datos", which serves as DBQ, the dBase folder.
+        ' This scans back to the last path separator ("\" on Windows, "/" here) and keeps the text
+        ' before it. For example, "C:\datos\CTA010.DBF" becomes "C:\datos", which serves as DBQ,
+        ' the dBase folder.
         Do While i >= 0
-            If TextBox1.Text.Substring(i - 1, 1) <> "\" Then
+            If TextBox1.Text.Substring(i - 1, 1) <> IO.Path.DirectorySeparatorChar Then
                 Carpeta = TextBox1.Text.Substring(0, i - 1)
             Else
                 Carpeta = TextBox1.Text.Substring(0, i - 1)

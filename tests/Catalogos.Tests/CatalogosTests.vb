@@ -1,3 +1,5 @@
+Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Contabilidad
 Imports Xunit
@@ -118,6 +120,40 @@ Public Class CatalogosTests
         Clic(f, "cmdEliminar")
         Assert.Equal("Registro Eliminado", Aviso(f))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM MODELO WHERE CODMODELO = @p0", codigo)))
+    End Sub
+
+    ''' <summary>
+    ''' Contabilidad › Importar Plan Como Modelo: a .gr file (each character of the text XOR 93, the
+    ''' numbers written as Write # writes them) is chosen in the open dialog, read (the program
+    ''' checks its temporary file through Scripting.FileSystemObject) and imported into a model.
+    ''' </summary>
+    <Fact>
+    Public Sub PlanImportadoComoModelo()
+        Dim modelo As Long = Siguiente("CODMODELO", "MODELO")
+        Ejecutar("INSERT INTO MODELO (CODMODELO, CODEMPRESA, CODUSUARIO, DESMODELO) VALUES (@p0, @p1, @p2, @p3)", modelo, E.Codigo, E.Usuario, "IMPORTADO " & modelo)
+        Dim texto As String = "PLAN DE PRUEBA" & vbCrLf & "#@PLANDECUENTAS#@" & vbCrLf & "1@k@ACTIVO@k@1@k@0@k@1@k@" & vbCrLf & "101@k@CAJA@k@1@k@1@k@2@k@" & vbCrLf
+        Dim archivo As String = Path.Combine(Path.GetTempPath(), "plan" & modelo & ".gr")
+        File.WriteAllText(archivo, String.Join(",", texto.Select(Function(c) (AscW(c) Xor 93).ToString())))
+        Dim f = Abrir(Of Importador)("ImportarPlanComoModeloToolStripMenuItem", "RangoLibroMayor")
+        Dim dialogo As FileDialog = CType(C(f, "OpenFileDialog1"), FileDialog)
+        Dim reloj As New Timer With {.Interval = 200}
+        AddHandler reloj.Tick, Sub()
+                                   Dim ventana As Form = CType(GetType(CommonDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialogo), Form)
+                                   If ventana Is Nothing OrElse Not ventana.Visible Then Exit Sub
+                                   CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialogo), ComboBox).Text = archivo
+                                   CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialogo), Button).PerformClick()
+                               End Sub
+        reloj.Start()
+        Clic(f, "CmdAbrir1")
+        reloj.Dispose()
+        File.Delete(archivo)
+        Assert.Equal("Se procesaron 3 Lineas", Aviso(f))
+
+        C(f, "comboModelo").SelectedValue = CDec(modelo)
+        Clic(f, "cmdImportar")
+        Assert.Equal("Se ha importado correctamente el Plan de Cuentas", Aviso(f))
+        Assert.Equal({"1 ACTIVO 1 0 1", "101 CAJA 1 1 2"}, Filas("SELECT NUMPLANCUENTAMOD, RTRIM(DESPLANCUENTAMOD), TIPOCUENTAMOD, ASENTABLEMOD, NIVELCUENTAMOD FROM PLANES WHERE CODMODELO = @p0 ORDER BY NUMPLANCUENTAMOD", modelo).
+                     Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v)))))
     End Sub
 
     <Fact>
