@@ -15,6 +15,9 @@ Partial Public Class ConAsientos
 
 #Region "Formulario"
     Private Sub ConAsientos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        For Each caja As Control In New Control() {txtCodAsiento, txtNumAsiento, txtFecha, txtCentroCosto, lblDesCentro, txtMoneda, txtCotizacion1, txtCotizacion2, TextBox1, TextBox2, TextBox3}
+            AddHandler caja.DataBindings.CollectionChanged, AddressOf EnlaceAgregado
+        Next
         AsignarEventos(Me)
         Configuraciones()
         MakeTable()
@@ -25,6 +28,16 @@ Partial Public Class ConAsientos
         HabilitarBotones()
         Ultimo()
         Me.cmdNuevo.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' The header boxes are bound only to be filled (AsignarDataBinds): their edits never go back
+    ''' to the data. Under Mono a binding, even once cleared, writes its box back when the box is
+    ''' left, and a text the column can't take (the number emptied after a delete) then keeps the
+    ''' focus in the box, so no button works. Each binding is made never to write back.
+    ''' </summary>
+    Private Sub EnlaceAgregado(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
+        If e.Action = System.ComponentModel.CollectionChangeAction.Add Then CType(e.Element, Binding).DataSourceUpdateMode = DataSourceUpdateMode.Never
     End Sub
 
     ''' <summary>

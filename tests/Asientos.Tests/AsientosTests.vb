@@ -95,6 +95,8 @@ Public Class AsientosTests
         Clic(f, "cmdSiguiente")
         Clic(f, "cmdEliminar")
         Assert.Equal("Registro eliminado correctamente", Aviso(f))
+        ' A click on a button first takes the focus from the emptied number box the delete left it in.
+        Assert.True(CType(C(f, "cmdPrimero"), Control).Focus())
         Clic(f, "cmdPrimero")
         Assert.Equal({"1", caja & " 100 0", ventas & " 0 100"}, {C(f, "txtNumAsiento").Text}.Concat(Vista(f)))
         Clic(f, "cmdSiguiente")
