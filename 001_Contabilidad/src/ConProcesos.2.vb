@@ -62,7 +62,7 @@ Partial Public Class ConProcesos
     ''' <summary>
     ''' The first wizard starts at option 1, with Back disabled and both grids hidden.
     ''' </summary>
-    Private Sub TabPage1_HandleCreated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TabPage1_HandleCreated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabPage1.HandleCreated
         RadioButton1.Checked = True
         cmdAnterior.Enabled = False
         DataGrid1.Visible = False
@@ -290,6 +290,7 @@ Partial Public Class ConProcesos
         RadioOption1.Checked = True
         ' The configuration is read last, after the grids and the combo are set up.
         LimpiarParametros()
+        MostrarParametros()
         cargarModelo()
         Configuraciones()
 
@@ -650,7 +651,7 @@ Partial Public Class ConProcesos
         RadioOption3.Checked = False
 
     End Sub
-    Private Sub RadioOption2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioOption2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioOption2.CheckedChanged
         If RadioOption4.Checked = False Then
             cmdReestablecer.Enabled = True
         End If
@@ -664,7 +665,7 @@ Partial Public Class ConProcesos
         End If
     End Sub
 
-    Private Sub RadioOption3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioOption3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioOption3.CheckedChanged
         ' The company's own chart can be chosen only if the company already has one. Otherwise the
         ' choice moves to the model plan.
         If sentProcesos.ExistePlan(EmpCodigo) = True Then
@@ -714,7 +715,7 @@ Partial Public Class ConProcesos
         ' Handled is set only for a null character; other keys reach the control.
         If Keyascii = 0 Then e.Handled = True
     End Sub
-    Private Sub RadioOption1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioOption1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioOption1.CheckedChanged
         RadioOption1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
     End Sub
 

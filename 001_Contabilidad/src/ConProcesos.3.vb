@@ -71,7 +71,7 @@ Partial Public Class ConProcesos
     ''' Underlining marks the chosen print-order option. Options 5 and 6 switch AutoCheck back on
     ''' only while neither of them is checked, so an existing choice between them is kept.
     ''' </summary>
-    Private Sub RadioOption4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioOption4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioOption4.CheckedChanged
         cmdReestablecer.Enabled = False
         RadioOption4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         ' Not binds tighter than And here, so this means "neither 5 nor 6 is checked".
@@ -86,15 +86,15 @@ Partial Public Class ConProcesos
     ''' Only the font changes here. Options 5 and 6 check RadioOption7 themselves and do nothing
     ''' while it is checked.
     ''' </summary>
-    Private Sub RadioOption7_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioOption7_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioOption7.CheckedChanged
         RadioOption7.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
     End Sub
 
-    Private Sub RadioOption1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioOption1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioOption1.Click
 
     End Sub
 
-    Private Sub RadioOption5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioOption5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioOption5.Click
         ' Ignored while RadioOption7 is checked, so that option overrides the by-level choice.
         If RadioOption5.Checked = True And RadioOption7.Checked = False Then
             RadioOption5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -116,7 +116,7 @@ Partial Public Class ConProcesos
     ''' <summary>
     ''' Ignored while RadioOption7 is checked.
     ''' </summary>
-    Private Sub RadioOption6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioOption6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioOption6.Click
         If RadioOption6.Checked = True And RadioOption7.Checked = False Then
             RadioOption5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
             RadioOption6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -140,7 +140,7 @@ Partial Public Class ConProcesos
     ''' moves to the next box. Only a confirmed lookup stores the code in the box's temp_ field and
     ''' shows its number.
     ''' </summary>
-    Private Sub TxtConta2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta2.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         ' This branch does not set e.Handled, so the '*' key is still passed on to the control
         ' after the dialog closes.
@@ -180,7 +180,7 @@ Partial Public Class ConProcesos
     End Sub
 
 
-    Private Sub TxtConta3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta3.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             Dim frm As New BuscarCuenta
@@ -210,7 +210,7 @@ Partial Public Class ConProcesos
     End Sub
 
 
-    Private Sub TxtConta4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta4.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             Dim frm As New BuscarCuenta
@@ -240,7 +240,7 @@ Partial Public Class ConProcesos
     End Sub
 
 
-    Private Sub TxtConta5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta5.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             Dim frm As New BuscarCuenta
@@ -270,7 +270,7 @@ Partial Public Class ConProcesos
     End Sub
 
 
-    Private Sub TxtConta6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta6.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             Dim frm As New BuscarCuenta
@@ -300,7 +300,7 @@ Partial Public Class ConProcesos
     End Sub
 
 
-    Private Sub TxtConta7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta7.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             Dim frm As New BuscarCuenta
@@ -330,7 +330,7 @@ Partial Public Class ConProcesos
     End Sub
 
 
-    Private Sub TxtConta8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta8.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             Dim frm As New BuscarCuenta
@@ -360,7 +360,7 @@ Partial Public Class ConProcesos
     End Sub
 
 
-    Private Sub TxtConta9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta9.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             Dim frm As New BuscarCuenta
@@ -390,7 +390,7 @@ Partial Public Class ConProcesos
     End Sub
 
 
-    Private Sub TxtConta10_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta10_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta10.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             Dim frm As New BuscarCuenta
@@ -420,7 +420,7 @@ Partial Public Class ConProcesos
     End Sub
 
 
-    Private Sub TxtConta11_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta11_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta11.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             Dim frm As New BuscarCuenta
@@ -450,7 +450,7 @@ Partial Public Class ConProcesos
     End Sub
 
 
-    Private Sub TxtConta12_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta12_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta12.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             Dim frm As New BuscarCuenta
@@ -480,7 +480,7 @@ Partial Public Class ConProcesos
     End Sub
 
 
-    Private Sub TxtConta13_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtConta13_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta13.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 42 Then
             Dim frm As New BuscarCuenta
@@ -514,7 +514,7 @@ Partial Public Class ConProcesos
     ''' <summary>
     ''' Enter moves through TextBox1 to TextBox9, then on to TextBox10.
     ''' </summary>
-    Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 13 Then
             TextBox2.Focus()
@@ -524,7 +524,7 @@ Partial Public Class ConProcesos
             e.Handled = True
         End If
     End Sub
-    Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 13 Then
             TextBox3.Focus()
@@ -534,7 +534,7 @@ Partial Public Class ConProcesos
             e.Handled = True
         End If
     End Sub
-    Private Sub TextBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 13 Then
             TextBox4.Focus()
@@ -573,7 +573,7 @@ Partial Public Class ConProcesos
             e.Handled = True
         End If
     End Sub
-    Private Sub TextBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox4.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 13 Then
             TextBox5.Focus()
@@ -583,7 +583,7 @@ Partial Public Class ConProcesos
             e.Handled = True
         End If
     End Sub
-    Private Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 13 Then
             TextBox6.Focus()
@@ -593,7 +593,7 @@ Partial Public Class ConProcesos
             e.Handled = True
         End If
     End Sub
-    Private Sub TextBox6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox6.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 13 Then
             TextBox7.Focus()
@@ -603,7 +603,7 @@ Partial Public Class ConProcesos
             e.Handled = True
         End If
     End Sub
-    Private Sub TextBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox7.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 13 Then
             TextBox8.Focus()
@@ -613,7 +613,7 @@ Partial Public Class ConProcesos
             e.Handled = True
         End If
     End Sub
-    Private Sub TextBox8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox8.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 13 Then
             TextBox9.Focus()
@@ -628,7 +628,7 @@ Partial Public Class ConProcesos
     ''' Only digits, '/', Backspace, Enter and '*' are accepted. Any other key sets KeyAscii to 0
     ''' and is swallowed further down.
     ''' </summary>
-    Private Sub TextBox9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox9.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         ' Keys.Back and Keys.Return have the codes 8 and 13, so Chr gives the backspace and
         ' carriage-return characters that KeyPress reports.
@@ -656,7 +656,7 @@ Partial Public Class ConProcesos
     ''' '*' fills in the value that Maximo returns for CODASIENTO in ASIENTOS. No other key is
     ''' filtered here.
     ''' </summary>
-    Private Sub TextBox13_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox13_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox13.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         If KeyAscii = 13 Then
             TextBox14.Focus()
@@ -672,7 +672,7 @@ Partial Public Class ConProcesos
     ''' <summary>
     ''' Entry numbers accept only digits, Backspace and Enter; '*' is rejected here.
     ''' </summary>
-    Private Sub TextBox14_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox14_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox14.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         Dim num As Object = "0123456789" & Chr(Keys.Back) & Chr(Keys.Return)
         If InStr(num, Chr(KeyAscii)) = 0 Then
@@ -690,7 +690,7 @@ Partial Public Class ConProcesos
     ''' <summary>
     ''' Same filter as TextBox14. Enter moves to cmdAplicar, which ends the chain.
     ''' </summary>
-    Private Sub TextBox15_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox15_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox15.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         Dim num As Object = "0123456789" & Chr(Keys.Back) & Chr(Keys.Return)
         If InStr(num, Chr(KeyAscii)) = 0 Then
@@ -710,7 +710,7 @@ Partial Public Class ConProcesos
     ''' An enabled cmdAplicar is taken to mean there are changes not yet applied, so the prompt
     ''' appears only then. The form closes in every case, whatever the answer.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAceptar.Click
 
         If cmdAplicar.Enabled = True Then
             Dim frm As New frmMensaje

@@ -1,3 +1,5 @@
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports Contabilidad
 Imports Xunit
 
@@ -46,12 +48,33 @@ Public Class ProcesosTests
         Assert.Equal({1, 2, 3}, numeros())
     End Sub
 
+    ''' <summary>
+    ''' The result account set in Contabilidad › Procesos › Parametros de Contabilidad: '*' in its box
+    ''' opens the account lookup, where the account is found by its name, and Aceptar saves it after
+    ''' the question.
+    ''' </summary>
+    Private Sub CuentaDeResultado(ByVal nombre As String)
+        Dim f = Abrir(Of ConProcesos)("ParametrosDeContabilidadToolStripMenuItem", "ConProcesos")
+        Dim reloj As New Timer With {.Interval = 200}
+        AddHandler reloj.Tick, Sub()
+                                   For Each b As Form In Application.OpenForms.OfType(Of BuscarCuenta)().ToList()
+                                       CType(C(b, "txtBuscar"), TextBox).Text = nombre
+                                       b.Close()
+                                   Next
+                               End Sub
+        reloj.Start()
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C(f, "TxtConta6"), {New KeyPressEventArgs("*"c)})
+        reloj.Dispose()
+        Clic(f, "cmdAceptar")
+        Assert.Equal("No desea guardar sus cambios?", Avisos.Last())
+    End Sub
+
     <Fact>
     Public Sub CierreReaperturaYEliminacionDelCierre()
         Ejecutar("INSERT INTO ORDENPLANDECUENTAS (CODEMPRESA, ACTIVO, PASIVO, PATRIMONIO, INGRESOS, EGRESOS, RESULTADO) VALUES (@p0, 1, 2, 3, 4, 5, 6)", E.Codigo)
         Dim caja As Long = Cuenta("10101", "CAJA"), proveedores As Long = Cuenta("20101", "PROVEEDORES"), capital As Long = Cuenta("30101", "CAPITAL")
         Dim resultado As Long = Cuenta("30201", "RESULTADO DEL EJERCICIO"), ventas As Long = Cuenta("40101", "VENTAS")
-        Ejecutar("UPDATE CONPARAMETRO SET CUENTARESULTADO = @p0 WHERE CODEMPRESA = @p1", resultado, E.Codigo)
+        CuentaDeResultado("RESULTADO")
         Clic(Asentar("15/03/2024", "10101", "1.000", "", "30101", "", "1.000"), "cmdGrabar")
         Clic(Asentar("15/03/2024", "10101", "500", "", "20101", "", "300", "40101", "", "200"), "cmdGrabar")
 
