@@ -15,6 +15,9 @@ Partial Public Class ConAsientos
 
 #Region "Formulario"
     Private Sub ConAsientos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        For Each caja As Control In New Control() {txtCodAsiento, txtNumAsiento, txtFecha, txtCentroCosto, lblDesCentro, txtMoneda, txtCotizacion1, txtCotizacion2, TextBox1, TextBox2, TextBox3}
+            AddHandler caja.DataBindings.CollectionChanged, AddressOf EnlaceAgregado
+        Next
         AsignarEventos(Me)
         Configuraciones()
         MakeTable()
@@ -25,6 +28,16 @@ Partial Public Class ConAsientos
         HabilitarBotones()
         Ultimo()
         Me.cmdNuevo.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' The header boxes are bound only to be filled (AsignarDataBinds): their edits never go back
+    ''' to the data. Under Mono a binding, even once cleared, writes its box back when the box is
+    ''' left, and a text the column can't take (the number emptied after a delete) then keeps the
+    ''' focus in the box, so no button works. Each binding is made never to write back.
+    ''' </summary>
+    Private Sub EnlaceAgregado(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
+        If e.Action = System.ComponentModel.CollectionChangeAction.Add Then CType(e.Element, Binding).DataSourceUpdateMode = DataSourceUpdateMode.Never
     End Sub
 
     ''' <summary>
@@ -254,18 +267,23 @@ Partial Public Class ConAsientos
 
 #Region "Detalle"
     ''' <summary>
-    ''' A new detAsiento in myDataSet; any lines held before are dropped.
+    ''' detAsiento emptied and put in myDataSet; any lines held before are dropped. It stays the
+    ''' one table of the form (its columns made the first time): the grid, bound to it entry after
+    ''' entry, follows it under Mono too, where it does not follow a new table.
     ''' </summary>
     Private Sub MakeTable()
-        detAsiento = New DataTable("detAsiento")
-        detAsiento.Columns.Add("Lin", GetType(System.Int64))
-        detAsiento.Columns.Add("Cuenta", GetType(System.String))
-        detAsiento.Columns.Add("Descripcion", GetType(System.String))
-        detAsiento.Columns.Add("Debe", GetType(System.String))
-        detAsiento.Columns.Add("Haber", GetType(System.String))
-        detAsiento.Columns.Add("Comentario", GetType(System.String))
-        detAsiento.Columns.Add("CodCuenta", GetType(System.Int64))
-        If myDataSet.Tables.Contains("detAsiento") Then myDataSet.Tables.Remove("detAsiento")
+        If detAsiento.Columns.Count = 0 Then
+            detAsiento.Columns.Add("Lin", GetType(System.Int64))
+            detAsiento.Columns.Add("Cuenta", GetType(System.String))
+            detAsiento.Columns.Add("Descripcion", GetType(System.String))
+            detAsiento.Columns.Add("Debe", GetType(System.String))
+            detAsiento.Columns.Add("Haber", GetType(System.String))
+            detAsiento.Columns.Add("Comentario", GetType(System.String))
+            detAsiento.Columns.Add("CodCuenta", GetType(System.Int64))
+        End If
+        detAsiento.Clear()
+        ' CargarDetalle and Eliminar give the form a new DataSet.
+        If detAsiento.DataSet IsNot Nothing Then detAsiento.DataSet.Tables.Remove(detAsiento)
         myDataSet.Tables.Add(detAsiento)
         TablesAlreadyAdded = True
         Diferencia = 0
