@@ -101,7 +101,7 @@ Partial Public Class Generar
                         CanAsientos = CanAsientos + 1
 
                         ''controla fecha
-                        sql = "SELECT CV.CODCONVENTAS FROM CONVENTAS CV  WHERE CV.CODASIENTO IS NULL AND CV.ACCION = 0 and CV.CODEMPRESA = " & EmpCodigo & " "
+                        sql = "SELECT CV.CODCONVENTAS FROM CONVENTAS CV  WHERE CV.ACCION <> 2 AND CV.ACCION <> 1 AND CV.CODIVA IS NOT NULL AND CV.CODASIENTO IS NULL AND CV.CUENTAD IS NOT NULL and CV.CODEMPRESA = " & EmpCodigo & " "
                         If agruparCC = True Then
                             sql = sql & " AND CV.CODCENTRO = " & centro & " "
                         End If

@@ -112,10 +112,10 @@ Partial Public Class Generar
                         Cuentad = dr2("CUENTAD")
                         CanAsientos += 1
 
-                        ' Picks the individual records of the new group that have CODIVA NULL and
-                        ' ACCION = 0. Each one is linked to this entry through MakeDataSet3, and
-                        ' UpdateVentas later stamps it.
-                        Sql = "SELECT CV.CODCONVENTAS FROM CONVENTAS CV  WHERE CV.CODIVA IS NULL AND CV.CODASIENTO IS NULL AND CV.ACCION = 0 and CV.CODEMPRESA = " & EmpCodigo & " "
+                        ' Picks the individual records of the new group, with the filters of the
+                        ' reader above, so only sales whose amounts are in this entry are linked to
+                        ' it through MakeDataSet3 and stamped by UpdateVentas.
+                        Sql = "SELECT CV.CODCONVENTAS FROM CONVENTAS CV  WHERE CV.ACCION <> 2 AND CV.ACCION <> 1 AND CV.CODIVA IS NULL AND CV.CODASIENTO IS NULL AND CV.CUENTAD IS NOT NULL and CV.CODEMPRESA = " & EmpCodigo & " "
 
                         If agruparCC Then
                             Sql = Sql & " AND CV.CODCENTRO = " & codcentro2 & " "
