@@ -501,9 +501,9 @@ Partial Public Class Generar
     End Function
 
     ''' <summary>
-    ''' Sets CODASIENTO to asiento on the sales records linked to entry number actual. With Quien =
-    ''' 0, each linked record is updated by its own key. With Quien = 1, every record already
-    ''' carrying CodAsiento is updated.
+    ''' Sets CODASIENTO to asiento on the sales records linked to entry number actual; "NULL"
+    ''' clears the link. With Quien = 0, each linked record is updated by its own key. With Quien =
+    ''' 1, every record already carrying CodAsiento is updated.
     ''' </summary>
     Public Sub UpdateVentas(ByVal actual As Long, ByVal asiento As String, CodAsiento As Long, Optional ByVal Quien As Integer = 0)
 
@@ -528,7 +528,7 @@ Partial Public Class Generar
                     Sql = "UPDATE CONVENTAS SET CODASIENTO = @Asiento WHERE CODASIENTO = " & CodAsiento & ""
                 End If
                 cmd = New SqlCommand(Sql, cnn2)
-                cmd.Parameters.AddWithValue("@Asiento", If(asiento, ""))
+                cmd.Parameters.AddWithValue("@Asiento", If(asiento = "NULL", DBNull.Value, CObj(If(asiento, ""))))
                 cmd.ExecuteNonQuery()
 
             End If
