@@ -32,6 +32,10 @@ namespace SqlServerStandIn
         public byte State { get; }
         public SqlServerException(int number, string message, byte @class = 16, byte state = 1) : base(message)
         { Number = number; Class = @class; State = state; }
+        /// <summary>For an error raised while a SELECT ran (a conversion, a division by zero): the columns
+        /// of its result, which SQL Server describes before the error, so a client's reader opens and
+        /// its first Read raises the error.</summary>
+        public IReadOnlyList<ResultColumn> Columns { get; set; }
     }
 
     public interface ISqlEngine

@@ -351,7 +351,20 @@ namespace SqlServerStandIn
                         var b = new Bound();
                         var names = new List<string>();
                         string sql = NewTranslator(b).Select(s, names);
-                        var rs = Query(sql, b, names);
+                        ResultSet rs;
+                        try { rs = Query(sql, b, names); }
+                        catch (SqlServerException e) when (e.Number is 8114 or 245 or 241 or 8134 or 8115 or 512)
+                        {
+                            var shape = new Bound();
+                            var shapeNames = new List<string>();
+                            string shapeSql = NewTranslator(shape).Select(s, shapeNames);
+                            e.Columns = Pg(shapeSql, shape, cmd =>
+                            {
+                                using var r = cmd.ExecuteReader(System.Data.CommandBehavior.SchemaOnly);
+                                return Results.Describe(r, new List<object[]>(), shapeNames).Columns;
+                            });
+                            throw;
+                        }
                         rowCount = rs.Rows.Count;
                         yield return rs;
                         break;

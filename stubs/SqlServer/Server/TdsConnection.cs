@@ -232,6 +232,7 @@ namespace SqlServerStandIn
             {
                 try { if (held != null) Write(held, doneToken); }
                 catch (Exception e2) { Log(e2.ToString()); }
+                if (e is SqlServerException { Columns: not null } run) w.ColMetadata(run.Columns);
                 Fail(e, procName);
                 final = TdsWriter.DoneError;
             }
