@@ -91,9 +91,11 @@ Public Class Funcion
     ''' SELECT RTRIM(campo) AS descripcion FROM tabla WHERE col = 'valor' AND CODEMPRESA = emp.
     ''' Callers pass SQL pieces in every argument, so all are concatenated; the value is read by
     ''' its alias, as a field "''), SUM(IMPORTED" puts a column before it. "0" when there is no
-    ''' row or the value is NULL.
+    ''' row or the value is NULL, and for an empty value (a code not loaded yet), which finds no
+    ''' row and would not convert in a numeric column.
     ''' </summary>
     Public Shared Function Descripcion_Tabla(ByVal nombre_campo As String, ByVal nombre_tabla As String, ByVal campo_buscado As String, ByVal variable_ingresada As String, ByVal codigo_empresa As String) As String
+        If variable_ingresada = "" Then Return "0"
         Dim t As DataTable = Tabla("SELECT RTRIM(" & nombre_campo & ") AS descripcion FROM " & nombre_tabla & " WHERE " & campo_buscado & " = '" & variable_ingresada & "' AND CODEMPRESA = " & codigo_empresa).Tables(0)
         If t.Rows.Count = 0 OrElse Nulo(t.Rows(0)("descripcion")) Then Return "0"
         Return CStr(t.Rows(0)("descripcion"))
