@@ -2,7 +2,8 @@
 ''' Breakdown of one voucher's amount by VAT rate. The caller hands the breakdown table in mIva
 ''' (columns of Funcion.MakeTableMIVA: Codigo, NumIVA, Descripcion, Importe, Impuesto; Nothing or a
 ''' table without columns on the first opening) and, optionally, the number of decimals in Tag. With OK, ImporteTotal holds
-''' the summed Importe and Impuesto and the edited table.
+''' the summed Importe and Impuesto and the edited table; the dialog edits a copy, so on Cancel the
+''' caller's table stays as it was.
 ''' </summary>
 Public Class frmmagicIVA
     Inherits System.Windows.Forms.Form
@@ -40,12 +41,24 @@ Public Class frmmagicIVA
     End Property
 
     Private Sub frmmagicIVA_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If mIva Is Nothing OrElse mIva.Columns.Count = 0 Then mIva = Global.Funcion.Funcion.MakeTableMIVA(New DataTable)
+        If mIva Is Nothing OrElse mIva.Columns.Count = 0 Then mIva = Global.Funcion.Funcion.MakeTableMIVA(New DataTable) Else mIva = mIva.Copy()
+        ' Lines are typed into a blank row kept at the end, not into the grid's row for new
+        ' records, whose adding Mono's grid loses from the second line on.
+        dgIVA.AllowUserToAddRows = False
+        mIva.Rows.Add(mIva.NewRow())
         dgIVA.DataSource = mIva
+    End Sub
+
+    Private Sub dgIVA_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgIVA.CellValueChanged
+        If e.RowIndex >= 0 AndAlso e.RowIndex = dgIVA.Rows.Count - 1 Then mIva.Rows.Add(mIva.NewRow())
     End Sub
 
     Private Sub cmdAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAceptar.Click
         dgIVA.EndEdit()
+        ' A line without a VAT code, as the blank row at the end, is no VAT line.
+        For Each fila As DataRow In mIva.Select("Codigo IS NULL")
+            fila.Delete()
+        Next
         Dim importe, impuesto As Decimal
         For Each fila As DataRow In mIva.Rows
             If fila.RowState = DataRowState.Deleted Then Continue For
