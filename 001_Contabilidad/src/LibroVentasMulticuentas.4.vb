@@ -77,6 +77,10 @@ Partial Public Class LibroVentasMulticuentas
             'Una ves cargados los valores procederemos a cargarlos en el datagrid
             'asiendo un nuevo procedimiento si existen serealizara la consulta
             DsMover = LibroVentasMC.DsRecorrerDescripcionMCV(TextBox1.Text, EmpCodigo)
+            ' Its values are only shown. Mono leaves a cleared binding's Validating handler on the
+            ' control, which would write the control's text back and, failing on a number, keep the
+            ' focus there; read-only columns are not written back.
+            For Each columna As DataColumn In DsMover.Tables(0).Columns : columna.ReadOnly = True : Next
 
             'cargar la ultima fila, para mostrarlas
 

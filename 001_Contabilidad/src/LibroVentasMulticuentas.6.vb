@@ -45,6 +45,10 @@ Partial Public Class LibroVentasMulticuentas
         ' CLng throws if TextBox1 is empty or not numeric, so a sale number must be in TextBox1
         ' before this is called.
         DsMover = LibroVentasMC.DsRecorrerDescripcionMCV(CLng(TextBox1.Text), EmpCodigo)
+        ' Its values are only shown. Mono leaves a cleared binding's Validating handler on the
+        ' control, which would write the control's text back and, failing on a number, keep the
+        ' focus there; read-only columns are not written back.
+        For Each columna As DataColumn In DsMover.Tables(0).Columns : columna.ReadOnly = True : Next
         ' ANULADO and TOTALCOMPROBANTE are bound first and on their own, because the test below
         ' reads their texts to choose which fields to bind.
         TextBox22.DataBindings.Add(New System.Windows.Forms.Binding("Text", DsMover, "Table.ANULADO"))
