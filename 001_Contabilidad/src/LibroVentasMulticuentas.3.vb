@@ -351,8 +351,8 @@ Partial Public Class LibroVentasMulticuentas
 
         txtGenerar.Visible = False
 
-        TxtConta1.Visible = False
-        TxtConta2.Visible = False
+        TxtConta1.Visible = LibroMultiIva
+        TxtConta2.Visible = LibroMultiIva
 
 
         TextBox23.Visible = False
@@ -480,7 +480,7 @@ Partial Public Class LibroVentasMulticuentas
             FechaL = sentFuncion.Periodo_Fecha_Fin(EmpCodigo)
 
 
-            ds = LibroVentasMC.DsRecorrerCodigoMC(EmpCodigo, FechaI, FechaL)
+            ds = If(LibroMultiIva, LibroVentasMC.DsRecorrerCodigoMIVA(EmpCodigo, FechaI, FechaL), LibroVentasMC.DsRecorrerCodigoMC(EmpCodigo, FechaI, FechaL))
 
             AsignarDataBinds(ds)
             ' The flag is cleared only after a successful load and bind. If either step throws,

@@ -86,14 +86,15 @@ Partial Public Class LibroVentasMulticuentas
                     Exit Sub
                 End If
             End If
-            If Label22.Text <> 0 Or Label23.Text <> 0 Or Label29.Text <> 0 Or Label30.Text <> 0 Then
+            If Not LibroMultiIva AndAlso (Label22.Text <> 0 Or Label23.Text <> 0 Or Label29.Text <> 0 Or Label30.Text <> 0) Then
                 Mensaje("Debe ingresar las cuentas...verifique!!")
                 Panel1.Visible = True
                 TxtConta2.Focus()
             End If
             ' Saving goes ahead only when all four difference labels read zero. Any nonzero value
-            ' reopens the account panel instead.
-            If Label22.Text <> 0 Or Label23.Text <> 0 Or Label29.Text <> 0 Or Label30.Text <> 0 Then
+            ' reopens the account panel instead. A Multi IVA sale has its own two accounts and no
+            ' panel lines to balance.
+            If Not LibroMultiIva AndAlso (Label22.Text <> 0 Or Label23.Text <> 0 Or Label29.Text <> 0 Or Label30.Text <> 0) Then
 
                 Mensaje("Existen diferencias a completar en las cuentas...verifique")
                 Panel1.Visible = True

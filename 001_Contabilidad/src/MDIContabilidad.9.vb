@@ -151,6 +151,7 @@ Partial Public Class MDIContabilidad
     ''' </summary>
     Private Sub MenuLibroMultiIVA_Click(sender As Object, e As EventArgs) Handles MenuLibroMultiIVA.Click
         Dim LibroVentaMIVA As New LibroVentasMulticuentas
+        LibroVentaMIVA.LibroMultiIva = True
         Me.IsMdiContainer = True
         LibroVentaMIVA.MdiParent = Me
         ModuloCodigo = "LibroVentaMIVA"

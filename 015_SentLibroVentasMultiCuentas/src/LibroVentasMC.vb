@@ -931,22 +931,22 @@ Public Class LibroVentasMC
                 sw1 = Len(numComprobante) > 0
                 If sw1 = True Then
                     sql = ""
-                    sql = "INSERT INTO CONVENTAS(CODCONVENTAS, NUMVENTA, CODUSUARIO, CODEMPRESA, CODCOMPROBANTE, CODSUCURSAL, CODMONEDA, CODCLIENTE, 
+                    sql = "INSERT INTO CONVENTAS(CODCONVENTAS, NUMVENTA, CODUSUARIO, CODEMPRESA, CODCOMPROBANTE, CODSUCURSAL, CODMONEDA, CODCLIENTE, CUENTAH, CUENTAD, 
   NUMCOMPROBANTE, FECCOMPROBANTE, TIPOIVA, IMPORTEEXENTA, IMPORTERETENCION, IMPORTEGRABADA, 
 IMPORTEIVA, COTIZACION1, COTIZACION2, FECGRA, IMPORTEBASEIMPO, CODCENTRO, DESDETICKET, HASTATICKET, ANULADO, ACCION, EXPORTACION, TIPODOCUMENTO, MODALIDADPAGO,TIPOTRANSACCION,LOCALES,NROTIMBRADO,CANTCUOTAS, NUMCOMPROBANTEASOC, NROTIMBRADOASOC, IMPUTAIVA, IMPUTAIRE, IMPUTAIRP_RSP, NOIMPUTA) 
 VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codEmpresa & "', @CodComprobante, @CodSucursal, 
-@CodMoneda, @CodCliente,   @NumComprobante, 
+@CodMoneda, @CodCliente, @CuentaH, @CuentaD,   @NumComprobante, 
 @FecComprobante, @TipoIva, @ImporteExenta, @ImporteRetencion, @ImporteGrabada, 
 @ImporteIva, @Cotizacion1, @Cotizacion2, GETDATE(), @ImporteBaseImpo, '" & codCentro & "', 
 @DesdeTicket, @HastaTicket, '" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & "," & LOCAL & ", " & NROTIMBRADO & ", " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc," & imputaiva & "," & imputaire & "," & imputairp_rsp & "," & noimputa & " )" & vbCrLf
                 Else
 
                     sql = ""
-                    sql = "INSERT INTO CONVENTAS(CODCONVENTAS, NUMVENTA, CODUSUARIO, CODEMPRESA, CODCOMPROBANTE, CODSUCURSAL, CODMONEDA, CODCLIENTE, 
+                    sql = "INSERT INTO CONVENTAS(CODCONVENTAS, NUMVENTA, CODUSUARIO, CODEMPRESA, CODCOMPROBANTE, CODSUCURSAL, CODMONEDA, CODCLIENTE, CUENTAH, CUENTAD, 
  NUMCOMPROBANTE, FECCOMPROBANTE, TIPOIVA, IMPORTEEXENTA, IMPORTERETENCION, IMPORTEGRABADA, 
 IMPORTEIVA, COTIZACION1, COTIZACION2, FECGRA, IMPORTEBASEIMPO, CODCENTRO, DESDETICKET, HASTATICKET, ANULADO, ACCION, EXPORTACION, TIPODOCUMENTO, MODALIDADPAGO,TIPOTRANSACCION,LOCALES,NROTIMBRADO,CANTCUOTAS, NUMCOMPROBANTEASOC, NROTIMBRADOASOC, IMPUTAIVA, IMPUTAIRE, IMPUTAIRP_RSP, NOIMPUTA) 
 VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codEmpresa & "', @CodComprobante, @CodSucursal, 
-@CodMoneda, @CodCliente , null, 
+@CodMoneda, @CodCliente , @CuentaH, @CuentaD, null, 
 @FecComprobante, @TipoIva, @ImporteExenta, @ImporteRetencion, @ImporteGrabada, 
 @ImporteIva, @Cotizacion1, @Cotizacion2, GETDATE(), @ImporteBaseImpo, '" & codCentro & "', @DesdeTicket, @HastaTicket, 
 '" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & " ," & LOCAL & ", " & NROTIMBRADO & ", " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc," & imputaiva & "," & imputaire & "," & imputairp_rsp & "," & noimputa & " )" & vbCrLf
@@ -969,6 +969,8 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
             AgregarTexto(cmd, "@CodSucursal", codSucursal)
             AgregarTexto(cmd, "@CodMoneda", codMoneda)
             AgregarTexto(cmd, "@CodCliente", codCliente)
+            AgregarCuenta(cmd, "@CuentaH", cuentaH)
+            AgregarCuenta(cmd, "@CuentaD", cuentaD)
             AgregarTexto(cmd, "@NumComprobante", numComprobante)
             AgregarTexto(cmd, "@FecComprobante", fecComprobante)
             AgregarTexto(cmd, "@TipoIva", tipoIva)
@@ -1046,6 +1048,7 @@ CODMONEDA = " & codMoneda & ",
 CODSUCURSAL = " & codSucursal & ", 
 CODUSUARIO = " & codUsuario & ", 
 CODCLIENTE = " & codCliente & ",  
+CUENTAH = @CuentaH, CUENTAD = @CuentaD, 
 CODCOMPROBANTE = " & codComprobante & ", 
 CODCENTRO = " & codCentro & ", 
 NUMCOMPROBANTE = @NumComprobante, 
@@ -1106,6 +1109,8 @@ NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "
             End If
 
             cmd.CommandText = sql
+            AgregarCuenta(cmd, "@CuentaH", cuentaH)
+            AgregarCuenta(cmd, "@CuentaD", cuentaD)
             AgregarTexto(cmd, "@NumComprobante", numComprobante)
             AgregarTexto(cmd, "@DesdeTicket", DesdeTicket)
             AgregarTexto(cmd, "@HastaTicket", HastaTicket)
@@ -1205,6 +1210,13 @@ NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "
     End Function 'Nuevo de mc
     Private Shared Sub AgregarTexto(ByVal comando As SqlClient.SqlCommand, ByVal nombre As String, ByVal valor As String)
         comando.Parameters.AddWithValue(nombre, If(valor, ""))
+    End Sub
+    ''' <summary>
+    ''' A sale's own debit or credit account: NULL when the form holds none (0 or empty), as a
+    ''' multi-account sale keeps them, for its lines carry the accounts.
+    ''' </summary>
+    Private Shared Sub AgregarCuenta(ByVal comando As SqlClient.SqlCommand, ByVal nombre As String, ByVal valor As String)
+        comando.Parameters.AddWithValue(nombre, If(Val(valor) = 0, DBNull.Value, CObj(valor)))
     End Sub
     ''' <summary>
     ''' The VAT lines (MagicIVA) of one sale of the company, with their rate, coefficient and
