@@ -85,6 +85,29 @@ Public MustInherit Class PruebaFormulario
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Opens a sales book's generation form, gives it the date range, the entry date 31/03/2024 and
+    ''' a comment, and clicks Generar (answering Yes); returns its notice.
+    ''' </summary>
+    Protected Function GenerarAsientos(Of T As {Form, New})(ByVal desde As String, ByVal hasta As String) As String
+        Dim f As Form = Abrir(Of T)()
+        Ctl(Of TextBox)(f, "TextBox1").Text = desde
+        Ctl(Of TextBox)(f, "TextBox2").Text = hasta
+        Escribir(f, "TextBox4", "31/03/2024")
+        Ctl(Of TextBox)(f, "TextBox5").Text = "VENTAS DE MARZO"
+        ConDialogos(Sub() Llamar(f, "cmdGenerar_Click", f, EventArgs.Empty))
+        Return Aviso(f)
+    End Function
+
+    ''' <summary>Opens a book's reversal form, gives it the date range and clicks Revertir (answering Yes); returns its notice.</summary>
+    Protected Function Revertir(Of T As {Form, New})(ByVal desde As String, ByVal hasta As String) As String
+        Dim f As Form = Abrir(Of T)()
+        Ctl(Of TextBox)(f, "TextBox1").Text = desde
+        Ctl(Of TextBox)(f, "TextBox2").Text = hasta
+        ConDialogos(Sub() Llamar(f, "cmdRevertir_Click", f, EventArgs.Empty))
+        Return Aviso(f)
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f As Form In Abiertos
             f.Dispose()

@@ -1,18 +1,23 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-''' <summary>Issue 9: the multi-account sales book, its generation by date and its reversal, through the forms.</summary>
+''' <summary>
+''' Issues 9 and 16: the multi-account sales book and the Multi IVA book that opens the same form,
+''' with their generations by date and their reversals, through the forms.
+''' </summary>
 Public Class VentasMCTests
     Inherits PruebaFormulario
 
-    Private clientes, ventasA, ventasB, ivaDebito, codIva As Long
+    Private clientes, ventasA, ventasB, ivaDebito, ivaDebito5, codIva, codIva5 As Long
 
     Public Sub New()
-        clientes = NuevaCuenta(e, "CLIENTES") : ventasA = NuevaCuenta(e, "VENTAS A") : ventasB = NuevaCuenta(e, "VENTAS B") : ivaDebito = NuevaCuenta(e, "IVA DEBITO")
+        clientes = NuevaCuenta(e, "CLIENTES") : ventasA = NuevaCuenta(e, "VENTAS A") : ventasB = NuevaCuenta(e, "VENTAS B") : ivaDebito = NuevaCuenta(e, "IVA DEBITO") : ivaDebito5 = NuevaCuenta(e, "IVA DEBITO 5")
         Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, CODEMPRESA, NUMTIPOCOMPRO, DESCOMPROBANTE, CONVENTAS) VALUES (@p0, @p1, '1', 'FACTURA', 1)", Siguiente("CODCOMPROBANTE", "TIPOCOMPROBANTE"), e.Codigo)
         Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, NUMCLIENTE, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'C1', 'PEREZ', 'LUIS', '900456-7')", Siguiente("CODCLIENTE", "CLIENTES"), e.Codigo)
         codIva = Siguiente("CODIVA", "IVA")
         Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, CUENTADEBE, CUENTAHABER) VALUES (@p0, @p1, '10', 'IVA 10%', 10, 1.1, @p2, @p2)", codIva, e.Codigo, ivaDebito)
+        codIva5 = Siguiente("CODIVA", "IVA")
+        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, CUENTADEBE, CUENTAHABER) VALUES (@p0, @p1, '5', 'IVA 5%', 5, 1.05, @p2, @p2)", codIva5, e.Codigo, ivaDebito5)
         Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, 1, 1, @p2)", e.Codigo, e.Moneda, #3/15/2024#)
     End Sub
 
@@ -21,31 +26,51 @@ Public Class VentasMCTests
         GetType(Control).GetMethod("OnKeyPress", Todo).Invoke(Ctl(Of Control)(f, caja), {New KeyPressEventArgs(c)})
     End Sub
 
-    ''' <summary>Presses '*' in the taxed total and answers the VAT dialog with one 10% line.</summary>
-    Private Sub CargarIva(ByVal f As Form, ByVal importe As Decimal, ByVal impuesto As Decimal)
+    ''' <summary>
+    ''' Presses '*' in the taxed total and types the VAT dialog's lines in its grid as a user does,
+    ''' cell after cell from the last row down (10% on 110.000 with 10.000 of VAT, 5% on 52.500
+    ''' with 2.500), then accepts it.
+    ''' </summary>
+    Private Sub CargarIva(ByVal f As Form)
+        Dim lineas()() As String = {New String() {CStr(codIva), "10", "IVA 10%", "110000", "10000"}, New String() {CStr(codIva5), "5", "IVA 5%", "52500", "2500"}}
         Dim reloj As New Timer With {.Interval = 200}
         AddHandler reloj.Tick, Sub()
                                    For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
                                        If TypeOf d Is Contabilidad.frmmagicIVA AndAlso d.Modal Then
                                            reloj.Stop()
-                                           CType(d, Contabilidad.frmmagicIVA).mIva.Rows.Add(codIva, "10", "IVA 10%", importe, impuesto)
+                                           Dim g As DataGridView = CType(d.GetType().GetProperty("dgIVA", Todo).GetValue(d), DataGridView)
+                                           For Each linea As String() In lineas
+                                               Dim fila As Integer = g.Rows.Count - 1
+                                               For columna As Integer = 0 To linea.Length - 1
+                                                   g.CurrentCell = g.Rows(fila).Cells(columna)
+                                                   g.BeginEdit(True)
+                                                   g.EditingControl.Text = linea(columna)
+                                                   Application.DoEvents()
+                                               Next
+                                               g.CurrentCell = g.Rows(fila).Cells(linea.Length)
+                                           Next
                                            CType(d.GetType().GetProperty("cmdAceptar", Todo).GetValue(d), Button).PerformClick()
                                        End If
                                    Next
                                End Sub
         reloj.Start()
         Try
+            Ctl(Of Control)(f, "TxtMoneda4").Focus()
             Tecla(f, "TxtMoneda4", "*"c)
         Finally
             reloj.Dispose()
         End Try
-        Escribir(f, "TxtMoneda4", Ctl(Of Control)(f, "TxtMoneda4").Text)
+    End Sub
+
+    ''' <summary>Types an account in an account box and leaves it.</summary>
+    Private Shared Sub EscribirCuenta(ByVal f As Form, ByVal caja As String, ByVal codigo As Long)
+        Ctl(Of TextConta.TxtConta)(f, caja).SetText(CStr(codigo))
+        Escribir(f, caja, Ctl(Of Control)(f, caja).Text)
     End Sub
 
     ''' <summary>Enters an account line in the panel and closes it with Enter in its comment.</summary>
     Private Shared Sub Linea(ByVal f As Form, ByVal cuenta As Long, ByVal lado As String, ByVal gravada As Decimal)
-        Ctl(Of TextConta.TxtConta)(f, "TxtConta3").SetText(CStr(cuenta))
-        Escribir(f, "TxtConta3", Ctl(Of Control)(f, "TxtConta3").Text)
+        EscribirCuenta(f, "TxtConta3", cuenta)
         Ctl(Of ComboBox)(f, "ComboBox1").SelectedItem = lado
         Ctl(Of TxtMoneda.TxtMoneda)(f, "TxtMoneda14").TextoSQL(0)
         Ctl(Of TxtMoneda.TxtMoneda)(f, "TxtMoneda13").TextoSQL(gravada)
@@ -53,59 +78,84 @@ Public Class VentasMCTests
         Tecla(f, "TextBox10", ChrW(13))
     End Sub
 
-    ''' <summary>Opens the sales book; with no sale in the period it says so in a message box, which is closed.</summary>
-    Private Function AbrirVentas() As Form
-        Dim f As Form = Nothing
-        ConDialogos(Sub() f = Abrir(Of Contabilidad.LibroVentasMulticuentas)())
-        Dialogos.Clear()
+    ''' <summary>
+    ''' Opens the sales book as its menu entry does: the Multi IVA entry sets LibroMultiIva. Any
+    ''' dialog is answered and kept in Dialogos.
+    ''' </summary>
+    Private Function AbrirVentas(Optional ByVal multiIva As Boolean = False) As Contabilidad.LibroVentasMulticuentas
+        Dim f As New Contabilidad.LibroVentasMulticuentas With {.LibroMultiIva = multiIva}
+        Abiertos.Add(f)
+        ConDialogos(Sub()
+                        f.Show()
+                        Application.DoEvents()
+                    End Sub)
         Return f
     End Function
 
     ''' <summary>
-    ''' Enters a sale of 110.000 with 10% VAT dated 15/03/2024 in LibroVentasMulticuentas and saves
-    ''' it: customers debited 110.000, two sales accounts credited 60.000 and 40.000 (unless left
-    ''' out), the VAT line 110.000/10.000.
+    ''' Nuevo and the voucher of a sale dated 15/03/2024 with the given number: 162.500 taxed through
+    ''' the VAT dialog (two rates, 12.500 of VAT), the total left as leaving its box does.
     ''' </summary>
-    Private Function CargarVenta(Optional ByVal conHaber As Boolean = True) As Form
-        Dim f As Form = AbrirVentas()
+    Private Sub Cabecera(ByVal f As Form, ByVal numero As String)
         Ctl(Of Button)(f, "cmdNuevo").PerformClick()
         Escribir(f, "TextBox2", "1")
-        Ctl(Of TextBox)(f, "TextBox3").Text = "001-001-0000001"
+        Ctl(Of TextBox)(f, "TextBox3").Text = numero
         Escribir(f, "TextBox4", "C1")
         Escribir(f, "TextBox6", "15/03/2024")
         Escribir(f, "TextBox7", "1")
         Escribir(f, "TxtMoneda3", "0")
-        CargarIva(f, 110000D, 10000D)
         Escribir(f, "TxtMoneda9", "0")
+        CargarIva(f)
+        Escribir(f, "TxtMoneda4", Ctl(Of Control)(f, "TxtMoneda4").Text)
+    End Sub
+
+    ''' <summary>
+    ''' Enters a sale of 162.500 (VAT 10.000 at 10% and 2.500 at 5%) dated 15/03/2024 in
+    ''' LibroVentasMulticuentas and saves it: customers debited 162.500, two sales accounts
+    ''' credited 100.000 and 50.000 (unless left out).
+    ''' </summary>
+    Private Function CargarVenta(Optional ByVal conHaber As Boolean = True) As Form
+        Dim f As Form = AbrirVentas()
+        Cabecera(f, "001-001-0000001")
         Tecla(f, "TxtMoneda6", ChrW(13))
-        Linea(f, clientes, "DEBE", 110000D)
+        Linea(f, clientes, "DEBE", 162500D)
         If conHaber Then
-            Linea(f, ventasA, "HABER", 60000D)
-            Linea(f, ventasB, "HABER", 40000D)
+            Linea(f, ventasA, "HABER", 100000D)
+            Linea(f, ventasB, "HABER", 50000D)
         End If
         Ctl(Of Button)(f, "cmdGrabar").PerformClick()
         Return f
     End Function
 
     <Fact>
+    Public Sub UnLibroVacioAbreSinMensajes()
+        Dim f As Form = AbrirVentas()
+        Assert.Empty(Dialogos)
+        Assert.Equal("", Ctl(Of TextBox)(f, "TextBox3").Text)
+    End Sub
+
+    <Fact>
     Public Sub UnaVentaMultiCuentaSeGrabaSeEncuentraSeModificaYSeBorra()
         Dim f As Form = CargarVenta()
         Assert.StartsWith("Registro guardado correctamente", Aviso(f))
-        Dim v As DataTable = Filas("SELECT CODCONVENTAS, FECCOMPROBANTE, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Dim v As DataTable = Filas("SELECT CODCONVENTAS, FECCOMPROBANTE, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, CODASIENTO, CUENTAD, CUENTAH FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
         Assert.Equal(1, v.Rows.Count)
         Dim cod As Object = v.Rows(0)("CODCONVENTAS")
         Assert.Equal(#3/15/2024#, CDate(v.Rows(0)("FECCOMPROBANTE")))
-        Assert.Equal({110000D, 10000D, 100000D}, {CDec(v.Rows(0)("IMPORTEGRABADA")), CDec(v.Rows(0)("IMPORTEIVA")), CDec(v.Rows(0)("IMPORTEBASEIMPO"))})
+        Assert.Equal({162500D, 12500D, 150000D}, {CDec(v.Rows(0)("IMPORTEGRABADA")), CDec(v.Rows(0)("IMPORTEIVA")), CDec(v.Rows(0)("IMPORTEBASEIMPO"))})
+        Assert.True(IsDBNull(v.Rows(0)("CUENTAD")) AndAlso IsDBNull(v.Rows(0)("CUENTAH")))
         Dim lineas As DataTable = Filas("SELECT CODPLANCUENTA, TIPOMOVIMIENTO, IMPORTENETOGRAVADO FROM CONVENTASDETALLE WHERE CODCONVENTAS = @p0 ORDER BY CONLINEA", cod)
         Assert.Equal({clientes, ventasA, ventasB}, lineas.Rows.Cast(Of DataRow).Select(Function(r) CLng(r(0))).ToArray())
         Assert.Equal({0, 1, 1}, lineas.Rows.Cast(Of DataRow).Select(Function(r) CInt(r(1))).ToArray())
-        Assert.Equal(10000D, CDec(Valor("SELECT SUM(IMPUESTO) FROM MAGICIVA WHERE CODCONVENTAS = @p0", cod)))
+        Dim iva As DataTable = Filas("SELECT CODIVA, IMPORTE, IMPUESTO FROM MAGICIVA WHERE CODCONVENTAS = @p0 ORDER BY IMPUESTO DESC", cod)
+        Assert.Equal({codIva, codIva5}, iva.Rows.Cast(Of DataRow).Select(Function(r) CLng(r(0))).ToArray())
+        Assert.Equal({110000D, 10000D, 52500D, 2500D}, {CDec(iva.Rows(0)(1)), CDec(iva.Rows(0)(2)), CDec(iva.Rows(1)(1)), CDec(iva.Rows(1)(2))})
 
         ' Found again by its code, as the search does.
         Dim g As Form = Abrir(Of Contabilidad.LibroVentasMulticuentas)()
         Llamar(g, "AsignarDataBindsBuscar", CLng(cod))
         Assert.Equal("001-001-0000001", Ctl(Of TextBox)(g, "TextBox3").Text.Trim())
-        Assert.Equal("110.000", Ctl(Of Control)(g, "TxtMoneda4").Text)
+        Assert.Equal("162.500", Ctl(Of Control)(g, "TxtMoneda4").Text)
         Assert.Equal(3, CType(Ctl(Of DataGrid)(g, "dgDetalle").DataSource, DataTable).Rows.Count)
 
         ' Changed: a new voucher number.
@@ -147,17 +197,76 @@ Public Class VentasMCTests
         Assert.False(IsDBNull(codAsiento))
         Assert.Equal(#3/15/2024#, CDate(Valor("SELECT FECHAASIENTO FROM ASIENTOS WHERE CODASIENTO = @p0", codAsiento)))
         Dim lineas As DataTable = Filas("SELECT CODPLANCUENTA, IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0", codAsiento)
-        Assert.Equal(110000D, CDec(lineas.Compute("SUM(IMPORTED)", "")))
-        Assert.Equal(110000D, CDec(lineas.Compute("SUM(IMPORTEH)", "")))
-        Assert.Equal(110000D, CDec(lineas.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & clientes)))
-        Assert.Equal({60000D, 40000D, 10000D}, {CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ventasA)), CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ventasB)), CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ivaDebito))})
+        Assert.Equal(162500D, CDec(lineas.Compute("SUM(IMPORTED)", "")))
+        Assert.Equal(162500D, CDec(lineas.Compute("SUM(IMPORTEH)", "")))
+        Assert.Equal(162500D, CDec(lineas.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & clientes)))
+        Assert.Equal({100000D, 50000D, 10000D, 2500D}, {CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ventasA)), CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ventasB)), CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ivaDebito)), CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ivaDebito5))})
 
-        Dim f As Form = Abrir(Of Contabilidad.ReversionLibroVentasMC)()
-        Ctl(Of TextBox)(f, "TextBox1").Text = "01/03/2024"
-        Ctl(Of TextBox)(f, "TextBox2").Text = "31/03/2024"
-        ConDialogos(Sub() Llamar(f, "cmdRevertir_Click", f, EventArgs.Empty))
-        Assert.StartsWith("Asientos Revertidos", Aviso(f))
+        Assert.StartsWith("Asientos Revertidos", Revertir(Of Contabilidad.ReversionLibroVentasMC)("01/03/2024", "31/03/2024"))
         Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    <Fact>
+    Public Sub TrasUnaVentaNuevoPreparaOtraYSuTotalDejaIrElFoco()
+        CargarVenta()
+        ' Opened again, the book shows the sale saved with the number 001-001-0000001.
+        Dim f As Form = AbrirVentas()
+        Assert.Equal("001-001-0000001", Ctl(Of TextBox)(f, "TextBox3").Text.Trim())
+        Ctl(Of Button)(f, "cmdNuevo").PerformClick()
+        Assert.Equal({"####", "1"}, {Ctl(Of TextBox)(f, "TextBox8").Text, Ctl(Of TextBox)(f, "TextBox3").Text})
+        Assert.True(Ctl(Of Button)(f, "cmdGrabar").Enabled)
+        ' The taxed total set by the VAT dialog is left for the next box, and the voucher totalled.
+        CargarIva(f)
+        Assert.True(Ctl(Of Control)(f, "TextBox17").Focus())
+        Assert.Equal("162.500", Ctl(Of Control)(f, "TxtMoneda6").Text)
+        Assert.Empty(Dialogos)
+    End Sub
+
+    ''' <summary>
+    ''' Enters a sale in the Multi IVA book as its menu entry opens it: the voucher of Cabecera with
+    ''' customers as its debit account and sales A as its credit account.
+    ''' </summary>
+    Private Function CargarVentaMultiIva() As Form
+        Dim f As Form = AbrirVentas(multiIva:=True)
+        Cabecera(f, "001-001-0000002")
+        EscribirCuenta(f, "TxtConta1", clientes)
+        EscribirCuenta(f, "TxtConta2", ventasA)
+        Ctl(Of Button)(f, "cmdGrabar").PerformClick()
+        Return f
+    End Function
+
+    Private Function GenerarMultiIva() As String
+        Return GenerarAsientos(Of Contabilidad.GeneracionLibroVentasMIVA)("01/03/2024", "31/03/2024")
+    End Function
+
+    <Fact>
+    Public Sub UnaVentaMultiIvaSeGeneraBalanceadaYSuReversionLaBorra()
+        Dim f As Form = CargarVentaMultiIva()
+        Assert.StartsWith("Registro guardado correctamente", Aviso(f))
+        Dim v As DataRow = Filas("SELECT CODIVA, CUENTAD, CUENTAH FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo).Rows(0)
+        Assert.True(IsDBNull(v("CODIVA")))
+        Assert.Equal({clientes, ventasA}, {CLng(v("CUENTAD")), CLng(v("CUENTAH"))})
+
+        Assert.StartsWith("Asientos Generados", GenerarMultiIva())
+        Dim codAsiento As Object = Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Dim lineas As DataTable = Filas("SELECT CODPLANCUENTA, IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0", codAsiento)
+        Assert.Equal({162500D, 162500D}, {CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", ""))})
+        Assert.Equal(162500D, CDec(lineas.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & clientes)))
+        Assert.Equal({150000D, 10000D, 2500D}, {CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ventasA)), CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ivaDebito)), CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ivaDebito5))})
+
+        Assert.StartsWith("Asientos Revertidos", Revertir(Of Contabilidad.ReversionLibroVentaMIVA)("01/03/2024", "31/03/2024"))
+        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    <Fact>
+    Public Sub LaGeneracionMultiIvaDejaFueraLasVentasMultiCuenta()
+        CargarVenta()
+        CargarVentaMultiIva()
+        Assert.StartsWith("Asientos Generados", GenerarMultiIva())
+        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0 AND CUENTAD IS NULL", e.Codigo)))
+        Dim lineas As DataTable = Filas("SELECT D.IMPORTED, D.IMPORTEH FROM DETASIENTO D, ASIENTOS A WHERE D.CODASIENTO = A.CODASIENTO AND A.CODEMPRESA = @p0", e.Codigo)
+        Assert.Equal({162500D, 162500D}, {CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", ""))})
     End Sub
 End Class

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-''' <summary>Issue 9: the single-VAT sales book, its journal entries and the check of unbalanced sales entries, through the forms.</summary>
+''' <summary>Issues 9 and 16: the single-VAT sales book, its journal entries and their reversal, and the check of unbalanced sales entries, through the forms.</summary>
 Public Class VentasTests
     Inherits PruebaFormulario
 
@@ -49,15 +49,8 @@ Public Class VentasTests
         Assert.Equal("PEREZ, LUIS", Ctl(Of Label)(f, "lblTextBox4").Text)
     End Sub
 
-    ''' <summary>Fills the generation form for the given range (entry dated 31/03/2024) and clicks Generar (answering Yes); returns its notice.</summary>
     Private Function Generar(ByVal desde As String, ByVal hasta As String) As String
-        Dim f As Form = Abrir(Of Contabilidad.GeneracionLibroVentas)()
-        Ctl(Of TextBox)(f, "TextBox1").Text = desde
-        Ctl(Of TextBox)(f, "TextBox2").Text = hasta
-        Escribir(f, "TextBox4", "31/03/2024")
-        Ctl(Of TextBox)(f, "TextBox5").Text = "VENTAS DE MARZO"
-        ConDialogos(Sub() Llamar(f, "cmdGenerar_Click", f, EventArgs.Empty))
-        Return Aviso(f)
+        Return GenerarAsientos(Of Contabilidad.GeneracionLibroVentas)(desde, hasta)
     End Function
 
     <Fact>
@@ -109,5 +102,30 @@ Public Class VentasTests
         Assert.Equal(1, filas.Length)
         Assert.Equal({110000D, 100000D, -10000D}, {CDec(filas(0)("SUMADEBE")), CDec(filas(0)("SUMAHABER")), CDec(filas(0)("DIFERENCIA"))})
         Assert.Empty(dt.Select("DESCRIPCION = '" & balanceado & "'"))
+    End Sub
+
+    <Fact>
+    Public Sub LaGeneracionSoloMarcaLasVentasQueAsienta()
+        CargarVenta("15/03/2024")
+        ' Sales of the other two books in the same group: a multi-account one (no accounts of its
+        ' own) and a Multi IVA one (accounts, no single rate).
+        For Each cuentas As Object() In {New Object() {DBNull.Value, DBNull.Value}, New Object() {clientes, ventas}}
+            Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, CUENTAD, CUENTAH) " &
+                     "SELECT @p0, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, 0, 0, 55000, 5000, 50000, @p1, @p2 FROM CONVENTAS WHERE CODEMPRESA = @p3 AND CODIVA IS NOT NULL",
+                     Siguiente("CODCONVENTAS", "CONVENTAS"), cuentas(0), cuentas(1), e.Codigo)
+        Next
+        Assert.StartsWith("Asientos Generados", Generar("01/03/2024", "31/03/2024"))
+        Dim marcadas As DataTable = Filas("SELECT CODIVA FROM CONVENTAS WHERE CODEMPRESA = @p0 AND CODASIENTO IS NOT NULL", e.Codigo)
+        Assert.Equal(1, marcadas.Rows.Count)
+        Assert.Equal(codIva, CLng(marcadas.Rows(0)("CODIVA")))
+    End Sub
+
+    <Fact>
+    Public Sub LaReversionBorraElAsientoYDesmarcaLaVenta()
+        CargarVenta("15/03/2024")
+        Assert.StartsWith("Asientos Generados", Generar("01/03/2024", "31/03/2024"))
+        Assert.StartsWith("Asientos Revertidos", Revertir(Of Contabilidad.ReversionLibroVenta)("01/03/2024", "31/03/2024"))
+        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 End Class
