@@ -112,10 +112,10 @@ Partial Public Class Generar
                         Cuentad = dr2("CUENTAD")
                         CanAsientos += 1
 
-                        ' Picks the individual records of the new group that have CODIVA NULL and
-                        ' ACCION = 0. Each one is linked to this entry through MakeDataSet3, and
-                        ' UpdateVentas later stamps it.
-                        Sql = "SELECT CV.CODCONVENTAS FROM CONVENTAS CV  WHERE CV.CODIVA IS NULL AND CV.CODASIENTO IS NULL AND CV.ACCION = 0 and CV.CODEMPRESA = " & EmpCodigo & " "
+                        ' Picks the individual records of the new group, with the filters of the
+                        ' reader above, so only sales whose amounts are in this entry are linked to
+                        ' it through MakeDataSet3 and stamped by UpdateVentas.
+                        Sql = "SELECT CV.CODCONVENTAS FROM CONVENTAS CV  WHERE CV.ACCION <> 2 AND CV.ACCION <> 1 AND CV.CODIVA IS NULL AND CV.CODASIENTO IS NULL AND CV.CUENTAD IS NOT NULL and CV.CODEMPRESA = " & EmpCodigo & " "
 
                         If agruparCC Then
                             Sql = Sql & " AND CV.CODCENTRO = " & codcentro2 & " "
@@ -501,9 +501,9 @@ Partial Public Class Generar
     End Function
 
     ''' <summary>
-    ''' Sets CODASIENTO to asiento on the sales records linked to entry number actual. With Quien =
-    ''' 0, each linked record is updated by its own key. With Quien = 1, every record already
-    ''' carrying CodAsiento is updated.
+    ''' Sets CODASIENTO to asiento on the sales records linked to entry number actual; "NULL"
+    ''' clears the link. With Quien = 0, each linked record is updated by its own key. With Quien =
+    ''' 1, every record already carrying CodAsiento is updated.
     ''' </summary>
     Public Sub UpdateVentas(ByVal actual As Long, ByVal asiento As String, CodAsiento As Long, Optional ByVal Quien As Integer = 0)
 
@@ -528,7 +528,7 @@ Partial Public Class Generar
                     Sql = "UPDATE CONVENTAS SET CODASIENTO = @Asiento WHERE CODASIENTO = " & CodAsiento & ""
                 End If
                 cmd = New SqlCommand(Sql, cnn2)
-                cmd.Parameters.AddWithValue("@Asiento", If(asiento, ""))
+                cmd.Parameters.AddWithValue("@Asiento", If(asiento = "NULL", DBNull.Value, CObj(If(asiento, ""))))
                 cmd.ExecuteNonQuery()
 
             End If
