@@ -53,12 +53,12 @@ Partial Public Class LibroVentasMulticuentas
     Private tempGenerar As Integer
     Public mIVA As DataTable
     ''' <summary>
-    ''' Set by the entry Libro de Ventas Multi IVA: each sale then carries one debit and one credit
-    ''' account (TxtConta1, TxtConta2), as that book's generation reads it, with no account lines to
-    ''' balance, and the form goes through the sales without a single VAT rate; otherwise the
-    ''' accounts come from the lines of the account panel.
+    ''' Set by LibroVentaMIVA (the entry Libro de Ventas Multi IVA): each sale then carries one
+    ''' debit and one credit account (TxtConta1, TxtConta2), as that book's generation reads it,
+    ''' with no account lines to balance, and the form goes through the sales without a single VAT
+    ''' rate; otherwise the accounts come from the lines of the account panel.
     ''' </summary>
-    Public LibroMultiIva As Boolean
+    Protected LibroMultiIva As Boolean
 
     'Requerido por el Diseñador de Windows Forms
     Private components As System.ComponentModel.IContainer

@@ -150,8 +150,7 @@ Partial Public Class MDIContabilidad
     ''' button set. The generation and reversal screens get a single button.
     ''' </summary>
     Private Sub MenuLibroMultiIVA_Click(sender As Object, e As EventArgs) Handles MenuLibroMultiIVA.Click
-        Dim LibroVentaMIVA As New LibroVentasMulticuentas
-        LibroVentaMIVA.LibroMultiIva = True
+        Dim LibroVentaMIVA As New LibroVentaMIVA
         Me.IsMdiContainer = True
         LibroVentaMIVA.MdiParent = Me
         ModuloCodigo = "LibroVentaMIVA"

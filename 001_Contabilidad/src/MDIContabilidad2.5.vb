@@ -692,8 +692,7 @@ Partial Public Class MDIContabilidad2
 
     ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi IVA > Libro de Ventas Multi IVA: as MenuLibroMultiIVA_Click (MDIContabilidad.9.vb).
     Private Sub LibroDeVentasMultiIVAToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LibroDeVentasMultiIVAToolStripMenuItem1.Click
-        Dim LibroVentaMIVA As New LibroVentasMulticuentas
-        LibroVentaMIVA.LibroMultiIva = True
+        Dim LibroVentaMIVA As New LibroVentaMIVA
         Me.IsMdiContainer = True
         LibroVentaMIVA.MdiParent = Me
         ModuloCodigo = "LibroVentaMIVA"

@@ -79,11 +79,11 @@ Public Class VentasMCTests
     End Sub
 
     ''' <summary>
-    ''' Opens the sales book as its menu entry does: the Multi IVA entry sets LibroMultiIva. Any
+    ''' Opens the sales book as its menu entry does: the Multi IVA entry opens LibroVentaMIVA. Any
     ''' dialog is answered and kept in Dialogos.
     ''' </summary>
     Private Function AbrirVentas(Optional ByVal multiIva As Boolean = False) As Contabilidad.LibroVentasMulticuentas
-        Dim f As New Contabilidad.LibroVentasMulticuentas With {.LibroMultiIva = multiIva}
+        Dim f As Contabilidad.LibroVentasMulticuentas = If(multiIva, New Contabilidad.LibroVentaMIVA, New Contabilidad.LibroVentasMulticuentas)
         Abiertos.Add(f)
         ConDialogos(Sub()
                         f.Show()
