@@ -586,7 +586,7 @@ Partial Public Class Generar
                     HCA = dt.Rows.Count - 1
 
                     While H <= HCA
-                        MakeDataSet(CanAsientos, "1010101001", "EMPRESA MODELO", dt.Rows(CInt(H))("Impuesto"), "0", Comentario_Asiento, dt.Rows(CInt(H))("CuentaHaber"), 1)
+                        MakeDataSet(CanAsientos, "1010101001", "EMPRESA MODELO", dt.Rows(CInt(H))("Impuesto"), "0", Comentario_Asiento, dt.Rows(CInt(H))("CuentaDebe"), 1)
 
                         H = H + 1
                     End While
