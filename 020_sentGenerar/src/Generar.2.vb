@@ -75,7 +75,7 @@ Partial Public Class Generar
                         Cuenta = dr.Item("CUENTAD")
                         CanAsientos += 1
                         sql = "SELECT C.CODCONCOMPRA FROM CONCOMPRAS C" & _
-                        " WHERE C.CODASIENTO IS NULL" & _
+                        " WHERE C.CODASIENTO IS NULL AND C.CODIVA IS NOT NULL" & _
                         " AND C.ACCION = 0"
                         sql += " and C.CODEMPRESA = " & EmpCodigo & " "
                         If agruparCC Then
