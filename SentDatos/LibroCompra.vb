@@ -6,11 +6,14 @@ Namespace SentLibroCompra
 
     ''' <summary>
     ''' The purchase book as form LibroCompra keeps it, in the shape of SentAsientos.Asientos: a
-    ''' purchase is a CONCOMPRAS row without CODIVA (number, date, cost centre, currency and rates)
+    ''' purchase is a CONCOMPRAS row (number, date, cost centre, currency and rates, voucher, supplier)
     ''' with its account lines in CONCOMPRASDETALLE (TIPOMOVIMIENTO 0 debit, 1 credit) and the VAT of
-    ''' its debit lines in MAGICIVA, where the entry generation and the reports read them. The
-    ''' header totals are those of the debit lines. Amounts in the detail come as the form shows
-    ''' them (current culture), dates as dd/MM/yyyy text.
+    ''' its debit lines in MAGICIVA, one row a debit line in line order. The header holds what the
+    ''' entry generations read: the totals of the debit lines, the account and comment of the first
+    ''' debit line (CUENTAD) and of the first credit line (CUENTAH), and CODIVA, the first debit
+    ''' line's rate in the purchase book (Libro de Compras) and NULL in the multi-VAT book (Libro de
+    ''' Compras MIVA). Amounts in the detail come as the form shows them (current culture), dates as
+    ''' dd/MM/yyyy text.
     ''' </summary>
     Public Class LibroCompra
 
@@ -22,12 +25,13 @@ Namespace SentLibroCompra
         End Function
 
         ''' <summary>
-        ''' The header totals (exempt, taxed, VAT) and the statements that store the lines and VAT
-        ''' of detalle for the purchase in @CODIGO.
+        ''' The header totals (exempt, taxed, VAT), accounts, rate and expense type, and the statements
+        ''' that store the lines and VAT of detalle for the purchase in @CODIGO.
         ''' </summary>
-        Private Shared Function Detalle(ByVal detalleCompra As DataTable, ByVal parametros As List(Of SqlParameter)) As String
+        Private Shared Function Detalle(ByVal detalleCompra As DataTable, ByVal multiIva As Boolean, ByVal parametros As List(Of SqlParameter)) As String
             Dim sql As New System.Text.StringBuilder
             Dim exenta, gravada, iva As Decimal
+            Dim debe, haber As DataRow
             Dim linea As Integer = 0
             For Each fila As DataRow In detalleCompra.Rows
                 If fila.RowState = DataRowState.Deleted Then Continue For
@@ -38,7 +42,9 @@ Namespace SentLibroCompra
                 ' A debit line keeps its taxed amount net of its VAT, which goes to MAGICIVA, as the entry generation debits them apart.
                 parametros.AddRange({P("@CUENTA" & linea, fila("CODPLANCUENTA")), P("@EXENTA" & linea, Importe(fila("EXENTA"))), _
                     P("@GRAVADA" & linea, Importe(fila("GRAVADA")) - If(tipo = 0, Importe(fila("IVA")), 0)), P("@TIPO" & linea, tipo), T("@COMENTARIO" & linea, "" & fila("COMENTARIO"))})
+                If tipo <> 0 AndAlso haber Is Nothing Then haber = fila
                 If tipo = 0 Then
+                    If debe Is Nothing Then debe = fila
                     exenta += Importe(fila("EXENTA"))
                     gravada += Importe(fila("GRAVADA"))
                     iva += Importe(fila("IVA"))
@@ -49,8 +55,20 @@ Namespace SentLibroCompra
                     End If
                 End If
             Next
-            parametros.AddRange({P("@IMPORTEEXENTA", exenta), P("@IMPORTEGRABADA", gravada), P("@IMPORTEIVA", iva), P("@IMPORTEBASEIMPO", gravada - iva)})
+            parametros.AddRange({P("@IMPORTEEXENTA", exenta), P("@IMPORTEGRABADA", gravada), P("@IMPORTEIVA", iva), P("@IMPORTEBASEIMPO", gravada - iva), _
+                P("@CUENTAD", Columna(debe, "CODPLANCUENTA")), T("@COMENTARIOD", "" & Columna(debe, "COMENTARIO")), _
+                P("@CUENTAH", Columna(haber, "CODPLANCUENTA")), T("@COMENTARIOH", "" & Columna(haber, "COMENTARIO")), _
+                P("@CODIVA", If(multiIva, Nothing, Columna(debe, "CODIVA"))), P("@CODTIPOGASTODET", Columna(debe, "CODTIPOGASTO"))})
             Return sql.ToString()
+        End Function
+
+        ''' <summary>
+        ''' A column of a line; Nothing when there is no such line or it holds no code.
+        ''' </summary>
+        Private Shared Function Columna(ByVal fila As DataRow, ByVal nombre As String) As Object
+            If fila Is Nothing OrElse IsDBNull(fila(nombre)) Then Return Nothing
+            If nombre.StartsWith("COD") AndAlso Val("" & fila(nombre)) = 0 Then Return Nothing
+            Return fila(nombre)
         End Function
 
         ''' <summary>
@@ -60,20 +78,23 @@ Namespace SentLibroCompra
         Public Function Insertar(ByVal numero As String, ByVal fecha As String, ByVal codCentro As Long, ByVal codMoneda As String, _
                                  ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal detalleCompra As DataTable, ByVal inicioPeriodo As String, _
                                  ByVal finPeriodo As String, ByVal codSucursal As Long, ByVal codUsuario As Long, ByVal codEmpresa As Long, _
-                                 Optional ByVal codComprobante As Long = 0, Optional ByVal codProveedor As Long = 0) As Boolean
+                                 Optional ByVal codComprobante As Long = 0, Optional ByVal codProveedor As Long = 0, Optional ByVal numComprobante As String = "", _
+                                 Optional ByVal timbrado As String = "", Optional ByVal multiIva As Boolean = False) As Boolean
             Dim parametros As New List(Of SqlParameter) From {P("@NUMERO", CLng(Val(numero))), T("@INICIO", inicioPeriodo), T("@FIN", finPeriodo), _
                 P("@CODEMPRESA", codEmpresa), T("@FECHA", fecha), P("@CODCENTRO", codCentro), P("@CODMONEDA", codMoneda), _
                 P("@COTIZACION1", cotizacion1), P("@COTIZACION2", cotizacion2), P("@CODSUCURSAL", codSucursal), P("@CODUSUARIO", codUsuario), _
-                P("@CODCOMPROBANTE", codComprobante), P("@CODPROVEEDOR", codProveedor)}
-            Dim lineas As String = Detalle(detalleCompra, parametros)
+                P("@CODCOMPROBANTE", codComprobante), P("@CODPROVEEDOR", codProveedor), T("@NUMCOMPROBANTE", numComprobante), T("@NROTIMBRADO", timbrado)}
+            Dim lineas As String = Detalle(detalleCompra, multiIva, parametros)
             Dim sql As String = "DECLARE @CODIGO AS NUMERIC(25), @NUMCOMPRA AS NUMERIC(25) " & _
                 "SET @CODIGO = (SELECT ISNULL(MAX(CODCONCOMPRA), 0) + 1 FROM CONCOMPRAS) SET @NUMCOMPRA = @NUMERO " & _
                 "WHILE EXISTS(SELECT CODCONCOMPRA FROM CONCOMPRAS WHERE RTRIM(NUMCOMPRA) = CAST(@NUMCOMPRA AS VARCHAR(25)) AND " & Periodo & ") " & _
                 "SET @NUMCOMPRA = @NUMCOMPRA + 1 " & _
                 "INSERT INTO CONCOMPRAS(CODCONCOMPRA, NUMCOMPRA, FECCOMPROBANTE, CODCENTRO, CODMONEDA, COTIZACION1, COTIZACION2, CODSUCURSAL, " & _
-                "CODUSUARIO, CODEMPRESA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, ACCION, FECGRA, CODCOMPROBANTE, CODPROVEEDOR) " & _
+                "CODUSUARIO, CODEMPRESA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, ACCION, FECGRA, CODCOMPROBANTE, CODPROVEEDOR, " & _
+                "NUMCOMPROBANTE, NROTIMBRADO, CUENTAD, COMENTARIOD, CUENTAH, COMENTARIOH, CODIVA, CODTIPOGASTODET) " & _
                 "VALUES(@CODIGO, CAST(@NUMCOMPRA AS VARCHAR(25)), CONVERT(DATETIME, @FECHA, 103), @CODCENTRO, @CODMONEDA, @COTIZACION1, @COTIZACION2, " & _
-                "@CODSUCURSAL, @CODUSUARIO, @CODEMPRESA, @IMPORTEEXENTA, @IMPORTEGRABADA, @IMPORTEIVA, @IMPORTEBASEIMPO, 0, GETDATE(), NULLIF(@CODCOMPROBANTE, 0), NULLIF(@CODPROVEEDOR, 0))" & lineas & _
+                "@CODSUCURSAL, @CODUSUARIO, @CODEMPRESA, @IMPORTEEXENTA, @IMPORTEGRABADA, @IMPORTEIVA, @IMPORTEBASEIMPO, 0, GETDATE(), NULLIF(@CODCOMPROBANTE, 0), NULLIF(@CODPROVEEDOR, 0), " & _
+                "@NUMCOMPROBANTE, @NROTIMBRADO, @CUENTAD, @COMENTARIOD, @CUENTAH, @COMENTARIOH, @CODIVA, @CODTIPOGASTODET)" & lineas & _
                 " SELECT @CODIGO"
             Return Grabar(sql, parametros.ToArray(), "LibroCompra", numero, fecha, 1, codUsuario, codEmpresa) IsNot Nothing
         End Function
@@ -83,15 +104,19 @@ Namespace SentLibroCompra
         ''' </summary>
         Public Function Modificar(ByVal codigo As Long, ByVal numero As String, ByVal fecha As String, ByVal codCentro As Long, ByVal codMoneda As String, _
                                   ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal detalleCompra As DataTable, ByVal codSucursal As Long, _
-                                  ByVal codUsuario As Long, ByVal codEmpresa As Long, Optional ByVal codComprobante As Long = 0, Optional ByVal codProveedor As Long = 0) As Boolean
+                                  ByVal codUsuario As Long, ByVal codEmpresa As Long, Optional ByVal codComprobante As Long = 0, Optional ByVal codProveedor As Long = 0, _
+                                  Optional ByVal numComprobante As String = "", Optional ByVal timbrado As String = "", Optional ByVal multiIva As Boolean = False) As Boolean
             Dim parametros As New List(Of SqlParameter) From {P("@CODIGO", codigo), P("@CODEMPRESA", codEmpresa), T("@FECHA", fecha), _
                 P("@CODCENTRO", codCentro), P("@CODMONEDA", codMoneda), P("@COTIZACION1", cotizacion1), P("@COTIZACION2", cotizacion2), _
-                P("@CODSUCURSAL", codSucursal), P("@CODUSUARIO", codUsuario), P("@CODCOMPROBANTE", codComprobante), P("@CODPROVEEDOR", codProveedor)}
-            Dim lineas As String = Detalle(detalleCompra, parametros)
+                P("@CODSUCURSAL", codSucursal), P("@CODUSUARIO", codUsuario), P("@CODCOMPROBANTE", codComprobante), P("@CODPROVEEDOR", codProveedor), _
+                T("@NUMCOMPROBANTE", numComprobante), T("@NROTIMBRADO", timbrado)}
+            Dim lineas As String = Detalle(detalleCompra, multiIva, parametros)
             Dim sql As String = "UPDATE CONCOMPRAS SET FECCOMPROBANTE = CONVERT(DATETIME, @FECHA, 103), CODCENTRO = @CODCENTRO, CODMONEDA = @CODMONEDA, " & _
                 "COTIZACION1 = @COTIZACION1, COTIZACION2 = @COTIZACION2, CODSUCURSAL = @CODSUCURSAL, CODUSUARIO = @CODUSUARIO, " & _
                 "IMPORTEEXENTA = @IMPORTEEXENTA, IMPORTEGRABADA = @IMPORTEGRABADA, IMPORTEIVA = @IMPORTEIVA, IMPORTEBASEIMPO = @IMPORTEBASEIMPO, " & _
-                "CODCOMPROBANTE = NULLIF(@CODCOMPROBANTE, 0), CODPROVEEDOR = NULLIF(@CODPROVEEDOR, 0), FECGRA = GETDATE() WHERE CODCONCOMPRA = @CODIGO AND CODEMPRESA = @CODEMPRESA " & _
+                "CODCOMPROBANTE = NULLIF(@CODCOMPROBANTE, 0), CODPROVEEDOR = NULLIF(@CODPROVEEDOR, 0), NUMCOMPROBANTE = @NUMCOMPROBANTE, NROTIMBRADO = @NROTIMBRADO, " & _
+                "CUENTAD = @CUENTAD, COMENTARIOD = @COMENTARIOD, CUENTAH = @CUENTAH, COMENTARIOH = @COMENTARIOH, CODIVA = @CODIVA, CODTIPOGASTODET = @CODTIPOGASTODET, " & _
+                "FECGRA = GETDATE() WHERE CODCONCOMPRA = @CODIGO AND CODEMPRESA = @CODEMPRESA " & _
                 "DELETE FROM MAGICIVA WHERE CODCONCOMPRA = @CODIGO DELETE FROM CONCOMPRASDETALLE WHERE CODCONCOMPRA = @CODIGO" & lineas
             Return Grabar(sql, parametros.ToArray(), "LibroCompra", numero, fecha, 2, codUsuario, codEmpresa) IsNot Nothing
         End Function
@@ -108,40 +133,55 @@ Namespace SentLibroCompra
         End Function
 
         ''' <summary>
-        ''' The purchases of the company in the period (CODCONCOMPRA).
+        ''' The purchases of the company in the period (CODCONCOMPRA) of one book: those with CODIVA in
+        ''' the purchase book, those without it in the multi-VAT book.
         ''' </summary>
-        Public Function DsRecorrerCodigo(ByVal codEmpresa As Long, ByVal inicioPeriodo As String, ByVal finPeriodo As String) As DataTable
-            Return Consultar("SELECT CODCONCOMPRA FROM CONCOMPRAS WHERE CODIVA IS NULL AND " & Periodo & " ORDER BY CODCONCOMPRA", _
+        Public Function DsRecorrerCodigo(ByVal codEmpresa As Long, ByVal inicioPeriodo As String, ByVal finPeriodo As String, Optional ByVal multiIva As Boolean = False) As DataTable
+            Return Consultar("SELECT CODCONCOMPRA FROM CONCOMPRAS WHERE CODIVA IS " & If(multiIva, "", "NOT ") & "NULL AND " & Periodo & " ORDER BY CODCONCOMPRA", _
                 T("@INICIO", inicioPeriodo), T("@FIN", finPeriodo), P("@CODEMPRESA", codEmpresa)).Tables(0)
         End Function
 
         ''' <summary>
         ''' The header of a purchase under the names the form binds (those of an entry): NUMASIENTO
         ''' is the purchase number and FECHAASIENTO its date; GENERADO is 1 once its entry was
-        ''' generated, and MARCACIERRE is that entry's closing mark.
+        ''' generated, and MARCACIERRE is that entry's closing mark. Supplier and voucher type come
+        ''' with their numbers and names, and with 0 as code when there is none.
         ''' </summary>
         Public Function DsRecorrerDescripcion(ByVal codigo As Object) As DataTable
             Return Consultar("SELECT C.CODCONCOMPRA, RTRIM(C.NUMCOMPRA) AS NUMASIENTO, CONVERT(VARCHAR(10), C.FECCOMPROBANTE, 103) AS FECHAASIENTO, " & _
                 "C.CODCENTRO, RTRIM(CC.NUMCENTRO) AS NUMCENTRO, RTRIM(CC.DESCENTRO) AS DESCENTRO, C.CODMONEDA, RTRIM(M.NUMMONEDA) AS NUMMONEDA, " & _
                 "RTRIM(M.DESMONEDA) AS DESMONEDA, C.CODSUCURSAL, C.COTIZACION1, C.COTIZACION2, " & _
-                "CASE WHEN C.CODASIENTO IS NULL THEN 0 ELSE 1 END AS GENERADO, ISNULL(A.MARCACIERRE, 0) AS MARCACIERRE " & _
+                "CASE WHEN C.CODASIENTO IS NULL THEN 0 ELSE 1 END AS GENERADO, ISNULL(A.MARCACIERRE, 0) AS MARCACIERRE, " & _
+                "ISNULL(C.CODPROVEEDOR, 0) AS CODPROVEEDOR, ISNULL(RTRIM(P.NUMPROVEEDOR), '') AS NUMPROVEEDOR, " & _
+                "ISNULL(RTRIM(P.APELLIDO) + ' ' + RTRIM(P.NOMBRE), '') AS NOMPROVEEDOR, ISNULL(C.CODCOMPROBANTE, 0) AS CODCOMPROBANTE, " & _
+                "ISNULL(RTRIM(TC.NUMTIPOCOMPRO), '') AS NUMTIPOCOMPRO, ISNULL(RTRIM(TC.DESCOMPROBANTE), '') AS DESCOMPROBANTE, " & _
+                "ISNULL(RTRIM(C.NUMCOMPROBANTE), '') AS NUMCOMPROBANTE, ISNULL(RTRIM(C.NROTIMBRADO), '') AS NROTIMBRADO " & _
                 "FROM CONCOMPRAS C LEFT OUTER JOIN CENTROCOSTO CC ON CC.CODCENTRO = C.CODCENTRO " & _
                 "LEFT OUTER JOIN MONEDA M ON M.CODMONEDA = C.CODMONEDA LEFT OUTER JOIN ASIENTOS A ON A.CODASIENTO = C.CODASIENTO " & _
+                "LEFT OUTER JOIN PROVEEDOR P ON P.CODPROVEEDOR = C.CODPROVEEDOR LEFT OUTER JOIN TIPOCOMPROBANTE TC ON TC.CODCOMPROBANTE = C.CODCOMPROBANTE " & _
                 "WHERE C.CODCONCOMPRA = @CODIGO", P("@CODIGO", codigo)).Tables(0)
         End Function
 
         ''' <summary>
-        ''' The lines of a purchase in order, with their amounts also as DEBE or HABER by movement.
+        ''' The lines of a purchase in order as the form enters them: a debit line with its VAT (the
+        ''' MAGICIVA row of the same rank among the debit lines) and its taxed amount with that VAT
+        ''' again, and the purchase's expense type.
         ''' </summary>
         Public Function DsRecorrerDetalle(ByVal codigo As Object) As DataTable
             Return Consultar("SELECT D.CONLINEA AS LIN, D.CODCONCOMPRA, D.CODPLANCUENTA, RTRIM(PL.NUMPLANCUENTA) AS NUMPLANCUENTA, " & _
-                "RTRIM(PL.DESPLANCUENTA) AS DESPLANCUENTA, ISNULL(D.IMPORTEEXENTO, 0) AS EXENTA, ISNULL(D.IMPORTENETOGRAVADO, 0) AS GRAVADA, " & _
+                "RTRIM(PL.DESPLANCUENTA) AS DESPLANCUENTA, MI.CODIVA, ISNULL(RTRIM(I.NUMIVA), '') AS NUMIVA, ISNULL(D.IMPORTEEXENTO, 0) AS EXENTA, " & _
+                "ISNULL(D.IMPORTENETOGRAVADO, 0) + ISNULL(MI.IMPUESTO, 0) AS GRAVADA, ISNULL(MI.IMPUESTO, 0) AS IVA, " & _
                 "D.TIPOMOVIMIENTO, CASE D.TIPOMOVIMIENTO WHEN 0 THEN 'DEBE' ELSE 'HABER' END AS DESTIPOMOVIMIENTO, " & _
-                "CASE D.TIPOMOVIMIENTO WHEN 0 THEN ISNULL(D.IMPORTEEXENTO, 0) + ISNULL(D.IMPORTENETOGRAVADO, 0) ELSE 0 END AS DEBE, " & _
-                "CASE D.TIPOMOVIMIENTO WHEN 0 THEN 0 ELSE ISNULL(D.IMPORTEEXENTO, 0) + ISNULL(D.IMPORTENETOGRAVADO, 0) END AS HABER, " & _
+                "G.CODTIPOGASTODET AS CODTIPOGASTO, ISNULL(RTRIM(G.NUMTIPOGASTODET), '') AS NUMTIPOGASTO, ISNULL(RTRIM(G.DESTIPOGASTODET), '') AS DESTIPOGASTO, " & _
                 "ISNULL(RTRIM(D.COMENTARIO), '') AS COMENTARIO FROM CONCOMPRASDETALLE D " & _
-                "LEFT OUTER JOIN PLANCUENTAS PL ON PL.CODPLANCUENTA = D.CODPLANCUENTA WHERE D.CODCONCOMPRA = @CODIGO ORDER BY D.CONLINEA", _
-                P("@CODIGO", codigo)).Tables(0)
+                "LEFT OUTER JOIN PLANCUENTAS PL ON PL.CODPLANCUENTA = D.CODPLANCUENTA " & _
+                "LEFT OUTER JOIN MAGICIVA MI ON MI.CODCONCOMPRA = D.CODCONCOMPRA AND D.TIPOMOVIMIENTO = 0 " & _
+                "AND (SELECT COUNT(*) FROM MAGICIVA M2 WHERE M2.CODCONCOMPRA = D.CODCONCOMPRA AND M2.CODMAGICIVA <= MI.CODMAGICIVA) = " & _
+                "(SELECT COUNT(*) FROM CONCOMPRASDETALLE D2 WHERE D2.CODCONCOMPRA = D.CODCONCOMPRA AND D2.TIPOMOVIMIENTO = 0 AND D2.CONLINEA <= D.CONLINEA) " & _
+                "LEFT OUTER JOIN IVA I ON I.CODIVA = MI.CODIVA " & _
+                "LEFT OUTER JOIN CONCOMPRAS C ON C.CODCONCOMPRA = D.CODCONCOMPRA AND D.TIPOMOVIMIENTO = 0 " & _
+                "LEFT OUTER JOIN TIPOGASTODET G ON G.CODTIPOGASTODET = C.CODTIPOGASTODET " & _
+                "WHERE D.CODCONCOMPRA = @CODIGO ORDER BY D.CONLINEA", P("@CODIGO", codigo)).Tables(0)
         End Function
 
         ''' <summary>

@@ -206,7 +206,7 @@ Partial Public Class LibroCompra
     Private Sub VerificarDatos()
         If CargarDatos = True Then
             dtCodigo.Rows.Clear()
-            dtCodigo = SentLibroCompra.DsRecorrerCodigo(Principal.EmpCodigo, Principal.INICIOPERIODOFISCAL, Principal.FINPERIODOFISCAL)
+            dtCodigo = SentLibroCompra.DsRecorrerCodigo(Principal.EmpCodigo, Principal.INICIOPERIODOFISCAL, Principal.FINPERIODOFISCAL, MultiIva)
             AsignarDataBinds()
             CargarDatos = False
         End If
@@ -364,6 +364,7 @@ Partial Public Class LibroCompra
     ''' The "Nuevo" preference wins over "Último". Without either, the record list is just loaded.
     ''' </summary>
     Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        MultiIva = (Principal.ModuloCodigo = "LibroCompraMIVA")
         Texto()
         If CheckBox1.Checked = True Then
             Nuevo()
@@ -481,7 +482,7 @@ Partial Public Class LibroCompra
         Else
             Dim result As Boolean
             If cmdGrabar.Text = "&Grabar" Then
-                result = SentLibroCompra.Insertar(Label1.Text, Fecha1.FechaCadena, Val(TextBox1.Tag), Val(TextBox2.Tag), TxtMoneda1.TxtMonedaBase, TxtMoneda8.TxtMonedaBase, dtDetalle, Principal.INICIOPERIODOFISCAL, Principal.FINPERIODOFISCAL, Principal.SucCodigo, Principal.UsuCodigo, Principal.EmpCodigo, Val(TextBox6.Tag), Val(TextBox5.Tag))
+                result = SentLibroCompra.Insertar(Label1.Text, Fecha1.FechaCadena, Val(TextBox1.Tag), Val(TextBox2.Tag), TxtMoneda1.TxtMonedaBase, TxtMoneda8.TxtMonedaBase, dtDetalle, Principal.INICIOPERIODOFISCAL, Principal.FINPERIODOFISCAL, Principal.SucCodigo, Principal.UsuCodigo, Principal.EmpCodigo, Val(TextBox6.Tag), Val(TextBox5.Tag), TextBox7.Text, TextBox8.Text, MultiIva)
                 If result = True Then
                     Principal.Mensaje("Registro guardado correctamente", WinPopup1)
                 Else
@@ -490,7 +491,7 @@ Partial Public Class LibroCompra
                     Exit Sub
                 End If
             Else
-                result = SentLibroCompra.Modificar(Val(Label1.Tag), Label1.Text, Fecha1.FechaCadena, Val(TextBox1.Tag), Val(TextBox2.Tag), TxtMoneda1.TxtMonedaBase, TxtMoneda8.TxtMonedaBase, dtDetalle, Principal.SucCodigo, Principal.UsuCodigo, Principal.EmpCodigo, Val(TextBox6.Tag), Val(TextBox5.Tag))
+                result = SentLibroCompra.Modificar(Val(Label1.Tag), Label1.Text, Fecha1.FechaCadena, Val(TextBox1.Tag), Val(TextBox2.Tag), TxtMoneda1.TxtMonedaBase, TxtMoneda8.TxtMonedaBase, dtDetalle, Principal.SucCodigo, Principal.UsuCodigo, Principal.EmpCodigo, Val(TextBox6.Tag), Val(TextBox5.Tag), TextBox7.Text, TextBox8.Text, MultiIva)
                 If result = True Then
                     Principal.Mensaje("Registro Modificado", WinPopup1)
                 Else

@@ -148,6 +148,12 @@ Partial Public Class LibroCompra
         TextBox1.DataBindings.Clear()
         TextBox2.DataBindings.Clear()
         TextBox3.DataBindings.Clear()
+        TextBox5.DataBindings.Clear()
+        TextBox6.DataBindings.Clear()
+        TextBox7.DataBindings.Clear()
+        TextBox8.DataBindings.Clear()
+        Label23.DataBindings.Clear()
+        Label25.DataBindings.Clear()
         Label1.DataBindings.Clear()
         Label7.DataBindings.Clear()
         Label6.DataBindings.Clear()
@@ -189,6 +195,14 @@ Partial Public Class LibroCompra
         Label6.DataBindings.Add(New Binding("Text", dtDescripcion, "DESMONEDA"))
         CheckBox4.DataBindings.Add(New Binding("Tag", dtDescripcion, "GENERADO"))
         CheckBox5.DataBindings.Add(New Binding("Tag", dtDescripcion, "MARCACIERRE"))
+        TextBox5.DataBindings.Add(New Binding("Tag", dtDescripcion, "CODPROVEEDOR"))
+        TextBox5.DataBindings.Add(New Binding("Text", dtDescripcion, "NUMPROVEEDOR"))
+        Label23.DataBindings.Add(New Binding("Text", dtDescripcion, "NOMPROVEEDOR"))
+        TextBox6.DataBindings.Add(New Binding("Tag", dtDescripcion, "CODCOMPROBANTE"))
+        TextBox6.DataBindings.Add(New Binding("Text", dtDescripcion, "NUMTIPOCOMPRO"))
+        Label25.DataBindings.Add(New Binding("Text", dtDescripcion, "DESCOMPROBANTE"))
+        TextBox7.DataBindings.Add(New Binding("Text", dtDescripcion, "NUMCOMPROBANTE"))
+        TextBox8.DataBindings.Add(New Binding("Text", dtDescripcion, "NROTIMBRADO"))
 
         ' DecimalMoneda runs before the rate fields are bound, and the order is the same in both
         ' loaders.
@@ -241,6 +255,14 @@ Partial Public Class LibroCompra
         Label6.DataBindings.Add(New Binding("Text", dtDescripcion, "DESMONEDA"))
         CheckBox4.DataBindings.Add(New Binding("Tag", dtDescripcion, "GENERADO"))
         CheckBox5.DataBindings.Add(New Binding("Tag", dtDescripcion, "MARCACIERRE"))
+        TextBox5.DataBindings.Add(New Binding("Tag", dtDescripcion, "CODPROVEEDOR"))
+        TextBox5.DataBindings.Add(New Binding("Text", dtDescripcion, "NUMPROVEEDOR"))
+        Label23.DataBindings.Add(New Binding("Text", dtDescripcion, "NOMPROVEEDOR"))
+        TextBox6.DataBindings.Add(New Binding("Tag", dtDescripcion, "CODCOMPROBANTE"))
+        TextBox6.DataBindings.Add(New Binding("Text", dtDescripcion, "NUMTIPOCOMPRO"))
+        Label25.DataBindings.Add(New Binding("Text", dtDescripcion, "DESCOMPROBANTE"))
+        TextBox7.DataBindings.Add(New Binding("Text", dtDescripcion, "NUMCOMPROBANTE"))
+        TextBox8.DataBindings.Add(New Binding("Text", dtDescripcion, "NROTIMBRADO"))
 
         DecimalMoneda()
         TxtMoneda1.DataBindings.Add(New Binding("Text", dtDescripcion, "COTIZACION1"))
@@ -287,29 +309,29 @@ Partial Public Class LibroCompra
                 'Fijando Registros al Grid'
                 i = dtDetalle.Rows.Count + 1
                 drDetalle = dtDetalle.NewRow
-                ' Debit and credit pass through TxtMoneda3/TxtMoneda4, and the grid stores the
-                ' controls' text rather than the raw value.
-                TxtMoneda3.Text = odtDetalle.Rows(l_intFila).Item("DEBE")
-                TxtMoneda3.TextoSQL(TxtMoneda3.Text)
-
-                TxtMoneda4.Text = odtDetalle.Rows(l_intFila).Item("HABER")
-                TxtMoneda4.TextoSQL(TxtMoneda4.Text)
+                ' The exempt, taxed and VAT amounts pass through TxtMoneda3, TxtMoneda4 and
+                ' TxtMoneda12, and the grid stores the controls' text rather than the raw value,
+                ' as AgregarDetalle does.
+                TxtMoneda3.TextoSQL(odtDetalle.Rows(l_intFila).Item("EXENTA"))
+                TxtMoneda4.TextoSQL(odtDetalle.Rows(l_intFila).Item("GRAVADA"))
+                TxtMoneda12.TextoSQL(odtDetalle.Rows(l_intFila).Item("IVA"))
 
                 drDetalle("LIN") = i
                 dtDetalle.Rows.Add(drDetalle)
-                dtDetalle.Rows.Item(i - 1).Item("CODASIENTO") = odtDetalle.Rows(l_intFila).Item("CODASIENTO")
-                dtDetalle.Rows.Item(i - 1).Item("CODPLANCUENTA") = odtDetalle.Rows(l_intFila).Item("CODPLANCUENTA")
-                dtDetalle.Rows.Item(i - 1).Item("NUMPLANCUENTA") = odtDetalle.Rows(l_intFila).Item("NUMPLANCUENTA")
-                dtDetalle.Rows.Item(i - 1).Item("DESPLANCUENTA") = odtDetalle.Rows(l_intFila).Item("DESPLANCUENTA")
-                dtDetalle.Rows.Item(i - 1).Item("DEBE") = TxtMoneda3.Text
-                dtDetalle.Rows.Item(i - 1).Item("HABER") = TxtMoneda4.Text
-                dtDetalle.Rows.Item(i - 1).Item("COMENTARIO") = odtDetalle.Rows(l_intFila).Item("COMENTARIO")
+                For Each columna As String In {"CODCONCOMPRA", "CODPLANCUENTA", "NUMPLANCUENTA", "DESPLANCUENTA", "CODIVA", "NUMIVA", "TIPOMOVIMIENTO", _
+                                                "DESTIPOMOVIMIENTO", "CODTIPOGASTO", "NUMTIPOGASTO", "DESTIPOGASTO", "COMENTARIO"}
+                    dtDetalle.Rows.Item(i - 1).Item(columna) = odtDetalle.Rows(l_intFila).Item(columna)
+                Next
+                dtDetalle.Rows.Item(i - 1).Item("EXENTA") = TxtMoneda3.Text
+                dtDetalle.Rows.Item(i - 1).Item("GRAVADA") = TxtMoneda4.Text
+                dtDetalle.Rows.Item(i - 1).Item("IVA") = TxtMoneda12.Text
             Next
 
             ' Grid display, totals and the new blank line run only if every row loaded without an
             ' exception.
             Call MostrarDataGrid()
             Call MakeTotales()
+            Call MakeTotalesCompra()
             Call AgregarNuevoDetalle()
 
         Catch ex As Exception

@@ -569,6 +569,8 @@ Partial Public Class LibroCompra
             TextBox3.Focus()
             Exit Sub
         End If
+        ' An empty VAT box is a line without VAT, as the totals add it up.
+        If TxtMoneda12.Text.Trim = "" Then TxtMoneda12.Text = 0
         ' MakeDatasetDetalle has to run before MostrarDataGrid, because the grid is rebuilt from
         ' the row count of dtDetalle.
         MakeDatasetDetalle()

@@ -102,5 +102,11 @@ Partial Public Class LibroCompra
     Dim EstadoDetalle As Integer
     Dim Linea As Integer
     Dim ds1 As System.Data.DataSet
+    ''' <summary>
+    ''' True when the form was opened as Libro de Compras Multi IVA (module LibroCompraMIVA), whose
+    ''' purchases are kept without CODIVA, as its generation reads them; set on Load, when the menu
+    ''' entry has set ModuloCodigo.
+    ''' </summary>
+    Dim MultiIva As Boolean
 #End Region
 End Class
