@@ -8,6 +8,9 @@ Imports FuncionBD = Funcion.Funcion
 ''' credit) and its VAT lines (MAGICIVA), kept through LibroComprasMultiCuentas (023). The header
 ''' amounts are those of the lines: exempt and taxed from the debit lines, base and VAT from the
 ''' VAT lines. Code boxes take the number of the row (Enter validates, * opens the search).
+''' The two grids hold their lines themselves (no data source): Mono's DataGridView bound to a
+''' table adds a blank row for each row typed in its new row and cannot store a combo's choice in
+''' a number column. detCuenta and mIVA take the lines from the grids when the voucher is saved.
 ''' </summary>
 Public Class frmLibroCompraMultiCuentas
 
@@ -136,48 +139,82 @@ Public Class frmLibroCompraMultiCuentas
         mIVA.Columns("Importe").DefaultValue = 0D
         mIVA.Columns("Impuesto").DefaultValue = 0D
 
-        Dim tipos As New DataTable
-        tipos.Columns.Add("Codigo", GetType(Int32))
-        tipos.Columns.Add("Tipo", GetType(String))
-        tipos.Rows.Add(0, "Debe")
-        tipos.Rows.Add(1, "Haber")
+        ' The Tipo cell holds the text the user picks; CodTipoMovimiento is its index (Debe 0, Haber 1).
         dgCuentas.AutoGenerateColumns = False
         Columna(dgCuentas, "Cuenta", "Cuenta", 90, False)
         Columna(dgCuentas, "Descripcion", "Descripción", 180, True)
         Dim tipo As New DataGridViewComboBoxColumn
-        tipo.DataPropertyName = "CodTipoMovimiento"
+        tipo.Name = "CodTipoMovimiento"
         tipo.HeaderText = "Tipo"
         tipo.Width = 60
-        tipo.DataSource = tipos
-        tipo.ValueMember = "Codigo"
-        tipo.DisplayMember = "Tipo"
+        tipo.Items.AddRange(Tipos)
         dgCuentas.Columns.Add(tipo)
         Columna(dgCuentas, "Exento", "Exenta", 90, False)
         Columna(dgCuentas, "Grabado", "Gravada", 90, False)
         Columna(dgCuentas, "Comentario", "Comentario", 200, False)
-        dgCuentas.DataSource = detCuenta
+        Columna(dgCuentas, "CodPlanCuenta", "", 5, True).Visible = False
         dgIva.AutoGenerateColumns = False
         Columna(dgIva, "NumIVA", "IVA", 70, False)
         Columna(dgIva, "Descripcion", "Descripción", 180, True)
         Columna(dgIva, "Importe", "Importe", 100, False)
         Columna(dgIva, "Impuesto", "Impuesto", 100, False)
-        dgIva.DataSource = mIVA
+        Columna(dgIva, "Codigo", "", 5, True).Visible = False
     End Sub
 
-    Private Sub Columna(ByVal grilla As DataGridView, ByVal campo As String, ByVal titulo As String, ByVal ancho As Integer, ByVal soloLectura As Boolean)
+    Private Shared ReadOnly Tipos As String() = {"Debe", "Haber"}
+
+    ''' <summary>Shows a table's lines in a grid, a cell a column of the same name (the movement by its text).</summary>
+    Private Shared Sub Mostrar(ByVal grilla As DataGridView, ByVal tabla As DataTable)
+        grilla.Rows.Clear()
+        For Each fila As DataRow In tabla.Rows
+            Dim r As DataGridViewRow = grilla.Rows(grilla.Rows.Add())
+            For Each col As DataGridViewColumn In grilla.Columns
+                If Not tabla.Columns.Contains(col.Name) Then Continue For
+                r.Cells(col.Index).Value = If(col.Name = "CodTipoMovimiento", Tipos(CInt(fila(col.Name))), fila(col.Name))
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Replaces a table's lines with the grid's (its new row left out); an empty amount is 0.</summary>
+    Private Sub Leer(ByVal grilla As DataGridView, ByVal tabla As DataTable)
+        tabla.Clear()
+        For Each r As DataGridViewRow In grilla.Rows
+            If r.IsNewRow Then Continue For
+            Dim fila As DataRow = tabla.NewRow
+            For Each col As DataGridViewColumn In grilla.Columns
+                If Not tabla.Columns.Contains(col.Name) Then Continue For
+                Dim valor As Object = r.Cells(col.Index).Value
+                If col.Name = "CodTipoMovimiento" Then
+                    fila(col.Name) = Math.Max(0, Array.IndexOf(Tipos, "" & valor))
+                ElseIf tabla.Columns(col.Name).DataType Is GetType(Decimal) Then
+                    fila(col.Name) = Monto(valor)
+                ElseIf valor IsNot Nothing Then
+                    fila(col.Name) = valor
+                End If
+            Next
+            tabla.Rows.Add(fila)
+        Next
+    End Sub
+
+    Private Function Columna(ByVal grilla As DataGridView, ByVal campo As String, ByVal titulo As String, ByVal ancho As Integer, ByVal soloLectura As Boolean) As DataGridViewColumn
         Dim col As New DataGridViewTextBoxColumn
-        col.DataPropertyName = campo
         col.Name = campo
         col.HeaderText = titulo
         col.Width = ancho
         col.ReadOnly = soloLectura
         grilla.Columns.Add(col)
-    End Sub
+        Return col
+    End Function
 
     ''' <summary>An account number typed in a line is looked up; it must exist and be imputable.</summary>
     Private Sub dgCuentas_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgCuentas.CellEndEdit
         If dgCuentas.Columns(e.ColumnIndex).Name <> "Cuenta" Then Exit Sub
-        Dim fila As DataGridViewRow = dgCuentas.Rows(e.RowIndex)
+        ' Mono's grid stores what was typed in its new row only after this event: the look-up waits for it.
+        BeginInvoke(New Action(Of Integer)(AddressOf BuscarCuenta), e.RowIndex)
+    End Sub
+
+    Private Sub BuscarCuenta(ByVal indice As Integer)
+        Dim fila As DataGridViewRow = dgCuentas.Rows(indice)
         Dim numero As String = ("" & fila.Cells("Cuenta").Value).Trim
         Dim codigo As Long = FuncionBD.Validar_Tabla("CODPLANCUENTA", "PLANCUENTAS", "NUMPLANCUENTA", numero, EmpCodigo)
         fila.Cells("Descripcion").Value = ""
@@ -189,12 +226,16 @@ Public Class frmLibroCompraMultiCuentas
         Else
             fila.Cells("Descripcion").Value = FuncionBD.Descripcion_Tabla("DESPLANCUENTA", "PLANCUENTAS", "CODPLANCUENTA", codigo, EmpCodigo)
         End If
-        CType(fila.DataBoundItem, DataRowView)("CodPlanCuenta") = codigo
+        fila.Cells("CodPlanCuenta").Value = codigo
     End Sub
 
     Private Sub dgIva_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgIva.CellEndEdit
         If dgIva.Columns(e.ColumnIndex).Name <> "NumIVA" Then Exit Sub
-        Dim fila As DataGridViewRow = dgIva.Rows(e.RowIndex)
+        BeginInvoke(New Action(Of Integer)(AddressOf BuscarIva), e.RowIndex)
+    End Sub
+
+    Private Sub BuscarIva(ByVal indice As Integer)
+        Dim fila As DataGridViewRow = dgIva.Rows(indice)
         Dim numero As String = ("" & fila.Cells("NumIVA").Value).Trim
         Dim codigo As Long = FuncionBD.Validar_Tabla("CODIVA", "IVA", "NUMIVA", numero, EmpCodigo)
         fila.Cells("Descripcion").Value = ""
@@ -203,7 +244,7 @@ Public Class frmLibroCompraMultiCuentas
         Else
             fila.Cells("Descripcion").Value = FuncionBD.Descripcion_Tabla("DESIVA", "IVA", "CODIVA", codigo, EmpCodigo)
         End If
-        CType(fila.DataBoundItem, DataRowView)("Codigo") = codigo
+        fila.Cells("Codigo").Value = codigo
     End Sub
 
     Private Sub Grilla_DataError(ByVal sender As Object, ByVal e As DataGridViewDataErrorEventArgs) Handles dgCuentas.DataError, dgIva.DataError
@@ -224,6 +265,8 @@ Public Class frmLibroCompraMultiCuentas
         Next
         detCuenta.Clear()
         mIVA.Clear()
+        dgCuentas.Rows.Clear()
+        dgIva.Rows.Clear()
     End Sub
 
     ''' <summary>Edit mode enables the fields and Grabar/Cancelar; browse mode the navigation and edit buttons.</summary>
@@ -298,8 +341,8 @@ Public Class frmLibroCompraMultiCuentas
             fila("Impuesto") = iva("IMPUESTO")
             mIVA.Rows.Add(fila)
         Next
-        detCuenta.AcceptChanges()
-        mIVA.AcceptChanges()
+        Mostrar(dgCuentas, detCuenta)
+        Mostrar(dgIva, mIVA)
     End Sub
 
     Private Sub MostrarPosicion()
@@ -327,6 +370,8 @@ Public Class frmLibroCompraMultiCuentas
     Private Sub Grabar()
         dgCuentas.EndEdit()
         dgIva.EndEdit()
+        Leer(dgCuentas, detCuenta)
+        Leer(dgIva, mIVA)
         If TextBox2.Tag = 0 Then
             Mensaje("Ingrese el Tipo de comprobante ")
             TextBox2.Focus()
