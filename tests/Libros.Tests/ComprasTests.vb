@@ -5,17 +5,22 @@ Imports Xunit
 Public Class ComprasTests
     Inherits PruebaFormulario
 
-    Private mercaderias, proveedores, ivaCredito, codProveedor As Long
+    Private mercaderias, proveedores, ivaCredito, ivaDebito, caja, codProveedor As Long
 
     Public Sub New()
         mercaderias = NuevaCuenta(e, "MERCADERIAS") : proveedores = NuevaCuenta(e, "PROVEEDORES") : ivaCredito = NuevaCuenta(e, "IVA CREDITO")
+        ivaDebito = NuevaCuenta(e, "IVA DEBITO") : caja = NuevaCuenta(e, "CAJA")
         Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, CODEMPRESA, NUMTIPOCOMPRO, DESCOMPROBANTE, CONCOMPRAS) VALUES (@p0, @p1, '1', 'FACTURA', 1)", Siguiente("CODCOMPROBANTE", "TIPOCOMPROBANTE"), e.Codigo)
         codProveedor = Siguiente("CODPROVEEDOR", "PROVEEDOR")
         Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, NUMPROVEEDOR, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'P1', 'GOMEZ', 'ANA', '800123-4')", codProveedor, e.Codigo)
-        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, CUENTADEBE, CUENTAHABER) VALUES (@p0, @p1, '10', 'IVA 10%', 10, @p2, @p2)", Siguiente("CODIVA", "IVA"), e.Codigo, ivaCredito)
+        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, CUENTADEBE, CUENTAHABER) VALUES (@p0, @p1, '10', 'IVA 10%', 10, @p2, @p3)", Siguiente("CODIVA", "IVA"), e.Codigo, ivaCredito, ivaDebito)
     End Sub
 
-    ''' <summary>Enters a purchase of 100.000 + 10% VAT (goods debited, the supplier credited with 110.000) in frmLibroCompraMultiCuentas and saves it; returns the popup's notice.</summary>
+    ''' <summary>
+    ''' Enters a purchase of 100.000 + 10% VAT (goods debited, the supplier credited with 110.000) in
+    ''' frmLibroCompraMultiCuentas, a cash line entered by mistake deleted with the Delete key, and saves it;
+    ''' returns the popup's notice.
+    ''' </summary>
     Private Function CargarCompra(ByVal fecha As String, ByVal numero As String) As String
         Dim f As Form = Abrir(Of Contabilidad.frmLibroCompraMultiCuentas)()
         Ctl(Of Button)(f, "cmdNuevo").PerformClick()
@@ -26,28 +31,30 @@ Public Class ComprasTests
         Escribir(f, "TextBox7", "1")
         Escribir(f, "TextBox17", "1")
         Ctl(Of TextBox)(f, "TextBox18").Text = "1"
-        Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(mercaderias), "CodTipoMovimiento", 0, "Grabado", 100000D})
-        Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(proveedores), "CodTipoMovimiento", 1, "Grabado", 110000D})
-        Linea(f, "dgIva", "NumIVA", {"NumIVA", "10", "Importe", 100000D, "Impuesto", 10000D})
+        Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(mercaderias), "CodTipoMovimiento", "Debe", "Grabado", "100000"})
+        Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(caja), "CodTipoMovimiento", "Haber", "Grabado", "1"})
+        Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(proveedores), "CodTipoMovimiento", "Haber", "Grabado", "110000"})
+        Linea(f, "dgIva", "NumIVA", {"NumIVA", "10", "Importe", "100000", "Impuesto", "10000"})
+        Dim dg As DataGridView = Ctl(Of DataGridView)(f, "dgCuentas")
+        dg.CurrentCell = dg.Rows(1).Cells("Cuenta")
+        dg.Rows(1).Selected = True
+        GetType(DataGridView).GetMethod("ProcessDeleteKey", Todo).Invoke(dg, {Keys.Delete})
         Ctl(Of Button)(f, "cmdGrabar").PerformClick()
         Return Aviso(f)
     End Function
 
     ''' <summary>
-    ''' Adds a line to a grid's table and ends the edit of its code cell, so the form looks the code
-    ''' up (Mono's grid does not follow rows typed in its new row, nor rows added to its table, so it is bound again).
+    ''' Adds a line to a grid with the values its cells take when typed or picked (the movement as
+    ''' the Tipo combo shows it) and ends the edit of its code cell, so the form looks the code up.
     ''' </summary>
     Private Shared Sub Linea(ByVal f As Form, ByVal grilla As String, ByVal columnaCodigo As String, ByVal valores() As Object)
         Dim dg As DataGridView = Ctl(Of DataGridView)(f, grilla)
-        Dim t As DataTable = CType(dg.DataSource, DataTable)
-        Dim r As DataRow = t.NewRow()
+        Dim r As DataGridViewRow = dg.Rows(dg.Rows.Add())
         For i As Integer = 0 To valores.Length - 1 Step 2
-            r(CStr(valores(i))) = valores(i + 1)
+            r.Cells(CStr(valores(i))).Value = valores(i + 1)
         Next
-        t.Rows.Add(r)
-        dg.DataSource = Nothing
-        dg.DataSource = t
-        GetType(DataGridView).GetMethod("OnCellEndEdit", Todo).Invoke(dg, {New DataGridViewCellEventArgs(dg.Columns(columnaCodigo).Index, t.Rows.Count - 1)})
+        GetType(DataGridView).GetMethod("OnCellEndEdit", Todo).Invoke(dg, {New DataGridViewCellEventArgs(dg.Columns(columnaCodigo).Index, r.Index)})
+        Application.DoEvents()
     End Sub
 
     <Fact>
@@ -61,6 +68,7 @@ Public Class ComprasTests
         Assert.Equal({100000D, 10000D, 100000D}, {CDec(c.Rows(0)("IMPORTEGRABADA")), CDec(c.Rows(0)("IMPORTEIVA")), CDec(c.Rows(0)("IMPORTEBASEIMPO"))})
         Assert.True(IsDBNull(c.Rows(0)("CODIVA")) AndAlso IsDBNull(c.Rows(0)("CODASIENTO")))
         Dim lineas As DataTable = Filas("SELECT CODPLANCUENTA, TIPOMOVIMIENTO, IMPORTENETOGRAVADO FROM CONCOMPRASDETALLE WHERE CODCONCOMPRA = @p0 ORDER BY CONLINEA", c.Rows(0)(0))
+        Assert.Equal(2, lineas.Rows.Count)
         Assert.Equal({mercaderias, proveedores}, {CLng(lineas.Rows(0)(0)), CLng(lineas.Rows(1)(0))})
         Assert.Equal({0, 1}, {CInt(lineas.Rows(0)(1)), CInt(lineas.Rows(1)(1))})
         Assert.Equal(10000D, CDec(Valor("SELECT SUM(IMPUESTO) FROM MAGICIVA WHERE CODCONCOMPRA = @p0", c.Rows(0)(0))))
@@ -92,7 +100,9 @@ Public Class ComprasTests
         Assert.Equal(#3/31/2024#, CDate(Valor("SELECT FECHAASIENTO FROM ASIENTOS WHERE CODASIENTO = @p0", codAsiento)))
         Dim lineas As DataTable = Filas("SELECT CODPLANCUENTA, IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0 ORDER BY CODDETASIENTO", codAsiento)
         Assert.Equal(CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", "")))
+        ' The VAT is debited to the rate's CUENTADEBE, not to its CUENTAHABER.
         Assert.Equal(10000D, CDec(lineas.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & ivaCredito)))
+        Assert.Empty(lineas.Select("CODPLANCUENTA = " & ivaDebito))
         Assert.Equal(110000D, CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & proveedores)))
     End Sub
 

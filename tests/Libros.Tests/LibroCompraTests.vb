@@ -1,16 +1,28 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-''' <summary>Issue 9: a purchase entered in the form LibroCompra (its rows are those GeneracionLibroComprasMIvaMCuenta reads: CODIVA NULL, lines, MAGICIVA).</summary>
+''' <summary>
+''' Issue 16: the form LibroCompra as Libro de Compras › Libro de Compras (module LibroCompraEstado)
+''' and as Libro de Compras Multi IVA › Libro de Compras MIVA (module LibroCompraMIVA) opens it, and
+''' each book's generation and reversal of what it saved.
+''' </summary>
 Public Class LibroCompraTests
     Inherits PruebaFormulario
 
-    Private mercaderias, proveedores, ivaCredito, codComprobante, codProveedor As Long
+    Private mercaderias, proveedores, ivaCredito10, ivaCredito5, ivaCompras, codComprobante, codProveedor As Long
 
     Public Sub New()
-        mercaderias = NuevaCuenta(e, "MERCADERIAS") : proveedores = NuevaCuenta(e, "PROVEEDORES") : ivaCredito = NuevaCuenta(e, "IVA CREDITO")
-        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, CUENTADEBE, CUENTAHABER) VALUES (@p0, @p1, '0', 'EXENTO', 0, 0, @p2, @p2)", Siguiente("CODIVA", "IVA"), e.Codigo, ivaCredito)
-        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, CUENTADEBE, CUENTAHABER) VALUES (@p0, @p1, '10', 'IVA 10%', 10, 11, @p2, @p2)", Siguiente("CODIVA", "IVA"), e.Codigo, ivaCredito)
+        mercaderias = NuevaCuenta(e, "MERCADERIAS") : proveedores = NuevaCuenta(e, "PROVEEDORES") : ivaCompras = NuevaCuenta(e, "IVA COMPRAS")
+        ivaCredito10 = NuevaCuenta(e, "IVA CREDITO 10") : ivaCredito5 = NuevaCuenta(e, "IVA CREDITO 5")
+        Dim ivaDebito As Long = NuevaCuenta(e, "IVA DEBITO")
+        ' With the working month set, the session loads the fiscal period the form numbers, lists and checks by.
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVADEBE = @p0, MES = 3 WHERE CODEMPRESA = @p1", ivaCompras, e.Codigo)
+        GetType(Contabilidad.frmMensaje).Assembly.GetType("Contabilidad.Principal").GetMethod("CargarParametrosContables", Todo).Invoke(Nothing, Nothing)
+        ' The VAT combo lists the rates lowest first: index 0 exempt, 1 the 5%, 2 the 10%.
+        For Each tasa As Object() In {New Object() {"0", "EXENTO", 0, 0, ivaCredito10}, New Object() {"5", "IVA 5%", 5, 21, ivaCredito5}, New Object() {"10", "IVA 10%", 10, 11, ivaCredito10}}
+            Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, CUENTADEBE, CUENTAHABER) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7)", _
+                     Siguiente("CODIVA", "IVA"), e.Codigo, tasa(0), tasa(1), tasa(2), tasa(3), tasa(4), ivaDebito)
+        Next
         codComprobante = Siguiente("CODCOMPROBANTE", "TIPOCOMPROBANTE")
         Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, CODEMPRESA, NUMTIPOCOMPRO, DESCOMPROBANTE, CONCOMPRAS) VALUES (@p0, @p1, '1', 'FACTURA', 1)", codComprobante, e.Codigo)
         codProveedor = Siguiente("CODPROVEEDOR", "PROVEEDOR")
@@ -18,72 +30,135 @@ Public Class LibroCompraTests
         Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, '1', 'MERCADERIAS')", Siguiente("CODTIPOGASTODET", "TIPOGASTODET"), e.Codigo)
     End Sub
 
-    ''' <summary>Adds a line: account, VAT combo index, exempt or taxed amount (with its VAT), movement (0 debit, 1 credit).</summary>
+    ''' <summary>
+    ''' Adds a line: account, VAT combo index, exempt and taxed amounts, the VAT typed in its box (Nothing
+    ''' leaves the box empty, as a credit line has it), movement (0 debit, 1 credit).
+    ''' </summary>
     Private Shared Sub Linea(ByVal f As Form, ByVal cuenta As Long, ByVal iva As Integer, ByVal exenta As String, ByVal gravada As String, ByVal impuesto As String, ByVal movimiento As Integer)
         Escribir(f, "TxtConta1", CStr(Valor("SELECT RTRIM(NUMPLANCUENTA) FROM PLANCUENTAS WHERE CODPLANCUENTA = @p0", cuenta)))
         Ctl(Of ComboBox)(f, "FlatComboBox2").SelectedIndex = iva
         Ctl(Of Control)(f, "TxtMoneda3").Text = exenta
         Ctl(Of Control)(f, "TxtMoneda4").Text = gravada
-        Ctl(Of Control)(f, "TxtMoneda12").Text = impuesto
+        If impuesto IsNot Nothing Then Ctl(Of Control)(f, "TxtMoneda12").Text = impuesto
         Ctl(Of ComboBox)(f, "FlatComboBox1").SelectedIndex = movimiento
         If movimiento = 0 Then Escribir(f, "TextBox9", "1")
         Ctl(Of TextBox)(f, "TextBox3").Text = "COMPRA DE MERCADERIAS"
         Llamar(f, "AgregarDetalle")
     End Sub
 
-    ''' <summary>Enters and saves a purchase of 110.000 with 10.000 VAT (goods debited, the supplier credited) for supplier P1 on voucher type 1.</summary>
-    Private Function Grabar() As Form
+    ''' <summary>Opens the form as the menu entry of the module does, and starts a purchase of supplier P1 on voucher type 1 dated 15/03/2024.</summary>
+    Private Function Nueva(ByVal modulo As String) As Form
+        Global_("ModuloCodigo", modulo)
         Dim f As Form = Abrir(Of Contabilidad.LibroCompra)()
         Ctl(Of Button)(f, "cmdNuevo").PerformClick()
         Ctl(Of Control)(f, "Fecha1").Text = "15/03/2024"
         Escribir(f, "TextBox6", "1")
         Escribir(f, "TextBox5", "P1")
-        Linea(f, mercaderias, 1, "0", "110000", "10000", 0)
-        Linea(f, proveedores, 0, "110000", "0", "0", 1)
-        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Ctl(Of TextBox)(f, "TextBox7").Text = "001-001-0000123"
+        Ctl(Of TextBox)(f, "TextBox8").Text = "12345678"
         Return f
     End Function
 
-    <Fact>
-    Public Sub UnaCompraSeGrabaConSusLineasYSuIvaYSeMuestra()
-        Dim f As Form = Grabar()
-        Assert.StartsWith("Registro guardado correctamente", Aviso(f))
-        Dim c As DataTable = Filas("SELECT CODCONCOMPRA, NUMCOMPRA, FECCOMPROBANTE, IMPORTEGRABADA, IMPORTEIVA, CODIVA, CODASIENTO, CODCOMPROBANTE, CODPROVEEDOR FROM CONCOMPRAS WHERE CODEMPRESA = @p0", e.Codigo)
-        Assert.Equal(1, c.Rows.Count)
-        Assert.Equal(#3/15/2024#, CDate(c.Rows(0)("FECCOMPROBANTE")))
-        Assert.Equal({codComprobante, codProveedor}, {CLng(c.Rows(0)("CODCOMPROBANTE")), CLng(c.Rows(0)("CODPROVEEDOR"))})
-        ' The debit line keeps its taxed amount net of the VAT, which stands in MAGICIVA.
-        Assert.Equal(100000D, CDec(Valor("SELECT IMPORTENETOGRAVADO FROM CONCOMPRASDETALLE WHERE CODCONCOMPRA = @p0 AND TIPOMOVIMIENTO = 0", c.Rows(0)(0))))
-        Assert.Equal(10000D, CDec(Valor("SELECT SUM(IMPUESTO) FROM MAGICIVA WHERE CODCONCOMPRA = @p0", c.Rows(0)(0))))
-        ' Found again: the form shows the saved purchase (last one after saving).
-        Assert.Equal("1", Ctl(Of Label)(f, "Label1").Text)
-        Assert.Empty(Dialogos)
-    End Sub
-
-    <Fact>
-    Public Sub LaGeneracionDejaUnAsientoBalanceadoYLaReversionLoBorra()
-        Grabar()
-        Dim g As Form = Abrir(Of Contabilidad.GeneracionLibroComprasMIvaMCuenta)()
+    ''' <summary>Fills a generation form for March and clicks Generar (answering Yes); returns its notice.</summary>
+    Private Function Generar(Of T As {Form, New})() As String
+        Dim g As Form = Abrir(Of T)()
         Ctl(Of TextBox)(g, "TextBox1").Text = "01/03/2024"
         Ctl(Of TextBox)(g, "TextBox2").Text = "31/03/2024"
         Escribir(g, "TextBox4", "31/03/2024")
         Ctl(Of TextBox)(g, "TextBox5").Text = "COMPRAS DE MARZO"
         ConDialogos(Sub() Llamar(g, "cmdGenerar_Click", g, EventArgs.Empty))
-        Assert.StartsWith("Asientos Generados", Aviso(g))
-        Dim codAsiento As Object = Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODEMPRESA = @p0", e.Codigo)
-        Assert.False(IsDBNull(codAsiento))
-        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
-        Dim lineas As DataTable = Filas("SELECT CODPLANCUENTA, IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0", codAsiento)
-        Assert.Equal({100000D, 10000D, 110000D}, {CDec(lineas.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & mercaderias)), _
-            CDec(lineas.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & ivaCredito)), CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & proveedores))})
-        Assert.Equal(CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", "")))
+        Return Aviso(g)
+    End Function
 
-        Dim r As Form = Abrir(Of Contabilidad.ReversionLibroCompraMIvaMCuenta)()
+    ''' <summary>Fills a reversal form for March and clicks Revertir (answering Yes); returns its notice.</summary>
+    Private Function Revertir(Of T As {Form, New})() As String
+        Dim r As Form = Abrir(Of T)()
         Ctl(Of TextBox)(r, "TextBox1").Text = "01/03/2024"
         Ctl(Of TextBox)(r, "TextBox2").Text = "31/03/2024"
         ConDialogos(Sub() Llamar(r, "cmdRevertir_Click", r, EventArgs.Empty))
-        Assert.StartsWith("Asientos Revertidos", Aviso(r))
-        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Return Aviso(r)
+    End Function
+
+    ''' <summary>The lines of the entry a purchase was posted to, as account → debit and account → credit.</summary>
+    Private Shared Function Lineas(ByVal codAsiento As Object) As DataTable
+        Return Filas("SELECT CODPLANCUENTA, IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0", codAsiento)
+    End Function
+
+    <Fact>
+    Public Sub UnaCompraDelLibroDeComprasSeGrabaSeModificaSeGeneraYSeRevierte()
+        Dim f As Form = Nueva("LibroCompraEstado")
+        Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
+        Linea(f, proveedores, 0, "110000", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Assert.StartsWith("Registro guardado correctamente", Aviso(f))
+        Dim c As DataRow = Filas("SELECT CODCONCOMPRA, CODIVA, CUENTAD, CUENTAH, RTRIM(NUMCOMPROBANTE) AS NUMCOMPROBANTE, RTRIM(NROTIMBRADO) AS NROTIMBRADO FROM CONCOMPRAS WHERE CODEMPRESA = @p0", e.Codigo).Rows(0)
+        Assert.False(IsDBNull(c("CODIVA")))
+        Assert.Equal({mercaderias, proveedores}, {CLng(c("CUENTAD")), CLng(c("CUENTAH"))})
+        Assert.Equal({"001-001-0000123", "12345678"}, {CStr(c("NUMCOMPROBANTE")), CStr(c("NROTIMBRADO"))})
+
+        ' Shown again (the last purchase after saving) with its lines, then changed: one more line of each side.
+        Assert.Equal({"001-001-0000123", "12345678", "P1"}, {Ctl(Of TextBox)(f, "TextBox7").Text, Ctl(Of TextBox)(f, "TextBox8").Text, Ctl(Of TextBox)(f, "TextBox5").Text})
+        Ctl(Of Button)(f, "cmdModificar").PerformClick()
+        Linea(f, mercaderias, 2, "0", "55000", "5000", 0)
+        Linea(f, proveedores, 0, "55000", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Assert.Equal("Registro Modificado", Aviso(f))
+        Assert.Equal({165000D, 15000D}, {CDec(Valor("SELECT IMPORTEGRABADA FROM CONCOMPRAS WHERE CODCONCOMPRA = @p0", c(0))), CDec(Valor("SELECT IMPORTEIVA FROM CONCOMPRAS WHERE CODCONCOMPRA = @p0", c(0)))})
+
+        Assert.StartsWith("Asientos Generados", Generar(Of Contabilidad.GeneracionLibroCompras)())
+        Dim codAsiento As Object = Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODCONCOMPRA = @p0", c(0))
+        Dim l As DataTable = Lineas(codAsiento)
+        Assert.Equal({150000D, 15000D, 165000D}, {CDec(l.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & mercaderias)), _
+            CDec(l.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & ivaCompras)), CDec(l.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & proveedores))})
+        Assert.Equal(CDec(l.Compute("SUM(IMPORTED)", "")), CDec(l.Compute("SUM(IMPORTEH)", "")))
+
+        Assert.StartsWith("Asientos Revertidos", Revertir(Of Contabilidad.ReversionLibroCompra)())
+        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODCONCOMPRA = @p0", c(0))))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    <Fact>
+    Public Sub UnaCompraMultiIvaSeGrabaSeModificaSeGeneraYSeRevierte()
+        Dim f As Form = Nueva("LibroCompraMIVA")
+        Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
+        Linea(f, proveedores, 0, "110000", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Dim cod As Object = Valor("SELECT CODCONCOMPRA FROM CONCOMPRAS WHERE CODEMPRESA = @p0 AND CODIVA IS NULL", e.Codigo)
+        Assert.False(IsDBNull(cod))
+
+        ' Changed: a second rate on the same purchase.
+        Ctl(Of Button)(f, "cmdModificar").PerformClick()
+        Linea(f, mercaderias, 1, "0", "52500", "2500", 0)
+        Linea(f, proveedores, 0, "52500", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Assert.Equal("Registro Modificado", Aviso(f))
+
+        Assert.StartsWith("Asientos Generados", Generar(Of Contabilidad.GeneracionLibroComprasMIVA)())
+        Dim l As DataTable = Lineas(Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODCONCOMPRA = @p0", cod))
+        Assert.Equal({150000D, 10000D, 2500D, 162500D}, {CDec(l.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & mercaderias)), CDec(l.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & ivaCredito10)), _
+            CDec(l.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & ivaCredito5)), CDec(l.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & proveedores))})
+        Assert.Equal(CDec(l.Compute("SUM(IMPORTED)", "")), CDec(l.Compute("SUM(IMPORTEH)", "")))
+
+        Assert.StartsWith("Asientos Revertidos", Revertir(Of Contabilidad.ReversionLibroCompraMIVA)())
+        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODCONCOMPRA = @p0", cod)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    <Fact>
+    Public Sub CadaLibroListaYGeneraSoloSusCompras()
+        Dim f As Form = Nueva("LibroCompraMIVA")
+        Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
+        Linea(f, proveedores, 0, "110000", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Dim g As Form = Nueva("LibroCompraEstado")
+        Linea(g, mercaderias, 2, "0", "22000", "2000", 0)
+        Linea(g, proveedores, 0, "22000", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(g, "cmdGrabar").PerformClick())
+        ' Each form shows its own book's purchase.
+        Assert.Equal({"110.000", "22.000"}, {Ctl(Of Control)(f, "TxtMoneda9").Text, Ctl(Of Control)(g, "TxtMoneda9").Text})
+
+        Assert.StartsWith("Asientos Generados", Generar(Of Contabilidad.GeneracionLibroCompras)())
+        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODEMPRESA = @p0 AND CODIVA IS NULL", e.Codigo)))
+        Assert.Equal(22000D, CDec(Valor("SELECT SUM(IMPORTED) FROM DETASIENTO D, ASIENTOS A WHERE D.CODASIENTO = A.CODASIENTO AND A.CODEMPRESA = @p0", e.Codigo)))
     End Sub
 End Class
