@@ -364,7 +364,6 @@ Partial Public Class LibroCompra
     ''' The "Nuevo" preference wins over "Último". Without either, the record list is just loaded.
     ''' </summary>
     Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        MultiIva = (Principal.ModuloCodigo = "LibroCompraMIVA")
         Texto()
         If CheckBox1.Checked = True Then
             Nuevo()

@@ -103,10 +103,9 @@ Partial Public Class LibroCompra
     Dim Linea As Integer
     Dim ds1 As System.Data.DataSet
     ''' <summary>
-    ''' True when the form was opened as Libro de Compras Multi IVA (module LibroCompraMIVA), whose
-    ''' purchases are kept without CODIVA, as its generation reads them; set on Load, when the menu
-    ''' entry has set ModuloCodigo.
+    ''' True in frmLibroCompraMIva (Libro de Compras Multi IVA), whose purchases are kept without
+    ''' CODIVA, as its generation reads them.
     ''' </summary>
-    Dim MultiIva As Boolean
+    Protected MultiIva As Boolean
 #End Region
 End Class

@@ -265,7 +265,7 @@ Partial Public Class MDIContabilidad
     ''' code, not the class name, selects the rights.
     ''' </summary>
     Private Sub MenuLibroComprasMIVA_Click(sender As Object, e As EventArgs) Handles MenuLibroComprasMIVA.Click
-        Dim frm As New LibroCompra
+        Dim frm As New frmLibroCompraMIva
         Me.IsMdiContainer = True
         frm.MdiParent = Me
         ModuloCodigo = "LibroCompraMIVA"

@@ -618,7 +618,7 @@ Partial Public Class MDIContabilidad2
 
     ' Contabilidad > Libros Auxiliares > Libro de Compras Multi IVA > Libro de Compras MIVA: as MenuLibroComprasMIVA_Click (MDIContabilidad.9.vb).
     Private Sub LibroDeComprasMIVAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LibroDeComprasMIVAToolStripMenuItem.Click
-        Dim frm As New LibroCompra
+        Dim frm As New frmLibroCompraMIva
         Me.IsMdiContainer = True
         frm.MdiParent = Me
         ModuloCodigo = "LibroCompraMIVA"

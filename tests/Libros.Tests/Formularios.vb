@@ -58,8 +58,13 @@ Public MustInherit Class PruebaFormulario
         Return Ctl(Of WinPopup.WinPopup)(f, "WinPopup1").WinPopupMensaje
     End Function
 
+    ''' <summary>Runs a method of obj's class or of the class it inherits (a form as frmLibroCompraMIva).</summary>
     Protected Shared Function Llamar(ByVal obj As Object, ByVal metodo As String, ByVal ParamArray args() As Object) As Object
-        Return obj.GetType().GetMethod(metodo, Todo).Invoke(obj, args)
+        Dim tipo As Type = obj.GetType()
+        Do While tipo.GetMethod(metodo, Todo) Is Nothing
+            tipo = tipo.BaseType
+        Loop
+        Return tipo.GetMethod(metodo, Todo).Invoke(obj, args)
     End Function
 
     ''' <summary>Runs accion while a timer answers the modal dialogs it opens.</summary>

@@ -3,7 +3,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Issue 16: the form LibroCompra as Libro de Compras › Libro de Compras (module LibroCompraEstado)
-''' and as Libro de Compras Multi IVA › Libro de Compras MIVA (module LibroCompraMIVA) opens it, and
+''' and as Libro de Compras Multi IVA › Libro de Compras MIVA (module LibroCompraMIVA, frmLibroCompraMIva) opens it, and
 ''' each book's generation and reversal of what it saved.
 ''' </summary>
 Public Class LibroCompraTests
@@ -47,9 +47,9 @@ Public Class LibroCompraTests
     End Sub
 
     ''' <summary>Opens the form as the menu entry of the module does, and starts a purchase of supplier P1 on voucher type 1 dated 15/03/2024.</summary>
-    Private Function Nueva(ByVal modulo As String) As Form
+    Private Function Nueva(Of T As {Form, New})(ByVal modulo As String) As Form
         Global_("ModuloCodigo", modulo)
-        Dim f As Form = Abrir(Of Contabilidad.LibroCompra)()
+        Dim f As Form = Abrir(Of T)()
         Ctl(Of Button)(f, "cmdNuevo").PerformClick()
         Ctl(Of Control)(f, "Fecha1").Text = "15/03/2024"
         Escribir(f, "TextBox6", "1")
@@ -86,7 +86,7 @@ Public Class LibroCompraTests
 
     <Fact>
     Public Sub UnaCompraDelLibroDeComprasSeGrabaSeModificaSeGeneraYSeRevierte()
-        Dim f As Form = Nueva("LibroCompraEstado")
+        Dim f As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
         Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
         Linea(f, proveedores, 0, "110000", "0", Nothing, 1)
         ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
@@ -119,7 +119,7 @@ Public Class LibroCompraTests
 
     <Fact>
     Public Sub UnaCompraMultiIvaSeGrabaSeModificaSeGeneraYSeRevierte()
-        Dim f As Form = Nueva("LibroCompraMIVA")
+        Dim f As Form = Nueva(Of Contabilidad.frmLibroCompraMIva)("LibroCompraMIVA")
         Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
         Linea(f, proveedores, 0, "110000", "0", Nothing, 1)
         ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
@@ -146,11 +146,11 @@ Public Class LibroCompraTests
 
     <Fact>
     Public Sub CadaLibroListaYGeneraSoloSusCompras()
-        Dim f As Form = Nueva("LibroCompraMIVA")
+        Dim f As Form = Nueva(Of Contabilidad.frmLibroCompraMIva)("LibroCompraMIVA")
         Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
         Linea(f, proveedores, 0, "110000", "0", Nothing, 1)
         ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
-        Dim g As Form = Nueva("LibroCompraEstado")
+        Dim g As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
         Linea(g, mercaderias, 2, "0", "22000", "2000", 0)
         Linea(g, proveedores, 0, "22000", "0", Nothing, 1)
         ConDialogos(Sub() Ctl(Of Button)(g, "cmdGrabar").PerformClick())
