@@ -4,8 +4,8 @@ Imports System.Xml
 ''' Login window that Sub main shows before the main window. The user picks company and branch,
 ''' gives user name and password, which are checked against USUARIO of that company. On success
 ''' the user, company and branch are written to ElriVo.XML beside the program (the keys that
-''' Principal.Configuraciones reads) and Principal.Entrar is set; closing without logging in
-''' ends the program.
+''' Principal.Configuraciones reads), the password is kept in Principal.UsuPassword and
+''' Principal.Entrar is set; closing without logging in ends the program.
 ''' </summary>
 Public Class Acceso
     Inherits System.Windows.Forms.Form
@@ -112,6 +112,7 @@ Public Class Acceso
             {"EmpDescripcion", cboEmpresa.Text}, _
             {"SucCodigo", cboSucursal.SelectedValue.ToString}, _
             {"SucDescripcion", cboSucursal.Text}})
+        Principal.UsuPassword = txtPassword.Text
         Principal.Entrar = 1
         aceptado = True
         Me.DialogResult = System.Windows.Forms.DialogResult.OK

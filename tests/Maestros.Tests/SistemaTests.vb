@@ -164,7 +164,17 @@ Public Class SistemaTests
 
     <Fact>
     Public Sub ElAsistenteDeEmpresasCreaLaEmpresaConSuSucursalMonedasYTablas()
-        GetType(Contabilidad.MDIContabilidad2).Assembly.GetType("Contabilidad.Principal").GetField("UsuPassword").SetValue(Nothing, "x")
+        ' The session's user logs in first: the wizard copies that user, with the password typed.
+        Dim acceso As New Contabilidad.Acceso
+        acceso.Show()
+        Application.DoEvents()
+        Dim empresas As ComboBox = CType(C(acceso, "cboEmpresa"), ComboBox)
+        empresas.SelectedIndex = empresas.Items.Cast(Of DataRowView).ToList().FindIndex(Function(r) CLng(r("Codigo")) = E.Codigo)
+        Application.DoEvents()
+        C(acceso, "txtUsuario").Text = "USU" & E.Usuario
+        C(acceso, "txtPassword").Text = "x"
+        Clic(acceso, "cmdAceptar")
+        acceso.Close()
         Dim f = Abrir(Of Contabilidad.AsistenteEmpresas)("AsistenteDeEmpresasToolStripMenuItem", "AsistenteEmpresas")
         Dim datos As String() = {"NUEVA", "NUEVA SOCIEDAD ANONIMA", "80000001-1", "ANA", "1234567", "NUEVA SA", "MCAL LOPEZ 1", "021 600", "a@b.py", "99"}
         For i As Integer = 1 To 10
