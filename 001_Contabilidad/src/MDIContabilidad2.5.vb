@@ -273,11 +273,11 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' ElriVo > Cambiar de Empresa: as MenuReiniciar_Click (MDIContabilidad.7.vb).
+    ' ElriVo > Cambiar de Empresa: as MenuReiniciar_Click (MDIContabilidad.7.vb), which closes the
+    ' window and starts Principal.main again. The window closes with Retry, so Principal.main
+    ' starts again once this click has returned and the window's dialog has ended.
     Private Sub CambiarDeEmpresaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CambiarDeEmpresaToolStripMenuItem.Click
-        Me.Close()
-        MyBase.Dispose()
-        Principal.main()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Retry
     End Sub
 
     ' ElriVo > Salir: as MenuSalir_Click (MDIContabilidad.4.vb).

@@ -55,6 +55,11 @@ Module Principal
         CargarParametrosContables()
         frmprincipal.Text = "Empresa = " & EmpDescripcion & " - " & "Sucursal = " & SucDescripcion
         frmprincipal.ShowDialog()
+        ' Cambiar de Empresa closed the main window: log in again, into a new main window.
+        If frmprincipal.DialogResult = System.Windows.Forms.DialogResult.Retry Then
+            frmprincipal.Dispose()
+            main()
+        End If
         If Entrar = 0 Then
             End
         End If

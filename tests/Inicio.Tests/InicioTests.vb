@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Threading.Tasks
 Imports System.Windows.Forms
 Imports System.Xml
 Imports Xunit
@@ -40,6 +41,8 @@ Public Class InicioTests
 
         Assert.Equal(1L, Leer("Entrar"))
         Assert.Equal(DialogResult.OK, frm.DialogResult)
+        ' The password stays in the session only (the company wizard copies it to the new user).
+        Assert.Equal("x", Leer("UsuPassword"))
         Dim s As Dictionary(Of String, String) = Archivo()
         Assert.Equal(e.Usuario.ToString, s("UsuCodigo"))
         Assert.Equal("USU" & e.Usuario, s("UsuDescripcion"))
@@ -109,6 +112,65 @@ Public Class InicioTests
         Assert.Equal(#1/1/2024#, CDate(Leer("INICIOPERIODOFISCAL")))
         Assert.Equal(#12/31/2024#, CDate(Leer("FINPERIODOFISCAL")))
     End Sub
+
+    ''' <summary>
+    ''' Principal.main as the program starts it, a timer playing the user: the login into a new
+    ''' company as its user, Archivos › Geografía › Zona (refused), ElriVo › Cambiar de Empresa, the
+    ''' login into the seed company as its administrator, Zona again (opened), the window closed.
+    ''' It runs on a thread of its own, so a window loop that never ends fails it at the timeout.
+    ''' </summary>
+    <Fact(Timeout:=60000)>
+    Public Async Function Cambiar_de_empresa_vuelve_al_acceso_y_abre_la_ventana_de_la_nueva_sesion() As Task
+        Dim e As Empresa = NuevaEmpresa()
+        Ejecutar("UPDATE EMPRESA SET NOMFANTASIA = @p1 WHERE CODEMPRESA = @p0", e.Codigo, "OTRA " & e.Codigo)
+        Dim logins As New Queue(Of String())({New String() {CStr(e.Codigo), "USU" & e.Usuario, "x"}, New String() {"1", "ADMIN", "1234"}})
+        Dim ventanas As New List(Of Contabilidad.MDIContabilidad2)
+        Dim vistas As New List(Of String)
+        Dim avisos As String() = Nothing
+        Await Task.Run(
+            Sub()
+                Dim hechos As New HashSet(Of Form)
+                Dim reloj As New Timer With {.Interval = 200}
+                AddHandler reloj.Tick,
+                    Sub()
+                        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                            If Not f.Visible OrElse Not hechos.Add(f) Then Continue For
+                            If TypeOf f Is Contabilidad.Acceso Then
+                                Dim datos As String() = logins.Dequeue()
+                                Dim empresas As ComboBox = Miembro(Of ComboBox)(f, "cboEmpresa")
+                                empresas.SelectedIndex = empresas.Items.Cast(Of DataRowView).ToList().FindIndex(Function(r) CStr(r("Codigo")) = datos(0))
+                                Application.DoEvents()
+                                Miembro(Of TextBox)(f, "txtUsuario").Text = datos(1)
+                                Miembro(Of TextBox)(f, "txtPassword").Text = datos(2)
+                                Miembro(Of Button)(f, "cmdAceptar").PerformClick()
+                            ElseIf TypeOf f Is Contabilidad.MDIContabilidad2 Then
+                                Dim mdi As Contabilidad.MDIContabilidad2 = CType(f, Contabilidad.MDIContabilidad2)
+                                ventanas.Add(mdi)
+                                vistas.Add(String.Join("|", mdi.Text, Miembro(Of Control)(mdi, "lblEmpresa").Text, Miembro(Of Control)(mdi, "lblUsuario").Text, Miembro(Of Control)(mdi, "lblDatosSucursal").Text))
+                                Miembro(Of ToolStripMenuItem)(mdi, "ZonaToolStripMenuItem").PerformClick()
+                                Application.DoEvents()
+                                vistas.Add(String.Join(",", mdi.MdiChildren.Select(Function(c) c.GetType().Name & ":" & c.Visible)))
+                                ' Clicked once this tick has returned, as a user's click comes from the window's loop.
+                                Dim cambiar As ToolStripMenuItem = Miembro(Of ToolStripMenuItem)(mdi, "CambiarDeEmpresaToolStripMenuItem")
+                                If ventanas.Count = 1 Then mdi.BeginInvoke(New MethodInvoker(AddressOf cambiar.PerformClick)) Else mdi.Close()
+                            End If
+                        Next
+                    End Sub
+                Using m As New Mensajes
+                    reloj.Start()
+                    Llamar("main")
+                    reloj.Stop()
+                    avisos = m.Textos.ToArray()
+                End Using
+            End Sub)
+
+        Assert.Equal({"Acceso Denegado"}, avisos)
+        Assert.Equal({"Empresa = OTRA " & e.Codigo & " - Sucursal = CASA CENTRAL|OTRA " & e.Codigo & "|USU" & e.Usuario & "|CASA CENTRAL", "Zona:False",
+                      "Empresa = EMPRESA - Sucursal = CASA CENTRAL|EMPRESA|ADMIN|CASA CENTRAL", "Zona:True"}, vistas)
+        Assert.True(ventanas(0).IsDisposed)
+        Assert.Equal(1L, Leer("EmpCodigo"))
+        Assert.Equal(1L, Leer("UsuCodigo"))
+    End Function
 
     ''' <summary>Archivos > Geografía > Zona clicked in the main window of this session.</summary>
     Private Shared Function AbrirZona() As Contabilidad.MDIContabilidad2
