@@ -4,12 +4,14 @@ Imports SentDatos
 Namespace sentAdecuacion
 
     ''' <summary>
-    ''' Report layouts ("adecuación fiscal") of a company. ADECUACION holds one row per layout with
-    ''' its name and its number of columns (COLADECUACION); COLUMNASADECUACION the title of each
-    ''' column; DETADECUACION the lines of the layout, shared by all its columns and numbered in
-    ''' the order shown (each stored with the column count of the last save); DET2ADECUACION the
-    ''' accounts or formulas of each line in each column, numbered by SUBLINEA, with the balance
-    ''' taken ("Actual", "Anterior", "Variacion") in ACCION, read back as Saldo.
+    ''' Report layouts ("adecuación fiscal") of a company. ADECUACION holds one row per column of a
+    ''' layout (COLADECUACION 1..n, each with the layout's name), so its column count is the highest
+    ''' COLADECUACION, as the reports read it (MAX(COLADECUACION) ... GROUP BY CODADECUACION);
+    ''' COLUMNASADECUACION the title of each column; DETADECUACION the lines of the layout, shared by
+    ''' all its columns and numbered in the order shown (each stored with the column count of the
+    ''' last save); DET2ADECUACION the accounts or formulas of each line in each column, numbered
+    ''' by SUBLINEA, with the balance taken ("Actual", "Anterior", "Variacion") in ACCION, read back
+    ''' as Saldo.
     ''' </summary>
     Public Class Adecuacion
 
@@ -18,22 +20,35 @@ Namespace sentAdecuacion
         End Function
 
         ''' <summary>
+        ''' Adds the rows of the columns after @COLUMNA up to @COLADECUACION (none while @COLUMNA is
+        ''' NULL).
+        ''' </summary>
+        Private Const AgregarColumnas As String = "WHILE @COLUMNA < @COLADECUACION BEGIN SET @COLUMNA = @COLUMNA + 1 " & _
+            "INSERT INTO ADECUACION(CODADECUACION, COLADECUACION, CODEMPRESA, CODUSUARIO, DESADECUACION, FECGRA) " & _
+            "VALUES(@CODIGO, @COLUMNA, @CODEMPRESA, @CODUSUARIO, @DESADECUACION, GETDATE()) END "
+
+        ''' <summary>
         ''' Returns the new CODADECUACION, or 0 when nothing was saved.
         ''' </summary>
         Public Function Insertar(ByVal desAdecuacion As String, ByVal columnas As Integer, ByVal codUsuario As Long, ByVal codEmpresa As Long) As Long
-            Dim sql As String = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODADECUACION), 0) + 1 FROM ADECUACION) " & _
-                "INSERT INTO ADECUACION(CODADECUACION, COLADECUACION, CODEMPRESA, CODUSUARIO, DESADECUACION, FECGRA) " & _
-                "VALUES(@CODIGO, @COLADECUACION, @CODEMPRESA, @CODUSUARIO, @DESADECUACION, GETDATE()) SELECT @CODIGO"
+            Dim sql As String = "DECLARE @CODIGO AS NUMERIC(18), @COLUMNA AS INT SET @CODIGO = (SELECT ISNULL(MAX(CODADECUACION), 0) + 1 FROM ADECUACION) " & _
+                "SET @COLUMNA = 0 " & AgregarColumnas & "SELECT @CODIGO"
             Return NuevoCodigo(Datos.Grabar(sql, {P("@COLADECUACION", columnas), P("@CODEMPRESA", codEmpresa), P("@CODUSUARIO", codUsuario), _
                 T("@DESADECUACION", desAdecuacion)}, "Adecuacion", "", desAdecuacion, 1, codUsuario, codEmpresa))
         End Function
 
+        ''' <summary>
+        ''' Renames the layout and gives it columnas columns: the rows of the columns beyond are
+        ''' dropped, the missing ones added.
+        ''' </summary>
         Public Function Modificar(ByVal codigo As String, ByVal desAdecuacion As String, ByVal columnas As Integer, ByVal codUsuario As Long, _
                                   ByVal codEmpresa As Long) As Boolean
-            Dim sql As String = "UPDATE ADECUACION SET DESADECUACION = @DESADECUACION, COLADECUACION = @COLADECUACION, CODUSUARIO = @CODUSUARIO, " & _
-                "FECGRA = GETDATE() WHERE CODADECUACION = @CODADECUACION AND CODEMPRESA = @CODEMPRESA"
+            Dim sql As String = "DELETE FROM ADECUACION WHERE CODADECUACION = @CODIGO AND CODEMPRESA = @CODEMPRESA AND COLADECUACION > @COLADECUACION " & _
+                "DECLARE @COLUMNA AS INT SET @COLUMNA = (SELECT MAX(COLADECUACION) FROM ADECUACION WHERE CODADECUACION = @CODIGO AND CODEMPRESA = @CODEMPRESA) " & _
+                AgregarColumnas & "UPDATE ADECUACION SET DESADECUACION = @DESADECUACION, CODUSUARIO = @CODUSUARIO, " & _
+                "FECGRA = GETDATE() WHERE CODADECUACION = @CODIGO AND CODEMPRESA = @CODEMPRESA"
             Return Datos.Grabar(sql, {T("@DESADECUACION", desAdecuacion), P("@COLADECUACION", columnas), P("@CODUSUARIO", codUsuario), _
-                P("@CODADECUACION", codigo), P("@CODEMPRESA", codEmpresa)}, "Adecuacion", codigo, desAdecuacion, 2, codUsuario, codEmpresa) IsNot Nothing
+                P("@CODIGO", codigo), P("@CODEMPRESA", codEmpresa)}, "Adecuacion", codigo, desAdecuacion, 2, codUsuario, codEmpresa) IsNot Nothing
         End Function
 
         ''' <summary>
@@ -47,30 +62,31 @@ Namespace sentAdecuacion
         End Function
 
         Public Function DsRecorrerCodigo(ByVal codEmpresa As Long) As DataSet
-            Return Consultar("SELECT CODADECUACION AS CodAdecuacion FROM ADECUACION WHERE CODEMPRESA = @CODEMPRESA ORDER BY CODADECUACION", _
+            Return Consultar("SELECT CODADECUACION AS CodAdecuacion FROM ADECUACION WHERE CODEMPRESA = @CODEMPRESA GROUP BY CODADECUACION ORDER BY CODADECUACION", _
                 P("@CODEMPRESA", codEmpresa))
         End Function
 
         Public Function DsRecorrerDescripcion(ByVal codigo As Long) As DataSet
-            Return Consultar("SELECT CODADECUACION AS CodAdecuacion, RTRIM(DESADECUACION) AS DesAdecuacion, COLADECUACION AS ColAdecuacion " & _
-                "FROM ADECUACION WHERE CODADECUACION = @CODADECUACION", P("@CODADECUACION", codigo))
+            Return Consultar("SELECT CODADECUACION AS CodAdecuacion, RTRIM(DESADECUACION) AS DesAdecuacion, MAX(COLADECUACION) AS ColAdecuacion " & _
+                "FROM ADECUACION WHERE CODADECUACION = @CODADECUACION GROUP BY CODADECUACION, DESADECUACION", P("@CODADECUACION", codigo))
         End Function
 
         ''' <summary>
         ''' The layouts of a company with their column count, for a combo box.
         ''' </summary>
         Public Function ComBoBoxAdecuacion(ByVal codEmpresa As Long) As DataSet
-            Return Consultar("SELECT CODADECUACION AS CodAdecuacion, RTRIM(DESADECUACION) AS DesAdecuacion, COLADECUACION AS COLADECUACION " & _
-                "FROM ADECUACION WHERE CODEMPRESA = @CODEMPRESA ORDER BY DESADECUACION", P("@CODEMPRESA", codEmpresa))
+            Return Consultar("SELECT CODADECUACION AS CodAdecuacion, RTRIM(DESADECUACION) AS DesAdecuacion, MAX(COLADECUACION) AS COLADECUACION " & _
+                "FROM ADECUACION WHERE CODEMPRESA = @CODEMPRESA GROUP BY CODADECUACION, DESADECUACION ORDER BY DESADECUACION", P("@CODEMPRESA", codEmpresa))
         End Function
 
         ''' <summary>
-        ''' The column titles of a layout in column order (Descripcion), open until the caller closes
-        ''' the reader.
+        ''' The title of each column of a layout in column order (Descripcion, empty while it has
+        ''' none), open until the caller closes the reader.
         ''' </summary>
         Public Function DesColumnas(ByVal codigo As Object) As SqlDataReader
-            Return Lector("SELECT ISNULL(RTRIM(DESCRIPCION), '') AS Descripcion FROM COLUMNASADECUACION WHERE CODADECUACION = @CODADECUACION " & _
-                "ORDER BY COLUMNA", P("@CODADECUACION", codigo))
+            Return Lector("SELECT ISNULL(RTRIM(C.DESCRIPCION), '') AS Descripcion FROM ADECUACION A LEFT JOIN COLUMNASADECUACION C " & _
+                "ON C.CODADECUACION = A.CODADECUACION AND C.COLUMNA = A.COLADECUACION WHERE A.CODADECUACION = @CODADECUACION " & _
+                "ORDER BY A.COLADECUACION", P("@CODADECUACION", codigo))
         End Function
 
         ''' <summary>

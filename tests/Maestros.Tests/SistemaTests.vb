@@ -38,7 +38,7 @@ Public Class SistemaTests
         Clic(f, "cmdGrabar")
         Assert.Equal("Registro grabado correctamente", Aviso(f))
         Dim codigo As Long = CLng(Texto(f, "TextBox1"))
-        Assert.Equal({"ANEXO V|3"}, Lista("SELECT DESADECUACION, COLADECUACION FROM ADECUACION WHERE CODEMPRESA = @p0", E.Codigo))
+        Assert.Equal({"ANEXO V|3"}, Lista("SELECT DESADECUACION, MAX(COLADECUACION) FROM ADECUACION WHERE CODEMPRESA = @p0 GROUP BY CODADECUACION, DESADECUACION", E.Codigo))
 
         Clic(f, "cmdCancelar")
         Clic(f, "cmdPrimero")
@@ -50,19 +50,65 @@ Public Class SistemaTests
         C(f, "NumericUpDown1").Value = 2D
         Clic(f, "cmdGrabar")
         Assert.Equal("Registro modificado correctamente", Aviso(f))
-        Assert.Equal({"ANEXO VI|2"}, Lista("SELECT DESADECUACION, COLADECUACION FROM ADECUACION WHERE CODEMPRESA = @p0", E.Codigo))
+        Assert.Equal({"ANEXO VI|2"}, Lista("SELECT DESADECUACION, MAX(COLADECUACION) FROM ADECUACION WHERE CODEMPRESA = @p0 GROUP BY CODADECUACION, DESADECUACION", E.Codigo))
 
         ' A type whose model has lines is kept; without them it goes.
         Ejecutar("INSERT INTO DETADECUACION (CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) VALUES (@p0, 1, 2, 'ACTIVO', '+')", codigo)
         Clic(f, "cmdEliminar")
         Assert.Contains("Desea eliminar el Tipo de Informe ANEXO VI  de la Adecuación Fiscal?", Avisos)
         Assert.Equal("El registro no se ha eliminado para proteger datos relacionados", Aviso(f))
-        Assert.Single(Lista("SELECT DESADECUACION FROM ADECUACION WHERE CODEMPRESA = @p0", E.Codigo))
+        Assert.Equal({"ANEXO VI|1", "ANEXO VI|2"}, Lista("SELECT DESADECUACION, COLADECUACION FROM ADECUACION WHERE CODEMPRESA = @p0 ORDER BY COLADECUACION", E.Codigo))
         Ejecutar("DELETE FROM DETADECUACION WHERE CODADECUACION = @p0", codigo)
         Clic(f, "cmdEliminar")
         Assert.Equal("Registro eliminado correctamente", Aviso(f))
         Assert.Empty(Lista("SELECT DESADECUACION FROM ADECUACION WHERE CODEMPRESA = @p0", E.Codigo))
     End Sub
+
+    ''' <summary>
+    ''' The titles of a new type's columns: the grid (the picture beside it) gives one row per
+    ''' column; a row clicked takes the text typed below it on Enter; CmdGrabar1 stores them.
+    ''' </summary>
+    <Fact>
+    Public Sub LosTitulosDeLasColumnasDeUnTipoNuevoSeGrabanYSeMuestran()
+        Dim f = Abrir(Of Contabilidad.ABMAdecuacion)("TiposDeInformesToolStripMenuItem", "ABMAdecuacion")
+        Clic(f, "cmdNuevo")
+        C(f, "TextBox2").Text = "ANEXO II"
+        C(f, "NumericUpDown1").Value = 2D
+        Clic(f, "cmdGrabar")
+        Dim codigo As Long = CLng(Texto(f, "TextBox1"))
+        Assert.Equal({"", ""}, Titulos(f, "GRAVADAS", "EXENTAS"))
+        Assert.Equal({"1|GRAVADAS", "2|EXENTAS"}, Lista("SELECT COLUMNA, DESCRIPCION FROM COLUMNASADECUACION WHERE CODADECUACION = @p0 ORDER BY COLUMNA", codigo))
+
+        ' A third column, shown after the stored two, gets its title too.
+        Clic(f, "cmdModificar")
+        C(f, "NumericUpDown1").Value = 3D
+        Clic(f, "cmdGrabar")
+        Assert.Equal("Registro modificado correctamente", Aviso(f))
+        Assert.Equal({"GRAVADAS", "EXENTAS", ""}, Titulos(f, Nothing, Nothing, "TOTALES"))
+        Clic(f, "cmdPrimero")
+        Assert.Equal({"GRAVADAS", "EXENTAS", "TOTALES"}, Titulos(f))
+    End Sub
+
+    ''' <summary>
+    ''' Loads the titles of the type shown into the grid and returns them; each text given (Nothing
+    ''' for none) is then entered on its row and the titles saved.
+    ''' </summary>
+    Private Function Titulos(ByVal f As Form, ByVal ParamArray textos() As String) As String()
+        Clic(f, "cmdPlan2")
+        Dim grilla As DataTable = CType(CType(C(f, "DataGrid1"), DataGrid).DataSource, DataTable)
+        Dim vistos As String() = grilla.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Descripcion"))).ToArray()
+        If textos.Length = 0 Then Return vistos
+        For i As Integer = 0 To textos.Length - 1
+            If textos(i) Is Nothing Then Continue For
+            Fila(f, "DataGrid1", i)
+            C(f, "TextBox4").Text = textos(i)
+            GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C(f, "TextBox4"), {New KeyPressEventArgs(ChrW(13))})
+        Next
+        Clic(f, "CmdGrabar1")
+        Assert.Contains("Desea grabar las descripciones de las comlumnas?", Avisos)
+        Assert.Equal("Registro guardado correctamente", Aviso(f))
+        Return vistos
+    End Function
 
     <Fact>
     Public Sub ElBackupEscribeUnZipEnLaCarpetaElegida()
@@ -213,8 +259,8 @@ Public Class SistemaTests
         Assert.Equal({"1|1|1|1|1|1|8|12|8|3|8|1|2|1|1|1"}, Lista("SELECT (SELECT COUNT(*) FROM PAIS WHERE CODEMPRESA = @p0), " &
             "(SELECT COUNT(*) FROM DEPARTAMENTO WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM CIUDAD WHERE CODEMPRESA = @p0), " &
             "(SELECT COUNT(*) FROM ZONA WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM CONFIGURACION WHERE CODEMPRESA = @p0), " &
-            "(SELECT COUNT(*) FROM CENTROCOSTO C, SUCURSAL S WHERE C.CODSUCURSAL = S.CODSUCURSAL AND C.CODEMPRESA = @p0), (SELECT COUNT(*) FROM ADECUACION WHERE CODEMPRESA = @p0), " &
-            "(SELECT COUNT(*) FROM COLUMNASADECUACION C, ADECUACION A WHERE C.CODADECUACION = A.CODADECUACION AND A.CODEMPRESA = @p0), " &
+            "(SELECT COUNT(*) FROM CENTROCOSTO C, SUCURSAL S WHERE C.CODSUCURSAL = S.CODSUCURSAL AND C.CODEMPRESA = @p0), (SELECT COUNT(DISTINCT CODADECUACION) FROM ADECUACION WHERE CODEMPRESA = @p0), " &
+            "(SELECT COUNT(*) FROM COLUMNASADECUACION WHERE CODADECUACION IN (SELECT CODADECUACION FROM ADECUACION WHERE CODEMPRESA = @p0)), " &
             "(SELECT COUNT(*) FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM TIPOGASTO WHERE CODEMPRESA = @p0), " &
             "(SELECT COUNT(*) FROM TIPOGASTODET WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM IVA WHERE CODEMPRESA = @p0), " &
             "(SELECT COUNT(*) FROM TIPOCLIENTE WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM VENDEDOR WHERE CODEMPRESA = @p0), " &
