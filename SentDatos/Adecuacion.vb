@@ -7,11 +7,10 @@ Namespace sentAdecuacion
     ''' Report layouts ("adecuación fiscal") of a company. ADECUACION holds one row per column of a
     ''' layout (COLADECUACION 1..n, each with the layout's name), so its column count is the highest
     ''' COLADECUACION, as the reports read it (MAX(COLADECUACION) ... GROUP BY CODADECUACION);
-    ''' COLUMNASADECUACION the title of each column; DETADECUACION the lines of the layout, shared by
-    ''' all its columns and numbered in the order shown (each stored with the column count of the
-    ''' last save); DET2ADECUACION the accounts or formulas of each line in each column, numbered
-    ''' by SUBLINEA, with the balance taken ("Actual", "Anterior", "Variacion") in ACCION, read back
-    ''' as Saldo.
+    ''' COLUMNASADECUACION the title of each column; DETADECUACION the lines of the layout, numbered
+    ''' in the order shown, one row for each column, as the model report reads each column's lines;
+    ''' DET2ADECUACION the accounts or formulas of each line in each column, numbered by SUBLINEA,
+    ''' with the balance taken ("Actual", "Anterior", "Variacion") in ACCION, read back as Saldo.
     ''' </summary>
     Public Class Adecuacion
 
@@ -108,15 +107,18 @@ Namespace sentAdecuacion
         End Function
 
         ''' <summary>
-        ''' The lines of a layout in order (Linea, CodAdecuacion, ColAdecuacion, Descripcion,
-        ''' Simbolo). Column 0 gives them with the column count they were saved with; any other
-        ''' column gives them tagged with that column, whose accounts DetAdecuacion2 then reads.
+        ''' The lines of a layout in order, once each (Linea, CodAdecuacion, ColAdecuacion,
+        ''' Descripcion, Simbolo). Column 0 gives them with the column count they were saved with;
+        ''' any other column gives them tagged with that column, whose accounts DetAdecuacion2 then
+        ''' reads.
         ''' </summary>
         Public Function DetAdecuacion(ByVal codigo As Object, ByVal columna As Integer) As SqlDataReader
             Return Lector("SELECT LINEA AS Linea, CODADECUACION AS CodAdecuacion, " & _
                 "CASE WHEN @COLUMNA = 0 THEN COLADECUACION ELSE @COLUMNA END AS ColAdecuacion, " & _
                 "ISNULL(RTRIM(DESCRIPCION), '') AS Descripcion, ISNULL(RTRIM(SIMBOLO), '') AS Simbolo " & _
-                "FROM DETADECUACION WHERE CODADECUACION = @CODADECUACION ORDER BY LINEA", P("@COLUMNA", columna), P("@CODADECUACION", codigo))
+                "FROM DETADECUACION WHERE CODADECUACION = @CODADECUACION " & _
+                "AND COLADECUACION = (SELECT MAX(COLADECUACION) FROM DETADECUACION WHERE CODADECUACION = @CODADECUACION) ORDER BY LINEA", _
+                P("@COLUMNA", columna), P("@CODADECUACION", codigo))
         End Function
 
         Private Const Cuentas As String = "SELECT SUBLINEA AS SubLinea, LINEA AS Linea, CODADECUACION AS CodAdecuacion, COLADECUACION AS ColAdecuacion, " & _
@@ -139,9 +141,10 @@ Namespace sentAdecuacion
         End Function
 
         ''' <summary>
-        ''' Replaces the lines and accounts of a layout. lineas holds Codigo, Descripcion and Simbolo
-        ''' in the order shown; cuentas holds Codigo (the line), Columna, Cuenta, Descripcion, Saldo
-        ''' and Simbolo. Lines are renumbered 1..n in that order and their accounts follow them.
+        ''' Replaces the lines and accounts of a layout of columnas columns. lineas holds Codigo,
+        ''' Descripcion and Simbolo in the order shown; cuentas holds Codigo (the line), Columna,
+        ''' Cuenta, Descripcion, Saldo and Simbolo. Lines are renumbered 1..n in that order, each
+        ''' stored for every column, and their accounts follow them.
         ''' </summary>
         Public Function Grabar(ByVal codigo As Object, ByVal columnas As Integer, ByVal lineas As DataTable, ByVal cuentas As DataTable) As Boolean
             Dim lote As New List(Of KeyValuePair(Of String, SqlParameter()))
@@ -152,9 +155,10 @@ Namespace sentAdecuacion
                 If fila.RowState = DataRowState.Deleted Then Continue For
                 Dim linea As Integer = numero.Count + 1
                 numero(Texto(fila("Codigo"))) = linea
-                lote.Add(Sentencia("INSERT INTO DETADECUACION(CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) " & _
-                    "VALUES(@CODADECUACION, @LINEA, @COLADECUACION, @DESCRIPCION, @SIMBOLO)", P("@CODADECUACION", codigo), P("@LINEA", linea), _
-                    P("@COLADECUACION", columnas), T("@DESCRIPCION", Texto(fila("Descripcion"))), T("@SIMBOLO", Texto(fila("Simbolo")))))
+                lote.Add(Sentencia("DECLARE @COLUMNA AS INT SET @COLUMNA = 0 WHILE @COLUMNA < @COLUMNAS BEGIN SET @COLUMNA = @COLUMNA + 1 " & _
+                    "INSERT INTO DETADECUACION(CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) " & _
+                    "VALUES(@CODADECUACION, @LINEA, @COLUMNA, @DESCRIPCION, @SIMBOLO) END", P("@CODADECUACION", codigo), P("@LINEA", linea), _
+                    P("@COLUMNAS", columnas), T("@DESCRIPCION", Texto(fila("Descripcion"))), T("@SIMBOLO", Texto(fila("Simbolo")))))
             Next
             Dim subLinea As Integer = 0
             For Each fila As DataRow In cuentas.Rows
