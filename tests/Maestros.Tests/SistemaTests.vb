@@ -31,12 +31,7 @@ Public Class SistemaTests
 
     <Fact>
     Public Sub TiposDeInformesSeGrabanBuscanCambianYBorranSiNoTienenLineas()
-        Dim f = Abrir(Of Contabilidad.ABMAdecuacion)("TiposDeInformesToolStripMenuItem", "ABMAdecuacion")
-        Clic(f, "cmdNuevo")
-        C(f, "TextBox2").Text = "ANEXO V"
-        C(f, "NumericUpDown1").Value = 3D
-        Clic(f, "cmdGrabar")
-        Assert.Equal("Registro grabado correctamente", Aviso(f))
+        Dim f As Form = NuevoTipo("ANEXO V", 3D)
         Dim codigo As Long = CLng(Texto(f, "TextBox1"))
         Assert.Equal({"ANEXO V|3"}, Lista("SELECT DESADECUACION, MAX(COLADECUACION) FROM ADECUACION WHERE CODEMPRESA = @p0 GROUP BY CODADECUACION, DESADECUACION", E.Codigo))
 
@@ -70,11 +65,7 @@ Public Class SistemaTests
     ''' </summary>
     <Fact>
     Public Sub LosTitulosDeLasColumnasDeUnTipoNuevoSeGrabanYSeMuestran()
-        Dim f = Abrir(Of Contabilidad.ABMAdecuacion)("TiposDeInformesToolStripMenuItem", "ABMAdecuacion")
-        Clic(f, "cmdNuevo")
-        C(f, "TextBox2").Text = "ANEXO II"
-        C(f, "NumericUpDown1").Value = 2D
-        Clic(f, "cmdGrabar")
+        Dim f As Form = NuevoTipo("ANEXO II", 2D)
         Dim codigo As Long = CLng(Texto(f, "TextBox1"))
         Assert.Equal({"", ""}, Titulos(f, "GRAVADAS", "EXENTAS"))
         Assert.Equal({"1|GRAVADAS", "2|EXENTAS"}, Lista("SELECT COLUMNA, DESCRIPCION FROM COLUMNASADECUACION WHERE CODADECUACION = @p0 ORDER BY COLUMNA", codigo))
@@ -88,6 +79,17 @@ Public Class SistemaTests
         Clic(f, "cmdPrimero")
         Assert.Equal({"GRAVADAS", "EXENTAS", "TOTALES"}, Titulos(f))
     End Sub
+
+    ''' <summary>Adecuación › Tipos de Informes with a new type saved.</summary>
+    Private Function NuevoTipo(ByVal nombre As String, ByVal columnas As Decimal) As Form
+        Dim f = Abrir(Of Contabilidad.ABMAdecuacion)("TiposDeInformesToolStripMenuItem", "ABMAdecuacion")
+        Clic(f, "cmdNuevo")
+        C(f, "TextBox2").Text = nombre
+        C(f, "NumericUpDown1").Value = columnas
+        Clic(f, "cmdGrabar")
+        Assert.Equal("Registro grabado correctamente", Aviso(f))
+        Return f
+    End Function
 
     ''' <summary>
     ''' Loads the titles of the type shown into the grid and returns them; each text given (Nothing
