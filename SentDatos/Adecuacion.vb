@@ -4,12 +4,13 @@ Imports SentDatos
 Namespace sentAdecuacion
 
     ''' <summary>
-    ''' Report layouts ("adecuación fiscal") of a company. ADECUACION holds one row per layout with
-    ''' its name and its number of columns (COLADECUACION); COLUMNASADECUACION the title of each
-    ''' column; DETADECUACION the lines of the layout, shared by all its columns and numbered in
-    ''' the order shown (each stored with the column count of the last save); DET2ADECUACION the
-    ''' accounts or formulas of each line in each column, numbered by SUBLINEA, with the balance
-    ''' taken ("Actual", "Anterior", "Variacion") in ACCION, read back as Saldo.
+    ''' Report layouts ("adecuación fiscal") of a company. ADECUACION holds one row per column of a
+    ''' layout (COLADECUACION 1..n, each with the layout's name), so its column count is the highest
+    ''' COLADECUACION, as the reports read it (MAX(COLADECUACION) ... GROUP BY CODADECUACION);
+    ''' COLUMNASADECUACION the title of each column; DETADECUACION the lines of the layout, numbered
+    ''' in the order shown, one row for each column, as the model report reads each column's lines;
+    ''' DET2ADECUACION the accounts or formulas of each line in each column, numbered by SUBLINEA,
+    ''' with the balance taken ("Actual", "Anterior", "Variacion") in ACCION, read back as Saldo.
     ''' </summary>
     Public Class Adecuacion
 
@@ -18,22 +19,35 @@ Namespace sentAdecuacion
         End Function
 
         ''' <summary>
+        ''' Adds the rows of the columns after @COLUMNA up to @COLADECUACION (none while @COLUMNA is
+        ''' NULL).
+        ''' </summary>
+        Private Const AgregarColumnas As String = "WHILE @COLUMNA < @COLADECUACION BEGIN SET @COLUMNA = @COLUMNA + 1 " & _
+            "INSERT INTO ADECUACION(CODADECUACION, COLADECUACION, CODEMPRESA, CODUSUARIO, DESADECUACION, FECGRA) " & _
+            "VALUES(@CODIGO, @COLUMNA, @CODEMPRESA, @CODUSUARIO, @DESADECUACION, GETDATE()) END "
+
+        ''' <summary>
         ''' Returns the new CODADECUACION, or 0 when nothing was saved.
         ''' </summary>
         Public Function Insertar(ByVal desAdecuacion As String, ByVal columnas As Integer, ByVal codUsuario As Long, ByVal codEmpresa As Long) As Long
-            Dim sql As String = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODADECUACION), 0) + 1 FROM ADECUACION) " & _
-                "INSERT INTO ADECUACION(CODADECUACION, COLADECUACION, CODEMPRESA, CODUSUARIO, DESADECUACION, FECGRA) " & _
-                "VALUES(@CODIGO, @COLADECUACION, @CODEMPRESA, @CODUSUARIO, @DESADECUACION, GETDATE()) SELECT @CODIGO"
+            Dim sql As String = "DECLARE @CODIGO AS NUMERIC(18), @COLUMNA AS INT SET @CODIGO = (SELECT ISNULL(MAX(CODADECUACION), 0) + 1 FROM ADECUACION) " & _
+                "SET @COLUMNA = 0 " & AgregarColumnas & "SELECT @CODIGO"
             Return NuevoCodigo(Datos.Grabar(sql, {P("@COLADECUACION", columnas), P("@CODEMPRESA", codEmpresa), P("@CODUSUARIO", codUsuario), _
                 T("@DESADECUACION", desAdecuacion)}, "Adecuacion", "", desAdecuacion, 1, codUsuario, codEmpresa))
         End Function
 
+        ''' <summary>
+        ''' Renames the layout and gives it columnas columns: the rows of the columns beyond are
+        ''' dropped, the missing ones added.
+        ''' </summary>
         Public Function Modificar(ByVal codigo As String, ByVal desAdecuacion As String, ByVal columnas As Integer, ByVal codUsuario As Long, _
                                   ByVal codEmpresa As Long) As Boolean
-            Dim sql As String = "UPDATE ADECUACION SET DESADECUACION = @DESADECUACION, COLADECUACION = @COLADECUACION, CODUSUARIO = @CODUSUARIO, " & _
-                "FECGRA = GETDATE() WHERE CODADECUACION = @CODADECUACION AND CODEMPRESA = @CODEMPRESA"
+            Dim sql As String = "DELETE FROM ADECUACION WHERE CODADECUACION = @CODIGO AND CODEMPRESA = @CODEMPRESA AND COLADECUACION > @COLADECUACION " & _
+                "DECLARE @COLUMNA AS INT SET @COLUMNA = (SELECT MAX(COLADECUACION) FROM ADECUACION WHERE CODADECUACION = @CODIGO AND CODEMPRESA = @CODEMPRESA) " & _
+                AgregarColumnas & "UPDATE ADECUACION SET DESADECUACION = @DESADECUACION, CODUSUARIO = @CODUSUARIO, " & _
+                "FECGRA = GETDATE() WHERE CODADECUACION = @CODIGO AND CODEMPRESA = @CODEMPRESA"
             Return Datos.Grabar(sql, {T("@DESADECUACION", desAdecuacion), P("@COLADECUACION", columnas), P("@CODUSUARIO", codUsuario), _
-                P("@CODADECUACION", codigo), P("@CODEMPRESA", codEmpresa)}, "Adecuacion", codigo, desAdecuacion, 2, codUsuario, codEmpresa) IsNot Nothing
+                P("@CODIGO", codigo), P("@CODEMPRESA", codEmpresa)}, "Adecuacion", codigo, desAdecuacion, 2, codUsuario, codEmpresa) IsNot Nothing
         End Function
 
         ''' <summary>
@@ -47,30 +61,31 @@ Namespace sentAdecuacion
         End Function
 
         Public Function DsRecorrerCodigo(ByVal codEmpresa As Long) As DataSet
-            Return Consultar("SELECT CODADECUACION AS CodAdecuacion FROM ADECUACION WHERE CODEMPRESA = @CODEMPRESA ORDER BY CODADECUACION", _
+            Return Consultar("SELECT CODADECUACION AS CodAdecuacion FROM ADECUACION WHERE CODEMPRESA = @CODEMPRESA GROUP BY CODADECUACION ORDER BY CODADECUACION", _
                 P("@CODEMPRESA", codEmpresa))
         End Function
 
         Public Function DsRecorrerDescripcion(ByVal codigo As Long) As DataSet
-            Return Consultar("SELECT CODADECUACION AS CodAdecuacion, RTRIM(DESADECUACION) AS DesAdecuacion, COLADECUACION AS ColAdecuacion " & _
-                "FROM ADECUACION WHERE CODADECUACION = @CODADECUACION", P("@CODADECUACION", codigo))
+            Return Consultar("SELECT CODADECUACION AS CodAdecuacion, RTRIM(DESADECUACION) AS DesAdecuacion, MAX(COLADECUACION) AS ColAdecuacion " & _
+                "FROM ADECUACION WHERE CODADECUACION = @CODADECUACION GROUP BY CODADECUACION, DESADECUACION", P("@CODADECUACION", codigo))
         End Function
 
         ''' <summary>
         ''' The layouts of a company with their column count, for a combo box.
         ''' </summary>
         Public Function ComBoBoxAdecuacion(ByVal codEmpresa As Long) As DataSet
-            Return Consultar("SELECT CODADECUACION AS CodAdecuacion, RTRIM(DESADECUACION) AS DesAdecuacion, COLADECUACION AS COLADECUACION " & _
-                "FROM ADECUACION WHERE CODEMPRESA = @CODEMPRESA ORDER BY DESADECUACION", P("@CODEMPRESA", codEmpresa))
+            Return Consultar("SELECT CODADECUACION AS CodAdecuacion, RTRIM(DESADECUACION) AS DesAdecuacion, MAX(COLADECUACION) AS COLADECUACION " & _
+                "FROM ADECUACION WHERE CODEMPRESA = @CODEMPRESA GROUP BY CODADECUACION, DESADECUACION ORDER BY DESADECUACION", P("@CODEMPRESA", codEmpresa))
         End Function
 
         ''' <summary>
-        ''' The column titles of a layout in column order (Descripcion), open until the caller closes
-        ''' the reader.
+        ''' The title of each column of a layout in column order (Descripcion, empty while it has
+        ''' none), open until the caller closes the reader.
         ''' </summary>
         Public Function DesColumnas(ByVal codigo As Object) As SqlDataReader
-            Return Lector("SELECT ISNULL(RTRIM(DESCRIPCION), '') AS Descripcion FROM COLUMNASADECUACION WHERE CODADECUACION = @CODADECUACION " & _
-                "ORDER BY COLUMNA", P("@CODADECUACION", codigo))
+            Return Lector("SELECT ISNULL(RTRIM(C.DESCRIPCION), '') AS Descripcion FROM ADECUACION A LEFT JOIN COLUMNASADECUACION C " & _
+                "ON C.CODADECUACION = A.CODADECUACION AND C.COLUMNA = A.COLADECUACION WHERE A.CODADECUACION = @CODADECUACION " & _
+                "ORDER BY A.COLADECUACION", P("@CODADECUACION", codigo))
         End Function
 
         ''' <summary>
@@ -92,15 +107,18 @@ Namespace sentAdecuacion
         End Function
 
         ''' <summary>
-        ''' The lines of a layout in order (Linea, CodAdecuacion, ColAdecuacion, Descripcion,
-        ''' Simbolo). Column 0 gives them with the column count they were saved with; any other
-        ''' column gives them tagged with that column, whose accounts DetAdecuacion2 then reads.
+        ''' The lines of a layout in order, once each (Linea, CodAdecuacion, ColAdecuacion,
+        ''' Descripcion, Simbolo). Column 0 gives them with the column count they were saved with;
+        ''' any other column gives them tagged with that column, whose accounts DetAdecuacion2 then
+        ''' reads.
         ''' </summary>
         Public Function DetAdecuacion(ByVal codigo As Object, ByVal columna As Integer) As SqlDataReader
             Return Lector("SELECT LINEA AS Linea, CODADECUACION AS CodAdecuacion, " & _
                 "CASE WHEN @COLUMNA = 0 THEN COLADECUACION ELSE @COLUMNA END AS ColAdecuacion, " & _
                 "ISNULL(RTRIM(DESCRIPCION), '') AS Descripcion, ISNULL(RTRIM(SIMBOLO), '') AS Simbolo " & _
-                "FROM DETADECUACION WHERE CODADECUACION = @CODADECUACION ORDER BY LINEA", P("@COLUMNA", columna), P("@CODADECUACION", codigo))
+                "FROM DETADECUACION WHERE CODADECUACION = @CODADECUACION " & _
+                "AND COLADECUACION = (SELECT MAX(COLADECUACION) FROM DETADECUACION WHERE CODADECUACION = @CODADECUACION) ORDER BY LINEA", _
+                P("@COLUMNA", columna), P("@CODADECUACION", codigo))
         End Function
 
         Private Const Cuentas As String = "SELECT SUBLINEA AS SubLinea, LINEA AS Linea, CODADECUACION AS CodAdecuacion, COLADECUACION AS ColAdecuacion, " & _
@@ -123,9 +141,10 @@ Namespace sentAdecuacion
         End Function
 
         ''' <summary>
-        ''' Replaces the lines and accounts of a layout. lineas holds Codigo, Descripcion and Simbolo
-        ''' in the order shown; cuentas holds Codigo (the line), Columna, Cuenta, Descripcion, Saldo
-        ''' and Simbolo. Lines are renumbered 1..n in that order and their accounts follow them.
+        ''' Replaces the lines and accounts of a layout of columnas columns. lineas holds Codigo,
+        ''' Descripcion and Simbolo in the order shown; cuentas holds Codigo (the line), Columna,
+        ''' Cuenta, Descripcion, Saldo and Simbolo. Lines are renumbered 1..n in that order, each
+        ''' stored for every column, and their accounts follow them.
         ''' </summary>
         Public Function Grabar(ByVal codigo As Object, ByVal columnas As Integer, ByVal lineas As DataTable, ByVal cuentas As DataTable) As Boolean
             Dim lote As New List(Of KeyValuePair(Of String, SqlParameter()))
@@ -136,9 +155,10 @@ Namespace sentAdecuacion
                 If fila.RowState = DataRowState.Deleted Then Continue For
                 Dim linea As Integer = numero.Count + 1
                 numero(Texto(fila("Codigo"))) = linea
-                lote.Add(Sentencia("INSERT INTO DETADECUACION(CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) " & _
-                    "VALUES(@CODADECUACION, @LINEA, @COLADECUACION, @DESCRIPCION, @SIMBOLO)", P("@CODADECUACION", codigo), P("@LINEA", linea), _
-                    P("@COLADECUACION", columnas), T("@DESCRIPCION", Texto(fila("Descripcion"))), T("@SIMBOLO", Texto(fila("Simbolo")))))
+                lote.Add(Sentencia("DECLARE @COLUMNA AS INT SET @COLUMNA = 0 WHILE @COLUMNA < @COLUMNAS BEGIN SET @COLUMNA = @COLUMNA + 1 " & _
+                    "INSERT INTO DETADECUACION(CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) " & _
+                    "VALUES(@CODADECUACION, @LINEA, @COLUMNA, @DESCRIPCION, @SIMBOLO) END", P("@CODADECUACION", codigo), P("@LINEA", linea), _
+                    P("@COLUMNAS", columnas), T("@DESCRIPCION", Texto(fila("Descripcion"))), T("@SIMBOLO", Texto(fila("Simbolo")))))
             Next
             Dim subLinea As Integer = 0
             For Each fila As DataRow In cuentas.Rows
