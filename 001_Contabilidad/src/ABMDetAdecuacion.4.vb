@@ -94,10 +94,17 @@ Partial Public Class ABMDetAdecuacion
 
     End Sub
 
+    ''' <summary>
+    ''' The line is stored with the grid unbound, then the grid is bound again (before its style,
+    ''' so it takes the new one): under Mono a read-only DataGrid bound to an empty table does not
+    ''' take the table's first row (it moves to the row before making it, and fails), so it showed
+    ''' nothing and a click on it ended the program.
+    ''' </summary>
     Public Sub agregarDetalle()
+        dgAdecuacion.DataSource = Nothing
         MakeDataSet()
+        dgAdecuacion.DataSource = detAdecuacion
         MakeDataStyle()
-
     End Sub
 
 

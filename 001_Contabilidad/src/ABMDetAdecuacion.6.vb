@@ -21,6 +21,9 @@ Partial Public Class ABMDetAdecuacion
                 myDataSet.Tables.Add(detAdecuacion2)
             End If
 
+            ' Refilled unbound, as agregarDetalle stores a line: a column's first account would
+            ' not show under Mono.
+            dgAdecuacion2.DataSource = Nothing
             detAdecuacion2.Rows.Clear()
             For lNumFilas = 0 To detalle.Rows.Count - 1
                 LNumRegistro = detalle.Rows(lNumFilas)("Codigo")

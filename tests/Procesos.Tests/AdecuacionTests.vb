@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -53,5 +54,55 @@ Public Class AdecuacionTests
         frm.Close()
         Assert.Equal({"1 ACTIVO 101 CAJA Actual +", "2 ACTIVO 102 BANCO Anterior -"},
                      impreso.Rows.Cast(Of DataRow).Select(Function(f) String.Join(" ", {CDec(f("Numero1")).ToString(), f("Campo3"), f("Campo5"), f("Campo6"), f("Campo7"), f("Campo8")})).OrderBy(Function(t) t).ToArray())
+    End Sub
+End Class
+
+''' <summary>
+''' Adecuación › Modelo de Informe from the menu: a new model's lines and their accounts per column
+''' entered in one opening of the form, each line and account picked in its grid as a click does.
+''' </summary>
+Public Class ModeloDeInformeTests
+    Inherits PruebaForma
+
+    ''' <summary>A click on a row of the grid: the cell's place, as the grid itself holds its rows.</summary>
+    Private Shared Sub Fila(ByVal f As Form, ByVal grilla As String, ByVal fila As Integer)
+        Dim g As DataGrid = CType(C(f, grilla), DataGrid)
+        Dim celda As Drawing.Rectangle = g.GetCellBounds(fila, 0)
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0)})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Two lines, each taking CAJA in column 1 and BANCO in column 2: every new line and every
+    ''' column's first account shows in its grid and can be clicked, and Grabar stores them all.
+    ''' </summary>
+    <Fact>
+    Public Sub DosLineasConSusCuentasPorColumnaEnUnaVentana()
+        Dim cuentas As Long() = {NuevaCuenta(E, "CAJA"), NuevaCuenta(E, "BANCO")}
+        Dim codigo As Long = New sentAdecuacion.Adecuacion().Insertar("BALANCE", 2, E.Usuario, E.Codigo)
+        Dim f = Abrir(Of Contabilidad.ABMDetAdecuacion)("ModeloDeInformeToolStripMenuItem", "ABMDetAdecuacion")
+        Dim lineas As String() = {"ACTIVO", "PASIVO"}
+        For l As Integer = 0 To 1
+            Clic(f, "Nuevo2")
+            C(f, "TextBox1").Text = lineas(l)
+            C(f, "TextBox2").Text = "+"
+            Clic(f, "Volcar2")
+            Fila(f, "dgAdecuacion", l)
+            Assert.Equal(lineas(l), C(f, "TextBox1").Text)
+            For columna As Integer = 1 To 2
+                C(f, "NumericUpDown1").Value = CDec(columna)
+                Clic(f, "CmdNuevo1")
+                C(f, "TxtConta1").SetText(CStr(cuentas(columna - 1)))
+                C(f, "TextBox4").Text = "+"
+                Clic(f, "Volcar4")
+                Fila(f, "dgAdecuacion2", 0)
+                Assert.Equal(CStr(cuentas(columna - 1)), C(f, "TxtConta1").Cuenta)
+            Next
+        Next
+        Clic(f, "CmdGrabar1")
+        Assert.Equal("Se grabaron correctamento los datos", Aviso(f))
+        Assert.Equal({"1 1 " & cuentas(0), "1 2 " & cuentas(1), "2 1 " & cuentas(0), "2 2 " & cuentas(1)},
+                     Filas("SELECT LINEA, COLADECUACION, CUENTA FROM DET2ADECUACION WHERE CODADECUACION = @p0 ORDER BY LINEA, COLADECUACION", codigo).
+                     Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0:0} {1:0} {2:0}", r(0), r(1), r(2))))
     End Sub
 End Class
