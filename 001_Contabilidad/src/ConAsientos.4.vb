@@ -141,6 +141,9 @@ Partial Public Class ConAsientos
             Exit Sub
         End If
 
+        ' The line is stored with the grid unbound, as in ABMDetAdecuacion: under Mono a DataGrid
+        ' bound to an empty table does not take the table's first row.
+        dgAsiento.DataSource = Nothing
         MakeDataSet()
         MakeDataStyle()
         dgAsiento.DataSource = myDataSet.tables("detAsiento")

@@ -84,6 +84,8 @@ Public Class AsientosTests
             Clic(f, "cmdNuevo")
             Escribir(f, "txtFecha", "15/03/2024")
             Linea(f, caja, importe, "")
+            ' The grid itself holds the first line: the place a click on it would take is found.
+            Assert.False(CType(C(f, "dgAsiento"), DataGrid).GetCellBounds(0, 0).IsEmpty)
             Linea(f, ventas, "", importe)
             Assert.Equal({caja & " " & importe & " 0", ventas & " 0 " & importe}, Vista(f))
             Clic(f, "cmdGrabar")
