@@ -10,8 +10,13 @@ bash stubs/SqlServer/start.sh || exit 1
 run=(dotnet test Contabilidad.sln --no-build -nologo -m:1)
 if [ -z "${DISPLAY:-}" ] && command -v xvfb-run >/dev/null; then run=(xvfb-run -a "${run[@]}"); fi
 log=$(mktemp)
-"${run[@]}" 2>&1 | tee "$log"
-rc=${PIPESTATUS[0]}
+for attempt in 1 2; do
+  "${run[@]}" 2>&1 | tee "$log"
+  rc=${PIPESTATUS[0]}
+  # Now and then Mono's test host crashes or does not reach the display, with no test at fault
+  # (seen in about one run in seven): then the whole run is made once more.
+  [ "$rc" -ne 0 ] && [ "$attempt" -eq 1 ] && grep -qE 'Test host process crashed|Could not open display' "$log" || break
+done
 passed=$(grep -oE 'Passed: +[0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
 failed=$(grep -oE 'Failed: +[0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
 rm -f "$log"
