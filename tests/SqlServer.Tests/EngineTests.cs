@@ -116,6 +116,17 @@ public class EngineTests : IClassFixture<Database>
     }
 
     [Fact]
+    public void OneTableIsReadInTheOrderOfItsPrimaryKey()
+    {
+        Run(@"DELETE FROM SUCURSAL WHERE CODEMPRESA = 90
+              INSERT INTO SUCURSAL (CODSUCURSAL, CODEMPRESA, DESSUCURSAL) VALUES (902, 90, 'NORTE')
+              INSERT INTO SUCURSAL (CODSUCURSAL, CODEMPRESA, DESSUCURSAL) VALUES (901, 90, 'SUR')");
+        Assert.Equal(new object[] { 901m, 902m }, Query("SELECT CODSUCURSAL FROM SUCURSAL WHERE CODEMPRESA = 90").Rows.Select(r => r[0]));
+        Assert.Equal("SUR", Query("SELECT TOP 1 S.DESSUCURSAL FROM SUCURSAL S WHERE S.CODEMPRESA = 90").Rows.Single()[0]);
+        Assert.Equal(2, Query("SELECT COUNT(*) FROM SUCURSAL WHERE CODEMPRESA = 90").Rows.Single()[0]);
+    }
+
+    [Fact]
     public void ViewsAreCreatedAndDroppedAtRunTime()
     {
         Run("CREATE VIEW FICHAPRUEBA AS SELECT CODEMPRESA AS CODIGO FROM EMPRESA");

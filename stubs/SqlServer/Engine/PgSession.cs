@@ -176,6 +176,7 @@ namespace SqlServerStandIn
         {
             Variable = name => Param(b, name),
             QueryTypes = sql => QueryTypes(sql, b),
+            PrimaryKeyOf = PrimaryKeyOf,
             TableVariable = name => Lookup(name).Table ?? throw new SqlServerException(1087, $"Must declare the table variable \"{name}\"."),
             ColumnTypeOf = (table, column) =>
             {
@@ -185,6 +186,21 @@ namespace SqlServerStandIn
                 return c.ExecuteScalar() as string;
             }
         };
+
+        readonly Dictionary<string, IReadOnlyList<string>> primaryKeys = new Dictionary<string, IReadOnlyList<string>>(StringComparer.OrdinalIgnoreCase);
+
+        /// <summary>A table's primary-key columns in key order, asked of PostgreSQL once a session (none for a view or an unknown name).</summary>
+        IReadOnlyList<string> PrimaryKeyOf(string table)
+        {
+            if (primaryKeys.TryGetValue(table, out var key)) return key;
+            using var c = new NpgsqlCommand("SELECT a.attname FROM pg_index i JOIN pg_attribute a ON a.attrelid = i.indrelid AND a.attnum = ANY(i.indkey) " +
+                "WHERE i.indrelid = to_regclass($1) AND i.indisprimary ORDER BY array_position(i.indkey::int2[], a.attnum)", conn);
+            c.Parameters.Add(new NpgsqlParameter { Value = Translator.Id(table) });
+            var columns = new List<string>();
+            using (var r = c.ExecuteReader())
+                while (r.Read()) columns.Add(r.GetString(0));
+            return primaryKeys[table] = columns;
+        }
 
         /// <summary>PostgreSQL's description of a query's column types (pg_type names), without running it; null when it fails.</summary>
         IReadOnlyList<string> QueryTypes(string sql, Bound b)

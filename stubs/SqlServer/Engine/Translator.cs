@@ -26,6 +26,8 @@ namespace SqlServerStandIn
         public Func<string, string, string> ColumnTypeOf;
         /// <summary>PostgreSQL types (pg_type names) of the columns of a translated query; null when it cannot be described alone.</summary>
         public Func<string, IReadOnlyList<string>> QueryTypes;
+        /// <summary>The primary-key columns of a table, in key order (empty when it has none).</summary>
+        public Func<string, IReadOnlyList<string>> PrimaryKeyOf;
 
         public static string Id(string name) => "\"" + name.ToLowerInvariant().Replace("\"", "\"\"") + "\"";
         public static string Lit(string s) => "'" + s.Replace("'", "''") + "'";
@@ -39,8 +41,36 @@ namespace SqlServerStandIn
             if (s.Into != null) throw No("SELECT ... INTO");
             var sb = new StringBuilder();
             if (s.WithCtesAndXmlNamespaces != null) sb.Append(Ctes(s.WithCtesAndXmlNamespaces));
-            sb.Append(Query(s.QueryExpression, names));
+            sb.Append(Query(s.QueryExpression, names, true));
             return sb.ToString();
+        }
+
+        /// <summary>
+        /// SQL Server reads one table without ORDER BY in the order of its clustered primary key, and the
+        /// program's record lists rely on it (after a save they move to the last row, the one just added);
+        /// PostgreSQL reads in storage order, which deletes and updates change. So a plain SELECT of one
+        /// table (no grouping, DISTINCT or aggregate) is ordered by the table's primary key.
+        /// </summary>
+        string ClusteredOrder(QuerySpecification q)
+        {
+            if (PrimaryKeyOf == null || q.GroupByClause != null || q.UniqueRowFilter == UniqueRowFilter.Distinct
+                || q.FromClause == null || q.FromClause.TableReferences.Count != 1 || q.FromClause.TableReferences[0] is not NamedTableReference n
+                || n.SchemaObject.SchemaIdentifier != null || n.SchemaObject.BaseIdentifier.Value.StartsWith("#")) return "";
+            var aggregates = new AggregateFinder();
+            foreach (var e in q.SelectElements) e.Accept(aggregates);
+            if (aggregates.Found) return "";
+            var key = PrimaryKeyOf(n.SchemaObject.BaseIdentifier.Value);
+            if (key == null || key.Count == 0) return "";
+            string table = n.Alias != null ? Id(n.Alias.Value) : Id(n.SchemaObject.BaseIdentifier.Value);
+            return " ORDER BY " + string.Join(", ", key.Select(c => table + "." + Id(c)));
+        }
+
+        sealed class AggregateFinder : TSqlFragmentVisitor
+        {
+            public bool Found;
+            public override void ExplicitVisit(ScalarSubquery node) { }
+            public override void Visit(FunctionCall node) =>
+                Found |= node.FunctionName.Value.ToUpperInvariant() is "SUM" or "MAX" or "MIN" or "AVG" or "COUNT" or "COUNT_BIG";
         }
 
         string Ctes(WithCtesAndXmlNamespaces w)
@@ -51,7 +81,8 @@ namespace SqlServerStandIn
                 + " AS (" + Query(c.QueryExpression, null) + ")")) + " ";
         }
 
-        public string Query(QueryExpression q, List<string> names)
+        /// <summary>A query; clustered (a whole SELECT statement) orders a plain SELECT of one table as SQL Server reads it.</summary>
+        public string Query(QueryExpression q, List<string> names, bool clustered = false)
         {
             string body;
             TopRowFilter top = null;
@@ -59,6 +90,7 @@ namespace SqlServerStandIn
             {
                 case QuerySpecification spec:
                     body = Spec(spec, names);
+                    if (clustered && q.OrderByClause == null) body += ClusteredOrder(spec);
                     top = spec.TopRowFilter;
                     break;
                 case BinaryQueryExpression b:
