@@ -435,6 +435,15 @@ Partial Public Class ConProcesos
         dgOrden.TableStyles.Clear()
         dgOrden.TableStyles.Add(TableStyle)
     End Sub
+    Private Sub dgOrden_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgOrden.MouseUp
+        ' The clicked account's number (column 0 under this grid's style) is the level that the
+        ' level mode marks, as a prefix. A click outside the rows throws and changes nothing.
+        Try
+            NivelSeleccionado = CLng(dgOrden.Item(dgOrden.HitTest(e.X, e.Y).Row, 0))
+            cmdSiguiente2.Enabled = True
+        Catch
+        End Try
+    End Sub
     Private Sub cmdSiguiente2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSiguiente2.Click
         ' Option 7 marks the confirm step, and a Yes answer here writes the memorandum accounts.
         If RadioOption7.Checked = True Then
@@ -638,6 +647,9 @@ Partial Public Class ConProcesos
         dgOrden.Visible = False
         lblNivel.Visible = False
         TxtConta1.Visible = False
+        For Each paso As RadioButton In New RadioButton() {RadioOption4, RadioOption5, RadioOption6, RadioOption7, RadioOption8, RadioOption9}
+            paso.Checked = False
+        Next
         RadioOption1.AutoCheck = False
         RadioOption2.AutoCheck = False
         RadioOption3.AutoCheck = False
@@ -717,6 +729,37 @@ Partial Public Class ConProcesos
     End Sub
     Private Sub RadioOption1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioOption1.CheckedChanged
         RadioOption1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    End Sub
+    Private Sub cmdReestablecer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdReestablecer.Click
+        ' The marks of the chart chosen in the first step are cleared: the company's own chart or
+        ' the model of the combo.
+        Dim reseteo As Long
+        sentProcesos = New sentProcesos.Procesos
+        If QuePlan = "MiPlan" Then reseteo = sentProcesos.ResetCuentasDeOrden(EmpCodigo)
+        If QuePlan = "Modelos" Then reseteo = sentProcesos.ResetCuentasDeOrden(0, comboModelo.SelectedValue)
+        If reseteo = 1 Then
+            Mensaje("Se han reestablecido las cuentas de orden correctamente")
+        Else
+            Mensaje("Ocurrió un error al intentar reestablecer las cuentas de orden")
+        End If
+    End Sub
+    Private Sub cmdAtras2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAtras2.Click
+        ' From the preview back to the choice of an account or a level; from that choice back to
+        ' the choice of the chart, as a layout pass leaves it.
+        If RadioOption7.Checked = True Then
+            NivelSeleccionado = 0
+            RadioOption5.Checked = False
+            RadioOption6.Checked = False
+            RadioOption7.Checked = False
+            RadioOption5.AutoCheck = True
+            RadioOption6.AutoCheck = True
+            dgOrden.Visible = False
+            TxtConta1.Visible = False
+            lblNivel.Visible = False
+            cmdSiguiente2.Enabled = False
+        Else
+            TabPage2_Layout(TabPage2, Nothing)
+        End If
     End Sub
 
 #End Region

@@ -298,7 +298,7 @@ Public Class Procesos
         Me.strFecha = b
         Try
             Me.sql = ""
-            Me.sql = "UPDATE PLANES SET CODUSUARIO = " & codigo_usuario & ", TIPOCUENTA = " & tipo_cuenta & ", FECGRA = '" & strFecha & "' WHERE CODPLANCUENTAMOD = " & codPlanCuenta & " AND CODMODELO = " & Codigo_de_Modelo & ""
+            Me.sql = "UPDATE PLANES SET CODUSUARIO = " & codigo_usuario & ", TIPOCUENTAMOD = " & tipo_cuenta & ", FECGRA = '" & strFecha & "' WHERE CODPLANCUENTAMOD = " & codPlanCuenta & " AND CODMODELO = " & Codigo_de_Modelo & ""
             Me.cmd = New SqlClient.SqlCommand(Me.sql, Me.cnn)
             Me.cmd.ExecuteNonQuery()
             ' Returns -1 on success and 0 on failure. This differs from Insertar, which returns

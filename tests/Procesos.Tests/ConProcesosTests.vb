@@ -27,55 +27,107 @@ Public Class ConProcesosTests
         Return m
     End Function
 
-    <Fact>
-    Public Sub CopiaDeUnModeloDesdeElPrimerPaso()
-        Dim m As Long = Modelo("1 ACTIVO", "101 CAJA")
-        Dim f = Abrir(Of ConProcesos)("CopiarPlanDeCuentasToolStripMenuItem", "ConProcesos")
+    ''' <summary>Clicks the row of a grid whose column has that value, as the mouse does.</summary>
+    Private Shared Sub Elegir(ByVal grilla As DataGrid, ByVal columna As String, ByVal valor As String)
+        Dim fila As Integer = CType(grilla.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) CStr(r(columna)).Trim = valor)
+        grilla.CurrentRowIndex = fila
+        Dim celda As Drawing.Rectangle = grilla.GetCellBounds(fila, 0)
+        Llamar(grilla, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+    End Sub
+
+    ''' <summary>The first tab: the model picked in the list of models and copied into the company.</summary>
+    Private Sub Copiar(ByVal f As ConProcesos, ByVal m As Long)
         Assert.True(C(f, "RadioButton1").Checked)
         Clic(f, "cmdSiguiente")
-        ' The model picked with the mouse in the list of models.
-        Dim modelos As DataGrid = CType(C(f, "DataGrid1"), DataGrid)
-        Dim fila As Integer = CType(modelos.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) CLng(r("CODMODELO")) = m)
-        modelos.CurrentRowIndex = fila
-        Dim celda As Drawing.Rectangle = modelos.GetCellBounds(fila, 0)
-        Llamar(modelos, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+        Elegir(CType(C(f, "DataGrid1"), DataGrid), "CODMODELO", CStr(m))
         Clic(f, "cmdSiguiente")
         Clic(f, "cmdSiguiente")
-        Assert.Equal("Desea copiar el plan de cuentas a la empresa EMPRESA " & E.Codigo & "?", Avisos.Single())
-        Assert.Equal({"1 ACTIVO 1 0", "101 CAJA 2 1"}, Filas("SELECT NUMPLANCUENTA, RTRIM(DESPLANCUENTA), NIVELCUENTA, ASENTABLE FROM PLANCUENTAS WHERE CODEMPRESA = @p0 ORDER BY NUMPLANCUENTA", E.Codigo).
-                     Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v)))))
+        Assert.Equal("Desea copiar el plan de cuentas a la empresa EMPRESA " & E.Codigo & "?", Avisos.First(Function(a) a.StartsWith("Desea copiar")))
         Assert.True(C(f, "RadioButton4").Checked)
     End Sub
 
-    ''' <summary>The wizard of the second tab with one account typed in: loaded from the option given, previewed and confirmed.</summary>
-    Private Sub CuentasDeOrden(ByVal modelo As Long, ByVal opcion As String, ByVal cuenta As String)
-        Dim f = Abrir(Of ConProcesos)("EstablecerCuentasDeOrdenToolStripMenuItem", "ConProcesos")
-        C(f, "comboModelo").SelectedValue = CDec(modelo)
+    <Fact>
+    Public Sub CopiaDeUnModeloDesdeElPrimerPaso()
+        Dim m As Long = Modelo("1 ACTIVO", "101 CAJA")
+        Copiar(Abrir(Of ConProcesos)("CopiarPlanDeCuentasToolStripMenuItem", "ConProcesos"), m)
+        Assert.Equal({"1 ACTIVO 1 0", "101 CAJA 2 1"}, Filas("SELECT NUMPLANCUENTA, RTRIM(DESPLANCUENTA), NIVELCUENTA, ASENTABLE FROM PLANCUENTAS WHERE CODEMPRESA = @p0 ORDER BY NUMPLANCUENTA", E.Codigo).
+                     Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v)))))
+    End Sub
+
+    ''' <summary>
+    ''' One run of the second tab's wizard in the open window: the chart chosen by its option, then
+    ''' an account typed in (Cargar nivel) or a level-1 account clicked in the grid (Nivel 1),
+    ''' previewed and confirmed.
+    ''' </summary>
+    Private Sub CuentasDeOrden(ByVal f As ConProcesos, ByVal opcion As String, ByVal cuenta As String, ByVal porNivel As Boolean)
         Clic(f, opcion)
         Assert.True(C(f, "cmdSiguiente2").Enabled)
         Clic(f, "cmdSiguiente2")
-        Clic(f, "RadioOption5")
-        C(f, "TxtConta1").SetText(cuenta)
-        Llamar(CType(C(f, "TxtConta1"), Control), "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
-        Clic(f, "cmdSiguiente2")
+        If porNivel Then
+            Clic(f, "RadioOption6")
+            Clic(f, "cmdSiguiente2")
+            Assert.False(C(f, "cmdSiguiente2").Enabled)
+            Elegir(CType(C(f, "dgOrden"), DataGrid), "NUMPLANCUENTA", cuenta)
+        Else
+            Clic(f, "RadioOption5")
+            C(f, "TxtConta1").SetText(cuenta)
+            Llamar(CType(C(f, "TxtConta1"), Control), "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+            Clic(f, "cmdSiguiente2")
+        End If
+        Assert.True(C(f, "dgOrden").Visible)
         Clic(f, "cmdSiguiente2")
         Assert.Equal("Desea establecer las cuentas visualizadas como cuentas de orden?", Avisos.Last())
         Assert.Equal("Se han establecido las cuentas de orden correctamente", Aviso(f))
-        f.Close()
+        ' The notice hides after its time.
+        C(f, "WinPopup1").Hide()
     End Sub
 
+    Private Function Marcas(ByVal sql As String, ByVal clave As Long) As String()
+        Return Filas(sql, clave).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) If(IsDBNull(v), "-", CStr(v))))).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Issue 21: order accounts set by account and by level-1 account, run after run in one window,
+    ''' on the company's chart and on a model (whose marks a copy carries into the company), stepped
+    ''' back with Atras and cleared with Reestablecer.
+    ''' </summary>
     <Fact>
-    Public Sub CuentasDeOrdenDeMiPlanYDeUnModelo()
-        Dim m As Long = Modelo("1 ACTIVO", "6 ORDEN", "601 GARANTIAS")
-        For Each c As String() In {({"1", "ACTIVO"}), ({"6", "ORDEN"}), ({"601", "GARANTIAS"})}
-            Ejecutar("INSERT INTO PLANCUENTAS (CODPLANCUENTA, CODEMPRESA, NUMPLANCUENTA, DESPLANCUENTA, TIPOCUENTA) VALUES (@p0, @p1, @p2, @p3, 0)", Siguiente("CODPLANCUENTA", "PLANCUENTAS"), E.Codigo, c(0), c(1))
+    Public Sub CuentasDeOrdenPorCuentaYPorNivelDeMiPlanYDeUnModelo()
+        Dim cuentas() As String = {"1 ACTIVO", "5 EGRESOS", "501 GASTOS", "6 ORDEN", "601 GARANTIAS"}
+        Dim m As Long = Modelo(cuentas)
+        For Each c As String In cuentas
+            Ejecutar("INSERT INTO PLANCUENTAS (CODPLANCUENTA, CODEMPRESA, NUMPLANCUENTA, DESPLANCUENTA, TIPOCUENTA) VALUES (@p0, @p1, @p2, @p3, 0)", Siguiente("CODPLANCUENTA", "PLANCUENTAS"), E.Codigo, c.Split(" "c)(0), c.Split(" "c)(1))
         Next
-        CuentasDeOrden(m, "RadioOption3", "6")
-        Assert.Equal({"1 0", "6 1", "601 1"}, Filas("SELECT NUMPLANCUENTA, TIPOCUENTA FROM PLANCUENTAS WHERE CODEMPRESA = @p0 ORDER BY NUMPLANCUENTA", E.Codigo).
-                     Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1)))
-        CuentasDeOrden(m, "RadioOption2", "6")
-        Assert.Equal({"1 ", "6 1", "601 1"}, Filas("SELECT NUMPLANCUENTAMOD, TIPOCUENTA FROM PLANES WHERE CODMODELO = @p0 ORDER BY NUMPLANCUENTAMOD", m).
-                     Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & If(IsDBNull(r(1)), "", CStr(r(1)))))
+        Dim plan As String = "SELECT NUMPLANCUENTA, TIPOCUENTA FROM PLANCUENTAS WHERE CODEMPRESA = @p0 ORDER BY NUMPLANCUENTA"
+        Dim planes As String = "SELECT NUMPLANCUENTAMOD, TIPOCUENTAMOD FROM PLANES WHERE CODMODELO = @p0 ORDER BY NUMPLANCUENTAMOD"
+        Dim f = Abrir(Of ConProcesos)("EstablecerCuentasDeOrdenToolStripMenuItem", "ConProcesos")
+        C(f, "comboModelo").SelectedValue = CDec(m)
+        ' Atras: from the preview back to the choice of a level, from there back to the choice of the chart.
+        Clic(f, "RadioOption3")
+        Clic(f, "cmdSiguiente2")
+        Clic(f, "RadioOption6")
+        Clic(f, "cmdSiguiente2")
+        Clic(f, "cmdAtras2")
+        Assert.Equal({True, False, False, False}, {C(f, "RadioOption4").Checked, C(f, "RadioOption7").Checked, C(f, "dgOrden").Visible, C(f, "cmdSiguiente2").Enabled})
+        Clic(f, "cmdAtras2")
+        Assert.Equal({False, False}, {C(f, "RadioOption4").Checked, C(f, "cmdAtras2").Enabled})
+        CuentasDeOrden(f, "RadioOption3", "501", False)
+        CuentasDeOrden(f, "RadioOption3", "6", True)
+        Assert.Equal({"1 0", "5 0", "6 1", "501 1", "601 1"}, Marcas(plan, E.Codigo))
+        Clic(f, "RadioOption3")
+        Clic(f, "cmdReestablecer")
+        Assert.Equal({"1 0", "5 0", "6 0", "501 0", "601 0"}, Marcas(plan, E.Codigo))
+        CuentasDeOrden(f, "RadioOption2", "501", False)
+        CuentasDeOrden(f, "RadioOption2", "6", True)
+        Assert.Equal({"1 0", "5 0", "6 1", "501 1", "601 1"}, Marcas(planes, m))
+        C(f, "TabControl1").SelectedIndex = 0
+        Copiar(f, m)
+        Assert.Equal({"1 0", "5 0", "6 1", "501 1", "601 1"}, Marcas(plan, E.Codigo))
+        C(f, "TabControl1").SelectedIndex = 1
+        Clic(f, "RadioOption2")
+        Clic(f, "cmdReestablecer")
+        Assert.Equal("Se han reestablecido las cuentas de orden correctamente", Aviso(f))
+        Assert.Equal({"1 0", "5 0", "6 0", "501 0", "601 0"}, Marcas(planes, m))
     End Sub
 
     <Fact>
