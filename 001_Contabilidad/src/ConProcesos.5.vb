@@ -23,18 +23,16 @@ Partial Public Class ConProcesos
     End Sub
 
     ''' <summary>
-    ''' Saves the tab in the company's CONPARAMETRO row. The accounts go as the codes kept by the
-    ''' lookups, in the boxes' order (TxtConta14 and TxtConta15, which have no lookup, by their
-    ''' number, without its dots); the month is the combo position plus one; each Imputaciones mark
-    ''' is 1 or 0. The notice shows in the tab's own popup.
+    ''' Saves the tab in the company's CONPARAMETRO row. The accounts go as the codes of the
+    ''' numbers the boxes show (typed or looked up, without their dots; 0 for none), in the boxes'
+    ''' order; the month is the combo position plus one; each Imputaciones mark is 1 or 0. The
+    ''' notice shows in the tab's own popup.
     ''' </summary>
     Private Sub aplicar()
         Dim parametros As New SentParametros.ConParametros
-        Dim ventaGravada As String = sentFuncion.Validar_Tabla("CODPLANCUENTA", "PLANCUENTAS", "NUMPLANCUENTA", TxtConta14.Cuenta, EmpCodigo)
-        Dim ventaExenta As String = sentFuncion.Validar_Tabla("CODPLANCUENTA", "PLANCUENTAS", "NUMPLANCUENTA", TxtConta15.Cuenta, EmpCodigo)
-        If parametros.Modificar(temp_CuentaIvaDebe, temp_CuentaIvaHaber, temp_CuentaCompra, temp_CuentaUtilidad, temp_CuentaResultado,
-                                temp_CuentaRevaluo, temp_CuentaDepreciacion, temp_CuentaDepreAcumulada, temp_CuentaTemporal1,
-                                temp_CuentaTemporal2, temp_CuentaTemporal3, temp_CuentaTemporal4, ventaGravada, ventaExenta,
+        Dim c() As String = Array.ConvertAll(New TextConta.TxtConta() {TxtConta2, TxtConta3, TxtConta4, TxtConta5, TxtConta6, TxtConta7, TxtConta8, TxtConta9, TxtConta10, TxtConta11, TxtConta12, TxtConta13, TxtConta14, TxtConta15},
+                                             Function(t) CStr(sentFuncion.Validar_Tabla("CODPLANCUENTA", "PLANCUENTAS", "NUMPLANCUENTA", t.Cuenta, EmpCodigo)))
+        If parametros.Modificar(c(0), c(1), c(2), c(3), c(4), c(5), c(6), c(7), c(8), c(9), c(10), c(11), c(12), c(13),
                                 UsuCodigo, EmpCodigo, SucCodigo, Val(TextBox3.Tag), TextBox4.Text.Trim, TextBox5.Text.Trim,
                                 TextBox6.Text.Trim, TextBox7.Text.Trim, TextBox8.Text.Trim, TextBox9.Text.Trim, TextBox10.Text.Trim,
                                 TextBox14.Text.Trim, TextBox15.Text.Trim, CStr(ComboBox1.SelectedIndex + 1),

@@ -132,17 +132,26 @@ Public Class ConProcesosTests
 
     <Fact>
     Public Sub ParametrosMostradosAplicadosYMostradosDeNuevo()
+        Dim codigo As New Dictionary(Of String, Long)
+        For Each numero As String In {"101", "201", "302", "303"}
+            codigo(numero) = Siguiente("CODPLANCUENTA", "PLANCUENTAS")
+            Ejecutar("INSERT INTO PLANCUENTAS (CODPLANCUENTA, CODEMPRESA, NUMPLANCUENTA, DESPLANCUENTA, ASENTABLE) VALUES (@p0, @p1, @p2, 'CUENTA', 1)", codigo(numero), E.Codigo, numero)
+        Next
+        ' I.V.A Debe and Haber as an earlier lookup kept them; Perdidas y Ganancias and Resultado typed in.
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVADEBE = @p0, CUENTAIVAHABER = @p1 WHERE CODEMPRESA = @p2", codigo("101"), codigo("201"), E.Codigo)
         Dim f = Abrir(Of ConProcesos)("ParametrosDeContabilidadToolStripMenuItem", "ConProcesos")
         Assert.Equal({"EMPRESA " & E.Codigo, "CASA CENTRAL", "01/01/2024", "31/12/2024", "Marzo"}, Textos(f, "TextBox1", "TextBox2", "TextBox9", "TextBox10", "ComboBox1"))
         Assert.False(C(f, "cmdAplicar").Enabled)
+        C(f, "TxtConta5").Text = "303"
+        C(f, "TxtConta6").Text = "302"
         C(f, "TextBox5").Text = "JUAN PEREZ"
         C(f, "ComboBox1").SelectedIndex = 5
         Clic(f, "cmdAplicar")
         Assert.Equal("Parámetros guardados", C(f, "WinPopupParam").WinPopupMensaje)
         Assert.False(C(f, "cmdAplicar").Enabled)
-        Assert.Equal({"JUAN PEREZ", "6"}, Filas("SELECT RTRIM(NOMCONTADOR), MES FROM CONPARAMETRO WHERE CODEMPRESA = @p0", E.Codigo).Rows(0).ItemArray.Select(Function(v) CStr(v)))
+        Assert.Equal({"JUAN PEREZ", "6", CStr(codigo("101")), CStr(codigo("201")), CStr(codigo("303")), CStr(codigo("302"))}, Filas("SELECT RTRIM(NOMCONTADOR), MES, CUENTAIVADEBE, CUENTAIVAHABER, CUENTAVENTA, CUENTARESULTADO FROM CONPARAMETRO WHERE CODEMPRESA = @p0", E.Codigo).Rows(0).ItemArray.Select(Function(v) CStr(v)))
         f.Close()
         f = Abrir(Of ConProcesos)("ParametrosDeContabilidadToolStripMenuItem", "ConProcesos")
-        Assert.Equal({"JUAN PEREZ", "Junio"}, Textos(f, "TextBox5", "ComboBox1"))
+        Assert.Equal({"JUAN PEREZ", "Junio", "1.01", "2.01", "3.03", "3.02"}, Textos(f, "TextBox5", "ComboBox1", "TxtConta2", "TxtConta3", "TxtConta5", "TxtConta6"))
     End Sub
 End Class
