@@ -6,9 +6,9 @@ Imports FuncionBD = Funcion.Funcion
 ''' <summary>
 ''' Single-VAT sales book, the sales twin of LibroCompra and the one-rate form of
 ''' LibroVentasMulticuentas: one CONVENTAS voucher with its VAT code (CODIVA), debit and credit
-''' accounts and amounts, kept through LibroVentasMC (015). The taxed amount is typed with its VAT;
-''' base and VAT come from the rate's COHEFICIENTE and PORCENTAJEIVA. Code boxes take the number of
-''' the row (Enter validates, * opens the search).
+''' accounts and amounts, and its VAT line in MAGICIVA, kept through LibroVentasMC (015). The taxed
+''' amount is typed with its VAT; base and VAT come from the rate's COHEFICIENTE and PORCENTAJEIVA.
+''' Code boxes take the number of the row (Enter validates, * opens the search).
 ''' </summary>
 Public Class LibroVenta
 

@@ -94,6 +94,11 @@ Public Class LibroVentasMC
             AgregarTexto(cmd, "@ComentarioD", Comentario_Debe)
             AgregarTexto(cmd, "@ComentarioH", Comentario_Haber)
             cmd.ExecuteNonQuery()
+            ' The sale's VAT line, as the Multi IVA book writes it: IMPORTE the taxed amount with its VAT, IMPUESTO the VAT.
+            cmd.CommandText = "INSERT INTO MAGICIVA (codiva, importe, impuesto, codconventas) VALUES (@CodIva, @ImporteGrabada, @ImporteIva, @CodVentas)"
+            cmd.Parameters.AddWithValue("@CodIva", codIva)
+            cmd.Parameters.AddWithValue("@CodVentas", CodVentas)
+            cmd.ExecuteNonQuery()
         Catch
             codigo(0) = -1
             codigo(1) = -1
@@ -358,6 +363,10 @@ Public Class LibroVentasMC
             AgregarTexto(cmd, "@ComentarioD", Comentario_Debe)
             AgregarTexto(cmd, "@ComentarioH", Comentario_Haber)
             cmd.ExecuteNonQuery()
+            cmd.CommandText = "DELETE FROM MAGICIVA WHERE CODCONVENTAS = @CodVentas INSERT INTO MAGICIVA (codiva, importe, impuesto, codconventas) VALUES (@CodIva, @ImporteGrabada, @ImporteIva, @CodVentas)"
+            cmd.Parameters.AddWithValue("@CodIva", codIva)
+            cmd.Parameters.AddWithValue("@CodVentas", CodVentas)
+            cmd.ExecuteNonQuery()
 
         Catch
             Return False
@@ -375,7 +384,7 @@ Public Class LibroVentasMC
 
         Try
 
-            sql = "DELETE FROM CONVENTAS WHERE CODCONVENTAS = @Codigo"
+            sql = "DELETE FROM MAGICIVA WHERE CODCONVENTAS = @Codigo DELETE FROM CONVENTAS WHERE CODCONVENTAS = @Codigo"
             cmd = New SqlClient.SqlCommand(sql, cnn)
             cmd.Parameters.AddWithValue("@Codigo", valor_de_la_clave_primaria.Trim())
             cmd.ExecuteNonQuery()

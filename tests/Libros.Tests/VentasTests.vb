@@ -47,6 +47,27 @@ Public Class VentasTests
         Assert.Equal({110000D, 100000D, 10000D}, {CDec(r("IMPORTEGRABADA")), CDec(r("IMPORTEBASEIMPO")), CDec(r("IMPORTEIVA"))})
         Assert.True(CInt(r("ACCION")) = 0 AndAlso IsDBNull(r("CODASIENTO")))
         Assert.Equal("PEREZ, LUIS", Ctl(Of Label)(f, "lblTextBox4").Text)
+        Assert.Equal({"" & codIva, "110000", "10000"}, LineaDeIva(f))
+    End Sub
+
+    ''' <summary>The VAT lines (MAGICIVA) of the sale the form shows, as code, IMPORTE and IMPUESTO in a row.</summary>
+    Private Function LineaDeIva(ByVal f As Form) As String()
+        Return Filas("SELECT CODIVA, IMPORTE, IMPUESTO FROM MAGICIVA WHERE CODCONVENTAS = @p0", CLng(Ctl(Of TextBox)(f, "TextBox1").Text)) _
+            .Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray.Select(Function(x) CDec(x).ToString("0"))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub LaLineaDeIvaSigueALaVentaModificadaYEliminada()
+        Dim f As Form = CargarVenta("15/03/2024")
+        Ctl(Of Button)(f, "cmdModificar").PerformClick()
+        Escribir(f, "TextBox22", "220000")
+        Ctl(Of Button)(f, "cmdGrabar").PerformClick()
+        Assert.Equal("Registro Modificado", Aviso(f))
+        Assert.Equal({"" & codIva, "220000", "20000"}, LineaDeIva(f))
+        Dim codigo As Long = CLng(Ctl(Of TextBox)(f, "TextBox1").Text)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdEliminar").PerformClick())
+        Assert.Equal("Registro Eliminado", Aviso(f))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM MAGICIVA WHERE CODCONVENTAS = @p0", codigo)))
     End Sub
 
     Private Function Generar(ByVal desde As String, ByVal hasta As String) As String
