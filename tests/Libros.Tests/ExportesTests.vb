@@ -36,14 +36,14 @@ Public Class ExportesTests
         Vender("10", #3/20/2024#, "LOPEZ", "JUAN", "1234567-8", 200000, 0)
     End Sub
 
-    ''' <summary>A sale numbered 001-001-(numero) to a new client: neto taxed at 10% (the VAT on top) and exenta exempt.</summary>
-    Private Sub Vender(ByVal numero As String, ByVal fecha As Date, ByVal apellido As String, ByVal nombre As String, ByVal ruc As String, ByVal neto As Decimal, ByVal exenta As Decimal)
+    ''' <summary>A sale numbered 001-001-(numero) to a new client: neto taxed at 10% (the VAT on top) and exenta exempt, in the main currency (code 1, which the exports read through IVA_VENTA) or in moneda at rate 1.</summary>
+    Private Sub Vender(ByVal numero As String, ByVal fecha As Date, ByVal apellido As String, ByVal nombre As String, ByVal ruc As String, ByVal neto As Decimal, ByVal exenta As Decimal, Optional ByVal moneda As Long = 1)
         Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), venta As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
         Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, NUMCLIENTE, APELLIDO, NOMBRE, RUC, CLIENTEEXENTO) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0)", cliente, e.Codigo, "C" & numero, apellido, nombre, ruc)
         Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, CODCLIENTE, CODMONEDA, FECCOMPROBANTE, NUMVENTA, NUMCOMPROBANTE, TIPODOCUMENTO, " &
                  "IMPORTEGRABADA, IMPORTEEXENTA, IMPORTEIVA, IMPORTERETENCION, COTIZACION1, ANULADO, EXPORTACION, ACCION) " &
                  "VALUES (@p0, @p1, @p2, (SELECT MAX(CODCOMPROBANTE) FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p1), @p3, @p4, @p5, @p6, @p7, 1, @p8, @p9, @p10, 0, 1, 0, 0, 0)",
-                 venta, e.Codigo, e.Sucursal, cliente, e.Moneda, fecha, numero, "001-001-" & numero.PadLeft(7, "0"c), neto, exenta, neto / 10)
+                 venta, e.Codigo, e.Sucursal, cliente, moneda, fecha, numero, "001-001-" & numero.PadLeft(7, "0"c), neto, exenta, neto / 10)
         Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p0, (SELECT MAX(CODIVA) FROM IVA WHERE CODEMPRESA = @p1), @p2, @p3)", venta, e.Codigo, neto * 1.1D, neto / 10)
     End Sub
 
@@ -176,8 +176,8 @@ Public Class ExportesTests
         Compra()
         Venta()
         Global_("OPCIONHECHAUKA", "2")
-        ' A second sale with an exempt amount, which the loader gives as text.
-        Vender("11", #3/25/2024#, "GOMEZ", "ANA", "800123-4", 100000, 50000)
+        ' A second sale with an exempt amount, which the loader gives as text, in another currency.
+        Vender("11", #3/25/2024#, "GOMEZ", "ANA", "800123-4", 100000, 50000, e.Moneda)
         Dim f As Form = Abrir(Of Contabilidad.Hechauka221)()
         Escribir(f, "TextBox1", "01/03/2024")
         Escribir(f, "TextBox2", "31/03/2024")
