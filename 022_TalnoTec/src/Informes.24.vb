@@ -66,9 +66,12 @@ Partial Public Class Informes
             ' whole numbers. COTIZACION3 is the average COTIZACION2 of all the company's sales in
             ' the date range. It ignores the Nulo, ACCION, cost center and branch filters added
             ' below. AVG skips nulls, and ISNULL turns an empty set into 0.
+            ' A sale with VAT lines (MAGICIVA), as every sales book writes them, is read by its lines
+            ' as one without CODIVA; CODIVA is kept only for a sale without lines.
             sql = " SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, " & _
                    " ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, COM.ANULADO, " & _
-                   " ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(CHAR(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONVENTAS,COM.CODIVA, COM.NUMVENTA, " & _
+                   " ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(CHAR(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONVENTAS, " & _
+                   " CASE WHEN EXISTS (SELECT 1 FROM MAGICIVA M WHERE M.CODCONVENTAS = COM.CODCONVENTAS) THEN NULL ELSE COM.CODIVA END AS CODIVA, COM.NUMVENTA, " & _
                    " (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS CLIENTE, PRO.RUC, " & _
                    " COM.IMPORTEBASEIMPO AS GRAVADAS, COM.IMPORTEIVA  AS IMPUESTOS, COM.IMPORTEEXENTA  AS EXENTAS, " & _
                    " (COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL, COM.ACCION , " & _

@@ -72,6 +72,26 @@ Public Class LibrosIvaTests
         Assert.Equal(New Decimal(5) {}, Columnas(filas(1)))
     End Sub
 
+    ''' <summary>
+    ''' Issue 23: a sale of the Libro de Ventas keeps its one rate (CODIVA) and its VAT line; the
+    ''' Libro Ventas MultiIVA reads it by that line: 20000 taxed at 5% (1000 VAT) and 5000 exempt.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroVentasMultiIva_lee_la_venta_de_una_tasa_por_su_linea_de_iva()
+        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 1, 0, 0, 5000, 21000, 1000, 20000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, iva5, #3/5/2024#)
+        Ejecutar("INSERT INTO MAGICIVA (CODIVA, IMPORTE, IMPUESTO, CODCONVENTAS) VALUES (@p0, 21000, 1000, @p1)", iva5, cv)
+
+        Dim r As DataRow = Mostrar(Of Contabilidad.RangoLibroVentas)("01/03/2024", "31/03/2024", "Libro de Ventas MIMC").Single()
+
+        ' Taxed, VAT 10%, VAT 5%, exempt, total.
+        Assert.Equal({20000D, 0D, 1000D, 5000D, 26000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero7")), Dec(r("Numero3")), Dec(r("Numero4"))})
+    End Sub
+
     <Fact>
     Public Sub LibroCompras_separa_gravadas_e_impuestos_por_tasa()
         Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
