@@ -50,8 +50,8 @@ Namespace SentLibroCompra
                     iva += Importe(fila("IVA"))
                     If Val("" & fila("CODIVA")) <> 0 Then
                         sql.Append(" INSERT INTO MAGICIVA(CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO)" & _
-                            String.Format(" SELECT ISNULL(MAX(CODMAGICIVA), 0) + 1, @CODIGO, @CODIVA{0}, @GRAVADA{0}, @IVA{0} FROM MAGICIVA", linea))
-                        parametros.AddRange({P("@CODIVA" & linea, fila("CODIVA")), P("@IVA" & linea, Importe(fila("IVA")))})
+                            String.Format(" SELECT ISNULL(MAX(CODMAGICIVA), 0) + 1, @CODIGO, @CODIVA{0}, @BRUTO{0}, @IVA{0} FROM MAGICIVA", linea))
+                        parametros.AddRange({P("@CODIVA" & linea, fila("CODIVA")), P("@BRUTO" & linea, Importe(fila("GRAVADA"))), P("@IVA" & linea, Importe(fila("IVA")))})
                     End If
                 End If
             Next

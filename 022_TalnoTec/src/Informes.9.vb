@@ -289,7 +289,9 @@ Partial Public Class Informes
                                     ' Without a breakdown, the whole converted tax goes into the
                                     ' 10% column and the 5% column stays 0. The converted taxable
                                     ' base becomes gimporte1.
-                                    gimporte1 = _reader("GRAVADASINF") 'para la columna exentas
+                                    _currencyBox.Text = _reader("GRAVADASINF")
+                                    _currencyBox.TextoSQL(_currencyBox.Text)
+                                    gimporte1 = _currencyBox.Text 'para la columna exentas
                                     fr.Item("Numero7") = 0
                                 End If
 
@@ -445,7 +447,9 @@ Partial Public Class Informes
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
-                                gimporte1 = _reader("GRAVADASINF") 'para la columna exentas
+                                _currencyBox.Text = _reader("GRAVADASINF")
+                                _currencyBox.TextoSQL(_currencyBox.Text)
+                                gimporte1 = _currencyBox.Text 'para la columna exentas
                                 fr.Item("Numero7") = 0
                             End If
 
@@ -615,7 +619,9 @@ Partial Public Class Informes
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = _currencyBox.Text
-                                    gimporte1 = _reader("GRAVADASINF")
+                                    _currencyBox.Text = _reader("GRAVADASINF")
+                                    _currencyBox.TextoSQL(_currencyBox.Text)
+                                    gimporte1 = _currencyBox.Text
                                     fr.Item("Numero7") = 0
                                 End If
 
@@ -700,7 +706,9 @@ Partial Public Class Informes
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
-                                    gimporte1 = _reader("GRAVADASINF") 'para la columna exentas
+                                    _currencyBox.Text = _reader("GRAVADASINF")
+                                    _currencyBox.TextoSQL(_currencyBox.Text)
+                                    gimporte1 = _currencyBox.Text 'para la columna exentas
                                     fr.Item("Numero7") = 0
                                 End If
 
@@ -797,7 +805,9 @@ Partial Public Class Informes
 
 
 
-                                    gimporte1 = _reader("GRAVADASINF")
+                                    _currencyBox.Text = _reader("GRAVADASINF")
+                                    _currencyBox.TextoSQL(_currencyBox.Text)
+                                    gimporte1 = _currencyBox.Text
 
 
                                 End If
@@ -957,7 +967,9 @@ Partial Public Class Informes
                                 fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
 
 
-                                gimporte1 = _reader("GRAVADASINF")
+                                _currencyBox.Text = _reader("GRAVADASINF")
+                                _currencyBox.TextoSQL(_currencyBox.Text)
+                                gimporte1 = _currencyBox.Text
                                 fr.Item("Numero7") = 0
                             End If
 
@@ -1124,7 +1136,9 @@ Partial Public Class Informes
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = _currencyBox.Text
 
-                                    gimporte1 = _reader("GRAVADASINF")
+                                    _currencyBox.Text = _reader("GRAVADASINF")
+                                    _currencyBox.TextoSQL(_currencyBox.Text)
+                                    gimporte1 = _currencyBox.Text
                                     fr.Item("Numero7") = 0
                                 End If
 
@@ -1211,7 +1225,9 @@ Partial Public Class Informes
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
-                                    gimporte1 = _reader("GRAVADASINF") 'para la columna exentas
+                                    _currencyBox.Text = _reader("GRAVADASINF")
+                                    _currencyBox.TextoSQL(_currencyBox.Text)
+                                    gimporte1 = _currencyBox.Text 'para la columna exentas
                                     fr.Item("Numero7") = 0
                                 End If
 

@@ -117,6 +117,46 @@ Public Class LibroCompraTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
+    ''' <summary>The Detalle rows of a report of March from its form opened with the menu's caption (factor: the day's rate 1).</summary>
+    Private Function Informe(Of T As {Form, New})(ByVal titulo As String) As DataRow()
+        Dim r As New T With {.Text = titulo}
+        Abiertos.Add(r) : r.Show() : Application.DoEvents()
+        Ctl(Of TextBox)(r, "TextBox1").Text = "01/03/2024"
+        Ctl(Of TextBox)(r, "TextBox2").Text = "31/03/2024"
+        ConDialogos(Sub() Ctl(Of Button)(r, "cmdRango").PerformClick())
+        Dim rpt = CType(r.GetType().Assembly.GetType("Contabilidad.Principal").GetField("reporte", Todo).GetValue(Nothing), CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        Return rpt.Tables(1).Rows.Cast(Of DataRow).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Issue 22: Libro de Compras (IVA) and Libro Compras MultiIVA show a purchase of 150000 + 15000 at 10% and a Multi IVA
+    ''' purchase of 100000 + 10000 at 10% and 50000 + 2500 at 5% as entered.
+    ''' </summary>
+    <Fact>
+    Public Sub LosInformesDeComprasMuestranLoIngresado()
+        Ejecutar("UPDATE CONFIGURACION SET MONEDA1 = '1', MONEDA2 = '1' WHERE CODEMPRESA = @p0", e.Codigo)
+        Ejecutar("UPDATE IVA SET COHEFICIENTE = 1 + PORCENTAJEIVA / 100 WHERE CODEMPRESA = @p0", e.Codigo)
+        Ejecutar("UPDATE TIPOCOMPROBANTE SET OTROS = 0 WHERE CODEMPRESA = @p0", e.Codigo)
+        Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, CODUSUARIO, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, @p2, 1, 1, @p3)", e.Codigo, e.Moneda, e.Usuario, Today)
+        GetType(Contabilidad.frmMensaje).Assembly.GetType("Contabilidad.Principal").GetMethod("CargarConfiguraciones", Todo).Invoke(Nothing, Nothing)
+        Dim f As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
+        Linea(f, mercaderias, 2, "0", "165000", "15000", 0)
+        Linea(f, proveedores, 0, "165000", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Dim g As Form = Nueva(Of Contabilidad.frmLibroCompraMIva)("LibroCompraMIVA")
+        Linea(g, mercaderias, 2, "0", "110000", "10000", 0)
+        Linea(g, mercaderias, 1, "0", "52500", "2500", 0)
+        Linea(g, proveedores, 0, "162500", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(g, "cmdGrabar").PerformClick())
+
+        ' Libro de Compras (IVA): total, taxed 10%, VAT 10%, taxed 5%, VAT 5%.
+        Dim iva = Informe(Of Contabilidad.RangoLibroComprasIva)("Libro de Compras").Select(Function(r) String.Join(" ", {"Numero1", "Numero2", "Numero7", "Numero3", "Numero4"}.Select(Function(c) CDec(r(c)).ToString("0")))).ToArray()
+        Assert.Equal({"165000 150000 15000 0 0", "162500 100000 10000 50000 2500"}, iva)
+        ' Libro Compras MultiIVA: taxed, VAT 10%, VAT 5%.
+        Dim miva = Informe(Of Contabilidad.RangoLibroCompras)("Libro de Compras MIVA").Select(Function(r) String.Join(" ", {"Numero1", "Numero2", "Numero7"}.Select(Function(c) CDec(r(c)).ToString("0")))).ToArray()
+        Assert.Equal({"150000 15000 0", "150000 10000 2500"}, miva)
+    End Sub
+
     <Fact>
     Public Sub UnaCompraMultiIvaSeGrabaSeModificaSeGeneraYSeRevierte()
         Dim f As Form = Nueva(Of Contabilidad.frmLibroCompraMIva)("LibroCompraMIVA")
