@@ -259,8 +259,8 @@ Module Principal
     End Sub
 
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        ' 27 is Escape.
-        If Asc(e.KeyChar) = 27 Then CType(sender, Control).FindForm().Close()
+        ' 27 is Escape. A form that closes itself on Escape (KeyPreview) has gone by now, and the control has no form.
+        If Asc(e.KeyChar) = 27 AndAlso CType(sender, Control).FindForm() IsNot Nothing Then CType(sender, Control).FindForm().Close()
     End Sub
     Function NumerosEnPalabras(ByVal Number As String, ByVal Moneda As String) As String
         Dim PalabrasEnDecimal As String, EnteroEnPalabras As String, DecimalEnPalabras As String

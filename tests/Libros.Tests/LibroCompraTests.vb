@@ -157,6 +157,17 @@ Public Class LibroCompraTests
         Assert.Equal({"150000 15000 0", "150000 10000 2500"}, miva)
     End Sub
 
+    ''' <summary>Issue 22: Escape in a box closes LibroCompra, which closes itself on the key first, and the program goes on.</summary>
+    <Fact>
+    Public Sub EscapeCierraElLibroDeCompras()
+        Global_("ModuloCodigo", "LibroCompraEstado")
+        Dim f As Form = Abrir(Of Contabilidad.LibroCompra)()
+        Dim caja As Control = Ctl(Of Control)(f, "TextBox9")
+        Dim tecla() As Object = {Message.Create(caja.Handle, &H102, New IntPtr(27), IntPtr.Zero)}
+        GetType(Control).GetMethod("ProcessKeyMessage", Todo).Invoke(caja, tecla)
+        Assert.True(f.IsDisposed)
+    End Sub
+
     <Fact>
     Public Sub UnaCompraMultiIvaSeGrabaSeModificaSeGeneraYSeRevierte()
         Dim f As Form = Nueva(Of Contabilidad.frmLibroCompraMIva)("LibroCompraMIVA")
