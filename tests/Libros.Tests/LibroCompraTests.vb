@@ -152,9 +152,9 @@ Public Class LibroCompraTests
         ' Libro de Compras (IVA): total, taxed 10%, VAT 10%, taxed 5%, VAT 5%.
         Dim iva = Informe(Of Contabilidad.RangoLibroComprasIva)("Libro de Compras").Select(Function(r) String.Join(" ", {"Numero1", "Numero2", "Numero7", "Numero3", "Numero4"}.Select(Function(c) CDec(r(c)).ToString("0")))).ToArray()
         Assert.Equal({"165000 150000 15000 0 0", "162500 100000 10000 50000 2500"}, iva)
-        ' Libro Compras MultiIVA: taxed, VAT 10%, VAT 5%.
-        Dim miva = Informe(Of Contabilidad.RangoLibroCompras)("Libro de Compras MIVA").Select(Function(r) String.Join(" ", {"Numero1", "Numero2", "Numero7"}.Select(Function(c) CDec(r(c)).ToString("0")))).ToArray()
-        Assert.Equal({"150000 15000 0", "150000 10000 2500"}, miva)
+        ' Libro Compras MultiIVA: taxed, VAT 10%, VAT 5%, total.
+        Dim miva = Informe(Of Contabilidad.RangoLibroCompras)("Libro de Compras MIVA").Select(Function(r) String.Join(" ", {"Numero1", "Numero2", "Numero7", "Numero4"}.Select(Function(c) CDec(r(c)).ToString("0")))).ToArray()
+        Assert.Equal({"150000 15000 0 165000", "150000 10000 2500 162500"}, miva)
     End Sub
 
     ''' <summary>Issue 22: Escape in a box closes LibroCompra, which closes itself on the key first, and the program goes on.</summary>
