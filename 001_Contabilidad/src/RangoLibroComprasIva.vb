@@ -234,7 +234,7 @@ Public Class RangoLibroComprasIva
     End Sub
 
     ''' <summary>
-    ''' The report currency starts as the company's main currency with factor 0.
+    ''' The report currency starts as the company's main currency and the factor as its rate of the day.
     ''' </summary>
     Private Sub CargaMoneda()
         Mon1 = CInt(sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo))
@@ -242,7 +242,7 @@ Public Class RangoLibroComprasIva
         TextBoxMon.Tag = Mon1
         TextBoxMon.Text = sentFuncion.Descripcion_Tabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Mon1), EmpCodigo)
         LabelMon.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", CStr(Mon1), EmpCodigo)
-        TextBoxFactor.Text = "0"
+        TextBoxFactor.Text = sentFuncion.Moneda_Cotizacion(EmpCodigo, TextBoxMon.Tag, Date.Today).Tables("Table").Rows(0)("Cotizacion1Compra")
     End Sub
 
     Private Sub TextBoxMon_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxMon.Validated
@@ -254,12 +254,12 @@ Public Class RangoLibroComprasIva
             TextBoxMon.Focus()
         Else
             LabelMon.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", CStr(TextBoxMon.Tag), EmpCodigo)
-            TextBoxFactor.Text = "0"
+            TextBoxFactor.Text = sentFuncion.Moneda_Cotizacion(EmpCodigo, TextBoxMon.Tag, Date.Today).Tables("Table").Rows(0)("Cotizacion1Compra")
         End If
     End Sub
 
     ''' <summary>
-    ''' A factor of 0 is accepted only for the two system currencies.
+    ''' A factor of 0 is refused: the routine divides the vouchers of other currencies by it.
     ''' </summary>
     Private Function ValidarMoneda() As Boolean
         If TextBoxFactor.Text.Trim = "" Or Not IsNumeric(TextBoxFactor.Text) Then TextBoxFactor.Text = "0"
@@ -268,7 +268,7 @@ Public Class RangoLibroComprasIva
             TextBoxMon.Focus()
             Return False
         End If
-        If CDec(TextBoxFactor.Text) = 0 And CLng(TextBoxMon.Tag) <> Mon1 And CLng(TextBoxMon.Tag) <> Mon2 Then
+        If CDec(TextBoxFactor.Text) = 0 Then
             Mensaje("Debe ingresar un Factor de Cotizacion para este tipo de moneda...")
             TextBoxFactor.Focus()
             Return False

@@ -122,7 +122,8 @@ Public Class InformesContablesTests
     <Fact>
     Public Sub Sin_cotizacion_del_dia_los_informes_que_dividen_por_el_factor_lo_piden()
         Call New sentAdecuacion.Adecuacion().Insertar("SITUACION", 1, e.Usuario, e.Codigo)
-        Dim formularios() As Form = {Abrir(Of Contabilidad.RangoBalances)(), Abrir(Of Contabilidad.RangoFlujo)(), Abrir(Of Contabilidad.RangoLibroCompras)("Libro de Compras - Tipo de Gasto")}
+        Dim formularios() As Form = {Abrir(Of Contabilidad.RangoBalances)(), Abrir(Of Contabilidad.RangoFlujo)(), Abrir(Of Contabilidad.RangoLibroCompras)("Libro de Compras - Tipo de Gasto"),
+                                 Abrir(Of Contabilidad.RangoLibroComprasIva)(), Abrir(Of Contabilidad.RangoLibroVentasIva)()}
         For Each frm As Form In formularios
             For i As Integer = 1 To If(TypeOf frm Is Contabilidad.RangoFlujo, 5, 1) Step 2
                 Control(Of TextBox)(frm, "TextBox" & i).Text = "01/01/2024"

@@ -20,6 +20,7 @@ Public Class LibrosIvaTests
         Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE) VALUES (@p0, @p1, '5', 'IVA 5%', 5, 1.05)", iva5, e.Codigo)
         comprobante = Siguiente("CODCOMPROBANTE", "TIPOCOMPROBANTE")
         Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, CODEMPRESA, NUMTIPOCOMPRO, DESCOMPROBANTE, OTROS) VALUES (@p0, @p1, 'FC', 'FACTURA CONTADO', 0)", comprobante, e.Codigo)
+        CotizacionDeHoy(1)
         Sesion()
     End Sub
 
