@@ -161,6 +161,28 @@ Public Class ContablesTests
         Assert.Equal(0, CInt(Valor("SELECT (SELECT COUNT(*) FROM TIPOGASTO WHERE CODTIPOGASTO = @p0) + (SELECT COUNT(*) FROM TIPOGASTODET WHERE CODTIPOGASTO = @p0)", codigo)))
     End Sub
 
+    ''' <summary>Types '*' in the voucher type of the tax authority and picks the code in the search window that opens.</summary>
+    Private Shared Sub ElegirCodigoSet(ByVal f As Form, ByVal codigo As String)
+        Dim reloj As New Timer With {.Interval = 200}
+        AddHandler reloj.Tick, Sub()
+                                   For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If TypeOf d Is BuscadoresGrilla AndAlso d.Visible Then
+                                           reloj.Stop()
+                                           C(d, "txtFiltro").Text = codigo
+                                           CType(C(d, "cmdAceptar"), Button).PerformClick()
+                                           ' With no such code the window stays open: it is closed, and nothing is chosen.
+                                           If d.Visible Then d.Close()
+                                       End If
+                                   Next
+                               End Sub
+        reloj.Start()
+        Try
+            GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C(f, "TextBox4"), {New KeyPressEventArgs("*"c)})
+        Finally
+            reloj.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TipoDeComprobante()
         Dim cuenta As Long = NuevaCuenta(E, "CAJA")
@@ -173,12 +195,15 @@ Public Class ContablesTests
         C(f, "CheckBox2").Checked = True
         Escribir(f, "TxtConta1", CStr(cuenta))
         Assert.Equal("CAJA", C(f, "Label4").Text)
+        ' '*' in the tax authority's voucher type opens its catalogue, where 109 is chosen.
+        ElegirCodigoSet(f, "109")
+        Assert.Equal("FACTURA", C(f, "TextBox4").Text)
         Clic(f, "cmdGrabar")
         Assert.Equal("Registro guardado correctamente", Aviso(f))
-        Dim fila As DataRow = Filas("SELECT CODCOMPROBANTE, RTRIM(DESCOMPROBANTE) AS D, COMPRAS, VENTAS, COBROS, CODPLANCUENTA FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p0 AND NUMTIPOCOMPRO = 'FC'", E.Codigo).Rows(0)
-        Assert.Equal({CObj("FACTURA CONTADO"), 1L, 1L, 0L, CLng(cuenta)}, {fila("D"), CLng(fila("COMPRAS")), CLng(fila("VENTAS")), CLng(fila("COBROS")), CLng(fila("CODPLANCUENTA"))})
+        Dim fila As DataRow = Filas("SELECT CODCOMPROBANTE, RTRIM(DESCOMPROBANTE) AS D, COMPRAS, VENTAS, COBROS, CODPLANCUENTA, CODCOMPROBANTESET FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p0 AND NUMTIPOCOMPRO = 'FC'", E.Codigo).Rows(0)
+        Assert.Equal({CObj("FACTURA CONTADO"), 1L, 1L, 0L, CLng(cuenta), 109L}, {fila("D"), CLng(fila("COMPRAS")), CLng(fila("VENTAS")), CLng(fila("COBROS")), CLng(fila("CODPLANCUENTA")), CLng(fila("CODCOMPROBANTESET"))})
         ' After an insert the form shows the last type, the one saved.
-        Assert.Equal({"FC", "FACTURA CONTADO", "CAJA"}, {C(f, "TextBox2").Text, C(f, "TextBox3").Text, C(f, "Label4").Text})
+        Assert.Equal({"FC", "FACTURA CONTADO", "CAJA", "FACTURA"}, {C(f, "TextBox2").Text, C(f, "TextBox3").Text, C(f, "Label4").Text, C(f, "TextBox4").Text})
         Assert.True(C(f, "CheckBox2").Checked)
 
         Clic(f, "cmdNuevo")
