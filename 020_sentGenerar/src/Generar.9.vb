@@ -100,7 +100,8 @@ Partial Public Class Generar
     End Function
 
     ''' <summary>
-    ''' Same steps as RevertirLibroVenta, but for sales without VAT (CODIVA IS NULL).
+    ''' Same steps as RevertirLibroVenta, but for the Multi IVA book's sales (CODIVA IS NULL and
+    ''' CUENTAD IS NOT NULL, as its generation picks them).
     ''' </summary>
     Public Function RevertirLibroVentaMIVA(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long,
                                 ByVal Desde_Fecha As String, ByVal Hasta_Fecha As String,
@@ -114,7 +115,7 @@ Partial Public Class Generar
             "  CV.CODCLIENTE, CV.CUENTAH, RTRIM(CV.COMENTARIOH) AS COMENTARIOH, CV.CUENTAD, RTRIM(CV.COMENTARIOD) AS COMENTARIOD, " &
             "  CV.CUENTAI, CV.NUMCOMPROBANTE, CV.FECCOMPROBANTE, CV.TIPOIVA, CV.IMPORTEEXENTA, CV.PORCENTAJEIVA, CV.COHEFICIENTE, CV.IMPORTERETENCION, " &
             "  CV.IMPORTEGRABADA, CV.IMPORTEIVA, CV.IMPORTEBASEIMPO, CV.COTIZACION1, CV.COTIZACION2, ISNULL(CV.LIBRO, 0) " &
-            "  from conventas CV where CV.CODEMPRESA = " & EmpCodigo & " AND CV.CODASIENTO IS NOT NULL AND CV.CODIVA IS NULL "
+            "  from conventas CV where CV.CODEMPRESA = " & EmpCodigo & " AND CV.CODASIENTO IS NOT NULL AND CV.CODIVA IS NULL AND CV.CUENTAD IS NOT NULL "
 
         If Desde_Fecha <> "" And Hasta_Fecha <> "" Then
             sql &= " AND CONVERT(DATETIME, CV.FECCOMPROBANTE, 103) BETWEEN (CAST(@DesdeFecha  AS DATETIME)) AND (CAST(@HastaFecha  AS DATETIME))   "
@@ -142,7 +143,7 @@ Partial Public Class Generar
             dr.Close()
 
             sql = ""
-            sql = " select distinct(CV.CODASIENTO)  from conventas CV WHERE CV.CODEMPRESA = " & EmpCodigo & " AND  CV.CODASIENTO IS NOT NULL AND CV.CODIVA IS NULL "
+            sql = " select distinct(CV.CODASIENTO)  from conventas CV WHERE CV.CODEMPRESA = " & EmpCodigo & " AND  CV.CODASIENTO IS NOT NULL AND CV.CODIVA IS NULL AND CV.CUENTAD IS NOT NULL "
             If Desde_Fecha <> "" And Hasta_Fecha <> "" Then
                 sql &= " AND CONVERT(DATETIME, CV.FECCOMPROBANTE, 103) BETWEEN (CAST(@DesdeFecha  AS DATETIME)) AND (CAST(@HastaFecha  AS DATETIME))   "
             End If

@@ -261,12 +261,20 @@ Public Class VentasMCTests
     End Sub
 
     <Fact>
-    Public Sub LaGeneracionMultiIvaDejaFueraLasVentasMultiCuenta()
+    Public Sub LaGeneracionYLaReversionMultiIvaDejanFueraLasVentasMultiCuenta()
         CargarVenta()
         CargarVentaMultiIva()
         Assert.StartsWith("Asientos Generados", GenerarMultiIva())
         Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0 AND CUENTAD IS NULL", e.Codigo)))
         Dim lineas As DataTable = Filas("SELECT D.IMPORTED, D.IMPORTEH FROM DETASIENTO D, ASIENTOS A WHERE D.CODASIENTO = A.CODASIENTO AND A.CODEMPRESA = @p0", e.Codigo)
         Assert.Equal({162500D, 162500D}, {CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", ""))})
+
+        ' With the multi-account book generated too, the Multi IVA reversal removes only its own entry.
+        Assert.StartsWith("Se han Generado asientos", Generar())
+        Dim asientoMC As Object = Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0 AND CUENTAD IS NULL", e.Codigo)
+        Assert.StartsWith("Asientos Revertidos", Revertir(Of Contabilidad.ReversionLibroVentaMIVA)("01/03/2024", "31/03/2024"))
+        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0 AND CUENTAD IS NOT NULL", e.Codigo)))
+        Assert.Equal(asientoMC, Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0 AND CUENTAD IS NULL", e.Codigo))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 End Class
