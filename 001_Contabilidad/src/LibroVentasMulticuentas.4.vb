@@ -114,6 +114,8 @@ Partial Public Class LibroVentasMulticuentas
                 TxtMoneda9.DataBindings.Add("Text", DsMover, "Table.DESCUENTO")
                 TextBox17.DataBindings.Add("Text", DsMover, "Table.NUMCENTRO")
                 TextBox17.DataBindings.Add("Tag", DsMover, "Table.CODCENTRO")
+                TxtConta1.DataBindings.Add("Text", DsMover, "Table.CUENTAD")
+                TxtConta2.DataBindings.Add("Text", DsMover, "Table.CUENTAH")
                 TxtConta1.DataBindings.Add("Tag", DsMover, "Table.CODCTAD")
                 TxtConta2.DataBindings.Add("Tag", DsMover, "Table.CODCTAH")
                 TextBox18.DataBindings.Add("Text", DsMover, "Table.DESDETICKET")

@@ -247,6 +247,9 @@ Public Class VentasMCTests
         Dim v As DataRow = Filas("SELECT CODIVA, CUENTAD, CUENTAH FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo).Rows(0)
         Assert.True(IsDBNull(v("CODIVA")))
         Assert.Equal({clientes, ventasA}, {CLng(v("CUENTAD")), CLng(v("CUENTAH"))})
+        ' The book opened again shows the sale with its two accounts.
+        Dim g As Form = AbrirVentas(multiIva:=True)
+        Assert.Equal({CStr(clientes), CStr(ventasA)}, {Ctl(Of TextConta.TxtConta)(g, "TxtConta1").Cuenta, Ctl(Of TextConta.TxtConta)(g, "TxtConta2").Cuenta})
 
         Assert.StartsWith("Asientos Generados", GenerarMultiIva())
         Dim codAsiento As Object = Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
