@@ -8,7 +8,8 @@ Namespace SentLibroCompra
     ''' The purchase book as form LibroCompra keeps it, in the shape of SentAsientos.Asientos: a
     ''' purchase is a CONCOMPRAS row (number, date, cost centre, currency and rates, voucher, supplier)
     ''' with its account lines in CONCOMPRASDETALLE (TIPOMOVIMIENTO 0 debit, 1 credit) and the VAT of
-    ''' its debit lines in MAGICIVA, one row a debit line in line order. The header holds what the
+    ''' its debit lines in MAGICIVA, one row a debit line in line order; a multi-VAT purchase has no
+    ''' CONCOMPRASDETALLE lines, which mark the multi-account book's purchases. The header holds what the
     ''' entry generations read: the totals of the debit lines, the account and comment of the first
     ''' debit line (CUENTAD) and of the first credit line (CUENTAH), and CODIVA, the first debit
     ''' line's rate in the purchase book (Libro de Compras) and NULL in the multi-VAT book (Libro de
@@ -37,7 +38,7 @@ Namespace SentLibroCompra
                 If fila.RowState = DataRowState.Deleted Then Continue For
                 linea += 1
                 Dim tipo As Integer = CInt(Val("" & fila("TIPOMOVIMIENTO")))
-                sql.Append(" INSERT INTO CONCOMPRASDETALLE(CODCONCOMPRA, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO, COMENTARIO)" & _
+                If Not multiIva Then sql.Append(" INSERT INTO CONCOMPRASDETALLE(CODCONCOMPRA, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO, COMENTARIO)" & _
                     String.Format(" VALUES(@CODIGO, {0}, @CUENTA{0}, @EXENTA{0}, @GRAVADA{0}, @TIPO{0}, @COMENTARIO{0})", linea))
                 ' A debit line keeps its taxed amount net of its VAT, which goes to MAGICIVA, as the entry generation debits them apart.
                 parametros.AddRange({P("@CUENTA" & linea, fila("CODPLANCUENTA")), P("@EXENTA" & linea, Importe(fila("EXENTA"))), _
@@ -134,10 +135,10 @@ Namespace SentLibroCompra
 
         ''' <summary>
         ''' The purchases of the company in the period (CODCONCOMPRA) of one book: those with CODIVA in
-        ''' the purchase book, those without it in the multi-VAT book.
+        ''' the purchase book, those without it and with a debit account (CUENTAD) in the multi-VAT book.
         ''' </summary>
         Public Function DsRecorrerCodigo(ByVal codEmpresa As Long, ByVal inicioPeriodo As String, ByVal finPeriodo As String, Optional ByVal multiIva As Boolean = False) As DataTable
-            Return Consultar("SELECT CODCONCOMPRA FROM CONCOMPRAS WHERE CODIVA IS " & If(multiIva, "", "NOT ") & "NULL AND " & Periodo & " ORDER BY CODCONCOMPRA", _
+            Return Consultar("SELECT CODCONCOMPRA FROM CONCOMPRAS WHERE CODIVA IS " & If(multiIva, "NULL AND CUENTAD IS NOT ", "NOT ") & "NULL AND " & Periodo & " ORDER BY CODCONCOMPRA", _
                 T("@INICIO", inicioPeriodo), T("@FIN", finPeriodo), P("@CODEMPRESA", codEmpresa)).Tables(0)
         End Function
 
@@ -165,10 +166,11 @@ Namespace SentLibroCompra
         ''' <summary>
         ''' The lines of a purchase in order as the form enters them: a debit line with its VAT (the
         ''' MAGICIVA row of the same rank among the debit lines) and its taxed amount with that VAT
-        ''' again, and the purchase's expense type.
+        ''' again, and the purchase's expense type. A multi-VAT purchase, which has no lines, shows a debit
+        ''' line on its debit account for each VAT row and one for its exempt amount, and its credit line.
         ''' </summary>
         Public Function DsRecorrerDetalle(ByVal codigo As Object) As DataTable
-            Return Consultar("SELECT D.CONLINEA AS LIN, D.CODCONCOMPRA, D.CODPLANCUENTA, RTRIM(PL.NUMPLANCUENTA) AS NUMPLANCUENTA, " & _
+            Dim tabla As DataTable = Consultar("SELECT D.CONLINEA AS LIN, D.CODCONCOMPRA, D.CODPLANCUENTA, RTRIM(PL.NUMPLANCUENTA) AS NUMPLANCUENTA, " & _
                 "RTRIM(PL.DESPLANCUENTA) AS DESPLANCUENTA, MI.CODIVA, ISNULL(RTRIM(I.NUMIVA), '') AS NUMIVA, ISNULL(D.IMPORTEEXENTO, 0) AS EXENTA, " & _
                 "ISNULL(D.IMPORTENETOGRAVADO, 0) + ISNULL(MI.IMPUESTO, 0) AS GRAVADA, ISNULL(MI.IMPUESTO, 0) AS IVA, " & _
                 "D.TIPOMOVIMIENTO, CASE D.TIPOMOVIMIENTO WHEN 0 THEN 'DEBE' ELSE 'HABER' END AS DESTIPOMOVIMIENTO, " & _
@@ -182,6 +184,16 @@ Namespace SentLibroCompra
                 "LEFT OUTER JOIN CONCOMPRAS C ON C.CODCONCOMPRA = D.CODCONCOMPRA AND D.TIPOMOVIMIENTO = 0 " & _
                 "LEFT OUTER JOIN TIPOGASTODET G ON G.CODTIPOGASTODET = C.CODTIPOGASTODET " & _
                 "WHERE D.CODCONCOMPRA = @CODIGO ORDER BY D.CONLINEA", P("@CODIGO", codigo)).Tables(0)
+            If tabla.Rows.Count > 0 Then Return tabla
+            Return Consultar("SELECT L.LIN, L.CODCONCOMPRA, L.CUENTA AS CODPLANCUENTA, RTRIM(PL.NUMPLANCUENTA) AS NUMPLANCUENTA, RTRIM(PL.DESPLANCUENTA) AS DESPLANCUENTA, " & _
+                "L.CODIVA, ISNULL(RTRIM(I.NUMIVA), '') AS NUMIVA, L.EXENTA, L.GRAVADA, L.IVA, L.TIPOMOVIMIENTO, CASE L.TIPOMOVIMIENTO WHEN 0 THEN 'DEBE' ELSE 'HABER' END AS DESTIPOMOVIMIENTO, " & _
+                "G.CODTIPOGASTODET AS CODTIPOGASTO, ISNULL(RTRIM(G.NUMTIPOGASTODET), '') AS NUMTIPOGASTO, ISNULL(RTRIM(G.DESTIPOGASTODET), '') AS DESTIPOGASTO, ISNULL(RTRIM(L.COMENTARIO), '') AS COMENTARIO FROM (" & _
+                "SELECT M.CODMAGICIVA AS LIN, C.CODCONCOMPRA, C.CUENTAD AS CUENTA, M.CODIVA, 0 AS EXENTA, M.IMPORTE + M.IMPUESTO AS GRAVADA, M.IMPUESTO AS IVA, 0 AS TIPOMOVIMIENTO, " & _
+                "C.CODTIPOGASTODET, C.COMENTARIOD AS COMENTARIO FROM MAGICIVA M INNER JOIN CONCOMPRAS C ON C.CODCONCOMPRA = M.CODCONCOMPRA WHERE C.CODCONCOMPRA = @CODIGO " & _
+                "UNION ALL SELECT 0, CODCONCOMPRA, CUENTAD, NULL, IMPORTEEXENTA, 0, 0, 0, CODTIPOGASTODET, COMENTARIOD FROM CONCOMPRAS WHERE CODCONCOMPRA = @CODIGO AND IMPORTEEXENTA <> 0 " & _
+                "UNION ALL SELECT 0, CODCONCOMPRA, CUENTAH, NULL, IMPORTEEXENTA + IMPORTEGRABADA, 0, 0, 1, NULL, COMENTARIOH FROM CONCOMPRAS WHERE CODCONCOMPRA = @CODIGO) L " & _
+                "LEFT OUTER JOIN PLANCUENTAS PL ON PL.CODPLANCUENTA = L.CUENTA LEFT OUTER JOIN IVA I ON I.CODIVA = L.CODIVA " & _
+                "LEFT OUTER JOIN TIPOGASTODET G ON G.CODTIPOGASTODET = L.CODTIPOGASTODET ORDER BY L.TIPOMOVIMIENTO, L.LIN", P("@CODIGO", codigo)).Tables(0)
         End Function
 
         ''' <summary>

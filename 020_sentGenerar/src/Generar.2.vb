@@ -240,7 +240,8 @@ Partial Public Class Generar
 
 
     ''' <summary>
-    ''' Grouped debit totals of unposted purchase records with no VAT code and ACCION not 1 or 2.
+    ''' Grouped debit totals of unposted purchase records with no VAT code, a debit account and ACCION
+    ''' not 1 or 2.
     ''' Each call replaces the cnn and dr fields. The reader is returned open, and the caller must
     ''' close it and its connection.
     ''' </summary>
@@ -257,7 +258,7 @@ Partial Public Class Generar
         "  SUM(C.IMPORTEBASEIMPO) AS IMPORTEBASEIMPO " & _
         " FROM CONCOMPRAS C  " & _
         " WHERE " & _
-        " C.ACCION <> 2 AND C.ACCION <> 1 AND C.CODIVA IS NULL AND C.CODASIENTO IS NULL AND C.CODEMPRESA = " & EmpCodigo & " "
+        " C.ACCION <> 2 AND C.ACCION <> 1 AND C.CODIVA IS NULL AND C.CODASIENTO IS NULL AND C.CUENTAD IS NOT NULL AND C.CODEMPRESA = " & EmpCodigo & " "
         If Not Fecha_Comprobante_Desde = "" And Not Fecha_Comprobante_Hasta = "" Then
             sql += " AND CONVERT(DATETIME, C.FECCOMPROBANTE, 103) BETWEEN (CAST(@FechaDesde AS DATETIME)) AND (CAST(@FechaHasta AS DATETIME))   "
         End If
@@ -316,7 +317,7 @@ Partial Public Class Generar
         "  SUM(C.IMPORTEBASEIMPO) AS IMPORTEBASEIMPO " & _
         " FROM CONCOMPRAS C  " & _
         " where " & _
-        " C.ACCION <> 2 AND C.ACCION <> 1  AND C.CODIVA IS NULL AND C.CODASIENTO IS NULL AND C.CODEMPRESA = " & EmpCodigo & " "
+        " C.ACCION <> 2 AND C.ACCION <> 1  AND C.CODIVA IS NULL AND C.CODASIENTO IS NULL AND C.CUENTAD IS NOT NULL AND C.CODEMPRESA = " & EmpCodigo & " "
         If Not Fecha_Comprobante_Desde = "" And Not Fecha_Comprobante_Hasta = "" Then
             sql += " AND CONVERT(DATETIME, C.FECCOMPROBANTE, 103) BETWEEN (CAST(@FechaDesde AS DATETIME)) AND (CAST(@FechaHasta AS DATETIME))   "
         End If

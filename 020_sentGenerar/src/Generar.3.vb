@@ -160,7 +160,7 @@ Partial Public Class Generar
                         ' Selects the purchase records of the new group with the same filters as
                         ' the ledger query. Each one is linked to the entry number in detAsiento3
                         ' so it can be stamped after saving.
-                        sql = "SELECT C.CODCONCOMPRA FROM CONCOMPRAS C WHERE C.CODASIENTO IS NULL AND C.CODIVA IS NULL AND C.ACCION = 0"
+                        sql = "SELECT C.CODCONCOMPRA FROM CONCOMPRAS C WHERE C.CODASIENTO IS NULL AND C.CODIVA IS NULL AND C.CUENTAD IS NOT NULL AND C.ACCION = 0"
                         sql = sql & " and C.CODEMPRESA = " & EmpCodigo & " "
                         If agruparCC Then sql = sql & " AND C.CODCENTRO = " & CentroAnt & " "
                         If agruparTC Then sql = sql & " AND C.CODCOMPROBANTE = " & ComprobanteAnt & " "

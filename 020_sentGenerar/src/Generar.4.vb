@@ -126,7 +126,7 @@ Partial Public Class Generar
               "  C.CODPROVEEDOR, C.CUENTAH, RTRIM(C.COMENTARIOH) AS COMENTARIOH, C.CUENTAD, RTRIM(C.COMENTARIOD) AS COMENTARIOD, " &
               "  C.CUENTAI, C.NUMCOMPROBANTE, CONVERT(char(10), C.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, C.TIPOIVA, C.IMPORTEEXENTA, C.PORCENTAJEIVA, C.COHEFICIENTE, C.IMPORTERETENCION, " &
               "  C.IMPORTEGRABADA, C.IMPORTEIVA, C.IMPORTEBASEIMPO, C.COTIZACION1, C.COTIZACION2, ISNULL(C.ACCION, 0) AS LIBRO " &
-              "  from concompras C where C.CODEMPRESA = " & EmpCodigo & " AND C.CODASIENTO IS NOT NULL AND C.CODIVA IS NULL  "
+              "  from concompras C where C.CODEMPRESA = " & EmpCodigo & " AND C.CODASIENTO IS NOT NULL AND C.CODIVA IS NULL AND C.CUENTAD IS NOT NULL "
         If Desde_Fecha <> "" And Hasta_Fecha <> "" Then
             sql = sql & " AND CONVERT(DATETIME, C.FECCOMPROBANTE, 103) BETWEEN (CAST(@DesdeFecha  AS DATETIME)) AND (CAST(@HastaFecha  AS DATETIME))  " & " "
         End If
@@ -165,7 +165,7 @@ Partial Public Class Generar
             ' entry reverse once even when several purchases share it.
             sql = " select distinct(C.CODASIENTO) " &
                   " from concompras C WHERE C.CODEMPRESA = " & EmpCodigo &
-                  " AND C.CODIVA IS NULL AND C.CODASIENTO IS NOT NULL  "
+                  " AND C.CODIVA IS NULL AND C.CODASIENTO IS NOT NULL AND C.CUENTAD IS NOT NULL "
             If Desde_Fecha <> "" And Hasta_Fecha <> "" Then
                 sql = sql & " AND CONVERT(DATETIME, C.FECCOMPROBANTE, 103) BETWEEN (CAST(@DesdeFecha  AS DATETIME)) AND (CAST(@HastaFecha  AS DATETIME))  " & " "
             End If

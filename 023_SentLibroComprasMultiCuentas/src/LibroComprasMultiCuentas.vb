@@ -341,9 +341,10 @@ Public Class LibroComprasMultiCuentas
         cnn = ser.Abrir
         da = New SqlDataAdapter
         sql = ""
-        ' CODIVA IS NULL picks out vouchers saved by InsertarMIvaCuentas, whose INSERT leaves
-        ' CODIVA out. DsRecorrerCodigo lists the other vouchers.
-        sql = "SELECT CODCONCOMPRA FROM CONCOMPRAS WHERE CODIVA IS NULL AND " &
+        ' CODIVA IS NULL and account lines pick out vouchers saved by InsertarMIvaCuentas, whose
+        ' INSERT leaves CODIVA out (a multi-VAT purchase has no lines). DsRecorrerCodigo lists the
+        ' vouchers with CODIVA.
+        sql = "SELECT CODCONCOMPRA FROM CONCOMPRAS WHERE CODIVA IS NULL AND CODCONCOMPRA IN(SELECT CODCONCOMPRA FROM CONCOMPRASDETALLE) AND " &
               "CODEMPRESA = " & codigo_empresa & "AND FECCOMPROBANTE BETWEEN " &
               "CAST(@PeriodoInicio AS DATETIME) AND " &
               "CAST(@PeriodoFin AS DATETIME)"

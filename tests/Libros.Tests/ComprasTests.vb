@@ -47,7 +47,7 @@ Public Class ComprasTests
     ''' Adds a line to a grid with the values its cells take when typed or picked (the movement as
     ''' the Tipo combo shows it) and ends the edit of its code cell, so the form looks the code up.
     ''' </summary>
-    Private Shared Sub Linea(ByVal f As Form, ByVal grilla As String, ByVal columnaCodigo As String, ByVal valores() As Object)
+    Friend Shared Sub Linea(ByVal f As Form, ByVal grilla As String, ByVal columnaCodigo As String, ByVal valores() As Object)
         Dim dg As DataGridView = Ctl(Of DataGridView)(f, grilla)
         Dim r As DataGridViewRow = dg.Rows(dg.Rows.Add())
         For i As Integer = 0 To valores.Length - 1 Step 2

@@ -144,21 +144,69 @@ Public Class LibroCompraTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
+    ''' <summary>The entry a purchase (by its voucher number) is posted to; DBNull while it is not.</summary>
+    Private Function Asiento(ByVal comprobante As String) As Object
+        Return Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODEMPRESA = @p0 AND NUMCOMPROBANTE = @p1", e.Codigo, comprobante)
+    End Function
+
+    ''' <summary>Debit and credit totals of a purchase's entry.</summary>
+    Private Function Totales(ByVal comprobante As String) As Decimal()
+        Dim l As DataTable = Lineas(Asiento(comprobante))
+        Return {CDec(l.Compute("SUM(IMPORTED)", "")), CDec(l.Compute("SUM(IMPORTEH)", ""))}
+    End Function
+
     <Fact>
-    Public Sub CadaLibroListaYGeneraSoloSusCompras()
+    Public Sub CadaLibroListaGeneraYRevierteSoloSusCompras()
         Dim f As Form = Nueva(Of Contabilidad.frmLibroCompraMIva)("LibroCompraMIVA")
         Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
-        Linea(f, proveedores, 0, "110000", "0", Nothing, 1)
+        Linea(f, mercaderias, 1, "0", "52500", "2500", 0)
+        Linea(f, proveedores, 0, "162500", "0", Nothing, 1)
         ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
         Dim g As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
+        Ctl(Of TextBox)(g, "TextBox7").Text = "001-001-0000124"
         Linea(g, mercaderias, 2, "0", "22000", "2000", 0)
         Linea(g, proveedores, 0, "22000", "0", Nothing, 1)
         ConDialogos(Sub() Ctl(Of Button)(g, "cmdGrabar").PerformClick())
-        ' Each form shows its own book's purchase.
-        Assert.Equal({"110.000", "22.000"}, {Ctl(Of Control)(f, "TxtMoneda9").Text, Ctl(Of Control)(g, "TxtMoneda9").Text})
+        ' A multi-account purchase of 50.000 + 10% VAT in its own book.
+        Dim m As Form = Abrir(Of Contabilidad.frmLibroCompraMultiCuentas)()
+        Ctl(Of Button)(m, "cmdNuevo").PerformClick()
+        For Each caja As String() In {New String() {"TextBox2", "1"}, New String() {"TextBox4", "P1"}, New String() {"TextBox7", "1"}, New String() {"TextBox17", "1"}}
+            Escribir(m, caja(0), caja(1))
+        Next
+        Ctl(Of TextBox)(m, "TextBox3").Text = "001-001-0000200"
+        Ctl(Of TextBox)(m, "TextBox6").Text = "15/03/2024"
+        ComprasTests.Linea(m, "dgCuentas", "Cuenta", {"Cuenta", CStr(mercaderias), "CodTipoMovimiento", "Debe", "Grabado", "50000"})
+        ComprasTests.Linea(m, "dgCuentas", "Cuenta", {"Cuenta", CStr(proveedores), "CodTipoMovimiento", "Haber", "Grabado", "55000"})
+        ComprasTests.Linea(m, "dgIva", "NumIVA", {"NumIVA", "10", "Importe", "50000", "Impuesto", "5000"})
+        Ctl(Of Button)(m, "cmdGrabar").PerformClick()
+        Assert.StartsWith("Registro guardado correctamente", Aviso(m))
 
+        ' Each form lists its own book's purchases only: the first of the multi-account book and the
+        ' last of the Multi IVA book (shown again with its lines as entered) are their own.
+        Ctl(Of Button)(m, "cmdPrimero").PerformClick()
+        Assert.Equal("001-001-0000200", Ctl(Of TextBox)(m, "TextBox3").Text)
+        Global_("ModuloCodigo", "LibroCompraMIVA")
+        f = Abrir(Of Contabilidad.frmLibroCompraMIva)()
+        Ctl(Of Button)(f, "cmdUltimo").PerformClick()
+        Assert.Equal({"001-001-0000123", "162.500", "162.500"}, {Ctl(Of TextBox)(f, "TextBox7").Text, Ctl(Of Control)(f, "TxtMoneda9").Text, Ctl(Of Control)(f, "TxtMoneda10").Text})
+        Assert.Equal(3, CType(GetType(Contabilidad.LibroCompra).GetField("dtDetalle", Todo).GetValue(f), DataTable).Rows.Count)
+
+        ' Each generation posts its own book's purchase into a balanced entry, and each reversal removes that entry only.
+        Assert.StartsWith("Asientos Generados", Generar(Of Contabilidad.GeneracionLibroComprasMIVA)())
+        Assert.Equal({162500D, 162500D}, Totales("001-001-0000123"))
+        Assert.True(IsDBNull(Asiento("001-001-0000124")) AndAlso IsDBNull(Asiento("001-001-0000200")))
+        Assert.StartsWith("Asientos Generados", Generar(Of Contabilidad.GeneracionLibroComprasMIvaMCuenta)())
+        Assert.Equal({55000D, 55000D}, Totales("001-001-0000200"))
+        Assert.NotEqual(Asiento("001-001-0000123"), Asiento("001-001-0000200"))
         Assert.StartsWith("Asientos Generados", Generar(Of Contabilidad.GeneracionLibroCompras)())
-        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODEMPRESA = @p0 AND CODIVA IS NULL", e.Codigo)))
-        Assert.Equal(22000D, CDec(Valor("SELECT SUM(IMPORTED) FROM DETASIENTO D, ASIENTOS A WHERE D.CODASIENTO = A.CODASIENTO AND A.CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal({22000D, 22000D}, Totales("001-001-0000124"))
+
+        Assert.StartsWith("Asientos Revertidos", Revertir(Of Contabilidad.ReversionLibroCompraMIVA)())
+        Assert.True(IsDBNull(Asiento("001-001-0000123")))
+        Assert.False(IsDBNull(Asiento("001-001-0000200")) OrElse IsDBNull(Asiento("001-001-0000124")))
+        Assert.StartsWith("Asientos Revertidos", Revertir(Of Contabilidad.ReversionLibroCompraMIvaMCuenta)())
+        Assert.True(IsDBNull(Asiento("001-001-0000200")))
+        Assert.False(IsDBNull(Asiento("001-001-0000124")))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 End Class
