@@ -34,7 +34,7 @@ Public Class ComprasTests
         Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(mercaderias), "CodTipoMovimiento", "Debe", "Grabado", "100000"})
         Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(caja), "CodTipoMovimiento", "Haber", "Grabado", "1"})
         Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(proveedores), "CodTipoMovimiento", "Haber", "Grabado", "110000"})
-        Linea(f, "dgIva", "NumIVA", {"NumIVA", "10", "Importe", "100000", "Impuesto", "10000"})
+        Linea(f, "dgIva", "NumIVA", {"NumIVA", "10", "Importe", "110000", "Impuesto", "10000"})
         Dim dg As DataGridView = Ctl(Of DataGridView)(f, "dgCuentas")
         dg.CurrentCell = dg.Rows(1).Cells("Cuenta")
         dg.Rows(1).Selected = True

@@ -149,12 +149,12 @@ Public Class LibroCompraTests
         Linea(g, proveedores, 0, "162500", "0", Nothing, 1)
         ConDialogos(Sub() Ctl(Of Button)(g, "cmdGrabar").PerformClick())
 
-        ' Libro de Compras (IVA): total, taxed 10%, VAT 10%, taxed 5%, VAT 5%.
-        Dim iva = Informe(Of Contabilidad.RangoLibroComprasIva)("Libro de Compras").Select(Function(r) String.Join(" ", {"Numero1", "Numero2", "Numero7", "Numero3", "Numero4"}.Select(Function(c) CDec(r(c)).ToString("0")))).ToArray()
-        Assert.Equal({"165000 150000 15000 0 0", "162500 100000 10000 50000 2500"}, iva)
+        ' Libro de Compras (IVA): total, taxed 10%, VAT 10%, taxed 5%, VAT 5% (rows of one day in any order).
+        Dim iva = Informe(Of Contabilidad.RangoLibroComprasIva)("Libro de Compras").Select(Function(r) String.Join(" ", {"Numero1", "Numero2", "Numero7", "Numero3", "Numero4"}.Select(Function(c) CDec(r(c)).ToString("0")))).OrderBy(Function(x) x).ToArray()
+        Assert.Equal({"162500 100000 10000 50000 2500", "165000 150000 15000 0 0"}, iva)
         ' Libro Compras MultiIVA: taxed, VAT 10%, VAT 5%, total.
-        Dim miva = Informe(Of Contabilidad.RangoLibroCompras)("Libro de Compras MIVA").Select(Function(r) String.Join(" ", {"Numero1", "Numero2", "Numero7", "Numero4"}.Select(Function(c) CDec(r(c)).ToString("0")))).ToArray()
-        Assert.Equal({"150000 15000 0 165000", "150000 10000 2500 162500"}, miva)
+        Dim miva = Informe(Of Contabilidad.RangoLibroCompras)("Libro de Compras MIVA").Select(Function(r) String.Join(" ", {"Numero1", "Numero2", "Numero7", "Numero4"}.Select(Function(c) CDec(r(c)).ToString("0")))).OrderBy(Function(x) x).ToArray()
+        Assert.Equal({"150000 10000 2500 162500", "150000 15000 0 165000"}, miva)
     End Sub
 
     ''' <summary>Issue 22: Escape in a box closes LibroCompra, which closes itself on the key first, and the program goes on.</summary>
@@ -228,7 +228,7 @@ Public Class LibroCompraTests
         Ctl(Of TextBox)(m, "TextBox6").Text = "15/03/2024"
         ComprasTests.Linea(m, "dgCuentas", "Cuenta", {"Cuenta", CStr(mercaderias), "CodTipoMovimiento", "Debe", "Grabado", "50000"})
         ComprasTests.Linea(m, "dgCuentas", "Cuenta", {"Cuenta", CStr(proveedores), "CodTipoMovimiento", "Haber", "Grabado", "55000"})
-        ComprasTests.Linea(m, "dgIva", "NumIVA", {"NumIVA", "10", "Importe", "50000", "Impuesto", "5000"})
+        ComprasTests.Linea(m, "dgIva", "NumIVA", {"NumIVA", "10", "Importe", "55000", "Impuesto", "5000"})
         Ctl(Of Button)(m, "cmdGrabar").PerformClick()
         Assert.StartsWith("Registro guardado correctamente", Aviso(m))
 
