@@ -117,10 +117,11 @@ Public Class LibroCompraTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
-    ''' <summary>The Detalle rows of a report of March from its form opened with the menu's caption (factor: the day's rate 1).</summary>
-    Private Function Informe(Of T As {Form, New})(ByVal titulo As String) As DataRow()
+    ''' <summary>The Detalle rows of a report of March from its form opened with the menu's caption, in the currency given (factor: its rate of the day).</summary>
+    Private Function Informe(Of T As {Form, New})(ByVal titulo As String, Optional ByVal moneda As String = "1") As DataRow()
         Dim r As New T With {.Text = titulo}
         Abiertos.Add(r) : r.Show() : Application.DoEvents()
+        Escribir(r, "TextBoxMon", moneda)
         Ctl(Of TextBox)(r, "TextBox1").Text = "01/03/2024"
         Ctl(Of TextBox)(r, "TextBox2").Text = "31/03/2024"
         ConDialogos(Sub() Ctl(Of Button)(r, "cmdRango").PerformClick())
@@ -130,7 +131,8 @@ Public Class LibroCompraTests
 
     ''' <summary>
     ''' Issue 22: Libro de Compras (IVA) and Libro Compras MultiIVA show a purchase of 150000 + 15000 at 10% and a Multi IVA
-    ''' purchase of 100000 + 10000 at 10% and 50000 + 2500 at 5% as entered.
+    ''' purchase of 100000 + 10000 at 10% and 50000 + 2500 at 5% as entered; a purchase of US$ 100 + 10 at 10% (rate 7000) shows
+    ''' in guaraníes converted and in Libro Compras MultiIVA in US$ as entered.
     ''' </summary>
     <Fact>
     Public Sub LosInformesDeComprasMuestranLoIngresado()
@@ -148,13 +150,26 @@ Public Class LibroCompraTests
         Linea(g, mercaderias, 1, "0", "52500", "2500", 0)
         Linea(g, proveedores, 0, "162500", "0", Nothing, 1)
         ConDialogos(Sub() Ctl(Of Button)(g, "cmdGrabar").PerformClick())
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 1, 2)", dolar, e.Codigo)
+        For Each dia As Date In {Today, #3/15/2024#}
+            Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, CODUSUARIO, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, @p2, 7000, 7000, @p3)", e.Codigo, dolar, e.Usuario, dia)
+        Next
+        Dim h As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
+        Ctl(Of TextBox)(h, "TextBox7").Text = "001-001-0000124"
+        Escribir(h, "TextBox2", "2")
+        Linea(h, mercaderias, 2, "0", "110", "10", 0)
+        Linea(h, proveedores, 0, "110", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(h, "cmdGrabar").PerformClick())
 
         ' Libro de Compras (IVA): total, taxed 10%, VAT 10%, taxed 5%, VAT 5% (rows of one day in any order).
         Dim iva = Informe(Of Contabilidad.RangoLibroComprasIva)("Libro de Compras").Select(Function(r) String.Join(" ", {"Numero1", "Numero2", "Numero7", "Numero3", "Numero4"}.Select(Function(c) CDec(r(c)).ToString("0")))).OrderBy(Function(x) x).ToArray()
-        Assert.Equal({"162500 100000 10000 50000 2500", "165000 150000 15000 0 0"}, iva)
+        Assert.Equal({"162500 100000 10000 50000 2500", "165000 150000 15000 0 0", "770000 700000 70000 0 0"}, iva)
         ' Libro Compras MultiIVA: taxed, VAT 10%, VAT 5%, total.
         Dim miva = Informe(Of Contabilidad.RangoLibroCompras)("Libro de Compras MIVA").Select(Function(r) String.Join(" ", {"Numero1", "Numero2", "Numero7", "Numero4"}.Select(Function(c) CDec(r(c)).ToString("0")))).OrderBy(Function(x) x).ToArray()
-        Assert.Equal({"150000 10000 2500 162500", "150000 15000 0 165000"}, miva)
+        Assert.Equal({"150000 10000 2500 162500", "150000 15000 0 165000", "700000 70000 0 770000"}, miva)
+        Dim usd As DataRow = Informe(Of Contabilidad.RangoLibroCompras)("Libro de Compras MIVA", "2").Single(Function(r) CStr(r("Campo2")).Trim = "001-001-0000124")
+        Assert.Equal("100 10 0 110", String.Join(" ", {"Numero1", "Numero2", "Numero7", "Numero4"}.Select(Function(c) CDec(usd(c)).ToString("0"))))
     End Sub
 
     ''' <summary>Issue 22: Escape in a box closes LibroCompra, which closes itself on the key first, and the program goes on.</summary>
