@@ -1,8 +1,8 @@
 Partial Public Class ConProcesos
 
     ''' <summary>
-    ''' Empties the "Parametros de Contabilidad" tab: the boxes lose the designer texts, the
-    ''' account codes picked in the lookups are forgotten and there is nothing to apply.
+    ''' Empties the "Parametros de Contabilidad" tab: the boxes lose the designer texts and there is
+    ''' nothing to apply.
     ''' </summary>
     Private Sub LimpiarParametros()
         For Each caja As TextBox In New TextBox() {TextBox1, TextBox2, TextBox3, TextBox4, TextBox5, TextBox6, TextBox7, TextBox8, TextBox9, TextBox10, TextBox11, TextBox13, TextBox14, TextBox15}
@@ -15,9 +15,6 @@ Partial Public Class ConProcesos
         For Each marca As CheckBox In New CheckBox() {CheckBox1, CheckBox2, CheckBox3, CheckBox4, CheckBox5, CheckBox6, CheckBox7, CheckBox8}
             marca.Checked = False
         Next
-        temp_CuentaIvaDebe = "" : temp_CuentaIvaHaber = "" : temp_CuentaCompra = "" : temp_CuentaUtilidad = ""
-        temp_CuentaResultado = "" : temp_CuentaRevaluo = "" : temp_CuentaDepreciacion = "" : temp_CuentaDepreAcumulada = ""
-        temp_CuentaTemporal1 = "" : temp_CuentaTemporal2 = "" : temp_CuentaTemporal3 = "" : temp_CuentaTemporal4 = ""
         ComboBox1.SelectedIndex = -1
         cmdAplicar.Enabled = False
     End Sub
@@ -46,10 +43,9 @@ Partial Public Class ConProcesos
     End Sub
 
     ''' <summary>
-    ''' Shows the company's CONPARAMETRO row in the tab: each account by its number, with its code
-    ''' kept for aplicar ("0" for none); the names and RUCs, the period as dd/MM/yyyy, the last
-    ''' entry, the form and order numbers, the working month and the Imputaciones marks. Nothing is
-    ''' left to apply.
+    ''' Shows the company's CONPARAMETRO row in the tab: each account by its number; the names and
+    ''' RUCs, the period as dd/MM/yyyy, the last entry, the form and order numbers, the working month
+    ''' and the Imputaciones marks. Nothing is left to apply.
     ''' </summary>
     Private Sub MostrarParametros()
         Dim parametros As New SentParametros.ConParametros
@@ -61,11 +57,6 @@ Partial Public Class ConProcesos
         For i As Integer = 0 To cuentas.Length - 1
             cuentas(i).SetText(Texto(d("cuenta" & (i + 1))))
         Next
-        temp_CuentaIvaDebe = Codigo(r("CUENTAIVADEBE")) : temp_CuentaIvaHaber = Codigo(r("CUENTAIVAHABER")) : temp_CuentaCompra = Codigo(r("CUENTACOMPRA"))
-        temp_CuentaUtilidad = Codigo(r("CUENTAVENTA")) : temp_CuentaResultado = Codigo(r("CUENTARESULTADO")) : temp_CuentaRevaluo = Codigo(r("CUENTAREVALUO"))
-        temp_CuentaDepreciacion = Codigo(r("CUENTADEPRECIACION")) : temp_CuentaDepreAcumulada = Codigo(r("CUENTADEPREACUMULADA"))
-        temp_CuentaTemporal1 = Codigo(r("CUENTATEMPORAL1")) : temp_CuentaTemporal2 = Codigo(r("CUENTATEMPORAL2"))
-        temp_CuentaTemporal3 = Codigo(r("CUENTATEMPORAL3")) : temp_CuentaTemporal4 = Codigo(r("CUENTATEMPORAL4"))
         TextBox1.Text = Texto(d("empresa")) : TextBox2.Text = Texto(d("sucursal"))
         TextBox3.Text = Texto(d("modelo")) : TextBox3.Tag = Codigo(d("CODMODELO"))
         TextBox4.Text = Texto(d("NOMEMPRESA")) : TextBox5.Text = Texto(d("NOMCONTADOR")) : TextBox6.Text = Texto(d("RUCREPRESENTANTE"))

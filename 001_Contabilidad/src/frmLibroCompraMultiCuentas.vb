@@ -7,7 +7,8 @@ Imports FuncionBD = Funcion.Funcion
 ''' voucher without CODIVA with its account lines (CONCOMPRASDETALLE, TIPOMOVIMIENTO 0 debit, 1
 ''' credit) and its VAT lines (MAGICIVA), kept through LibroComprasMultiCuentas (023). The header
 ''' amounts are those of the lines: exempt and taxed from the debit lines, base and VAT from the
-''' VAT lines, whose Importe is the taxed amount with its VAT, as MAGICIVA's readers take it. Code boxes take the number of the row (Enter validates, * opens the search).
+''' VAT lines, whose Importe is the taxed amount with its VAT, as MAGICIVA's readers take it.
+''' Code boxes take the number of the row (Enter validates, * opens the search).
 ''' The two grids hold their lines themselves (no data source): Mono's DataGridView bound to a
 ''' table adds a blank row for each row typed in its new row and cannot store a combo's choice in
 ''' a number column. detCuenta and mIVA take the lines from the grids when the voucher is saved.

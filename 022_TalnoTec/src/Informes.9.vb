@@ -352,15 +352,15 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round((((lgimp_iva) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva) / coheficiente5)), candecimales)
+                                            lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                             fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva) / coheficiente5)), candecimales)
+                                            lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
 
                                             fr.Item("Numero7") = Round(lgimponible5, candecimales)
                                             If IsDBNull(fr.Item("Numero2")) Then fr.Item("Numero2") = 0
@@ -868,16 +868,16 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round((((lgimp_iva) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva) / coheficiente5)), candecimales)
+                                            lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                             fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
 
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva) / coheficiente5)), candecimales)
+                                            lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
 
                                             fr.Item("Numero7") = Round(lgimponible5, candecimales)
                                             If IsDBNull(fr.Item("Numero2")) Then fr.Item("Numero2") = 0
