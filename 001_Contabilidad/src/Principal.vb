@@ -47,6 +47,7 @@ Module Principal
     ''' EmpCodigo it sets. The main window blocks until it is closed.
     ''' </summary>
     Sub main()
+        FechaCorta()
         Dim frmAcceso As New Contabilidad.Acceso
         Dim frmprincipal As New Contabilidad.MDIContabilidad2
         frmAcceso.ShowDialog()
@@ -63,6 +64,15 @@ Module Principal
         If Entrar = 0 Then
             End
         End If
+    End Sub
+    ''' <summary>
+    ''' The forms write dates in the culture's short date and cut them at the places of dd/MM/yyyy,
+    ''' the short date of es-PY on Windows; Mono's es-PY writes d/M/yyyy, so the program takes dd/MM/yyyy.
+    ''' </summary>
+    Sub FechaCorta()
+        Dim cultura As Globalization.CultureInfo = CType(Threading.Thread.CurrentThread.CurrentCulture.Clone(), Globalization.CultureInfo)
+        cultura.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
+        Threading.Thread.CurrentThread.CurrentCulture = cultura
     End Sub
     Sub CargarConfiguraciones()
         Try

@@ -20,6 +20,7 @@ Public MustInherit Class PruebaFormulario
 
     ''' <summary>The session Acceso and Principal.Configuraciones leave for company e, then its settings.</summary>
     Protected Shared Sub Sesion(ByVal e As Empresa)
+        Modulo.GetMethod("FechaCorta", Todo).Invoke(Nothing, Nothing)
         Fijar("UsuCodigo", e.Usuario)
         Fijar("UsuNivel", 1)
         Fijar("EmpCodigo", e.Codigo)

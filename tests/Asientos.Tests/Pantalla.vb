@@ -20,6 +20,7 @@ Public MustInherit Class PruebaForma
     Private sistema As Long
 
     Protected Sub New()
+        principal.GetMethod("FechaCorta", Todo).Invoke(Nothing, Nothing)
         E = NuevaEmpresa()
         Ejecutar("UPDATE CONPARAMETRO SET MES = 3 WHERE CODEMPRESA = @p0", E.Codigo)
         Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, CODUSUARIO, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, @p2, 1, 1, @p3)", E.Codigo, E.Moneda, E.Usuario, #3/15/2024#)

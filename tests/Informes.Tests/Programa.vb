@@ -25,6 +25,7 @@ Public MustInherit Class PruebaInforme
 
     ''' <summary>The session of the company's user, its settings and the account order 1..6 that MDIContabilidad2.CargarOrden loads.</summary>
     Protected Sub Sesion()
+        Principal.GetMethod("FechaCorta", Todo).Invoke(Nothing, Nothing)
         Poner("EmpCodigo", e.Codigo) : Poner("EmpDescripcion", "EMPRESA " & e.Codigo)
         Poner("SucCodigo", e.Sucursal) : Poner("SucDescripcion", "CASA CENTRAL")
         Poner("UsuCodigo", e.Usuario) : Poner("UsuNivel", 1)

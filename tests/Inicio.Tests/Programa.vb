@@ -29,6 +29,7 @@ Friend Module Programa
 
     ''' <summary>The session of a user as Configuraciones would set it.</summary>
     Sub Sesion(ByVal empresa As Long, ByVal sucursal As Long, ByVal usuario As Long, ByVal nivel As Integer)
+        Llamar("FechaCorta")
         Poner("EmpCodigo", empresa)
         Poner("SucCodigo", sucursal)
         Poner("UsuCodigo", usuario)

@@ -194,6 +194,24 @@ Public Class ExportesTests
                      lineas.Skip(1).OrderBy(Function(l) l))
     End Sub
 
+    ''' <summary>Issue 24: Resolución 90 › Ventas for 01/03/2024–31/03/2024, a month below 10, whose file name the form cuts from the Hasta box as the program writes it back.</summary>
+    <Fact>
+    Public Sub LaResolucion90ExportaLasVentasDeMarzo()
+        Compra()
+        Venta()
+        Ejecutar("UPDATE TIPOCOMPROBANTE SET CODCOMPROBANTESET = 109, TXT = 1 WHERE CODEMPRESA = @p0", e.Codigo)
+        Dim f As Form = Abrir(Of Contabilidad.RES90Ventas)()
+        Escribir(f, "TextBox1", "01/03/2024")
+        Escribir(f, "TextBox2", "31/03/2024")
+        Llamar(Ctl(Of Control)(f, "cmdCargar"), "OnClick", EventArgs.Empty)
+        Ctl(Of TextBox)(f, "TextBox3").Text = carpeta
+        ConDialogos(Sub() Llamar(Ctl(Of Control)(f, "cmdExportar"), "OnClick", EventArgs.Empty))
+        Assert.Empty(Dialogos)
+        ' The export takes every company's vouchers of the period, so other runs' sales may stand beside this one.
+        Assert.Contains(String.Join(vbTab, "1", "11", "1234567", "LOPEZ JUAN", "109", "20/03/2024", "0", "001-001-0000010", "220000", "0", "0", "220000", "2", "N", "N", "N", "N", "", ""),
+                        File.ReadAllLines(Path.Combine(carpeta, "80012345_REG_032024_V0001.txt")))
+    End Sub
+
     ''' <summary>
     ''' Two assets depreciated over 10 years, each credited to its own account: one bought on
     ''' 15/03/2020 at 1.200.000 (80.000 for 2024), one on 10/06/2021 at 600.000 (25.000); the

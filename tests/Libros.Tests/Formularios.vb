@@ -17,6 +17,7 @@ Public MustInherit Class PruebaFormulario
     Protected Dialogos As New List(Of String)
 
     Protected Sub New()
+        Modulo.GetMethod("FechaCorta", Todo).Invoke(Nothing, Nothing)
         Ejecutar("UPDATE CONFIGURACION SET CANDECIMALESIMPORTE = 0, CANDECIMALESCANTIDAD = 0 WHERE CODEMPRESA = @p0", e.Codigo)
         Global_("EmpCodigo", e.Codigo) : Global_("SucCodigo", e.Sucursal) : Global_("UsuCodigo", e.Usuario)
         Global_("EmpDescripcion", "EMPRESA " & e.Codigo) : Global_("SucDescripcion", "CASA CENTRAL") : Global_("UsuNivel", 1)
