@@ -183,6 +183,11 @@ Public Class SistemaTests
         Clic(f, "cmdGrabar1")
         Assert.Equal("Modificaciones Establecidas con éxito", Aviso(f))
         Assert.Equal({"1|1|0|0|1"}, Lista("SELECT [SELECT], [INSERT], [UPDATE], [DELETE], [PRINT] FROM MODULOUSUARIO WHERE CODUSUARIO = @p0 AND CODMODULO = @p1", codigo, modulo))
+        ' Habilitar grants every module of the company, those whose name is longer than 25 too.
+        Clic(f, "cmdHabilitar")
+        Assert.Equal({"GeneracionLibroComprasMIVA", "GeneracionLibroComprasMIvaMCuenta", "ReversionLibroCompraMIvaMCuenta", "SubDiario de Ventas y Cobranzas"},
+                     Lista("SELECT M.DESMODULO FROM MODULOS M, MODULOUSUARIO U WHERE M.CODMODULO = U.CODMODULO AND U.CODUSUARIO = @p0 AND LEN(M.DESMODULO) > 25 ORDER BY M.DESMODULO", codigo))
+        Assert.Equal(85, CInt(Valor("SELECT COUNT(*) FROM MODULOUSUARIO WHERE CODUSUARIO = @p0", codigo)))
 
         Clic(f, "cmdPrimero")
         Assert.Equal("USU" & E.Usuario, Texto(f, "TextBox2"))
