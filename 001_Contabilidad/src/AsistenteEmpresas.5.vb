@@ -111,7 +111,7 @@ Partial Public Class AsistenteEmpresas
         Dim codigoPais As Integer = paissent.Insertar(1, codigoUsuario, codigoEmpresa, geoTextBox1.Text.Trim, geoTextBox2.Text.Trim, "1")
         ProgressBar1.PerformStep()
         ProgressBar1.PerformStep()
-        Dim codigoDepartamento As Integer = departamentosent.Insertar(1, codigoUsuario, codigoEmpresa, geoTextBox3.Text.Trim, geoTextBox3.Text.Trim, codigoPais)
+        Dim codigoDepartamento As Integer = departamentosent.Insertar(1, codigoUsuario, codigoEmpresa, geoTextBox3.Text.Trim, geoTextBox4.Text.Trim, codigoPais)
         ProgressBar1.PerformStep()
         ProgressBar1.PerformStep()
         Dim codigoCiudad As Integer = ciudadsent.Insertar(1, codigoUsuario, codigoEmpresa, geoTextBox5.Text.Trim, geoTextBox6.Text.Trim, codigoDepartamento)
