@@ -183,6 +183,11 @@ Public Class SistemaTests
         Clic(f, "cmdGrabar1")
         Assert.Equal("Modificaciones Establecidas con éxito", Aviso(f))
         Assert.Equal({"1|1|0|0|1"}, Lista("SELECT [SELECT], [INSERT], [UPDATE], [DELETE], [PRINT] FROM MODULOUSUARIO WHERE CODUSUARIO = @p0 AND CODMODULO = @p1", codigo, modulo))
+        ' Habilitar grants every module of the company, those whose name is longer than 25 too.
+        Clic(f, "cmdHabilitar")
+        Assert.Equal({"GeneracionLibroComprasMIVA", "GeneracionLibroComprasMIvaMCuenta", "ReversionLibroCompraMIvaMCuenta", "SubDiario de Ventas y Cobranzas"},
+                     Lista("SELECT M.DESMODULO FROM MODULOS M, MODULOUSUARIO U WHERE M.CODMODULO = U.CODMODULO AND U.CODUSUARIO = @p0 AND LEN(M.DESMODULO) > 25 ORDER BY M.DESMODULO", codigo))
+        Assert.Equal(85, CInt(Valor("SELECT COUNT(*) FROM MODULOUSUARIO WHERE CODUSUARIO = @p0", codigo)))
 
         Clic(f, "cmdPrimero")
         Assert.Equal("USU" & E.Usuario, Texto(f, "TextBox2"))
@@ -251,6 +256,7 @@ Public Class SistemaTests
         Dim usuario As Long = CLng(Valor("SELECT CODUSUARIO FROM USUARIO WHERE CODEMPRESA = @p0", nueva))
         Assert.Equal({"NUEVA|NUEVA SA|" & usuario}, Lista("SELECT NOMFANTASIA, DESEMPRESA, CODUSUARIO FROM EMPRESA WHERE CODEMPRESA = @p0", nueva))
         Assert.Equal({"USU" & E.Usuario & "|x|1"}, Lista("SELECT DESUSUARIO, PASSUSUARIO, NIVELCUENTA FROM USUARIO WHERE CODEMPRESA = @p0", nueva))
+        Assert.Equal({"CEN|CENTRAL"}, Lista("SELECT NUMDEPARTAMENTO, DESDEPARTAMENTO FROM DEPARTAMENTO WHERE CODEMPRESA = @p0", nueva))
         Assert.Equal({"2|SUCURSAL NORTE|VISTA ALEGRE"}, Lista("SELECT S.NUMSUCURSAL, S.DESSUCURSAL, Z.DESZONA FROM SUCURSAL S, ZONA Z WHERE S.CODZONA = Z.CODZONA AND S.CODEMPRESA = @p0", nueva))
         Assert.Equal({"GUARANIES|1|1", "DOLARES|7000|7100"}, Lista("SELECT M.DESMONEDA, C.FACTORCOBRO, C.FACTORVENTA FROM MONEDA M, COTIZACION C WHERE M.CODMONEDA = C.CODMONEDA AND M.CODEMPRESA = @p0 ORDER BY M.CODMONEDA", nueva))
         Assert.Equal({"GC"}, Lista("SELECT NUMTIPOGASTODET FROM TIPOGASTODET WHERE PREDETERMINADO = 1 AND CODEMPRESA = @p0", nueva))
