@@ -17,15 +17,15 @@ Public Class VentasTests
         Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE) VALUES (@p0, @p1, '10', 'IVA 10%', 10, 1.1)", codIva, e.Codigo)
     End Sub
 
-    ''' <summary>Enters a sale of 110.000 taxed at 10% (customers debited, sales credited) in LibroVenta and saves it; returns the form.</summary>
-    Private Function CargarVenta(ByVal fecha As String) As Form
+    ''' <summary>Enters a sale of 110.000 taxed at 10% (customers debited, sales credited) in LibroVenta, in the currency numbered moneda, and saves it; returns the form.</summary>
+    Private Function CargarVenta(ByVal fecha As String, Optional ByVal moneda As String = "1") As Form
         Dim f As Form = Abrir(Of Contabilidad.LibroVenta)()
         Ctl(Of Button)(f, "cmdNuevo").PerformClick()
         Escribir(f, "TextBox2", "1")
         Ctl(Of TextBox)(f, "TextBox3").Text = "001-001-0000001"
         Escribir(f, "TextBox4", "C1")
         Ctl(Of TextBox)(f, "TextBox6").Text = fecha
-        Escribir(f, "TextBox7", "1")
+        Escribir(f, "TextBox7", moneda)
         Escribir(f, "TextBox17", "1")
         Escribir(f, "TextBox9", "10")
         Escribir(f, "TextBox12", CStr(clientes))
@@ -48,6 +48,27 @@ Public Class VentasTests
         Assert.True(CInt(r("ACCION")) = 0 AndAlso IsDBNull(r("CODASIENTO")))
         Assert.Equal("PEREZ, LUIS", Ctl(Of Label)(f, "lblTextBox4").Text)
         Assert.Equal({"" & codIva, "110000", "10000"}, LineaDeIva(f))
+    End Sub
+
+    ''' <summary>Issue 30: a sale of US$ 110.000 at 7.300 saved in LibroVenta is in the Libro de Ventas Hechauka in guaraníes with its total.</summary>
+    <Fact>
+    Public Sub ElLibroDeVentasHechaukaMuestraLaVentaEnDolares()
+        Ejecutar("UPDATE CONFIGURACION SET MONEDA1 = '1', MONEDA2 = '1' WHERE CODEMPRESA = @p0", e.Codigo)
+        GetType(Contabilidad.frmMensaje).Assembly.GetType("Contabilidad.Principal").GetMethod("CargarConfiguraciones", Todo).Invoke(Nothing, Nothing)
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 0, 2)", dolar, e.Codigo)
+        Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, 7300, 7300, @p2)", e.Codigo, dolar, #3/15/2024#)
+        Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, 1, 1, @p2)", e.Codigo, e.Moneda, Today)
+        CargarVenta("15/03/2024", "2")
+        Dim r As New Contabilidad.RangoLibroVentasIvaCOPIA With {.Text = "Libro de Ventas"}
+        Abiertos.Add(r) : r.Show() : Application.DoEvents()
+        Escribir(r, "TextBoxMon", "1")
+        Ctl(Of TextBox)(r, "TextBox1").Text = "01/03/2024"
+        Ctl(Of TextBox)(r, "TextBox2").Text = "31/03/2024"
+        ConDialogos(Sub() Ctl(Of Button)(r, "cmdRango").PerformClick())
+        Assert.Empty(Dialogos)
+        Dim rpt = CType(r.GetType().Assembly.GetType("Contabilidad.Principal").GetField("reporte", Todo).GetValue(Nothing), CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        Assert.Equal(803000000D, CDec(rpt.Tables(1).Rows.Cast(Of DataRow).Single()("Numero1")))
     End Sub
 
     ''' <summary>The VAT lines (MAGICIVA) of the sale the form shows, as code, IMPORTE and IMPUESTO in a row.</summary>
