@@ -194,6 +194,23 @@ Public Class ExportesTests
                      lineas.Skip(1).OrderBy(Function(l) l))
     End Sub
 
+    ''' <summary>Issue 30: the 221 of the company of a new install, whose VENTASCONFIG comes with the schema, counts in its header the lines it loads.</summary>
+    <Fact>
+    Public Sub ElHechauka221DeLaEmpresaInicialCuentaSusLineas()
+        e = New Empresa With {.Codigo = 1, .Sucursal = 1}
+        Global_("EmpCodigo", 1) : Global_("OPCIONHECHAUKA", "2") : Global_("IMPORTEMINIMO", "0") : Global_("COMPROBANTESVENTAS", " AND TC.CODEMPRESA = 1")
+        Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, CODEMPRESA, NUMTIPOCOMPRO, DESCOMPROBANTE, CONVENTAS) VALUES (@p0, 1, 'F221', 'FACTURA', 1)", Siguiente("CODCOMPROBANTE", "TIPOCOMPROBANTE"))
+        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA) VALUES (@p0, 1, '10', 'IVA 10%', 10)", Siguiente("CODIVA", "IVA"))
+        Vender("12", #3/20/2024#, "LOPEZ", "JUAN", "1234567-8", 200000, 0)
+        Dim f As Form = Abrir(Of Contabilidad.Hechauka221)()
+        Escribir(f, "TextBox1", "01/03/2024")
+        Escribir(f, "TextBox2", "31/03/2024")
+        Llamar(Ctl(Of Control)(f, "cmdCargar"), "OnClick", EventArgs.Empty)
+        Dim lineas As Integer = CType(Ctl(Of DataGrid)(f, "DataGrid1").DataSource, DataTable).Select("TIPO <> 1").Length
+        Assert.True(lineas > 0)
+        Assert.Equal("Se han cargado " & lineas & " registros para exportar", Aviso(f))
+    End Sub
+
     ''' <summary>Issue 24: Resolución 90 › Ventas for 01/03/2024–31/03/2024, a month below 10, whose file name the form cuts from the Hasta box as the program writes it back.</summary>
     <Fact>
     Public Sub LaResolucion90ExportaLasVentasDeMarzo()
