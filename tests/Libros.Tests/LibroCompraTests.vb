@@ -124,6 +124,11 @@ Public Class LibroCompraTests
         Escribir(r, "TextBoxMon", moneda)
         Ctl(Of TextBox)(r, "TextBox1").Text = "01/03/2024"
         Ctl(Of TextBox)(r, "TextBox2").Text = "31/03/2024"
+        If titulo = "Libro Mayor Compendio" Then
+            ' The account range that this book asks for.
+            Ctl(Of TextBox)(r, "TextBox9").Text = "1"
+            Ctl(Of TextBox)(r, "TextBox10").Text = "9"
+        End If
         ConDialogos(Sub() Ctl(Of Button)(r, "cmdRango").PerformClick())
         Dim rpt = CType(r.GetType().Assembly.GetType("Contabilidad.Principal").GetField("reporte", Todo).GetValue(Nothing), CrystalDecisions.CrystalReports.Engine.ReportDocument)
         Return rpt.Tables(1).Rows.Cast(Of DataRow).ToArray()
@@ -132,7 +137,8 @@ Public Class LibroCompraTests
     ''' <summary>
     ''' Issue 22: Libro de Compras (IVA) and Libro Compras MultiIVA show a purchase of 150000 + 15000 at 10% and a Multi IVA
     ''' purchase of 100000 + 10000 at 10% and 50000 + 2500 at 5% as entered; a purchase of US$ 100 + 10 at 10% (rate 7000) shows
-    ''' in guaraníes converted and in Libro Compras MultiIVA in US$ as entered.
+    ''' in guaraníes converted and in Libro Compras MultiIVA in US$ as entered. Issue 30: Libro Mayor Compendio totals each
+    ''' purchase with its VAT once.
     ''' </summary>
     <Fact>
     Public Sub LosInformesDeComprasMuestranLoIngresado()
@@ -170,6 +176,8 @@ Public Class LibroCompraTests
         Assert.Equal({"150000 10000 2500 162500", "150000 15000 0 165000", "700000 70000 0 770000"}, miva)
         Dim usd As DataRow = Informe(Of Contabilidad.RangoLibroCompras)("Libro de Compras MIVA", "2").Single(Function(r) CStr(r("Campo2")).Trim = "001-001-0000124")
         Assert.Equal("100 10 0 110", String.Join(" ", {"Numero1", "Numero2", "Numero7", "Numero4"}.Select(Function(c) CDec(usd(c)).ToString("0"))))
+        Dim compendio = Informe(Of Contabilidad.RangoLibroCompras)("Libro Mayor Compendio").Select(Function(r) CDec(r("Numero5")).ToString("0")).OrderBy(Function(x) x).ToArray()
+        Assert.Equal({"162500", "165000", "770000"}, compendio)
     End Sub
 
     ''' <summary>Issue 22: Escape in a box closes LibroCompra, which closes itself on the key first, and the program goes on.</summary>
