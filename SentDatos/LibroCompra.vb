@@ -13,8 +13,9 @@ Namespace SentLibroCompra
     ''' entry generations read: the totals of the debit lines, the account and comment of the first
     ''' debit line (CUENTAD) and of the first credit line (CUENTAH), and CODIVA, the first debit
     ''' line's rate in the purchase book (Libro de Compras) and NULL in the multi-VAT book (Libro de
-    ''' Compras MIVA). Amounts in the detail come as the form shows them (current culture), dates as
-    ''' dd/MM/yyyy text.
+    ''' Compras MIVA); CUENTAI is the account the generation debits the VAT to (CONPARAMETRO.CUENTAIVADEBE),
+    ''' which Sub Diario de Compras shows. Amounts in the detail come as the form shows them (current
+    ''' culture), dates as dd/MM/yyyy text.
     ''' </summary>
     Public Class LibroCompra
 
@@ -92,10 +93,11 @@ Namespace SentLibroCompra
                 "SET @NUMCOMPRA = @NUMCOMPRA + 1 " & _
                 "INSERT INTO CONCOMPRAS(CODCONCOMPRA, NUMCOMPRA, FECCOMPROBANTE, CODCENTRO, CODMONEDA, COTIZACION1, COTIZACION2, CODSUCURSAL, " & _
                 "CODUSUARIO, CODEMPRESA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, ACCION, FECGRA, CODCOMPROBANTE, CODPROVEEDOR, " & _
-                "NUMCOMPROBANTE, NROTIMBRADO, CUENTAD, COMENTARIOD, CUENTAH, COMENTARIOH, CODIVA, CODTIPOGASTODET) " & _
+                "NUMCOMPROBANTE, NROTIMBRADO, CUENTAD, COMENTARIOD, CUENTAH, COMENTARIOH, CODIVA, CODTIPOGASTODET, CUENTAI) " & _
                 "VALUES(@CODIGO, CAST(@NUMCOMPRA AS VARCHAR(25)), CONVERT(DATETIME, @FECHA, 103), @CODCENTRO, @CODMONEDA, @COTIZACION1, @COTIZACION2, " & _
                 "@CODSUCURSAL, @CODUSUARIO, @CODEMPRESA, @IMPORTEEXENTA, @IMPORTEGRABADA, @IMPORTEIVA, @IMPORTEBASEIMPO, 0, GETDATE(), NULLIF(@CODCOMPROBANTE, 0), NULLIF(@CODPROVEEDOR, 0), " & _
-                "@NUMCOMPROBANTE, @NROTIMBRADO, @CUENTAD, @COMENTARIOD, @CUENTAH, @COMENTARIOH, @CODIVA, @CODTIPOGASTODET)" & lineas & _
+                "@NUMCOMPROBANTE, @NROTIMBRADO, @CUENTAD, @COMENTARIOD, @CUENTAH, @COMENTARIOH, @CODIVA, @CODTIPOGASTODET, " & _
+                "(SELECT CUENTAIVADEBE FROM CONPARAMETRO WHERE CODEMPRESA = @CODEMPRESA))" & lineas & _
                 " SELECT @CODIGO"
             Return Grabar(sql, parametros.ToArray(), "LibroCompra", numero, fecha, 1, codUsuario, codEmpresa) IsNot Nothing
         End Function

@@ -180,6 +180,30 @@ Public Class LibroCompraTests
         Assert.Equal({"162500", "165000", "770000"}, compendio)
     End Sub
 
+    ''' <summary>
+    ''' Issue 30: Sub Diario Libro de Compras shows the VAT line of a purchase of the Libro de Compras on the account that
+    ''' the generation debits the VAT to (CUENTAIVADEBE): 100000 + 10000 at 10%, by voucher date.
+    ''' </summary>
+    <Fact>
+    Public Sub SubDiarioDeComprasMuestraLaCuentaDelIva()
+        Ejecutar("UPDATE CONFIGURACION SET MONEDA1 = '1', MONEDA2 = '1' WHERE CODEMPRESA = @p0", e.Codigo)
+        GetType(Contabilidad.frmMensaje).Assembly.GetType("Contabilidad.Principal").GetMethod("CargarConfiguraciones", Todo).Invoke(Nothing, Nothing)
+        Dim f As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
+        Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
+        Linea(f, proveedores, 0, "110000", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Dim r As New Contabilidad.RangoSubDiarioCompra With {.Text = "Rango SubDiario Compra Multicuenta"}
+        Abiertos.Add(r) : r.Show() : Application.DoEvents()
+        Ctl(Of CheckedListBox)(r, "CheckedListBox1").SetSelected(1, True)
+        Ctl(Of TextBox)(r, "TextBox1").Text = "01/03/2024"
+        Ctl(Of TextBox)(r, "TextBox2").Text = "31/03/2024"
+        ConDialogos(Sub() Ctl(Of Button)(r, "cmdRango").PerformClick())
+        Dim rpt = CType(r.GetType().Assembly.GetType("Contabilidad.Principal").GetField("reporte", Todo).GetValue(Nothing), CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        ' Account, debit and credit of each line.
+        Dim lineas = rpt.Tables(1).Rows.Cast(Of DataRow).Select(Function(l) String.Join(" ", ("" & l("Codigo")).Trim, CDec(l("Debito")).ToString("0"), CDec(l("Haber")).ToString("0"))).ToArray()
+        Assert.Equal({mercaderias & " 100000 0", ivaCompras & " 10000 0", proveedores & " 0 110000"}, lineas)
+    End Sub
+
     ''' <summary>Issue 22: Escape in a box closes LibroCompra, which closes itself on the key first, and the program goes on.</summary>
     <Fact>
     Public Sub EscapeCierraElLibroDeCompras()
