@@ -55,6 +55,8 @@ Public Class frmmagicIVA
 
     Private Sub cmdAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAceptar.Click
         dgIVA.EndEdit()
+        ' The row being typed keeps its edit pending until it is left: ended here, its line counts.
+        Me.BindingContext(mIva).EndCurrentEdit()
         ' A line without a VAT code, as the blank row at the end, is no VAT line.
         For Each fila As DataRow In mIva.Select("Codigo IS NULL")
             fila.Delete()

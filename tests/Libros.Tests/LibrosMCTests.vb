@@ -28,11 +28,12 @@ Public Class VentasMCTests
 
     ''' <summary>
     ''' Presses '*' in the taxed total and types the VAT dialog's lines in its grid as a user does,
-    ''' cell after cell from the last row down (10% on 110.000 with 10.000 of VAT, 5% on 52.500
-    ''' with 2.500), then accepts it.
+    ''' cell after cell from the last row down (10% on 110.000 with 10.000 of VAT, then, unless
+    ''' only one line is asked for, 5% on 52.500 with 2.500), then accepts it.
     ''' </summary>
-    Private Sub CargarIva(ByVal f As Form)
+    Private Sub CargarIva(ByVal f As Form, Optional ByVal unaLinea As Boolean = False)
         Dim lineas()() As String = {New String() {CStr(codIva), "10", "IVA 10%", "110000", "10000"}, New String() {CStr(codIva5), "5", "IVA 5%", "52500", "2500"}}
+        If unaLinea Then lineas = {lineas(0)}
         Dim reloj As New Timer With {.Interval = 200}
         AddHandler reloj.Tick, Sub()
                                    For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -96,7 +97,7 @@ Public Class VentasMCTests
     ''' Nuevo and the voucher of a sale dated 15/03/2024 with the given number: 162.500 taxed through
     ''' the VAT dialog (two rates, 12.500 of VAT), the total left as leaving its box does.
     ''' </summary>
-    Private Sub Cabecera(ByVal f As Form, ByVal numero As String)
+    Private Sub Cabecera(ByVal f As Form, ByVal numero As String, Optional ByVal unaLinea As Boolean = False)
         Ctl(Of Button)(f, "cmdNuevo").PerformClick()
         Escribir(f, "TextBox2", "1")
         Ctl(Of TextBox)(f, "TextBox3").Text = numero
@@ -105,7 +106,7 @@ Public Class VentasMCTests
         Escribir(f, "TextBox7", "1")
         Escribir(f, "TxtMoneda3", "0")
         Escribir(f, "TxtMoneda9", "0")
-        CargarIva(f)
+        CargarIva(f, unaLinea)
         Escribir(f, "TxtMoneda4", Ctl(Of Control)(f, "TxtMoneda4").Text)
     End Sub
 
@@ -227,14 +228,23 @@ Public Class VentasMCTests
     ''' Enters a sale in the Multi IVA book as its menu entry opens it: the voucher of Cabecera with
     ''' customers as its debit account and sales A as its credit account.
     ''' </summary>
-    Private Function CargarVentaMultiIva() As Form
+    Private Function CargarVentaMultiIva(Optional ByVal unaLinea As Boolean = False) As Form
         Dim f As Form = AbrirVentas(multiIva:=True)
-        Cabecera(f, "001-001-0000002")
+        Cabecera(f, "001-001-0000002", unaLinea)
         EscribirCuenta(f, "TxtConta1", clientes)
         EscribirCuenta(f, "TxtConta2", ventasA)
         Ctl(Of Button)(f, "cmdGrabar").PerformClick()
         Return f
     End Function
+
+    ''' <summary>Issue 30: a single VAT line typed and accepted without leaving its row is kept.</summary>
+    <Fact>
+    Public Sub UnaVentaMultiIvaConUnaSolaLineaDeIvaLaGuarda()
+        Dim f As Form = CargarVentaMultiIva(unaLinea:=True)
+        Assert.StartsWith("Registro guardado correctamente", Aviso(f))
+        Dim iva As DataTable = Filas("SELECT M.CODIVA, M.IMPORTE, M.IMPUESTO FROM MAGICIVA M, CONVENTAS V WHERE M.CODCONVENTAS = V.CODCONVENTAS AND V.CODEMPRESA = @p0", e.Codigo)
+        Assert.Equal({CDec(codIva), 110000D, 10000D}, iva.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray.Select(Function(x) CDec(x))).ToArray())
+    End Sub
 
     Private Function GenerarMultiIva() As String
         Return GenerarAsientos(Of Contabilidad.GeneracionLibroVentasMIVA)("01/03/2024", "31/03/2024")
