@@ -93,6 +93,29 @@ Public Class LibrosIvaTests
         Assert.Equal({20000D, 0D, 1000D, 5000D, 26000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero7")), Dec(r("Numero3")), Dec(r("Numero4"))})
     End Sub
 
+    ''' <summary>
+    ''' Issue 30: the Sub Diario de Ventas y Cobranzas credits the sales account with the taxed and
+    ''' the exempt amount of a multi-account sale: 35000 debited, 30000 taxed + 2000 exempt + 3000 VAT.
+    ''' </summary>
+    <Fact>
+    Public Sub SubDiarioVentasCobranzas_acredita_la_exenta()
+        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), venta As Long = Siguiente("CODVENTA", "VENTAS"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO VENTAS (CODVENTA, CODEMPRESA, CODCLIENTE, ESTADO) VALUES (@p0, @p1, @p2, 5)", venta, e.Codigo, cliente)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODVENTA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 1, 0, 0, 2000, 33000, 3000, 30000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, venta, #3/5/2024#)
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 1, @p1, 0, 35000, 0)", cv, Cuenta("1010101", "CLIENTES"))
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 2, @p1, 2000, 30000, 1)", cv, Cuenta("4010101", "VENTAS"))
+        Ejecutar("INSERT INTO MAGICIVA (CODIVA, IMPORTE, IMPUESTO, CODCONVENTAS) VALUES (@p0, 33000, 3000, @p1)", iva10, cv)
+
+        Dim filas() As DataRow = Mostrar(Of Contabilidad.RangoSubDiarioVentasCobranzas)("01/03/2024", "31/03/2024")
+
+        ' Debit and credit of the sale.
+        Assert.Equal({35000D, 35000D}, {filas.Sum(Function(r) Dec(r("Numero2"))), filas.Sum(Function(r) Dec(r("Numero3")))})
+    End Sub
+
     <Fact>
     Public Sub LibroCompras_separa_gravadas_e_impuestos_por_tasa()
         Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
