@@ -55,6 +55,11 @@ Public MustInherit Class PruebaFormulario
         GetType(Control).GetMethod("OnValidated", Todo).Invoke(c, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>The report a report form's cmdRango last left in Principal.reporte.</summary>
+    Protected Shared Function Reporte() As CrystalDecisions.CrystalReports.Engine.ReportDocument
+        Return CType(Modulo.GetField("reporte", Todo).GetValue(Nothing), CrystalDecisions.CrystalReports.Engine.ReportDocument)
+    End Function
+
     Protected Shared Function Aviso(ByVal f As Form) As String
         Return Ctl(Of WinPopup.WinPopup)(f, "WinPopup1").WinPopupMensaje
     End Function

@@ -130,8 +130,7 @@ Public Class LibroCompraTests
             Ctl(Of TextBox)(r, "TextBox10").Text = "9"
         End If
         ConDialogos(Sub() Ctl(Of Button)(r, "cmdRango").PerformClick())
-        Dim rpt = CType(r.GetType().Assembly.GetType("Contabilidad.Principal").GetField("reporte", Todo).GetValue(Nothing), CrystalDecisions.CrystalReports.Engine.ReportDocument)
-        Return rpt.Tables(1).Rows.Cast(Of DataRow).ToArray()
+        Return Reporte().Tables(1).Rows.Cast(Of DataRow).ToArray()
     End Function
 
     ''' <summary>
@@ -198,9 +197,8 @@ Public Class LibroCompraTests
         Ctl(Of TextBox)(r, "TextBox1").Text = "01/03/2024"
         Ctl(Of TextBox)(r, "TextBox2").Text = "31/03/2024"
         ConDialogos(Sub() Ctl(Of Button)(r, "cmdRango").PerformClick())
-        Dim rpt = CType(r.GetType().Assembly.GetType("Contabilidad.Principal").GetField("reporte", Todo).GetValue(Nothing), CrystalDecisions.CrystalReports.Engine.ReportDocument)
         ' Account, debit and credit of each line.
-        Dim lineas = rpt.Tables(1).Rows.Cast(Of DataRow).Select(Function(l) String.Join(" ", ("" & l("Codigo")).Trim, CDec(l("Debito")).ToString("0"), CDec(l("Haber")).ToString("0"))).ToArray()
+        Dim lineas = Reporte().Tables(1).Rows.Cast(Of DataRow).Select(Function(l) String.Join(" ", ("" & l("Codigo")).Trim, CDec(l("Debito")).ToString("0"), CDec(l("Haber")).ToString("0"))).ToArray()
         Assert.Equal({mercaderias & " 100000 0", ivaCompras & " 10000 0", proveedores & " 0 110000"}, lineas)
     End Sub
 

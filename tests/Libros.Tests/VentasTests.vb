@@ -67,8 +67,7 @@ Public Class VentasTests
         Ctl(Of TextBox)(r, "TextBox2").Text = "31/03/2024"
         ConDialogos(Sub() Ctl(Of Button)(r, "cmdRango").PerformClick())
         Assert.Empty(Dialogos)
-        Dim rpt = CType(r.GetType().Assembly.GetType("Contabilidad.Principal").GetField("reporte", Todo).GetValue(Nothing), CrystalDecisions.CrystalReports.Engine.ReportDocument)
-        Assert.Equal(803000000D, CDec(rpt.Tables(1).Rows.Cast(Of DataRow).Single()("Numero1")))
+        Assert.Equal(803000000D, CDec(Reporte().Tables(1).Rows.Cast(Of DataRow).Single()("Numero1")))
     End Sub
 
     ''' <summary>The VAT lines (MAGICIVA) of the sale the form shows, as code, IMPORTE and IMPUESTO in a row.</summary>
