@@ -29,9 +29,9 @@ Public Class ExportesTests
         Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p0, @p1, 110000, 10000)", compra, iva)
     End Sub
 
-    ''' <summary>A sale of 20/03/2024 to LOPEZ JUAN, RUC 1234567-8: 200.000 taxed at 10% (20.000 VAT), in the sales the C.O.A reads as the 221 export (OpcionHechauka 1).</summary>
+    ''' <summary>A sale of 20/03/2024 to LOPEZ JUAN, RUC 1234567-8: 200.000 taxed at 10% (20.000 VAT), in the sales the C.O.A reads as the 221 export (by the OpcionHechauka of the shipped ElriVo.XML).</summary>
     Private Sub Venta()
-        Global_("OPCIONHECHAUKA", "1") : Global_("IMPORTEMINIMO", "0") : Global_("COMPROBANTESVENTAS", " AND TC.CODEMPRESA = " & e.Codigo)
+        Global_("IMPORTEMINIMO", "0") : Global_("COMPROBANTESVENTAS", " AND TC.CODEMPRESA = " & e.Codigo)
         Ejecutar("INSERT INTO VENTASCONFIG (CODCONFIG, CODEMPRESA, CLIENTE, RANGOTICKET) VALUES (@p0, @p1, 0, 0)", Siguiente("CODCONFIG", "VENTASCONFIG"), e.Codigo)
         Vender("10", #3/20/2024#, "LOPEZ", "JUAN", "1234567-8", 200000, 0)
     End Sub

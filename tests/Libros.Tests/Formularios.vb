@@ -18,6 +18,8 @@ Public MustInherit Class PruebaFormulario
 
     Protected Sub New()
         Modulo.GetMethod("FechaCorta", Todo).Invoke(Nothing, Nothing)
+        ' The settings of the shipped ElriVo.XML, read as at login; the session below then replaces its user, company and branch.
+        Modulo.GetMethod("Configuraciones", Todo).Invoke(Nothing, Nothing)
         Ejecutar("UPDATE CONFIGURACION SET CANDECIMALESIMPORTE = 0, CANDECIMALESCANTIDAD = 0 WHERE CODEMPRESA = @p0", e.Codigo)
         Global_("EmpCodigo", e.Codigo) : Global_("SucCodigo", e.Sucursal) : Global_("UsuCodigo", e.Usuario)
         Global_("EmpDescripcion", "EMPRESA " & e.Codigo) : Global_("SucDescripcion", "CASA CENTRAL") : Global_("UsuNivel", 1)
