@@ -27,7 +27,7 @@ Public MustInherit Class PruebaFormulario
         Modulo.GetMethod("CargarParametrosContables", Todo).Invoke(Nothing, Nothing)
     End Sub
 
-    Private Shared ReadOnly Property Modulo As Type
+    Protected Shared ReadOnly Property Modulo As Type
         Get
             Return GetType(Contabilidad.frmMensaje).Assembly.GetType("Contabilidad.Principal")
         End Get

@@ -17,7 +17,7 @@ Public Class LibroCompraTests
         Dim ivaDebito As Long = NuevaCuenta(e, "IVA DEBITO")
         ' With the working month set, the session loads the fiscal period the form numbers, lists and checks by.
         Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVADEBE = @p0, MES = 3 WHERE CODEMPRESA = @p1", ivaCompras, e.Codigo)
-        GetType(Contabilidad.frmMensaje).Assembly.GetType("Contabilidad.Principal").GetMethod("CargarParametrosContables", Todo).Invoke(Nothing, Nothing)
+        Modulo.GetMethod("CargarParametrosContables", Todo).Invoke(Nothing, Nothing)
         ' The VAT combo lists the rates lowest first: index 0 exempt, 1 the 5%, 2 the 10%.
         For Each tasa As Object() In {New Object() {"0", "EXENTO", 0, 0, ivaCredito10}, New Object() {"5", "IVA 5%", 5, 21, ivaCredito5}, New Object() {"10", "IVA 10%", 10, 11, ivaCredito10}}
             Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, CUENTADEBE, CUENTAHABER) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7)", _
@@ -145,7 +145,7 @@ Public Class LibroCompraTests
         Ejecutar("UPDATE IVA SET COHEFICIENTE = 1 + PORCENTAJEIVA / 100 WHERE CODEMPRESA = @p0", e.Codigo)
         Ejecutar("UPDATE TIPOCOMPROBANTE SET OTROS = 0 WHERE CODEMPRESA = @p0", e.Codigo)
         Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, CODUSUARIO, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, @p2, 1, 1, @p3)", e.Codigo, e.Moneda, e.Usuario, Today)
-        GetType(Contabilidad.frmMensaje).Assembly.GetType("Contabilidad.Principal").GetMethod("CargarConfiguraciones", Todo).Invoke(Nothing, Nothing)
+        Modulo.GetMethod("CargarConfiguraciones", Todo).Invoke(Nothing, Nothing)
         Dim f As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
         Linea(f, mercaderias, 2, "0", "165000", "15000", 0)
         Linea(f, proveedores, 0, "165000", "0", Nothing, 1)
@@ -186,7 +186,7 @@ Public Class LibroCompraTests
     <Fact>
     Public Sub SubDiarioDeComprasMuestraLaCuentaDelIva()
         Ejecutar("UPDATE CONFIGURACION SET MONEDA1 = '1', MONEDA2 = '1' WHERE CODEMPRESA = @p0", e.Codigo)
-        GetType(Contabilidad.frmMensaje).Assembly.GetType("Contabilidad.Principal").GetMethod("CargarConfiguraciones", Todo).Invoke(Nothing, Nothing)
+        Modulo.GetMethod("CargarConfiguraciones", Todo).Invoke(Nothing, Nothing)
         Dim f As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
         Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
         Linea(f, proveedores, 0, "110000", "0", Nothing, 1)

@@ -54,7 +54,7 @@ Public Class VentasTests
     <Fact>
     Public Sub ElLibroDeVentasHechaukaMuestraLaVentaEnDolares()
         Ejecutar("UPDATE CONFIGURACION SET MONEDA1 = '1', MONEDA2 = '1' WHERE CODEMPRESA = @p0", e.Codigo)
-        GetType(Contabilidad.frmMensaje).Assembly.GetType("Contabilidad.Principal").GetMethod("CargarConfiguraciones", Todo).Invoke(Nothing, Nothing)
+        Modulo.GetMethod("CargarConfiguraciones", Todo).Invoke(Nothing, Nothing)
         Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA")
         Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 0, 2)", dolar, e.Codigo)
         Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, 7300, 7300, @p2)", e.Codigo, dolar, #3/15/2024#)
