@@ -121,10 +121,9 @@ namespace SentParametros
             cnn = new SqlConnection();
             cnn = ser.Abrir();
             string sql;
-            // The current time goes to text, back to a DateTime through es-PY, and then to text
-            // again in the thread's current culture. SQL Server must accept that final format as a
-            // date, because it is inlined as a quoted literal.
-            string strFecha = Conversions.ToString(DateTime.Parse(Conversions.ToString(DateAndTime.Now), formato));
+            // The current time is inlined as a quoted literal in the form yyyyMMdd HH:mm:ss,
+            // which SQL Server reads the same way whatever its date settings.
+            string strFecha = DateAndTime.Now.ToString("yyyyMMdd HH:mm:ss", CultureInfo.InvariantCulture);
             string a = strFecha;
             try
             {
@@ -236,7 +235,7 @@ namespace SentParametros
             cnn = new SqlConnection();
             cnn = ser.Abrir();
             string sql;
-            string strFecha = Conversions.ToString(DateTime.Parse(Conversions.ToString(DateAndTime.Now), formato));
+            string strFecha = DateAndTime.Now.ToString("yyyyMMdd HH:mm:ss", CultureInfo.InvariantCulture);
             string a = strFecha;
             try
             {
@@ -330,8 +329,8 @@ namespace SentParametros
                 max = 1;
 
  
-            DateTime fecha = DateTime.Parse(Conversions.ToString(DateAndTime.Now), formato);
-            strFecha = Conversions.ToString(fecha);
+            DateTime fecha = DateAndTime.Now;
+            strFecha = fecha.ToString("yyyyMMdd HH:mm:ss", CultureInfo.InvariantCulture);
 
             try
             {
@@ -598,7 +597,7 @@ namespace SentParametros
 
                 cmd = new SqlCommand(sql,
                                     cnn);
-                dr = cmd.ExecuteReader();
+                dr = cmd.ExecuteReader(CommandBehavior.CloseConnection);
                 return dr;
             }
             catch (Exception ex)
