@@ -81,8 +81,8 @@ namespace SentVidaUtil
             // Verificamos que el maximo no devuelto por nuestra funcion maximo mas 1
             if (codvidautil == 0)
                 codvidautil = 1;
-            // Creamos el objeto de tipo fecha y le pasamos fecha en formato Visual Basic (dd/mm/yyyy)
-            b = DateTime.Parse(Conversions.ToString(DateAndTime.Now), formato);
+            // Creamos el objeto de tipo fecha con la fecha actual
+            b = DateAndTime.Now;
             // Ahora convertimos la fecha en el formato correcto y se lo pasamos a la cadena
             strFecha = Conversions.ToString(b);
             // Iniciamos la transaccion
@@ -111,9 +111,9 @@ namespace SentVidaUtil
                 cmd.Parameters.AddWithValue("@usugra", usugra);
                 cmd.Parameters.AddWithValue("@codempresa", codempresa);
                 cmd.Parameters.AddWithValue("@cantidadanho", cantidadanho);
-                // The date goes in as text built from the current time through the es-PY round
-                // trip above. How the server reads it depends on its date settings.
-                cmd.Parameters.AddWithValue("@fecgra", strFecha);
+                // The date goes in as a DateTime value taken from the current time, so it does
+                // not depend on the server's date settings.
+                cmd.Parameters.AddWithValue("@fecgra", b);
                 cmd.Parameters.AddWithValue("@porcentajeVR", porcentajeVR);
                 // Ejecutamos el comando sql
                 cmd.ExecuteNonQuery();
@@ -168,8 +168,8 @@ namespace SentVidaUtil
             cnn = ser.Abrir();
             // Creamos el comando Sql
             cmd = cnn.CreateCommand();
-            // Creamos el objeto de tipo fecha y le pasamos fecha en formato Visual Basic (dd/mm/yyyy)
-            b = DateTime.Parse(Conversions.ToString(DateAndTime.Now), formato);
+            // Creamos el objeto de tipo fecha con la fecha actual
+            b = DateAndTime.Now;
             // Ahora convertimos la fecha en el formato correcto y se lo pasamos a la cadena
             strFecha = Conversions.ToString(b);
             // Iniciamos la transaccion
@@ -245,8 +245,8 @@ namespace SentVidaUtil
             // and "2.500" is stored as "2500".
             porcentajeVR = porcentajeVR.Replace(".", "");
             porcentajeVR = porcentajeVR.Replace(",", ".");
-            // Creamos el objeto de tipo fecha y le pasamos fecha en formato Visual Basic (dd/mm/yyyy)
-            b = DateTime.Parse(Conversions.ToString(DateAndTime.Now), formato);
+            // Creamos el objeto de tipo fecha con la fecha actual
+            b = DateAndTime.Now;
             // Ahora convertimos la fecha en el formato correcto y se lo pasamos a la cadena
             strFecha = Conversions.ToString(b);
             // Iniciamos la transaccion
@@ -268,7 +268,7 @@ namespace SentVidaUtil
                 cmd.Parameters.AddWithValue("@usugra", usugra);
                 cmd.Parameters.AddWithValue("@codempresa", codempresa);
                 cmd.Parameters.AddWithValue("@cantidadanho", cantidadanho);
-                cmd.Parameters.AddWithValue("@fecgra", strFecha);
+                cmd.Parameters.AddWithValue("@fecgra", b);
                 cmd.Parameters.AddWithValue("@porcentajeVR", porcentajeVR);
                 // Parameters are matched by name, so being added last does not affect their
                 // binding to the WHERE clause.
