@@ -51,11 +51,11 @@ namespace SentCentroCostos
 			}
 			
 			
-			// Round-trips the current time through the es-PY culture so FECGRA is written in that
+			// Formats the current time with the es-PY culture so FECGRA is written in that
 			// day/month order. The server's date settings must read that text the same way, or the
 			// insert fails.
-			b = DateTime.Parse(Conversions.ToString(DateAndTime.Now), formato);
-			strFecha = Conversions.ToString(b);
+			b = DateAndTime.Now;
+			strFecha = b.ToString(formato);
 			
 			// Only one priority cost centre is allowed per company. When the new row has priority
 			// 1, any existing priority row for that company is first reset to 0, before the
@@ -123,8 +123,8 @@ namespace SentCentroCostos
 			cnn = new SqlConnection();
 			cnn = ser.Abrir();
 			
-			b = DateTime.Parse(Conversions.ToString(DateAndTime.Now), formato);
-			strFecha = Conversions.ToString(b);
+			b = DateAndTime.Now;
+			strFecha = b.ToString(formato);
 			
 			// Same priority rule as in Insertar. The reset runs even when the row being saved is
 			// already the company's priority row, and the update then sets it back to 1.
