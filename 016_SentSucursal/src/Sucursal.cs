@@ -35,7 +35,7 @@ namespace SentSucursal
                 // The new CODSUCURSAL is MAX(CODSUCURSAL)+1 over the whole SUCURSAL table, not per
                 // company, so keys are shared across companies; an empty table starts at 1 (ISNULL
                 // gives 0, plus 1).
-                sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODSUCURSAL), 0) + 1 FROM SUCURSAL) INSERT INTO SUCURSAL(CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODZONA, DIRECCION, TELEFONO, CODUSUARIO, CODEMPRESA, FECGRA) VALUES(@CODIGO, @NUMSUCURSAL, @DESSUCURSAL, " + codzona.ToString() + ", @DIRECCION, @TELEFONO, " + codUsuario.ToString() + ", " + codEmpresa.ToString() + ", GETDATE())";
+                sql = "DECLARE @CODIGO AS NUMERIC(18) SET @CODIGO = (SELECT ISNULL(MAX(CODSUCURSAL), 0) + 1 FROM SUCURSAL WITH (UPDLOCK, HOLDLOCK)) INSERT INTO SUCURSAL(CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODZONA, DIRECCION, TELEFONO, CODUSUARIO, CODEMPRESA, FECGRA) VALUES(@CODIGO, @NUMSUCURSAL, @DESSUCURSAL, " + codzona.ToString() + ", @DIRECCION, @TELEFONO, " + codUsuario.ToString() + ", " + codEmpresa.ToString() + ", GETDATE())";
                 cmd.CommandText = sql;
                 cmd.Parameters.Clear();
                 cmd.Parameters.AddWithValue("@NUMSUCURSAL", codigo ?? "");
@@ -271,12 +271,15 @@ namespace SentSucursal
                 cmd.Connection = sqlc;
                 cmd.CommandText = sql;
                 da = new SqlDataAdapter(cmd);
-                // There is no finally here, so unlike the other readers this method leaves closing
-                // the connection to whatever Fill and later calls do.
+                // Like the other readers, the connection is closed in the finally block.
                 da.Fill(dtZona);
             }
             catch (Exception)
             {
+            }
+            finally
+            {
+                ser.Cerrar(ref sqlc);
             }
             return this.dtZona;
         }
@@ -284,16 +287,23 @@ namespace SentSucursal
         public DataSet ComBoSucursal(int Codigo_De_Empresa)
         {
             // The DataSet is built anew on each call, and Fill puts the rows in its first table.
-            // There is no try, so database errors reach the caller.
+            // There is no catch, so database errors reach the caller.
             ser.Abrir(ref sqlc);
-            da = new SqlDataAdapter();
-            sql = "";
-            sql = "SELECT CODSUCURSAL, RTRIM(NUMSUCURSAL) AS NUMSUCURSAL, RTRIM(DESSUCURSAL) AS DESSUCURSAL FROM SUCURSAL WHERE CODEMPRESA = " + Codigo_De_Empresa.ToString() + " ";
-            cmd.Connection = sqlc;
-            cmd.CommandText = sql;
-            da = new SqlDataAdapter(cmd);
-            ds = new DataSet();
-            da.Fill(ds);
+            try
+            {
+                da = new SqlDataAdapter();
+                sql = "";
+                sql = "SELECT CODSUCURSAL, RTRIM(NUMSUCURSAL) AS NUMSUCURSAL, RTRIM(DESSUCURSAL) AS DESSUCURSAL FROM SUCURSAL WHERE CODEMPRESA = " + Codigo_De_Empresa.ToString() + " ";
+                cmd.Connection = sqlc;
+                cmd.CommandText = sql;
+                da = new SqlDataAdapter(cmd);
+                ds = new DataSet();
+                da.Fill(ds);
+            }
+            finally
+            {
+                ser.Cerrar(ref sqlc);
+            }
             return ds;
         }
     }
