@@ -47,9 +47,8 @@ namespace SentProveedor
             codProveedor = checked((int)max.MaximoMas1("CODPROVEEDOR", "PROVEEDOR", cnn));
             if (codProveedor == 0)
                 codProveedor = 1;
-            // The current time is rendered as text, read back with the es-PY culture and turned
-            // into text again, so FECGRA receives a string, not a typed date.
-            b = DateTime.Parse(Conversions.ToString(DateAndTime.Now), formato);
+            // The current time is turned into text, so FECGRA receives a string, not a typed date.
+            b = DateAndTime.Now;
             strFecha = Conversions.ToString(b);
             // A zero account code becomes the "NULL" marker, which is sent as DBNull below so
             // CODPLANCUENTA is left empty. A null string converts to 0 here; a non-numeric code
@@ -134,7 +133,7 @@ namespace SentProveedor
         {
             cnn = new SqlConnection();
             cnn = ser.Abrir();
-            b = DateTime.Parse(Conversions.ToString(DateAndTime.Now), formato);
+            b = DateAndTime.Now;
             strFecha = Conversions.ToString(b);
             // Same zero-to-NULL rule for the ledger account as in Insertar.
             if (Conversions.ToDouble(codCuenta) == 0.0)
@@ -277,7 +276,7 @@ namespace SentProveedor
             }
             finally
             {
-                dr.Close();
+                dr?.Close();
                 ser.Cerrar(ref cnn);
             }
             return r;
