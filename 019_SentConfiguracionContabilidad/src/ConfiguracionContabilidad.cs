@@ -262,6 +262,10 @@ namespace SentConfiguracionContabilidad
 			{
 				System.Exception e = ex;
 			}
+			finally
+			{
+				ser.Cerrar(ref sqlc);
+			}
 			return dtModelo;
 		}
 	}
