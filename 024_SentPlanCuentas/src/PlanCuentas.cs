@@ -288,11 +288,12 @@ namespace SentPlanCuentas
 
         #region Datos
         /// <summary>
-        /// dtDatos is never cleared, so each call adds rows to those already returned by earlier
-        /// calls on this instance.
+        /// dtDatos is cleared and refilled on each call, so callers holding an earlier result
+        /// see it change.
         /// </summary>
         public DataTable DatosPlanCuentas(long codEmpresa)
         {
+            dtDatos.Rows.Clear();
             ser.Abrir(ref sqlc);
 
             sql = "";
