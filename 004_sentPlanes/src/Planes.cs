@@ -148,9 +148,8 @@ namespace sentPlanes
             cnn = new SqlConnection();
             cnn = ser.Abrir();
 
-            // Round-trips the current time through text under es-PY parsing; a system culture with
-            // a different date order can make Parse throw here, outside the try.
-            b = DateTime.Parse(Conversions.ToString(DateAndTime.Now), formato);
+            // The current time, turned into text under the current culture.
+            b = DateAndTime.Now;
             strFecha = Conversions.ToString(b);
 
             try

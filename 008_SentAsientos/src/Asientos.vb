@@ -611,7 +611,7 @@ Public Class Asientos
         Dim resultado As Long
         ' strFecha is the client's current time as text. It is written into FECELIMINADO as a
         ' quoted literal, so the server must be able to read that culture's date format.
-        b = Date.Parse(Now, formato)
+        b = Now
         strFecha = b
         Dim transaccion As SqlTransaction = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "AsientosContablesEliminar")
         comando.Connection = cnn
@@ -797,7 +797,7 @@ Public Class Asientos
 
         ' An upper bound of 1 gives two elements: code and number.
         Dim respuesta_asiento(1) As String
-        b = Date.Parse(Now, formato)
+        b = Now
         strFecha = b
 
         Dim transaccion As SqlTransaction = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "AsientosContables")

@@ -61,10 +61,9 @@ Public Class Configuracion
         codConfiguracion = max.MaximoMas1("CODCONFIGURACION", "CONFIGURACION", cnn)
         ' A result of 0 makes the first code 1.
         If codConfiguracion = 0 Then codConfiguracion = 1
-        ' Now goes to text under the current culture and is parsed back with es-PY. strFecha then
-        ' turns it into text again, under the current culture, and that text is quoted into
-        ' FECGRA. The server has to accept that format.
-        b = DateTime.Parse(Now, formato)
+        ' strFecha turns the current time into text under the current culture, and that text is
+        ' quoted into FECGRA. The server has to accept that format.
+        b = Now
         strFecha = b
         Try
             cmd = New SqlCommand("", cnn)
@@ -413,8 +412,8 @@ Public Class Configuracion
 
         cnn = New SqlConnection
         cnn = ser.Abrir
-        ' The timestamp goes through the same text round trip as in Insertar.
-        b = DateTime.Parse(Now, formato)
+        ' The timestamp is turned into text as in Insertar.
+        b = Now
         strFecha = b
         Try
             cmd = New SqlCommand("", cnn)

@@ -39,7 +39,7 @@ Public Class Comprobante
             codigo = 1
         End If
 
-        b = DateTime.Parse(DateAndTime.Now(), formato)
+        b = DateAndTime.Now()
         strFecha = b
 
         ' Val gives 0 for an empty, zero or non-numeric account, so such input stores NULL through
@@ -117,7 +117,7 @@ Public Class Comprobante
 
         ' FECGRA is overwritten on every update, so it holds the time of the last write and not
         ' the creation time.
-        b = DateTime.Parse(DateAndTime.Now(), formato)
+        b = DateAndTime.Now()
         strFecha = b
 
         ' The text "Null" works like "NULL" here because ValorParametro compares without case.

@@ -39,7 +39,7 @@ Public Class LibroVentasMC
         cnn = ser.Abrir()
 
 
-        b = Date.Parse(Now, formato)
+        b = Now
         strFecha = b
         CodVentas = sentFuncion.MaximoMas1("CODCONVENTAS", "CONVENTAS", cnn)
 
@@ -268,7 +268,7 @@ Public Class LibroVentasMC
         cnn = New SqlClient.SqlConnection
         cnn = ser.Abrir()
 
-        b = Date.Parse(Now, formato)
+        b = Now
         strFecha = b
 
         Try

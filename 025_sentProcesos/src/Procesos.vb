@@ -118,7 +118,7 @@ Public Class Procesos
         Me.cnn = New SqlConnection
         Me.cnn = Me.ser.Abrir()
         cmd = Me.cnn.CreateCommand()
-        Me.b = DateTime.Parse(Now, Me.formato)
+        Me.b = Now
         Me.strFecha = b
         ' BeginTransaction needs an open connection, so Abrir must return one already opened. The
         ' rollback below passes this same name, so the two strings must match.
@@ -292,7 +292,7 @@ Public Class Procesos
 
         Me.ser = New BD.ABD
         Me.cnn = Me.ser.Abrir
-        b = DateTime.Parse(Now, Me.formato)
+        b = Now
         ' strFecha is the date as text in the current culture, and it is embedded as a literal in
         ' FECGRA, so SQL Server must accept that format.
         Me.strFecha = b
@@ -345,7 +345,7 @@ Public Class Procesos
 
         Me.ser = New BD.ABD
         Me.cnn = Me.ser.Abrir
-        b = DateTime.Parse(Now, Me.formato)
+        b = Now
         Me.strFecha = b
         Try
             Me.sql = ""
@@ -415,7 +415,7 @@ Public Class Procesos
 
         Me.ser = New BD.ABD
         Me.cnn = Me.ser.Abrir 'ABRIR LA COXEXION
-        b = DateTime.Parse(Now, Me.formato)
+        b = Now
         Me.strFecha = b
         Try
             Me.sql = ""
