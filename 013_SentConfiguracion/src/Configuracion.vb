@@ -765,8 +765,7 @@ Public Class Configuracion
     End Function
     ''' <summary>
     ''' Returns an open SqlDataReader over the configuration row plus company accounting parameters.
-    ''' The connection stays open under the reader, and the caller must close both. Returns Nothing
-    ''' when the command throws.
+    ''' Closing the reader closes its connection. Returns Nothing when the command throws.
     ''' </summary>
     Public Function BuscarConfiguracion(ByVal Codigo_Empresa As Long) As SqlDataReader
         ' A fresh ABD replaces the field instance before the connection is opened.
@@ -821,7 +820,7 @@ Public Class Configuracion
         Try
             cmd = New SqlCommand(sql, cnn)
             ' Returned without closing, so the reader is still readable when the caller gets it.
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
 
             Return dr
