@@ -95,6 +95,29 @@ Public Class CatalogosTests
     End Sub
 
     <Fact>
+    Public Sub ElPlanExportadoDosVecesTraeCadaCuentaUnaVez()
+        NuevaCuenta(E, "CAJA")
+        Dim f = Abrir(Of PlanCuentas)("PlanDeCuentasToolStripMenuItem1", "ConPlan")
+        Dim dialogo As FileDialog = CType(C(f, "SaveFileDialog1"), FileDialog)
+        Dim privado As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim archivos As New List(Of String)
+        Dim reloj As New Timer With {.Interval = 200}
+        AddHandler reloj.Tick, Sub()
+                                   Dim ventana As Form = CType(GetType(CommonDialog).GetField("form", privado).GetValue(dialogo), Form)
+                                   If ventana Is Nothing OrElse Not ventana.Visible Then Exit Sub
+                                   CType(GetType(FileDialog).GetField("fileNameComboBox", privado).GetValue(dialogo), ComboBox).Text = archivos.Last()
+                                   CType(GetType(FileDialog).GetField("openSaveButton", privado).GetValue(dialogo), Button).PerformClick()
+                               End Sub
+        reloj.Start()
+        For Each nombre As String In {"primero.gr", "segundo.gr"}
+            archivos.Add(Path.Combine(Path.GetTempPath(), E.Codigo & nombre))
+            Clic(f, "cmdArchivo")
+        Next
+        reloj.Dispose()
+        Assert.Equal(File.ReadAllBytes(archivos(0)), File.ReadAllBytes(archivos(1)))
+    End Sub
+
+    <Fact>
     Public Sub ModelosDePlan()
         Dim f = Abrir(Of ConModelo)("ModelosToolStripMenuItem", "ConModeloEstado")
         Clic(f, "cmdNuevo")
