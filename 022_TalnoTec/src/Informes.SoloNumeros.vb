@@ -1,7 +1,8 @@
 Partial Public Class Informes
     ''' <summary>
     ''' Keeps digits only, e.g. "12.345,67" becomes "1234567"; text without digits gives Nothing.
-    ''' Used by the "#LINEA" and "T" formulas of the adecuación reports (Informes.15, Informes.16).
+    ''' Used by the "#LINEA" and "T" formulas of the adecuación reports
+    ''' (Informes.FlujoEfectivo, Informes.FlujoEfectivoVariacion).
     ''' </summary>
     Public Shared Function SoloNumeros(ByVal Micadena As String) As String
         Dim newtext As String = Nothing
