@@ -115,7 +115,7 @@ Partial Public Class MDIContabilidad2
         TimerOptimizar.Enabled = False
     End Sub
 
-    ' ElriVo > Empresas > Empresa: as MenuEmpresa_Click (MDIContabilidad.4.vb).
+    ' ElriVo > Empresas > Empresa: as MenuEmpresa_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub EmpresaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EmpresaToolStripMenuItem.Click
         Dim Principal As New Empresa
         Me.IsMdiContainer = True
@@ -137,7 +137,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' ElriVo > Empresas > Asistente de Empresas: as MenuAsistenteEmpresas_Click (MDIContabilidad.8.vb).
+    ' ElriVo > Empresas > Asistente de Empresas: as MenuAsistenteEmpresas_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub AsistenteDeEmpresasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AsistenteDeEmpresasToolStripMenuItem.Click
         Try
             Dim frm As New AsistenteEmpresas ' Form1 para abrir
@@ -158,7 +158,7 @@ Partial Public Class MDIContabilidad2
         End Try
     End Sub
 
-    ' ElriVo > Sucursal: as MenuSucursal_Click (MDIContabilidad.4.vb).
+    ' ElriVo > Sucursal: as MenuSucursal_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub SucursalToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SucursalToolStripMenuItem1.Click
         Dim Principal As New Sucursal
         Me.IsMdiContainer = True
@@ -180,7 +180,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' ElriVo > Usuario > Usuario: as MenuUsuario2_Click (MDIContabilidad.9.vb).
+    ' ElriVo > Usuario > Usuario: as MenuUsuario2_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub UsuarioToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UsuarioToolStripMenuItem1.Click
         Dim UsuarioFrm As New Usuario
         Me.IsMdiContainer = True
@@ -201,7 +201,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' ElriVo > Usuario > Asistente de Usuarios: as MenuAsistenteUsuarios_Click (MDIContabilidad.8.vb).
+    ' ElriVo > Usuario > Asistente de Usuarios: as MenuAsistenteUsuarios_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub AsistenteDeUsuariosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AsistenteDeUsuariosToolStripMenuItem.Click
         Dim frm As New AsistenteUsuarios ' Form1 para abrir
         Me.IsMdiContainer = True
@@ -219,7 +219,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' ElriVo > Configuraciones > Configuración: as MenuConfiguracion_Click (MDIContabilidad.5.vb).
+    ' ElriVo > Configuraciones > Configuración: as MenuConfiguracion_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub ConfiguraciónToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConfiguraciónToolStripMenuItem.Click
         Dim Conf As New Configuracion
 
@@ -234,7 +234,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' ElriVo > Configuraciones > Madre: as MenuMadre_Click (MDIContabilidad.9.vb).
+    ' ElriVo > Configuraciones > Madre: as MenuMadre_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub MadreToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MadreToolStripMenuItem.Click
         Dim MadreFrm As New Madre
         Me.IsMdiContainer = True
@@ -252,7 +252,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' ElriVo > Configuraciones > Backup: as MenuBackup_Click (MDIContabilidad.10.vb).
+    ' ElriVo > Configuraciones > Backup: as MenuBackup_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub BackupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackupToolStripMenuItem.Click
         Dim ModuloForm As New frmBackup
         Me.IsMdiContainer = True
@@ -273,19 +273,19 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' ElriVo > Cambiar de Empresa: as MenuReiniciar_Click (MDIContabilidad.7.vb), which closes the
+    ' ElriVo > Cambiar de Empresa: as MenuReiniciar_Click (MDIContabilidad.MenuInformesListados.vb), which closes the
     ' window and starts Principal.main again. The window closes with Retry, so Principal.main
     ' starts again once this click has returned and the window's dialog has ended.
     Private Sub CambiarDeEmpresaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CambiarDeEmpresaToolStripMenuItem.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.Retry
     End Sub
 
-    ' ElriVo > Salir: as MenuSalir_Click (MDIContabilidad.4.vb).
+    ' ElriVo > Salir: as MenuSalir_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub SalirToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalirToolStripMenuItem1.Click
         End
     End Sub
 
-    ' Archivos > Proveedor: as MenuProveedor_Click (MDIContabilidad.5.vb).
+    ' Archivos > Proveedor: as MenuProveedor_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub ProveedorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProveedorToolStripMenuItem.Click
         Dim Prove As New Proveedor
 
@@ -302,7 +302,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Archivos > Clientes > Clientes: as MenuClientes_Click (MDIContabilidad.5.vb).
+    ' Archivos > Clientes > Clientes: as MenuClientes_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub ClientesToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClientesToolStripMenuItem1.Click
         Dim Client As New Cliente
 
@@ -320,7 +320,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Archivos > Clientes > Tipo de Cliente: as MenuTipoCliente_Click (MDIContabilidad.5.vb).
+    ' Archivos > Clientes > Tipo de Cliente: as MenuTipoCliente_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub TipoDeClienteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipoDeClienteToolStripMenuItem.Click
         Dim TipoClientes As New TipoCliente
 
@@ -337,7 +337,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Archivos > Clientes > Cargo Contacto: as MenuCargoContacto_Click (MDIContabilidad.5.vb).
+    ' Archivos > Clientes > Cargo Contacto: as MenuCargoContacto_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub CargoContactoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CargoContactoToolStripMenuItem.Click
         Dim CargoC As New CargoContacto
 
@@ -354,7 +354,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Archivos > Clientes > Contactos de Clientes: as MenuContactosDeClientes_Click (MDIContabilidad.8.vb).
+    ' Archivos > Clientes > Contactos de Clientes: as MenuContactosDeClientes_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub ContactosDeClientesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContactosDeClientesToolStripMenuItem.Click
         Dim frm As New NombreContacto2 ' Form1 para abrir
         Me.IsMdiContainer = True
@@ -372,7 +372,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Archivos > Cobrador: as MenuCobrador_Click (MDIContabilidad.5.vb).
+    ' Archivos > Cobrador: as MenuCobrador_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub CobradorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CobradorToolStripMenuItem.Click
         Dim cobra As New Cobrador
 
@@ -389,7 +389,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Archivos > Geografía > País: as MenuPais_Click (MDIContabilidad.5.vb).
+    ' Archivos > Geografía > País: as MenuPais_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub PaísToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PaísToolStripMenuItem.Click
         Dim paises As New Pais
         Me.IsMdiContainer = True
@@ -405,7 +405,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Archivos > Geografía > Departamento: as MenuDepartamento_Click (MDIContabilidad.5.vb).
+    ' Archivos > Geografía > Departamento: as MenuDepartamento_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub DepartamentoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DepartamentoToolStripMenuItem.Click
         Dim Dept As New Departamento
 
@@ -424,7 +424,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Archivos > Geografía > Ciudad: as MenuCiudad_Click (MDIContabilidad.5.vb).
+    ' Archivos > Geografía > Ciudad: as MenuCiudad_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub CiudadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CiudadToolStripMenuItem.Click
         Dim Ciudad As New Ciudad
 
@@ -441,7 +441,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Archivos > Geografía > Zona: as MenuZona_Click (MDIContabilidad.5.vb).
+    ' Archivos > Geografía > Zona: as MenuZona_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub ZonaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZonaToolStripMenuItem.Click
         Dim Zona As New Zona
 
@@ -459,7 +459,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Asientos: as menuAsientos_Click (MDIContabilidad.4.vb).
+    ' Contabilidad > Asientos: as menuAsientos_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub AsientosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AsientosToolStripMenuItem.Click
         Dim Principal As New ConAsientos
         Me.IsMdiContainer = True
@@ -481,7 +481,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libros de Compras Multi Cuentas > Libro Compras: as MenuItem4_Click_1 (MDIContabilidad.10.vb).
+    ' Contabilidad > Libros Auxiliares > Libros de Compras Multi Cuentas > Libro Compras: as MenuItem4_Click_1 (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub LibroComprasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LibroComprasToolStripMenuItem.Click
         Dim ModuloForm As New frmLibroCompraMultiCuentas
         Me.IsMdiContainer = True
@@ -500,7 +500,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libros de Compras Multi Cuentas > Generación de Asientos: as MenuItem8_Click (MDIContabilidad.10.vb).
+    ' Contabilidad > Libros Auxiliares > Libros de Compras Multi Cuentas > Generación de Asientos: as MenuItem8_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub GeneraciónDeAsientosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneraciónDeAsientosToolStripMenuItem.Click
         Dim ModuloForm As New GeneracionLibroComprasMIvaMCuenta
         Me.IsMdiContainer = True
@@ -521,7 +521,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libros de Compras Multi Cuentas > Reversion de Asientos: as MenuItem11_Click (MDIContabilidad.10.vb).
+    ' Contabilidad > Libros Auxiliares > Libros de Compras Multi Cuentas > Reversion de Asientos: as MenuItem11_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub ReversionDeAsientosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReversionDeAsientosToolStripMenuItem.Click
         Dim ModuloForm As New ReversionLibroCompraMIvaMCuenta
         Me.IsMdiContainer = True
@@ -540,7 +540,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libros de Compras Multi Cuentas > Tipo de Gastos: as MenuItem10_Click (MDIContabilidad.10.vb).
+    ' Contabilidad > Libros Auxiliares > Libros de Compras Multi Cuentas > Tipo de Gastos: as MenuItem10_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub TipoDeGastosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipoDeGastosToolStripMenuItem.Click
         Dim ModuloForm As New TipoGasto
         Me.IsMdiContainer = True
@@ -559,7 +559,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi Cuentas > Libro Ventas: as MenuItem7_Click_1 (MDIContabilidad.10.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi Cuentas > Libro Ventas: as MenuItem7_Click_1 (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub LibroVentasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LibroVentasToolStripMenuItem.Click
         Dim ModuloForm As New LibroVentasMulticuentas
         Me.IsMdiContainer = True
@@ -578,7 +578,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi Cuentas > Generación de Asientos: as MenuItem12_Click (MDIContabilidad.10.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi Cuentas > Generación de Asientos: as MenuItem12_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub GeneraciónDeAsientosToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneraciónDeAsientosToolStripMenuItem1.Click
         Dim ModuloForm As New GeneracionLibroVentasMC
         Me.IsMdiContainer = True
@@ -597,7 +597,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi Cuentas > Reversión de Asientos: as MenuItem13_Click (MDIContabilidad.10.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi Cuentas > Reversión de Asientos: as MenuItem13_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub ReversiónDeAsientosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReversiónDeAsientosToolStripMenuItem.Click
         Dim ModuloForm As New ReversionLibroVentasMC
         Me.IsMdiContainer = True
@@ -616,7 +616,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Compras Multi IVA > Libro de Compras MIVA: as MenuLibroComprasMIVA_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Compras Multi IVA > Libro de Compras MIVA: as MenuLibroComprasMIVA_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub LibroDeComprasMIVAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LibroDeComprasMIVAToolStripMenuItem.Click
         Dim frm As New frmLibroCompraMIva
         Me.IsMdiContainer = True
@@ -634,7 +634,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Compras Multi IVA > Generación de Asientos MIVA: as MenuGeneAsieLibroComprasMIVA_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Compras Multi IVA > Generación de Asientos MIVA: as MenuGeneAsieLibroComprasMIVA_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub GeneraciónDeAsientosMIVAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneraciónDeAsientosMIVAToolStripMenuItem.Click
         Dim frm As New GeneracionLibroComprasMIVA
         Me.IsMdiContainer = True
@@ -652,7 +652,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Compras Multi IVA > Revesión de Asientos: as MenuReverLibroComprasMIVA_Click (MDIContabilidad.10.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Compras Multi IVA > Revesión de Asientos: as MenuReverLibroComprasMIVA_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub RevesiónDeAsientosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RevesiónDeAsientosToolStripMenuItem.Click
         Dim ModuloForm As New ReversionLibroCompraMIVA
         Me.IsMdiContainer = True
@@ -671,7 +671,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Compras Multi IVA > Tipo de Gastos MIVA: as MenuTipodeGastosMIVA_Click (MDIContabilidad.10.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Compras Multi IVA > Tipo de Gastos MIVA: as MenuTipodeGastosMIVA_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub TipoDeGastosMIVAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipoDeGastosMIVAToolStripMenuItem.Click
         Dim ModuloForm As New TipoGasto
         Me.IsMdiContainer = True
@@ -690,7 +690,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi IVA > Libro de Ventas Multi IVA: as MenuLibroMultiIVA_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi IVA > Libro de Ventas Multi IVA: as MenuLibroMultiIVA_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub LibroDeVentasMultiIVAToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LibroDeVentasMultiIVAToolStripMenuItem1.Click
         Dim LibroVentaMIVA As New LibroVentaMIVA
         Me.IsMdiContainer = True
@@ -708,7 +708,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi IVA > Generación de Asientos: as MenuGeneraVenMIVA_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi IVA > Generación de Asientos: as MenuGeneraVenMIVA_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub GeneraciónDeAsientosToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneraciónDeAsientosToolStripMenuItem2.Click
         Dim GeneracionLibroVentasMIVA As New GeneracionLibroVentasMIVA
         Me.IsMdiContainer = True
@@ -726,7 +726,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi IVA > Reversión de Asientos: as MenuRevierVenMIVA_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Ventas Multi IVA > Reversión de Asientos: as MenuRevierVenMIVA_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub ReversiónDeAsientosToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReversiónDeAsientosToolStripMenuItem1.Click
         Dim ReversionsLibroVentaMIVA As New ReversionLibroVentaMIVA
         Me.IsMdiContainer = True
@@ -744,7 +744,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Compras > Libro de Compras: as MenuFrmCompras_Click (MDIContabilidad.7.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Compras > Libro de Compras: as MenuFrmCompras_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub LibroDeComprasToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LibroDeComprasToolStripMenuItem1.Click
         Dim frmLC As New LibroCompra
         Me.IsMdiContainer = True
@@ -763,7 +763,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Compras > Generación de Asientos: as MenuGeneAsieLibroCompras_Click (MDIContabilidad.8.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Compras > Generación de Asientos: as MenuGeneAsieLibroCompras_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub GeneraciónDeAsientosToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneraciónDeAsientosToolStripMenuItem3.Click
         Dim frm As New GeneracionLibroCompras ' Form1 para abrir
         Me.IsMdiContainer = True
@@ -782,7 +782,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Compras > Reversión de Asientos: as MenuReverLibroCompras_Click (MDIContabilidad.8.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Compras > Reversión de Asientos: as MenuReverLibroCompras_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub ReversiónDeAsientosToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReversiónDeAsientosToolStripMenuItem2.Click
         Dim frm As New ReversionLibroCompra ' Form1 para abrir
         Me.IsMdiContainer = True
@@ -800,7 +800,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Compras > Tipo de Gastos: as MenuTipoGasto_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Compras > Tipo de Gastos: as MenuTipoGasto_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub TipoDeGastosToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipoDeGastosToolStripMenuItem1.Click
         Dim TipoGasto As New TipoGasto
         Me.IsMdiContainer = True
@@ -818,7 +818,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Ventas > Libro de Ventas: as MenuFrmVentas_Click (MDIContabilidad.7.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Ventas > Libro de Ventas: as MenuFrmVentas_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub LibroDeVentasToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LibroDeVentasToolStripMenuItem1.Click
         Dim frmLV As New LibroVenta()
         Me.IsMdiContainer = True
@@ -837,7 +837,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Ventas > Generación de Asientos: as MenuGeneLibroVentas_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Ventas > Generación de Asientos: as MenuGeneLibroVentas_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub GeneraciónDeAsientosToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneraciónDeAsientosToolStripMenuItem4.Click
         Dim GeneracionLibroVentas As New GeneracionLibroVentas
         Me.IsMdiContainer = True
@@ -855,7 +855,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Libros Auxiliares > Libro de Ventas > Reversión de Asientos: as MenuReversionVentas_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Libros Auxiliares > Libro de Ventas > Reversión de Asientos: as MenuReversionVentas_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub ReversiónDeAsientosToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReversiónDeAsientosToolStripMenuItem3.Click
         Dim ReversionLibroVenta As New ReversionLibroVenta
         Me.IsMdiContainer = True
@@ -873,7 +873,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Plan de Cuentas > Plan de Cuentas: as MenuPlanCuentas_Click (MDIContabilidad.4.vb).
+    ' Contabilidad > Plan de Cuentas > Plan de Cuentas: as MenuPlanCuentas_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub PlanDeCuentasToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlanDeCuentasToolStripMenuItem1.Click
         Dim Principal As New PlanCuentas
         Me.IsMdiContainer = True
@@ -895,7 +895,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Plan de Cuentas > Predefinidos > Modelos: as MenuModelos_Click (MDIContabilidad.4.vb).
+    ' Contabilidad > Plan de Cuentas > Predefinidos > Modelos: as MenuModelos_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub ModelosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModelosToolStripMenuItem.Click
         Dim Principal As New ConModelo
         Me.IsMdiContainer = True
@@ -917,7 +917,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Plan de Cuentas > Predefinidos > Planes: as MenuPlanes_Click (MDIContabilidad.4.vb).
+    ' Contabilidad > Plan de Cuentas > Predefinidos > Planes: as MenuPlanes_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub PlanesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlanesToolStripMenuItem.Click
         Dim Principal As New ConPlanDeCuentas
         Me.IsMdiContainer = True
@@ -939,7 +939,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Procesos > Copiar Plan de Cuentas: as MenuCopiarPlandeCuentas_Click (MDIContabilidad.4.vb).
+    ' Contabilidad > Procesos > Copiar Plan de Cuentas: as MenuCopiarPlandeCuentas_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub CopiarPlanDeCuentasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopiarPlanDeCuentasToolStripMenuItem.Click
         Dim Principal As New ConProcesos
         Me.IsMdiContainer = True
@@ -959,7 +959,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Procesos > Establecer Cuentas de Orden: as MenuEstablecerCuentas_Click (MDIContabilidad.4.vb).
+    ' Contabilidad > Procesos > Establecer Cuentas de Orden: as MenuEstablecerCuentas_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub EstablecerCuentasDeOrdenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EstablecerCuentasDeOrdenToolStripMenuItem.Click
         Dim Principal As New ConProcesos
         Me.IsMdiContainer = True
@@ -980,7 +980,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Procesos > Parametros de Contabilidad: as MenuParametros_Click (MDIContabilidad.5.vb).
+    ' Contabilidad > Procesos > Parametros de Contabilidad: as MenuParametros_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub ParametrosDeContabilidadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ParametrosDeContabilidadToolStripMenuItem.Click
         Dim Concon As New ConProcesos
         Me.IsMdiContainer = True
@@ -997,7 +997,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Procesos > Renumeración de Asientos: as MenuRenumeracionDeAsientos_Click (MDIContabilidad.8.vb).
+    ' Contabilidad > Procesos > Renumeración de Asientos: as MenuRenumeracionDeAsientos_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub RenumeraciónDeAsientosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RenumeraciónDeAsientosToolStripMenuItem.Click
         Dim frm As New Renumeracion
         Me.IsMdiContainer = True
@@ -1015,7 +1015,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Procesos > Cierre Anual > Cancelación: as MenuCancelacion_Click (MDIContabilidad.8.vb).
+    ' Contabilidad > Procesos > Cierre Anual > Cancelación: as MenuCancelacion_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub CancelaciónToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelaciónToolStripMenuItem.Click
         Dim frm As New GeneracionCierre
         Me.IsMdiContainer = True
@@ -1037,7 +1037,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Procesos > Cierre Anual > Cierre: as MenuCierre_Click (MDIContabilidad.8.vb).
+    ' Contabilidad > Procesos > Cierre Anual > Cierre: as MenuCierre_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub CierreToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CierreToolStripMenuItem.Click
         Dim frm As New GeneracionCierre
         Me.IsMdiContainer = True
@@ -1061,7 +1061,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Procesos > Cierre Anual > Reapertura: as MenuReapertura_Click (MDIContabilidad.8.vb).
+    ' Contabilidad > Procesos > Cierre Anual > Reapertura: as MenuReapertura_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub ReaperturaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReaperturaToolStripMenuItem.Click
         Dim frm As New GeneracionReapertura
         Me.IsMdiContainer = True
@@ -1080,7 +1080,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Revaluo > Activo Fijo: as MenuActivoFijo_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Revaluo > Activo Fijo: as MenuActivoFijo_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub ActivoFijoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActivoFijoToolStripMenuItem.Click
         Dim ActivoFijoFrm As New ActivoFijo
         Me.IsMdiContainer = True
@@ -1098,7 +1098,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Revaluo > Carga de Saldo Activo Fijo: as MenuCargaSActivoF_Click (MDIContabilidad.10.vb).
+    ' Contabilidad > Revaluo > Carga de Saldo Activo Fijo: as MenuCargaSActivoF_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub CargaDeSaldoActivoFijoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CargaDeSaldoActivoFijoToolStripMenuItem.Click
         Dim ModuloForm As New frmSaldoActivo
         Me.IsMdiContainer = True
@@ -1117,7 +1117,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Revaluo > Periodos de Vida Util: as MenuVidaUtil_Click (MDIContabilidad.8.vb).
+    ' Contabilidad > Revaluo > Periodos de Vida Util: as MenuVidaUtil_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub PeriodosDeVidaUtilToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PeriodosDeVidaUtilToolStripMenuItem.Click
         Dim frm As New VidaUtil
         Me.IsMdiContainer = True
@@ -1135,7 +1135,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Revaluo > Coeficientes de Revaluo: as MenuCoeficiente_Click (MDIContabilidad.8.vb).
+    ' Contabilidad > Revaluo > Coeficientes de Revaluo: as MenuCoeficiente_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub CoeficientesDeRevaluoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CoeficientesDeRevaluoToolStripMenuItem.Click
         Dim frm As New Coeficiente
         Me.IsMdiContainer = True
@@ -1153,7 +1153,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Revaluo > Procesos de Revaluo > Generación: as MenuPRGeneracion_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Revaluo > Procesos de Revaluo > Generación: as MenuPRGeneracion_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub GeneraciónToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeneraciónToolStripMenuItem.Click
         Dim frm As New RangoProcRevaluo
         Me.IsMdiContainer = True
@@ -1172,7 +1172,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Revaluo > Procesos de Revaluo > Anulación: as MenuPRAnulacion_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Revaluo > Procesos de Revaluo > Anulación: as MenuPRAnulacion_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub AnulaciónToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnulaciónToolStripMenuItem.Click
         Dim frm As New RangoProcRevaluo
         Me.IsMdiContainer = True
@@ -1191,7 +1191,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Revaluo > Generación de Asientos > Asiento de Revaluo: as MenuPRGARevaluo_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Revaluo > Generación de Asientos > Asiento de Revaluo: as MenuPRGARevaluo_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub AsientoDeRevaluoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AsientoDeRevaluoToolStripMenuItem.Click
         Dim frm As New GeneracionRevaluo
         Me.IsMdiContainer = True
@@ -1210,7 +1210,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Revaluo > Generación de Asientos > Asiento de Depreciación: as MenuPRGAADepre_Click (MDIContabilidad.9.vb).
+    ' Contabilidad > Revaluo > Generación de Asientos > Asiento de Depreciación: as MenuPRGAADepre_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
     Private Sub AsientoDeDepreciaciónToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AsientoDeDepreciaciónToolStripMenuItem.Click
         Dim frm As New GeneracionRevaluo
         Me.IsMdiContainer = True
@@ -1229,7 +1229,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Presupuesto: as MenuPresupuesto_Click (MDIContabilidad.8.vb).
+    ' Contabilidad > Presupuesto: as MenuPresupuesto_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub PresupuestoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PresupuestoToolStripMenuItem.Click
         Dim frm As New Presupuesto ' Form1 para abrir
         Me.IsMdiContainer = True
@@ -1248,7 +1248,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Moneda: as menuMoneda_Click (MDIContabilidad.4.vb).
+    ' Contabilidad > Moneda: as menuMoneda_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub MonedaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MonedaToolStripMenuItem.Click
         Dim Principal As New Moneda
         Me.IsMdiContainer = True
@@ -1270,7 +1270,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Centro de Costos: as MenuCentroDeCostos_Click (MDIContabilidad.5.vb).
+    ' Contabilidad > Centro de Costos: as MenuCentroDeCostos_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub CentroDeCostosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CentroDeCostosToolStripMenuItem.Click
         Dim CenCos As New ConCentroCostos
         Me.IsMdiContainer = True
@@ -1286,7 +1286,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > IVA: as MenuIVA_Click (MDIContabilidad.7.vb).
+    ' Contabilidad > IVA: as MenuIVA_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub IVAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IVAToolStripMenuItem.Click
         Dim CIva As New Iva()
         Me.IsMdiContainer = True
@@ -1305,7 +1305,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Tipo de Comprobante: as MenuComprobante_Click (MDIContabilidad.7.vb).
+    ' Contabilidad > Tipo de Comprobante: as MenuComprobante_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub TipoDeComprobanteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipoDeComprobanteToolStripMenuItem.Click
         Dim comprobantes As New Comprobante()
         Me.IsMdiContainer = True
@@ -1324,7 +1324,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Contabilidad > Formularios > Formulario 800: as Menufrm800_Click (MDIContabilidad.10.vb).
+    ' Contabilidad > Formularios > Formulario 800: as Menufrm800_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub Formulario800ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Formulario800ToolStripMenuItem.Click
         Dim ModuloForm As New Form800
         Me.IsMdiContainer = True
@@ -1343,7 +1343,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Libros Auxiliares > Libro Ventas Control de Carga: as MenuItem15_Click (MDIContabilidad.10.vb).
+    ' Informes > Libros Auxiliares > Libro Ventas Control de Carga: as MenuItem15_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub LibroVentasControlDeCargaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LibroVentasControlDeCargaToolStripMenuItem.Click
         Dim ModuloForm As New RangoLibroVentas
         Me.IsMdiContainer = True
@@ -1363,7 +1363,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Resolución 173 > Informes: as MenuFlujoEfectivo_Click (MDIContabilidad.6.vb).
+    ' Informes > Resolución 173 > Informes: as MenuFlujoEfectivo_Click (MDIContabilidad.MenuInformesLibros.vb).
     Private Sub InformesToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InformesToolStripMenuItem1.Click
         Dim vista As New RangoFlujo
         Me.IsMdiContainer = True
@@ -1379,7 +1379,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Informes Auxiliares: as MenuInformesAuxiliares_Click (MDIContabilidad.7.vb).
+    ' Informes > Informes Auxiliares: as MenuInformesAuxiliares_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub InformesAuxiliaresToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InformesAuxiliaresToolStripMenuItem.Click
         Dim DetallesxCta As New InformesAuxiliares()
         Me.IsMdiContainer = True
@@ -1396,7 +1396,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Revaluo > Activo Fijo: as MenuInfActivoFijo_Click (MDIContabilidad.7.vb).
+    ' Informes > Revaluo > Activo Fijo: as MenuInfActivoFijo_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub ActivoFijoToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActivoFijoToolStripMenuItem1.Click
         Dim ActivosFijos As New RangoActivoFijo()
         Me.IsMdiContainer = True
@@ -1413,7 +1413,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Revaluo > Hoja de Trabajo: as MenuinfHojaTRabajo_Click (MDIContabilidad.7.vb).
+    ' Informes > Revaluo > Hoja de Trabajo: as MenuinfHojaTRabajo_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub HojaDeTrabajoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HojaDeTrabajoToolStripMenuItem.Click
         Dim HojaTrabajo As New RangoRevaluo()
         Me.IsMdiContainer = True
@@ -1431,7 +1431,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Revaluo > Revaluo Impositivo: as MenuinfRevaluoImpositivo_Click (MDIContabilidad.7.vb).
+    ' Informes > Revaluo > Revaluo Impositivo: as MenuinfRevaluoImpositivo_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub RevaluoImpositivoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RevaluoImpositivoToolStripMenuItem.Click
         Dim RevaluoImp As New RangoRevaluo()
         Me.IsMdiContainer = True
@@ -1449,7 +1449,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Presupuesto > Detalle/Resumen: as MenuInfPresuDetalleResumen_Click (MDIContabilidad.7.vb).
+    ' Informes > Presupuesto > Detalle/Resumen: as MenuInfPresuDetalleResumen_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub DetalleResumenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DetalleResumenToolStripMenuItem.Click
         Dim Presupuesto As New RangoPresupuesto()
         Me.IsMdiContainer = True
@@ -1467,7 +1467,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Presupuesto > Ejecución Presupuestaria: as MenuInfEjecucion_Click (MDIContabilidad.7.vb).
+    ' Informes > Presupuesto > Ejecución Presupuestaria: as MenuInfEjecucion_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub EjecuciónPresupuestariaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EjecuciónPresupuestariaToolStripMenuItem.Click
         Dim Ejecucion As New RangoPresupuesto()
         Me.IsMdiContainer = True
@@ -1485,7 +1485,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Listados > Cotizaciones: as MenuItem14_Click (MDIContabilidad.10.vb).
+    ' Informes > Listados > Cotizaciones: as MenuItem14_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub CotizacionesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CotizacionesToolStripMenuItem.Click
         Dim ModuloForm As New RangoMoneda
         Me.IsMdiContainer = True
@@ -1505,7 +1505,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Listados > Proveedores: as MenuInfProveedores_Click (MDIContabilidad.7.vb).
+    ' Informes > Listados > Proveedores: as MenuInfProveedores_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub ProveedoresToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProveedoresToolStripMenuItem.Click
         Dim Proveedores As New RangoProveedores()
         Me.IsMdiContainer = True
@@ -1523,7 +1523,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Listados > Clientes: as MenuInfClientes_Click (MDIContabilidad.7.vb).
+    ' Informes > Listados > Clientes: as MenuInfClientes_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub ClientesToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClientesToolStripMenuItem2.Click
         Dim Clientes As New RangoClientes()
         Me.IsMdiContainer = True
@@ -1541,7 +1541,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Listados > Geografía > Departamento: as MenuinfDepartamento_Click (MDIContabilidad.7.vb).
+    ' Informes > Listados > Geografía > Departamento: as MenuinfDepartamento_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub DepartamentoToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DepartamentoToolStripMenuItem1.Click
         Dim Departamento As New RangoGeografia()
         Me.IsMdiContainer = True
@@ -1559,7 +1559,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Listados > Geografía > Ciudad: as MenuinfCiudad_Click (MDIContabilidad.7.vb).
+    ' Informes > Listados > Geografía > Ciudad: as MenuinfCiudad_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub CiudadToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CiudadToolStripMenuItem1.Click
         Dim Ciudad As New RangoGeografia()
         Me.IsMdiContainer = True
@@ -1577,7 +1577,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Listados > Geografía > Zona: as MenuinfZona_Click (MDIContabilidad.7.vb).
+    ' Informes > Listados > Geografía > Zona: as MenuinfZona_Click (MDIContabilidad.MenuInformesListados.vb).
     Private Sub ZonaToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZonaToolStripMenuItem1.Click
         Dim Zona As New RangoGeografia()
         Me.IsMdiContainer = True
@@ -1595,13 +1595,13 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Informes > Magic IVA: as MenuItem1_Click (MDIContabilidad.10.vb).
+    ' Informes > Magic IVA: as MenuItem1_Click (MDIContabilidad.MenuMultiCuentas.vb).
     Private Sub MagicIVAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MagicIVAToolStripMenuItem.Click
         Dim ModuloForm As New frmMagicIVATest
         ModuloForm.Show()
     End Sub
 
-    ' Adecuación > Tipos de Informes: as MenuR173Tipo_Click (MDIContabilidad.8.vb).
+    ' Adecuación > Tipos de Informes: as MenuR173Tipo_Click (MDIContabilidad.MenuProcesosYCierreAnual.vb).
     Private Sub TiposDeInformesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TiposDeInformesToolStripMenuItem.Click
         Dim frm As New ABMAdecuacion
         Me.IsMdiContainer = True
@@ -1619,7 +1619,7 @@ Partial Public Class MDIContabilidad2
         End If
     End Sub
 
-    ' Adecuación > Modelo de Informe: as MenuR173Modelo_Click (MDIContabilidad.6.vb).
+    ' Adecuación > Modelo de Informe: as MenuR173Modelo_Click (MDIContabilidad.MenuInformesLibros.vb).
     Private Sub ModeloDeInformeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModeloDeInformeToolStripMenuItem.Click
         Dim vista As New ABMDetAdecuacion
         Me.IsMdiContainer = True

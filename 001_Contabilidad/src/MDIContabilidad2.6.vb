@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The listings of the Informes menu that take no range, as in the old window
-''' (MDIContabilidad.12.vb): same module and listing.
+''' (MDIContabilidad.Listados.vb): same module and listing.
 ''' </summary>
 Partial Public Class MDIContabilidad2
 
