@@ -21,7 +21,7 @@ Public Class ControlesTests
     End Sub
 
     ' The report code puts STR(x,15,3) text into the box, calls TextoSQL and reads the amount
-    ' back with CDbl(Text) (Informes.19 / TalnoTec Informes.12).
+    ' back with CDbl(Text) (Informes.LibroVenta / TalnoTec Informes.12).
     <Fact>
     Public Sub TxtMoneda_TextoSQL_convierte_STR_de_SQL_en_importe_legible()
         Using aux As New TxtMoneda.TxtMoneda
