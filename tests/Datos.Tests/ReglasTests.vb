@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-''' <summary>Issue 6 item 5: rules of the data classes of SentDatos that the jobs rest on.</summary>
+''' <summary>Rules of the data classes of SentDatos that the jobs rest on.</summary>
 Public Class ZonaTests
     Inherits PruebaBD
 
@@ -73,7 +73,7 @@ Public Class PermisosTests
     End Sub
 End Class
 
-''' <summary>Issue 3: the members of Funcion that read the database.</summary>
+''' <summary>The members of Funcion that read the database.</summary>
 Public Class FuncionBDTests
     Inherits PruebaBD
 

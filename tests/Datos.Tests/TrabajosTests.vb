@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>Issue 4 item 6: the batches with the hardest SQL, run by the program's own classes.</summary>
+''' <summary>The batches with the hardest SQL, run by the program's own classes.</summary>
 Public Class GenerarVentasTests
     Inherits PruebaBD
 

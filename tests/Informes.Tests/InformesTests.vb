@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Issue 10: the accounting reports run from their Rango forms on entries of a company made here:
+''' The accounting reports run from their Rango forms on entries of a company made here:
 ''' cash 1010101, suppliers 2010101 and sales 4010101; entry 1 (02/01) cash 1000 / sales 1000,
 ''' entry 2 (15/01) cash 400 / suppliers 400, entry 3 (10/02) suppliers 250 / cash 250.
 ''' </summary>
@@ -177,7 +177,7 @@ Public Class InformesContablesTests
 End Class
 
 ''' <summary>
-''' Issue 17: the inventory book from the rows of CONINVENTARIO, and the fixed-asset revaluation
+''' The inventory book from the rows of CONINVENTARIO, and the fixed-asset revaluation
 ''' worksheet of a fiscal year with the date check of its form.
 ''' </summary>
 Public Class LibroInventarioYRevaluoTests

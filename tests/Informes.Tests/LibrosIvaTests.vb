@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Issue 10: the sales and purchase books with their VAT columns, from RangoLibroVentasIva and
+''' The sales and purchase books with their VAT columns, from RangoLibroVentasIva and
 ''' RangoLibroComprasIva, in the company's main currency. Each book gets, in March 2024, one voucher
 ''' with 10% VAT (110000 with tax), 5% VAT (21000 with tax) and 5000 exempt, one annulled (sales
 ''' only), and one voucher in April outside the range.
@@ -74,7 +74,7 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
-    ''' Issue 23: a sale of the Libro de Ventas keeps its one rate (CODIVA) and its VAT line; the
+    ''' A sale of the Libro de Ventas keeps its one rate (CODIVA) and its VAT line; the
     ''' Libro Ventas MultiIVA reads it by that line: 20000 taxed at 5% (1000 VAT) and 5000 exempt.
     ''' </summary>
     <Fact>
@@ -94,7 +94,7 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
-    ''' Issue 30: the Sub Diario de Ventas y Cobranzas credits the sales account with the taxed and
+    ''' The Sub Diario de Ventas y Cobranzas credits the sales account with the taxed and
     ''' the exempt amount of a multi-account sale: 35000 debited, 30000 taxed + 2000 exempt + 3000 VAT.
     ''' </summary>
     <Fact>
@@ -137,7 +137,7 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
-    ''' Issue 17: the purchase book by expense type divides every amount by the factor, which the
+    ''' The purchase book by expense type divides every amount by the factor, which the
     ''' form loads as the day's rate of the currency: two rent vouchers and one stationery voucher.
     ''' </summary>
     <Fact>

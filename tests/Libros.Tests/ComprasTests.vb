@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-''' <summary>Issue 9: the multi-account purchase book, its journal entries and their reversal, through the forms.</summary>
+''' <summary>The multi-account purchase book, its journal entries and their reversal, through the forms.</summary>
 Public Class ComprasTests
     Inherits PruebaFormulario
 

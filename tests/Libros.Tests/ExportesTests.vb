@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports Xunit
 
-''' <summary>Issue 9: the Hechauka 211 and C.O.A export files of a period's purchases, and the revaluation process and its annulment, through the forms; issue 17: the Hechauka 221 export, the opening balances of the fixed assets and the depreciation entry.</summary>
+''' <summary>The Hechauka 211 and C.O.A export files of a period's purchases, and the revaluation process and its annulment, through the forms; the Hechauka 221 export, the opening balances of the fixed assets and the depreciation entry.</summary>
 Public Class ExportesTests
     Inherits PruebaFormulario
 
@@ -194,7 +194,7 @@ Public Class ExportesTests
                      lineas.Skip(1).OrderBy(Function(l) l))
     End Sub
 
-    ''' <summary>Issue 30: the 221 of the company of a new install, whose VENTASCONFIG comes with the schema, counts in its header the lines it loads.</summary>
+    ''' <summary>The 221 of the company of a new install, whose VENTASCONFIG comes with the schema, counts in its header the lines it loads.</summary>
     <Fact>
     Public Sub ElHechauka221DeLaEmpresaInicialCuentaSusLineas()
         e = New Empresa With {.Codigo = 1, .Sucursal = 1}
@@ -211,7 +211,7 @@ Public Class ExportesTests
         Assert.Equal("Se han cargado " & lineas & " registros para exportar", Aviso(f))
     End Sub
 
-    ''' <summary>Issue 24: Resolución 90 › Ventas for 01/03/2024–31/03/2024, a month below 10, whose file name the form cuts from the Hasta box as the program writes it back.</summary>
+    ''' <summary>Resolución 90 › Ventas for 01/03/2024–31/03/2024, a month below 10, whose file name the form cuts from the Hasta box as the program writes it back.</summary>
     <Fact>
     Public Sub LaResolucion90ExportaLasVentasDeMarzo()
         Compra()

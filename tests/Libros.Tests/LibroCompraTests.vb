@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Issue 16: the form LibroCompra as Libro de Compras › Libro de Compras (module LibroCompraEstado)
+''' The form LibroCompra as Libro de Compras › Libro de Compras (module LibroCompraEstado)
 ''' and as Libro de Compras Multi IVA › Libro de Compras MIVA (module LibroCompraMIVA, frmLibroCompraMIva) opens it, and
 ''' each book's generation and reversal of what it saved.
 ''' </summary>
@@ -134,9 +134,9 @@ Public Class LibroCompraTests
     End Function
 
     ''' <summary>
-    ''' Issue 22: Libro de Compras (IVA) and Libro Compras MultiIVA show a purchase of 150000 + 15000 at 10% and a Multi IVA
+    ''' Libro de Compras (IVA) and Libro Compras MultiIVA show a purchase of 150000 + 15000 at 10% and a Multi IVA
     ''' purchase of 100000 + 10000 at 10% and 50000 + 2500 at 5% as entered; a purchase of US$ 100 + 10 at 10% (rate 7000) shows
-    ''' in guaraníes converted and in Libro Compras MultiIVA in US$ as entered. Issue 30: Libro Mayor Compendio totals each
+    ''' in guaraníes converted and in Libro Compras MultiIVA in US$ as entered. Libro Mayor Compendio totals each
     ''' purchase with its VAT once.
     ''' </summary>
     <Fact>
@@ -180,7 +180,7 @@ Public Class LibroCompraTests
     End Sub
 
     ''' <summary>
-    ''' Issue 30: Sub Diario Libro de Compras shows the VAT line of a purchase of the Libro de Compras on the account that
+    ''' Sub Diario Libro de Compras shows the VAT line of a purchase of the Libro de Compras on the account that
     ''' the generation debits the VAT to (CUENTAIVADEBE): 100000 + 10000 at 10%, by voucher date.
     ''' </summary>
     <Fact>
@@ -202,7 +202,7 @@ Public Class LibroCompraTests
         Assert.Equal({mercaderias & " 100000 0", ivaCompras & " 10000 0", proveedores & " 0 110000"}, lineas)
     End Sub
 
-    ''' <summary>Issue 22: Escape in a box closes LibroCompra, which closes itself on the key first, and the program goes on.</summary>
+    ''' <summary>Escape in a box closes LibroCompra, which closes itself on the key first, and the program goes on.</summary>
     <Fact>
     Public Sub EscapeCierraElLibroDeCompras()
         Global_("ModuloCodigo", "LibroCompraEstado")

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Issues 9 and 16: the multi-account sales book and the Multi IVA book that opens the same form,
+''' The multi-account sales book and the Multi IVA book that opens the same form,
 ''' with their generations by date and their reversals, through the forms.
 ''' </summary>
 Public Class VentasMCTests
@@ -237,7 +237,7 @@ Public Class VentasMCTests
         Return f
     End Function
 
-    ''' <summary>Issue 30: a single VAT line typed and accepted without leaving its row is kept.</summary>
+    ''' <summary>A single VAT line typed and accepted without leaving its row is kept.</summary>
     <Fact>
     Public Sub UnaVentaMultiIvaConUnaSolaLineaDeIvaLaGuarda()
         Dim f As Form = CargarVentaMultiIva(unaLinea:=True)

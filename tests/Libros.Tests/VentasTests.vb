@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-''' <summary>Issues 9 and 16: the single-VAT sales book, its journal entries and their reversal, and the check of unbalanced sales entries, through the forms.</summary>
+''' <summary>The single-VAT sales book, its journal entries and their reversal, and the check of unbalanced sales entries, through the forms.</summary>
 Public Class VentasTests
     Inherits PruebaFormulario
 
@@ -50,7 +50,7 @@ Public Class VentasTests
         Assert.Equal({"" & codIva, "110000", "10000"}, LineaDeIva(f))
     End Sub
 
-    ''' <summary>Issue 30: a sale of US$ 110.000 at 7.300 saved in LibroVenta is in the Libro de Ventas Hechauka in guaraníes with its total.</summary>
+    ''' <summary>A sale of US$ 110.000 at 7.300 saved in LibroVenta is in the Libro de Ventas Hechauka in guaraníes with its total.</summary>
     <Fact>
     Public Sub ElLibroDeVentasHechaukaMuestraLaVentaEnDolares()
         Ejecutar("UPDATE CONFIGURACION SET MONEDA1 = '1', MONEDA2 = '1' WHERE CODEMPRESA = @p0", e.Codigo)

@@ -3,8 +3,8 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' The two report buttons of ABMDetAdecuacion (Adecuación › Modelo de Informe): issue 11 item 3 on a
-''' model "BALANCE" with one line ACTIVO that takes account 101, issue 14 item 4 on a model of two
+''' The two report buttons of ABMDetAdecuacion (Adecuación › Modelo de Informe): one on a
+''' model "BALANCE" with one line ACTIVO that takes account 101, the other on a model of two
 ''' columns.
 ''' </summary>
 Public Class AdecuacionTests
@@ -27,7 +27,7 @@ Public Class AdecuacionTests
     End Sub
 
     ''' <summary>
-    ''' Issue 14 item 4: a model of two columns saved as the form saves it (Grabar with the type's
+    ''' A model of two columns saved as the form saves it (Grabar with the type's
     ''' column count), its line ACTIVO taking account 101 in column 1 and 102 in column 2: the
     ''' printed model (Imprimir) lists both, each under its column.
     ''' </summary>

@@ -1,7 +1,7 @@
 Imports Xunit
 
 ''' <summary>
-''' Issue 11 item 4: the year-end processes run on entries saved as ConAsientos saves them
+''' The year-end processes run on entries saved as ConAsientos saves them
 ''' (NuevoAsiento + GrabarAsiento), called as the forms Renumeracion, GeneracionCierre,
 ''' GeneracionReapertura and EliminarCierre call them. Account groups: 1 Activo, 2 Pasivo,
 ''' 3 Patrimonio, 4 Ingresos, 5 Egresos, 6 Resultados.

@@ -87,7 +87,7 @@ Public Class ConProcesosTests
     End Function
 
     ''' <summary>
-    ''' Issue 21: order accounts set by account and by level-1 account, run after run in one window,
+    ''' Order accounts set by account and by level-1 account, run after run in one window,
     ''' on the company's chart and on a model (whose marks a copy carries into the company), stepped
     ''' back with Atras and cleared with Reestablecer.
     ''' </summary>
