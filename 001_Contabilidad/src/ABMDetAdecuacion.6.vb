@@ -71,11 +71,11 @@ Partial Public Class ABMDetAdecuacion
             agregarNuevoDetalle2()
             TxtConta1.Focus()
 
-            ' FuckIt2 holds the last row clicked in dgAdecuacion2. A value of 0 (set by CmdNuevo1)
+            ' FilaElegida2 holds the last row clicked in dgAdecuacion2. A value of 0 (set by CmdNuevo1)
             ' skips moving the grid back to it.
-            If Not FuckIt2 = 0 Then
+            If Not FilaElegida2 = 0 Then
 
-                IrRow(dgAdecuacion2, FuckIt2, 2)
+                IrRow(dgAdecuacion2, FilaElegida2, 2)
 
             End If
         End If
@@ -93,7 +93,7 @@ Partial Public Class ABMDetAdecuacion
             LineaDet2 = dgAdecuacion2.Item(myGridHitTestInfo.Row, 0)
 
             dgAdecuacion2.Select(myGridHitTestInfo.Row)
-            FuckIt2 = myGridHitTestInfo.Row
+            FilaElegida2 = myGridHitTestInfo.Row
             Call CargarLinea2()
         Catch
         Finally
@@ -179,7 +179,7 @@ Partial Public Class ABMDetAdecuacion
     End Sub
 
     Private Sub CmdNuevo1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdNuevo1.Click
-        FuckIt2 = 0
+        FilaElegida2 = 0
         txtFocus2.Text = "agregarNuevoDetalle2()"
         txtFocus2.Focus()
         EstadoDetalle2 = 1
@@ -419,7 +419,7 @@ Partial Public Class ABMDetAdecuacion
             Else
                 'existe el soporte fisico de la linea
                 Dim LineaDetalle As Long
-                Dim LineaDetalleDows As Long
+                Dim LineaDetalleSiguiente As Long
                 Dim Codigo As String
                 Dim Columna As String
                 Dim Cuenta As String
@@ -430,21 +430,21 @@ Partial Public Class ABMDetAdecuacion
                 ' This is the same swap as moving up, done with the next view row. The two lines
                 ' need not be next to each other in detalle, only in this filtered view.
                 LineaDetalle = detAdecuacion2.Rows(LineaCod2).Item("Lin")
-                LineaDetalleDows = detAdecuacion2.Rows(LineaCod2 + 1).Item("Lin")
+                LineaDetalleSiguiente = detAdecuacion2.Rows(LineaCod2 + 1).Item("Lin")
 
-                Codigo = detalle.Rows(LineaDetalleDows - 1).Item("Codigo")
-                Columna = detalle.Rows(LineaDetalleDows - 1).Item("Columna")
-                Cuenta = detalle.Rows(LineaDetalleDows - 1).Item("Cuenta")
-                Descripcion = detalle.Rows(LineaDetalleDows - 1).Item("Descripcion")
-                Saldo = detalle.Rows(LineaDetalleDows - 1).Item("Saldo")
-                Simbolo = detalle.Rows(LineaDetalleDows - 1).Item("Simbolo")
+                Codigo = detalle.Rows(LineaDetalleSiguiente - 1).Item("Codigo")
+                Columna = detalle.Rows(LineaDetalleSiguiente - 1).Item("Columna")
+                Cuenta = detalle.Rows(LineaDetalleSiguiente - 1).Item("Cuenta")
+                Descripcion = detalle.Rows(LineaDetalleSiguiente - 1).Item("Descripcion")
+                Saldo = detalle.Rows(LineaDetalleSiguiente - 1).Item("Saldo")
+                Simbolo = detalle.Rows(LineaDetalleSiguiente - 1).Item("Simbolo")
 
-                detalle.Rows(LineaDetalleDows - 1).Item("Codigo") = detalle.Rows(LineaDetalle - 1).Item("Codigo")
-                detalle.Rows(LineaDetalleDows - 1).Item("Columna") = detalle.Rows(LineaDetalle - 1).Item("Columna")
-                detalle.Rows(LineaDetalleDows - 1).Item("Cuenta") = detalle.Rows(LineaDetalle - 1).Item("Cuenta")
-                detalle.Rows(LineaDetalleDows - 1).Item("Descripcion") = detalle.Rows(LineaDetalle - 1).Item("Descripcion")
-                detalle.Rows(LineaDetalleDows - 1).Item("Saldo") = detalle.Rows(LineaDetalle - 1).Item("Saldo")
-                detalle.Rows(LineaDetalleDows - 1).Item("Simbolo") = detalle.Rows(LineaDetalle - 1).Item("Simbolo")
+                detalle.Rows(LineaDetalleSiguiente - 1).Item("Codigo") = detalle.Rows(LineaDetalle - 1).Item("Codigo")
+                detalle.Rows(LineaDetalleSiguiente - 1).Item("Columna") = detalle.Rows(LineaDetalle - 1).Item("Columna")
+                detalle.Rows(LineaDetalleSiguiente - 1).Item("Cuenta") = detalle.Rows(LineaDetalle - 1).Item("Cuenta")
+                detalle.Rows(LineaDetalleSiguiente - 1).Item("Descripcion") = detalle.Rows(LineaDetalle - 1).Item("Descripcion")
+                detalle.Rows(LineaDetalleSiguiente - 1).Item("Saldo") = detalle.Rows(LineaDetalle - 1).Item("Saldo")
+                detalle.Rows(LineaDetalleSiguiente - 1).Item("Simbolo") = detalle.Rows(LineaDetalle - 1).Item("Simbolo")
 
                 detalle.Rows(LineaDetalle - 1).Item("Codigo") = Codigo
                 detalle.Rows(LineaDetalle - 1).Item("Columna") = Columna

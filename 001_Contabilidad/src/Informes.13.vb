@@ -36,7 +36,7 @@ Partial Public Class Informes
 
         Dim darEmpresa As SqlDataReader
         Dim Recta As Decimal
-        Dim Bohemia As Decimal
+        Dim HaberEgreso As Decimal
         Dim TransporteSumasDebe As Decimal
         Dim TransporteSumasHaber As Decimal
         Dim TransporteSumasDebeSuperiorIF As Decimal
@@ -376,7 +376,7 @@ Partial Public Class Informes
 
                             If ImporteHEgreso <> 0 Then
                                 drC.Item("Numero10") = CalculoMoneda(Moneda_del_informe, Cotizacion1, Cotizacion2, ImporteHEgreso, CodMoneda, Redondear, Moneda_Principal, Moneda_Secundaria)
-                                Bohemia = ImporteHEgreso
+                                HaberEgreso = ImporteHEgreso
                             End If
 
 

@@ -241,10 +241,10 @@ Partial Public Class Informes
                 ' Both arrays are recreated for each column, so a "#LINEA" reference only sees
                 ' earlier lines of the same column, and later lines still read 0. The Temp array
                 ' holds the first period and the other holds the comparison period.
-                Dim AlphabetColumnaSaldoTemp(15000) As Decimal
+                Dim ColumnaSaldoTemp(15000) As Decimal
                 Dim ContadorDeColumnasTemp As Long = 1
 
-                Dim AlphabetColumnaSaldo(15000) As Decimal
+                Dim ColumnaSaldo(15000) As Decimal
                 Dim ContadorDeColumnas As Long = 1
 
                 ' Column 11 builds the Detalle table, and later columns reset X to 0 to walk its
@@ -353,20 +353,20 @@ Partial Public Class Informes
                                     Cadena = SoloNumeros(Cadena)
                                     Select Case Signo
                                         Case "*"
-                                            numero1 = (AlphabetColumnaSaldoTemp(CadenaFinal)) * Cadena
-                                            numero2 = (AlphabetColumnaSaldo(CadenaFinal)) * Cadena
+                                            numero1 = (ColumnaSaldoTemp(CadenaFinal)) * Cadena
+                                            numero2 = (ColumnaSaldo(CadenaFinal)) * Cadena
                                         Case "%"
-                                            numero1 = (AlphabetColumnaSaldoTemp(CadenaFinal)) * Cadena / 100
-                                            numero2 = (AlphabetColumnaSaldo(CadenaFinal)) * Cadena / 100
+                                            numero1 = (ColumnaSaldoTemp(CadenaFinal)) * Cadena / 100
+                                            numero2 = (ColumnaSaldo(CadenaFinal)) * Cadena / 100
                                         Case "/"
-                                            numero1 = (AlphabetColumnaSaldoTemp(CadenaFinal)) / Cadena
-                                            numero2 = (AlphabetColumnaSaldo(CadenaFinal)) / Cadena
+                                            numero1 = (ColumnaSaldoTemp(CadenaFinal)) / Cadena
+                                            numero2 = (ColumnaSaldo(CadenaFinal)) / Cadena
                                         Case "+"
-                                            numero1 = (AlphabetColumnaSaldoTemp(CadenaFinal)) + Cadena
-                                            numero2 = (AlphabetColumnaSaldo(CadenaFinal)) + Cadena
+                                            numero1 = (ColumnaSaldoTemp(CadenaFinal)) + Cadena
+                                            numero2 = (ColumnaSaldo(CadenaFinal)) + Cadena
                                         Case "-"
-                                            numero1 = (AlphabetColumnaSaldoTemp(CadenaFinal)) - Cadena
-                                            numero2 = (AlphabetColumnaSaldo(CadenaFinal)) - Cadena
+                                            numero1 = (ColumnaSaldoTemp(CadenaFinal)) - Cadena
+                                            numero2 = (ColumnaSaldo(CadenaFinal)) - Cadena
                                     End Select
                                 End If
                             End If
@@ -502,8 +502,8 @@ Partial Public Class Informes
                         ' and "]" lines that print no row. So "#LINEA3" means the third configured
                         ' line of this column. Bracket lines store whatever SumaGeneral1 and
                         ' SumaGeneral still hold from the line before.
-                        AlphabetColumnaSaldoTemp(ContadorDeColumnasTemp) = SumaGeneral1
-                        AlphabetColumnaSaldo(ContadorDeColumnas) = SumaGeneral
+                        ColumnaSaldoTemp(ContadorDeColumnasTemp) = SumaGeneral1
+                        ColumnaSaldo(ContadorDeColumnas) = SumaGeneral
                         ContadorDeColumnasTemp = ContadorDeColumnasTemp + 1
                         ContadorDeColumnas = ContadorDeColumnas + 1
                         ' Bracket lines only open or close groups and add no row to Detalle.

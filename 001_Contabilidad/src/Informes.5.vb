@@ -100,7 +100,7 @@ Partial Public Class Informes
                 Dim m As Integer
                 Dim Cuenta As Long
                 Dim total1 As Decimal
-                Dim reyearning As Decimal
+                Dim SaldoMes As Decimal
                 Dim EjecutadoAcum As Decimal
                 Dim PorcentajeMes As Decimal
                 Dim SumMes1, SumMes2, SumMes3, SumMes4, SumMes5, SumMes6, SumMes7, SumMes8, SumMes9, SumMes10, SumMes11, SumMes12 As Decimal
@@ -212,16 +212,16 @@ Partial Public Class Informes
                         ' credits, and for income it is credits minus debits. A positive value
                         ' therefore always means the budget is being consumed.
                         If tipo = "GASTOS" Then
-                            reyearning = DebeMes - HaberMes
+                            SaldoMes = DebeMes - HaberMes
                             EjecutadoAcum = TotalDebe - TotalHaber
                         Else
-                            reyearning = HaberMes - DebeMes
+                            SaldoMes = HaberMes - DebeMes
                             EjecutadoAcum = TotalHaber - TotalDebe
                         End If
 
                         'mes actual 
                         reg("Numero1") = total1
-                        reg("Numero2") = reyearning
+                        reg("Numero2") = SaldoMes
 
 
                         ' Numero3 is the budget left over for the month range, that is, budget
@@ -231,7 +231,7 @@ Partial Public Class Informes
                         ' The exception lands in the empty Catch, so no further detail rows and no
                         ' Cabecera row are added. Example: executed 150 against a budget of 600
                         ' gives 25.
-                        PorcentajeMes = ((reyearning * 100) / total1)
+                        PorcentajeMes = ((SaldoMes * 100) / total1)
                         reg("Numero7") = PorcentajeMes
 
                         'acumulado para el año 
@@ -566,22 +566,22 @@ Partial Public Class Informes
                 reg("Campo3") = tipo
 
                 If tipo = "GASTOS" Then
-                    reyearning = DebeMes - HaberMes
+                    SaldoMes = DebeMes - HaberMes
                     EjecutadoAcum = TotalDebe - TotalHaber
                 Else
-                    reyearning = HaberMes - DebeMes
+                    SaldoMes = HaberMes - DebeMes
                     EjecutadoAcum = TotalHaber - TotalDebe
                 End If
 
                 'mes actual 
                 reg("Numero1") = total1
-                reg("Numero2") = reyearning
+                reg("Numero2") = SaldoMes
 
 
                 reg("Numero3") = (reg("numero1") - reg("numero2"))
                 ' The same zero-budget rule applies here. With an empty result set, total1 is
                 ' still 0, so this line throws before the header row is built.
-                PorcentajeMes = ((reyearning * 100) / total1)
+                PorcentajeMes = ((SaldoMes * 100) / total1)
                 reg("Numero7") = PorcentajeMes
 
                 'acumulado para el año 

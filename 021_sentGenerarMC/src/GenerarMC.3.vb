@@ -11,13 +11,13 @@ Partial Public Class GenerarMC
                                 ByVal Fecha_Comprobante_Hasta As String, ByVal Numero_Comprobante_Desde As Long, _
                                 ByVal Numero_Comprobante_Hasta As Long, ByVal Codigo_Proveedor As Long, ByVal todos As Boolean, ByVal agruparCC As Boolean, ByVal agruparTC As Boolean, ByVal agruparM As Boolean, ByVal agruparFC As Boolean, ByVal generarUNO As Boolean, ByVal Codigo_De_Comprobante As Long) As SqlDataReader
         Dim sql2 As String
-        Dim SequelUNO As String
+        Dim sql1 As String
 
 
         Dim abd As BD.ABD = New BD.ABD
         cnn = abd.Abrir
 
-        SequelUNO = ""
+        sql1 = ""
         sql2 = ""
         sql = ""
 
@@ -34,9 +34,9 @@ Partial Public Class GenerarMC
         If Fecha_Comprobante_Desde <> "" And Fecha_Comprobante_Hasta = "" Then
 
             sql = sql & " AND CONVERT(DATETIME, C.FECCOMPROBANTE,103) >= CAST(@FechaDesde AS DATETIME)"
-            ' SequelUNO is still empty here, so this starts sql2 afresh. Only one date branch
+            ' sql1 is still empty here, so this starts sql2 afresh. Only one date branch
             ' runs, so nothing built earlier is dropped.
-            sql2 = SequelUNO & " AND CONVERT(DATETIME, CD.FECCOMPROBANTE,103) >= CAST(@FechaDesde AS DATETIME)"
+            sql2 = sql1 & " AND CONVERT(DATETIME, CD.FECCOMPROBANTE,103) >= CAST(@FechaDesde AS DATETIME)"
 
         End If
 
@@ -86,10 +86,10 @@ Partial Public Class GenerarMC
 
         End If
 
-        ' SequelUNO keeps the filters with alias C for the outer WHERE. sql2 holds the same
+        ' sql1 keeps the filters with alias C for the outer WHERE. sql2 holds the same
         ' filters with alias CD because inside the COTI1/COTI2 subqueries CD names CONCOMPRAS, not
         ' the detail table.
-        SequelUNO = sql
+        sql1 = sql
         sql = ""
 
         'SELECT POR COMPENSACION DE FECHA DE COTIZACION
@@ -108,7 +108,7 @@ Partial Public Class GenerarMC
         ' COTI1 and COTI2 average the rates of all pending debit purchases in the row's currency
         ' under the same filters, or 0 when none match. Each detail line counts once, so purchase
         ' A at 40 with 3 lines and B at 44 with 1 line give (40*3+44)/4 = 41.
-        sql = sql & SequelUNO
+        sql = sql & sql1
 
         'GROUP BY 
         sql = sql + " GROUP BY C.CODCENTRO, C.CODCOMPROBANTE, C.CODMONEDA, CD.CODPLANCUENTA, C.CODCONCOMPRA, C.COTIZACION1, C.COTIZACION2, CD.COMENTARIO"

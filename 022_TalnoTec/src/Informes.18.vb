@@ -70,7 +70,7 @@ Partial Public Class Informes
 
         '--------------------------------------------------------------------------------------------------------------------------------
 
-        Dim Function_26 As Integer
+        Dim GrupoCuenta As Integer
         Dim co As New BD.ABD
 
         ' There are two connections because _reader stays open on the first one while each
@@ -124,18 +124,18 @@ Partial Public Class Informes
                     Case 0
                         Desde_Numplancuenta = Activo
                         Hasta_Numplancuenta = Activo
-                        Function_26 = 1
+                        GrupoCuenta = 1
                     Case 1
                         Desde_Numplancuenta = Pasivo
                         ' Patrimonio - 1 is computed numerically and stored back as text. For
                         ' example, Pasivo "2" and Patrimonio "3" give the range "2" to
                         ' "2999999999999", which stops short of equity.
                         Hasta_Numplancuenta = Patrimonio - 1
-                        Function_26 = 2
+                        GrupoCuenta = 2
                     Case 2
                         Desde_Numplancuenta = Patrimonio
                         Hasta_Numplancuenta = Patrimonio
-                        Function_26 = 2
+                        GrupoCuenta = 2
                 End Select
 
                 ' Only the upper bound is padded, because this loop has an empty body. The short
