@@ -48,7 +48,7 @@ Partial Public Class ABMDetAdecuacion
             ' Each appended line takes the current code and advances it, so codes stay distinct
             ' within the table.
             codigo = codigo + 1
-            FuckIt = nLinea - 1
+            FilaElegida = nLinea - 1
 
         End If
 
@@ -243,7 +243,7 @@ Partial Public Class ABMDetAdecuacion
             ' action text.
             If key = 14 Then
 
-                FuckIt = 0
+                FilaElegida = 0
                 txtFocus.Text = "agregarNuevoDetalle()"
                 txtFocus.Focus()
                 EstadoDetalle = 1
@@ -497,7 +497,7 @@ Partial Public Class ABMDetAdecuacion
 
             dgAdecuacion.Select(miInformeHit.Row)
 
-            FuckIt = miInformeHit.Row
+            FilaElegida = miInformeHit.Row
 
             ' Cleared before reloading so rows from the previously selected line do not remain.
             detAdecuacion2.Clear()

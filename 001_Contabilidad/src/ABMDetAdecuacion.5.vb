@@ -62,8 +62,8 @@ Partial Public Class ABMDetAdecuacion
     End Sub
 
     Private Sub Nuevo2_Click(ByVal sender As Object, ByVal e As        System.EventArgs) Handles Nuevo2.Click
-        ' Clearing FuckIt stops txtFocus_GotFocus from jumping the grid to an earlier row.
-        FuckIt = 0
+        ' Clearing FilaElegida stops txtFocus_GotFocus from jumping the grid to an earlier row.
+        FilaElegida = 0
         ' Routed through txtFocus_GotFocus rather than called directly, so the report-selected
         ' check applies.
         txtFocus.Text = "agregarNuevoDetalle()" : txtFocus.Focus() : EstadoDetalle = 1
@@ -346,8 +346,8 @@ Partial Public Class ABMDetAdecuacion
             If txtFocus.Text = "agregarNuevoDetalle()" Then
                 agregarNuevoDetalle()
                 TextBox1.Focus()
-                ' FuckIt is 0 after Nuevo2, so a plain new entry leaves the grid where it is.
-                If FuckIt <> 0 Then IrRow(dgAdecuacion, FuckIt, 1)
+                ' FilaElegida is 0 after Nuevo2, so a plain new entry leaves the grid where it is.
+                If FilaElegida <> 0 Then IrRow(dgAdecuacion, FilaElegida, 1)
             End If
         Else
             Mensaje("No ha seleccionado ningún informe")
@@ -501,11 +501,11 @@ Partial Public Class ABMDetAdecuacion
                 CargarDetalle2()
 
                 ' Selects the grid row whose Lin equals actual, the sub-line that was last before
-                ' the insert, and keeps its index in FuckIt2.
+                ' the insert, and keeps its index in FilaElegida2.
                 For i As Long = 0 To detAdecuacion2.Rows.Count - 1
                     If detAdecuacion2.Rows(i)("Lin") = actual Then
                         dgAdecuacion2.Select(i)
-                        FuckIt2 = i
+                        FilaElegida2 = i
                         Exit For
                     End If
                 Next

@@ -599,20 +599,20 @@ Partial Public Class ABMDetAdecuacion
     ''' Moving to the row above first makes the second assignment a change even when the grid
     ''' already sits on that row.
     ''' </summary>
-    Sub IrRow(ByVal bebe As DataGrid, ByVal Fuckit As Long, ByVal Cual As Integer)
-        bebe.CurrentRowIndex = Fuckit - 1
-        bebe.CurrentRowIndex = Fuckit
-        bebe.Select(Fuckit)
+    Sub IrRow(ByVal grilla As DataGrid, ByVal filaActual As Long, ByVal Cual As Integer)
+        grilla.CurrentRowIndex = filaActual - 1
+        grilla.CurrentRowIndex = filaActual
+        grilla.Select(filaActual)
 
         Select Case Cual
             Case 1
                 Try
                     ' Column 0 holds the line number and column 1 the code. Any error while
                     ' loading the line is ignored.
-                    Linea = dgAdecuacion.Item(Fuckit, 0)
+                    Linea = dgAdecuacion.Item(filaActual, 0)
                     EstadoDetalle2 = 0
-                    LineaCod = dgAdecuacion.Item(Fuckit, 1)
-                    dgAdecuacion.Select(Fuckit)
+                    LineaCod = dgAdecuacion.Item(filaActual, 1)
+                    dgAdecuacion.Select(filaActual)
                     detAdecuacion2.Clear()
                     Call CargarLinea()
                     Call CargarDetalle2()
@@ -621,11 +621,11 @@ Partial Public Class ABMDetAdecuacion
                 End Try
 
             Case 2
-                ' Case 2 uses the FuckIt2 field, not the parameter, so it must be set before the
+                ' Case 2 uses the FilaElegida2 field, not the parameter, so it must be set before the
                 ' call.
-                LineaCod2 = FuckIt2
-                LineaDet2 = dgAdecuacion2.Item(FuckIt2, 0)
-                dgAdecuacion2.Select(FuckIt2)
+                LineaCod2 = FilaElegida2
+                LineaDet2 = dgAdecuacion2.Item(FilaElegida2, 0)
+                dgAdecuacion2.Select(FilaElegida2)
                 Call CargarLinea2()
 
         End Select

@@ -58,8 +58,8 @@ Partial Public Class ABMDetAdecuacion
     Dim LineaDet2 As Long
     Dim EstadoDetalle2 As Integer
     Dim UltimoComentario2 As String
-    Dim FuckIt As Long
-    Dim FuckIt2 As Long
+    Dim FilaElegida As Long
+    Dim FilaElegida2 As Long
     Dim codigo As Long
     Dim LineaCod As Long
     Dim LineaCod2 As Long

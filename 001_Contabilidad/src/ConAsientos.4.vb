@@ -612,7 +612,7 @@ Partial Public Class ConAsientos
             If txtFocus.Text = "agregarNuevoDetalle()" Then
 
                 Call agregarNuevoDetalle()
-                IrRow(Me.dgAsiento, FuckIt)
+                IrRow(Me.dgAsiento, FilaElegida)
 
                 txtAsiento1.Focus()
             End If
@@ -623,14 +623,14 @@ Partial Public Class ConAsientos
     ''' Selects the last row of detAsiento. With zero or one row, filaActual is -1 or 0 and nothing
     ''' moves.
     ''' </summary>
-    Public Sub IrRow(ByVal bebe As DataGrid, ByVal filaActual As Long)
+    Public Sub IrRow(ByVal grilla As DataGrid, ByVal filaActual As Long)
 
         filaActual = detAsiento.Rows.Count - 1
         If filaActual <> 0 And filaActual <> -1 Then
 
-            bebe.CurrentRowIndex = filaActual - 1
-            bebe.CurrentRowIndex = filaActual
-            bebe.Select(filaActual)
+            grilla.CurrentRowIndex = filaActual - 1
+            grilla.CurrentRowIndex = filaActual
+            grilla.Select(filaActual)
             filaActual = 0
         End If
 

@@ -309,7 +309,7 @@ Partial Public Class ConAsientos
             ' in Item, which the empty Catch ignores, leaving the previous line selected.
             Linea = CType(dgAsiento.Item(hti.Row, 0), Integer)
             dgAsiento.Select(hti.Row)
-            FuckIt = hti.Row
+            FilaElegida = hti.Row
 
             If Me.cmdGrabar.Enabled = True Then
                 CargarLinea()

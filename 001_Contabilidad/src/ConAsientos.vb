@@ -101,7 +101,7 @@ Partial Public Class ConAsientos
     Friend WithEvents Linea4 As System.Windows.Forms.Label
     Friend WithEvents Linea5 As System.Windows.Forms.Label
     Friend WithEvents Linea6 As System.Windows.Forms.Label
-    Dim FuckIt As Integer
+    Dim FilaElegida As Integer
     Dim Control As Boolean = False
     Friend WithEvents lblDiferencia As System.Windows.Forms.Label
     Friend WithEvents cbHistorico As System.Windows.Forms.CheckBox

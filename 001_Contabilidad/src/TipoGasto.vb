@@ -695,7 +695,7 @@ Public Class TipoGasto
     Dim myDataSet As Object = New DataSet("myDataSet")
     Dim Linea As Decimal = -1
 
-    Private FuckIt As Integer
+    Private FilaElegida As Integer
     Private EstadoDetalle As Integer
 
     Private Sub MakeDataSet()
@@ -1091,7 +1091,7 @@ Public Class TipoGasto
 
                 If txtFocus.Text = "agregarNuevoDetalle()" Then
                     agregarNuevoDetalle()
-                    If FuckIt <> 0 Then
+                    If FilaElegida <> 0 Then
 
                     End If
 
