@@ -332,9 +332,9 @@ Partial Public Class AsistenteEmpresas
     Public Sub Configuraciones()
 
 
-        Dim MyAssemblicus As System.Reflection.Assembly
-        MyAssemblicus = Reflection.Assembly.GetExecutingAssembly()
-        Dim file As String = MyAssemblicus.Location
+        Dim MyAssembly As System.Reflection.Assembly
+        MyAssembly = Reflection.Assembly.GetExecutingAssembly()
+        Dim file As String = MyAssembly.Location
 
         Dim myPath As String = file
 

@@ -11,18 +11,18 @@ Partial Public Class AsistenteEmpresas
     ''' editing still works, and Enter (13) stays so it can move focus.
     ''' </summary>
     Private Sub geoTextBox8_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles geoTextBox8.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ/&#@0123456789" + Chr(8) + Chr(13) + " "
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
             ' Enter on the last geography field jumps to Siguiente instead of to another field.
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 cmdSiguiente2.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
 #End Region
 
@@ -200,143 +200,143 @@ Partial Public Class AsistenteEmpresas
 #Region "validar campos"
     'Moneda 1
     Private Sub mon1TextBox1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles mon1TextBox1.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ/&#@0123456789" + Chr(8) + Chr(13) + " "
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 mon1TextBox2.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
     Private Sub mon1TextBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles mon1TextBox2.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ/&#@0123456789" + Chr(8) + Chr(13) + " "
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 mon1TextBox3.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
     Private Sub mon1TextBox3_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles mon1TextBox3.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ/&#@0123456789" + Chr(8) + Chr(13) + " "
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 mon1TextBox4.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
     Private Sub mon1TextBox4_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles mon1TextBox4.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         ' Rate fields accept only digits and both "." and ",", so either decimal separator can be
         ' typed. No letters or spaces are accepted.
         Dim s = "0123456789.," + Chr(8) + Chr(13) 'para poder borrar y ENTER
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 mon1TextBox5.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
     Private Sub mon1TextBox5_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles mon1TextBox5.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "0123456789.," + Chr(8) + Chr(13) 'para poder borrar y ENTER
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 ' Enter on the last field of the first currency continues to the first field of
                 ' the second currency, matching the Down arrow.
                 mon2TextBox1.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
 
 
     'Moneda 2
     Private Sub mon2TextBox1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles mon2TextBox1.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ/&#@0123456789" + Chr(8) + Chr(13) + " "
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 mon2TextBox2.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
     Private Sub mon2TextBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles mon2TextBox2.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ/&#@0123456789" + Chr(8) + Chr(13) + " "
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 mon2TextBox3.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
     Private Sub mon2TextBox3_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles mon2TextBox3.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ/&#@0123456789" + Chr(8) + Chr(13) + " "
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 mon2TextBox4.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
     Private Sub mon2TextBox4_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles mon2TextBox4.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "0123456789.," + Chr(8) + Chr(13) 'para poder borrar y ENTER
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 mon2TextBox5.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
     Private Sub mon2TextBox5_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles mon2TextBox5.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "0123456789.," + Chr(8) + Chr(13) 'para poder borrar y ENTER
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 ' Enter on the last currency field goes to Siguiente, the same place the Down
                 ' arrow reaches.
                 cmdSiguiente2.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
 #End Region
 
@@ -400,32 +400,32 @@ Partial Public Class AsistenteEmpresas
 
 #Region "validar campos"
     Private Sub ccTextBox1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles ccTextBox1.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ/&#@0123456789" + Chr(8) + Chr(13) + " "
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 ccTextBox2.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
     Private Sub ccTextBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles ccTextBox2.KeyPress
-        Dim kpa As Short
-        kpa = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         Dim s = "abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ/&#@0123456789" + Chr(8) + Chr(13) + " "
-        If InStr(s, Chr(kpa)) = 0 Then
-            kpa = 0
+        If InStr(s, Chr(KeyAscii)) = 0 Then
+            KeyAscii = 0
         Else
             ' Enter on the last field goes to Finalizar, because Siguiente is disabled on this
             ' page.
-            If kpa = 13 Then
+            If KeyAscii = 13 Then
                 cmdFinalizar.Focus()
             End If
         End If
-        If kpa = 0 Then e.Handled = True
+        If KeyAscii = 0 Then e.Handled = True
     End Sub
 #End Region
 

@@ -92,11 +92,11 @@ Public Class AsistenteUsuarios
 
 
     Sub CargarUsuarios()
-        Dim SentUsuark As New sentUsuario.Usuario
+        Dim usuariosent As New sentUsuario.Usuario
         Dim Usuario, Password, Nivel As String
         Dim cont As Integer = 0
         Dim lector As SqlClient.SqlDataReader
-        lector = SentUsuark.TodosLosUsuarios(Contabilidad.Principal.EmpCodigo)
+        lector = usuariosent.TodosLosUsuarios(Contabilidad.Principal.EmpCodigo)
         Try
             Dim sw As Boolean = False
             While lector.Read

@@ -251,15 +251,15 @@ Public Class BuscarCuenta
     ''' </summary>
     Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
 
-        Dim RainbowBrush As Brush
+        Dim gradientBrush As Brush
 
         Try
-            RainbowBrush = New System.Drawing.Drawing2D.LinearGradientBrush( _
+            gradientBrush = New System.Drawing.Drawing2D.LinearGradientBrush( _
             Me.ClientRectangle, TopLeftColor.Color, _
             BottomRightColor.Color, _
             Drawing2D.LinearGradientMode.ForwardDiagonal)
 
-            e.Graphics.FillRectangle(RainbowBrush, Me.ClientRectangle)
+            e.Graphics.FillRectangle(gradientBrush, Me.ClientRectangle)
         Catch
             'Ok, maybe the ClientRectangle was Empty, 
             'or the gradient failed for some other reason.
@@ -267,10 +267,10 @@ Public Class BuscarCuenta
             'just let the base class handle the painting.
             'This is most likely to occur at design time.
         Finally
-            ' RainbowBrush stays Nothing when the LinearGradientBrush constructor throws, for
+            ' gradientBrush stays Nothing when the LinearGradientBrush constructor throws, for
             ' example on an empty ClientRectangle.
-            If Not RainbowBrush Is Nothing Then
-                RainbowBrush.Dispose()
+            If Not gradientBrush Is Nothing Then
+                gradientBrush.Dispose()
             End If
         End Try
 

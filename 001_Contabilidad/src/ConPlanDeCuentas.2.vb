@@ -11,14 +11,14 @@ Partial Public Class ConPlanDeCuentas
         If rutaEXE.EndsWith("bin") Then rutaEXE = rutaEXE.Substring(0, rutaEXE.Length - 4)
         rutaEXE = rutaEXE + "\DsInfPlanDeCuentas.xsd"
         Dim ds As New Informes
-        Dim vvv As New VerInformes
+        Dim frm As New VerInformes
         Dim iii As New InfPlanDeCuentas
         Dim resultado As String = Me.comboModelo.Text
         Dim tamanorma As String = "Modelo = " + resultado.Substring(0, 1).ToUpper + resultado.Substring(1).ToLower
         iii.SetDataSource(ds.InfPlanDeCuentasModelo(rutaEXE, Principal.EmpCodigo, Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, Me.comboModelo.SelectedValue, tamanorma, Principal.TAMANO4))
-        vvv.CrystalReportViewer1.ReportSource = iii
-        vvv.WindowState = FormWindowState.Maximized
-        vvv.Show()
+        frm.CrystalReportViewer1.ReportSource = iii
+        frm.WindowState = FormWindowState.Maximized
+        frm.Show()
     End Sub
 
 End Class

@@ -1229,9 +1229,9 @@ Public Class EnlacePlanDeCuentas
         Finally
         End Try
         rutaEXE = rutaEXE + "\DsInfPlanDeCuentas.xsd"
-        Dim vvv As New VerInformes
+        Dim frm As New VerInformes
         Dim iii As New InfPlanDeCuentas
-        vvv.CrystalReportViewer1.DisplayGroupTree = vvv.CrystalReportViewer1.DisplayGroupTree
+        frm.CrystalReportViewer1.DisplayGroupTree = frm.CrystalReportViewer1.DisplayGroupTree
         Dim resultado As String = Me.comboModelo.Text
         ' Capitalises the model name: "GENERAL" becomes "General".
         Dim resultado2 As String = resultado.Substring(0, 1)
@@ -1243,9 +1243,9 @@ Public Class EnlacePlanDeCuentas
         Dim tamanorma As String = "Modelo = " + resultadonorma
 
         iii.SetDataSource(ds.InfPlanDeCuentasModelo(rutaEXE, Principal.EmpCodigo, Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, Me.comboModelo.SelectedValue, tamanorma, Principal.TAMANO4))
-        vvv.CrystalReportViewer1.ReportSource = iii
-        vvv.WindowState = FormWindowState.Maximized
-        vvv.Show()
+        frm.CrystalReportViewer1.ReportSource = iii
+        frm.WindowState = FormWindowState.Maximized
+        frm.Show()
 
     End Sub
 

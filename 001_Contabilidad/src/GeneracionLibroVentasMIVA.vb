@@ -563,9 +563,9 @@ Public Class GeneracionLibroVentasMIVA
                 Mensaje("No ha ingresado una fecha correcta", 5000) '5000
                 TextBox1.Focus()
             Else
-                Dim pepe As Date
-                pepe = TextBox1.Text
-                TextBox1.Text = pepe
+                Dim fecha As Date
+                fecha = TextBox1.Text
+                TextBox1.Text = fecha
             End If
         End If
     End Sub
@@ -576,9 +576,9 @@ Public Class GeneracionLibroVentasMIVA
                 Mensaje("No ha ingresado una fecha correcta", 5000) '5000
                 TextBox2.Focus()
             Else
-                Dim pepe As Date
-                pepe = TextBox2.Text
-                TextBox2.Text = pepe
+                Dim fecha As Date
+                fecha = TextBox2.Text
+                TextBox2.Text = fecha
             End If
         End If
     End Sub
@@ -592,9 +592,9 @@ Public Class GeneracionLibroVentasMIVA
             Mensaje("No ha ingresado una fecha correcta", 5000) '5000
             TextBox4.Focus()
         Else
-            Dim pepe As Date
-            pepe = TextBox4.Text
-            TextBox4.Text = pepe
+            Dim fecha As Date
+            fecha = TextBox4.Text
+            TextBox4.Text = fecha
             If sentFuncion.FechaEnPeriodo(TextBox4.Text, EmpCodigo) = False Then
                 Mensaje("La Fecha del Asiento está fuera del Periodo Fiscal Actual", 5000)
                 TextBox4.Focus()
@@ -737,9 +737,9 @@ Public Class GeneracionLibroVentasMIVA
                 TextBox1.Focus()
                 Exit Sub
             Else
-                Dim pepe As Date
-                pepe = TextBox1.Text
-                TextBox1.Text = pepe
+                Dim fecha As Date
+                fecha = TextBox1.Text
+                TextBox1.Text = fecha
             End If
         End If
         If TextBox2.Text.Trim <> "" Then
@@ -748,9 +748,9 @@ Public Class GeneracionLibroVentasMIVA
                 TextBox2.Focus()
                 Exit Sub
             Else
-                Dim pepe As Date
-                pepe = TextBox2.Text
-                TextBox2.Text = pepe
+                Dim fecha As Date
+                fecha = TextBox2.Text
+                TextBox2.Text = fecha
             End If
         End If
         ' The array allocated here is replaced by the one GenerarAsientosLibroVentasMIVA returns.

@@ -469,25 +469,25 @@ Public Class Importador
                     Dim lencod As Long
                     lencod = Len(codigocta)
 
-                    Dim sergio As Integer = 0
+                    Dim largoMinimo As Integer = 0
 
 
-                    ' sergio becomes the shortest length the trimming below may stop at. It is set
+                    ' largoMinimo becomes the shortest length the trimming below may stop at. It is set
                     ' by the last group, read from the right end, that holds a nonzero value.
                     If codigocta.Substring(codigocta.Length - 9, 2) > 0 Then
-                        sergio = 3
+                        largoMinimo = 3
                     End If
 
                     If codigocta.Substring(codigocta.Length - 7, 2) > 0 Then
-                        sergio = 5
+                        largoMinimo = 5
                     End If
 
                     If codigocta.Substring(codigocta.Length - 5, 2) > 0 Then
-                        sergio = 7
+                        largoMinimo = 7
                     End If
 
                     If codigocta.Substring(codigocta.Length - 3, 3) > 0 Then
-                        sergio = 10
+                        largoMinimo = 10
                     End If
 
 
@@ -496,9 +496,9 @@ Public Class Importador
                         codigoctaSistema = codigocta
                     Else
                         ' Trailing zeros are dropped until a nonzero digit is found or the length
-                        ' reaches sergio. For example, "1010000000000" has every group zero, so it
+                        ' reaches largoMinimo. For example, "1010000000000" has every group zero, so it
                         ' trims to "101".
-                        Do While (lencod > sergio)
+                        Do While (lencod > largoMinimo)
                             If codigocta.Substring(lencod - 1, 1) = 0 Then
                                 codigoctaSistema = codigocta.Substring(0, lencod - 1)
                             Else

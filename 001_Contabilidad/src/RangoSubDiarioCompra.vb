@@ -414,8 +414,8 @@ Public Class RangoSubDiarioCompra
             ' When the application path ends in "bin", the last four characters are removed, so
             ' C:\App\bin becomes C:\App. A path shorter than three characters makes Substring
             ' throw; the Catch ignores that, and Finally still appends the schema file name.
-            Dim Verson As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If Verson = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If
         Catch Ex As Exception
