@@ -57,8 +57,8 @@ Partial Public Class Informes
         ' The decimals are set before any TextoSQL call, so every amount below is formatted with
         ' candecimales.
         _currencyBox.TxtMonedaDecimales = candecimales
-        MainCurrencyFormatter.TxtMonedaDecimales = candecimales
-        SecondaryCurrencyFormatter.TxtMonedaDecimales = candecimales
+        _taxedAmountBox.TxtMonedaDecimales = candecimales
+        _exemptAmountBox.TxtMonedaDecimales = candecimales
 
         Dim FECHA As Date
 
@@ -277,9 +277,9 @@ Partial Public Class Informes
                             FilaD.Item("Numero3") = _currencyBox.Text / FactorCambio
 
                             _currencyBox.Text = _accountReader.Item("IMPUESTOSINF")
-                            SecondaryCurrencyFormatter.Text = _accountReader.Item("EXENTASINF")
-                            MainCurrencyFormatter.Text = _accountReader.Item("GRAVADASINF")
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _exemptAmountBox.Text = _accountReader.Item("EXENTASINF")
+                            _taxedAmountBox.Text = _accountReader.Item("GRAVADASINF")
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                             FilaD.Item("Numero4") = _accountReader.Item("TOTALINF") / FactorCambio
                         Else
                             '... CUANDO GENERA, SE DETALLA EL IVA10 EN LAS COLUMNAS CORRESPONDIENTES
@@ -343,9 +343,9 @@ Partial Public Class Informes
                             FilaD.Item("Numero3") = _currencyBox.Text / FactorCambio
 
                             _currencyBox.Text = _accountReader.Item("IMPUESTOSINF")
-                            MainCurrencyFormatter.Text = _accountReader.Item("GRAVADASINF")
-                            SecondaryCurrencyFormatter.Text = _accountReader.Item("EXENTASINF")
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _taxedAmountBox.Text = _accountReader.Item("GRAVADASINF")
+                            _exemptAmountBox.Text = _accountReader.Item("EXENTASINF")
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
                             FilaD.Item("Numero4") = _accountReader.Item("TOTALINF") / FactorCambio
                         End If

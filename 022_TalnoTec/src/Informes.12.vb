@@ -52,8 +52,8 @@ Partial Public Class Informes
         ' The decimals are set on all three formatter controls before any value is assigned to
         ' them.
         _currencyBox.TxtMonedaDecimales = candecimales
-        MainCurrencyFormatter.TxtMonedaDecimales = candecimales
-        SecondaryCurrencyFormatter.TxtMonedaDecimales = candecimales
+        _taxedAmountBox.TxtMonedaDecimales = candecimales
+        _exemptAmountBox.TxtMonedaDecimales = candecimales
 
         Try
             sql = ""
@@ -228,13 +228,13 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                 _currencyBox.Text = vIva5 + vIva10
-                                MainCurrencyFormatter.Text = Recorre
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
+                                _taxedAmountBox.Text = Recorre
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
                                 ' Val reads only up to the first character that is not part of a
                                 ' number and accepts only '.' as the decimal point. This sum
                                 ' therefore depends on the Text each control holds after being
                                 ' assigned. The three terms are tax, exempt amount and taxed base.
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                             Else
                                 ' Here the voucher currency is the report currency and not the
@@ -341,9 +341,9 @@ Partial Public Class Informes
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                             _currencyBox.Text = vIva5 + vIva10
-                            MainCurrencyFormatter.Text = Recorre
-                            SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _taxedAmountBox.Text = Recorre
+                            _exemptAmountBox.Text = _reader("EXENTASINF")
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                             dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                         End If
                     Else
@@ -461,9 +461,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = _currencyBox.Text
                                 _currencyBox.Text = vIva5 + vIva10
-                                MainCurrencyFormatter.Text = Recorre
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = Recorre
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 dr("Numero4") = _currencyBox.Text
                             Else
                                 _currencyBox.Text = 0
@@ -524,9 +524,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
                                 _currencyBox.Text = vIva5 + vIva10
-                                MainCurrencyFormatter.Text = Recorre
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = Recorre
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
                             End If
 
@@ -600,9 +600,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                 _currencyBox.Text = vIva5 + vIva10
-                                MainCurrencyFormatter.Text = Recorre
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = Recorre
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                             Else
                                 vIva5 = 0
@@ -709,9 +709,9 @@ Partial Public Class Informes
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                             _currencyBox.Text = vIva5 + vIva10
-                            MainCurrencyFormatter.Text = Recorre
-                            SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _taxedAmountBox.Text = Recorre
+                            _exemptAmountBox.Text = _reader("EXENTASINF")
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                             dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                         End If
                     Else
@@ -836,9 +836,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = _currencyBox.Text
                                 _currencyBox.Text = vIva5 + vIva10
-                                MainCurrencyFormatter.Text = Recorre
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = Recorre
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero4") = _currencyBox.Text
                             Else
@@ -891,10 +891,10 @@ Partial Public Class Informes
                                     Recorre = CDec(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
-                                MainCurrencyFormatter.Text = 0
-                                MainCurrencyFormatter.Text = Recorre
+                                _taxedAmountBox.Text = 0
+                                _taxedAmountBox.Text = Recorre
                                 Dim vGravadasTotal As Decimal = Recorre
-                                dr("Numero1") = MainCurrencyFormatter.Text
+                                dr("Numero1") = _taxedAmountBox.Text
                                 dr("Numero6") = 0
                                 Dim vExentas As Decimal = _reader("EXENTASINF")
                                 ' Exempt amounts are converted with COTIZACION1 in SQL and then

@@ -407,10 +407,10 @@ Partial Public Class Informes
         Try
             ' The connection is kept between calls and reopened only when its Database name is
             ' empty.
-            If _personalConnection.Database = "" Then
-                _personalConnection = New SqlConnection
+            If _saldoConnection.Database = "" Then
+                _saldoConnection = New SqlConnection
                 _connectionManager = New BD.ABD
-                _personalConnection = _connectionManager.Abrir
+                _saldoConnection = _connectionManager.Abrir
             End If
         Catch ex As Exception
         End Try
@@ -458,7 +458,7 @@ Partial Public Class Informes
             Dim numplancuenta As String
             Dim desplancuenta As String
 
-            cmd = New SqlCommand(sql, _personalConnection)
+            cmd = New SqlCommand(sql, _saldoConnection)
             cmd.Parameters.AddWithValue("@DesdeTexto", If(Desde, ""))
             cmd.Parameters.AddWithValue("@HastaTexto", If(Hasta, ""))
             cmd.Parameters.AddWithValue("@CuentaTexto", If(Cuenta, ""))

@@ -814,9 +814,9 @@ Partial Public Class Informes
 
         ' Both layout connections and, when one is open, the personal connection are closed before
         ' the DataSet is returned.
-        If _personalConnection.Database <> "" Then
-            _connectionManager.Cerrar(_personalConnection)
-            _personalConnection.Close()
+        If _saldoConnection.Database <> "" Then
+            _connectionManager.Cerrar(_saldoConnection)
+            _saldoConnection.Close()
         End If
 
         _connection.Close()

@@ -863,9 +863,9 @@ Partial Public Class Informes
         Next
 
         ' The personal connection is closed only when it names a database.
-        If (Not _personalConnection.Database = "") Then
-            _connectionManager.Cerrar(_personalConnection)
-            _personalConnection.Close()
+        If (Not _saldoConnection.Database = "") Then
+            _connectionManager.Cerrar(_saldoConnection)
+            _saldoConnection.Close()
         End If
 
         '***************************************

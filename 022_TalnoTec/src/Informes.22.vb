@@ -11,8 +11,8 @@ Partial Public Class Informes
         _connectionManager = New BD.ABD
         _connection = _connectionManager.Abrir
         _currencyBox.TxtMonedaDecimales = candecimales
-        MainCurrencyFormatter.TxtMonedaDecimales = candecimales
-        SecondaryCurrencyFormatter.TxtMonedaDecimales = candecimales
+        _taxedAmountBox.TxtMonedaDecimales = candecimales
+        _exemptAmountBox.TxtMonedaDecimales = candecimales
 
         Try
             RangoFecha = ""

@@ -23,8 +23,8 @@ Partial Public Class Informes
         _connection = _connectionManager.Abrir
         'Creamos los select de las busquedas
         _currencyBox.TxtMonedaDecimales = candecimales
-        MainCurrencyFormatter.TxtMonedaDecimales = candecimales
-        SecondaryCurrencyFormatter.TxtMonedaDecimales = candecimales
+        _taxedAmountBox.TxtMonedaDecimales = candecimales
+        _exemptAmountBox.TxtMonedaDecimales = candecimales
 
         Try
 

@@ -48,8 +48,8 @@ Partial Public Class Informes
         ' The decimal count of the three controls used below for amount text is set once here,
         ' before any row is read.
         _currencyBox.TxtMonedaDecimales = candecimales
-        MainCurrencyFormatter.TxtMonedaDecimales = candecimales
-        SecondaryCurrencyFormatter.TxtMonedaDecimales = candecimales
+        _taxedAmountBox.TxtMonedaDecimales = candecimales
+        _exemptAmountBox.TxtMonedaDecimales = candecimales
 
         Dim dr As DataRow
 
@@ -282,9 +282,9 @@ Partial Public Class Informes
                                 ' stops at the first other character, so the sum depends on the
                                 ' text those controls hold after assignment.
                                 _currencyBox.Text = (grav05 + grav10)
-                                MainCurrencyFormatter.Text = TotalGravadas
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = TotalGravadas
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                             Else
 
@@ -427,9 +427,9 @@ Partial Public Class Informes
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                             _currencyBox.Text = (grav05 + grav10)
-                            MainCurrencyFormatter.Text = TotalGravadas
-                            SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _taxedAmountBox.Text = TotalGravadas
+                            _exemptAmountBox.Text = _reader("EXENTASINF")
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                             dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
 
 
@@ -587,9 +587,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = _currencyBox.Text
                                 _currencyBox.Text = (grav05 + grav10)
-                                MainCurrencyFormatter.Text = TotalGravadas
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = TotalGravadas
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 dr("Numero4") = _currencyBox.Text
                             Else
 
@@ -665,9 +665,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
                                 _currencyBox.Text = (grav05 + grav10)
-                                MainCurrencyFormatter.Text = TotalGravadas
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = TotalGravadas
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
 
                             End If
@@ -765,9 +765,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                 _currencyBox.Text = (grav05 + grav10)
-                                MainCurrencyFormatter.Text = TotalGravadas
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = TotalGravadas
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                             Else
 
@@ -907,9 +907,9 @@ Partial Public Class Informes
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                             _currencyBox.Text = (grav05 + grav10)
-                            MainCurrencyFormatter.Text = TotalGravadas
-                            SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _taxedAmountBox.Text = TotalGravadas
+                            _exemptAmountBox.Text = _reader("EXENTASINF")
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                             dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
 
                         End If
@@ -1066,9 +1066,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = _currencyBox.Text
                                 _currencyBox.Text = (grav05 + grav10)
-                                MainCurrencyFormatter.Text = TotalGravadas
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = TotalGravadas
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero4") = _currencyBox.Text
                             Else
@@ -1133,10 +1133,10 @@ Partial Public Class Informes
                                 Dim monto_gravadas As Decimal
                                 Dim monto_exentas As Decimal
                                 Dim monto_impuestos As Decimal
-                                MainCurrencyFormatter.Text = 0
-                                MainCurrencyFormatter.Text = TotalGravadas
+                                _taxedAmountBox.Text = 0
+                                _taxedAmountBox.Text = TotalGravadas
                                 monto_gravadas = TotalGravadas
-                                dr("Numero1") = MainCurrencyFormatter.Text
+                                dr("Numero1") = _taxedAmountBox.Text
                                 dr("Numero6") = 0
                                 'TOTAL IVA
                                 monto_exentas = _reader("EXENTASINF")

@@ -72,8 +72,8 @@ Partial Public Class Informes
         ' All three amount boxes get the same decimal count before any amount passes through them
         ' in the loop.
         _currencyBox.TxtMonedaDecimales = candecimales
-        MainCurrencyFormatter.TxtMonedaDecimales = candecimales
-        SecondaryCurrencyFormatter.TxtMonedaDecimales = candecimales
+        _taxedAmountBox.TxtMonedaDecimales = candecimales
+        _exemptAmountBox.TxtMonedaDecimales = candecimales
 
         'tomamos las cadenas, en la variable para
         'iniciar una nueva consulta.
@@ -305,9 +305,9 @@ Partial Public Class Informes
 
                                 _currencyBox.Text = skIva5 + skIva10
 
-                                MainCurrencyFormatter.Text = _reader.Item("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader.Item("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = _reader.Item("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader.Item("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
                                 ' All four terms here are in converted units, because skIva5 and
                                 ' skIva10 were multiplied by COTIZACION1 above. The division below
@@ -431,9 +431,9 @@ Partial Public Class Informes
 
                             _currencyBox.Text = skIva5 + skIva10
 
-                            MainCurrencyFormatter.Text = _reader.Item("GRAVADASINF")
-                            SecondaryCurrencyFormatter.Text = _reader.Item("EXENTASINF")
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _taxedAmountBox.Text = _reader.Item("GRAVADASINF")
+                            _exemptAmountBox.Text = _reader.Item("EXENTASINF")
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
                             _currencyBox.Text = _reader.Item("EXENTASINF") + skIva5 + skIva10 + _reader.Item("GRAVADASINF")
 
@@ -563,9 +563,9 @@ Partial Public Class Informes
 
                                 _currencyBox.Text = skIva5 + skIva10
 
-                                MainCurrencyFormatter.Text = _reader.Item("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader.Item("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = _reader.Item("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader.Item("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
                                 _currencyBox.Text = _reader.Item("EXENTASINF") + skIva5 + skIva10 + _reader.Item("GRAVADASINF")
 
@@ -643,9 +643,9 @@ Partial Public Class Informes
 
                                 _currencyBox.Text = skIva5 + skIva10
 
-                                MainCurrencyFormatter.Text = _reader.Item("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader.Item("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = _reader.Item("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader.Item("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
                                 _currencyBox.Text = _reader.Item("EXENTASINF") + skIva5 + skIva10 + _reader.Item("GRAVADASINF")
 
@@ -730,9 +730,9 @@ Partial Public Class Informes
 
                                 _currencyBox.Text = skIva5 + skIva10
 
-                                MainCurrencyFormatter.Text = _reader.Item("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader.Item("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = _reader.Item("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader.Item("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
                                 _currencyBox.Text = _reader.Item("EXENTASINF") + skIva5 + skIva10 + _reader.Item("GRAVADASINF")
 
@@ -853,9 +853,9 @@ Partial Public Class Informes
 
                             _currencyBox.Text = skIva5 + skIva10
 
-                            MainCurrencyFormatter.Text = _reader.Item("GRAVADASINF")
-                            SecondaryCurrencyFormatter.Text = _reader.Item("EXENTASINF")
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _taxedAmountBox.Text = _reader.Item("GRAVADASINF")
+                            _exemptAmountBox.Text = _reader.Item("EXENTASINF")
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
                             _currencyBox.Text = _reader.Item("EXENTASINF") + skIva5 + skIva10 + _reader.Item("GRAVADASINF")
 
@@ -984,11 +984,11 @@ Partial Public Class Informes
 
                                 _currencyBox.Text = skIva5 + skIva10
 
-                                MainCurrencyFormatter.Text = _reader.Item("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader.Item("EXENTASINF")
+                                _taxedAmountBox.Text = _reader.Item("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader.Item("EXENTASINF")
 
-                                MainCurrencyFormatter.Text = Val(MainCurrencyFormatter.Text)
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = Val(_taxedAmountBox.Text)
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
                                 _currencyBox.Text = _reader.Item("EXENTASINF") + skIva5 + skIva10 + _reader.Item("GRAVADASINF")
                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1064,10 +1064,10 @@ Partial Public Class Informes
 
                                 _currencyBox.Text = skIva5 + skIva10
 
-                                MainCurrencyFormatter.Text = _reader.Item("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader.Item("EXENTASINF")
+                                _taxedAmountBox.Text = _reader.Item("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader.Item("EXENTASINF")
 
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
                                 _currencyBox.Text = _reader.Item("EXENTASINF") + skIva5 + skIva10 + _reader.Item("GRAVADASINF")
                                 ' This runs only in this branch. When neither rate produced an

@@ -85,8 +85,8 @@ Partial Public Class Informes
 
         ' Redondeo is also the digit count for Math.Round below, which accepts only 0 to 15. The
         ' default of 0 rounds to whole units.
-        MainCurrencyFormatter.TxtMonedaDecimales = Redondeo
-        SecondaryCurrencyFormatter.TxtMonedaDecimales = Redondeo
+        _taxedAmountBox.TxtMonedaDecimales = Redondeo
+        _exemptAmountBox.TxtMonedaDecimales = Redondeo
 
         ' The loop runs exactly once, so the header table gets a single row.
         For Instacia As Long = 0 To 0
@@ -337,7 +337,7 @@ Partial Public Class Informes
                     _dataSet.Tables("Detalle").Rows.Add(FilaD)
 
                     ' The cast requires TxtMoneda to be a TextBox.
-                    CType(SecondaryCurrencyFormatter, System.Windows.Forms.TextBox).Text = 0
+                    CType(_exemptAmountBox, System.Windows.Forms.TextBox).Text = 0
 
                 End While
 

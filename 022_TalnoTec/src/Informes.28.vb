@@ -294,7 +294,7 @@ Partial Public Class Informes
                         _dataSet.Tables("Detalle").Rows.Add(dr)
 
 
-                        SecondaryCurrencyFormatter.Text = 0
+                        _exemptAmountBox.Text = 0
 
                     End While
                 Catch ex As Exception

@@ -170,13 +170,13 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 FilaDetalle.Item("Numero3") = CDbl(_currencyBox.Text) / FactorCambio
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
-                                MainCurrencyFormatter.Text = _reader("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
+                                _taxedAmountBox.Text = _reader("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
                                 ' The total is rebuilt from the three *INF strings with Val, which
                                 ' always reads "." as the decimal point and skips the leading
                                 ' spaces from STR. Because EXENTASINF is rounded, this total can
                                 ' differ from TOTALINF by less than one unit.
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 FilaDetalle.Item("Numero4") = CDbl(_currencyBox.Text) / FactorCambio
                             Else
                                 FilaDetalle.Item("Numero6") = _reader("GRAVADAS")
@@ -198,9 +198,9 @@ Partial Public Class Informes
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             FilaDetalle.Item("Numero3") = CDbl(_currencyBox.Text) / FactorCambio
                             _currencyBox.Text = _reader("IMPUESTOSINF")
-                            MainCurrencyFormatter.Text = _reader("GRAVADASINF")
-                            SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _taxedAmountBox.Text = _reader("GRAVADASINF")
+                            _exemptAmountBox.Text = _reader("EXENTASINF")
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                             FilaDetalle.Item("Numero4") = CDbl(_currencyBox.Text) / FactorCambio
                         End If
                     Else
@@ -236,9 +236,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 FilaDetalle.Item("Numero3") = _currencyBox.Text
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
-                                MainCurrencyFormatter.Text = _reader("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = _reader("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 FilaDetalle.Item("Numero4") = _currencyBox.Text
                             Else
                                 _currencyBox.Text = 0
@@ -253,9 +253,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 FilaDetalle.Item("Numero3") = CDbl(_currencyBox.Text) / tempCotizacion2
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
-                                MainCurrencyFormatter.Text = _reader("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = _reader("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 FilaDetalle.Item("Numero4") = CDbl(_currencyBox.Text) / tempCotizacion2
                             End If
                         End If
@@ -278,9 +278,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 FilaDetalle.Item("Numero3") = CDbl(_currencyBox.Text) / FactorCambio
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
-                                MainCurrencyFormatter.Text = _reader("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = _reader("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 FilaDetalle.Item("Numero4") = CDbl(_currencyBox.Text) / FactorCambio
                             Else
                                 FilaDetalle.Item("Numero1") = _reader("GRAVADAS")
@@ -302,9 +302,9 @@ Partial Public Class Informes
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             FilaDetalle.Item("Numero3") = CDbl(_currencyBox.Text) / FactorCambio
                             _currencyBox.Text = _reader("IMPUESTOSINF")
-                            MainCurrencyFormatter.Text = _reader("GRAVADASINF")
-                            SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _taxedAmountBox.Text = _reader("GRAVADASINF")
+                            _exemptAmountBox.Text = _reader("EXENTASINF")
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                             FilaDetalle.Item("Numero4") = CDbl(_currencyBox.Text) / FactorCambio
                         End If
                     Else
@@ -333,9 +333,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 FilaDetalle.Item("Numero3") = _currencyBox.Text
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
-                                MainCurrencyFormatter.Text = _reader("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = _reader("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 FilaDetalle.Item("Numero4") = _currencyBox.Text
                             Else
@@ -351,9 +351,9 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 FilaDetalle.Item("Numero3") = CDbl(_currencyBox.Text) / tempCotizacion2
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
-                                MainCurrencyFormatter.Text = _reader("GRAVADASINF")
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _taxedAmountBox.Text = _reader("GRAVADASINF")
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 FilaDetalle.Item("Numero4") = CDbl(_currencyBox.Text) / tempCotizacion2
                             End If

@@ -60,8 +60,8 @@ Partial Public Class Informes
 
         ' The three formatters take candecimales so that their text matches the Round calls below.
         _currencyBox.TxtMonedaDecimales = candecimales
-        MainCurrencyFormatter.TxtMonedaDecimales = candecimales
-        SecondaryCurrencyFormatter.TxtMonedaDecimales = candecimales
+        _taxedAmountBox.TxtMonedaDecimales = candecimales
+        _exemptAmountBox.TxtMonedaDecimales = candecimales
 
         Try
 
@@ -302,14 +302,14 @@ Partial Public Class Informes
                                 fr.Item("Numero3") = Round(_currencyBox.Text / FactorCambio, candecimales)
 
                                 _currencyBox.Text = lgimponible5 + lgimponible10
-                                MainCurrencyFormatter.Text = gimporte1
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
+                                _taxedAmountBox.Text = gimporte1
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
 
                                 ' Val reads only up to the first character it cannot parse and
                                 ' takes '.' as the decimal point. This sum holds only while the
                                 ' three Text values come back as plain digits, without group
                                 ' separators.
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
 
                                 ' Numero4 is the sum of both rate amounts, the exempt amount and
@@ -460,10 +460,10 @@ Partial Public Class Informes
                             fr.Item("Numero3") = Round(_currencyBox.Text / FactorCambio, candecimales)
 
                             _currencyBox.Text = lgimponible5 + lgimponible10
-                            MainCurrencyFormatter.Text = gimporte1
-                            SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
+                            _taxedAmountBox.Text = gimporte1
+                            _exemptAmountBox.Text = _reader("EXENTASINF")
 
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
 
                             fr.Item("Numero4") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -632,10 +632,10 @@ Partial Public Class Informes
                                 fr.Item("Numero3") = _currencyBox.Text
 
                                 _currencyBox.Text = lgimponible5 + lgimponible10
-                                MainCurrencyFormatter.Text = gimporte1
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
+                                _taxedAmountBox.Text = gimporte1
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
 
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
 
                                 fr.Item("Numero4") = _currencyBox.Text
@@ -719,11 +719,11 @@ Partial Public Class Informes
                                 fr.Item("Numero3") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
 
                                 _currencyBox.Text = lgimponible5 + lgimponible10
-                                MainCurrencyFormatter.Text = gimporte1
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
+                                _taxedAmountBox.Text = gimporte1
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
 
 
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
                                 fr.Item("Numero4") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
 
@@ -830,10 +830,10 @@ Partial Public Class Informes
                                 fr.Item("Numero3") = Round(_currencyBox.Text / FactorCambio, candecimales)
 
                                 _currencyBox.Text = lgimponible5 + lgimponible10
-                                MainCurrencyFormatter.Text = gimporte1
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
+                                _taxedAmountBox.Text = gimporte1
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
 
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
 
                                 fr.Item("Numero4") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -988,10 +988,10 @@ Partial Public Class Informes
                             fr.Item("Numero3") = Round(_currencyBox.Text / FactorCambio, candecimales)
 
                             _currencyBox.Text = lgimponible5 + lgimponible10
-                            MainCurrencyFormatter.Text = gimporte1
-                            SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
+                            _taxedAmountBox.Text = gimporte1
+                            _exemptAmountBox.Text = _reader("EXENTASINF")
 
-                            _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                            _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
 
 
                             fr.Item("Numero4") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -1158,10 +1158,10 @@ Partial Public Class Informes
                                 fr.Item("Numero3") = _currencyBox.Text
 
                                 _currencyBox.Text = lgimponible5 + lgimponible10
-                                MainCurrencyFormatter.Text = gimporte1
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
+                                _taxedAmountBox.Text = gimporte1
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
 
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 _currencyBox.TextoSQL(_currencyBox.Text)
 
 
@@ -1246,10 +1246,10 @@ Partial Public Class Informes
                                 fr.Item("Numero3") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
 
                                 _currencyBox.Text = lgimponible5 + lgimponible10
-                                MainCurrencyFormatter.Text = gimporte1
-                                SecondaryCurrencyFormatter.Text = _reader("EXENTASINF")
+                                _taxedAmountBox.Text = gimporte1
+                                _exemptAmountBox.Text = _reader("EXENTASINF")
 
-                                _currencyBox.Text = Val(_currencyBox.Text) + Val(SecondaryCurrencyFormatter.Text) + Val(MainCurrencyFormatter.Text)
+                                _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 _currencyBox.TextoSQL(_currencyBox.Text)
 
 

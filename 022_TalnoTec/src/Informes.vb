@@ -24,14 +24,14 @@ Partial Public Class Informes
     Dim Funcion As New Funcion.Funcion
     Dim sentAdecuacion As New sentAdecuacion.Adecuacion
     Dim _currencyBox As New TxtMoneda.TxtMoneda
-    Dim MainCurrencyFormatter As New TxtMoneda.TxtMoneda
-    Dim SecondaryCurrencyFormatter As New TxtMoneda.TxtMoneda
+    Dim _taxedAmountBox As New TxtMoneda.TxtMoneda
+    Dim _exemptAmountBox As New TxtMoneda.TxtMoneda
     Dim tempCotizacion1 As Integer
     Dim tempCotizacion2 As Integer
     Dim tempCODMONEDA As Integer
     Dim tempImporte As Decimal
     Dim RangoFecha As String = ""
-    Dim _personalConnection As New SqlConnection
+    Dim _saldoConnection As New SqlConnection
     Dim OrdenCuenta As String
     Dim Orden As Long
     Dim detalle As New DataTable
