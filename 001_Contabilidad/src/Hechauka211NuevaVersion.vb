@@ -222,8 +222,7 @@ Public Class Hechauka211NuevaVersion
         Dim dia As String = Microsoft.VisualBasic.Mid(Now.ToShortDateString, 1, 2)
         Dim mes As String = Microsoft.VisualBasic.Mid(Now.ToShortDateString, 4, 2)
         Dim anio As String = Microsoft.VisualBasic.Mid(Now.ToShortDateString, 7)
-        Dim fec As String = anio & mes
-        Return fec
+        Return anio & mes
     End Function
 
     Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

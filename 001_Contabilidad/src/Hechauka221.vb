@@ -376,9 +376,7 @@ Public Class Hechauka221
         Dim aa As String
         aa = Mid(Now.ToShortDateString, 7)
 
-        Dim FechaE As String = aa & ds
-
-        Return FechaE
+        Return aa & ds
 
     End Function
 

@@ -171,8 +171,7 @@ Partial Public Class Informes
     Private Function MakeDsTotal() As Decimal
         Try
             ' Returns 0 when detalle has no rows or the last row's cell is DBNull.
-            Dim result As Decimal = CType(detalle.Rows((detalle.Rows.Count - 1)).Item("Total"), Decimal)
-            Return result
+            Return CType(detalle.Rows((detalle.Rows.Count - 1)).Item("Total"), Decimal)
 
         Catch e As Exception
             Return 0
