@@ -131,8 +131,8 @@ Partial Public Class Informes
             Catch
             End Try
 
-            dr("Numero10") = CInt(0)
-            dr("Numero11") = CInt(0)
+            dr("Numero10") = 0
+            dr("Numero11") = 0
             ds.Tables("Cabecera").Rows.Add(dr)
         Next
 

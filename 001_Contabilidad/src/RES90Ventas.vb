@@ -441,7 +441,7 @@ Public Class RES90Ventas
                 ' This holds the part of _12_TOTALVENTA not covered by the 10%, 5% and exempt
                 ' columns. The next line removes that part, so TxtMoneda2 ends up as their sum.
                 ' For example, 320000 - (110000 + 105000 + 100000) = 5000 gives 315000.
-                TxtMoneda8.Text = CDec(_GravadosTotal10) - CDec(CDec(tmp1) + CDec(tmp2) + CDec(tmp1a))
+                TxtMoneda8.Text = CDec(_GravadosTotal10) - (CDec(tmp1) + CDec(tmp2) + CDec(tmp1a))
                 TxtMoneda2.Text = CDec(TxtMoneda2.Text) - CDec(TxtMoneda8.Text)
                 ' TxtMoneda8 is reused here for the total at 10% after serving as a scratch value
                 ' above.
