@@ -35,7 +35,7 @@ Partial Public Class Informes
         cnn2 = loc.Abrir()
 
         Dim darEmpresa As SqlDataReader
-        Dim Recta As Decimal
+        Dim DebeEgreso As Decimal
         Dim HaberEgreso As Decimal
         Dim TransporteSumasDebe As Decimal
         Dim TransporteSumasHaber As Decimal
@@ -371,7 +371,7 @@ Partial Public Class Informes
                             '////////EGRESOS
                             If ImporteDEgreso <> 0 Then
                                 drC.Item("Numero9") = CalculoMoneda(Moneda_del_informe, Cotizacion1, Cotizacion2, ImporteDEgreso, CodMoneda, Redondear, Moneda_Principal, Moneda_Secundaria)
-                                Recta = ImporteDEgreso
+                                DebeEgreso = ImporteDEgreso
                             End If
 
                             If ImporteHEgreso <> 0 Then

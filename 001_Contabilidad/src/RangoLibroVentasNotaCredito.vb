@@ -324,41 +324,41 @@ Partial Public Class RangoLibroVentasNotaCredito
     ''' inside containers are not visited.
     ''' </summary>
     Private Sub AsignarEventos(ByVal elControl As Windows.Forms.Control)
-        Dim demoControl As Windows.Forms.Control
-        Dim frecuncia1, frecuncia2, frecuncia3, frecuncia4 As Single
+        Dim unControl As Windows.Forms.Control
+        Dim tamanoFuente1, tamanoFuente2, tamanoFuente3, tamanoFuente4 As Single
         Dim objfuncion As New Funcion.Funcion
 
         ' Each configured size is enlarged by a quarter point; a TAMANO1 of 8 gives 8.25.
-        frecuncia1 = CType(Principal.TAMANO1 + 0.25, Single)
-        frecuncia2 = CType(Principal.TAMANO2 + 0.25, Single)
-        frecuncia3 = CType(Principal.TAMANO3 + 0.25, Single)
-        frecuncia4 = CType(Principal.TAMANO4 + 0.25, Single)
+        tamanoFuente1 = CType(Principal.TAMANO1 + 0.25, Single)
+        tamanoFuente2 = CType(Principal.TAMANO2 + 0.25, Single)
+        tamanoFuente3 = CType(Principal.TAMANO3 + 0.25, Single)
+        tamanoFuente4 = CType(Principal.TAMANO4 + 0.25, Single)
         ' Every direct child gets the Escape handler, so Escape closes the form from any of them.
-        For Each demoControl In elControl.Controls
-            AddHandler demoControl.KeyPress, AddressOf Salir
+        For Each unControl In elControl.Controls
+            AddHandler unControl.KeyPress, AddressOf Salir
 
             ' Type names must match exactly. Derived controls such as FlatComboBox, FlatCheckBox,
             ' Fecha and TxtMoneda do not match, so they keep their own font and colour.
-            If demoControl.GetType.Name = "TextBox" Or _
-            demoControl.GetType.Name = "RadioButton" Or _
-            demoControl.GetType.Name = "TxtConta" Or _
-            demoControl.GetType.Name = "ComboBox" Or _
-            demoControl.GetType.Name = "CheckedListBox" Then
-                demoControl.Font = New System.Drawing.Font("Microsoft Sans Serif", frecuncia1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                demoControl.ForeColor = Color.FromArgb(CType(objfuncion.ColorRed(Principal.CONCOLOR1), Byte), CType(objfuncion.ColorGreen(Principal.CONCOLOR1), Byte), CType(objfuncion.ColorBlue(Principal.CONCOLOR1), Byte))
+            If unControl.GetType.Name = "TextBox" Or _
+            unControl.GetType.Name = "RadioButton" Or _
+            unControl.GetType.Name = "TxtConta" Or _
+            unControl.GetType.Name = "ComboBox" Or _
+            unControl.GetType.Name = "CheckedListBox" Then
+                unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                unControl.ForeColor = Color.FromArgb(CType(objfuncion.ColorRed(Principal.CONCOLOR1), Byte), CType(objfuncion.ColorGreen(Principal.CONCOLOR1), Byte), CType(objfuncion.ColorBlue(Principal.CONCOLOR1), Byte))
             End If
-            If demoControl.GetType.Name = "Label" Or _
-               demoControl.GetType.Name = "GroupBox" Then
-                demoControl.Font = New System.Drawing.Font("Microsoft Sans Serif", frecuncia2, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                demoControl.ForeColor = Color.FromArgb(CType(objfuncion.ColorRed(Principal.CONCOLOR2), Byte), CType(objfuncion.ColorGreen(Principal.CONCOLOR2), Byte), CType(objfuncion.ColorBlue(Principal.CONCOLOR2), Byte))
+            If unControl.GetType.Name = "Label" Or _
+               unControl.GetType.Name = "GroupBox" Then
+                unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", tamanoFuente2, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                unControl.ForeColor = Color.FromArgb(CType(objfuncion.ColorRed(Principal.CONCOLOR2), Byte), CType(objfuncion.ColorGreen(Principal.CONCOLOR2), Byte), CType(objfuncion.ColorBlue(Principal.CONCOLOR2), Byte))
             End If
-            If demoControl.GetType.Name = "CheckBox" Then
-                demoControl.Font = New System.Drawing.Font("Microsoft Sans Serif", frecuncia1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                demoControl.ForeColor = Color.FromArgb(CType(objfuncion.ColorRed(Principal.CONCOLOR4), Byte), CType(objfuncion.ColorGreen(Principal.CONCOLOR4), Byte), CType(objfuncion.ColorBlue(Principal.CONCOLOR4), Byte))
+            If unControl.GetType.Name = "CheckBox" Then
+                unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                unControl.ForeColor = Color.FromArgb(CType(objfuncion.ColorRed(Principal.CONCOLOR4), Byte), CType(objfuncion.ColorGreen(Principal.CONCOLOR4), Byte), CType(objfuncion.ColorBlue(Principal.CONCOLOR4), Byte))
             End If
-            If demoControl.GetType.Name = "Button" Then
-                demoControl.Font = New System.Drawing.Font("Microsoft Sans Serif", frecuncia3, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                demoControl.ForeColor = Color.FromArgb(CType(objfuncion.ColorRed(Principal.CONCOLOR3), Byte), CType(objfuncion.ColorGreen(Principal.CONCOLOR3), Byte), CType(objfuncion.ColorBlue(Principal.CONCOLOR3), Byte))
+            If unControl.GetType.Name = "Button" Then
+                unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", tamanoFuente3, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                unControl.ForeColor = Color.FromArgb(CType(objfuncion.ColorRed(Principal.CONCOLOR3), Byte), CType(objfuncion.ColorGreen(Principal.CONCOLOR3), Byte), CType(objfuncion.ColorBlue(Principal.CONCOLOR3), Byte))
             End If
         Next
 
