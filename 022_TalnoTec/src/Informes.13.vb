@@ -112,7 +112,7 @@ Partial Public Class Informes
             cmd.Parameters.AddWithValue("@DesdeFechaGrabacion", If(Desde_Fecha_Grabacion, ""))
             cmd.Parameters.AddWithValue("@HastaFechaGrabacion", If(Hasta_Fecha_Grabacion, ""))
 
-            Dim targetString As DateTime
+            Dim FechaComp As DateTime
             _reader = cmd.ExecuteReader
 
             While _reader.Read
@@ -121,12 +121,12 @@ Partial Public Class Informes
                 Dim detaCN As DataRow = _dataSet.Tables("Detalle").NewRow
 
                 'ASIGNA FECHA
-                targetString = _reader.Item("FECCOMPROBANTE")
+                FechaComp = _reader.Item("FECCOMPROBANTE")
                 ' FECCOMPROBANTE arrives as dd/mm/yyyy text, and the implicit conversion to a date
                 ' uses the current culture. Numero10 holds the month as two digits, for example
                 ' 03, and Campo10 holds the month name in that culture.
-                detaCN.Item("Numero10") = (Format(targetString, "MM"))
-                detaCN.Item("Campo10") = (Format(targetString, "MMMM"))
+                detaCN.Item("Numero10") = (Format(FechaComp, "MM"))
+                detaCN.Item("Campo10") = (Format(FechaComp, "MMMM"))
 
                 detaCN.Item("Numero11") = _reader.Item("CODCOMPROBANTE")
                 detaCN.Item("Campo11") = _reader.Item("DESCOMPROBANTE")
