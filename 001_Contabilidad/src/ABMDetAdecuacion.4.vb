@@ -486,18 +486,18 @@ Partial Public Class ABMDetAdecuacion
         ' Any failure in here, such as a click outside the rows, is dropped by the empty Catch.
         Try
             Dim miGrid As DataGrid = DirectCast(sender, DataGrid)
-            Dim miInformeHit As DataGrid.HitTestInfo = miGrid.HitTest(e.X, e.Y)
+            Dim miHitTestInfo As DataGrid.HitTestInfo = miGrid.HitTest(e.X, e.Y)
 
             ' Columns 0 and 1 are Lin and Codigo, in the order MakeDataStyle adds them.
-            Linea = dgAdecuacion.Item(miInformeHit.Row, 0)
+            Linea = dgAdecuacion.Item(miHitTestInfo.Row, 0)
 
             EstadoDetalle2 = 0
 
-            LineaCod = dgAdecuacion.Item(miInformeHit.Row, 1)
+            LineaCod = dgAdecuacion.Item(miHitTestInfo.Row, 1)
 
-            dgAdecuacion.Select(miInformeHit.Row)
+            dgAdecuacion.Select(miHitTestInfo.Row)
 
-            FilaElegida = miInformeHit.Row
+            FilaElegida = miHitTestInfo.Row
 
             ' Cleared before reloading so rows from the previously selected line do not remain.
             detAdecuacion2.Clear()
