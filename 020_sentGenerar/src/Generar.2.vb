@@ -34,8 +34,8 @@ Partial Public Class Generar
                 Dim CentroCostos As String
                 Dim TipoComprobante As String
                 Dim Moneda As String
-                Dim Facturita1 As String
-                Dim Facturita2 As String
+                Dim CotizacionGrupo1 As String
+                Dim CotizacionGrupo2 As String
                 Dim Cuenta As String
                 Dim Total1 As Decimal = 0
                 Dim Total2 As Decimal = 0
@@ -55,7 +55,7 @@ Partial Public Class Generar
                     ' VB's And binds tighter than Or, so each key counts only when its agrupar
                     ' flag is set, and any one changed key starts a new entry. Neither operator
                     ' short-circuits, so every field is read on every row.
-                    If CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or Facturita1 <> dr.Item("Cotizacion1") And agruparFC Or Facturita2 <> dr.Item("Cotizacion2") And agruparFC Then
+                    If CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or CotizacionGrupo1 <> dr.Item("Cotizacion1") And agruparFC Or CotizacionGrupo2 <> dr.Item("Cotizacion2") And agruparFC Then
                         ' Pending totals belong to the group that just ended, so they are written
                         ' under CanAsientos before it is incremented below.
                         If Total1 <> 0 Then
@@ -70,8 +70,8 @@ Partial Public Class Generar
                         CentroCostos = dr.Item("CODCENTRO")
                         TipoComprobante = dr.Item("CODCOMPROBANTE")
                         Moneda = dr.Item("CODMONEDA")
-                        Facturita1 = dr.Item("Cotizacion1")
-                        Facturita2 = dr.Item("Cotizacion2")
+                        CotizacionGrupo1 = dr.Item("Cotizacion1")
+                        CotizacionGrupo2 = dr.Item("Cotizacion2")
                         Cuenta = dr.Item("CUENTAD")
                         CanAsientos += 1
                         sql = "SELECT C.CODCONCOMPRA FROM CONCOMPRAS C" & _
@@ -90,7 +90,7 @@ Partial Public Class Generar
                         If agruparFC Then
                             ' Cotizacion values are held as strings. A decimal comma is turned
                             ' into a point for the SQL literal, e.g. "1234,50" becomes 1234.50.
-                            sql += " AND C.COTIZACION1 = " & Facturita1.Replace(",", ".") & " AND C.COTIZACION2 = " & Facturita2.Replace(",", ".") & " "
+                            sql += " AND C.COTIZACION1 = " & CotizacionGrupo1.Replace(",", ".") & " AND C.COTIZACION2 = " & CotizacionGrupo2.Replace(",", ".") & " "
                         End If
                         ' The date filter applies only when both bounds are given. FECCOMPROBANTE
                         ' is read as dd/mm/yyyy (style 103), while the parameters are cast by the
@@ -116,7 +116,7 @@ Partial Public Class Generar
                         Do While dr2.Read
                             ' One row per matching record, tagged with the entry number it will be
                             ' linked to.
-                            Call MakeDataSet3(dr2.Item("CODCONCOMPRA"), CanAsientos, Moneda, Facturita1, Facturita2, CentroCostos)
+                            Call MakeDataSet3(dr2.Item("CODCONCOMPRA"), CanAsientos, Moneda, CotizacionGrupo1, CotizacionGrupo2, CentroCostos)
                         Loop
                         dr2.Close()
                     Else
@@ -146,8 +146,8 @@ Partial Public Class Generar
                 CentroCostos = 0
                 TipoComprobante = 0
                 Moneda = 0
-                Facturita1 = 0
-                Facturita2 = 0
+                CotizacionGrupo1 = 0
+                CotizacionGrupo2 = 0
                 Cuenta = 0
                 ' The credit pass numbers its groups from 1 again, so the nth credit group joins
                 ' the nth debit entry. Both readers must therefore give their groups in the same
@@ -157,7 +157,7 @@ Partial Public Class Generar
                     If generarUNO Then
                         Comentario_Asiento = dr.Item("COMENTARIOH")
                     End If
-                    If CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or Facturita1 <> dr.Item("Cotizacion1") And agruparFC Or Facturita2 <> dr.Item("Cotizacion2") And agruparFC Then
+                    If CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or CotizacionGrupo1 <> dr.Item("Cotizacion1") And agruparFC Or CotizacionGrupo2 <> dr.Item("Cotizacion2") And agruparFC Then
                         If Total2 <> 0 Then
                             Call MakeDataSet(CanAsientos, "1010101001", "Pedro Alvarez", 0, Total2, Comentario_Asiento, Cuenta, 1)
                             Total2 = 0
@@ -166,8 +166,8 @@ Partial Public Class Generar
                         CentroCostos = dr.Item("CODCENTRO")
                         TipoComprobante = dr.Item("CODCOMPROBANTE")
                         Moneda = dr.Item("CODMONEDA")
-                        Facturita1 = dr.Item("Cotizacion1")
-                        Facturita2 = dr.Item("Cotizacion2")
+                        CotizacionGrupo1 = dr.Item("Cotizacion1")
+                        CotizacionGrupo2 = dr.Item("Cotizacion2")
                         Cuenta = dr.Item("CUENTAH")
                         CanAsientos += 1
                     Else

@@ -725,7 +725,7 @@ Partial Public Class Generar
 
             Do Until AsientoUno > CanAsientos
                 Dim CodigoNuevo As Long
-                Dim MayusculaD As String
+                Dim CotizacionUS As String
                 Try
                     ' detAsiento2 can be Nothing on the first pass, so the error from disposing it
                     ' is swallowed.
@@ -739,19 +739,19 @@ Partial Public Class Generar
                 CrearDataTable(AsientoUno)
 
                 CodigoNuevo = sentAsientos.NuevoAsiento(EmpCodigo)
-                MayusculaD = CotizacionUSMatriz(AsientoUno)
-                MayusculaD.Replace(".", "")
-                MayusculaD.Replace(",", ".")
-                Dim MayusculaH As String
-                MayusculaH = CotizacionRSMatriz(AsientoUno)
-                MayusculaH.Replace(".", "")
-                MayusculaH.Replace(",", ".")
+                CotizacionUS = CotizacionUSMatriz(AsientoUno)
+                CotizacionUS.Replace(".", "")
+                CotizacionUS.Replace(",", ".")
+                Dim CotizacionRS As String
+                CotizacionRS = CotizacionRSMatriz(AsientoUno)
+                CotizacionRS.Replace(".", "")
+                CotizacionRS.Replace(",", ".")
 
                 ' Element 0 of the returned array is used as the saved entry's code. A value of 0
                 ' means the save did not succeed.
                 Asiento = sentAsientos.GrabarAsiento(CodMonedaMatriz(AsientoUno), UsuCodigo, detAsiento3.Rows(AsientoUno - 1)("Centro"), SucCodigo, _
                             CodigoNuevo, EmpCodigo, Fecha_Asiento, _
-                            MayusculaD, MayusculaH, _
+                            CotizacionUS, CotizacionRS, _
                             0, 1, 0, _
                             detAsiento2)(0)
 
