@@ -129,8 +129,8 @@ Partial Public Class InformesAuxiliares
         Try
             ' Substring throws on a path shorter than 3 characters. The Finally block still
             ' appends the file name in that case.
-            Dim prueba1 As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If prueba1 = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If
         Catch ex As Exception

@@ -404,8 +404,8 @@ Public Class RangoControlDeAsientos
             ' A path ending in "bin" loses four characters, the "\bin", so the schema is looked
             ' for one folder up. A path shorter than three characters throws here and is ignored,
             ' and Finally still appends the file name.
-            Dim L As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If L = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If
         Catch ex As Exception

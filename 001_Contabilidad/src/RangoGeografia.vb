@@ -366,8 +366,8 @@ Public Class RangoGeografia
         Try
             ' Substring throws when the path is shorter than 3 characters. The Catch ignores that,
             ' and the Finally still appends the file name.
-            Dim Flag As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If Flag = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 ' This strips "\bin" as 4 characters, so "C:\App\bin" becomes "C:\App".
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If

@@ -453,8 +453,8 @@ Public Class RangoLibroVentas
             ' Strips a trailing "bin" folder plus its separator, so "...\App\bin" becomes
             ' "...\App". A path shorter than three characters throws and is caught. The schema
             ' file name is appended in Finally either way.
-            Dim nueva As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If nueva = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If
         Catch ex As Exception

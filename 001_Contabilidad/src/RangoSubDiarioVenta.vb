@@ -476,8 +476,8 @@ Partial Public Class RangoSubDiarioVenta
         Direccion = sentSistema.AppPath(False)
 
         Try
-            Dim inf As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If inf = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If
         Catch ex As Exception

@@ -93,10 +93,10 @@ Boton:
         ' Substring throws when the path has fewer than 3 characters. The Catch then shows a
         ' message, and Finally still fills txtDir with the unchanged path.
         Try
-            Dim da As String = Direccion.Substring(Direccion.Length - 3, 3)
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
             ' The test is case-sensitive. Removing 4 characters drops "bin" and the separator
             ' before it, so "C:\App\bin" becomes "C:\App".
-            If da = "bin" Then
+            If carpetaFinal = "bin" Then
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If
         Catch ex As Exception
