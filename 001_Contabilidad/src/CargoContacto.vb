@@ -55,8 +55,8 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
     ''' restored with Color.FromName.
     ''' </summary>
     Sub Configuraciones()
-        Dim config As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim configPath As String = config.Location
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim configPath As String = ensamblado.Location
         Dim dt As String = configPath
         dt = Path.GetDirectoryName(configPath)
         Dim info As New System.IO.FileInfo(dt & "\ElriVo.xml")
@@ -89,8 +89,8 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
     ''' file is then saved over.
     ''' </summary>
     Private Sub CargoContacto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim config As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim configPath As String = config.Location
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim configPath As String = ensamblado.Location
         Dim dt As String = configPath
         dt = Path.GetDirectoryName(configPath)
         Dim info As New System.IO.FileInfo(dt & "\ElriVo.xml")

@@ -297,8 +297,8 @@ Partial Public Class ConProcesos
     End Sub
     Private Sub Grabar_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MyBase.Closing
         'almaceno la posición y tamaño de la ventana
-        Dim md As Assembly = System.Reflection.Assembly.GetExecutingAssembly
-        Dim ruta As String = md.Location
+        Dim ensamblado As Assembly = System.Reflection.Assembly.GetExecutingAssembly
+        Dim ruta As String = ensamblado.Location
         Dim rutaNueva As String
         rutaNueva = ruta
         ' The settings file is looked up beside the running assembly, not in the working folder.
@@ -336,9 +336,9 @@ Partial Public Class ConProcesos
     End Sub
     Public Sub Configuraciones()
         'me fijo si este formulario esta maximizado o normal
-        Dim md As Assembly = System.Reflection.Assembly.GetExecutingAssembly
+        Dim ensamblado As Assembly = System.Reflection.Assembly.GetExecutingAssembly
 
-        Dim ruta As String = md.Location
+        Dim ruta As String = ensamblado.Location
 
         Dim rutaNueva As String
         rutaNueva = ruta

@@ -681,8 +681,8 @@ Public Class EnlacePlanDeCuentas
         'CARGA CONFIG
 
 
-        Dim rutaappcon As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim rutacompletaapp As String = rutaappcon.Location
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim rutacompletaapp As String = ensamblado.Location
         Dim directorio As String = rutacompletaapp
         directorio = System.IO.Path.GetDirectoryName(rutacompletaapp)
         Dim config As New System.IO.FileInfo(directorio & "\ElriVo.xml")
@@ -728,8 +728,8 @@ Public Class EnlacePlanDeCuentas
     Public Sub Configuraciones()
 
         'CARGA CONFIG
-        Dim rutaappcon As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim rutacompletaapp As String = rutaappcon.Location
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim rutacompletaapp As String = ensamblado.Location
         Dim directorio As String = rutacompletaapp
         directorio = System.IO.Path.GetDirectoryName(rutacompletaapp)
         Dim config As New System.IO.FileInfo(directorio & "\ElriVo.xml")

@@ -59,8 +59,8 @@ Partial Public Class LibroCompra
     ''' node throws here.
     ''' </summary>
     Private Sub Configuraciones()
-        Dim ass As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
-        Dim archSalida As String = ass.Location
+        Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
+        Dim archSalida As String = ensamblado.Location
         archSalida = IO.Path.GetDirectoryName(archSalida)
         Dim archC As FileInfo
         archC = New FileInfo(archSalida & "\ElriVo.xml")
@@ -108,8 +108,8 @@ Partial Public Class LibroCompra
     ''' none are created, so a preference persists only if its key exists.
     ''' </summary>
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim ass As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
-        Dim archSalida As String = ass.Location
+        Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
+        Dim archSalida As String = ensamblado.Location
         archSalida = IO.Path.GetDirectoryName(archSalida)
         Dim archC As FileInfo
         archC = New FileInfo(archSalida & "\ElriVo.xml")

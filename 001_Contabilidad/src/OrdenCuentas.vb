@@ -138,10 +138,10 @@ Public Class OrdenCuentas
     Sub Configuraciones()
         Dim mFicheroXml As System.IO.FileInfo
         Dim mRuta As String
-        Dim assemReader As System.Reflection.Assembly
+        Dim ensamblado As System.Reflection.Assembly
         Dim Node As System.Xml.XmlNode
-        assemReader = System.Reflection.Assembly.GetExecutingAssembly
-        mRuta = assemReader.Location
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly
+        mRuta = ensamblado.Location
         Dim mRutaDir As String
         mRutaDir = mRuta
         mRutaDir = System.IO.Path.GetDirectoryName(mRuta)
@@ -179,10 +179,10 @@ Fin:
     Private Sub OrdenCuentas_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim mFicheroXml As System.IO.FileInfo
         Dim mRuta As String
-        Dim assemReader As System.Reflection.Assembly
+        Dim ensamblado As System.Reflection.Assembly
         Dim Node As System.Xml.XmlNode
-        assemReader = System.Reflection.Assembly.GetExecutingAssembly
-        mRuta = assemReader.Location
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly
+        mRuta = ensamblado.Location
         Dim mRutaDir As String
         mRutaDir = mRuta
         mRutaDir = System.IO.Path.GetDirectoryName(mRuta)

@@ -68,12 +68,12 @@ Public Class PlanCuentas
     ''' designer value stays. A missing file makes Load throw.
     ''' </summary>
     Private Sub Configuraciones()
-        Dim _Reflect As System.Reflection.Assembly
-        _Reflect = System.Reflection.Assembly.GetExecutingAssembly
+        Dim ensamblado As System.Reflection.Assembly
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly
         Dim miXMLFile As System.IO.FileInfo
         Dim objNode As XmlNode
         Dim xmlDoc As Xml.XmlDocument
-        Dim directory As String = _Reflect.Location
+        Dim directory As String = ensamblado.Location
         Dim Path As String = directory
         Path = System.IO.Path.GetDirectoryName(directory)
         miXMLFile = New System.IO.FileInfo(Path & "\ElriVo.xml")
@@ -106,12 +106,12 @@ Public Class PlanCuentas
     ''' keys are updated, and no entry is ever added.
     ''' </summary>
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim _Reflect As System.Reflection.Assembly
-        _Reflect = System.Reflection.Assembly.GetExecutingAssembly
+        Dim ensamblado As System.Reflection.Assembly
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly
         Dim miXMLFile As System.IO.FileInfo
         Dim objNode As XmlNode
         Dim xmlDoc As Xml.XmlDocument
-        Dim directory As String = _Reflect.Location
+        Dim directory As String = ensamblado.Location
         Dim Path As String = directory
         Path = System.IO.Path.GetDirectoryName(directory)
         miXMLFile = New System.IO.FileInfo(Path & "\ElriVo.xml")

@@ -64,8 +64,8 @@ Public Class RangoFlujo
 
     Private Sub Configuraciones()
         Dim path As String
-        Dim ayudar As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
-        path = ayudar.Location
+        Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
+        path = ensamblado.Location
         Dim my As String = path
         my = System.IO.Path.GetDirectoryName(path)
         Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
@@ -85,8 +85,8 @@ Public Class RangoFlujo
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim path As String
-        Dim ayudar As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
-        path = ayudar.Location
+        Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
+        path = ensamblado.Location
         Dim my As String = path
         my = System.IO.Path.GetDirectoryName(path)
         Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")

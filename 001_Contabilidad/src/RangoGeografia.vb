@@ -500,8 +500,8 @@ Public Class RangoGeografia
     End Sub
 
     Sub Configuraciones()
-        Dim appPath As Assembly = Assembly.GetExecutingAssembly
-        Dim sPath As String = appPath.Location
+        Dim ensamblado As Assembly = Assembly.GetExecutingAssembly
+        Dim sPath As String = ensamblado.Location
         Dim pPathUsr As String = sPath
         pPathUsr = Path.GetDirectoryName(sPath)
 
@@ -533,8 +533,8 @@ Public Class RangoGeografia
     ''' Runs on every close, including Esc and cmdCerrar. It rewrites the whole settings file.
     ''' </summary>
     Private Sub RangoGeografia_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim appPath As Assembly = Assembly.GetExecutingAssembly
-        Dim sPath As String = appPath.Location
+        Dim ensamblado As Assembly = Assembly.GetExecutingAssembly
+        Dim sPath As String = ensamblado.Location
         Dim pPathUsr As String = sPath
         pPathUsr = Path.GetDirectoryName(sPath)
 

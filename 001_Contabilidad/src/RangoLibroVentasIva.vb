@@ -63,8 +63,8 @@ Public Class RangoLibroVentasIva
 
     Private Sub Configuraciones()
         Dim path As String
-        Dim ayudar As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
-        path = ayudar.Location
+        Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
+        path = ensamblado.Location
         Dim my As String = path
         my = System.IO.Path.GetDirectoryName(path)
         Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
@@ -84,8 +84,8 @@ Public Class RangoLibroVentasIva
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim path As String
-        Dim ayudar As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
-        path = ayudar.Location
+        Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
+        path = ensamblado.Location
         Dim my As String = path
         my = System.IO.Path.GetDirectoryName(path)
         Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")

@@ -61,8 +61,8 @@ Public Class RangoRevaluo
 
     Private Sub Configuraciones()
         Dim path As String
-        Dim ayudar As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
-        path = ayudar.Location
+        Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
+        path = ensamblado.Location
         Dim my As String = path
         my = System.IO.Path.GetDirectoryName(path)
         Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
@@ -82,8 +82,8 @@ Public Class RangoRevaluo
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim path As String
-        Dim ayudar As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
-        path = ayudar.Location
+        Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
+        path = ensamblado.Location
         Dim my As String = path
         my = System.IO.Path.GetDirectoryName(path)
         Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")

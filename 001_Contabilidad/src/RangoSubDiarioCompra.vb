@@ -457,9 +457,9 @@ Public Class RangoSubDiarioCompra
     ''' or this throws.
     ''' </summary>
     Sub Configuraciones()
-        Dim Configuracion As System.Reflection.Assembly
-        Configuracion = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim filename As String = Configuracion.Location()
+        Dim ensamblado As System.Reflection.Assembly
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim filename As String = ensamblado.Location()
         Dim dir As String = filename
         dir = System.IO.Path.GetDirectoryName(filename)
         Dim dir2 As New System.IO.FileInfo(dir & "\ElriVo.xml")
@@ -494,9 +494,9 @@ Public Class RangoSubDiarioCompra
     Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
 
-        Dim Configuracion As System.Reflection.Assembly
-        Configuracion = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim filename As String = Configuracion.Location()
+        Dim ensamblado As System.Reflection.Assembly
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim filename As String = ensamblado.Location()
         Dim dir As String = filename
         dir = System.IO.Path.GetDirectoryName(filename)
         Dim dir2 As New System.IO.FileInfo(dir & "\ElriVo.xml")

@@ -507,11 +507,11 @@ Partial Public Class RangoSubDiarioVenta
     ''' attributes.
     ''' </summary>
     Public Sub Configuraciones()
-        Dim lector As Reflection.Assembly
+        Dim ensamblado As Reflection.Assembly
         Dim mens As String
         Dim mens2 As String
-        lector = Reflection.Assembly.GetExecutingAssembly
-        mens = lector.Location
+        ensamblado = Reflection.Assembly.GetExecutingAssembly
+        mens = ensamblado.Location
         mens2 = mens
 
         'obtiene el directorio padre del ejemplo
@@ -541,11 +541,11 @@ Partial Public Class RangoSubDiarioVenta
     ''' the whole file.
     ''' </summary>
     Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim lector As Reflection.Assembly
+        Dim ensamblado As Reflection.Assembly
         Dim mens As String
         Dim mens2 As String
-        lector = Reflection.Assembly.GetExecutingAssembly
-        mens = lector.Location
+        ensamblado = Reflection.Assembly.GetExecutingAssembly
+        mens = ensamblado.Location
         mens2 = mens
 
         'obtiene el directorio padre del ejemplo

@@ -273,8 +273,8 @@ Public Class RangoTipoComprobante
 #End Region
 
     Public Sub Configuraciones()
-        Dim info As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
-        Dim path As String = info.Location
+        Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
+        Dim path As String = ensamblado.Location
 
         Dim Ruta = path
         Ruta = System.IO.Path.GetDirectoryName(path)
@@ -315,8 +315,8 @@ Public Class RangoTipoComprobante
 
 
     Private Sub RangoTipoComprobante_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim info As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
-        Dim path As String = info.Location
+        Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
+        Dim path As String = ensamblado.Location
 
         Dim Ruta = path
         Ruta = System.IO.Path.GetDirectoryName(path)

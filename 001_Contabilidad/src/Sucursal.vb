@@ -46,8 +46,8 @@ Public Class Sucursal
     ''' the keys "SucursalColor1" and "SucursalColor2".
     ''' </summary>
     Public Sub Configuraciones()
-        Dim appPath As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
-        Dim str As String = appPath.Location
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
+        Dim str As String = ensamblado.Location
         Dim strDirectorio As String = str
         strDirectorio = System.IO.Path.GetDirectoryName(str)
         Dim file As New System.IO.FileInfo(strDirectorio & "\" & "ElriVo.xml")
@@ -79,8 +79,8 @@ Public Class Sucursal
     ''' add nodes are updated; a missing key is never created.
     ''' </summary>
     Private Sub Sucursal_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim appPath As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
-        Dim str As String = appPath.Location
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
+        Dim str As String = ensamblado.Location
         Dim strDirectorio As String = str
         strDirectorio = System.IO.Path.GetDirectoryName(str)
         Dim file As New System.IO.FileInfo(strDirectorio & "\" & "ElriVo.xml")
