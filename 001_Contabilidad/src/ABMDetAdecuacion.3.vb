@@ -155,11 +155,11 @@ Partial Public Class ABMDetAdecuacion
 
         sRuta = Path.GetDirectoryName(pRuta)
 
-        Dim Versionxml As New FileInfo(sRuta + "\ElriVo.xml")
+        Dim fileXML As New FileInfo(sRuta + "\ElriVo.xml")
 
         Dim Doc As New XmlDocument
 
-        Doc.Load(Versionxml.FullName)
+        Doc.Load(fileXML.FullName)
 
         Dim elemento As XmlNode
 
@@ -198,7 +198,7 @@ Partial Public Class ABMDetAdecuacion
 
         Next
 
-        Doc.Save(Versionxml.FullName)
+        Doc.Save(fileXML.FullName)
 
     End Sub
 
@@ -216,11 +216,11 @@ Partial Public Class ABMDetAdecuacion
 
         sRuta = Path.GetDirectoryName(pRuta)
 
-        Dim Versionxml As New FileInfo(sRuta + "\ElriVo.xml")
+        Dim fileXML As New FileInfo(sRuta + "\ElriVo.xml")
 
         Dim Doc As New XmlDocument
 
-        Doc.Load(Versionxml.FullName)
+        Doc.Load(fileXML.FullName)
 
         Dim elemento As XmlNode
 

@@ -544,13 +544,13 @@ Public Class BuscarCuenta
         Dim strdir As String = path
         strdir = System.IO.Path.GetDirectoryName(path)
 
-        Dim TextXmlStreamReader As New FileInfo(strdir & "\ElriVo.xml")
+        Dim fileXML As New FileInfo(strdir & "\ElriVo.xml")
 
 
         Dim xmlDoc As New XmlDocument
         ' No external DTDs or entities are resolved while loading.
         xmlDoc.XmlResolver = Nothing
-        xmlDoc.Load(TextXmlStreamReader.FullName)
+        xmlDoc.Load(fileXML.FullName)
         Dim Nodo As XmlNode
         For Each Nodo In xmlDoc.Item("configuration").Item("Usuario")
             If Nodo.Name = "add" Then
@@ -595,11 +595,11 @@ Public Class BuscarCuenta
         Dim path As String = assem.Location
         Dim strdir As String = path
         strdir = System.IO.Path.GetDirectoryName(path)
-        Dim TextXmlStreamReader As New FileInfo(strdir & "\ElriVo.xml")
+        Dim fileXML As New FileInfo(strdir & "\ElriVo.xml")
 
         Dim xmlDoc As New XmlDocument
         xmlDoc.XmlResolver = Nothing
-        xmlDoc.Load(TextXmlStreamReader.FullName)
+        xmlDoc.Load(fileXML.FullName)
         Dim Nodo As XmlNode
         ' The whole settings document is loaded and saved back, so entries with other keys are
         ' kept; only the three BuscarCuenta entries are rewritten.
@@ -625,7 +625,7 @@ Public Class BuscarCuenta
                 End If
             End If
         Next
-        xmlDoc.Save(TextXmlStreamReader.FullName)
+        xmlDoc.Save(fileXML.FullName)
     End Sub
 
     Private Sub BuscarCuenta_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -609,10 +609,10 @@ Public Class Cliente
     ''' </summary>
     Public Sub Configuraciones()
         Dim MyDataPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-        Dim dir As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
+        Dim fileXML As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
         Dim MyXML As XmlDocument = New XmlDocument
 
-        MyXML.Load(dir.FullName)
+        MyXML.Load(fileXML.FullName)
 
         For Each subnodo As XmlNode In MyXML.Item("configuration").Item("Usuario")
             If subnodo.Name = "add" Then
@@ -637,10 +637,10 @@ Public Class Cliente
     ''' </summary>
     Private Sub Cliente_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim MyDataPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-        Dim dir As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
+        Dim fileXML As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
         Dim MyXML As XmlDocument = New XmlDocument
 
-        MyXML.Load(dir.FullName)
+        MyXML.Load(fileXML.FullName)
 
         For Each subnodo As XmlNode In MyXML.Item("configuration").Item("Usuario")
             If subnodo.Name = "add" Then
@@ -659,7 +659,7 @@ Public Class Cliente
                 End If
             End If
         Next
-        MyXML.Save(dir.FullName)
+        MyXML.Save(fileXML.FullName)
     End Sub
     Private Sub Cliente_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Refresh()

@@ -630,10 +630,10 @@ Partial Public Class Departamento
         Dim s As String = exe.Location
         Dim MyDataPath As String = s
         MyDataPath = System.IO.Path.GetDirectoryName(s)
-        Dim dir As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
+        Dim fileXML As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
         Dim MyXML As XmlDocument = New XmlDocument
 
-        MyXML.Load(dir.FullName)
+        MyXML.Load(fileXML.FullName)
 
         For Each subnodo As XmlNode In MyXML.Item("configuration").Item("Usuario")
             If subnodo.Name = "add" Then
@@ -664,10 +664,10 @@ Partial Public Class Departamento
         Dim s As String = exe.Location
         Dim MyDataPath As String = s
         MyDataPath = System.IO.Path.GetDirectoryName(s)
-        Dim dir As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
+        Dim fileXML As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
         Dim MyXML As XmlDocument = New XmlDocument
 
-        MyXML.Load(dir.FullName)
+        MyXML.Load(fileXML.FullName)
 
         For Each subnodo As XmlNode In MyXML.Item("configuration").Item("Usuario")
             If subnodo.Name = "add" Then
@@ -690,7 +690,7 @@ Partial Public Class Departamento
                 End If
             End If
         Next
-        MyXML.Save(dir.FullName)
+        MyXML.Save(fileXML.FullName)
 
     End Sub
 

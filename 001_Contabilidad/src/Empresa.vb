@@ -384,10 +384,10 @@ Partial Public Class Empresa
     ''' </summary>
     Public Sub Configuraciones()
         Dim MyDataPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-        Dim dir As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
+        Dim fileXML As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
         Dim MyXML As XmlDocument = New XmlDocument
 
-        MyXML.Load(dir.FullName)
+        MyXML.Load(fileXML.FullName)
 
         For Each subnodo As XmlNode In MyXML.Item("configuration").Item("Usuario")
             If subnodo.Name = "add" Then
@@ -412,10 +412,10 @@ Partial Public Class Empresa
     ''' </summary>
     Private Sub Empresa_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim MyDataPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-        Dim dir As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
+        Dim fileXML As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
         Dim MyXML As XmlDocument = New XmlDocument
 
-        MyXML.Load(dir.FullName)
+        MyXML.Load(fileXML.FullName)
 
         For Each subnodo As XmlNode In MyXML.Item("configuration").Item("Usuario")
             If subnodo.Name = "add" Then
@@ -434,7 +434,7 @@ Partial Public Class Empresa
                 End If
             End If
         Next
-        MyXML.Save(dir.FullName)
+        MyXML.Save(fileXML.FullName)
     End Sub
     Private Sub Empresa_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Refresh()

@@ -685,9 +685,9 @@ Public Class EnlacePlanDeCuentas
         Dim rutacompletaapp As String = ensamblado.Location
         Dim directorio As String = rutacompletaapp
         directorio = System.IO.Path.GetDirectoryName(rutacompletaapp)
-        Dim config As New System.IO.FileInfo(directorio & "\ElriVo.xml")
+        Dim fileXML As New System.IO.FileInfo(directorio & "\ElriVo.xml")
         Dim docxml As New Xml.XmlDocument
-        docxml.Load(config.FullName)
+        docxml.Load(fileXML.FullName)
         Dim key As String
         Dim childnode As System.Xml.XmlNode
         For Each childnode In docxml("configuration")("Usuario")
@@ -717,7 +717,7 @@ Public Class EnlacePlanDeCuentas
 
         Next
         ' Writes the whole document back to ElriVo.xml beside the executing assembly.
-        docxml.Save(config.FullName)
+        docxml.Save(fileXML.FullName)
 
     End Sub
 
@@ -732,9 +732,9 @@ Public Class EnlacePlanDeCuentas
         Dim rutacompletaapp As String = ensamblado.Location
         Dim directorio As String = rutacompletaapp
         directorio = System.IO.Path.GetDirectoryName(rutacompletaapp)
-        Dim config As New System.IO.FileInfo(directorio & "\ElriVo.xml")
+        Dim fileXML As New System.IO.FileInfo(directorio & "\ElriVo.xml")
         Dim docxml As New Xml.XmlDocument
-        docxml.Load(config.FullName)
+        docxml.Load(fileXML.FullName)
         Dim key As String
         Dim childnode As System.Xml.XmlNode
         For Each childnode In docxml("configuration")("Usuario")

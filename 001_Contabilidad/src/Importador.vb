@@ -223,7 +223,7 @@ Public Class Importador
     End Sub
     Public Sub Configuraciones()
 
-        Dim config As System.IO.FileInfo
+        Dim fileXML As System.IO.FileInfo
         Dim xdoc As System.Xml.XmlDocument
         Dim xNode As System.Xml.XmlNode
         Dim XRuta As String
@@ -235,9 +235,9 @@ Public Class Importador
         XRuta = System.IO.Path.GetDirectoryName(sURLAssembly)
         ' Settings live in ElriVo.xml beside the executing assembly, under configuration/Usuario
         ' as add elements with key and value.
-        config = New System.IO.FileInfo(XRuta & "\ElriVo.xml")
+        fileXML = New System.IO.FileInfo(XRuta & "\ElriVo.xml")
         xdoc = New System.Xml.XmlDocument
-        xdoc.Load(config.FullName)
+        xdoc.Load(fileXML.FullName)
         For Each xNode In xdoc.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
                 If xNode.Attributes.GetNamedItem("key").Value = "ImportarPlan" Then
@@ -259,7 +259,7 @@ Public Class Importador
         Next
     End Sub
     Private Sub ImportarPlan_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim config As System.IO.FileInfo
+        Dim fileXML As System.IO.FileInfo
         Dim xdoc As System.Xml.XmlDocument
         Dim xNode As System.Xml.XmlNode
         Dim XRuta As String
@@ -269,9 +269,9 @@ Public Class Importador
         sURLAssembly = aAsm.Location
         XRuta = sURLAssembly
         XRuta = System.IO.Path.GetDirectoryName(sURLAssembly)
-        config = New System.IO.FileInfo(XRuta & "\ElriVo.xml")
+        fileXML = New System.IO.FileInfo(XRuta & "\ElriVo.xml")
         xdoc = New System.Xml.XmlDocument
-        xdoc.Load(config.FullName)
+        xdoc.Load(fileXML.FullName)
         ' Only existing add entries are updated. A missing key is not created, so its setting is
         ' not saved.
         For Each xNode In xdoc.Item("configuration").Item("Usuario")
@@ -291,7 +291,7 @@ Public Class Importador
                 End If
             End If
         Next
-        xdoc.Save(config.FullName)
+        xdoc.Save(fileXML.FullName)
     End Sub
     Public Sub cargarModelo()
         comboModelo.DataSource = sentPlanes.ComBoBoxModelo().Tables("Table")

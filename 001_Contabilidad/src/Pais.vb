@@ -356,10 +356,10 @@ Partial Public Class Pais
     ''' </summary>
     Public Sub Configuraciones()
         Dim MyDataPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-        Dim dir As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
+        Dim fileXML As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
         Dim MyXML As XmlDocument = New XmlDocument
 
-        MyXML.Load(dir.FullName)
+        MyXML.Load(fileXML.FullName)
 
         For Each subnodo As XmlNode In MyXML.Item("configuration").Item("Usuario")
             If subnodo.Name = "add" Then
@@ -384,10 +384,10 @@ Partial Public Class Pais
     ''' </summary>
     Private Sub Pais_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim MyDataPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-        Dim dir As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
+        Dim fileXML As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
         Dim MyXML As XmlDocument = New XmlDocument
 
-        MyXML.Load(dir.FullName)
+        MyXML.Load(fileXML.FullName)
 
         For Each subnodo As XmlNode In MyXML.Item("configuration").Item("Usuario")
             If subnodo.Name = "add" Then
@@ -406,7 +406,7 @@ Partial Public Class Pais
                 End If
             End If
         Next
-        MyXML.Save(dir.FullName)
+        MyXML.Save(fileXML.FullName)
     End Sub
     Private Sub Pais_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Refresh()

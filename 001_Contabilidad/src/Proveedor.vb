@@ -553,10 +553,10 @@ Partial Public Class Proveedor
     ''' </summary>
     Public Sub Configuraciones()
         Dim MyDataPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-        Dim dir As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
+        Dim fileXML As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
         Dim MyXML As XmlDocument = New XmlDocument
 
-        MyXML.Load(dir.FullName)
+        MyXML.Load(fileXML.FullName)
 
         For Each subnodo As XmlNode In MyXML.Item("configuration").Item("Usuario")
             If subnodo.Name = "add" Then
@@ -581,10 +581,10 @@ Partial Public Class Proveedor
     ''' </summary>
     Private Sub Proveedor_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim MyDataPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-        Dim dir As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
+        Dim fileXML As New FileInfo(MyDataPath & "\ElriVo.xml") 'nombre del archivo
         Dim MyXML As XmlDocument = New XmlDocument
 
-        MyXML.Load(dir.FullName)
+        MyXML.Load(fileXML.FullName)
 
         For Each subnodo As XmlNode In MyXML.Item("configuration").Item("Usuario")
             If subnodo.Name = "add" Then
@@ -603,7 +603,7 @@ Partial Public Class Proveedor
                 End If
             End If
         Next
-        MyXML.Save(dir.FullName)
+        MyXML.Save(fileXML.FullName)
     End Sub
     Private Sub Proveedor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Refresh()

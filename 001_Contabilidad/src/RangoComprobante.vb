@@ -52,11 +52,11 @@ Public Class RangoComprobante
         Dim Ruta As String = Asm.Location
         Dim filename As String = Ruta
         filename = System.IO.Path.GetDirectoryName(Ruta)
-        Dim Inf As System.IO.FileInfo
+        Dim fileXML As System.IO.FileInfo
         Dim Nodo As System.Xml.XmlNode
-        Inf = New System.IO.FileInfo(filename & "\ElriVo.xml")
+        fileXML = New System.IO.FileInfo(filename & "\ElriVo.xml")
         Dim doc As New System.Xml.XmlDocument
-        doc.Load(Inf.FullName)
+        doc.Load(fileXML.FullName)
         For Each Nodo In doc.Item("configuration").Item("Usuario")
             If Nodo.Name = "add" Then
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
@@ -86,11 +86,11 @@ Public Class RangoComprobante
         Dim Ruta As String = Asm.Location
         Dim filename As String = Ruta
         filename = System.IO.Path.GetDirectoryName(Ruta)
-        Dim Inf As System.IO.FileInfo
+        Dim fileXML As System.IO.FileInfo
         Dim Nodo As System.Xml.XmlNode
-        Inf = New System.IO.FileInfo(filename & "\ElriVo.xml")
+        fileXML = New System.IO.FileInfo(filename & "\ElriVo.xml")
         Dim doc As New System.Xml.XmlDocument
-        doc.Load(Inf.FullName)
+        doc.Load(fileXML.FullName)
         For Each Nodo In doc.Item("configuration").Item("Usuario")
             If Nodo.Name = "add" Then
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
@@ -110,7 +110,7 @@ Public Class RangoComprobante
 
             End If
         Next
-        doc.Save(Inf.FullName)
+        doc.Save(fileXML.FullName)
     End Sub
 
     ''' <summary>

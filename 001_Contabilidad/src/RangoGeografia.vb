@@ -507,11 +507,11 @@ Public Class RangoGeografia
 
         ' The settings file lives beside the executing assembly, not in a per-user folder.
         Dim appVirtualPath As String = pPathUsr + "\ElriVo.xml"
-        Dim appTargetFileUsr As New FileInfo(appVirtualPath)
+        Dim fileXML As New FileInfo(appVirtualPath)
         Dim docPersonalUsr As New XmlDocument
 
         'setea la ruta del archivo xml
-        docPersonalUsr.Load(appTargetFileUsr.FullName)
+        docPersonalUsr.Load(fileXML.FullName)
 
         ' This requires configuration/Usuario to exist. Every add element in it must carry both
         ' key and value attributes, or GetNamedItem returns Nothing and the read fails.
@@ -539,11 +539,11 @@ Public Class RangoGeografia
         pPathUsr = Path.GetDirectoryName(sPath)
 
         Dim appVirtualPath As String = pPathUsr + "\ElriVo.xml"
-        Dim appTargetFileUsr As New FileInfo(appVirtualPath)
+        Dim fileXML As New FileInfo(appVirtualPath)
         Dim docPersonalUsr As New XmlDocument
 
         'setea la ruta del archivo xml
-        docPersonalUsr.Load(appTargetFileUsr.FullName)
+        docPersonalUsr.Load(fileXML.FullName)
 
         For Each linkNode As XmlNode In docPersonalUsr("configuration")("Usuario")
             If linkNode.Name = "add" Then
@@ -561,7 +561,7 @@ Public Class RangoGeografia
             End If
         Next
         ' Saving overwrites the file in the assembly folder, which needs write access there.
-        docPersonalUsr.Save(appTargetFileUsr.FullName)
+        docPersonalUsr.Save(fileXML.FullName)
     End Sub
 
     Private Sub cmdRango_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRango.Click

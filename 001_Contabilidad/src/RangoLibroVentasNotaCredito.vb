@@ -581,10 +581,10 @@ Partial Public Class RangoLibroVentasNotaCredito
         rutaAcceso = aensamblado.Location
         Dim NuevaRutaAcceso As String = rutaAcceso
         NuevaRutaAcceso = System.IO.Path.GetDirectoryName(rutaAcceso)
-        Dim INIFile As System.IO.FileInfo = New System.IO.FileInfo(NuevaRutaAcceso + "\ElriVo.xml")
+        Dim fileXML As System.IO.FileInfo = New System.IO.FileInfo(NuevaRutaAcceso + "\ElriVo.xml")
         Dim xmlDocument As New System.Xml.XmlDocument
         Dim nodo As System.Xml.XmlNode
-        xmlDocument.Load(INIFile.FullName)
+        xmlDocument.Load(fileXML.FullName)
         ' Only "add" nodes are read; their "key" and "value" attributes are used directly.
         For Each nodo In xmlDocument.Item("configuration").Item("Usuario")
             If nodo.Name = "add" Then
@@ -610,10 +610,10 @@ Partial Public Class RangoLibroVentasNotaCredito
         rutaAcceso = aensamblado.Location
         Dim NuevaRutaAcceso As String = rutaAcceso
         NuevaRutaAcceso = System.IO.Path.GetDirectoryName(rutaAcceso)
-        Dim INIFile As System.IO.FileInfo = New System.IO.FileInfo(NuevaRutaAcceso + "\ElriVo.xml")
+        Dim fileXML As System.IO.FileInfo = New System.IO.FileInfo(NuevaRutaAcceso + "\ElriVo.xml")
         Dim xmlDocument As New System.Xml.XmlDocument
         Dim nodo As System.Xml.XmlNode
-        xmlDocument.Load(INIFile.FullName)
+        xmlDocument.Load(fileXML.FullName)
         For Each nodo In xmlDocument.Item("configuration").Item("Usuario")
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoLibroVentasColor1" Then
@@ -624,7 +624,7 @@ Partial Public Class RangoLibroVentasNotaCredito
                 End If
             End If
         Next
-        xmlDocument.Save(INIFile.FullName)
+        xmlDocument.Save(fileXML.FullName)
     End Sub
 
 

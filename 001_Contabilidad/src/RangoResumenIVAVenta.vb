@@ -93,9 +93,9 @@ Public Class RangoResumenIVAVenta
         Dim path As String = asm.Location
         Dim dir As String = path
         dir = System.IO.Path.GetDirectoryName(path)
-        Dim configfilePath As FileInfo = New FileInfo(dir & "\ElriVo.xml")
+        Dim fileXML As FileInfo = New FileInfo(dir & "\ElriVo.xml")
         Dim lectorDoc As XmlDocument = New XmlDocument
-        lectorDoc.Load(configfilePath.FullName)
+        lectorDoc.Load(fileXML.FullName)
         Dim nodo As XmlNode
         For Each nodo In lectorDoc("configuration")("Usuario")
             If nodo.Name = "add" Then
@@ -127,9 +127,9 @@ Public Class RangoResumenIVAVenta
         Dim path As String = asm.Location
         Dim dir As String = path
         dir = System.IO.Path.GetDirectoryName(path)
-        Dim configfilePath As FileInfo = New FileInfo(dir & "\ElriVo.xml")
+        Dim fileXML As FileInfo = New FileInfo(dir & "\ElriVo.xml")
         Dim lectorDoc As XmlDocument = New XmlDocument
-        lectorDoc.Load(configfilePath.FullName)
+        lectorDoc.Load(fileXML.FullName)
         Dim nodo As XmlNode
         For Each nodo In lectorDoc("configuration")("Usuario")
             If nodo.Name = "add" Then
@@ -148,7 +148,7 @@ Public Class RangoResumenIVAVenta
                 End If
             End If
         Next
-        lectorDoc.Save(configfilePath.FullName)
+        lectorDoc.Save(fileXML.FullName)
     End Sub
     ''' <summary>
     ''' Escape closes the form. This handler is attached to the form in Texto and to every direct

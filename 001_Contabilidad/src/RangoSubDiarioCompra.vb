@@ -462,10 +462,10 @@ Public Class RangoSubDiarioCompra
         Dim filename As String = ensamblado.Location()
         Dim dir As String = filename
         dir = System.IO.Path.GetDirectoryName(filename)
-        Dim dir2 As New System.IO.FileInfo(dir & "\ElriVo.xml")
+        Dim fileXML As New System.IO.FileInfo(dir & "\ElriVo.xml")
         Dim xd As System.Xml.XmlDocument = New System.Xml.XmlDocument
 
-        xd.Load(dir2.FullName)
+        xd.Load(fileXML.FullName)
 
 
         For Each node As System.Xml.XmlNode In xd.Item("configuration").Item("Usuario")
@@ -499,10 +499,10 @@ Public Class RangoSubDiarioCompra
         Dim filename As String = ensamblado.Location()
         Dim dir As String = filename
         dir = System.IO.Path.GetDirectoryName(filename)
-        Dim dir2 As New System.IO.FileInfo(dir & "\ElriVo.xml")
+        Dim fileXML As New System.IO.FileInfo(dir & "\ElriVo.xml")
         Dim xd As System.Xml.XmlDocument = New System.Xml.XmlDocument
 
-        xd.Load(dir2.FullName)
+        xd.Load(fileXML.FullName)
         For Each node As System.Xml.XmlNode In xd.Item("configuration").Item("Usuario")
             If node.Name = "add" Then
 
@@ -519,7 +519,7 @@ Public Class RangoSubDiarioCompra
                 End If
             End If
         Next
-        xd.Save(dir2.FullName)
+        xd.Save(fileXML.FullName)
     End Sub
     ''' <summary>
     ''' Makes the checked list act like a single choice: every item is unchecked and only the

@@ -84,10 +84,10 @@ Public Class Vendedor
         exeTitle = exeAssembly.Location
         strStartUpPath = exeTitle
         strStartUpPath = System.IO.Path.GetDirectoryName(exeTitle)
-        Dim miDir As New IO.FileInfo(strStartUpPath & "\ElriVo.xml")
+        Dim fileXML As New IO.FileInfo(strStartUpPath & "\ElriVo.xml")
         Dim Doc As New XmlDocument()
 
-        Doc.Load(miDir.FullName)
+        Doc.Load(fileXML.FullName)
         Dim nodo As XmlNode
 
         For Each nodo In Doc("configuration")("Usuario")
