@@ -324,7 +324,7 @@ Public Class BuscarCoeficiente
         Dim myLocation As String
         Dim myPath As String
         Dim myFile As FileInfo
-        Dim vcXml As XmlDocument
+        Dim documentoXml As XmlDocument
         Dim node As XmlNode
 
         myAssembly = System.Reflection.Assembly.GetExecutingAssembly
@@ -335,10 +335,10 @@ Public Class BuscarCoeficiente
         ' ElriVo.xml must sit beside the executing assembly and contain configuration/Usuario.
         ' Load throws if the file is missing, and For Each throws if either element is absent.
         myFile = New FileInfo(myPath & "\ElriVo.xml")
-        vcXml = New XmlDocument
-        vcXml.Load(myFile.FullName)
+        documentoXml = New XmlDocument
+        documentoXml.Load(myFile.FullName)
 
-        For Each node In vcXml.Item("configuration").Item("Usuario")
+        For Each node In documentoXml.Item("configuration").Item("Usuario")
 
             ' Only add elements are read. A missing key or value attribute makes GetNamedItem
             ' return Nothing, and the comparison then throws.
@@ -374,7 +374,7 @@ Public Class BuscarCoeficiente
         Dim myLocation As String
         Dim myPath As String
         Dim myFile As FileInfo
-        Dim vcXml As XmlDocument
+        Dim documentoXml As XmlDocument
         Dim node As XmlNode
 
         myAssembly = System.Reflection.Assembly.GetExecutingAssembly
@@ -382,10 +382,10 @@ Public Class BuscarCoeficiente
         myPath = myLocation
         myPath = System.IO.Path.GetDirectoryName(myLocation)
         myFile = New FileInfo(myPath & "\ElriVo.xml")
-        vcXml = New XmlDocument
-        vcXml.Load(myFile.FullName)
+        documentoXml = New XmlDocument
+        documentoXml.Load(myFile.FullName)
 
-        For Each node In vcXml.Item("configuration").Item("Usuario")
+        For Each node In documentoXml.Item("configuration").Item("Usuario")
 
             If node.Name = "add" Then
 
@@ -402,7 +402,7 @@ Public Class BuscarCoeficiente
         Next
 
         'Guarda los cambios realizados 
-        vcXml.Save(myFile.FullName)
+        documentoXml.Save(myFile.FullName)
 
     End Sub
 

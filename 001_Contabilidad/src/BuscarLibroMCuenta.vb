@@ -534,11 +534,11 @@ Public Class BuscarLibroMCuenta
         patch = codigoDireccion
         patch = Path.GetDirectoryName(codigoDireccion)
         Dim fichero As FileInfo = New FileInfo(patch & "\ElriVo.xml")
-        Dim temporal As XmlDocument = New XmlDocument
+        Dim documentoXml As XmlDocument = New XmlDocument
 
-        temporal.Load(fichero.FullName)
+        documentoXml.Load(fichero.FullName)
 
-        For Each nodo As XmlNode In temporal("configuration")("Usuario")
+        For Each nodo As XmlNode In documentoXml("configuration")("Usuario")
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = "BuscarLibroMCuenta" Then
 
@@ -581,11 +581,11 @@ Public Class BuscarLibroMCuenta
         patch = codigoDireccion
         patch = Path.GetDirectoryName(codigoDireccion)
         Dim fichero As FileInfo = New FileInfo(patch & "\ElriVo.xml")
-        Dim temporal As XmlDocument = New XmlDocument
+        Dim documentoXml As XmlDocument = New XmlDocument
 
-        temporal.Load(fichero.FullName)
+        documentoXml.Load(fichero.FullName)
 
-        For Each nodo As XmlNode In temporal("configuration")("Usuario")
+        For Each nodo As XmlNode In documentoXml("configuration")("Usuario")
 
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = "BuscarLibroMCuenta" Then
@@ -604,7 +604,7 @@ Public Class BuscarLibroMCuenta
             End If
         Next
 
-        temporal.Save(fichero.FullName)
+        documentoXml.Save(fichero.FullName)
 
 
     End Sub

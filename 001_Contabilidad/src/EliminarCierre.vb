@@ -140,13 +140,13 @@ Public Class EliminarCierre
         StrFkey = System.IO.Path.GetDirectoryName(Ruta)
         ' The settings file must sit next to the executing assembly. Load throws if it is missing.
         Dim fi As New System.IO.FileInfo(StrFkey & "\ElriVo.xml")
-        Dim sw As New System.Xml.XmlDocument
-        sw.Load(fi.FullName)
+        Dim documentoXml As New System.Xml.XmlDocument
+        documentoXml.Load(fi.FullName)
         Dim xmlRoot As System.Xml.XmlNode
         Dim xmlNodo As System.Xml.XmlNode
         ' Colours are read from <add key= value=> entries under configuration/Usuario. Other keys
         ' are ignored.
-        xmlRoot = sw("configuration").Item("Usuario")
+        xmlRoot = documentoXml("configuration").Item("Usuario")
         For Each xmlNodo In xmlRoot
             If xmlNodo.Name = "add" Then
                 If xmlNodo.Attributes.GetNamedItem("key").Value = "MadreColor1" Then
@@ -165,13 +165,13 @@ Public Class EliminarCierre
         Dim StrFkey As String = Ruta
         StrFkey = System.IO.Path.GetDirectoryName(Ruta)
         Dim fi As New System.IO.FileInfo(StrFkey & "\ElriVo.xml")
-        Dim sw As New System.Xml.XmlDocument
+        Dim documentoXml As New System.Xml.XmlDocument
         ' The file is loaded again so only the two colour values change and every other setting is
         ' kept.
-        sw.Load(fi.FullName)
+        documentoXml.Load(fi.FullName)
         Dim xmlRoot As System.Xml.XmlNode
         Dim xmlNodo As System.Xml.XmlNode
-        xmlRoot = sw("configuration").Item("Usuario")
+        xmlRoot = documentoXml("configuration").Item("Usuario")
         For Each xmlNodo In xmlRoot
             If xmlNodo.Name = "add" Then
                 If xmlNodo.Attributes.GetNamedItem("key").Value = "MadreColor1" Then
@@ -183,7 +183,7 @@ Public Class EliminarCierre
             End If
         Next
         'Grabamos los cambios.
-        sw.Save(fi.FullName)
+        documentoXml.Save(fi.FullName)
     End Sub
 
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)

@@ -508,14 +508,14 @@ Public Class RangoGeografia
         ' The settings file lives beside the executing assembly, not in a per-user folder.
         Dim appVirtualPath As String = pPathUsr + "\ElriVo.xml"
         Dim fileXML As New FileInfo(appVirtualPath)
-        Dim docPersonalUsr As New XmlDocument
+        Dim documentoXml As New XmlDocument
 
         'setea la ruta del archivo xml
-        docPersonalUsr.Load(fileXML.FullName)
+        documentoXml.Load(fileXML.FullName)
 
         ' This requires configuration/Usuario to exist. Every add element in it must carry both
         ' key and value attributes, or GetNamedItem returns Nothing and the read fails.
-        For Each linkNode As XmlNode In docPersonalUsr("configuration")("Usuario")
+        For Each linkNode As XmlNode In documentoXml("configuration")("Usuario")
             If linkNode.Name = "add" Then
                 If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
                     TopLeftColor.Color = Color.FromName(linkNode.Attributes.GetNamedItem("value").Value.ToString)
@@ -540,12 +540,12 @@ Public Class RangoGeografia
 
         Dim appVirtualPath As String = pPathUsr + "\ElriVo.xml"
         Dim fileXML As New FileInfo(appVirtualPath)
-        Dim docPersonalUsr As New XmlDocument
+        Dim documentoXml As New XmlDocument
 
         'setea la ruta del archivo xml
-        docPersonalUsr.Load(fileXML.FullName)
+        documentoXml.Load(fileXML.FullName)
 
-        For Each linkNode As XmlNode In docPersonalUsr("configuration")("Usuario")
+        For Each linkNode As XmlNode In documentoXml("configuration")("Usuario")
             If linkNode.Name = "add" Then
 
                 If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
@@ -561,7 +561,7 @@ Public Class RangoGeografia
             End If
         Next
         ' Saving overwrites the file in the assembly folder, which needs write access there.
-        docPersonalUsr.Save(fileXML.FullName)
+        documentoXml.Save(fileXML.FullName)
     End Sub
 
     Private Sub cmdRango_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRango.Click

@@ -389,10 +389,10 @@ Public Class RangoMoneda
         dir = System.IO.Path.GetDirectoryName(fichero)
         Dim finfo As New System.IO.FileInfo(dir & "\ElriVo.xml")
 
-        Dim configFile As New Xml.XmlDocument
-        configFile.Load(finfo.FullName)
+        Dim documentoXml As New Xml.XmlDocument
+        documentoXml.Load(finfo.FullName)
         ' Nodes other than "add" under Usuario are skipped.
-        For Each FSet As Xml.XmlNode In configFile.Item("configuration").Item("Usuario")
+        For Each FSet As Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
             If FSet.Name = "add" Then
                 If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor1" Then
                     TopLeftColor.Color = System.Drawing.Color.FromName(FSet.Attributes.GetNamedItem("value").Value.ToString)
@@ -420,9 +420,9 @@ Public Class RangoMoneda
         dir = System.IO.Path.GetDirectoryName(fichero)
         Dim finfo As New System.IO.FileInfo(dir & "\ElriVo.xml")
 
-        Dim configFile As New Xml.XmlDocument
-        configFile.Load(finfo.FullName)
-        For Each FSet As Xml.XmlNode In configFile.Item("configuration").Item("Usuario")
+        Dim documentoXml As New Xml.XmlDocument
+        documentoXml.Load(finfo.FullName)
+        For Each FSet As Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
             If FSet.Name = "add" Then
                 If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor1" Then
                     FSet.Attributes.GetNamedItem("value").Value = Color1
@@ -432,7 +432,7 @@ Public Class RangoMoneda
                 End If
             End If
         Next
-        configFile.Save(finfo.FullName)
+        documentoXml.Save(finfo.FullName)
     End Sub
 #End Region
 

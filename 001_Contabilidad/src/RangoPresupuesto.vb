@@ -508,14 +508,14 @@ Public Class RangoPresupuesto
         argen = System.IO.Path.GetDirectoryName(directorio)
 
         Dim objeto_fichero As System.IO.FileInfo = New System.IO.FileInfo(argen & "\ElriVo.xml")
-        Dim fichero_xml As System.Xml.XmlDocument = New System.Xml.XmlDocument
+        Dim documentoXml As System.Xml.XmlDocument = New System.Xml.XmlDocument
 
         ' Cargar en XmlDocument el fichero de configuración de la aplicación
-        fichero_xml.Load(objeto_fichero.FullName)
+        documentoXml.Load(objeto_fichero.FullName)
 
         ' ElriVo.xml must sit beside the assembly and contain configuration/Usuario, or Load
         ' throws. Only "add" nodes with this form's two keys are read.
-        For Each nodo As System.Xml.XmlNode In fichero_xml("configuration")("Usuario")
+        For Each nodo As System.Xml.XmlNode In documentoXml("configuration")("Usuario")
             If nodo.Name = "add" Then
 
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoPresupuestoColor1" Then
@@ -535,12 +535,12 @@ Public Class RangoPresupuesto
 
         argen = System.IO.Path.GetDirectoryName(directorio)
         Dim objeto_fichero As System.IO.FileInfo = New System.IO.FileInfo(argen & "\ElriVo.xml")
-        Dim fichero_xml As System.Xml.XmlDocument = New System.Xml.XmlDocument
+        Dim documentoXml As System.Xml.XmlDocument = New System.Xml.XmlDocument
 
         ' Cargar en XmlDocument el fichero de configuración de la aplicación
-        fichero_xml.Load(objeto_fichero.FullName)
+        documentoXml.Load(objeto_fichero.FullName)
 
-        For Each nodo As System.Xml.XmlNode In fichero_xml("configuration")("Usuario")
+        For Each nodo As System.Xml.XmlNode In documentoXml("configuration")("Usuario")
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoPresupuestoColor1" Then
                     nodo.Attributes.GetNamedItem("value").Value = Me.Color1
@@ -551,7 +551,7 @@ Public Class RangoPresupuesto
             End If
         Next
         ' Only keys already in the file are updated; missing keys are not added.
-        fichero_xml.Save(objeto_fichero.FullName)
+        documentoXml.Save(objeto_fichero.FullName)
     End Sub
 
     Dim sentSistema As New Funcion.Sistema

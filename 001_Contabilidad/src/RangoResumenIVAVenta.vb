@@ -94,10 +94,10 @@ Public Class RangoResumenIVAVenta
         Dim dir As String = path
         dir = System.IO.Path.GetDirectoryName(path)
         Dim fileXML As FileInfo = New FileInfo(dir & "\ElriVo.xml")
-        Dim lectorDoc As XmlDocument = New XmlDocument
-        lectorDoc.Load(fileXML.FullName)
+        Dim documentoXml As XmlDocument = New XmlDocument
+        documentoXml.Load(fileXML.FullName)
         Dim nodo As XmlNode
-        For Each nodo In lectorDoc("configuration")("Usuario")
+        For Each nodo In documentoXml("configuration")("Usuario")
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoResumenFacturas" Then
                     ' "1" maximises the form; any other value gives Normal.
@@ -128,10 +128,10 @@ Public Class RangoResumenIVAVenta
         Dim dir As String = path
         dir = System.IO.Path.GetDirectoryName(path)
         Dim fileXML As FileInfo = New FileInfo(dir & "\ElriVo.xml")
-        Dim lectorDoc As XmlDocument = New XmlDocument
-        lectorDoc.Load(fileXML.FullName)
+        Dim documentoXml As XmlDocument = New XmlDocument
+        documentoXml.Load(fileXML.FullName)
         Dim nodo As XmlNode
-        For Each nodo In lectorDoc("configuration")("Usuario")
+        For Each nodo In documentoXml("configuration")("Usuario")
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoResumenFacturas" Then
                     If Me.WindowState = Windows.Forms.FormWindowState.Maximized Then
@@ -148,7 +148,7 @@ Public Class RangoResumenIVAVenta
                 End If
             End If
         Next
-        lectorDoc.Save(fileXML.FullName)
+        documentoXml.Save(fileXML.FullName)
     End Sub
     ''' <summary>
     ''' Escape closes the form. This handler is attached to the form in Texto and to every direct

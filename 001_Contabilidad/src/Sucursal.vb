@@ -52,9 +52,9 @@ Public Class Sucursal
         strDirectorio = System.IO.Path.GetDirectoryName(str)
         Dim file As New System.IO.FileInfo(strDirectorio & "\" & "ElriVo.xml")
 
-        Dim returnDoc As New System.Xml.XmlDocument
-        returnDoc.Load(file.FullName)
-        For Each lanode As System.Xml.XmlNode In returnDoc.Item("configuration").Item("Usuario")
+        Dim documentoXml As New System.Xml.XmlDocument
+        documentoXml.Load(file.FullName)
+        For Each lanode As System.Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
             If lanode.Name = "add" Then
                 If lanode.Attributes.GetNamedItem("key").Value = "Sucursal" Then
                     If lanode.Attributes.GetNamedItem("value").Value = "1" Then
@@ -85,9 +85,9 @@ Public Class Sucursal
         strDirectorio = System.IO.Path.GetDirectoryName(str)
         Dim file As New System.IO.FileInfo(strDirectorio & "\" & "ElriVo.xml")
 
-        Dim returnDoc As New System.Xml.XmlDocument
-        returnDoc.Load(file.FullName)
-        For Each lanode As System.Xml.XmlNode In returnDoc.Item("configuration").Item("Usuario")
+        Dim documentoXml As New System.Xml.XmlDocument
+        documentoXml.Load(file.FullName)
+        For Each lanode As System.Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
             If lanode.Name = "add" Then
                 If lanode.Attributes.GetNamedItem("key").Value = "Sucursal" Then
                     If Me.WindowState = FormWindowState.Maximized Then
@@ -104,7 +104,7 @@ Public Class Sucursal
                 End If
             End If
         Next
-        returnDoc.Save(file.FullName)
+        documentoXml.Save(file.FullName)
     End Sub
     ''' <summary>
     ''' Styles only direct children, matched by exact type name. Each size is the configured one
