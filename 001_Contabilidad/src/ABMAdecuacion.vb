@@ -617,17 +617,17 @@ Public Class ABMAdecuacion
             Try
                 ' Errors while reading are swallowed; the Finally block still rebinds the grid,
                 ' which then shows whatever rows were loaded.
-                Dim Col As SqlClient.SqlDataReader = sentAdecuacion.DesColumnas(TextBox1.Text)
-                While Col.Read
+                Dim lector As SqlClient.SqlDataReader = sentAdecuacion.DesColumnas(TextBox1.Text)
+                While lector.Read
                     mycount = Adecuacion.Rows.Count + 1
                     Dim myRowData = Adecuacion.NewRow()
                     Adecuacion.Rows.Add(myRowData)
                     ' The new row is always the last one, at index Count - 1, for example the
                     ' third read goes to row 2.
-                    Adecuacion.Rows(mycount - 1)("Descripcion") = Col.Item("Descripcion")
+                    Adecuacion.Rows(mycount - 1)("Descripcion") = lector.Item("Descripcion")
                     i = i + 1
                 End While
-                Col.Close()
+                lector.Close()
             Catch ex As Exception
             End Try
 

@@ -176,38 +176,38 @@ Partial Public Class MDIContabilidad
         name = System.IO.Path.GetDirectoryName(fullName)
         Dim fic As New System.IO.FileInfo(name & "\ElriVo.XML")
         Dim x As New System.Xml.XmlDocument()
-        Dim strYes As System.Xml.XmlNode
+        Dim nodo As System.Xml.XmlNode
 
         x.Load(fic.FullName) 'carga archivo a memoria 
 
         ' Only "add" children of configuration/Usuario are read, so comments and other nodes are
         ' skipped. A missing file makes Load throw. A missing configuration or Usuario element
         ' makes the loop throw. An "add" without a key attribute also throws.
-        For Each strYes In x("configuration")("Usuario")
-            If strYes.Name = "add" Then
+        For Each nodo In x("configuration")("Usuario")
+            If nodo.Name = "add" Then
                 ' The keys are compared with exact, case-sensitive text. If a key appears twice,
                 ' the later entry wins. An unknown key is ignored, and its global keeps its
                 ' earlier value.
-                If strYes.Attributes.GetNamedItem("key").Value = "UsuCodigo" Then
-                    UsuCodigo = strYes.Attributes.GetNamedItem("value").Value
+                If nodo.Attributes.GetNamedItem("key").Value = "UsuCodigo" Then
+                    UsuCodigo = nodo.Attributes.GetNamedItem("value").Value
                 End If
-                If strYes.Attributes.GetNamedItem("key").Value = "UsuDescripcion" Then
-                    UsuDescripcion = strYes.Attributes.GetNamedItem("value").Value
+                If nodo.Attributes.GetNamedItem("key").Value = "UsuDescripcion" Then
+                    UsuDescripcion = nodo.Attributes.GetNamedItem("value").Value
                 End If
-                If strYes.Attributes.GetNamedItem("key").Value = "UsuNivel" Then
-                    UsuNivel = strYes.Attributes.GetNamedItem("value").Value
+                If nodo.Attributes.GetNamedItem("key").Value = "UsuNivel" Then
+                    UsuNivel = nodo.Attributes.GetNamedItem("value").Value
                 End If
-                If strYes.Attributes.GetNamedItem("key").Value = "EmpCodigo" Then
-                    EmpCodigo = strYes.Attributes.GetNamedItem("value").Value
+                If nodo.Attributes.GetNamedItem("key").Value = "EmpCodigo" Then
+                    EmpCodigo = nodo.Attributes.GetNamedItem("value").Value
                 End If
-                If strYes.Attributes.GetNamedItem("key").Value = "EmpDescripcion" Then
-                    EmpDescripcion = strYes.Attributes.GetNamedItem("value").Value
+                If nodo.Attributes.GetNamedItem("key").Value = "EmpDescripcion" Then
+                    EmpDescripcion = nodo.Attributes.GetNamedItem("value").Value
                 End If
-                If strYes.Attributes.GetNamedItem("key").Value = "SucCodigo" Then
-                    SucCodigo = strYes.Attributes.GetNamedItem("value").Value
+                If nodo.Attributes.GetNamedItem("key").Value = "SucCodigo" Then
+                    SucCodigo = nodo.Attributes.GetNamedItem("value").Value
                 End If
-                If strYes.Attributes.GetNamedItem("key").Value = "SucDescripcion" Then
-                    SucDescripcion = strYes.Attributes.GetNamedItem("value").Value
+                If nodo.Attributes.GetNamedItem("key").Value = "SucDescripcion" Then
+                    SucDescripcion = nodo.Attributes.GetNamedItem("value").Value
                 End If
             End If
         Next

@@ -75,24 +75,24 @@ Partial Public Class VentasContabilidad
         doc = New System.Xml.XmlDocument()
         doc.Load(fic.FullName)
 
-        Dim cn As System.Xml.XmlNode
+        Dim nodo As System.Xml.XmlNode
         ' This needs configuration/Usuario to exist, and every "add" child must carry both key and
         ' value attributes, or the lookups below throw.
-        For Each cn In doc("configuration")("Usuario")
-            If cn.Name = "add" Then
-                If cn.Attributes.GetNamedItem("key").Value = "VentasContabilidad" Then
+        For Each nodo In doc("configuration")("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "VentasContabilidad" Then
                     ' "1" means maximised. Any other value restores the normal window state.
-                    If cn.Attributes.GetNamedItem("value").Value = "1" Then
+                    If nodo.Attributes.GetNamedItem("value").Value = "1" Then
                         WindowState = System.Windows.Forms.FormWindowState.Maximized
                     Else
                         WindowState = System.Windows.Forms.FormWindowState.Normal
                     End If
                 End If
-                If cn.Attributes.GetNamedItem("key").Value = "VentasContabilidadColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(cn.Attributes.GetNamedItem("value").Value.ToString())
+                If nodo.Attributes.GetNamedItem("key").Value = "VentasContabilidadColor1" Then
+                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
-                If cn.Attributes.GetNamedItem("key").Value = "VentasContabilidadColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(cn.Attributes.GetNamedItem("value").Value.ToString())
+                If nodo.Attributes.GetNamedItem("key").Value = "VentasContabilidadColor2" Then
+                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
@@ -127,23 +127,23 @@ Partial Public Class VentasContabilidad
         doc = New System.Xml.XmlDocument()
         doc.Load(fic.FullName)
 
-        Dim cn As System.Xml.XmlNode
+        Dim nodo As System.Xml.XmlNode
         ' Only keys already present are updated; no nodes are created. A key missing from the file
         ' is never saved.
-        For Each cn In doc("configuration")("Usuario")
-            If cn.Name = "add" Then
-                If cn.Attributes.GetNamedItem("key").Value = "VentasContabilidad" Then
+        For Each nodo In doc("configuration")("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "VentasContabilidad" Then
                     If WindowState = System.Windows.Forms.FormWindowState.Maximized Then
-                        cn.Attributes.GetNamedItem("value").Value = "1"
+                        nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
-                        cn.Attributes.GetNamedItem("value").Value = "0"
+                        nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If cn.Attributes.GetNamedItem("key").Value = "VentasContabilidadColor1" Then
-                    cn.Attributes.GetNamedItem("value").Value = Color1
+                If nodo.Attributes.GetNamedItem("key").Value = "VentasContabilidadColor1" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If cn.Attributes.GetNamedItem("key").Value = "VentasContabilidadColor2" Then
-                    cn.Attributes.GetNamedItem("value").Value = Color2
+                If nodo.Attributes.GetNamedItem("key").Value = "VentasContabilidadColor2" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If
         Next
