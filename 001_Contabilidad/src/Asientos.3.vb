@@ -54,11 +54,11 @@ Partial Public Class Asientos
         Dim fiDatos As System.IO.FileInfo
 
         Dim xRuta As String = objAssembly.Location
-        Dim xpruxRuta As String
+        Dim carpeta As String
 
-        xpruxRuta = System.IO.Path.GetDirectoryName(xRuta)
+        carpeta = System.IO.Path.GetDirectoryName(xRuta)
 
-        fiDatos = New System.IO.FileInfo(xpruxRuta & "\" & "ElriVo.xml")
+        fiDatos = New System.IO.FileInfo(carpeta & "\" & "ElriVo.xml")
         Dim nx As Xml.XmlNode
         Dim xdp As New Xml.XmlDocument
         Dim Color As Color
@@ -114,11 +114,11 @@ Partial Public Class Asientos
         Dim fiDatos As System.IO.FileInfo
 
         Dim xRuta As String = objAssembly.Location
-        Dim xpruxRuta As String
+        Dim carpeta As String
 
-        xpruxRuta = System.IO.Path.GetDirectoryName(xRuta)
+        carpeta = System.IO.Path.GetDirectoryName(xRuta)
 
-        fiDatos = New System.IO.FileInfo(xpruxRuta & "\" & "ElriVo.xml")
+        fiDatos = New System.IO.FileInfo(carpeta & "\" & "ElriVo.xml")
         Dim nx As Xml.XmlNode
         Dim xdp As New Xml.XmlDocument
 

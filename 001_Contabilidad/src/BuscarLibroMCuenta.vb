@@ -528,12 +528,12 @@ Public Class BuscarLibroMCuenta
     ''' missing configuration or Usuario element makes the loop fail on Nothing.
     ''' </summary>
     Public Sub Configuraciones()
-        Dim codigoDireccion, patch As String
+        Dim rutaEnsamblado, carpeta As String
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
-        codigoDireccion = ensamblado.Location
-        patch = codigoDireccion
-        patch = Path.GetDirectoryName(codigoDireccion)
-        Dim fichero As FileInfo = New FileInfo(patch & "\ElriVo.xml")
+        rutaEnsamblado = ensamblado.Location
+        carpeta = rutaEnsamblado
+        carpeta = Path.GetDirectoryName(rutaEnsamblado)
+        Dim fichero As FileInfo = New FileInfo(carpeta & "\ElriVo.xml")
         Dim documentoXml As XmlDocument = New XmlDocument
 
         documentoXml.Load(fichero.FullName)
@@ -570,17 +570,17 @@ Public Class BuscarLibroMCuenta
     ''' DialogResult is set here so every way of closing reports OK only while a match stands.
     ''' </summary>
     Private Sub BuscarLibroMCuenta_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim codigoDireccion, patch As String
+        Dim rutaEnsamblado, carpeta As String
 
         If encontrado = True Then
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Else : Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End If
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
-        codigoDireccion = ensamblado.Location
-        patch = codigoDireccion
-        patch = Path.GetDirectoryName(codigoDireccion)
-        Dim fichero As FileInfo = New FileInfo(patch & "\ElriVo.xml")
+        rutaEnsamblado = ensamblado.Location
+        carpeta = rutaEnsamblado
+        carpeta = Path.GetDirectoryName(rutaEnsamblado)
+        Dim fichero As FileInfo = New FileInfo(carpeta & "\ElriVo.xml")
         Dim documentoXml As XmlDocument = New XmlDocument
 
         documentoXml.Load(fichero.FullName)

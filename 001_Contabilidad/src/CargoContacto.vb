@@ -57,9 +57,9 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
     Sub Configuraciones()
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim configPath As String = ensamblado.Location
-        Dim dt As String = configPath
-        dt = Path.GetDirectoryName(configPath)
-        Dim info As New System.IO.FileInfo(dt & "\ElriVo.xml")
+        Dim carpeta As String = configPath
+        carpeta = Path.GetDirectoryName(configPath)
+        Dim info As New System.IO.FileInfo(carpeta & "\ElriVo.xml")
         Dim document As New XmlDocument
         ' With no resolver, the file's DTDs and external entities are not fetched.
         document.XmlResolver = Nothing
@@ -91,9 +91,9 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
     Private Sub CargoContacto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim configPath As String = ensamblado.Location
-        Dim dt As String = configPath
-        dt = Path.GetDirectoryName(configPath)
-        Dim info As New System.IO.FileInfo(dt & "\ElriVo.xml")
+        Dim carpeta As String = configPath
+        carpeta = Path.GetDirectoryName(configPath)
+        Dim info As New System.IO.FileInfo(carpeta & "\ElriVo.xml")
         Dim document As New XmlDocument
         document.XmlResolver = Nothing
         document.Load(info.FullName)

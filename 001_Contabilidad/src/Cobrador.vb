@@ -136,9 +136,9 @@ Public Class Cobrador
         Dim Asm As System.Reflection.Assembly
         Asm = System.Reflection.Assembly.GetExecutingAssembly()
         Dim cad As String = Asm.Location
-        Dim server As String = cad
-        server = System.IO.Path.GetDirectoryName(cad)
-        Dim fichAdjunto As New System.IO.FileInfo(server + "\ElriVo.xml")
+        Dim carpeta As String = cad
+        carpeta = System.IO.Path.GetDirectoryName(cad)
+        Dim fichAdjunto As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim doc As New Xml.XmlDocument
         doc.Load(fichAdjunto.FullName)
         For Each nodo As Xml.XmlNode In doc("configuration")("Usuario")
@@ -171,9 +171,9 @@ Public Class Cobrador
         Dim Asm As System.Reflection.Assembly
         Asm = System.Reflection.Assembly.GetExecutingAssembly
         Dim cad As String = Asm.Location
-        Dim server As String = cad
-        server = System.IO.Path.GetDirectoryName(cad)
-        Dim fichAdjunto As New System.IO.FileInfo(server + "\ElriVo.xml")
+        Dim carpeta As String = cad
+        carpeta = System.IO.Path.GetDirectoryName(cad)
+        Dim fichAdjunto As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim doc As New Xml.XmlDocument
         doc.Load(fichAdjunto.FullName)
         For Each nodo As Xml.XmlNode In doc("configuration")("Usuario")

@@ -136,10 +136,10 @@ Public Class EliminarCierre
     Sub Configuraciones()
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim Ruta As String = ensamblado.Location
-        Dim StrFkey As String = Ruta
-        StrFkey = System.IO.Path.GetDirectoryName(Ruta)
+        Dim carpeta As String = Ruta
+        carpeta = System.IO.Path.GetDirectoryName(Ruta)
         ' The settings file must sit next to the executing assembly. Load throws if it is missing.
-        Dim fi As New System.IO.FileInfo(StrFkey & "\ElriVo.xml")
+        Dim fi As New System.IO.FileInfo(carpeta & "\ElriVo.xml")
         Dim documentoXml As New System.Xml.XmlDocument
         documentoXml.Load(fi.FullName)
         Dim xmlRoot As System.Xml.XmlNode
@@ -162,9 +162,9 @@ Public Class EliminarCierre
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim Ruta As String = ensamblado.Location
-        Dim StrFkey As String = Ruta
-        StrFkey = System.IO.Path.GetDirectoryName(Ruta)
-        Dim fi As New System.IO.FileInfo(StrFkey & "\ElriVo.xml")
+        Dim carpeta As String = Ruta
+        carpeta = System.IO.Path.GetDirectoryName(Ruta)
+        Dim fi As New System.IO.FileInfo(carpeta & "\ElriVo.xml")
         Dim documentoXml As New System.Xml.XmlDocument
         ' The file is loaded again so only the two colour values change and every other setting is
         ' kept.

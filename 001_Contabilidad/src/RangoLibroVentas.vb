@@ -543,17 +543,17 @@ Public Class RangoLibroVentas
         Dim Ensamblado As [Assembly]
         Dim Direccion As String
         Dim ArchivoXml As FileInfo
-        Dim Resultado As String
+        Dim carpeta As String
 
         Ensamblado = Reflection.Assembly.GetExecutingAssembly()
 
         Direccion = Ensamblado.Location
 
-        Resultado = Direccion
+        carpeta = Direccion
 
-        Resultado = Path.GetDirectoryName(Direccion)
+        carpeta = Path.GetDirectoryName(Direccion)
 
-        ArchivoXml = New FileInfo(Resultado & "\ElriVo.xml")
+        ArchivoXml = New FileInfo(carpeta & "\ElriVo.xml")
 
         Dim document As New XmlDocument()
         document.Load(ArchivoXml.FullName)
@@ -582,17 +582,17 @@ Public Class RangoLibroVentas
         Dim Ensamblado As [Assembly]
         Dim Direccion As String
         Dim ArchivoXml As FileInfo
-        Dim Resultado As String
+        Dim carpeta As String
 
         Ensamblado = Reflection.Assembly.GetExecutingAssembly()
 
         Direccion = Ensamblado.Location
 
-        Resultado = Direccion
+        carpeta = Direccion
 
-        Resultado = Path.GetDirectoryName(Direccion)
+        carpeta = Path.GetDirectoryName(Direccion)
 
-        ArchivoXml = New FileInfo(Resultado & "\ElriVo.xml")
+        ArchivoXml = New FileInfo(carpeta & "\ElriVo.xml")
 
         Dim document As New XmlDocument()
         document.Load(ArchivoXml.FullName)

@@ -503,11 +503,11 @@ Public Class RangoPresupuesto
     Sub Configuraciones()
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim directorio As String = ensamblado.Location
-        Dim argen As String = directorio
+        Dim carpeta As String = directorio
 
-        argen = System.IO.Path.GetDirectoryName(directorio)
+        carpeta = System.IO.Path.GetDirectoryName(directorio)
 
-        Dim objeto_fichero As System.IO.FileInfo = New System.IO.FileInfo(argen & "\ElriVo.xml")
+        Dim objeto_fichero As System.IO.FileInfo = New System.IO.FileInfo(carpeta & "\ElriVo.xml")
         Dim documentoXml As System.Xml.XmlDocument = New System.Xml.XmlDocument
 
         ' Cargar en XmlDocument el fichero de configuración de la aplicación
@@ -531,10 +531,10 @@ Public Class RangoPresupuesto
     Private Sub RangoPresupuesto_Closing(sender As Object, e As ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim directorio As String = ensamblado.Location
-        Dim argen As String = directorio
+        Dim carpeta As String = directorio
 
-        argen = System.IO.Path.GetDirectoryName(directorio)
-        Dim objeto_fichero As System.IO.FileInfo = New System.IO.FileInfo(argen & "\ElriVo.xml")
+        carpeta = System.IO.Path.GetDirectoryName(directorio)
+        Dim objeto_fichero As System.IO.FileInfo = New System.IO.FileInfo(carpeta & "\ElriVo.xml")
         Dim documentoXml As System.Xml.XmlDocument = New System.Xml.XmlDocument
 
         ' Cargar en XmlDocument el fichero de configuración de la aplicación

@@ -508,16 +508,16 @@ Partial Public Class RangoSubDiarioVenta
     ''' </summary>
     Public Sub Configuraciones()
         Dim ensamblado As Reflection.Assembly
-        Dim mens As String
-        Dim mens2 As String
+        Dim rutaEnsamblado As String
+        Dim carpeta As String
         ensamblado = Reflection.Assembly.GetExecutingAssembly
-        mens = ensamblado.Location
-        mens2 = mens
+        rutaEnsamblado = ensamblado.Location
+        carpeta = rutaEnsamblado
 
         'obtiene el directorio padre del ejemplo
-        mens2 = System.IO.Path.GetDirectoryName(mens)
+        carpeta = System.IO.Path.GetDirectoryName(rutaEnsamblado)
 
-        Dim ArchivoInfo As New System.IO.FileInfo(mens2 + "\ElriVo.xml")
+        Dim ArchivoInfo As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim Elxml As New System.Xml.XmlDocument
         Elxml.Load(ArchivoInfo.FullName)
         Dim node As XmlNode
@@ -542,16 +542,16 @@ Partial Public Class RangoSubDiarioVenta
     ''' </summary>
     Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblado As Reflection.Assembly
-        Dim mens As String
-        Dim mens2 As String
+        Dim rutaEnsamblado As String
+        Dim carpeta As String
         ensamblado = Reflection.Assembly.GetExecutingAssembly
-        mens = ensamblado.Location
-        mens2 = mens
+        rutaEnsamblado = ensamblado.Location
+        carpeta = rutaEnsamblado
 
         'obtiene el directorio padre del ejemplo
-        mens2 = System.IO.Path.GetDirectoryName(mens)
+        carpeta = System.IO.Path.GetDirectoryName(rutaEnsamblado)
 
-        Dim ArchivoInfo As New System.IO.FileInfo(mens2 + "\ElriVo.xml")
+        Dim ArchivoInfo As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim Elxml As New System.Xml.XmlDocument
         Elxml.Load(ArchivoInfo.FullName)
         Dim node As XmlNode
