@@ -65,38 +65,38 @@ Partial Public Class LibroCompra
         Dim archC As FileInfo
         archC = New FileInfo(archSalida & "\ElriVo.xml")
         Dim x As New XmlDocument
-        Dim nodes As XmlNode
+        Dim nodo As XmlNode
         x.Load(archC.FullName)
         Dim Coloract2 As System.Drawing.Color
 
-        For Each nodes In x("configuration").Item("Usuario")
+        For Each nodo In x("configuration").Item("Usuario")
 
-            If nodes.Name = "add" Then
+            If nodo.Name = "add" Then
                 ' The key equal to the bare form Name holds the window state: "1" means maximized
                 ' and any other value means normal.
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString Then
-                    If nodes.Attributes.GetNamedItem("value").Value = "1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString Then
+                    If nodo.Attributes.GetNamedItem("value").Value = "1" Then
                         WindowState = FormWindowState.Maximized
                     Else
                         WindowState = FormWindowState.Normal
                     End If
                 End If
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodes.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "Color1" Then
+                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodes.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "Color2" Then
+                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString & "Ultimo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "Ultimo" Then
                     ' Val turns the stored text into a number, and any nonzero value checks the
                     ' box.
-                    CheckBox2.Checked = Val(nodes.Attributes.GetNamedItem("value").Value)
+                    CheckBox2.Checked = Val(nodo.Attributes.GetNamedItem("value").Value)
                 End If
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString & "Nuevo" Then
-                    CheckBox1.Checked = Val(nodes.Attributes.GetNamedItem("value").Value)
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "Nuevo" Then
+                    CheckBox1.Checked = Val(nodo.Attributes.GetNamedItem("value").Value)
                 End If
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString & "ControlMes" Then
-                    CheckBox3.Checked = Val(nodes.Attributes.GetNamedItem("value").Value)
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "ControlMes" Then
+                    CheckBox3.Checked = Val(nodo.Attributes.GetNamedItem("value").Value)
                 End If
             End If
         Next
@@ -114,44 +114,44 @@ Partial Public Class LibroCompra
         Dim archC As FileInfo
         archC = New FileInfo(archSalida & "\ElriVo.xml")
         Dim x As New XmlDocument
-        Dim nodes As XmlNode
+        Dim nodo As XmlNode
         x.Load(archC.FullName)
 
-        For Each nodes In x("configuration").Item("Usuario")
+        For Each nodo In x("configuration").Item("Usuario")
 
-            If nodes.Name = "add" Then
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString Then
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString Then
                     If WindowState = FormWindowState.Maximized Then
-                        nodes.Attributes.GetNamedItem("value").Value = "1"
+                        nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
-                        nodes.Attributes.GetNamedItem("value").Value = "0"
+                        nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString & "Color1" Then
-                    nodes.Attributes.GetNamedItem("value").Value = Color1
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "Color1" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString & "Color2" Then
-                    nodes.Attributes.GetNamedItem("value").Value = Color2
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "Color2" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString & "Ultimo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "Ultimo" Then
                     If CheckBox2.Checked Then
-                        nodes.Attributes.GetNamedItem("value").Value = "1"
+                        nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
-                        nodes.Attributes.GetNamedItem("value").Value = "0"
+                        nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString & "Nuevo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "Nuevo" Then
                     If CheckBox1.Checked Then
-                        nodes.Attributes.GetNamedItem("value").Value = "1"
+                        nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
-                        nodes.Attributes.GetNamedItem("value").Value = "0"
+                        nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If nodes.Attributes.GetNamedItem("key").Value = Name.ToString & "ControlMes" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "ControlMes" Then
                     If CheckBox3.Checked Then
-                        nodes.Attributes.GetNamedItem("value").Value = "1"
+                        nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
-                        nodes.Attributes.GetNamedItem("value").Value = "0"
+                        nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
             End If
