@@ -48,7 +48,7 @@ Partial Public Class ABMDetAdecuacion
             ' Each appended line takes the current code and advances it, so codes stay distinct
             ' within the table.
             codigo = codigo + 1
-            FuckIt = nLinea - 1
+            FilaElegida = nLinea - 1
 
         End If
 
@@ -243,7 +243,7 @@ Partial Public Class ABMDetAdecuacion
             ' action text.
             If key = 14 Then
 
-                FuckIt = 0
+                FilaElegida = 0
                 txtFocus.Text = "agregarNuevoDetalle()"
                 txtFocus.Focus()
                 EstadoDetalle = 1
@@ -486,18 +486,18 @@ Partial Public Class ABMDetAdecuacion
         ' Any failure in here, such as a click outside the rows, is dropped by the empty Catch.
         Try
             Dim miGrid As DataGrid = DirectCast(sender, DataGrid)
-            Dim miInformeHit As DataGrid.HitTestInfo = miGrid.HitTest(e.X, e.Y)
+            Dim miHitTestInfo As DataGrid.HitTestInfo = miGrid.HitTest(e.X, e.Y)
 
             ' Columns 0 and 1 are Lin and Codigo, in the order MakeDataStyle adds them.
-            Linea = dgAdecuacion.Item(miInformeHit.Row, 0)
+            Linea = dgAdecuacion.Item(miHitTestInfo.Row, 0)
 
             EstadoDetalle2 = 0
 
-            LineaCod = dgAdecuacion.Item(miInformeHit.Row, 1)
+            LineaCod = dgAdecuacion.Item(miHitTestInfo.Row, 1)
 
-            dgAdecuacion.Select(miInformeHit.Row)
+            dgAdecuacion.Select(miHitTestInfo.Row)
 
-            FuckIt = miInformeHit.Row
+            FilaElegida = miHitTestInfo.Row
 
             ' Cleared before reloading so rows from the previously selected line do not remain.
             detAdecuacion2.Clear()

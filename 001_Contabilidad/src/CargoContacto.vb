@@ -55,11 +55,11 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
     ''' restored with Color.FromName.
     ''' </summary>
     Sub Configuraciones()
-        Dim config As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim configPath As String = config.Location
-        Dim dt As String = configPath
-        dt = Path.GetDirectoryName(configPath)
-        Dim info As New System.IO.FileInfo(dt & "\ElriVo.xml")
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim configPath As String = ensamblado.Location
+        Dim carpeta As String = configPath
+        carpeta = Path.GetDirectoryName(configPath)
+        Dim info As New System.IO.FileInfo(carpeta & "\ElriVo.xml")
         Dim document As New XmlDocument
         ' With no resolver, the file's DTDs and external entities are not fetched.
         document.XmlResolver = Nothing
@@ -89,11 +89,11 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
     ''' file is then saved over.
     ''' </summary>
     Private Sub CargoContacto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim config As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim configPath As String = config.Location
-        Dim dt As String = configPath
-        dt = Path.GetDirectoryName(configPath)
-        Dim info As New System.IO.FileInfo(dt & "\ElriVo.xml")
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim configPath As String = ensamblado.Location
+        Dim carpeta As String = configPath
+        carpeta = Path.GetDirectoryName(configPath)
+        Dim info As New System.IO.FileInfo(carpeta & "\ElriVo.xml")
         Dim document As New XmlDocument
         document.XmlResolver = Nothing
         document.Load(info.FullName)

@@ -681,13 +681,13 @@ Public Class EnlacePlanDeCuentas
         'CARGA CONFIG
 
 
-        Dim rutaappcon As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim rutacompletaapp As String = rutaappcon.Location
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim rutacompletaapp As String = ensamblado.Location
         Dim directorio As String = rutacompletaapp
         directorio = System.IO.Path.GetDirectoryName(rutacompletaapp)
-        Dim config As New System.IO.FileInfo(directorio & "\ElriVo.xml")
+        Dim fileXML As New System.IO.FileInfo(directorio & "\ElriVo.xml")
         Dim docxml As New Xml.XmlDocument
-        docxml.Load(config.FullName)
+        docxml.Load(fileXML.FullName)
         Dim key As String
         Dim childnode As System.Xml.XmlNode
         For Each childnode In docxml("configuration")("Usuario")
@@ -717,7 +717,7 @@ Public Class EnlacePlanDeCuentas
 
         Next
         ' Writes the whole document back to ElriVo.xml beside the executing assembly.
-        docxml.Save(config.FullName)
+        docxml.Save(fileXML.FullName)
 
     End Sub
 
@@ -728,13 +728,13 @@ Public Class EnlacePlanDeCuentas
     Public Sub Configuraciones()
 
         'CARGA CONFIG
-        Dim rutaappcon As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim rutacompletaapp As String = rutaappcon.Location
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim rutacompletaapp As String = ensamblado.Location
         Dim directorio As String = rutacompletaapp
         directorio = System.IO.Path.GetDirectoryName(rutacompletaapp)
-        Dim config As New System.IO.FileInfo(directorio & "\ElriVo.xml")
+        Dim fileXML As New System.IO.FileInfo(directorio & "\ElriVo.xml")
         Dim docxml As New Xml.XmlDocument
-        docxml.Load(config.FullName)
+        docxml.Load(fileXML.FullName)
         Dim key As String
         Dim childnode As System.Xml.XmlNode
         For Each childnode In docxml("configuration")("Usuario")
@@ -1229,9 +1229,9 @@ Public Class EnlacePlanDeCuentas
         Finally
         End Try
         rutaEXE = rutaEXE + "\DsInfPlanDeCuentas.xsd"
-        Dim vvv As New VerInformes
+        Dim frm As New VerInformes
         Dim iii As New InfPlanDeCuentas
-        vvv.CrystalReportViewer1.DisplayGroupTree = vvv.CrystalReportViewer1.DisplayGroupTree
+        frm.CrystalReportViewer1.DisplayGroupTree = frm.CrystalReportViewer1.DisplayGroupTree
         Dim resultado As String = Me.comboModelo.Text
         ' Capitalises the model name: "GENERAL" becomes "General".
         Dim resultado2 As String = resultado.Substring(0, 1)
@@ -1243,9 +1243,9 @@ Public Class EnlacePlanDeCuentas
         Dim tamanorma As String = "Modelo = " + resultadonorma
 
         iii.SetDataSource(ds.InfPlanDeCuentasModelo(rutaEXE, Principal.EmpCodigo, Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, Me.comboModelo.SelectedValue, tamanorma, Principal.TAMANO4))
-        vvv.CrystalReportViewer1.ReportSource = iii
-        vvv.WindowState = FormWindowState.Maximized
-        vvv.Show()
+        frm.CrystalReportViewer1.ReportSource = iii
+        frm.WindowState = FormWindowState.Maximized
+        frm.Show()
 
     End Sub
 

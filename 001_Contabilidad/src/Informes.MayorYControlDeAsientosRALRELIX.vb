@@ -35,8 +35,8 @@ Partial Public Class Informes
         cnn2 = loc.Abrir()
 
         Dim darEmpresa As SqlDataReader
-        Dim Recta As Decimal
-        Dim Bohemia As Decimal
+        Dim DebeEgreso As Decimal
+        Dim HaberEgreso As Decimal
         Dim TransporteSumasDebe As Decimal
         Dim TransporteSumasHaber As Decimal
         Dim TransporteSumasDebeSuperiorIF As Decimal
@@ -371,12 +371,12 @@ Partial Public Class Informes
                             '////////EGRESOS
                             If ImporteDEgreso <> 0 Then
                                 drC.Item("Numero9") = CalculoMoneda(Moneda_del_informe, Cotizacion1, Cotizacion2, ImporteDEgreso, CodMoneda, Redondear, Moneda_Principal, Moneda_Secundaria)
-                                Recta = ImporteDEgreso
+                                DebeEgreso = ImporteDEgreso
                             End If
 
                             If ImporteHEgreso <> 0 Then
                                 drC.Item("Numero10") = CalculoMoneda(Moneda_del_informe, Cotizacion1, Cotizacion2, ImporteHEgreso, CodMoneda, Redondear, Moneda_Principal, Moneda_Secundaria)
-                                Bohemia = ImporteHEgreso
+                                HaberEgreso = ImporteHEgreso
                             End If
 
 

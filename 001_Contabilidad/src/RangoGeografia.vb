@@ -366,8 +366,8 @@ Public Class RangoGeografia
         Try
             ' Substring throws when the path is shorter than 3 characters. The Catch ignores that,
             ' and the Finally still appends the file name.
-            Dim Flag As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If Flag = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 ' This strips "\bin" as 4 characters, so "C:\App\bin" becomes "C:\App".
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If
@@ -500,22 +500,22 @@ Public Class RangoGeografia
     End Sub
 
     Sub Configuraciones()
-        Dim appPath As Assembly = Assembly.GetExecutingAssembly
-        Dim sPath As String = appPath.Location
+        Dim ensamblado As Assembly = Assembly.GetExecutingAssembly
+        Dim sPath As String = ensamblado.Location
         Dim pPathUsr As String = sPath
         pPathUsr = Path.GetDirectoryName(sPath)
 
         ' The settings file lives beside the executing assembly, not in a per-user folder.
         Dim appVirtualPath As String = pPathUsr + "\ElriVo.xml"
-        Dim appTargetFileUsr As New FileInfo(appVirtualPath)
-        Dim docPersonalUsr As New XmlDocument
+        Dim fileXML As New FileInfo(appVirtualPath)
+        Dim documentoXml As New XmlDocument
 
         'setea la ruta del archivo xml
-        docPersonalUsr.Load(appTargetFileUsr.FullName)
+        documentoXml.Load(fileXML.FullName)
 
         ' This requires configuration/Usuario to exist. Every add element in it must carry both
         ' key and value attributes, or GetNamedItem returns Nothing and the read fails.
-        For Each linkNode As XmlNode In docPersonalUsr("configuration")("Usuario")
+        For Each linkNode As XmlNode In documentoXml("configuration")("Usuario")
             If linkNode.Name = "add" Then
                 If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
                     TopLeftColor.Color = Color.FromName(linkNode.Attributes.GetNamedItem("value").Value.ToString)
@@ -533,19 +533,19 @@ Public Class RangoGeografia
     ''' Runs on every close, including Esc and cmdCerrar. It rewrites the whole settings file.
     ''' </summary>
     Private Sub RangoGeografia_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim appPath As Assembly = Assembly.GetExecutingAssembly
-        Dim sPath As String = appPath.Location
+        Dim ensamblado As Assembly = Assembly.GetExecutingAssembly
+        Dim sPath As String = ensamblado.Location
         Dim pPathUsr As String = sPath
         pPathUsr = Path.GetDirectoryName(sPath)
 
         Dim appVirtualPath As String = pPathUsr + "\ElriVo.xml"
-        Dim appTargetFileUsr As New FileInfo(appVirtualPath)
-        Dim docPersonalUsr As New XmlDocument
+        Dim fileXML As New FileInfo(appVirtualPath)
+        Dim documentoXml As New XmlDocument
 
         'setea la ruta del archivo xml
-        docPersonalUsr.Load(appTargetFileUsr.FullName)
+        documentoXml.Load(fileXML.FullName)
 
-        For Each linkNode As XmlNode In docPersonalUsr("configuration")("Usuario")
+        For Each linkNode As XmlNode In documentoXml("configuration")("Usuario")
             If linkNode.Name = "add" Then
 
                 If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
@@ -561,7 +561,7 @@ Public Class RangoGeografia
             End If
         Next
         ' Saving overwrites the file in the assembly folder, which needs write access there.
-        docPersonalUsr.Save(appTargetFileUsr.FullName)
+        documentoXml.Save(fileXML.FullName)
     End Sub
 
     Private Sub cmdRango_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRango.Click

@@ -503,19 +503,19 @@ Public Class RangoPresupuesto
     Sub Configuraciones()
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim directorio As String = ensamblado.Location
-        Dim argen As String = directorio
+        Dim carpeta As String = directorio
 
-        argen = System.IO.Path.GetDirectoryName(directorio)
+        carpeta = System.IO.Path.GetDirectoryName(directorio)
 
-        Dim objeto_fichero As System.IO.FileInfo = New System.IO.FileInfo(argen & "\ElriVo.xml")
-        Dim fichero_xml As System.Xml.XmlDocument = New System.Xml.XmlDocument
+        Dim objeto_fichero As System.IO.FileInfo = New System.IO.FileInfo(carpeta & "\ElriVo.xml")
+        Dim documentoXml As System.Xml.XmlDocument = New System.Xml.XmlDocument
 
         ' Cargar en XmlDocument el fichero de configuración de la aplicación
-        fichero_xml.Load(objeto_fichero.FullName)
+        documentoXml.Load(objeto_fichero.FullName)
 
         ' ElriVo.xml must sit beside the assembly and contain configuration/Usuario, or Load
         ' throws. Only "add" nodes with this form's two keys are read.
-        For Each nodo As System.Xml.XmlNode In fichero_xml("configuration")("Usuario")
+        For Each nodo As System.Xml.XmlNode In documentoXml("configuration")("Usuario")
             If nodo.Name = "add" Then
 
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoPresupuestoColor1" Then
@@ -531,16 +531,16 @@ Public Class RangoPresupuesto
     Private Sub RangoPresupuesto_Closing(sender As Object, e As ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim directorio As String = ensamblado.Location
-        Dim argen As String = directorio
+        Dim carpeta As String = directorio
 
-        argen = System.IO.Path.GetDirectoryName(directorio)
-        Dim objeto_fichero As System.IO.FileInfo = New System.IO.FileInfo(argen & "\ElriVo.xml")
-        Dim fichero_xml As System.Xml.XmlDocument = New System.Xml.XmlDocument
+        carpeta = System.IO.Path.GetDirectoryName(directorio)
+        Dim objeto_fichero As System.IO.FileInfo = New System.IO.FileInfo(carpeta & "\ElriVo.xml")
+        Dim documentoXml As System.Xml.XmlDocument = New System.Xml.XmlDocument
 
         ' Cargar en XmlDocument el fichero de configuración de la aplicación
-        fichero_xml.Load(objeto_fichero.FullName)
+        documentoXml.Load(objeto_fichero.FullName)
 
-        For Each nodo As System.Xml.XmlNode In fichero_xml("configuration")("Usuario")
+        For Each nodo As System.Xml.XmlNode In documentoXml("configuration")("Usuario")
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoPresupuestoColor1" Then
                     nodo.Attributes.GetNamedItem("value").Value = Me.Color1
@@ -551,7 +551,7 @@ Public Class RangoPresupuesto
             End If
         Next
         ' Only keys already in the file are updated; missing keys are not added.
-        fichero_xml.Save(objeto_fichero.FullName)
+        documentoXml.Save(objeto_fichero.FullName)
     End Sub
 
     Dim sentSistema As New Funcion.Sistema

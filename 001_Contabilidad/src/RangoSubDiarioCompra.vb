@@ -414,8 +414,8 @@ Public Class RangoSubDiarioCompra
             ' When the application path ends in "bin", the last four characters are removed, so
             ' C:\App\bin becomes C:\App. A path shorter than three characters makes Substring
             ' throw; the Catch ignores that, and Finally still appends the schema file name.
-            Dim Verson As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If Verson = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If
         Catch Ex As Exception
@@ -457,15 +457,15 @@ Public Class RangoSubDiarioCompra
     ''' or this throws.
     ''' </summary>
     Sub Configuraciones()
-        Dim Configuracion As System.Reflection.Assembly
-        Configuracion = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim filename As String = Configuracion.Location()
+        Dim ensamblado As System.Reflection.Assembly
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim filename As String = ensamblado.Location()
         Dim dir As String = filename
         dir = System.IO.Path.GetDirectoryName(filename)
-        Dim dir2 As New System.IO.FileInfo(dir & "\ElriVo.xml")
+        Dim fileXML As New System.IO.FileInfo(dir & "\ElriVo.xml")
         Dim xd As System.Xml.XmlDocument = New System.Xml.XmlDocument
 
-        xd.Load(dir2.FullName)
+        xd.Load(fileXML.FullName)
 
 
         For Each node As System.Xml.XmlNode In xd.Item("configuration").Item("Usuario")
@@ -494,15 +494,15 @@ Public Class RangoSubDiarioCompra
     Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
 
-        Dim Configuracion As System.Reflection.Assembly
-        Configuracion = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim filename As String = Configuracion.Location()
+        Dim ensamblado As System.Reflection.Assembly
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim filename As String = ensamblado.Location()
         Dim dir As String = filename
         dir = System.IO.Path.GetDirectoryName(filename)
-        Dim dir2 As New System.IO.FileInfo(dir & "\ElriVo.xml")
+        Dim fileXML As New System.IO.FileInfo(dir & "\ElriVo.xml")
         Dim xd As System.Xml.XmlDocument = New System.Xml.XmlDocument
 
-        xd.Load(dir2.FullName)
+        xd.Load(fileXML.FullName)
         For Each node As System.Xml.XmlNode In xd.Item("configuration").Item("Usuario")
             If node.Name = "add" Then
 
@@ -519,7 +519,7 @@ Public Class RangoSubDiarioCompra
                 End If
             End If
         Next
-        xd.Save(dir2.FullName)
+        xd.Save(fileXML.FullName)
     End Sub
     ''' <summary>
     ''' Makes the checked list act like a single choice: every item is unchecked and only the

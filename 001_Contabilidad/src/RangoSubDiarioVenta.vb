@@ -476,8 +476,8 @@ Partial Public Class RangoSubDiarioVenta
         Direccion = sentSistema.AppPath(False)
 
         Try
-            Dim inf As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If inf = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If
         Catch ex As Exception
@@ -507,17 +507,17 @@ Partial Public Class RangoSubDiarioVenta
     ''' attributes.
     ''' </summary>
     Public Sub Configuraciones()
-        Dim lector As Reflection.Assembly
-        Dim mens As String
-        Dim mens2 As String
-        lector = Reflection.Assembly.GetExecutingAssembly
-        mens = lector.Location
-        mens2 = mens
+        Dim ensamblado As Reflection.Assembly
+        Dim rutaEnsamblado As String
+        Dim carpeta As String
+        ensamblado = Reflection.Assembly.GetExecutingAssembly
+        rutaEnsamblado = ensamblado.Location
+        carpeta = rutaEnsamblado
 
         'obtiene el directorio padre del ejemplo
-        mens2 = System.IO.Path.GetDirectoryName(mens)
+        carpeta = System.IO.Path.GetDirectoryName(rutaEnsamblado)
 
-        Dim ArchivoInfo As New System.IO.FileInfo(mens2 + "\ElriVo.xml")
+        Dim ArchivoInfo As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim Elxml As New System.Xml.XmlDocument
         Elxml.Load(ArchivoInfo.FullName)
         Dim node As XmlNode
@@ -541,17 +541,17 @@ Partial Public Class RangoSubDiarioVenta
     ''' the whole file.
     ''' </summary>
     Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim lector As Reflection.Assembly
-        Dim mens As String
-        Dim mens2 As String
-        lector = Reflection.Assembly.GetExecutingAssembly
-        mens = lector.Location
-        mens2 = mens
+        Dim ensamblado As Reflection.Assembly
+        Dim rutaEnsamblado As String
+        Dim carpeta As String
+        ensamblado = Reflection.Assembly.GetExecutingAssembly
+        rutaEnsamblado = ensamblado.Location
+        carpeta = rutaEnsamblado
 
         'obtiene el directorio padre del ejemplo
-        mens2 = System.IO.Path.GetDirectoryName(mens)
+        carpeta = System.IO.Path.GetDirectoryName(rutaEnsamblado)
 
-        Dim ArchivoInfo As New System.IO.FileInfo(mens2 + "\ElriVo.xml")
+        Dim ArchivoInfo As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim Elxml As New System.Xml.XmlDocument
         Elxml.Load(ArchivoInfo.FullName)
         Dim node As XmlNode

@@ -46,15 +46,15 @@ Public Class Sucursal
     ''' the keys "SucursalColor1" and "SucursalColor2".
     ''' </summary>
     Public Sub Configuraciones()
-        Dim appPath As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
-        Dim str As String = appPath.Location
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
+        Dim str As String = ensamblado.Location
         Dim strDirectorio As String = str
         strDirectorio = System.IO.Path.GetDirectoryName(str)
         Dim file As New System.IO.FileInfo(strDirectorio & "\" & "ElriVo.xml")
 
-        Dim returnDoc As New System.Xml.XmlDocument
-        returnDoc.Load(file.FullName)
-        For Each lanode As System.Xml.XmlNode In returnDoc.Item("configuration").Item("Usuario")
+        Dim documentoXml As New System.Xml.XmlDocument
+        documentoXml.Load(file.FullName)
+        For Each lanode As System.Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
             If lanode.Name = "add" Then
                 If lanode.Attributes.GetNamedItem("key").Value = "Sucursal" Then
                     If lanode.Attributes.GetNamedItem("value").Value = "1" Then
@@ -79,15 +79,15 @@ Public Class Sucursal
     ''' add nodes are updated; a missing key is never created.
     ''' </summary>
     Private Sub Sucursal_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim appPath As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
-        Dim str As String = appPath.Location
+        Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
+        Dim str As String = ensamblado.Location
         Dim strDirectorio As String = str
         strDirectorio = System.IO.Path.GetDirectoryName(str)
         Dim file As New System.IO.FileInfo(strDirectorio & "\" & "ElriVo.xml")
 
-        Dim returnDoc As New System.Xml.XmlDocument
-        returnDoc.Load(file.FullName)
-        For Each lanode As System.Xml.XmlNode In returnDoc.Item("configuration").Item("Usuario")
+        Dim documentoXml As New System.Xml.XmlDocument
+        documentoXml.Load(file.FullName)
+        For Each lanode As System.Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
             If lanode.Name = "add" Then
                 If lanode.Attributes.GetNamedItem("key").Value = "Sucursal" Then
                     If Me.WindowState = FormWindowState.Maximized Then
@@ -104,7 +104,7 @@ Public Class Sucursal
                 End If
             End If
         Next
-        returnDoc.Save(file.FullName)
+        documentoXml.Save(file.FullName)
     End Sub
     ''' <summary>
     ''' Styles only direct children, matched by exact type name. Each size is the configured one
