@@ -27,7 +27,6 @@ namespace SentParametros
         private SqlConnection cnn;
         private long codParam;
         private string strFecha;
-        private CultureInfo formato;
         private DateTime fecha;
         private DateTime b;
 
@@ -35,9 +34,6 @@ namespace SentParametros
         {
             ser = new BD.ABD();
             sentFuncion = new Funcion.Funcion();
-            // es-PY is the culture used to re-parse the current time before it is turned into the
-            // FECGRA text that Modificar and Insertar write.
-            formato = new CultureInfo("es-PY", true);
         }
         #region Eliminar
         /// <summary>
@@ -314,7 +310,6 @@ namespace SentParametros
             long max;
             Funcion.Funcion sentFuncion = new Funcion.Funcion();
             string strFecha;
-            CultureInfo formato = new CultureInfo("es-PY", true);
 
             cnn = ser.Abrir();
             // The next key is read before the insert, in a separate statement. Opening the
@@ -329,8 +324,7 @@ namespace SentParametros
                 max = 1;
 
  
-            DateTime fecha = DateAndTime.Now;
-            strFecha = fecha.ToString("yyyyMMdd HH:mm:ss", CultureInfo.InvariantCulture);
+            strFecha = DateAndTime.Now.ToString("yyyyMMdd HH:mm:ss", CultureInfo.InvariantCulture);
 
             try
             {

@@ -31,8 +31,6 @@ namespace SentVidaUtil
         private System.Data.SqlClient.SqlConnection cnn;
         private System.Data.SqlClient.SqlTransaction myTrans;
         private long codvidautil;
-        private string strFecha;
-        private CultureInfo formato;
         private DateTime fecha, b;
 
         // Creamos el constructor de la clase
@@ -42,8 +40,6 @@ namespace SentVidaUtil
             ser = new BD.ABD();
             // Instanciamos la funcion maxima
             max = new Funcion.Funcion();
-            // Establecemos un formato de tipo de datos valido (es-PY)
-            formato = new CultureInfo("es-PY", true);
         }
 
         /// <summary>
@@ -83,8 +79,6 @@ namespace SentVidaUtil
                 codvidautil = 1;
             // Creamos el objeto de tipo fecha con la fecha actual
             b = DateAndTime.Now;
-            // Ahora convertimos la fecha en el formato correcto y se lo pasamos a la cadena
-            strFecha = Conversions.ToString(b);
             // Iniciamos la transaccion
             myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "VidaUtilInsertar");
             // Asignamos la transaccion al comando sql
@@ -170,8 +164,6 @@ namespace SentVidaUtil
             cmd = cnn.CreateCommand();
             // Creamos el objeto de tipo fecha con la fecha actual
             b = DateAndTime.Now;
-            // Ahora convertimos la fecha en el formato correcto y se lo pasamos a la cadena
-            strFecha = Conversions.ToString(b);
             // Iniciamos la transaccion
             myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "VidaUtilEliminar");
             // Asignamos la transaccion al comando sql
@@ -247,8 +239,6 @@ namespace SentVidaUtil
             porcentajeVR = porcentajeVR.Replace(",", ".");
             // Creamos el objeto de tipo fecha con la fecha actual
             b = DateAndTime.Now;
-            // Ahora convertimos la fecha en el formato correcto y se lo pasamos a la cadena
-            strFecha = Conversions.ToString(b);
             // Iniciamos la transaccion
             myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "VidaUtilModificar");
             // Asignamos la transaccion al comando sql

@@ -27,7 +27,6 @@ namespace sentPlanes
         long codPlanes;
 
         string strFecha;
-        CultureInfo formato = new CultureInfo("es-PY", true);
         DateTime fecha;
 
         DateTime b;

@@ -28,7 +28,6 @@ namespace SentClientes
         Funcion.Funcion max;
         SqlTransaction myTrans;
         string strFecha = "";
-        System.Globalization.CultureInfo formato;
         DateTime fecha;
         DateTime b;
 
@@ -39,8 +38,6 @@ namespace SentClientes
             sentFuncion = new Funcion.Funcion();
             sentFuncion2 = new Funcion.Cadenas();
             max = new Funcion.Funcion();
-            // The es-PY culture is used only to format and parse the timestamp text in the write methods.
-            formato = new System.Globalization.CultureInfo("es-PY", true);
         }
 
         /// <summary>
@@ -87,10 +84,9 @@ namespace SentClientes
             if (Convert.ToDouble(codplancuenta) == 0)
                 codplancuenta = "NULL";
 
-            // The current time is turned into text and parsed back with the es-PY culture, and turned
-            // into text again with the current culture. FECGRA therefore gets a string that SQL
-            // Server must parse, and that parse depends on the server's date settings.
-            b = DateTime.Parse(Convert.ToString(System.DateTime.Now, formato), formato);
+            // The current time is turned into text with the current culture. FECGRA therefore gets a
+            // string that SQL Server must parse, and that parse depends on the server's date settings.
+            b = System.DateTime.Now;
             strFecha = Convert.ToString(b);
 
             myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "ClientesInsertar");
@@ -192,7 +188,7 @@ namespace SentClientes
             bool estado;
             SqlCommand comando = cnn.CreateCommand();
 
-            b = DateTime.Parse(Convert.ToString(System.DateTime.Now, formato), formato);
+            b = System.DateTime.Now;
             strFecha = Convert.ToString(b);
 
             // The transaction name must match the one passed to Rollback below.
@@ -248,7 +244,7 @@ namespace SentClientes
             bool estado;
             SqlCommand comando = cnn.CreateCommand();
 
-            b = DateTime.Parse(Convert.ToString(System.DateTime.Now, formato), formato);
+            b = System.DateTime.Now;
             strFecha = Convert.ToString(b);
             myTrans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "ClientesModificar");
             comando.Connection = cnn;

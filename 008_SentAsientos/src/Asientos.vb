@@ -32,7 +32,6 @@ Public Class Asientos
     ''' <summary>
     ''' Used only to parse the current time in EliminarAsiento and GrabarAsiento.
     ''' </summary>
-    Private formato As New System.Globalization.CultureInfo("es-PY", True)
     Private fecha, b As DateTime
 
     Private Shared Sub AgregarTexto(ByVal comando As SqlCommand, ByVal nombre As String, ByVal valor As Object)

@@ -22,7 +22,6 @@ Public Class Configuracion
     ''' <summary>
     ''' Culture used to read the record timestamp back from text in Insertar and Modificar.
     ''' </summary>
-    Dim formato As New System.Globalization.CultureInfo("es-PY", True)
     Dim fecha As Date
     Private b As Date
 

@@ -17,7 +17,6 @@ Public Class Comprobante
     Private da As SqlDataAdapter
     Private cnn As SqlConnection
     Private strFecha As String
-    Private formato As New Globalization.CultureInfo("es-PY", True)
     Private fecha As DateTime
     Private b As DateTime
 

@@ -20,7 +20,6 @@ Public Class LibroVentasMC
     Dim CodVentas As Long
     Dim NumVentas As Long
     Dim strFecha As String
-    Dim formato As New System.Globalization.CultureInfo("es-PY", True)
     Dim fecha As Date
     Dim b As Date
     Public Function Insertar(ByVal CodVentas As Long, ByVal codUsuario As Long, ByVal codEmpresa As Long, ByVal codComprobante As String, _

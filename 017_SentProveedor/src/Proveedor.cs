@@ -25,13 +25,11 @@ namespace SentProveedor
         private DataTable dt;
         private SqlConnection cnn;
         private string strFecha;
-        private CultureInfo formato;
         private DateTime fecha, b;
         public Proveedor()
         {
             ser = new ABD();
             max = new Funcion.Funcion();
-            formato = new CultureInfo("es-PY", true);
         }
         /// <summary>
         /// Adds a supplier and returns its new CODPROVEEDOR. Null text arguments are stored as

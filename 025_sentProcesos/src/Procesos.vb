@@ -15,7 +15,6 @@ Public Class Procesos
     Private cnn, cnn2 As SqlConnection
     Private codPlanes As Long
     Private strFecha As String
-    Private formato As Globalization.CultureInfo = New Globalization.CultureInfo("es-PY", True)
     Private fecha As Date
     Private b As Date
     Public Function DsPlanes(ByVal parametro_busqueda As Integer) As DataSet
