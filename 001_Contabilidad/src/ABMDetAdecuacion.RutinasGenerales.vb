@@ -21,11 +21,23 @@ Partial Public Class ABMDetAdecuacion
         Me.Refresh()
 
         ' Color.Name is what the Closing handler writes to ElriVo.xml, and Configuraciones turns
-        ' it back into a colour with Color.FromName.
+        ' it back into a colour with ColorDesdeNombre.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
 
     End Sub
+
+    ''' <summary>
+    ''' Turns a saved Color.Name back into a colour: known names by name, others as ARGB hex.
+    ''' </summary>
+    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
+        Dim c As Color = Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     ''' <summary>
     ''' The base background painting is replaced by a diagonal gradient from TopLeftColor to
@@ -244,13 +256,13 @@ Partial Public Class ABMDetAdecuacion
 
                 If elemento.Attributes.GetNamedItem("key").Value = "ABMDetAdecuacionColor1" Then
 
-                    TopLeftColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
                 If elemento.Attributes.GetNamedItem("key").Value = "ABMDetAdecuacionColor2" Then
 
-                    BottomRightColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
@@ -552,8 +564,9 @@ Partial Public Class ABMDetAdecuacion
 
         Finally
 
-            ' A zero rate means no quote is loaded for today, so the user is asked to enter one.
-            If txtFC.Text = 0 Then
+            ' An empty or zero rate means no quote is loaded for today, so the user is asked to enter one.
+            Dim cotizacion As Double
+            If Not Double.TryParse(txtFC.Text, cotizacion) OrElse cotizacion = 0 Then
 
                 Me.Mensaje("No existe una cotización cargada para la fecha  , por favor ingrese una")
 
