@@ -157,11 +157,11 @@ Partial Public Class ABMDetAdecuacion
                 dgAdecuacion.DataSource = myDataSet.tables("detAdecuacion")
             End Try
             sentAdecuacion.DetAdecuacion(ComboBox1.SelectedValue, 0).Close()
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message)
 
         Finally
-            ' Runs even when loading the first grid fails, because the empty Catch drops the
-            ' error.
+            ' Runs even when loading the first grid fails.
             CargarDetalleAdecuacion()
         End Try
     End Sub
@@ -174,7 +174,8 @@ Partial Public Class ABMDetAdecuacion
             Linea = 0
             LineaCod = 0
             EstadoDetalle = 0
-            myDataSet = New DataSet()
+            If myDataSet Is Nothing Then myDataSet = New DataSet()
+            If myDataSet.Tables.Contains("Detalle") Then myDataSet.Tables.Remove("Detalle")
 
             If myDataSet.Tables.Contains("Detalle") = False Then
                 MakeTableDetalle()
@@ -202,7 +203,8 @@ Partial Public Class ABMDetAdecuacion
             End Try
             sentAdecuacion.DetAdecuacion2DescripcionTotal(ComboBox1.SelectedValue).Close()
 
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message)
 
         Finally
 
@@ -212,7 +214,10 @@ Partial Public Class ABMDetAdecuacion
 
 
     Private Sub cmdNuevo_Click(sender As System.Object, e As System.EventArgs)
+        If myDataSet Is Nothing Then myDataSet = New DataSet()
+        If myDataSet.Tables.Contains("detAdecuacion") Then myDataSet.Tables.Remove("detAdecuacion")
         MakeTable()
+        myDataSet.Tables.Add(detAdecuacion)
     End Sub
 
     Private Sub cmdAgregar_Click(sender As System.Object, e As System.EventArgs)
@@ -446,23 +451,27 @@ Partial Public Class ABMDetAdecuacion
 
             If e.KeyChar = "+" Then
                 TextBox4.Text = e.KeyChar
+                e.Handled = True
 
             End If
 
 
             If e.KeyChar = "-" Then
                 TextBox4.Text = e.KeyChar
+                e.Handled = True
 
             End If
 
             If e.KeyChar = "t" Or e.KeyChar = "T" Then
                 TextBox4.Text = "T"
+                e.Handled = True
 
             End If
 
 
             If e.KeyChar = "f" Or e.KeyChar = "F" Then
                 TextBox4.Text = "F"
+                e.Handled = True
 
             End If
 
