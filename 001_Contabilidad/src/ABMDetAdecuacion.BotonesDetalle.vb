@@ -7,8 +7,9 @@ Partial Public Class ABMDetAdecuacion
     Private Sub EliminarDetalleAsiento()
         If Linea <> 0 Then
 
+            Dim msj As frmMensaje = Nothing
             Try
-                Dim msj As New frmMensaje : Dim fila As Integer
+                msj = New frmMensaje : Dim fila As Integer
                 msj.lblMensaje.Text = "Desea eliminar el detalle de Modelo de Informes"
                 msj.ShowDialog()
 
@@ -26,6 +27,11 @@ Partial Public Class ABMDetAdecuacion
                         End If
                     Next
 
+                    'Reordeno
+                    For i As Integer = 0 To detalle.Rows.Count - 1
+                        detalle.Rows(i)("Lin") = i + 1
+                    Next
+
                     ' The sub-line grid belonged to the deleted line, so it is emptied before the
                     ' parent row goes.
                     detAdecuacion2.Rows.Clear()
@@ -41,7 +47,9 @@ Partial Public Class ABMDetAdecuacion
 
                 End If
                 msj.Dispose()
-            Catch 'Nada
+            Catch ex As Exception
+                Mensaje(ex.Message)
+                If msj IsNot Nothing Then msj.Dispose()
             End Try
 
         End If
@@ -440,7 +448,7 @@ Partial Public Class ABMDetAdecuacion
 
             LineaDet2 = 0
             EstadoDetalle2 = 0
-            LineaCod2 = 0
+            LineaCod2 = -1
         Else
             ' With no sub-lines yet for this line, the new one is appended at the end of detalle.
             ' Lin equals the new row count.
