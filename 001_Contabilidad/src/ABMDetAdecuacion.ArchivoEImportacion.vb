@@ -210,7 +210,7 @@ Partial Public Class ABMDetAdecuacion
                 ' Runs on success and on error so the decoded copy is not left in the application
                 ' folder; failures here are ignored.
                 Try
-                    FileClose(2)
+                    FileClose(1, 2)
                     File.Delete(Mipath & "\temp.gr")
                 Catch ex As Exception
 
@@ -230,9 +230,7 @@ Partial Public Class ABMDetAdecuacion
         SaveFileDialog1.AddExtension = True
         SaveFileDialog1.Title = "ElriVo guardar modelos de informes"
         SaveFileDialog1.Filter = "Archivos de PrivaLor (*.gr)|*.gr"
-        SaveFileDialog1.ShowDialog()
-
-        If SaveFileDialog1.FileName <> "" Then
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK AndAlso SaveFileDialog1.FileName <> "" Then
 
             Dim contraseña As String
             Dim Letra As Char
@@ -356,12 +354,12 @@ Partial Public Class ABMDetAdecuacion
         Else
             nReg = inf.Cuentas(Principal.EmpCodigo, 1, 2)
 
-            ' The step is 100 / cn rounded to an integer: 30 accounts give 3.33, so step 3 and the
+            ' The step is 100 / cn rounded to an integer, at least 1: 30 accounts give 3.33, so step 3 and the
             ' bar ends at 90.
             Dim incValue As Decimal = 100 / cn
             Me.ProgressBar2.Value = 0
             Me.ProgressBar2.Refresh()
-            Me.ProgressBar2.Step = Convert.ToInt32(incValue)
+            Me.ProgressBar2.Step = Math.Max(1, Convert.ToInt32(incValue))
 
             ' Stack of pending "TOTAL name" labels. A push happens when an accumulator opens and a
             ' pop when it closes. The depth is at most two, one level-1 and one level-2
@@ -505,6 +503,7 @@ Partial Public Class ABMDetAdecuacion
 
                 Me.ProgressBar2.PerformStep()
             Loop
+            nReg.Close()
 
             ' The same closes run after the last account so every "(" and "[" has its ")" and "]".
             If sumador Or cabezales Then 'cerrar detalle anterior
