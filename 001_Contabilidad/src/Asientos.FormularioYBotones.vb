@@ -11,6 +11,19 @@ Partial Public Class Asientos
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
+
+    ''' <summary>
+    ''' Turns a stored colour name back into a colour. Custom colours are stored as their
+    ''' hexadecimal ARGB name, so an unknown name is read as hexadecimal ARGB.
+    ''' </summary>
+    Private Function ColorDesdeNombre(ByVal Nombre As String) As Color
+        Dim c As Color = Color.FromName(Nombre)
+        If Not c.IsKnownColor Then
+            Dim Argb As Integer
+            If Integer.TryParse(Nombre, Globalization.NumberStyles.HexNumber, Nothing, Argb) Then c = Color.FromArgb(Argb)
+        End If
+        Return c
+    End Function
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
 
         '--- defines the gradient beginning with the upper left corner TopLeftColor property
@@ -77,11 +90,11 @@ Partial Public Class Asientos
                     End If
                 End If
                 If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(nx.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(nx.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(nx.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(nx.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
@@ -516,6 +529,7 @@ Partial Public Class Asientos
         TxtMoneda7.ReadOnly = False
         TxtMoneda9.ReadOnly = False
         TxtMoneda10.ReadOnly = False
+        CheckBox3.Enabled = True
         CheckBox4.Enabled = True
         CheckBox5.Enabled = True
         Call HabilitarBotones()
@@ -542,6 +556,7 @@ Partial Public Class Asientos
         TxtMoneda7.ReadOnly = False
         TxtMoneda9.ReadOnly = False
         TxtMoneda10.ReadOnly = False
+        CheckBox3.Enabled = True
         CheckBox4.Enabled = True
         CheckBox5.Enabled = True
         cmdNuevo.Focus()
