@@ -518,6 +518,12 @@ Partial Public Class Asientos
 
         ' Balances are converted by dividing by the quotation in TxtMoneda1 and rounding to the
         ' currency's decimals, e.g. a debit total of 1500 at quotation 3 shows 500.
+        If CDec(TxtMoneda1.Text) = 0 Then
+            TxtMoneda5.Text = ""
+            TxtMoneda6.Text = ""
+            TxtMoneda7.Text = ""
+            Exit Sub
+        End If
         TxtMoneda5.Text = Math.Round(TOTALDEUDOR / CDec(TxtMoneda1.Text), canDecimales)
         TxtMoneda5.TextoSQL(TxtMoneda5.Text)
 
