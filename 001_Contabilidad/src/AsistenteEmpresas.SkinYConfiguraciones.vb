@@ -173,7 +173,7 @@ Partial Public Class AsistenteEmpresas
         '
         'cmdCerrar
         '
-        Me.PanBtn.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdCerrar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdCerrar.BackColor = System.Drawing.Color.Transparent
         Me.cmdCerrar.Location = New System.Drawing.Point(Me.Size.Width - 20, 0)
         Me.cmdCerrar.Size = New System.Drawing.Size(20, 19)
@@ -199,6 +199,7 @@ Partial Public Class AsistenteEmpresas
         ' window has.
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Text = "Rango de Balances"
+        Me.PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
