@@ -392,8 +392,8 @@ Friend Class Buscar
     End Sub
 
     ''' <summary>
-    ''' Closing reports OK only when the last search found a match, however the form is closed. So
-    ''' Escape after a match still returns OK.
+    ''' Closing reports OK only when the last search found a match; Escape clears the match first,
+    ''' so it returns Cancel.
     ''' </summary>
     Private Sub Buscar_Closing(ByVal sender As Object, _
    ByVal e As System.ComponentModel.CancelEventArgs) _
@@ -430,7 +430,7 @@ Friend Class Buscar
         ' Frame1, so AsignarEventos never attaches Salir to it; this handler does the same job.
         Dim vkey As Short = Asc(e.KeyChar)
 
-        If vkey = 27 Then Me.Close()
+        If vkey = 27 Then encontrado = False : Me.Close()
         If vkey = 0 Then e.Handled = True
     End Sub
 
@@ -449,11 +449,13 @@ Friend Class Buscar
     End Sub
 
     ''' <summary>
-    ''' Copying the description back fires TextChanged, which reselects the first description that
-    ''' starts with that text.
+    ''' Copying the description back fires TextChanged, after which the clicked row is selected
+    ''' again.
     ''' </summary>
     Private Sub lstDetalle1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDetalle1.Click
+        Dim indice As Integer = lstDetalle1.SelectedIndex
         Me.txtBuscar.Text = CStr(lstDetalle1.SelectedItem)
+        lstDetalle1.SelectedIndex = indice
         Me.txtBuscar.Focus()
     End Sub
 
@@ -500,7 +502,7 @@ Friend Class Buscar
                 UnControl.ForeColor = System.Drawing.Color.FromArgb(Funciones.ColorRed(Principal.CONCOLOR2), Funciones.ColorGreen(Principal.CONCOLOR2), Funciones.ColorBlue(Principal.CONCOLOR2))
             End If
             If UnControl.GetType().Name = "CheckBox" Then
-                UnControl.Font = New System.Drawing.Font("Microsoft Sans Serif", tamLETRA, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                UnControl.Font = New System.Drawing.Font("Microsoft Sans Serif", tamCHECK, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 UnControl.ForeColor = System.Drawing.Color.FromArgb(Funciones.ColorRed(Principal.CONCOLOR4), Funciones.ColorGreen(Principal.CONCOLOR4), Funciones.ColorBlue(Principal.CONCOLOR4))
             End If
             If UnControl.GetType().Name = "Button" Then
@@ -514,7 +516,7 @@ Friend Class Buscar
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim vkey As Short = Asc(e.KeyChar)
 
-        If vkey = 27 Then Me.Close()
+        If vkey = 27 Then encontrado = False : Me.Close()
         If vkey = 0 Then e.Handled = True
 
     End Sub
@@ -565,11 +567,11 @@ Friend Class Buscar
                 If node.Attributes.GetNamedItem("key").Value = "BuscarColor1" Then
                     ' FromName reads back the Name saved on close, so "SteelBlue" comes back as
                     ' Color.SteelBlue.
-                    Me.TopLeftColor.Color = Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = "BuscarColor2" Then
-                    Me.BottomRightColor.Color = Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -628,6 +630,15 @@ Friend Class Buscar
         doc.Save(fi.FullName)
 
     End Sub
+
+    Private Function ColorDesdeNombre(ByVal nombre As String) As Drawing.Color
+        Dim c As Drawing.Color = Drawing.Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then
+            c = Drawing.Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     Private Sub lstDetalle1_Layout(ByVal sender As Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles lstDetalle1.Layout
 
