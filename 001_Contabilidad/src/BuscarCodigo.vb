@@ -261,8 +261,8 @@ Public Class BuscarCodigo
 
 	Private Sub FindMyString(ByVal searchString As String)
 
-		' ListBox.FindString matches the start of an item and ignores case. Only description order
-		' skips an empty search text.
+		' ListBox.FindString matches the start of an item and ignores case. An empty search text is
+		' skipped.
 		If searchString <> String.Empty Then
 			If ordenDescripcion.Checked = True Then
 				Dim myIndex As Integer
@@ -278,7 +278,6 @@ Public Class BuscarCodigo
 					encontrado = False
 				End If
 			End If
-		End If
 		If ordenCodigo.Checked = True Then
 			Dim myIndex As Integer
 			'Find the index of the first entry containing myString.
@@ -290,6 +289,7 @@ Public Class BuscarCodigo
 			Else
 				encontrado = False
 			End If
+		End If
 		End If
 
 	End Sub
@@ -347,7 +347,10 @@ Public Class BuscarCodigo
 	Private Sub txtBuscar_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress, txtBuscar.KeyPress, txtResultado.KeyPress, lstDetalle1.KeyPress, lstDetalle2.KeyPress, lstDetalle4.KeyPress, TopLeftColor.KeyPress, BottomRightColor.KeyPress
 		Dim KeyAscii As Short
 		KeyAscii = Asc(e.KeyChar)
-		If KeyAscii = System.Windows.Forms.Keys.Escape Then Me.Close()
+		If KeyAscii = System.Windows.Forms.Keys.Escape Then
+			encontrado = False
+			Me.Close()
+		End If
 		' A null character is swallowed. Keys.Escape is 27, which equals the character code of
 		' Esc, so the comparison works on KeyChar.
 		If KeyAscii = 0 Then e.Handled = True
@@ -372,10 +375,17 @@ Public Class BuscarCodigo
 	End Sub
 
 	''' <summary>
-	''' Copying the clicked item into the search box reruns the search through TextChanged.
+	''' Copying the clicked item into the search box reruns the search through TextChanged, after
+	''' which the clicked row is selected again.
 	''' </summary>
 	Private Sub _Click(ByVal sender As Object, ByVal e As EventArgs) Handles lstDetalle2.Click,lstDetalle1.Click
-		txtBuscar.Text = sender.SelectedItem
+		Dim indice As Integer = sender.SelectedIndex
+		If ordenCodigo.Checked Then
+			txtBuscar.Text = lstDetalle2.SelectedItem
+		Else
+			txtBuscar.Text = lstDetalle1.SelectedItem
+		End If
+		lstDetalle1.SelectedIndex = indice
 		txtBuscar.Focus()
 	End Sub
 
@@ -478,18 +488,27 @@ Public Class BuscarCodigo
 
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor1" Then
-                    TopLeftColor.Color = Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor2" Then
-                    BottomRightColor.Color = Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
 
     End Sub
 
+    Private Function ColorDesdeNombre(ByVal nombre As String) As Drawing.Color
+        Dim c As Drawing.Color = Drawing.Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then
+            c = Drawing.Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
+
     ''' <summary>
-    ''' The result depends only on encontrado: the last search or Enter decided it, not the current
+    ''' The result depends only on encontrado: the last search, Enter or Escape decided it, not the current
     ''' selection.
     ''' </summary>
     Private Sub BuscarCodigo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
@@ -596,7 +615,10 @@ Public Class BuscarCodigo
 	Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
 		Dim keyAscii As Short
 		keyAscii = Asc(e.KeyChar)
-		If keyAscii = System.Windows.Forms.Keys.Escape Then Me.Close()
+		If keyAscii = System.Windows.Forms.Keys.Escape Then
+			encontrado = False
+			Me.Close()
+		End If
 	End Sub
 
 	Public Sub limpiar()
