@@ -233,7 +233,7 @@ Public Class BuscarCoeficiente
         Me.Refresh() 'Redibihuja el Formulario. 
         ' Colours are stored by name and read back with Color.FromName. A known colour such as
         ' "SteelBlue" comes back the same. A custom colour's Name is its hexadecimal ARGB text,
-        ' which FromName does not turn back into the same colour.
+        ' which ColorDesdeNombre reads back as that hexadecimal value.
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
     End Sub
@@ -345,11 +345,11 @@ Public Class BuscarCoeficiente
             If node.Name = "add" Then
 
                 If node.Attributes.GetNamedItem("key").Value = "BuscarCoeficienteColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = "BuscarCoeficienteColor2" Then
-                    BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -357,6 +357,15 @@ Public Class BuscarCoeficiente
         Next
 
     End Sub
+
+    Private Function ColorDesdeNombre(ByVal nombre As String) As System.Drawing.Color
+        Dim argb As Integer
+        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(nombre)
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = System.Drawing.Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     Private Sub BuscarCoeficiente_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
@@ -495,6 +504,7 @@ Public Class BuscarCoeficiente
 
         ' 27 is the Escape character.
         If tecla = 27 Then
+            encontrado = False
             Me.Close()
         End If
 
@@ -541,7 +551,7 @@ Public Class BuscarCoeficiente
     Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown1.ValueChanged
 
         ' Value 0 means no year. The Escape handlers set it just before closing, and this guard
-        ' keeps that from running a lookup. ResultadoBusqueda then reports year "0".
+        ' keeps that from running a lookup and clears encontrado, so closing yields Cancel.
         If NumericUpDown1.Value <> 0 Then
 
             temp_año = System.Convert.ToInt32(NumericUpDown1.Value)
@@ -575,6 +585,8 @@ Public Class BuscarCoeficiente
             End If
 
 
+        Else
+            encontrado = False
         End If
 
     End Sub
@@ -615,10 +627,6 @@ Public Class BuscarCoeficiente
             If encontrado Then
                 Me.txtResultado.Text = Array.IndexOf(meses, (lstDetalle1.SelectedItem))
                 Me.txtResultado2.Text = NumericUpDown1.Value.ToString()
-
-                ' Also puts the month number, behind a fixed text prefix, on the clipboard,
-                ' replacing what the user had there.
-                Clipboard.SetDataObject("ANDRES" & txtResultado.Text)
                 Form.ActiveForm.Close()
             Else 'no se encontro la cuenta
                 Form.ActiveForm.Close()
