@@ -313,9 +313,8 @@ Public Class BuscarCuenta
                 End If
 
             End If
-        End If
 
-        If ordenCodigo.Checked = True Then
+            If ordenCodigo.Checked = True Then
             Dim foundIndex2 As Integer = lstDetalle2.FindString(searchString)
             ' Determine whether a matching item was located.
             If foundIndex2 <> ListBox.NoMatches Then
@@ -347,6 +346,7 @@ Public Class BuscarCuenta
             Else
                 encontrado = False
             End If
+        End If
         End If
 
     End Sub
@@ -417,7 +417,7 @@ Public Class BuscarCuenta
 
         ' Keys.Escape is 27, the character code of Esc, so the typed character can be compared
         ' with the key code.
-        If KeyAscii = System.Windows.Forms.Keys.Escape Then Me.Close()
+        If KeyAscii = System.Windows.Forms.Keys.Escape Then encontrado = False : Me.Close()
         ' Only a NUL character has code 0; it is swallowed.
         If KeyAscii = 0 Then e.Handled = True
     End Sub
@@ -464,12 +464,22 @@ Public Class BuscarCuenta
     End Sub
 
     ''' <summary>
-    ''' Copying the clicked item into txtBuscar raises TextChanged, which searches again for that
-    ''' exact text.
+    ''' Copying the selected item of the list for the checked order into txtBuscar raises
+    ''' TextChanged, which searches again for that exact text; the clicked row is then selected
+    ''' again.
     ''' </summary>
     Private Sub _Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstDetalle2.Click, lstDetalle1.Click, lstDetalle3.Click
         Dim obj As Object = sender
+        Dim indice As Integer = obj.SelectedIndex
+        If ordenDescripcion.Checked = True Then
+            obj = lstDetalle1
+        ElseIf ordenCodigo.Checked = True Then
+            obj = lstDetalle2
+        ElseIf ordenSubCuenta.Checked = True Then
+            obj = lstDetalle3
+        End If
         txtBuscar.Text = obj.SelectedItem
+        lstDetalle1.SelectedIndex = indice
         txtBuscar.Focus()
 
     End Sub
@@ -524,7 +534,7 @@ Public Class BuscarCuenta
 
         If e.KeyCode = System.Windows.Forms.Keys.Enter Then
             If encontrado = True Then
-                txtResultado.Text = lstDetalle2.SelectedItem
+                txtResultado.Text = lstDetalle4.SelectedItem
                 ActiveForm.Close()
             Else
                 ActiveForm.Close()
@@ -566,12 +576,12 @@ Public Class BuscarCuenta
                     End If
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor1" Then
-                    ' Color.FromName rebuilds the colour from the name the closing handler stored
+                    ' ColorDesdeNombre rebuilds the colour from the name the closing handler stored
                     ' from Color.Name.
-                    TopLeftColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -678,9 +688,20 @@ Public Class BuscarCuenta
         Next
     End Sub
 
+    Private Function ColorDesdeNombre(ByVal nombre As String) As System.Drawing.Color
+        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(nombre)
+        If Not c.IsKnownColor Then
+            Try
+                c = System.Drawing.Color.FromArgb(Integer.Parse(nombre, System.Globalization.NumberStyles.HexNumber))
+            Catch
+            End Try
+        End If
+        Return c
+    End Function
+
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        If KeyAscii = System.Windows.Forms.Keys.Escape Then Me.Close()
+        If KeyAscii = System.Windows.Forms.Keys.Escape Then encontrado = False : Me.Close()
     End Sub
 
     ''' <summary>
