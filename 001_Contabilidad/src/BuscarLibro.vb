@@ -740,7 +740,7 @@ LstDetalle1.Click, LstDetalle2.Click, LstDetalle3.Click
                 Cargar_Datos(dr)
             End If
             Me.txtBuscar.Focus()
-            LstDetalle1.Sorted = True
+            LstDetalle1.Sorted = False
 
         Else
             ' limpiar keeps lists based on the current check state, so the lists of the order
@@ -753,6 +753,7 @@ LstDetalle1.Click, LstDetalle2.Click, LstDetalle3.Click
     Private Sub OrdenCodigo_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OrdenCodigo.CheckedChanged
         If Me.OrdenCodigo.Checked = True Then
             limpiar()
+            Bandera_Gral = 0
             Dim dr As System.Data.SqlClient.SqlDataReader
             If Me.Text = "Libro Compras Multi Cuentas" Then
                 dr = funcionbuscarcuenta.BuscarMovimientoCompra(Principal.EmpCodigo, 2, "LC.CODCONCOMPRA", "RTRIM(TC.DESCOMPROBANTE)+'-'+RTRIM(LC.NUMCOMPROBANTE)", "RTRIM(P.APELLIDO)+', '+RTRIM(P.NOMBRE)", "LC.FECCOMPROBANTE", "CONCOMPRAS LC, PROVEEDOR P, TIPOCOMPROBANTE TC", "LC.CODPROVEEDOR = P.CODPROVEEDOR AND LC.CODCOMPROBANTE = TC.CODCOMPROBANTE AND LC.CODEMPRESA", Miva, MCuenta)
