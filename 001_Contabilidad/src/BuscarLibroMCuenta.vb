@@ -238,7 +238,7 @@ Public Class BuscarLibroMCuenta
 
     ''' <summary>
     ''' Keeps the names of both colours for the Closing handler to write to the settings file;
-    ''' Configuraciones reads them back with Color.FromName.
+    ''' Configuraciones reads them back with ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) _
     Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -385,6 +385,7 @@ Public Class BuscarLibroMCuenta
         CharAsc = Asc(e.KeyChar)
 
         If CharAsc = Keys.Escape Then
+            encontrado = False
             Me.Close()
         End If
 
@@ -519,6 +520,7 @@ Public Class BuscarLibroMCuenta
         Dim CharAsc As Short
         CharAsc = Asc(e.KeyChar)
         If CharAsc = Keys.Escape Then
+            encontrado = False
             Me.Close()
         End If
     End Sub
@@ -557,14 +559,23 @@ Public Class BuscarLibroMCuenta
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "BuscarLibroMCuentaColor1" Then
                     ' An unknown colour name gives a Color with ARGB value 0.
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "BuscarLibroMCuentaColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
+
+    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
+        Dim c As Color = Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     ''' <summary>
     ''' DialogResult is set here so every way of closing reports OK only while a match stands.
@@ -675,7 +686,7 @@ Public Class BuscarLibroMCuenta
                 sqldr = funcionbuscarcuenta.BuscarMovimientoCompra(EmpCodigo, 2, "LC.CODCONCOMPRA", "RTRIM(TC.DESCOMPROBANTE)+'-'+RTRIM(LC.NUMCOMPROBANTE)", "RTRIM(P.APELLIDO)+',  '+RTRIM(P.NOMBRE)", "LC.NUMCOMPROBANTE", "CONCOMPRAS LC, PROVEEDOR P, TIPOCOMPROBANTE TC", "LC.CODPROVEEDOR = P.CODPROVEEDOR AND LC.CODCOMPROBANTE = TC.CODCOMPROBANTE AND LC.CODEMPRESA", Me.Miva, Me.MCuenta)
                 Cargar_Datos(sqldr)
             Else
-                sqldr = funcionbuscarcuenta.BuscarMovimientoVenta(EmpCodigo, 2, "LC.CODCONVENTAS", "RTRIM(TC.DESCOMPROBANTE)+'-'+RTRIM(LC.NUMCOMPROBANTE)", "RTRIM(C.APELLIDO)+',  '+RTRIM(C.NOMBRE)", "C.NUMCLIENTE", "CONVENTAS LC, CLIENTES C, TIPOCOMPROBANTE TC", "LC.CODCLIENTE = C.CODCLIENTE AND LC.CODCOMPROBANTE = TC.CODCOMPROBANTE AND LC.CODEMPRESA", Me.Miva, Me.MCuenta)
+                sqldr = funcionbuscarcuenta.BuscarMovimientoVenta(EmpCodigo, 2, "LC.CODCONVENTAS", "RTRIM(TC.DESCOMPROBANTE)+'-'+RTRIM(LC.NUMCOMPROBANTE)", "RTRIM(C.APELLIDO)+',  '+RTRIM(C.NOMBRE)", "LC.NUMCOMPROBANTE", "CONVENTAS LC, CLIENTES C, TIPOCOMPROBANTE TC", "LC.CODCLIENTE = C.CODCLIENTE AND LC.CODCOMPROBANTE = TC.CODCOMPROBANTE AND LC.CODEMPRESA", Me.Miva, Me.MCuenta)
                 Cargar_Datos(sqldr)
             End If
             txtBuscar.Focus()
