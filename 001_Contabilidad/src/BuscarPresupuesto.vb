@@ -244,7 +244,7 @@ Public Class BuscarPresupuesto
 
     ''' <summary>
     ''' Color.Name is kept as text for the Closing handler. Configuraciones reads it back with
-    ''' Color.FromName, so both ends must use the same naming.
+    ''' ColorDesdeNombre, so both ends must use the same naming.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
@@ -350,16 +350,25 @@ Public Class BuscarPresupuesto
         ' designer colour in place.
         For Each item In doc.Item("configuration").Item("Usuario")
             If item.Name = "add" Then
-                If (item.Attributes.GetNamedItem("key").Value() = "BuscarPresupuestoColor1") Then TopLeftColor.Color = System.Drawing.Color.FromName(item.Attributes.GetNamedItem("value").Value.ToString())
-                If (item.Attributes.GetNamedItem("key").Value() = "BuscarPresupuestoColor2") Then BottomRightColor.Color = System.Drawing.Color.FromName(item.Attributes.GetNamedItem("value").Value.ToString())
+                If (item.Attributes.GetNamedItem("key").Value() = "BuscarPresupuestoColor1") Then TopLeftColor.Color = ColorDesdeNombre(item.Attributes.GetNamedItem("value").Value.ToString())
+                If (item.Attributes.GetNamedItem("key").Value() = "BuscarPresupuestoColor2") Then BottomRightColor.Color = ColorDesdeNombre(item.Attributes.GetNamedItem("value").Value.ToString())
             End If
         Next
     End Sub
 
+    Private Function ColorDesdeNombre(ByVal nombre As String) As System.Drawing.Color
+        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then
+            c = System.Drawing.Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
+
     ''' <summary>
-    ''' The result is decided here from encontrado, not by the code that closed the form. Every way
-    ''' of closing (Esc, Enter or ActiveForm.Close) therefore returns OK only while a postable
-    ''' account with budget years is loaded.
+    ''' The result is decided here from encontrado, not by the code that closed the form. Enter or
+    ''' ActiveForm.Close therefore returns OK only while a postable account with budget years is
+    ''' loaded; Esc clears encontrado first and returns Cancel.
     ''' </summary>
     Private Sub BuscarPresupuesto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If encontrado Then
@@ -459,6 +468,7 @@ Public Class BuscarPresupuesto
         Dim tecla As Short = Asc(e.KeyChar)
 
         If tecla = 27 Then
+            encontrado = False
             Me.Close()
         End If
 
@@ -480,10 +490,11 @@ Public Class BuscarPresupuesto
             Me.lstDetalle1.Focus()
         End If
 
-        ' Tag 0 clears the account id before closing. encontrado is left as it is, so Closing
-        ' still picks the result from it.
+        ' Tag 0 clears the account id before closing, and encontrado is cleared too, so Closing
+        ' returns Cancel.
         If (tecla = 27) Then
             Me.TxtConta1.Tag = 0
+            encontrado = False
             Me.Close()
         End If
 
@@ -549,8 +560,7 @@ Public Class BuscarPresupuesto
             ' first. Closing then sets OK or Cancel from encontrado.
             If encontrado Then
                 Me.txtResultado.Text = Me.lstDetalle1.SelectedItem
-                Me.txtResultado2.Text = Me.TxtConta1.Text
-                Clipboard.SetDataObject("PEDRO" & Me.txtResultado.Text)
+                Me.txtResultado2.Text = Me.TxtConta1.Tag
                 System.Windows.Forms.Form.ActiveForm.Close()
             Else
                 System.Windows.Forms.Form.ActiveForm.Close()
@@ -651,6 +661,7 @@ Public Class BuscarPresupuesto
 
         If (tecla = 27) Then
             Me.TxtConta1.Tag = 0
+            encontrado = False
             Me.Close()
         End If
 
