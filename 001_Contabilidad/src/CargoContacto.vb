@@ -52,7 +52,7 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
     ''' <summary>
     ''' Reads ElriVo.xml from the assembly folder, using the add nodes under configuration/Usuario.
     ''' Value "1" means maximized and any other value means normal. Colours are stored by name and
-    ''' restored with Color.FromName.
+    ''' restored with Color.FromName, or from the hex ARGB value when the name is not a known colour.
     ''' </summary>
     Sub Configuraciones()
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
@@ -76,14 +76,22 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "CargoContactoColor1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "CargoContactoColor2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
+    Private Function ColorDesdeNombre(ByVal nombre As String) As System.Drawing.Color
+        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then
+            c = System.Drawing.Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
     ''' <summary>
     ''' Only existing add nodes are updated; keys missing from the file are not created. The whole
     ''' file is then saved over.
@@ -284,6 +292,7 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
 
         End If
         TextBox2.ReadOnly = False
+        estado = 1
         ' Forces the next VerificarDatos to reload the list so the saved record shows up.
         CargarDatos = True
 
@@ -296,7 +305,9 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
             Dim frm2 As New frmMensaje
             frm2.lblMensaje.Text = "Esta seguro de eliminar el Cargo " & TextBox3.Text & "?"
             frm2.ShowDialog()
-            If frm2.DialogResult = DialogResult.Yes Then
+            Dim respuesta As DialogResult = frm2.DialogResult
+            frm2.Dispose()
+            If respuesta = DialogResult.Yes Then
                 If sentCargo.Eliminar(TextBox1.Text) Then
                     Limpiar()
                     Me.CargarDatos = True
