@@ -398,6 +398,7 @@ Public Class Ciudad
                 Mensaje("Registro no fue Eliminado")
             End If
         End If
+        frm.Dispose()
     End Sub
 
     ''' <summary>
@@ -425,6 +426,7 @@ Public Class Ciudad
                 cmdGrabar.Text = "&Grabar"
             Else
                 Mensaje("Registro no se ha modificado")
+                cmdGrabar.Text = "&Grabar"
             End If
         End If
         TextBox2.ReadOnly = False
@@ -537,8 +539,11 @@ Public Class Ciudad
     End Sub
 
     Private Sub TextBox2_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.Leave
-        ' An empty field is not validated, so codDepartamento keeps its last value.
-        If TextBox2.Text.Length = 0 Then Exit Sub
+        ' An empty field is not validated, and codDepartamento becomes "0" as for an unknown department.
+        If TextBox2.Text.Length = 0 Then
+            codDepartamento = "0"
+            Exit Sub
+        End If
         Dim var As Long
         Dim desc As String
 
@@ -613,15 +618,24 @@ Public Class Ciudad
                     End If
                 End If
                 If nodo_secundario.Attributes.GetNamedItem("key").Value = "CiudadColor1" Then
-                    TopLeftColor.Color = Color.FromName(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo_secundario.Attributes.GetNamedItem("key").Value = "CiudadColor2" Then
-                    BottomRightColor.Color = Color.FromName(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
         Next
     End Sub
+
+    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
+        Dim c As Color = Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
 
     ''' <summary>
     ''' Writes the window state and colours back into the existing add elements and saves the file.
