@@ -52,6 +52,14 @@ Public Class Cobrador
         color2 = BottomRightColor.Color.Name.ToString()
 
     End Sub
+    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
+        Dim c As Color = System.Drawing.Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
     ''' <summary>
     ''' Paints the whole client area from the top-left colour to the bottom-right colour.
     ''' LinearGradientBrush throws for a zero-width or zero-height rectangle, such as a minimized
@@ -154,10 +162,10 @@ Public Class Cobrador
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "CobradorColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "CobradorColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
@@ -228,7 +236,7 @@ Public Class Cobrador
                 hijos.ForeColor = Color.FromArgb(fun.ColorRed(CONCOLOR2), fun.ColorGreen(CONCOLOR2), fun.ColorBlue(CONCOLOR2))
             End If
             If hijos.GetType.Name = "CheckBox" Then
-                hijos.Font = New Font("Microsoft Sans Serif", tamano_letra_caja, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                hijos.Font = New Font("Microsoft Sans Serif", tamano_letra_check, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 hijos.ForeColor = Color.FromArgb(fun.ColorRed(CONCOLOR4), fun.ColorGreen(CONCOLOR4), fun.ColorBlue(CONCOLOR4))
             End If
             If hijos.GetType.Name = "Button" Then
@@ -397,6 +405,11 @@ Public Class Cobrador
     Public Sub Modificar()
         Try
             estado = 2
+            If TextBox4.Text.Length = 0 Then
+                TextBox4.Tag = Nothing
+            Else
+                TextBox4.Tag = sentFuncion.Validar_Tabla("CODUSUARIO", "USUARIO", "DESUSUARIO", TextBox4.Text.ToUpper, EmpCodigo)
+            End If
             TextBox3.Focus()    'Asigna foco al campo Descripcion
             DeshabilitarBotones()
             cmdGrabar.Text = "&Grabar Mod."
@@ -424,6 +437,11 @@ Public Class Cobrador
             Exit Sub
 
         End If
+        If estado = 0 AndAlso sentFuncion.Validar_Tabla("CODCOBRADOR", "COBRADOR", "NUMCOBRADOR", TextBox2.Text.ToUpper, EmpCodigo) <> 0 Then
+            Mensaje("Codigo ya existe")
+            TextBox2.Focus()
+            Exit Sub
+        End If
         If cmdGrabar.Text = "&Grabar" Then
             ' Returns a count. Greater than 0 is reported as saved.
             insertado = sentenciasCobrador.Insertar(1, UsuCodigo, EmpCodigo, TextBox2.Text.Trim, TextBox3.Text.Trim, CLng(TextBox4.Tag))
@@ -436,7 +454,7 @@ Public Class Cobrador
         End If
         If cmdGrabar.Text = "&Grabar Mod." And estado = 2 Then
             ' TextBox1 holds the internal key of the bound row.
-            If sentenciasCobrador.Modificar(CInt(TextBox1.Text), UsuCodigo, TextBox2.Text.Trim, TextBox3.Text.Trim, CLng(TextBox4.Tag)) Then
+            If TextBox1.Text.Length > 0 AndAlso sentenciasCobrador.Modificar(CInt(TextBox1.Text), UsuCodigo, TextBox2.Text.Trim, TextBox3.Text.Trim, CLng(TextBox4.Tag)) Then
                 Me.Mensaje("Registro Modificado")
             Else
                 Me.Mensaje("Registro no se ha modificado")
@@ -490,6 +508,7 @@ Public Class Cobrador
                 Mensaje("Registro no fue Eliminado")
             End If
         End If
+        msgEliminar.Dispose()
     End Sub
     ''' <summary>
     ''' Only TextBox1 follows ds. The other fields come from a per-record query, so AsignarDataBinds
