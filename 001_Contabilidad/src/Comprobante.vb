@@ -383,6 +383,13 @@ Public Class Comprobante
         Else
             TxtConta1.SetText(TxtConta1.Text)
         End If
+        TxtConta1.DataBindings.Clear()
+        For i As Integer = 0 To ds.Tables("Table").Rows.Count - 1
+            If Val(ds.Tables("Table").Rows(i)("CODCOMPROBANTE").ToString) = parametro_busqueda Then
+                Me.BindingContext.Item(ds, "Table").Position = i
+                Exit For
+            End If
+        Next
         poner_check()
 
     End Sub
@@ -655,6 +662,7 @@ Public Class Comprobante
                 Call Mensaje("Registro no fue Eliminado")
             End If
         End If
+        msg.Dispose()
     End Sub
     Private Sub Grabar()
         ' Ver_Check must run before Insertar or Modificar. The flag fields are read at call time,
@@ -708,6 +716,7 @@ Public Class Comprobante
         ' just above, and moves to the last row of that list.
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            CargarDatos = False
         Else
             Call Limpiar()
             Call VerificarDatos()
@@ -1222,12 +1231,20 @@ Public Class Comprobante
         End If
     End Sub
 
+    Dim Panel1Asignado, GroupBox1Asignado As Boolean
+
     Private Sub Panel1_Layout(ByVal sender As Object, ByVal e As LayoutEventArgs) Handles Panel1.Layout
-        AsignarEventos(Panel1)
+        If Not Panel1Asignado Then
+            Panel1Asignado = True
+            AsignarEventos(Panel1)
+        End If
     End Sub
 
     Private Sub GroupBox1_Layout(ByVal sender As Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles GroupBox1.Layout
-        AsignarEventos(GroupBox1)
+        If Not GroupBox1Asignado Then
+            GroupBox1Asignado = True
+            AsignarEventos(GroupBox1)
+        End If
     End Sub
 
     Private Sub TextBox2_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextBox2.TextChanged
