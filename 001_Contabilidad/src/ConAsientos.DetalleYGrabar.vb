@@ -5,6 +5,8 @@ Imports System.Data.SqlClient
 Partial Public Class ConAsientos
     Inherits System.Windows.Forms.Form
 
+    Private detalleAgregado As Boolean
+
     ''' <summary>
     ''' The style's MappingName must match the name of the table bound to dgAsiento, and each
     ''' column's MappingName must match a column of detAsiento, or the grid falls back to default
@@ -114,6 +116,7 @@ Partial Public Class ConAsientos
         Return FilterString(Micadena, Comparacion)
     End Function
     Public Sub agregarDetalle()
+        detalleAgregado = False
 
         ' The comment is remembered before any check, so a line rejected below still becomes the
         ' last comment offered by copiarComentario and F9.
@@ -124,9 +127,14 @@ Partial Public Class ConAsientos
             Exit Sub
         End If
         ' Blank amounts become 0 so the comparisons below compare numbers. Text that is not
-        ' numeric makes the implicit conversion throw.
+        ' numeric is rejected before any comparison.
         If txtAsiento3.Text.Trim = "" Then txtAsiento3.Text = 0
         If txtAsiento4.Text.Trim = "" Then txtAsiento4.Text = 0
+        If Not IsNumeric(txtAsiento3.Text) Or Not IsNumeric(txtAsiento4.Text) Then
+            Mensaje("Debe cargar valores numéricos en una columna")
+            txtAsiento3.Focus()
+            Exit Sub
+        End If
 
         ' A line must carry an amount in exactly one column, debit or credit.
         If txtAsiento3.Text <> 0 And txtAsiento4.Text <> 0 Then
@@ -144,6 +152,7 @@ Partial Public Class ConAsientos
         ' The line is stored with the grid unbound, as in ABMDetAdecuacion: under Mono a DataGrid
         ' bound to an empty table does not take the table's first row.
         dgAsiento.DataSource = Nothing
+        detalleAgregado = True
         MakeDataSet()
         MakeDataStyle()
         dgAsiento.DataSource = myDataSet.tables("detAsiento")
@@ -326,7 +335,7 @@ Partial Public Class ConAsientos
             End With
 
         Catch ex As Exception
-
+            Mensaje(ex.Message)
         Finally
 
         End Try
@@ -599,6 +608,7 @@ Partial Public Class ConAsientos
                 ' text change below makes the next block run in this same call, so "linea" adds
                 ' the line and then starts a new one.
                 Call agregarDetalle()
+                If Not detalleAgregado Then Exit Sub
 
                 ' The text is left in place, so any later focus of txtFocus repeats the new-line
                 ' step.
