@@ -635,9 +635,9 @@ Partial Public Class ConAsientos
                 limpiar()
                 limpiarAsiento()
                 txtNumAsiento.Focus()
+                myDataSet = New DataSet("detAsiento")
                 MakeTable()
                 MakeDataStyle()
-                myDataSet = New DataSet("detAsiento")
                 dgAsiento.DataSource = myDataSet.tables("detAsiento")
             Else
                 Mensaje("El registro no se ha eliminado")
