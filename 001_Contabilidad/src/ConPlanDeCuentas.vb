@@ -466,6 +466,7 @@ Public Class ConPlanDeCuentas
                 Mensaje("El registro no se ha eliminado para proteger datos relacionados")
             End If
         End If
+        msg.Dispose()
     End Sub
 
     ''' <summary>
