@@ -116,6 +116,7 @@ Partial Public Class ConProcesos
                                 RadioButton4.Checked = True
                             End If
                         Else
+                            formMensaje.Dispose()
                             Exit Sub
                         End If
                         formMensaje.Dispose()
@@ -132,7 +133,10 @@ Partial Public Class ConProcesos
                         RadioButton2.Checked = False
                         RadioButton3.Checked = False
                         RadioButton4.Checked = True
+                        formMensaje.Dispose()
                     End If
+                Else
+                    formMensaje.Dispose()
                 End If
             Else
                 Mensaje("El modelo de plan de cuentas no contiene Cuentas Contables")
@@ -175,7 +179,7 @@ Partial Public Class ConProcesos
         Dim altoVentana As Long
         Dim altoGrid As Long
         filas = data_grid.VisibleRowCount
-        altoFila = data_grid.RowHeaderWidth
+        altoFila = data_grid.PreferredRowHeight
         altoVentana = data_grid.Height - 5
         altoGrid = filas * altoFila
         If altoVentana > altoGrid Then
@@ -255,6 +259,7 @@ Partial Public Class ConProcesos
         For Each control In elControl.Controls
             ' Every child control gets the Escape handler, so Escape closes the form from any of
             ' them.
+            RemoveHandler control.KeyPress, AddressOf Salir
             AddHandler control.KeyPress, AddressOf Salir
             ' Controls are matched by their exact type name, so derived types with other names are
             ' left unstyled. Only direct children of elControl are visited.
@@ -470,6 +475,7 @@ Partial Public Class ConProcesos
                         End If
                         RadioOption9.Checked = True
                         cmdSiguiente2.Enabled = False
+                        form.Dispose()
                         Exit Sub
                     End If
                     ' This path is reached in single-account mode and uses the account typed in
@@ -500,6 +506,7 @@ Partial Public Class ConProcesos
                         End If
                         RadioOption9.Checked = True
                         cmdSiguiente2.Enabled = False
+                        form.Dispose()
                         Exit Sub
                     End If
                     If sentProcesos.EstablecerCuentasDeOrdenModelo(EmpCodigo, SucCodigo, TxtConta1.Cuenta, UsuCodigo, comboModelo.SelectedValue) = True Then
@@ -636,10 +643,12 @@ Partial Public Class ConProcesos
         End If
     End Sub
     ''' <summary>
-    ''' Every layout pass resets this wizard to its first step. All options are made non-clickable
-    ''' except the two plan choices.
+    ''' A layout pass resets this wizard to its first step, but not in the middle of a run (a step
+    ''' past the chart's choice, before the end), so resizing the form keeps the step shown. All
+    ''' options are made non-clickable except the two plan choices.
     ''' </summary>
     Private Sub TabPage2_Layout(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles TabPage2.Layout
+        If RadioOption4.Checked And Not RadioOption9.Checked Then Exit Sub
         AsignarEventos(TabPage2)
         RadioOption1.Checked = True
         cmdSiguiente2.Enabled = False
@@ -717,6 +726,7 @@ Partial Public Class ConProcesos
                 TxtConta1.SetText(datos.NumBuscarCuenta)
             End If
             Buscar_Cuentas_Contables.Dispose()
+            Keyascii = 0
         End If
         ' Enter (13) enables Next and moves focus to it, so the account can be confirmed from the
         ' keyboard.
@@ -758,6 +768,7 @@ Partial Public Class ConProcesos
             lblNivel.Visible = False
             cmdSiguiente2.Enabled = False
         Else
+            RadioOption4.Checked = False
             TabPage2_Layout(TabPage2, Nothing)
         End If
     End Sub
