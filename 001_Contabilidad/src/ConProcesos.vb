@@ -247,6 +247,7 @@ Partial Public Class ConProcesos
         Me.Controls.Add(Me.BottomRightColor)
 
         Me.Controls.Add(Me.lblNombre)
+        Me.Controls.Add(Me.PanBtn)
         Me.Controls.Add(Me.ImagenEncabezado)
         ' With no system border, ImagenEncabezado and PanBtn take the place of the title bar and
         ' the Linea controls form the frame.
