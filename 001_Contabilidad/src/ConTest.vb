@@ -121,12 +121,14 @@ Public Class ConTest
                 While Reader.Read()
                     IndiceDato += 1
                 End While
-            Catch
+            Catch ex As Exception
+                MsgBox(ex.Message)
             Finally
                 Reader.Close()
                 myConnection.Close()
             End Try
         Finally
+            myConnection.Close()
         End Try
     End Sub
     Private WithEvents myDataSet As DataSet
@@ -169,8 +171,8 @@ Public Class ConTest
 
         ' Each account number is right-padded with zeros to 13 characters so that sorting the text
         ' puts a parent before its children: 1 becomes 1000000000000 and 101 becomes
-        ' 1010000000000.
-        vSql1 = "select codplancuenta, numplancuenta, case len(numplancuenta) when 1 then cast(numplancuenta as varchar(18)) + '000000000000' when 3 then cast(numplancuenta as varchar(18)) + '0000000000' when 5 then cast(numplancuenta as varchar(18)) + '00000000' when 7 then cast(numplancuenta as varchar(18)) + '000000' when 7 then cast(numplancuenta as varchar(18)) + '' end as Cuenta, '    ' + cast(nivelcuenta as varchar(1)) as NivelCuenta, rtrim(desplancuenta) as desplancuenta, case asentable when 1 then '   Sí' else '   No' end as Asentable from plancuentas where codempresa = '2' order by Cuenta"
+        ' 1010000000000. Numbers of length 10 are kept as they are.
+        vSql1 = "select codplancuenta, numplancuenta, case len(numplancuenta) when 1 then cast(numplancuenta as varchar(18)) + '000000000000' when 3 then cast(numplancuenta as varchar(18)) + '0000000000' when 5 then cast(numplancuenta as varchar(18)) + '00000000' when 7 then cast(numplancuenta as varchar(18)) + '000000' when 10 then cast(numplancuenta as varchar(18)) + '' end as Cuenta, '    ' + cast(nivelcuenta as varchar(1)) as NivelCuenta, rtrim(desplancuenta) as desplancuenta, case asentable when 1 then '   Sí' else '   No' end as Asentable from plancuentas where codempresa = '2' order by Cuenta"
         Try
             vCmd1 = New SqlCommand(vSql1, myConnection)
 
@@ -193,13 +195,15 @@ Public Class ConTest
                     Indice = Indice + 1
                     IndiceDato += 1
                 End While
-            Catch
+            Catch ex As Exception
+                MsgBox(ex.Message)
             Finally
                 Reader1.Close()
                 myConnection.Close()
 
             End Try
         Finally
+            myConnection.Close()
         End Try
 
         ' Indents by level once all rows are loaded: level 2 gets 3 spaces and each deeper level
