@@ -392,6 +392,7 @@ Partial Public Class Departamento
                 Mensaje("Registro no fue Eliminado")
             End If
         End If
+        frmM.Dispose()
     End Sub
     'Sub que graba u modifica un registro
     Private Sub Grabar()
@@ -400,6 +401,7 @@ Partial Public Class Departamento
         ' either caption changes which branch runs. After an insert the text is still "&Grabar",
         ' so the modify block below does not run in the same call.
         If Me.cmdGrabar.Text = "&Grabar" Then
+            codPais = CStr(sentFuncion.Validar_Tabla("CODPAIS", "PAIS", "NUMPAIS", TextBox2.Text, cod_Empresa))
             TextBox1.Text = sentDepartamento.Insertar(1, UsuCodigo, cod_Empresa, _
                                                 TextBox3.Text, TextBox4.Text, codPais)
             ' Insertar's result becomes the new code. A value of 0 or less means nothing was
@@ -420,6 +422,7 @@ Partial Public Class Departamento
                 Me.cmdGrabar.Text = "&Grabar"
             Else
                 Mensaje("El registro no se ha modificado")
+                Me.cmdGrabar.Text = "&Grabar"
             End If
 
         End If
