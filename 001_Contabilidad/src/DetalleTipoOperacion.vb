@@ -25,6 +25,7 @@ Public Class DetalleTipoOperacion
     Private Linea As Integer
 
     Private Estado As Integer = 1
+    Private LineaGrabada As Boolean
     Public mIvaTipoOperacion As New DataTable
 
 
@@ -302,6 +303,7 @@ Public Class DetalleTipoOperacion
 
     Private Sub CmdNuevo1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdNuevo1.Click
         Limpiar()
+        Estado = 1
         Me.TextBox1.Focus()
     End Sub
 
@@ -353,8 +355,8 @@ Public Class DetalleTipoOperacion
                         ' boxes, and clearing them keeps the text but drops the link. If this
                         ' throws, the text stays as it was and the check in Finally reports an
                         ' empty code.
-                        Me.TextBox1.DataBindings.Add(New Binding("Text", dt, "Table.NUMIVA"))
-                        Me.TextBox2.DataBindings.Add(New Binding("Text", dt, "Table.DESIVA"))
+                        Me.TextBox1.DataBindings.Add(New Binding("Text", dt, "NUMIVA"))
+                        Me.TextBox2.DataBindings.Add(New Binding("Text", dt, "DESIVA"))
 
 
                         Me.TextBox1.DataBindings.Clear()
@@ -466,13 +468,14 @@ Public Class DetalleTipoOperacion
             If tecla = 13 Then
 
                 ' Here a zero amount is accepted as long as the tax box is non-zero.
-                If Me.TextBox1.Tag = 0 Or Me.TextBox1.Text.Trim = "" Or Me.TextBox2.Text.Trim = "" Or (Me.TxtMoneda1.TxtMonedaBase = 0 And Convert.ToDecimal(Me.TxtMoneda3.Text) = 0) Then
+                If Me.TextBox1.Tag = 0 OrElse Me.TextBox1.Text.Trim = "" OrElse Me.TextBox2.Text.Trim = "" OrElse (Me.TxtMoneda1.TxtMonedaBase = 0 AndAlso (Me.TxtMoneda3.Text.Trim = "" OrElse Convert.ToDecimal(Me.TxtMoneda3.Text) = 0)) Then
                     Mensaje("Debe completar todos los datos")
                     Me.TextBox1.Focus()
                     Exit Sub
                 End If
 
                 MakeDataSet()
+                If Not LineaGrabada Then Exit Sub
                 Me.CalcularTotal()
                 Limpiar()
                 Me.TextBox1.Focus()
@@ -545,9 +548,12 @@ Public Class DetalleTipoOperacion
     ''' <summary>
     ''' Commits the entry boxes into mIvaTipoOperacion, one row per VAT code. The stored tax is
     ''' always recomputed from the amount, and a value typed into TxtMoneda3 is never stored. Any
-    ''' exception ends the step silently, keeping whatever was already written to the row.
+    ''' exception ends the step with a message and removes a row it had just added; changes to an
+    ''' existing row are kept, and LineaGrabada stays False.
     ''' </summary>
     Private Sub MakeDataSet()
+        Dim FilaNueva As DataRow = Nothing
+        LineaGrabada = False
         Try
 
             Dim ImporteIVATABLA As Decimal
@@ -565,6 +571,7 @@ Public Class DetalleTipoOperacion
                 Dim temporal1 As DataRow
                 temporal1 = mIvaTipoOperacion.NewRow()
                 mIvaTipoOperacion.Rows.Add(temporal1)
+                FilaNueva = temporal1
                 mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPORTE") = Me.TxtMoneda1.Text
 
                 Dim Pct As String
@@ -578,13 +585,13 @@ Public Class DetalleTipoOperacion
                 If (Val(Pct) = 0 And Val(Coh) = 0) Then
                     mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPUESTO") = 0
                 Else
-                    ' Tax = amount / coefficient * rate / 100. Math.Round with no digit count
-                    ' rounds to a whole unit, sending halves to the even neighbour, whatever
-                    ' CANDECIMALESIMPORTE says. Example: 1210 / 1.21 * 21 / 100 = 210. Rate and
+                    ' Tax = amount / coefficient * rate / 100. Math.Round rounds to
+                    ' CANDECIMALESIMPORTE digits, sending halves to the even neighbour.
+                    ' Example: 1210 / 1.21 * 21 / 100 = 210. Rate and
                     ' coefficient are read from TxtMoneda5 and TxtMoneda6, which only
                     ' TextBox1_Validated fills, so it must have run for the current code.
                     I = (((Convert.ToDecimal(Me.TxtMoneda1.Text) / Convert.ToDecimal(TxtMoneda6.Text)) * Convert.ToDecimal(TxtMoneda5.Text)) / 100)
-                    mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPUESTO") = Math.Round(I)
+                    mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPUESTO") = Math.Round(I, CInt(CANDECIMALESIMPORTE))
                 End If
             Else
 
@@ -606,7 +613,7 @@ Public Class DetalleTipoOperacion
                         mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPUESTO") = 0
                     Else
                         P = (((Convert.ToDecimal(Me.TxtMoneda1.Text) / Convert.ToDecimal(TxtMoneda6.Text)) * Convert.ToDecimal(TxtMoneda5.Text)) / 100)
-                        mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPUESTO") = Math.Round(P)
+                        mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPUESTO") = Math.Round(P, CInt(CANDECIMALESIMPORTE))
                     End If
                 Else
                     mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPORTE") = mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPORTE") + Me.TxtMoneda1.Text
@@ -622,7 +629,7 @@ Public Class DetalleTipoOperacion
                         ' the summed tax is rounded again. Example at 21% and 1.21: a row of 1210
                         ' / 210 plus 605 becomes 1815 / 315.
                         P = mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPUESTO") + (((Convert.ToDecimal(Me.TxtMoneda1.Text) / Convert.ToDecimal(TxtMoneda6.Text)) * Convert.ToDecimal(TxtMoneda5.Text)) / 100)
-                        mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPUESTO") = Math.Round(P)
+                        mIvaTipoOperacion.Rows(ImporteIVATABLA)("IMPUESTO") = Math.Round(P, CInt(CANDECIMALESIMPORTE))
                     End If
 
                 End If
@@ -632,10 +639,11 @@ Public Class DetalleTipoOperacion
             mIvaTipoOperacion.Rows(ImporteIVATABLA)("CODIGO") = TextBox1.Tag
             mIvaTipoOperacion.Rows(ImporteIVATABLA)("NUMIVA") = Me.TextBox1.Text
             mIvaTipoOperacion.Rows(ImporteIVATABLA)("DESCRIPCION") = Me.TextBox2.Text.Trim
-
+            LineaGrabada = True
 
         Catch ex As Exception
-
+            If Not FilaNueva Is Nothing Then mIvaTipoOperacion.Rows.Remove(FilaNueva)
+            Mensaje("No se pudo grabar el detalle del IVA, verifique los datos")
         End Try
     End Sub
 
@@ -727,7 +735,7 @@ Public Class DetalleTipoOperacion
         Me.TxtMoneda1.TextoText(mIvaTipoOperacion.Rows(Linea - 1)("IMPORTE"))
         Me.TxtMoneda3.TextoText(mIvaTipoOperacion.Rows(Linea - 1)("IMPUESTO"))
 
-        ' Only the edit branch of MakeDataSet sets Estado back to 1; clearing the boxes does not.
+        ' The edit branch of MakeDataSet, New and a confirmed delete set Estado back to 1; Limpiar does not.
         Estado = 2
 
         Me.TextBox1.Focus()
@@ -745,6 +753,7 @@ Public Class DetalleTipoOperacion
         End If
 
         MakeDataSet()
+        If Not LineaGrabada Then Exit Sub
         Me.CalcularTotal()
 
         Limpiar()
@@ -776,8 +785,8 @@ Public Class DetalleTipoOperacion
                 Me.TextBox1.DataBindings.Clear()
                 Me.TextBox2.DataBindings.Clear()
 
-                Me.TextBox1.DataBindings.Add(New Binding("Text", dt, "Table.NUMIVA"))
-                Me.TextBox2.DataBindings.Add(New Binding("Text", dt, "Table.DESIVA"))
+                Me.TextBox1.DataBindings.Add(New Binding("Text", dt, "NUMIVA"))
+                Me.TextBox2.DataBindings.Add(New Binding("Text", dt, "DESIVA"))
 
 
                 Me.TextBox1.DataBindings.Clear()
@@ -810,6 +819,7 @@ Public Class DetalleTipoOperacion
                     ' Rows added in this form were never accepted, so Delete removes them from
                     ' Rows outright. Every later index then shifts down by one.
                     mIvaTipoOperacion.Rows(Linea - 1).Delete()
+                    Estado = 1
                 End If
                 x.Dispose()
                 Me.Linea = 0
@@ -870,7 +880,7 @@ Public Class DetalleTipoOperacion
                 ' Previews the tax MakeDataSet will store, using the same formula and rounding. A
                 ' failure leaves TxtMoneda3 as it was.
                 IMP = (((Convert.ToDecimal(Me.TxtMoneda1.Text) / Convert.ToDecimal(TxtMoneda6.Text)) * Convert.ToDecimal(TxtMoneda5.Text)) / 100)
-                Me.TxtMoneda3.Text = Math.Round(IMP)
+                Me.TxtMoneda3.Text = Math.Round(IMP, CInt(CANDECIMALESIMPORTE))
             End If
 
 
