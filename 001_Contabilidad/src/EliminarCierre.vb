@@ -25,7 +25,7 @@ Public Class EliminarCierre
         'Refresh the background & status bar
         Me.Refresh()
         ' The colour names kept here are what _Closing writes back and Configuraciones reads with
-        ' Color.FromName.
+        ' Color.FromName, or as hex ARGB when the name is not a known colour.
         color1 = TopLeftColor.Color.Name.ToString()
         color2 = BottomRightColor.Color.Name.ToString()
     End Sub
@@ -150,14 +150,25 @@ Public Class EliminarCierre
         For Each xmlNodo In xmlRoot
             If xmlNodo.Name = "add" Then
                 If xmlNodo.Attributes.GetNamedItem("key").Value = "MadreColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName((xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
+                    TopLeftColor.Color = ColorGuardado((xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
                 End If
                 If xmlNodo.Attributes.GetNamedItem("key").Value = "MadreColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(CStr(xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
+                    BottomRightColor.Color = ColorGuardado(CStr(xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
                 End If
             End If
         Next
     End Sub
+
+    Private Function ColorGuardado(ByVal valor As String) As System.Drawing.Color
+        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
+        If Not c.IsKnownColor Then
+            Try
+                c = System.Drawing.Color.FromArgb(Convert.ToInt32(valor, 16))
+            Catch
+            End Try
+        End If
+        Return c
+    End Function
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
@@ -254,9 +265,9 @@ Public Class EliminarCierre
                 ' shows NUMASIENTO.
                 TextBox4.Text = sentFuncion.Descripcion_Tabla("NUMASIENTO", "ASIENTOS", "CODASIENTO", Campo_clave_tablas, EmpCodigo)
                 Label4.Text = Campo_descripcion_tablas
+                TxtMoneda4.ResetText()
                 TxtMoneda4.Text = sentFuncion.Descripcion_Tabla("''), SUM(IMPORTED", "DETASIENTO D INNER JOIN ASIENTOS A  ON D.CODASIENTO = A.CODASIENTO", "A.CODASIENTO", Val(TextBox4.Tag), EmpCodigo)
                 moneda = sentFuncion.Validar_Tabla("CODMONEDA", "ASIENTOS", "CODASIENTO", TextBox4.Tag, EmpCodigo)
-                TxtMoneda4.ResetText()
                 ' A currency with zero decimals shows the total without decimals. Any other
                 ' currency uses the global decimal setting.
                 If sentFuncion.Descripcion_Tabla("DECIMALES", "MONEDA", "CODMONEDA", moneda, EmpCodigo) = 0 Then
@@ -296,8 +307,9 @@ Public Class EliminarCierre
     Private Sub TextBox4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox4.Validated
         Dim labelResultado As New Label
         Dim Mensaje As String
-        ' Accepts a typed number only if its date falls within the shown period.
-        Mensaje = sentFuncion.validacion_codigo_tabla_dependiente(cmdEliminar, TextBox4, labelResultado, "CODASIENTO", "ASIENTOS", "NUMASIENTO", "FECHAASIENTO >= CAST('" & Replace(TextBox3.Text.Trim, "'", "''") & "' AS DATETIME) AND FECHAASIENTO <= CAST('" & Replace(TextBox1.Text.Trim, "'", "''") & "' AS DATETIME) AND NUMASIENTO", EmpCodigo)
+        ' Accepts a typed number only if its date falls within the shown period and it is a
+        ' closing or generated reopening entry.
+        Mensaje = sentFuncion.validacion_codigo_tabla_dependiente(cmdEliminar, TextBox4, labelResultado, "CODASIENTO", "ASIENTOS", "NUMASIENTO", "FECHAASIENTO >= CAST('" & Replace(TextBox3.Text.Trim, "'", "''") & "' AS DATETIME) AND FECHAASIENTO <= CAST('" & Replace(TextBox1.Text.Trim, "'", "''") & "' AS DATETIME) AND (MARCACIERRE <> 0 OR (GENERADO = 1 AND (SELECT COUNT(D.CODDETASIENTO) FROM DETASIENTO D WHERE D.CODASIENTO = ASIENTOS.CODASIENTO AND D.COMENTARIO = 'ASIENTO DE REAPERTURA') > 0)) AND NUMASIENTO", EmpCodigo)
         Call Me.Mensaje(Mensaje)
         ' A zero Tag means the typed number matched no entry in the period. Limpiar then clears
         ' everything, including the period.
