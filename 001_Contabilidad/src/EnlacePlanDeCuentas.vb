@@ -128,12 +128,13 @@ Public Class EnlacePlanDeCuentas
     Public Sub Siguiente()
 
         ' A reload inside VerificarDatos replaces ds. BindingContext then returns a manager for
-        ' the new DataSet, starting at position 0, and the step below is taken from there.
+        ' the new DataSet, so the position is read before and the step is taken from it.
+        Dim posicion As Integer = Me.BindingContext(Me.ds, "Table").Position
         Me.VerificarDatos()
         Dim administrador As BindingManagerBase = Me.BindingContext(Me.ds, "Table")
         ' The manager clamps Position to the row range, so pressing Siguiente on the last row
         ' stays on it.
-        administrador.Position = administrador.Position + 1
+        administrador.Position = posicion + 1
         Me.AsignarDataBinds(Me.ds)
         If Me.TextBox1.Text = "" Then
             Me.TextBox2.Text = ""
@@ -143,9 +144,10 @@ Public Class EnlacePlanDeCuentas
     End Sub
     Public Sub Anterior()
 
+        Dim posicion As Integer = Me.BindingContext(Me.ds, "Table").Position
         Me.VerificarDatos()
         Dim administrador As BindingManagerBase = Me.BindingContext(Me.ds, "Table")
-        administrador.Position = administrador.Position - 1
+        administrador.Position = posicion - 1
         Me.AsignarDataBinds(Me.ds)
 
 
@@ -670,6 +672,8 @@ Public Class EnlacePlanDeCuentas
             Else
                 Me.Mensaje("El registro no se ha eliminado para proteger datos relacionados")
             End If
+        Else
+            ew.Dispose()
         End If
 
     End Sub
@@ -753,12 +757,13 @@ Public Class EnlacePlanDeCuentas
 
                 If childnode.Attributes.GetNamedItem("key").Value = "ConPlanModeloColor1" Then
 
-                    ' A name FromName does not know yields a colour with ARGB 0.
-                    Me.TopLeftColor.Color = Color.FromName(childnode.Attributes.GetNamedItem("value").Value.ToString)
+                    ' A hex ARGB name is read back as that colour. Any other name FromName does not
+                    ' know yields a colour with ARGB 0.
+                    Me.TopLeftColor.Color = ColorDesdeNombre(childnode.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If childnode.Attributes.GetNamedItem("key").Value = "ConPlanModeloColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(childnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(childnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -766,6 +771,14 @@ Public Class EnlacePlanDeCuentas
         Next
 
     End Sub
+    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
+        Dim c As Color = Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
+            c = Color.FromArgb(argb)
+        End If
+        Return c
+    End Function
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
 
         Dim ascii As Short = Asc(e.KeyChar)
