@@ -110,9 +110,10 @@ Public Class GeneracionCierre
         sql = "ASIENTOS WHERE CODEMPRESA = " & Principal.EmpCodigo & " AND fechaasiento between '" & FechaInicioDePeriodo & "' and '" & FechaCierreDePeriodo & "' and MARCACIERRE = 2 AND GENERADO = 1"
 
         rscantidad = sentFuncion.Cantidad_De_Registros_Sin_Empresa("CODASIENTO", sql)
-        ' Generar is hidden only when more than one such entry is found. The message is still
+        ' Cancellation and closing each write one such entry, cancellation first. Cancellation
+        ' mode hides Generar once one is found, closing mode once both are. The message is still
         ' shown and the rest of the form loads.
-        If rscantidad > 1 Then
+        If rscantidad > 1 Or (rscantidad = 1 And Me.Text = "Generación Asiento Cancelacion") Then
             Mensaje("Ya se corrió el proceso de Cierre para este periodo", 5000)
             Me.cmdGenerar.Visible = False
         End If
@@ -640,6 +641,7 @@ Public Class GeneracionCierre
                 If Me.TextBox3.Text.Trim = "" Then
                     Mensaje("Cargue una descripción para el asiento!!", 5000)
                     Me.TextBox3.Focus()
+                    frmMsg.Dispose()
                     Exit Sub
                 End If
                 GenerarCierre()
@@ -648,6 +650,7 @@ Public Class GeneracionCierre
                 If Me.TextBox5.Text.Trim = "" Then
                     Mensaje("Cargue una descripción para el asiento!!", 5000)
                     Me.TextBox5.Focus()
+                    frmMsg.Dispose()
                     Exit Sub
                 End If
                 GenerarCancelacion()
@@ -666,8 +669,10 @@ Public Class GeneracionCierre
                 Dim CuentaResultado As String = rs.Item("CUENTARESULTADO")
                 If CuentaResultado = 0 Then
                     Mensaje("Debe cargar la cuenta de resultados del ejercicio en Parametros del Sistema", 5000)
+                    rs.Close()
                     Return False
                 Else
+                    rs.Close()
                     Return True
                 End If
             Catch ex As Exception
@@ -686,8 +691,10 @@ Public Class GeneracionCierre
                 Dim CuentaResultado As String = rs.Item("CUENTAVENTA")
                 If CuentaResultado = 0 Then
                     Mensaje("Debe cargar la cuenta de resultados del ejercicio en Parametros del Sistema", 5000)
+                    rs.Close()
                     Return False
                 Else
+                    rs.Close()
                     Return True
                 End If
             Catch ex As Exception
@@ -739,12 +746,13 @@ Public Class GeneracionCierre
                 Continua = False
             End If
             Renglon = Renglon + 1
-            cmdDiario.Visible = True
         End While
         If Diarios = "Ha ocurrido un Error al Generar los Asientos" Then
             Mensaje(Diarios, 5000)
             Exit Sub
         End If
+        cmdDiario.Visible = True
+        cmdGenerar.Visible = False
         ' The list of numbers stays up with a display time six times that of the error message.
         Mensaje(Diarios, 30000)
     End Sub
@@ -782,12 +790,13 @@ Public Class GeneracionCierre
                 Continua = False
             End If
             Renglon = Renglon + 1
-            cmdDiario.Visible = True
         End While
         If Diarios = "Ha ocurrido un Error al Generar los Asientos" Then
             Mensaje(Diarios, 5000)
             Exit Sub
         End If
+        cmdDiario.Visible = True
+        cmdGenerar.Visible = False
         Mensaje(Diarios, 30000)
     End Sub
 
