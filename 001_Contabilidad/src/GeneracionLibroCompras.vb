@@ -294,17 +294,20 @@ Public Class GeneracionLibroCompras
             If KeyAscii = 42 Then
 
                 Dim dsBuscarDatos As New DataSet()
+                campo_clave_tablas = ""
                 buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
 
                 ' A property can hold only one binding, so the old one is cleared before the new
                 ' one is added. buscar_tabla updates campo_clave_tablas only when the dialog
-                ' returns OK. On cancel the lookup runs with whatever an earlier search left
-                ' there. The bound NUMCODIGO then replaces what was typed.
-                TextBox3.DataBindings.Clear()
-                dsBuscarDatos.Dispose()
-                dsBuscarDatos.Clear()
-                dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
-                TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                ' returns OK. It is emptied first, so on cancel the box keeps what was typed.
+                ' After a choice the bound NUMCODIGO replaces what was typed.
+                If campo_clave_tablas <> "" Then
+                    TextBox3.DataBindings.Clear()
+                    dsBuscarDatos.Dispose()
+                    dsBuscarDatos.Clear()
+                    dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                End If
 
                 e.Handled = True
 
@@ -1010,6 +1013,7 @@ Public Class GeneracionLibroCompras
             ' Otherwise numbers are taken in order until the first element equal to 0 or -1. For
             ' example, elements 1 to 3 holding 120, 121 and 0 give DesdeDiario 120, HastaDiario
             ' 121 and the text "Nros.:  120  121  ".
+            DesdeDiario = 0
             While band
                 If diario(1) = -1 Then
                     band = False
@@ -1022,9 +1026,9 @@ Public Class GeneracionLibroCompras
                 End If
 
                 If diario(i) <> 0 And diario(i) <> -1 Then
-                    ' DesdeDiario is set only while it is still 0 and is never reset. After
-                    ' several runs in the same window it keeps the first number of the first run,
-                    ' while HastaDiario follows the latest one.
+                    ' DesdeDiario is set only while it is still 0 and is reset before each run,
+                    ' so it holds the first number of the latest run, while HastaDiario follows
+                    ' the latest one.
                     If DesdeDiario = 0 Then
                         DesdeDiario = diario(i)
                     End If
@@ -1037,7 +1041,7 @@ Public Class GeneracionLibroCompras
 
 
                 i = i + 1
-                Me.cmdDiario.Visible = True
+                Me.cmdDiario.Visible = (diario(1) <> 0 And diario(1) <> -1)
             End While
 
 
