@@ -241,14 +241,17 @@ Public Class GeneracionLibroComprasMIVA
          End If
          If tecla = 42 Then
             Dim DsBusqueda As New DataSet
+            campo_clave_tablas = ""
             buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
             ' The number shown comes from rebinding Text to the row for the code the search
             ' returned. Label14 is filled only when TextBox3_Validated runs.
-            TextBox3.DataBindings.Clear()
-            DsBusqueda.Dispose()
-            DsBusqueda.Clear()
-            DsBusqueda = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
-            TextBox3.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            If campo_clave_tablas <> "" Then
+               TextBox3.DataBindings.Clear()
+               DsBusqueda.Dispose()
+               DsBusqueda.Clear()
+               DsBusqueda = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
+               TextBox3.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            End If
             e.Handled = True
          End If
       End If
@@ -589,7 +592,7 @@ Public Class GeneracionLibroComprasMIVA
       Catch
       Finally
          If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
-            Mensaje("No existe una cotización cargada para la fecha " & TextBox6.Text & " , por favor ingrese una", 5000)
+            Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una", 5000)
 
          End If
       End Try
@@ -902,6 +905,7 @@ Public Class GeneracionLibroComprasMIVA
                 If res(1) = -1 Then
                     hay = False
                     textoMensaje = "No hay Asientos para Generar"
+                    cmdDiario.Visible = False
                 End If
 
                 If res(1) = 0 Then
@@ -918,13 +922,13 @@ Public Class GeneracionLibroComprasMIVA
                If DesdeDiario = 0 Then DesdeDiario = res(cont)
                textoMensaje = textoMensaje & res(cont) & "  "
                HastaDiario = res(cont)
+               cmdDiario.Visible = True
             Else
                hay = False
             End If
 
 
             cont = cont + 1
-            cmdDiario.Visible = True
             Loop
             ' The error message stays 5000 and any other outcome 30000, so the entry list remains
             ' on screen longer.
