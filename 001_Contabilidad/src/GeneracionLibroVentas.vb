@@ -13,6 +13,10 @@ Public Class GeneracionLibroVentas
     ''' form.
     ''' </summary>
     Dim DesdeDiario, HastaDiario As Long
+    ''' <summary>
+    ''' The entry date whose rates were last loaded.
+    ''' </summary>
+    Dim FechaCotizacion As Date
 
 #Region "Mensajes"
     ''' <summary>
@@ -542,7 +546,7 @@ Public Class GeneracionLibroVentas
     End Sub
 
     Private Sub Label14_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label14.TextChanged
-        If Label14.Text = "" And TextBox7.Visible = True Then
+        If Label14.Text = "" And TextBox3.Visible = True Then
             Label14.Visible = False
         Else
             Label14.Visible = True
@@ -621,7 +625,12 @@ Public Class GeneracionLibroVentas
             TxtMoneda2.Text = Me.rbCotizacion2Compra.Tag
             TxtMoneda2.TextoSQL(TxtMoneda2.Text)
             Me.rbCotizacion2Compra.Checked = True
+            FechaCotizacion = CDate(Me.TextBox4.Text)
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Finally
             ' The rate check runs even when the lookup threw, so an empty rate always produces the
             ' message.
@@ -689,6 +698,7 @@ Public Class GeneracionLibroVentas
         Else
             ' Assigning CDate back rewrites the text in the current culture's short date format.
             Me.TextBox4.Text = CDate(Me.TextBox4.Text)
+            If CDate(Me.TextBox4.Text) <> FechaCotizacion Then MonedaCotizacion()
             ' The date is kept even when it falls outside the fiscal period; only focus is sent
             ' back.
             If sentFuncion.FechaEnPeriodo(Me.TextBox4.Text, EmpCodigo) = False Then
@@ -893,6 +903,7 @@ Public Class GeneracionLibroVentas
 
         Dim Mensajes As String = "Asientos Generados " + vbNewLine
         Mensajes = Mensajes + "Nros.:  "
+        DesdeDiario = 0
         ' Respuesta is read from index 1 until an element equals 0 or -1. If index 1 is -1, there
         ' is nothing to generate; if it is 0, generation failed. For example, 105, 106, 0 gives
         ' "Nros.:  105  106  ", DesdeDiario 105 and HastaDiario 106.
@@ -900,6 +911,7 @@ Public Class GeneracionLibroVentas
             If Respuesta(1) = -1 Then
                 hay = False
                 Mensajes = "No hay Asientos para Generar"
+                cmdDiario.Visible = False
             End If
             If Respuesta(1) = 0 Then
                 hay = False
