@@ -598,9 +598,12 @@ Public Class GeneracionLibroVentasMC
                     ' returns, and the form is re-enabled right after.
                     Me.Enabled = False
                     Me.Cursor = Cursors.WaitCursor
-                    Call Generar()
-                    Me.Enabled = True
-                    Me.Cursor = Cursors.Default
+                    Try
+                        Call Generar()
+                    Finally
+                        Me.Enabled = True
+                        Me.Cursor = Cursors.Default
+                    End Try
                 Else
                     Mensaje("Tiene que cargar las cuentas contables en IVA", 5000)
                 End If
@@ -674,6 +677,7 @@ Public Class GeneracionLibroVentasMC
         frmRangoControlDeAsientos.TextBox2.Text = HastaDiario
         Me.Close()
         frmRangoControlDeAsientos.ShowDialog()
+        frmRangoControlDeAsientos.Dispose()
 
     End Sub
 
@@ -784,7 +788,7 @@ Public Class GeneracionLibroVentasMC
     End Sub
 
     Private Sub TextBox6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox6.Validated
-        If TextBox7.Text.Length = 0 Then
+        If TextBox6.Text.Length = 0 Then
             Exit Sub
         End If
 
@@ -1066,13 +1070,16 @@ Public Class GeneracionLibroVentasMC
                 Dim ds As New DataSet
                 ' Only Text is rebound here. Tag is refreshed from that number by
                 ' TextBox7_Validated when focus leaves.
+                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
-                TextBox7.DataBindings.Clear()
-                ds.Dispose()
-                ds.Clear()
-                ds = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+                If campo_clave_tablas <> "" Then
+                    TextBox7.DataBindings.Clear()
+                    ds.Dispose()
+                    ds.Clear()
+                    ds = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
 
-                TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+                    TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+                End If
 
                 e.Handled = True
             End If
