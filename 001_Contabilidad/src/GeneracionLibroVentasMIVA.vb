@@ -5,6 +5,7 @@ Public Class GeneracionLibroVentasMIVA
     Private campo_clave_tablas As String
     Private DesdeDiario As Long
     Private HastaDiario As Long
+    Private FechaCotizacion As String
     Private sentGenerar As New sentGenerar.Generar
 
     Public Sub Mensaje(ByVal mensaje_desplegar As String, ByVal tiempo As Integer)
@@ -206,17 +207,20 @@ Public Class GeneracionLibroVentasMIVA
                 todos.Focus()
             End If
             ' The star key opens the search on PROVEEDOR and rebinds TextBox3 to the NUMCODIGO of
-            ' the chosen key. campo_clave_tablas is shared by all three lookups and only changes
-            ' when the search ends with OK. After a cancel, the key from the last accepted search
-            ' is used.
+            ' the chosen key. campo_clave_tablas is shared by all three lookups, is cleared before
+            ' this search and is set only when the search ends with OK. After a cancel, TextBox3
+            ' is left as it was.
             If KeyAscii = 42 Then
                 Dim dstClienteCodigo As DataSet = New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
-                TextBox3.DataBindings.Clear()
-                dstClienteCodigo.Dispose()
-                dstClienteCodigo.Clear()
-                dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
-                TextBox3.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox3.DataBindings.Clear()
+                    dstClienteCodigo.Dispose()
+                    dstClienteCodigo.Clear()
+                    dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox3.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                End If
                 e.Handled = True
             End If
         End If
@@ -494,6 +498,7 @@ Public Class GeneracionLibroVentasMIVA
     ''' </summary>
     Private Sub MonedaCotizacion()
         Dim ds As DataSet = New DataSet
+        FechaCotizacion = TextBox4.Text
         Try
 
             ds = sentFuncion.Moneda_Cotizacion(EmpCodigo, TextBox6.Tag, TextBox4.Text)
@@ -520,6 +525,10 @@ Public Class GeneracionLibroVentasMIVA
             rbCotizacion2Compra.Checked = True
 
         Catch ex As Exception
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Finally
             If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & TextBox6.Text & " , por favor ingrese una", 5000)
@@ -599,7 +608,7 @@ Public Class GeneracionLibroVentasMIVA
                 Mensaje("La Fecha del Asiento está fuera del Periodo Fiscal Actual", 5000)
                 TextBox4.Focus()
             Else
-
+                If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
             End If
         End If
     End Sub
@@ -779,6 +788,7 @@ Public Class GeneracionLibroVentasMIVA
             If NumDiarioGenerado(1) = -1 Then
                 Error_Grabar = False
                 MENSAJE_GENERACION = "No hay Asientos para Generar"
+                cmdDiario.Visible = False
             End If
             If NumDiarioGenerado(1) = 0 Then
                 Error_Grabar = False
@@ -794,11 +804,11 @@ Public Class GeneracionLibroVentasMIVA
                 End If
                 MENSAJE_GENERACION = MENSAJE_GENERACION + NumDiarioGenerado(Desde) + "  "
                 HastaDiario = NumDiarioGenerado(Desde)
+                cmdDiario.Visible = True
             Else
                 Error_Grabar = False
             End If
             Desde += 1
-            cmdDiario.Visible = True
         End While
         ' Only the error text gets the short display time. The list of entry numbers and the
         ' no-entries text both stay up for 30000.
