@@ -438,7 +438,7 @@ Public Class GeneracionReapertura
         Finally
             ' The message fires when either rate is empty, including when the lookup threw.
             If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
-                Call Mensaje("No existe una cotización cargada para la fecha " & TextBox6.Text & " , por favor ingrese una", 5000)
+                Call Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una", 5000)
             End If
         End Try
     End Sub
@@ -493,6 +493,7 @@ Public Class GeneracionReapertura
             If Not IsDate(TextBox4.Text) Then
                 Call Mensaje("No ha ingresado una fecha correcta", 5000)
                 TextBox4.Focus()
+                Exit Sub
             Else
                 TextBox4.Text = CDate(TextBox4.Text)
             End If
@@ -543,9 +544,10 @@ Public Class GeneracionReapertura
 
         If tabla_buscar.DialogResult = DialogResult.OK Then
             Dim resultado_busqueda As Parametros = tabla_buscar.ResultadoBusqueda
-            TextBox1.Text = resultado_busqueda.CodBuscar
-            ' campo_clave_tablas keeps its old value when the search is cancelled.
+            ' campo_clave_tablas is cleared when the search is cancelled.
             campo_clave_tablas = resultado_busqueda.CodBuscar
+        Else
+            campo_clave_tablas = ""
         End If
 
         tabla_buscar.Dispose()
@@ -593,11 +595,15 @@ Public Class GeneracionReapertura
                 cuentaResultado = dr.Item("CUENTARESULTADO")
                 If cuentaResultado = 0 Then
                     Call Mensaje("Debe cargar la cuenta de resultados del ejercicio en Parametros del Sistema", 5000)
+                    dr.Close()
                     Return False
                 Else
+                    dr.Close()
                     Return True
                 End If
             Catch eEndOfReader As Exception
+                Call Mensaje("Debe cargar la cuenta de resultados del ejercicio en Parametros del Sistema", 5000)
+                Exit While
             End Try
         End While
         dr.Close()
@@ -634,6 +640,7 @@ Public Class GeneracionReapertura
             Call Mensaje("No tiene definidos los parametros de contabilidad, imposible ocntinuar", 5000)
             Exit Sub
         End If
+        Try
         'Proceso para cargar el Asiento
         Dim sentGenerar As New sentGenerar.Generar
         Dim ActualizarAsientosProceso(0 To 999999) As String
@@ -665,11 +672,11 @@ Public Class GeneracionReapertura
                 End If
                 ResultadoAsientos = ResultadoAsientos & ActualizarAsientosProceso(I) & "  "
                 HastaDiario = CLng(ActualizarAsientosProceso(I))
+                cmdDiario.Visible = True
             Else
                 Salir = False
             End If
             I = I + 1
-            cmdDiario.Visible = True
         End While
         ' This comparison has to match the literal assigned in the loop character for character.
         ' Otherwise an error would be shown for 30000 instead of 5000.
@@ -679,6 +686,7 @@ Public Class GeneracionReapertura
             Call Mensaje(ResultadoAsientos, 30000)
         End If
 
+        Finally
         ' These lines rebuild the current-year dates from the boxes. They restore the stored
         ' period whether or not any entries were generated.
         vFfecha = Format(CDate(TextBox1.Text), "dd")
@@ -697,6 +705,7 @@ Public Class GeneracionReapertura
         Else
             Call Mensaje("No tiene definidos los parametros de contabilidad, imposible ocntinuar", 5000)
         End If
+        End Try
     End Sub
 
 
