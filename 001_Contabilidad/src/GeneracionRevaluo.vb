@@ -774,6 +774,8 @@ Public Class GeneracionRevaluo
     mensajeAsientos = "Asientos Generados " & vbCrLf
     mensajeAsientos = mensajeAsientos & "Nros.:  "
 
+    DesdeDiario = 0
+
     While seguir
 
       ' A zero in the first slot means nothing was posted. The message text is replaced by the
@@ -786,8 +788,8 @@ Public Class GeneracionRevaluo
 
       If Not CDbl(Asientos(i)) = 0 Then
 
-        ' For a Long, Nothing is 0, so only the first nonzero number is kept. DesdeDiario is never
-        ' reset inside this method, so a value from an earlier run on the same form stays.
+        ' For a Long, Nothing is 0, so only the first nonzero number is kept. DesdeDiario is reset
+        ' before the loop, so each run starts its own range.
         If DesdeDiario = Nothing Then
           DesdeDiario = Asientos(i)
         End If
