@@ -379,7 +379,7 @@ Public Class Hechauka211NuevaVersion
             TextBox3.Text = dlExportar.SelectedPath
         End If
 
-        If TextBox3.Text Is Nothing Then
+        If TextBox3.Text.Trim.Length = 0 Then
             Mensaje("No ha Seleccionado directorio para exportar", 5000)
             Exit Sub
         End If
