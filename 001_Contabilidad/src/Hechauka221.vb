@@ -172,7 +172,6 @@ Public Class Hechauka221
 
                             If dt.Rows(i).Item("NUMVENTA") = "003001341414" Then
                                 Dim prueba As String = "prueba"
-                                Mensaje("Se han exportado los " & dt.Rows(i).Item("NUMVENTA") & " Registros cargados ", 50000)
                             End If
 
                             temp14 = dt.Rows(i).Item("TIPODOCUMENTO")
@@ -454,7 +453,7 @@ Public Class Hechauka221
 
         ' KeyPress fires before the typed character is inserted, so the slash goes in first. After
         ' "12", typing 0 gives "12/0".
-        If (tecla <> 8) And (TextBox1.Text.Trim.Length = 2 Or TextBox1.Text.Trim.Length = 5) Then
+        If (tecla <> 8) And (tecla <> 0) And (tecla <> 47) And (TextBox1.Text.Trim.Length = 2 Or TextBox1.Text.Trim.Length = 5) Then
             TextBox1.AppendText("/")
         End If
         ' "*" replaces the whole field with today's short date.
@@ -479,7 +478,7 @@ Public Class Hechauka221
             cmdCargar.Focus()
         End If
 
-        If (tecla <> 8) And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
+        If (tecla <> 8) And (tecla <> 0) And (tecla <> 47) And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
             TextBox2.AppendText("/")
         End If
 
