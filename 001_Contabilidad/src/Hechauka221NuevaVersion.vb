@@ -923,7 +923,7 @@ Public Class Hechauka221NuevaVersion
                             frmConfirma.lblAtencion.Text = "Estos Clientes no poseen un RUC, debe ingresar el RUC de estos clientes..."
                             frmConfirma.dgSaldo.CaptionText = "Clientes"
                             frmConfirma.MakeStyleSaldo()
-                            frmConfirma.dgSaldo.DataSource = dt
+                            frmConfirma.dgSaldo.DataSource = dtverificar
                             frmConfirma.ShowDialog()
                             dt.Rows.Clear()
                             If frmConfirma.DialogResult = Windows.Forms.DialogResult.Cancel Then
