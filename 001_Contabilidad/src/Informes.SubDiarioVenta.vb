@@ -12,6 +12,7 @@ Partial Public Class Informes
         Dim LibVentas As New SentLibroVentasMultiCuentas.LibroVentasMC
         Dim Funcion As New Funcion.Funcion
         Dim TempDataSet As DataSet
+        Dim tempCotizacion2 As Decimal
         Try
             TempDataSet = New DataSet
         Catch ex As Exception
@@ -25,6 +26,7 @@ Partial Public Class Informes
         ds.ReadXml(Direccion)
 
         Dim Criterio_Fecha As String = ""
+        RangoFecha = ""
 
 
         ' This connection serves both the header and detail queries and is closed only in the
@@ -131,6 +133,7 @@ Partial Public Class Informes
             Case 4
                 ' Criterio 4 filters by one client within the date range and compares as datetime,
                 ' with style 103 on the stored column.
+                Hasta_Fecha_Comprobante &= " 23:59:59.000"
                 Criterio_Fecha &= "  AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN (CAST(@DesdeFechaComprobante AS DATETIME)) AND (cast(@HastaFechaComprobante AS DATETIME)) AND COM.CODCLIENTE =  " & Codigo_De_Cliente & ""
                 RangoFecha = " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN (CAST(@DesdeFechaComprobante AS DATETIME)) AND (cast(@HastaFechaComprobante AS DATETIME)) "
         End Select
@@ -175,9 +178,9 @@ Partial Public Class Informes
         & "	RTRIM((SELECT PLA.NUMPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAI)) AS NUMPLANCUENTAI, " _
         & "	RTRIM((SELECT PLA.DESPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAI)) AS DESPLANCUENTAI,  " _
         & "	 COM.IMPORTEIVA,  COM.IMPORTEIVA * COM.COTIZACION1 AS IMPORTEIVAINF, " _
-        & "	 ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA,  " _
-        & "	 CAST (ISNULL ((select AVG (com.cotizacion2)   FROM CONVENTAS COM   " _
-        & "	 WHERE COM.CODEMPRESA = " & EmpCodigo & "  " & RangoFecha & "  ),0)AS NUMERIC) AS COTIZACION3 , " _
+        & "	 ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (COM.COTIZACION2,0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA,  " _
+        & "	 ISNULL ((select AVG (com.cotizacion2)   FROM CONVENTAS COM   " _
+        & "	 WHERE COM.CODEMPRESA = " & EmpCodigo & "  " & RangoFecha & "  ),0) AS COTIZACION3 , " _
         & "	 COM.CUENTAH, " _
         & "	RTRIM((SELECT PLA.NUMPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAH)) AS NUMPLANCUENTAH, " _
         & "	RTRIM((SELECT PLA.DESPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAH)) AS DESPLANCUENTAH,  " _
@@ -405,6 +408,10 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
         ' ds is a class field, so the next call disposes and replaces the DataSet returned here.
         Return ds
