@@ -86,6 +86,7 @@ Partial Public Class Informes
                 row.Item("Numero1") = Totalregistros
                 ds.Tables("Cabecera").Rows.Add(row)
             Catch
+                Throw
             Finally
                 ' The reader is closed before the connection that owns it.
                 dar.Close()
@@ -93,7 +94,8 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            cnn.Close()
+            ser.Cerrar(cnn)
         End Try
 
         Return ds
@@ -197,6 +199,10 @@ Partial Public Class Informes
             Finally
                 dar.Close()
             End Try
+        Catch
+            cnn.Close()
+            ser.Cerrar(cnn)
+            Throw
         Finally
         End Try
 
@@ -371,10 +377,10 @@ Partial Public Class Informes
                     If AcumuladorMiles = Nothing Then
                         AcumuladorMiles = ds.Tables("Detalle").Rows.Count - 1
                     End If
-                    ' The row goes in at AcumuladorMiles − 1. For example, if the first result
-                    ' account sits at index 5, the result row is inserted at index 4, ahead of
-                    ' the row that was there.
-                    ds.Tables("Detalle").Rows.InsertAt(row, AcumuladorMiles - 1)
+                    ' The row goes in at AcumuladorMiles − 1, but not before index 0. For example,
+                    ' if the first result account sits at index 5, the result row is inserted at
+                    ' index 4, ahead of the row that was there.
+                    ds.Tables("Detalle").Rows.InsertAt(row, Math.Max(AcumuladorMiles - 1, 0))
                 End If
                 dar.Close()
                 cnn.Close()
