@@ -150,7 +150,7 @@ Partial Public Class Informes
                     cont = cont + 1
                 End While
                 ' The header row is added only after every detail row has been read. If reading
-                ' fails, the detail rows added so far stay in Ds without a header.
+                ' fails, the error is passed on to the caller and Ds is not returned.
                 Dr = Ds.Tables("Cabecera").NewRow
                 Dr.Item("Campo1") = EmpDescripcion
                 ' Val gives 0 for an empty or non-numeric size, so the title then defaults to 14.
@@ -160,6 +160,7 @@ Partial Public Class Informes
                 Dr.Item("Numero1") = cont
                 Ds.Tables("Cabecera").Rows.Add(Dr)
             Catch ex As Exception
+                Throw
             Finally
                 ' The reader and connection are closed whether or not reading succeeded.
                 dar.Close()
@@ -168,6 +169,10 @@ Partial Public Class Informes
 
             End Try
         Finally
+            If cnn IsNot Nothing AndAlso cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
         Return Ds
     End Function
