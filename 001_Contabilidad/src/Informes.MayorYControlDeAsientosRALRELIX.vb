@@ -6,8 +6,9 @@ Partial Public Class Informes
     ''' Fills Cabecera with one header row. It fills Detalle with one row per entry line of each
     ''' postable account in the code range. Each row holds line debit and credit (Numero3/4),
     ''' cumulative debit and credit (Numero5/6) and carried-forward sums (Numero7/8). It also holds
-    ''' the carried-forward balance on the first line (Numero9) and the running balance (Numero11
-    ''' for debit-nature groups, Numero12 for credit-nature ones).
+    ''' the carried-forward balance on the first line (Numero9 for debit-nature groups, Numero10 for
+    ''' credit-nature ones) and the running balance (Numero11 for debit-nature groups, Numero12 for
+    ''' credit-nature ones).
     ''' </summary>
     Function InfLibroMayorRALRELIX(ByVal Direccion As String, ByVal EmpCodigo As Long, ByVal EmpDescripcion As String, ByVal SucCodigo As Long, ByVal SucDescripcion As String, ByVal Desde As String, ByVal Hasta As String, ByVal Activo As String, ByVal Pasivo As String, ByVal Ingresos As String, ByVal Egresos As String, ByVal Resultados As String, ByVal Patrimonio As String, ByVal Futuro1 As String, ByVal Futuro2 As String, ByVal CodigoCuentaDesde As String, ByVal CodigoCuentaHasta As String, ByVal Inicio As String, ByVal Fin As String, ByVal Desde_Centro_De_Costos As Long, ByVal Hasta_Centro_De_Costos As Long, ByVal Desde_Sucursal As Long, ByVal Hasta_Sucursal As Long, ByVal Tamano_Titulo As String, Optional ByVal Incluir_excluir_Cuentas As Boolean = True, Optional ByVal Incluir_excluir_Movimientos As Boolean = True, Optional ByVal MostrarCabecera As Boolean = True, Optional ByVal Moneda_del_informe As Integer = 0, Optional ByVal Moneda_Principal As Integer = 0, Optional ByVal Moneda_Secundaria As Integer = 0, Optional ByVal Redondear As Integer = 0, Optional ByVal TipoDePlan As String = "BID") As DataSet
 
@@ -86,7 +87,7 @@ Partial Public Class Informes
             ' characters, lies between the bounds, ordered by that padded code. Only code lengths
             ' 1, 3, 5, 7 and 10 are padded. Any other length gives NULL, which fails both range
             ' tests, so such accounts never appear. The Transporte columns total the account's
-            ' debits and credits dated up to @Desde inside the period @Inicio to @Fin, or 0 when
+            ' debits and credits dated before @Desde inside the period @Inicio to @Fin, or 0 when
             ' there are none.
             sql = SqlDeclaraciones & " /*Todas las cuentas asentables de mi Plan de Cuentas*/ " & _
                         " select c.codplancuenta,(c.NUMPLANCUENTA) AS NUMPLANCUENTA, " & _
@@ -94,8 +95,8 @@ Partial Public Class Informes
                         "ISNULL(rtrim(c.DESSUBCUENTA), '') as DESSUBCUENTA,  " & _
                         "   (select case len(ppp.numplancuenta) when 1 then cast(ppp.numplancuenta as varchar(18)) + '000000000000' when 3 then cast(ppp.numplancuenta as varchar(18)) + '0000000000' when 5 then cast(ppp.numplancuenta as varchar(18)) + '00000000' when 7 then cast(ppp.numplancuenta as varchar(18)) + '000000' when 10 then cast(ppp.numplancuenta as varchar(18)) + '000' end as Cuenta" & _
                         " from plancuentas ppp where ppp.codempresa = @Empre and ppp.codplancuenta = c.codplancuenta) as  Cuenta,  " & _
-                        "isnull((select sum(d.ImporteD) from detasiento d, asientos a where a.codempresa = @empre and a.codasiento = d.codasiento AND d.codplancuenta = c.codplancuenta AND (a.fechaasiento <= @Desde) AND (a.fechaasiento between @Inicio and @Fin)), 0) as TransporteSumasDebe,  " & _
-                        " isnull((select sum(d.ImporteH) from detasiento d, asientos a where a.codempresa = @empre and a.codasiento = d.codasiento AND d.codplancuenta = c.codplancuenta AND (a.fechaasiento <= @Desde) AND (a.fechaasiento between @Inicio and @Fin)), 0) as TransporteSumasHaber  from plancuentas c where c.codempresa = @Empre  " & _
+                        "isnull((select sum(d.ImporteD) from detasiento d, asientos a where a.codempresa = @empre and a.codasiento = d.codasiento AND d.codplancuenta = c.codplancuenta AND (a.fechaasiento < @Desde) AND (a.fechaasiento between @Inicio and @Fin)), 0) as TransporteSumasDebe,  " & _
+                        " isnull((select sum(d.ImporteH) from detasiento d, asientos a where a.codempresa = @empre and a.codasiento = d.codasiento AND d.codplancuenta = c.codplancuenta AND (a.fechaasiento < @Desde) AND (a.fechaasiento between @Inicio and @Fin)), 0) as TransporteSumasHaber  from plancuentas c where c.codempresa = @Empre  " & _
                        " and (select case len(p.numplancuenta) when 1 then cast(p.numplancuenta as varchar(18)) + '000000000000' when 3 then cast(p.numplancuenta as varchar(18)) + '0000000000' when 5 then cast(p.numplancuenta as varchar(18)) + '00000000' when 7 then cast(p.numplancuenta as varchar(18)) + '000000' when 10 then cast(p.numplancuenta as varchar(18)) + '000' end as Cuenta" & _
                         " from plancuentas p where p.codempresa = @Empre and p.codplancuenta = c.codplancuenta ) >= @CuentaDesde " & _
                         "  and (select case len(p.numplancuenta) when 1 then cast(p.numplancuenta as varchar(18)) + '000000000000' when 3 then cast(p.numplancuenta as varchar(18)) + '0000000000' when 5 then cast(p.numplancuenta as varchar(18)) + '00000000' when 7 then cast(p.numplancuenta as varchar(18)) + '000000' when 10 then cast(p.numplancuenta as varchar(18)) + '000' end as Cuenta" & _
@@ -280,7 +281,7 @@ Partial Public Class Informes
                                 Orden = Val(NumPlanCuenta.Substring(0, Len(Pasivo)))
                                 If Orden = Val(Pasivo) Then
 
-                                    TransporteSumasHaberSuperiorIF = TransporteSumasHaberSuperiorIF - TransporteSumasDebeSuperiorIF
+                                    ImporteHEgreso = TransporteSumasHaberSuperiorIF - TransporteSumasDebeSuperiorIF
 
                                     ImporteHActivo = ImporteHActivo + (Convert.ToDecimal(SumasHaber_ActivoNOTEXT) - Convert.ToDecimal(SumasDebe_ActivoNOTEXT))
                                     Dim TotalImporteActivoSaldo As Decimal
@@ -293,7 +294,7 @@ Partial Public Class Informes
                                 Orden = Val(NumPlanCuenta.Substring(0, Len(Patrimonio)))
                                 If Orden = Val(Patrimonio) Then
 
-                                    TransporteSumasHaberSuperiorIF = TransporteSumasHaberSuperiorIF - TransporteSumasDebeSuperiorIF
+                                    ImporteHEgreso = TransporteSumasHaberSuperiorIF - TransporteSumasDebeSuperiorIF
 
                                     ImporteHActivo = ImporteHActivo + (Convert.ToDecimal(SumasHaber_ActivoNOTEXT) - Convert.ToDecimal(SumasDebe_ActivoNOTEXT))
                                     Dim TotalImporteActivoSaldo As Decimal
@@ -306,7 +307,7 @@ Partial Public Class Informes
                                 Orden = Val(NumPlanCuenta.Substring(0, Len(Ingresos)))
                                 If Orden = Val(Ingresos) Then
 
-                                    TransporteSumasHaberSuperiorIF = TransporteSumasHaberSuperiorIF - TransporteSumasDebeSuperiorIF
+                                    ImporteHEgreso = TransporteSumasHaberSuperiorIF - TransporteSumasDebeSuperiorIF
 
                                     ImporteHActivo = ImporteHActivo + (Convert.ToDecimal(SumasHaber_ActivoNOTEXT) - Convert.ToDecimal(SumasDebe_ActivoNOTEXT))
                                     Dim TotalImporteActivoSaldo As Decimal
@@ -332,7 +333,7 @@ Partial Public Class Informes
                                 Orden = Val(NumPlanCuenta.Substring(0, Len(Resultados)))
                                 If Orden = Val(Resultados) Then
 
-                                    TransporteSumasHaberSuperiorIF = TransporteSumasHaberSuperiorIF - TransporteSumasDebeSuperiorIF
+                                    ImporteHEgreso = TransporteSumasHaberSuperiorIF - TransporteSumasDebeSuperiorIF
 
                                     ImporteHActivo = ImporteHActivo + (Convert.ToDecimal(SumasHaber_ActivoNOTEXT) - Convert.ToDecimal(SumasDebe_ActivoNOTEXT))
                                     Dim TotalImporteActivoSaldo As Decimal
@@ -444,12 +445,12 @@ Partial Public Class Informes
 
             Finally
                 dar.Close()
-                cnn.Close()
-                loc.Cerrar(cnn)
             End Try
 
         Finally
-
+            cnn.Close()
+            loc.Cerrar(cnn)
+            cnn2.Close()
         End Try
 
 
@@ -551,7 +552,7 @@ Partial Public Class Informes
             Case 2
                 sql = sql & "  ORDER BY CONVERT(DATETIME, asie.fechaasiento, 103), asie.numasiento, d.coddetasiento"
             Case 3
-                sql = sql & "  ORDER BY CONVERT(char(10), ASIE.FECGRA, 103), asie.numasiento, d.coddetasiento"
+                sql = sql & "  ORDER BY CONVERT(DATETIME, CONVERT(char(10), ASIE.FECGRA, 103), 103), asie.numasiento, d.coddetasiento"
         End Select
 
         Try
@@ -616,11 +617,10 @@ Partial Public Class Informes
 
             Finally
                 dar.Close()
-                cnn.Close()
-                ser.Cerrar(cnn)
             End Try
         Finally
-
+            cnn.Close()
+            ser.Cerrar(cnn)
         End Try
 
         Return ds
