@@ -103,7 +103,7 @@ Partial Public Class Informes
 
             ' Lists the postable accounts whose 13-character padded code lies between the padded
             ' bounds, ordered by that code. The two carried totals sum the debits and credits
-            ' dated on or before @Desde that also fall inside @Inicio to @Fin; an account with
+            ' dated before @Desde that also fall inside @Inicio to @Fin; an account with
             ' none gets 0. A plan number of any length other than 1, 3, 5, 7 or 10 yields NULL and
             ' falls outside the range.
             sql = Str_Declaraciones & " /*Todas las cuentas asentables de mi Plan de Cuentas*/  " &
@@ -114,10 +114,10 @@ Partial Public Class Informes
                         "+ '000000' when 10 then cast(ppp.numplancuenta as varchar(18)) + '000' end as Cuenta " &
                         "from plancuentas ppp where ppp.codempresa = @Empre and ppp.codplancuenta = c.codplancuenta) as  Cuenta,  " &
                         "isnull((select sum(d.ImporteD) from detasiento d, asientos a where a.codempresa = @empre and a.codasiento = d.codasiento " &
-                        "AND d.codplancuenta = c.codplancuenta AND (a.fechaasiento <= @Desde) " &
+                        "AND d.codplancuenta = c.codplancuenta AND (a.fechaasiento < @Desde) " &
                         "AND (a.fechaasiento between @Inicio and @Fin)), 0) as TransporteSumasDebe,   " &
                         "isnull((select sum(d.ImporteH) from detasiento d, asientos a where a.codempresa = @empre and a.codasiento = d.codasiento " &
-                        "AND d.codplancuenta = c.codplancuenta AND (a.fechaasiento <= @Desde) " &
+                        "AND d.codplancuenta = c.codplancuenta AND (a.fechaasiento < @Desde) " &
                         "AND (a.fechaasiento between @Inicio and @Fin)), 0) as TransporteSumasHaber  " &
                         "from plancuentas c where c.codempresa = @Empre  " &
                         " and (select case len(p.numplancuenta) when 1 then cast(p.numplancuenta " &
@@ -218,7 +218,7 @@ Partial Public Class Informes
                                     "str ((d.ImporteH * a.cotizacion1),12,0) as ImporteHinforme,  " &
                                     "CAST (ISNULL ((select AVG (asie.cotizacion2) from detasiento d, plancuentas p, asientos asie  " &
                                     "where p.codplancuenta = d.codplancuenta and d.codasiento = asie.codasiento " &
-                                    "and asie.codempresa = " & MonPrincipal & "  " &
+                                    "and asie.codmoneda = " & MonPrincipal & "  " &
                                     "and asie.codempresa = " & EmpCodigo & " " & Str_cotizacion2 &
                                     " ),0)AS NUMERIC) as cotizacion3  " &
                                     "from detasiento d, asientos a where a.codempresa = @empre and a.codasiento = d.codasiento " &
@@ -347,8 +347,8 @@ Partial Public Class Informes
                                     ' in this order and the first match wins. Exit Try leaves
                                     ' through the empty Finally and carries on with the rounding
                                     ' below. If a group code is longer than the account number,
-                                    ' Substring throws, and the Catch further down stops reading
-                                    ' the rest of that account's entries.
+                                    ' Substring throws, and the Catch further down passes the
+                                    ' error on to the caller.
                                     Orden = Val(Str_Orden.Substring(0, Len(Activo)))
                                     If Orden = Val(Activo) Then
                                         'Si es el activo
@@ -364,7 +364,7 @@ Partial Public Class Informes
                                     Orden = Val(Str_Orden.Substring(0, Len(Pasivo)))
 
                                     If Orden = Val(Pasivo) Then
-                                        Variacion_varya = Variacion_varya - Variacion_varia
+                                        Variacion_De_Pasivo = Variacion_varya - Variacion_varia
                                         ' Liability, equity, income and result accounts grow by
                                         ' credit minus debit. Within one account only one
                                         ' accumulator moves, so the other stays at 0.
@@ -376,7 +376,7 @@ Partial Public Class Informes
                                     Orden = Val(Str_Orden.Substring(0, Len(Patrimonio)))
 
                                     If Orden = Val(Patrimonio) Then
-                                        Variacion_varya = Variacion_varya - Variacion_varia
+                                        Variacion_De_Pasivo = Variacion_varya - Variacion_varia
                                         Acumulado_De_Pasivo = Acumulado_De_Pasivo + (Convert.ToDecimal(ImporteH) - Convert.ToDecimal(ImporteD))
                                         drw2.Item("Numero12") = Acumulado_De_Pasivo - Acumulado_De_Activo
 
@@ -386,7 +386,7 @@ Partial Public Class Informes
 
                                     Orden = Val(Str_Orden.Substring(0, Len(Ingresos)))
                                     If Orden = Val(Ingresos) Then
-                                        Variacion_varya = Variacion_varya - Variacion_varia
+                                        Variacion_De_Pasivo = Variacion_varya - Variacion_varia
                                         Acumulado_De_Pasivo = Acumulado_De_Pasivo + (Convert.ToDecimal(ImporteH) - Convert.ToDecimal(ImporteD))
                                         drw2.Item("Numero12") = Acumulado_De_Pasivo - Acumulado_De_Activo
 
@@ -404,7 +404,7 @@ Partial Public Class Informes
 
                                     Orden = Val(Str_Orden.Substring(0, Len(Resultados)))
                                     If Orden = Val(Resultados) Then
-                                        Variacion_varya = Variacion_varya - Variacion_varia
+                                        Variacion_De_Pasivo = Variacion_varya - Variacion_varia
                                         Acumulado_De_Pasivo = Acumulado_De_Pasivo + (Convert.ToDecimal(ImporteH) - Convert.ToDecimal(ImporteD))
                                         drw2.Item("Numero12") = Acumulado_De_Pasivo - Acumulado_De_Activo
                                         Exit Try
@@ -455,7 +455,7 @@ Partial Public Class Informes
                                 ds.Tables("Detalle").Rows.Add(drw2)
                             End While
                         Catch ex As Exception
-
+                            Throw
                         End Try
 
                     Finally
@@ -515,8 +515,8 @@ Partial Public Class Informes
             End Try
 
         Finally
-
-
+            cnn.Close()
+            cnn2.Close()
         End Try
 
         'Retorno el valor para el reporte
