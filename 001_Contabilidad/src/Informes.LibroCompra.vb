@@ -46,7 +46,7 @@ Partial Public Class Informes
                 & "ISNULL (STR ((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF, " _
                  & "  ISNULL (STR ((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1))),15,3),0) AS TOTALINF, " _
                 & "   ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF, " _
-                 & "CAST (ISNULL ((select AVG (com.cotizacion2)  FROM CONCOMPRAS COM, PROVEEDOR PRO  WHERE COM.CODEMPRESA = 1 " _
+                 & "CAST (ISNULL ((select AVG (com.cotizacion2)  FROM CONCOMPRAS COM, PROVEEDOR PRO  WHERE COM.CODEMPRESA = " & EmpCodigo & " " _
                 & "And PRO.CODPROVEEDOR = COM.CODPROVEEDOR  AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND  " _
                 & " (cast(@FechaHasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3 " _
                 & " FROM CONCOMPRAS COM, PROVEEDOR PRO   " _
@@ -466,6 +466,8 @@ Partial Public Class Informes
         Catch ex As Exception
             ' An error is only shown in a message box. The data set is still returned with
             ' whatever Detalle rows were added before the failure.
+            If dar IsNot Nothing AndAlso Not dar.IsClosed Then dar.Close()
+            If cnn IsNot Nothing Then cnn.Close()
             MsgBox(ex.ToString)
         End Try
 
