@@ -41,9 +41,9 @@ Partial Public Class Informes
             ' The *INF columns are the amounts multiplied by COTIZACION1, returned as text by STR.
             ' That text is space padded to 15 characters with three decimals. EXENTASINF is the
             ' exception: STR(...,15,0) rounds it to whole units. Example: GRAVADAS 1000 with
-            ' COTIZACION1 7 gives GRAVADASINF "       7000.000". These expressions multiply by the
-            ' raw COTIZACION1, so a voucher with no rate gets '0' in every *INF column while the
-            ' COTIZACION1 column itself reports 1. COTIZACION2 and COTIZACION3 are cast to NUMERIC
+            ' COTIZACION1 7 gives GRAVADASINF "       7000.000". These expressions take a missing
+            ' COTIZACION1 as 1, the same value the COTIZACION1 column itself reports. COTIZACION2
+            ' and COTIZACION3 are cast to NUMERIC
             ' with no scale, so any decimals of the rate are rounded away before they reach the
             ' code. COTIZACION3 is the average COTIZACION2 over the same date range. It is only
             ' used as a fallback when a voucher's own COTIZACION2 is 0. FECCOMPROBANTE comes back
@@ -51,12 +51,12 @@ Partial Public Class Informes
             sql = "  SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA,COM.CODIVA, COM.NUMCOMPRA, " & _
                     "   (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC,  COM.IMPORTEBASEIMPO AS GRAVADAS, COM.IMPORTEIVA  AS IMPUESTOS, COM.IMPORTEEXENTA  AS EXENTAS,  " & _
                     "(COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL, COM.ACCION ," & _
-                    " ISNULL (STR ((COM.IMPORTEBASEIMPO * COM.COTIZACION1),15,3),0) AS GRAVADASINF," & _
-                    "ISNULL(STR((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF,   " & _
-                    "ISNULL (STR ((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1))),15,3),0) AS TOTALINF,   " & _
-                    "ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF, " & _
+                    " ISNULL (STR ((COM.IMPORTEBASEIMPO * ISNULL(COM.COTIZACION1,1)),15,3),0) AS GRAVADASINF," & _
+                    "ISNULL(STR((COM.IMPORTEIVA * ISNULL(COM.COTIZACION1,1)),15,3),0) AS IMPUESTOSINF,   " & _
+                    "ISNULL (STR ((((ISNULL(COM.COTIZACION1,1) * COM.IMPORTEBASEIMPO) + (ISNULL(COM.COTIZACION1,1) * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,1)))),15,3),0) AS TOTALINF,   " & _
+                    "ISNULL (STR ((COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,1)),15,0),0)  AS EXENTASINF, " & _
                     "CAST (ISNULL ((select AVG (com.cotizacion2)  FROM CONCOMPRAS COM, PROVEEDOR PRO          " & _
-                    " WHERE COM.CODEMPRESA = 1 And PRO.CODPROVEEDOR = COM.CODPROVEEDOR " & _
+                    " WHERE COM.CODEMPRESA = " & EmpCodigo & " And PRO.CODPROVEEDOR = COM.CODPROVEEDOR " & _
                     " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN  " & _
                     " (cast(@Fecha_Desde AS DATETIME)) AND  " & _
                     " (cast(@Fecha_Hasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3" & _
@@ -206,6 +206,7 @@ Partial Public Class Informes
                                     ' A voucher with a CODIVA puts its whole converted VAT in
                                     ' Numero2. The code does not check which rate that CODIVA
                                     ' stands for.
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                     aux.Text = dar.Item("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
@@ -217,7 +218,7 @@ Partial Public Class Informes
                                 aux.TextoSQL(aux.Text)
                                 Fila_Datos.Item("Numero3") = aux.Text / FactorCambio
 
-                                ' The total is rebuilt from converted parts: the breakdown VAT
+                                ' The total is rebuilt from converted parts: the VAT
                                 ' plus GRAVADASINF plus EXENTASINF, then divided like the other
                                 ' amounts. Example: 700 + 0 + 7000 = 7700, and 7700 / 5 = 1540.
                                 ' Val takes '.' as the only decimal separator and skips leading
@@ -268,6 +269,7 @@ Partial Public Class Informes
 
                                 Else
                                     Fila_Datos.Item("Numero2") = dar.Item("IMPUESTOS")
+                                    Control_Monto_Iva1 = dar.Item("IMPUESTOS")
                                     Fila_Datos.Item("Numero7") = 0
                                 End If
 
@@ -325,6 +327,7 @@ Partial Public Class Informes
                                 aux.TextoSQL(aux.Text)
                                 Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
                                 Fila_Datos.Item("Numero7") = 0
+                                Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                             End If
                             aux.Text = dar.Item("EXENTASINF")
                             aux.TextoSQL(aux.Text)
@@ -384,6 +387,7 @@ Partial Public Class Informes
                                 End While
                             Else
                                 Fila_Datos.Item("Numero2") = dar.Item("IMPUESTOS")
+                                Control_Monto_Iva1 = dar.Item("IMPUESTOS")
                                 Fila_Datos.Item("Numero7") = 0
                             End If
                             Fila_Datos.Item("Numero3") = dar.Item("EXENTAS")
@@ -439,6 +443,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text
                                     Fila_Datos.Item("Numero7") = 0
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                 End If
                                 aux.Text = dar.Item("EXENTASINF")
                                 aux.TextoSQL(aux.Text)
@@ -497,6 +502,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text / Cotizacion2
                                     Fila_Datos.Item("Numero7") = 0
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                 End If
                                 aux.Text = dar.Item("EXENTASINF")
                                 aux.TextoSQL(aux.Text)
@@ -563,6 +569,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
                                     Fila_Datos.Item("Numero7") = 0
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                 End If
                                 aux.Text = dar.Item("EXENTASINF")
                                 aux.TextoSQL(aux.Text)
@@ -659,6 +666,7 @@ Partial Public Class Informes
                                 aux.TextoSQL(aux.Text)
                                 Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
                                 Fila_Datos.Item("Numero7") = 0
+                                Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                             End If
                             aux.Text = dar.Item("EXENTASINF")
                             aux.TextoSQL(aux.Text)
@@ -717,6 +725,7 @@ Partial Public Class Informes
                                 End While
                             Else
                                 Fila_Datos.Item("Numero2") = dar.Item("IMPUESTOS")
+                                Control_Monto_Iva1 = dar.Item("IMPUESTOS")
                                 Fila_Datos.Item("Numero7") = 0
                             End If
                             Fila_Datos.Item("Numero3") = dar.Item("EXENTAS")
@@ -773,6 +782,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text
                                     Fila_Datos.Item("Numero7") = 0
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                 End If
                                 aux.Text = dar.Item("EXENTASINF")
                                 aux.TextoSQL(aux.Text)
@@ -829,6 +839,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text / Cotizacion2
                                     Fila_Datos.Item("Numero7") = 0
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                 End If
                                 aux.Text = dar.Item("EXENTASINF")
                                 aux.TextoSQL(aux.Text)
@@ -921,6 +932,9 @@ Partial Public Class Informes
             ' Any failure is shown in a message box and ds is still returned. Detail rows already
             ' added stay in it, and the Cabecera row is absent if the failure came before it was
             ' added.
+            If dar IsNot Nothing Then dar.Close()
+            cnn.Close()
+            ser.Cerrar(cnn)
             MsgBox(ex.ToString)
         End Try
         Return ds
