@@ -448,6 +448,10 @@ Partial Public Class Informes
         Catch ex As Exception
             ' Errors are shown and not rethrown. The caller receives the rows added so far,
             ' possibly with no Cabecera row.
+            ' Closing each connection also closes any reader still open on it.
+            If cnn IsNot Nothing AndAlso cnn.State <> ConnectionState.Closed Then ser.Cerrar(cnn)
+            If cnn2 IsNot Nothing AndAlso cnn2.State <> ConnectionState.Closed Then ser2.Cerrar(cnn2)
+            If cnn3 IsNot Nothing AndAlso cnn3.State <> ConnectionState.Closed Then ser3.Cerrar(cnn3)
             MsgBox(ex.ToString)
         End Try
         Return (ds)
