@@ -92,8 +92,8 @@ Partial Public Class Informes
                     sql = ""
                     ' Each *INF column is the amount times COTIZACION1. For example, a base of
                     ' 1,000 with COTIZACION1 = 7 gives GRAVADASINF 7,000, and dividing by a
-                    ' FactorCambio of 7 prints 1,000. A null COTIZACION1 makes every *INF column
-                    ' null, because ISNULL covers only the plain COTIZACION1 column.
+                    ' FactorCambio of 7 prints 1,000. A null COTIZACION1 counts as 0 in every *INF
+                    ' column, as in the plain COTIZACION1 column.
                     sql = " /*Datos*/   SELECT COM.NUMCOMPROBANTE, " &
                           "CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, " &
                           "COM.CODCONCOMPRA, " &
@@ -102,13 +102,13 @@ Partial Public Class Informes
                           "RTRIM(PRO.NOMBRE)) AS PROVEEDOR, " &
                           "PRO.RUC,  " &
                           "COM.IMPORTEBASEIMPO  AS GRAVADAS, " &
-                          "(COM.COTIZACION1 * COM.IMPORTEBASEIMPO)  AS GRAVADASINF, " &
+                          "(ISNULL(COM.COTIZACION1,0) * COM.IMPORTEBASEIMPO)  AS GRAVADASINF, " &
                           "COM.IMPORTEIVA  AS IMPUESTOS, " &
-                          "(COM.IMPORTEIVA * COM.COTIZACION1) AS IMPUESTOSINF, " &
+                          "(COM.IMPORTEIVA * ISNULL(COM.COTIZACION1,0)) AS IMPUESTOSINF, " &
                           "COM.IMPORTEEXENTA  AS EXENTAS, " &
-                          "(COM.IMPORTEEXENTA * COM.COTIZACION1) AS EXENTASINF, " &
+                          "(COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,0)) AS EXENTASINF, " &
                           "(COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL,  " &
-                          "((COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1) + (COM.IMPORTEEXENTA * COM.COTIZACION1)) AS TOTALINF,  " &
+                          "((COM.IMPORTEBASEIMPO * ISNULL(COM.COTIZACION1,0)) + (COM.IMPORTEIVA * ISNULL(COM.COTIZACION1,0)) + (COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,0))) AS TOTALINF,  " &
                           "COM.ACCION,  " &
                           "ISNULL (COM.COTIZACION1,0) AS COTIZACION1," &
                           "ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " &
@@ -248,6 +248,7 @@ Partial Public Class Informes
                                 aux.Text = dar3("IMPUESTOSINF")
                                 aux.TextoSQL(aux.Text)
                                 row("Numero2") = CDbl(aux.Text) / FactorCambio
+                                MIVA10 = CDec(aux.Text)
                                 row("Numero7") = 0
                             End If
                             aux.Text = 0
@@ -255,9 +256,9 @@ Partial Public Class Informes
                             aux.TextoSQL(aux.Text)
                             row("Numero3") = CDbl(aux.Text) / FactorCambio
                             aux.Text = 0
-                            ' MIVA10 and MIVA5 are already converted by COTIZACION1 here, and they
-                            ' stay 0 when CODIVA is set. In that case the total is the exempt
-                            ' amount alone. Example: exempt 100 and MIVA10 50 give 150 before the
+                            ' MIVA10 and MIVA5 are already converted by COTIZACION1 here. When
+                            ' CODIVA is set, MIVA10 holds the whole IMPUESTOSINF and MIVA5 stays 0.
+                            ' Example: exempt 100 and MIVA10 50 give 150 before the
                             ' FactorCambio division.
                             aux.Text = (MIVA10 + MIVA5 + dar3("EXENTASINF"))
                             aux.TextoSQL(aux.Text)
@@ -364,12 +365,13 @@ Partial Public Class Informes
                       "  )), '') AS DESTIPOGASTO,   " &
                       "SUM(COM.IMPORTEBASEIMPO) AS GRAVADAS,SUM(COM.IMPORTEBASEIMPO * COM.COTIZACION1) AS GRAVADASINF,  " &
                       "SUM(COM.IMPORTEIVA)  AS IMPUESTOS, SUM(COM.IMPORTEIVA * COM.COTIZACION1)  AS IMPUESTOSINF,  " &
-                      "ISNULL((SELECT SUM(M.IMPUESTO) FROM MAGICIVA M, IVA I WHERE M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 10.00000)  AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET)),0) AS MIVA10,  " &
-                      "ISNULL((SELECT SUM(M.IMPUESTO) FROM MAGICIVA M, IVA I WHERE M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 5.00000)  AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET)),0) AS MIVA5,  " &
+                      "ISNULL(SUM(MI.MIVA10 * COM.COTIZACION1),0) AS MIVA10,  " &
+                      "ISNULL(SUM(MI.MIVA5 * COM.COTIZACION1),0) AS MIVA5,  " &
                       "SUM(COM.IMPORTEEXENTA) AS EXENTAS, SUM(COM.IMPORTEEXENTA * COM.COTIZACION1) AS EXENTASINF,   " &
                       "SUM((COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA)) AS TOTAL,   " &
                       "SUM(((COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1) + (COM.IMPORTEEXENTA * COM.COTIZACION1))) AS TOTALINF   " &
                       "FROM CONCOMPRAS COM   " &
+                      "LEFT JOIN (SELECT M.CODCONCOMPRA, SUM(CASE WHEN I.PORCENTAJEIVA = 10.00000 THEN M.IMPUESTO ELSE 0 END) AS MIVA10, SUM(CASE WHEN I.PORCENTAJEIVA = 5.00000 THEN M.IMPUESTO ELSE 0 END) AS MIVA5 FROM MAGICIVA M, IVA I WHERE M.CODIVA = I.CODIVA GROUP BY M.CODCONCOMPRA) MI ON MI.CODCONCOMPRA = COM.CODCONCOMPRA   " &
                       "WHERE COM.CODEMPRESA = " & EmpCodigo & "  " &
                       " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Codempresa & " "
                 Select Case Nulo
@@ -470,10 +472,6 @@ Partial Public Class Informes
             End While
             dar.Close()
 
-            ser.Cerrar(cnn)
-            ser2.Cerrar(cnn2)
-            ser3.Cerrar(cnn3)
-
             Dim fila5 As DataRow = ds.Tables("Cabecera").NewRow
 
             fila5("Campo1") = EmpDescripcion
@@ -495,6 +493,10 @@ Partial Public Class Informes
         Catch ex As Exception
             ' On any error the message is shown and the partly filled ds is still returned.
             MsgBox(ex.ToString)
+        Finally
+            ser.Cerrar(cnn)
+            ser2.Cerrar(cnn2)
+            ser3.Cerrar(cnn3)
         End Try
         Return ds
 
