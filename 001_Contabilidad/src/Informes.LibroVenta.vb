@@ -214,7 +214,7 @@ Partial Public Class Informes
                 End If
                 ' RTRIM in the query turns an all-blank RUC into "", so the cédula is shown in its
                 ' place.
-                If dar.Item("RUC") = "" Then
+                If IsDBNull(dar.Item("RUC")) OrElse dar.Item("RUC") = "" Then
                     fila.Item("Campo5") = dar.Item("NUMCEDULA")
                 Else
                     fila.Item("Campo5") = dar.Item("RUC")
@@ -293,6 +293,12 @@ Partial Public Class Informes
             ds.Tables("Cabecera").Rows.Add(fila)
 
         Catch ex As Exception
+            If dar IsNot Nothing AndAlso Not dar.IsClosed Then
+                dar.Close()
+            End If
+            If cnn IsNot Nothing Then
+                cnn.Close()
+            End If
             ' Errors reach the user only through this message box, and the caller still gets the
             ' DataSet.
             MsgBox(ex.ToString)
