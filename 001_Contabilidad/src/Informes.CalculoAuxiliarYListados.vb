@@ -26,8 +26,8 @@ Partial Public Class Informes
 
         sql = "SELECT codadecuacion, rtrim(desAdecuacion) AS Descripcion, colAdecuacion AS Columnas " & _
                "FROM adecuacion WHERE codadecuacion = @Codigo"
-        ' The Catch blocks here and inside are empty, so any error ends the fill quietly and the
-        ' caller gets Ds with the rows added before it.
+        ' The Catch blocks here and inside pass any error on to the caller once the connections
+        ' have been released.
         Try
             cmd = New SqlClient.SqlCommand(sql, cnn)
             cmd.Parameters.AddWithValue("@Codigo", Codigo_Del_Informe_A_Mostrar)
@@ -100,6 +100,7 @@ Partial Public Class Informes
                                         ' placeholder rows for lines without entries get 0.
                                         fila("Numero3") = 1
                                         Ds.Tables("Detalle").Rows.Add(fila)
+                                        Cantidad += 1
                                         VerDato3 = True
                                     Loop
                                 End If
@@ -114,6 +115,7 @@ Partial Public Class Informes
                                     fila("Numero2") = linea
                                     fila("Numero3") = 0
                                     Ds.Tables("Detalle").Rows.Add(fila)
+                                    Cantidad += 1
                                 End If
 
                                 ' Closed per line so the next cmd3 can open a reader on cnn3.
@@ -143,6 +145,7 @@ Partial Public Class Informes
                     Ds.Tables("Cabecera").Rows.Add(fila)
                 End If
             Catch ex As Exception
+                Throw
             Finally
                 ' Runs whether or not reading failed, so the connections go back through ser, ser2
                 ' and ser3 in every case.
@@ -150,16 +153,29 @@ Partial Public Class Informes
                 cnn.Close()
                 ser.Cerrar(cnn)
 
-                dar2.Close()
+                If dar2 IsNot Nothing Then dar2.Close()
                 cnn2.Close()
                 ser2.Cerrar(cnn2)
 
-                dar3.Close()
+                If dar3 IsNot Nothing Then dar3.Close()
                 cnn3.Close()
                 ser3.Cerrar(cnn3)
             End Try
         Catch ex As Exception
+            Throw
         Finally
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
+            If cnn2 IsNot Nothing AndAlso cnn2.State = ConnectionState.Open Then
+                cnn2.Close()
+                ser2.Cerrar(cnn2)
+            End If
+            If cnn3 IsNot Nothing AndAlso cnn3.State = ConnectionState.Open Then
+                cnn3.Close()
+                ser3.Cerrar(cnn3)
+            End If
         End Try
 
         Return Ds
@@ -212,7 +228,10 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return Ds
@@ -264,7 +283,10 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return Ds
@@ -315,7 +337,10 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return Ds
@@ -372,7 +397,10 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return Ds
@@ -418,7 +446,10 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return Ds
@@ -464,7 +495,10 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return Ds
@@ -532,7 +566,10 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return Ds
@@ -607,7 +644,10 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return Ds
@@ -686,7 +726,10 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            If cnn IsNot Nothing AndAlso cnn.State = ConnectionState.Open Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return Ds
