@@ -32,6 +32,7 @@ Partial Public Class Informes
         Try
 
 
+            RangoFecha = ""
             ' A date range is applied only when both bounds are filled in; a single bound is
             ' ignored. The same condition decides the header captions below.
             If Desde_Fecha_Comprobante <> "" And Hasta_Fecha_Comprobante <> "" Then
@@ -248,6 +249,9 @@ Partial Public Class Informes
             ds.Tables("Cabecera").Rows.Add(Fila)
 
         Catch ex As Exception
+        Finally
+            If dar IsNot Nothing Then dar.Close()
+            cnn.Close()
         End Try
         Return (ds)
 
@@ -281,10 +285,13 @@ Partial Public Class Informes
         Try
 
             cmd = New SqlClient.SqlCommand(sql, cnn)
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
             Return (dr)
 
+        Catch
+            cnn.Close()
+            Throw
         Finally
 
         End Try
@@ -423,7 +430,7 @@ Partial Public Class Informes
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Try
