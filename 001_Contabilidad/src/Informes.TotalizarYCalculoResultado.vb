@@ -300,6 +300,10 @@ Partial Public Class Informes
 
                 darTemp.Close()
             End Try
+        Catch
+            cnnTemp.Close()
+            ABD.Cerrar(cnnTemp)
+            Throw
         Finally
 
         End Try
@@ -435,8 +439,8 @@ Partial Public Class Informes
                 row.Item("Numero7") = TotalTotal
                 ' The result row goes in at index numerolinea - 1, one place above the position
                 ' the first income or expense row took. If no income or expense row had a non-zero
-                ' amount, numerolinea is still 0 and the position passed is -1.
-                dsTemp.Tables("Detalle").Rows.InsertAt(row, numerolinea - 1)
+                ' amount, numerolinea is still 0 and the row goes in at index 0.
+                dsTemp.Tables("Detalle").Rows.InsertAt(row, Math.Max(numerolinea - 1, 0))
 
                 darTemp.Close()
 
@@ -447,6 +451,10 @@ Partial Public Class Informes
             End Try
 
 
+        Catch
+            cnnTemp.Close()
+            ABD.Cerrar(cnnTemp)
+            Throw
         Finally
         End Try
 
