@@ -100,6 +100,7 @@ Partial Public Class Informes
         ds.Tables("Detalle").Clear()
         cnn = ser.Abrir 'Conexion Local Empresa Logged ND
         cnn2 = ser.Abrir 'Conexion Local Empresa Logged ND
+        Try
 
         FilaFinal = ds.Tables("Cabecera").NewRow
         Dim adecuacion As New sentAdecuacion.Adecuacion
@@ -114,6 +115,7 @@ Partial Public Class Informes
             FolCab = FolCab + 1
             I = I + 1
         End While
+        dar.Close()
         ' Pide el Resultado
         Cuenta = ""
         Cuenta = " SELECT " & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & _
@@ -168,6 +170,8 @@ Partial Public Class Informes
                 dar.Close()
             Catch
 
+            Finally
+                dar.Close()
             End Try
         Catch
 
@@ -588,6 +592,7 @@ Partial Public Class Informes
                             End If
                         End If
                     End While
+                    dar.Close()
                 Else
                     '#Llenar Columnas
                     If CodigoDeColAdecuacion > 1 And ConColumnaDeTotales Then
@@ -618,6 +623,7 @@ Partial Public Class Informes
         Next
 
 
+        Finally
         If cnnPer.Database <> "" Then ser.Cerrar(cnnPer) : cnnPer.Close()
         ' Both connections opened above are closed here and released through ser.Cerrar.
         cnn.Close()
@@ -625,6 +631,7 @@ Partial Public Class Informes
 
         ser.Cerrar(cnn)
         ser.Cerrar(cnn2)
+        End Try
         Return ds
     End Function
 
