@@ -270,11 +270,12 @@ Partial Public Class Informes
                 cmd3.Parameters.AddWithValue("@pFin", If(Fin, ""))
                 cmd3.Parameters.AddWithValue("@pDesde", If(Desde, ""))
                 cmd3.Parameters.AddWithValue("@pHasta", If(Hasta, ""))
-                cmd3.Parameters.AddWithValue("@pTexto", If(Texto, ""))
+                cmd3.Parameters.AddWithValue("@pTexto", If(Texto, "").Replace("(-)", ""))
                 dar3 = cmd3.ExecuteReader
 
-                ' With no matching entries, CuentaSaldo and SaldoHaber keep the previous line's
-                ' amounts.
+                ' With no matching entries, CuentaSaldo and SaldoHaber stay at 0.
+                CuentaSaldo = 0
+                SaldoHaber = 0
                 Do While dar3.Read
                     CuentaSaldo = dar3("SumasDebe")
                     SaldoHaber = dar3("SumasHaber")
@@ -317,7 +318,7 @@ Partial Public Class Informes
 
                 Case "S"
 
-                    OrdenCuenta = Texto
+                    OrdenCuenta = Texto.Replace("(-)", "")
                     ' Texto must be at least as long as each prefix, or Substring throws. Example:
                     ' Activo "1", Texto "1101", debit 800, credit 300 gives 500.
                     Orden = Val(OrdenCuenta.Substring(0, Len(Activo)))
@@ -445,7 +446,7 @@ Partial Public Class Informes
                     Arr3.Item("Numero9") = Linea2
                     Arr3.Item("Campo10") = DescripcionConLinea
                     Arr3.Item("Campo11") = CuentaConLinea
-                    Arr3.Item("Numero1") = 1
+                    If IsDBNull(Arr3.Item("Numero1")) Then Arr3.Item("Numero1") = 1
                     Arr3.Item("Numero2") = 2
                 End If
             Catch ex As Exception
@@ -453,6 +454,10 @@ Partial Public Class Informes
             End Try
 
         Loop
+
+        dar.Close()
+        cnn.Close()
+        cnn2.Close()
 
         Return ds
 
