@@ -27,6 +27,7 @@ Partial Public Class Informes
         cnn = Abd.Abrir
         Abd = New BD.ABD
         cnn2 = Abd.Abrir
+        Try
 
         Dim NoPaso As Integer = 0 'Variable que controla la primera pasada que debemos hacer para R y Q
         ' Drops any rows loaded from the XML, so only this report's rows are returned.
@@ -43,6 +44,7 @@ Partial Public Class Informes
         recibo.Item("Numero15") = Val(Tamano_Titulo) '15
         ds.Tables("Cabecera").Rows.Add(recibo)
         Dim Pas As Integer = 0
+        If FactorCambio = 0 Then FactorCambio = 1
         ' Pass 0 covers assets, pass 1 covers liabilities and pass 2 covers equity.
         Do
             Try
@@ -151,6 +153,7 @@ Partial Public Class Informes
                                 SumDH = Math.Round(CDbl(SumDH), Redondeo)
                                 SumHB = Math.Round(CDbl(SumHB), Redondeo)
 
+                                To_Rs = 0
                                 Try
                                     NumCta = dar.Item("NUMPLANCUENTA")
                                     Orden = Val(NumCta.Substring(0, Len(Ingresos))) '"Ingresos"
@@ -177,7 +180,7 @@ Partial Public Class Informes
                                             GoTo Te
                                         End If
                                     End If
-                                    If Pas = 1 And Orden <> Val(NumCta.Substring(0, Len(Patrimonio))) Then  '"Patrimonio"
+                                    If Pas = 1 And Val(Patrimonio) <> Val(NumCta.Substring(0, Len(Patrimonio))) Then  '"Patrimonio"
                                         Orden = Val(NumCta.Substring(0, Len(Pasivo))) '"Pasivo"
                                         If Orden = Val(Pasivo) Then
                                             To_Rs = CDec(SumHB) - CDec(SumDH) 'Haber menos debe
@@ -281,10 +284,12 @@ Te:
             Pas += 1
         Loop Until Pas > 2
 
+        Finally
         cnn.Close()
         Abd.Cerrar(cnn)
         cnn2.Close()
         Abd.Cerrar(cnn2)
+        End Try
 
         Return ds
     End Function
