@@ -109,6 +109,7 @@ Partial Public Class Informes
 
         ' Pass 0 covers assets, pass 1 liabilities, pass 2 equity. The pass number also picks the
         ' sign rule applied further down.
+        Try
         For I = 0 To 2
             Try
                 Select Case I
@@ -264,6 +265,7 @@ Partial Public Class Informes
                             ' postings in the period returns no row and is left out.
                             While dar2.Read
                                 Objetivo = ds.Tables("Detalle").NewRow
+                                VariacionPatrimonialNegativa = 0
                                 TODASDesc = dar.Item("DesPlanCuenta")
                                 NuevaDescripcion = dar.Item("subcuenta")
                                 DesSubCuenta = dar.Item("desSubcuenta")
@@ -318,7 +320,7 @@ Partial Public Class Informes
                                             GoTo A
                                         End If
                                     End If
-                                    If I = 1 And Orden <> Val(Cursor.Substring(0, Len(Patrimonio))) Then
+                                    If I = 1 And Val(Cursor.Substring(0, Len(Patrimonio))) <> Val(Patrimonio) Then
                                         'es con el dos
                                         Orden = CLng(Val(Cursor.Substring(0, Len(Pasivo))))
                                         If Orden = Val(Pasivo) Then
@@ -468,6 +470,7 @@ A:                              If Nivel <= HastaNivel Then
                             End While
 
                         Catch
+                            Throw
                         Finally
                             dar2.Close()
                         End Try
@@ -483,12 +486,13 @@ A:                              If Nivel <= HastaNivel Then
             NelgativosAcumulados2 = 0
         Next I
 
-        ' Both connections are closed only on this path. An exception that escapes the loop skips
-        ' these lines.
+        Finally
+        ' Both connections are closed here, also when an exception escapes the loop.
         cnn.Close()
         _abd.Cerrar(cnn)
         cnn2.Close()
         _abd.Cerrar(cnn2)
+        End Try
 
         Return ds
     End Function
@@ -590,6 +594,7 @@ A:                              If Nivel <= HastaNivel Then
         ds.Tables("Detalle").Clear()
         ds.Tables("Cabecera").Clear()
 
+        Try
         M = 0
         Do While M <= 1
 
@@ -858,6 +863,7 @@ A:                              If VariacionPatrimonialNegativa <> 0 Then
                             End While
 
                         Catch
+                            Throw
                         Finally
                             dar2.Close()
                         End Try
@@ -874,10 +880,12 @@ A:                              If VariacionPatrimonialNegativa <> 0 Then
             M = M + 1
         Loop
 
+        Finally
         cnn.Close()
         _abd.Cerrar(cnn)
         cnn2.Close()
         _abd.Cerrar(cnn2)
+        End Try
 
         Return ds
     End Function
