@@ -126,8 +126,8 @@ Partial Public Class Informes
             " @TransporteSaldoDebe decimal(13,5), @Desde datetime, @Hasta datetime," & _
             " @TransporteSaldoHaber decimal(13,5),  @CuentaDesde varchar(25), @CuentaHasta varchar(25), @Empre  numeric(9) " & _
             " set @Empre 		= " & EmpCodigo & "		" & _
-            " set @Desde		= '" & CDate(Desde) & "' 		" & _
-            " set @Hasta		= '" & CDate(Hasta) & "'		" & _
+            " set @Desde		= '" & CDate(Desde).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' 		" & _
+            " set @Hasta		= '" & CDate(Hasta).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'		" & _
             " set @CuentaDesde	= '1000000000000'	    " & _
             " set @CuentaHasta	= '9000000000000'        " & _
             ""
@@ -299,7 +299,7 @@ Partial Public Class Informes
                             GoTo siguiente
                         End If
 
-                        Orden = Val(OrdenCuenta.Substring(0, Len(Egresos)))
+                        Orden = Val(OrdenCuenta.Substring(0, Len(Resultados)))
                         If Orden = Val(Resultados) Then
                             HaberActivo = HaberActivo - DebeActivo
                             Ejercicio2 = HaberActivo + HaberGastos - DebeGastos
@@ -360,7 +360,9 @@ siguiente:
                 cnn3.Close() : Consaldos.Cerrar(cnn3)
             End Try
         Finally
-
+            cnn.Close()
+            cnn2.Close()
+            cnn3.Close()
         End Try
         ' The same DataSet stays in the field ds and is disposed at the start of the next call.
         InfBalanceSumasSaldoPNUD = ds
