@@ -71,14 +71,14 @@ Partial Public Class Informes
             Dim Fin As Date = "31/12/" & CDate(Hasta).Year - 1
 
             SqlVariables = ""
-            ' @Desde and @Hasta are written as text from CDate, so the text follows the client's
-            ' culture and SQL Server must read it under its own date settings. The account bounds
-            ' are 13-digit strings matching the padded account numbers built below.
+            ' @Desde and @Hasta are written as text in the form yyyyMMdd, which SQL Server reads the
+            ' same under any date setting. The account bounds are 13-digit strings matching the
+            ' padded account numbers built below.
             SqlVariables = SqlVariables & " DECLARE @TransporteDebe decimal(13,5), @TransporteHaber decimal(13,5), " &
             "  @TransporteSaldoDebe decimal(13,5), @Desde datetime, @Hasta datetime, @TransporteSaldoHaber decimal(13,5), " &
             " @CuentaDesde varchar(25), @CuentaHasta varchar(25), @Empre  numeric(9) " &
             " set @Empre 		= " & EmpCodigo &
-            "		 set @Desde		= '" & CDate(Desde) & "' 		 set @Hasta		= '" & CDate(Hasta) & "'		 set @CuentaDesde	= '1000000000000'	     set @CuentaHasta	= '9000000000000'        "
+            "		 set @Desde		= '" & CDate(Desde).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' 		 set @Hasta		= '" & CDate(Hasta).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'		 set @CuentaDesde	= '1000000000000'	     set @CuentaHasta	= '9000000000000'        "
 
             ' Todas las cuentas asentables en Plan de Cuentas
             CuentaInicial = SqlVariables & " /*Todas las cuentas asentables de mi Plan de Cuentas*/ " &
@@ -433,7 +433,18 @@ NATURALEZAENCONTRADA:
 
 
         Finally
-
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                Servidor.Cerrar(cnn)
+            End If
+            If cnn2.State <> ConnectionState.Closed Then
+                cnn2.Close()
+                Servidor.Cerrar(cnn2)
+            End If
+            If cnn3.State <> ConnectionState.Closed Then
+                cnn3.Close()
+                Servidor.Cerrar(cnn3)
+            End If
         End Try
 
         Return ds
@@ -491,15 +502,15 @@ NATURALEZAENCONTRADA:
                 End While
 
                 ' The Cabecera row is added after the loop so that Numero1 holds the number of
-                ' Detalle rows. If reading throws, the empty Catch returns the rows read so far
-                ' and no Cabecera row.
+                ' Detalle rows. If reading throws, the error is passed on to the caller once the
+                ' reader and connection are closed.
                 Dr = ds.Tables("Cabecera").NewRow
                 Dr("Campo1") = EmpDescripcion
                 Dr("Numero1") = Cantidad
                 ds.Tables("Cabecera").Rows.Add(Dr)
 
             Catch ex As Exception
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
@@ -507,6 +518,10 @@ NATURALEZAENCONTRADA:
             End Try
 
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -563,6 +578,7 @@ NATURALEZAENCONTRADA:
                 ds.Tables("Cabecera").Rows.Add(Dr)
 
             Catch ex As Exception
+                Throw
 
             Finally
                 dar.Close()
@@ -571,6 +587,10 @@ NATURALEZAENCONTRADA:
             End Try
 
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -629,6 +649,7 @@ NATURALEZAENCONTRADA:
                 ds.Tables("Cabecera").Rows.Add(Dr)
 
             Catch ex As Exception
+                Throw
 
             Finally
                 dar.Close()
@@ -637,6 +658,10 @@ NATURALEZAENCONTRADA:
             End Try
 
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -692,6 +717,7 @@ NATURALEZAENCONTRADA:
                 ds.Tables("Cabecera").Rows.Add(Dr)
 
             Catch ex As Exception
+                Throw
 
             Finally
                 dar.Close()
@@ -700,6 +726,10 @@ NATURALEZAENCONTRADA:
             End Try
 
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -755,6 +785,7 @@ NATURALEZAENCONTRADA:
                 ds.Tables("Cabecera").Rows.Add(Dr)
 
             Catch ex As Exception
+                Throw
 
             Finally
                 dar.Close()
@@ -763,6 +794,10 @@ NATURALEZAENCONTRADA:
             End Try
 
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
