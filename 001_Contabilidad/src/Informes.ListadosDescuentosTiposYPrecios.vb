@@ -49,12 +49,12 @@ Partial Public Class Informes
                 cmd.Parameters.AddWithValue("@desdecodigo", If(desdecodigo, ""))
                 cmd.Parameters.AddWithValue("@hastacodigo", If(hastacodigo, ""))
             End If
-            ' If ExecuteReader throws, the inner Try is never entered, so its Finally does not run
-            ' and the exception reaches the caller through the outer Try.
+            ' If ExecuteReader throws, the inner Try is never entered, so the outer Finally closes
+            ' the connection and the exception reaches the caller.
             dar = cmd.ExecuteReader
 
-            ' An error while copying rows is caught and nothing is done with it. The caller still
-            ' gets ds, holding the detail rows added so far and possibly no header row.
+            ' An error while copying rows is passed on to the caller once the Finally below has
+            ' closed the reader and the connection.
             Try
                 While dar.Read
                     dr = ds.Tables("Detalle").NewRow
@@ -74,7 +74,7 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(dr)
 
             Catch
-
+                Throw
             Finally
                 ' The reader is closed before the connection, and then ser.Cerrar receives the
                 ' same connection object.
@@ -83,6 +83,10 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -145,13 +149,17 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(dr)
 
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -211,13 +219,17 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(dr)
 
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -278,13 +290,17 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(dr)
 
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -345,13 +361,17 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(dr)
 
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -418,13 +438,17 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(dr)
 
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -499,13 +523,17 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(dr)
 
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -573,13 +601,17 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(dr)
 
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -653,13 +685,17 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(dr)
 
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
