@@ -55,13 +55,19 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Cont
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Catch ex As Exception
+            Throw
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
         Return ds
     End Function
@@ -107,12 +113,17 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Cont
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
         Return ds
     End Function
@@ -158,12 +169,17 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Cont
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
         Return ds
     End Function
@@ -218,12 +234,17 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Cont
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
         Return ds
     End Function
@@ -257,12 +278,12 @@ Partial Public Class Informes
               " FROM COMPRAS COM, MONEDA M, PROVEEDOR P, TIPOCOMPROBANTE C " & _
               " WHERE COM.CODMONEDA = M.CODMONEDA AND COM.CODPROVEEDOR = P.CODPROVEEDOR " & _
               " AND C.CODCOMPROBANTE = COM.CODCOMPROBANTE " & _
-              " AND COM.CODEMPRESA = 1  " & _
-              " AND CONVERT(DATETIME, COM.FECHACOMPRA, 103) BETWEEN (CAST('01/01/2005' AS DATETIME)) AND (CAST('31/12/2005' AS DATETIME))  " & _
+              " AND COM.CODEMPRESA = @CodEmpresa  " & _
+              " AND CONVERT(DATETIME, COM.FECHACOMPRA, 103) BETWEEN (CAST(@Desde AS DATETIME)) AND (CAST(@Hasta AS DATETIME))  " & _
               " AND COM.CODPROVEEDOR BETWEEN 1 AND 99999999999 " & _
               " AND COM.CODMONEDA BETWEEN 1 AND 3 " & _
               " AND COM.CODCOMPROBANTE BETWEEN 1 AND 9999 " & _
-              " AND COM.CODSUCURSAL BETWEEN 1 AND 2 "
+              " AND COM.CODSUCURSAL = @CodSucursal "
         Select Case Orden
             Case 0
                 sql = sql & " ORDER BY COM.FECHACOMPRA"
@@ -271,6 +292,10 @@ Partial Public Class Informes
         End Select
         Try
             cmd = New SqlCommand(sql, cnn)
+            cmd.Parameters.AddWithValue("@CodEmpresa", EmpCodigo)
+            cmd.Parameters.AddWithValue("@CodSucursal", SucCodigo)
+            cmd.Parameters.AddWithValue("@Desde", If(Desde, ""))
+            cmd.Parameters.AddWithValue("@Hasta", If(Hasta, ""))
             dar = cmd.ExecuteReader()
             Try
                 Cont = 0
@@ -292,12 +317,17 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Cont
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
         Return ds
     End Function
