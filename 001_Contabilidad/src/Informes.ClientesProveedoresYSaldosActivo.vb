@@ -108,6 +108,7 @@ Partial Public Class Informes
                 InfClientes.Tables("Cabecera").Rows.Add(dr)
 
             Catch ex As Exception
+                Throw
 
             Finally
                 dar.Close()
@@ -116,6 +117,11 @@ Partial Public Class Informes
             End Try
             Return InfClientes
         Catch ex As Exception
+            If cnn IsNot Nothing AndAlso cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
+            Throw
 
         Finally
 
@@ -171,6 +177,7 @@ Partial Public Class Informes
                 InfProveedores.Tables("Cabecera").Rows.Add(dr)
 
             Catch ex As Exception
+                Throw
 
             Finally
                 dar.Close()
@@ -178,6 +185,12 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
             Return InfProveedores
+        Catch ex As Exception
+            If cnn IsNot Nothing AndAlso cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
+            Throw
         Finally
 
         End Try
@@ -199,10 +212,11 @@ Partial Public Class Informes
             " R.CUOTADEPRE,  ISNULL(R.DEPREACU,0) AS DEPREACU, ISNULL(R.NETO,0) AS NETO, " & _
             " ISNULL(R.DEPREACUANTERIOR, 0) AS DEPREACUANTERIOR, " & _
             " R.INICIO, R.FIN, ISNULL(R.FECHA, '') AS FECHA, R.FECGRA, R.ACCION " & _
-            "FROM  REVALUO R, ACTIVOFIJO A  WHERE R.CODACTIVO = A.CODACTIVO AND ACCION = 1 "
+            "FROM  REVALUO R, ACTIVOFIJO A  WHERE R.CODACTIVO = A.CODACTIVO AND ACCION = 1 AND R.CODEMPRESA = @CodEmpresa "
 
         Try
             cmd = New SqlCommand(sql, cnn)
+            cmd.Parameters.AddWithValue("@CodEmpresa", EmpCodigo)
             dar = cmd.ExecuteReader
             Try
                 Dim dr As DataRow
@@ -229,6 +243,7 @@ Partial Public Class Informes
                 InfCargaDeSaldosActivo.Tables("Cabecera").Rows.Add(dr)
 
             Catch ex As Exception
+                Throw
 
             Finally
                 dar.Close()
@@ -236,6 +251,12 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
             Return InfCargaDeSaldosActivo
+        Catch ex As Exception
+            If cnn IsNot Nothing AndAlso cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
+            Throw
         Finally
 
         End Try
