@@ -179,7 +179,7 @@ Partial Public Class Informes
                                 aux.Text = 0
                                 aux.Text = dar("GRAVADASINF")
                                 aux.TextoSQL(aux.Text)
-                                dr("Numero6") = CDbl(aux.Text) / FactorCambio
+                                dr("Numero6") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
                                 dr("Numero1") = 0
                                 monto_iva_gs5 = 0
                                 monto_iva_gs10 = 0
@@ -229,7 +229,7 @@ Partial Public Class Informes
                                             ' decimals IMPORTE 1000 gives 909 and 91. A zero
                                             ' COHEFICIENTE throws DivideByZeroException, which
                                             ' ends the report in the outer Catch.
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -242,7 +242,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -260,10 +260,10 @@ Partial Public Class Informes
                                     aux.Text = dar("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
-                                    ' monto_letras takes the converted text here, so the total
+                                    ' monto_letras takes the converted amount here, so the total
                                     ' below is built from converted amounts before the factor
                                     ' division.
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = dar("EXENTASINF")
@@ -309,7 +309,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             dr("Numero2") = Math.Round(monto_iva_gs10, candecimales)
                                             If IsDBNull(dr("Numero7")) Then
@@ -317,7 +317,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             dr("Numero7") = Math.Round(monto_iva_gs5, candecimales)
                                             If IsDBNull(dr("Numero2")) Then
@@ -365,7 +365,7 @@ Partial Public Class Informes
                                     pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                     If porcentajeiva = 10 Then
-                                        monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                         aux.TextoSQL(aux.Text)
@@ -375,7 +375,7 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If porcentajeiva = 5 Then
-                                        monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                         aux.TextoSQL(aux.Text)
@@ -391,7 +391,7 @@ Partial Public Class Informes
                                 aux.Text = dar("IMPUESTOSINF")
                                 aux.TextoSQL(aux.Text)
                                 dr("Numero2") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
-                                monto_letras = dar("GRAVADASINF")
+                                monto_letras = Val(dar("GRAVADASINF"))
                                 dr("Numero7") = 0
                             End If
                             aux.Text = dar("EXENTASINF")
@@ -443,7 +443,7 @@ Partial Public Class Informes
                                     pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                     If porcentajeiva = 10 Then
-                                        monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         dr("Numero2") = Math.Round(monto_iva_gs10, candecimales)
                                         If IsDBNull(dr("Numero7")) Then
@@ -451,7 +451,7 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If porcentajeiva = 5 Then
-                                        monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         dr("Numero7") = Math.Round(monto_iva_gs5, candecimales)
                                         If IsDBNull(dr("Numero2")) Then
@@ -499,7 +499,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -509,7 +509,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -525,7 +525,7 @@ Partial Public Class Informes
                                     aux.Text = dar("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = aux.Text
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = dar("EXENTASINF")
@@ -568,7 +568,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -578,7 +578,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -594,7 +594,7 @@ Partial Public Class Informes
                                     aux.Text = dar("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = Math.Round(CDbl(aux.Text) / tempCotizacion2, candecimales)
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = dar("EXENTASINF")
@@ -643,7 +643,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -653,7 +653,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -669,7 +669,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
                                     dr("Numero7") = 0
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
                                 End If
                                 aux.Text = 0
                                 aux.Text = monto_letras
@@ -711,7 +711,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             dr("Numero2") = Math.Round(monto_iva_gs10, candecimales)
                                             If IsDBNull(dr("Numero7")) Then
@@ -719,7 +719,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             dr("Numero7") = Math.Round(monto_iva_gs5, candecimales)
                                             If IsDBNull(dr("Numero2")) Then
@@ -766,7 +766,7 @@ Partial Public Class Informes
                                     pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                     If porcentajeiva = 10 Then
-                                        monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                         aux.TextoSQL(aux.Text)
@@ -776,7 +776,7 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If porcentajeiva = 5 Then
-                                        monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                         aux.TextoSQL(aux.Text)
@@ -791,7 +791,7 @@ Partial Public Class Informes
                                 aux.Text = dar("IMPUESTOSINF")
                                 aux.TextoSQL(aux.Text)
                                 dr("Numero2") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
-                                monto_letras = dar("GRAVADASINF")
+                                monto_letras = Val(dar("GRAVADASINF"))
                                 dr("Numero7") = 0
                             End If
                             aux.Text = 0
@@ -844,7 +844,7 @@ Partial Public Class Informes
                                     pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                     If porcentajeiva = 10 Then
-                                        monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         dr("Numero2") = Math.Round(monto_iva_gs10, candecimales)
                                         If IsDBNull(dr("Numero7")) Then
@@ -852,7 +852,7 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If porcentajeiva = 5 Then
-                                        monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         dr("Numero7") = Math.Round(monto_iva_gs5, candecimales)
                                         If IsDBNull(dr("Numero2")) Then
@@ -897,7 +897,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -907,7 +907,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -922,7 +922,7 @@ Partial Public Class Informes
                                     aux.Text = dar("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = aux.Text
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = 0
@@ -965,7 +965,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -975,7 +975,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -990,7 +990,7 @@ Partial Public Class Informes
                                     aux.Text = dar("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = Math.Round(CDbl(aux.Text) / tempCotizacion2, candecimales)
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = 0
@@ -1096,6 +1096,11 @@ Partial Public Class Informes
 
             ' Any error here shows the full exception text. The function still returns ds, holding
             ' the detail rows added so far.
+            If dar IsNot Nothing AndAlso Not dar.IsClosed Then dar.Close()
+            If cnn IsNot Nothing AndAlso cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
             MsgBox(ex2.ToString)
 
         End Try
