@@ -55,6 +55,7 @@ Partial Public Class Informes
 
 
         str_Update = " update revaluo set "
+        Try
         ' If the company has no data row, the form number and order number stay Nothing in the
         ' header.
         dar_Report = Funcion.DatosEmpresa(EmpCodigo, SucCodigo)
@@ -71,8 +72,6 @@ Partial Public Class Informes
         End If
         dar_Report.Close()
 
-
-        Try
 
             cmd = New SqlCommand(sql, cnn)
             cmd.Parameters.AddWithValue("@pfecini", If(fecini, ""))
@@ -217,8 +216,8 @@ Partial Public Class Informes
                         dr("Numero5") = dar("CANTIDADANHO")
 
                         ' Assets acquired in the starting year, when this period is not
-                        ' depreciated, show only their previous value and coefficient. Every other
-                        ' amount is shown as zero.
+                        ' depreciated, show only their previous value, coefficient and remaining
+                        ' years. Every other amount is shown as zero.
                         If (Ver_Activos_del_Periodo = True And dar("ANHO") = CDate(fecini).Year) And Deprecia_Este_Periodo = False Then
                             dr("Numero6") = dar("RAVALUOANTERIOR")
                             dr("Numero7") = 0
@@ -229,7 +228,7 @@ Partial Public Class Informes
                             dr("Numero12") = 0
                             dr("Numero13") = 0
                             dr("Numero14") = 0
-                            dr("Numero15") = mesdepre - 1
+                            dr("Numero15") = mesdepre
                             dr("Numero16") = dar("RAVALUOANTERIOR")
                             dr("Numero17") = dar("cuentaactivo")
                         Else
@@ -324,8 +323,11 @@ Partial Public Class Informes
                     ' rows of this period.
                     cmd2.Parameters.AddWithValue("@pfecini", If(fecini, ""))
                     cmd2.Parameters.AddWithValue("@pfecfin", If(fecfin, ""))
-                    cmd2.ExecuteNonQuery()
-                    cnn2.Close()
+                    Try
+                        cmd2.ExecuteNonQuery()
+                    Finally
+                        cnn2.Close()
+                    End Try
                 End If
 
             Catch sqlex As SqlException
@@ -339,7 +341,7 @@ Partial Public Class Informes
                 cnn.Close()
             End Try
         Finally
-
+            cnn.Close()
         End Try
         Return ds
 
@@ -408,7 +410,7 @@ Partial Public Class Informes
                 cnn.Close()
             End Try
         Finally
-
+            cnn.Close()
         End Try
         Return ds
 
@@ -496,7 +498,7 @@ Partial Public Class Informes
                 cnn.Close()
             End Try
         Finally
-
+            cnn.Close()
         End Try
         Return ds
 
