@@ -148,7 +148,7 @@ Public Class Importador
                     ' This cleanup runs on success, failure and early exit. Its own errors are
                     ' swallowed, for example when temp.gr was never created.
                     Try
-                        FileClose(2)
+                        FileClose(1, 2)
                         System.IO.File.Delete(Dir & "\temp.gr")
                     Catch ex As Exception
 
