@@ -646,8 +646,7 @@ Public Class PlanCuentas
         Me.SaveFileDialog1.AddExtension = True
         Me.SaveFileDialog1.Title = "ElriVo guardar el plan de cuentas a archivo GR"
         Me.SaveFileDialog1.Filter = "Archivos de Trust-Py (*.gr)|*.gr"
-        Me.SaveFileDialog1.ShowDialog()
-        If SaveFileDialog1.FileName <> "" Then
+        If Me.SaveFileDialog1.ShowDialog() = DialogResult.OK AndAlso SaveFileDialog1.FileName <> "" Then
             Dim contrasen As String
             contrasen = "93"
             If contrasen = "" Then
