@@ -218,6 +218,7 @@ Public Class RangoControlDeAsientos
         Me.Controls.Add(Me.btnCerrar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Text = "Rango de Balances"
+        PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
         '------------------FIN INICIALIZACION DE CONTROLES DEL SKIN-------------------------
 
