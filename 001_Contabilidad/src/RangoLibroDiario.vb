@@ -241,6 +241,7 @@ Public Class RangoLibroDiario
         Me.Controls.Add(Me.btnCerrar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Text = "Libro Diario"
+        Me.PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
     End Sub
 
