@@ -250,6 +250,7 @@ Public Class RangoGeografia
         Me.Controls.Add(btnCerrar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Text = "Rango de Geografía"
+        PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
     End Sub
 
