@@ -230,6 +230,7 @@ Public Class RangoTipoComprobante
         Me.Controls.Add(btnCerrar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Text = "RangoCargoContacto"
+        PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
