@@ -229,6 +229,7 @@ Public Class RangoPresupuesto
         Me.Controls.Add(btnCerrar)
         FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Text = "RangoPresupuesto"
+        Me.PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
