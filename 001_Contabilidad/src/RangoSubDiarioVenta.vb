@@ -243,6 +243,7 @@ Partial Public Class RangoSubDiarioVenta
         Me.Controls.Add(btnCerrar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Text = "Rango de Balances"
+        Me.PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
