@@ -198,6 +198,7 @@ Public Class RangoMoneda
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Text = "Libro Diario"
 
+        PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
     End Sub
 #End Region
