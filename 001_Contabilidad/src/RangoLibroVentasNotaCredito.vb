@@ -248,6 +248,7 @@ Partial Public Class RangoLibroVentasNotaCredito
         Me.Controls.Add(btnCerrar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Text = "Libro Mayor"
+        PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
     End Sub
 
