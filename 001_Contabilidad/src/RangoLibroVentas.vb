@@ -221,6 +221,7 @@ Public Class RangoLibroVentas
         Me.Controls.Add(btnCerrar)
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
         Me.Text = "Libro Mayor"
+        PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
