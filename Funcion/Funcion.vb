@@ -74,15 +74,28 @@ Public Class Funcion
 
 #Region "Colores"
     ' Colours are kept as colour names, the form the program writes with Color.Name and reads back
-    ' with Color.FromName. An empty or unknown name gives 0 for each component.
+    ' with ColorDesdeNombre. An empty or unknown name gives 0 for each component.
     Public Shared Function ColorRed(ByVal color As String) As Integer
-        Return Drawing.Color.FromName(If(color, "").Trim).R
+        Return ColorDesdeNombre(If(color, "").Trim).R
     End Function
     Public Shared Function ColorGreen(ByVal color As String) As Integer
-        Return Drawing.Color.FromName(If(color, "").Trim).G
+        Return ColorDesdeNombre(If(color, "").Trim).G
     End Function
     Public Shared Function ColorBlue(ByVal color As String) As Integer
-        Return Drawing.Color.FromName(If(color, "").Trim).B
+        Return ColorDesdeNombre(If(color, "").Trim).B
+    End Function
+
+    ''' <summary>
+    ''' Turns a saved Color.Name back into a colour: a known name by name, a custom colour's name
+    ''' (its ARGB in hexadecimal, e.g. "ff8080c0") as that ARGB.
+    ''' </summary>
+    Public Shared Function ColorDesdeNombre(ByVal nombre As String) As Drawing.Color
+        Dim c As Drawing.Color = Drawing.Color.FromName(nombre)
+        Dim argb As Integer
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, NumberStyles.HexNumber, CultureInfo.InvariantCulture, argb) Then
+            c = Drawing.Color.FromArgb(argb)
+        End If
+        Return c
     End Function
 #End Region
 
