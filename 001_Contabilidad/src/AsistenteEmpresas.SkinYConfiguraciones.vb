@@ -218,7 +218,7 @@ Partial Public Class AsistenteEmpresas
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         Me.Refresh()
-        ' Name is the text form that Configuraciones later passes to Color.FromName. Painting
+        ' Name is the text form that Configuraciones later passes to ColorDesdeNombre. Painting
         ' reads the pickers directly, not these strings.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -358,15 +358,15 @@ Partial Public Class AsistenteEmpresas
 
                 If nd.Attributes.GetNamedItem("key").Value = "AsistenteEmpresasColor1" Then
 
-                    ' Color.FromName gives an ARGB value of 0 for a name that is not a predefined
-                    ' color. If a key appears twice, the later entry wins.
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nd.Attributes.GetNamedItem("value").Value.ToString())
+                    ' ColorDesdeNombre gives an ARGB value of 0 for a name that is neither a
+                    ' predefined color nor hexadecimal ARGB. If a key appears twice, the later entry wins.
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nd.Attributes.GetNamedItem("value").Value.ToString())
 
                 End If
 
                 If nd.Attributes.GetNamedItem("key").Value = "AsistenteEmpresasColor2" Then
 
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nd.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nd.Attributes.GetNamedItem("value").Value.ToString())
 
                 End If
 
