@@ -624,10 +624,10 @@ Public Class Cliente
                     End If
                 End If
                 If subnodo.Attributes.GetNamedItem("key").Value = "ClienteColor1" Then
-                    TopLeftColor.Color = Color.FromName(subnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(subnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If subnodo.Attributes.GetNamedItem("key").Value = "ClienteColor2" Then
-                    BottomRightColor.Color = Color.FromName(subnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(subnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
