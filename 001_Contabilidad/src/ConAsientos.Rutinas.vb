@@ -60,10 +60,10 @@ Partial Public Class ConAsientos
                     End If
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = "ConAsientosColor1" Then
-                    TopLeftColor.Color = Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xmlnode.Attributes.GetNamedItem("value").Value)
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = "ConAsientosColor2" Then
-                    BottomRightColor.Color = Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xmlnode.Attributes.GetNamedItem("value").Value)
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = "ConAsientosMesDeTrabajo" Then
                     CheckBox1.Checked = (Val(xmlnode.Attributes.GetNamedItem("value").Value) <> 0)
