@@ -181,7 +181,7 @@ Public Class Importador
 
         Me.Refresh()
         ' Color names are kept so that the Closing handler can write them to ElriVo.xml.
-        ' Configuraciones restores them with Color.FromName.
+        ' Configuraciones restores them with ColorDesdeNombre.
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
 
@@ -250,10 +250,10 @@ Public Class Importador
                     End If
                 End If
                 If xNode.Attributes.GetNamedItem("key").Value = "ImportarPlanColor1" Then
-                    TopLeftColor.Color = Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If xNode.Attributes.GetNamedItem("key").Value = "ImportarPlanColor2" Then
-                    BottomRightColor.Color = Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
