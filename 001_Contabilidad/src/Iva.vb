@@ -639,12 +639,12 @@ Partial Public Class Iva
                     End If
                 End If
                 If nod.Attributes.GetNamedItem("key").Value = "IvaColor1" Then
-                    ' Colours are stored as Color.Name and read back with Color.FromName, so both
+                    ' Colours are stored as Color.Name and read back with ColorDesdeNombre, so both
                     ' ends must use the name form.
-                    TopLeftColor.Color = Color.FromName(nod.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nod.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nod.Attributes.GetNamedItem("key").Value = "IvaColor2" Then
-                    BottomRightColor.Color = Color.FromName(nod.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nod.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
