@@ -10,7 +10,7 @@ Partial Public Class LibroCompra
 
     ''' <summary>
     ''' Color1 and Color2 keep the colour names that _Closing writes back to ElriVo.xml.
-    ''' Color.FromName reads them back in Configuraciones, so only names it accepts round-trip.
+    ''' ColorDesdeNombre reads them back in Configuraciones.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
@@ -82,10 +82,10 @@ Partial Public Class LibroCompra
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Name.ToString & "Ultimo" Then
                     ' Val turns the stored text into a number, and any nonzero value checks the
