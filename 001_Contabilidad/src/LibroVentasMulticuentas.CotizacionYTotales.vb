@@ -311,9 +311,9 @@ Partial Public Class LibroVentasMulticuentas
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaColor1" Then
-                    ' Color.FromName gives an empty color with alpha 0 for an unknown name instead
+                    ' ColorDesdeNombre gives an empty color with alpha 0 for an unknown name instead
                     ' of throwing.
-                    TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaCargar" Then
@@ -322,7 +322,7 @@ Partial Public Class LibroVentasMulticuentas
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaColor2" Then
-                    BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaMesDeTrabajo" Then
