@@ -64,12 +64,12 @@ Public Class Moneda
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = "MonedaColor1" Then
-                    ' Color.FromName only recognises known colour names; an unknown name yields a
-                    ' colour whose ARGB components are all zero.
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    ' ColorDesdeNombre reads a known colour name or a custom colour's hexadecimal
+                    ' ARGB; any other name yields a colour whose ARGB components are all zero.
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "MonedaColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
@@ -603,7 +603,7 @@ Public Class Moneda
         ' event gets called
         Me.Refresh()
         ' Keep the names rather than the Color values, because Configuraciones reads them back
-        ' through Color.FromName.
+        ' through ColorDesdeNombre.
         color1 = Me.TopLeftColor.Color.Name.ToString
         color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub
