@@ -90,12 +90,12 @@ Public Class NombreContacto2
                     End If
                 End If
                 If CurrentNode.Attributes.GetNamedItem("key").Value = "NombreContacto2Color1" Then
-                    ' The value is a colour name, read back with Color.FromName, the same form
+                    ' The value is a colour name, read back with ColorDesdeNombre, the same form
                     ' ColorChanged stores.
-                    Me.TopLeftColor.Color = Color.FromName(CurrentNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(CurrentNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If CurrentNode.Attributes.GetNamedItem("key").Value = "NombreContacto2Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(CurrentNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(CurrentNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
