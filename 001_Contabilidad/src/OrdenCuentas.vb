@@ -133,7 +133,7 @@ Public Class OrdenCuentas
     ''' <summary>
     ''' Reads ElriVo.xml from the folder of the executing assembly, taking "add" entries under
     ''' configuration/Usuario. A value of "1" maximizes the form and any other value leaves it
-    ''' normal. Colours are restored by name through Color.FromName.
+    ''' normal. Colours are restored by name through ColorDesdeNombre.
     ''' </summary>
     Sub Configuraciones()
         Dim mFicheroXml As System.IO.FileInfo
@@ -161,10 +161,10 @@ Public Class OrdenCuentas
                     End If
                 End If
                 If Node.Attributes.GetNamedItem("key").Value = "OrdenCuentasColor1" Then
-                    TopLeftColor.Color = Color.FromName(Node.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(Node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If Node.Attributes.GetNamedItem("key").Value = "OrdenCuentasColor2" Then
-                    BottomRightColor.Color = Color.FromName(Node.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(Node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
