@@ -371,10 +371,10 @@ Partial Public Class Pais
                     End If
                 End If
                 If subnodo.Attributes.GetNamedItem("key").Value = "PaisColor1" Then
-                    TopLeftColor.Color = Color.FromName(subnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(subnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If subnodo.Attributes.GetNamedItem("key").Value = "PaisColor2" Then
-                    BottomRightColor.Color = Color.FromName(subnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(subnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
