@@ -32,7 +32,7 @@ Public Class PlanCuentas
 
 	Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 		Me.Refresh()
-        ' Names are stored because Color.FromName reads them back in Configuraciones. A system
+        ' Names are stored because ColorDesdeNombre reads them back in Configuraciones. A system
         ' colour keeps its name, e.g. "Control".
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -92,10 +92,10 @@ Public Class PlanCuentas
                     End If
                 End If
                 If objNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(objNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(objNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If objNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(objNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(objNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
