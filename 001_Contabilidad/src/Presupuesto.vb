@@ -127,7 +127,7 @@ Public Class Presupuesto
     ''' <summary>
     ''' Reads ElriVo.xml from beside the executing assembly and expects configuration/Usuario with
     ''' add key/value entries. A value of "1" for the key Presupuesto maximises the window; any
-    ''' other value gives a normal window. Colours are read as names through Color.FromName. Nothing
+    ''' other value gives a normal window. Colours are read as names through ColorDesdeNombre. Nothing
     ''' here catches a missing file, node or attribute, so those errors propagate out of Load.
     ''' </summary>
     Sub Configuraciones()
@@ -152,11 +152,11 @@ Public Class Presupuesto
                 End If
                 If code.Attributes.GetNamedItem("key").Value = "PresupuestoColor1" Then          'Saber el color del titulo azul
                     TopLeftColor.Color =
-                        Drawing.Color.FromName(code.Attributes.GetNamedItem("value").Value.ToString)
+                        Global.Funcion.Funcion.ColorDesdeNombre(code.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If code.Attributes.GetNamedItem("key").Value = "PresupuestoColor2" Then          'Saber el color de fondo
                     BottomRightColor.Color =
-                        Drawing.Color.FromName(code.Attributes.GetNamedItem("value").Value.ToString)
+                        Global.Funcion.Funcion.ColorDesdeNombre(code.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
