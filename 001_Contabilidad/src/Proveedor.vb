@@ -568,10 +568,10 @@ Partial Public Class Proveedor
                     End If
                 End If
                 If subnodo.Attributes.GetNamedItem("key").Value = "ProveedorColor1" Then
-                    TopLeftColor.Color = Color.FromName(subnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(subnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If subnodo.Attributes.GetNamedItem("key").Value = "ProveedorColor2" Then
-                    BottomRightColor.Color = Color.FromName(subnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(subnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
