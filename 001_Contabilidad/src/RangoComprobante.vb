@@ -44,7 +44,7 @@ Public Class RangoComprobante
     ''' <summary>
     ''' Settings come from ElriVo.xml beside the executing assembly, read as
     ''' configuration/Usuario/add entries. The key equal to the form Name holds "1" for maximised.
-    ''' Name &amp; "Color1" and Name &amp; "Color2" hold colour names for Color.FromName. A missing
+    ''' Name &amp; "Color1" and Name &amp; "Color2" hold colour names for ColorDesdeNombre. A missing
     ''' file or section throws.
     ''' </summary>
     Private Sub Configuraciones()
@@ -67,11 +67,11 @@ Public Class RangoComprobante
                     End If
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
