@@ -218,8 +218,7 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Repaints first, because OnPaintBackground reads the pickers directly.
         Me.Refresh()
         ' Color1 and Color2 are only assigned here. The Closing handler writes exactly these two
-        ' strings back to ElriVo.xml. Configuraciones rebuilds them with Color.FromName, so named
-        ' colours such as SteelBlue round-trip by name.
+        ' strings back to ElriVo.xml. Configuraciones rebuilds them with ColorDesdeNombre.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
 
@@ -349,10 +348,10 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
                 ' Keys are compared exactly and case-sensitively. A missing key leaves the
                 ' designer colour in place.
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoConInventarioColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoConInventarioColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next nodo
