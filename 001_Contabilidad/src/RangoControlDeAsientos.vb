@@ -455,10 +455,10 @@ Public Class RangoControlDeAsientos
             If objNode.Name = "add" Then
                 If objNode.Attributes.GetNamedItem("key").Value = "RangoControlDeAsientosColor1" Then
                     ' The name read here is the one the Closing handler stored from Color.Name.
-                    TopLeftColor.Color = System.Drawing.Color.FromName(objNode.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(objNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If objNode.Attributes.GetNamedItem("key").Value = "RangoControlDeAsientosColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(objNode.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(objNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
