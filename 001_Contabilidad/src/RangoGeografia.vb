@@ -278,8 +278,7 @@ Public Class RangoGeografia
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Refresh repaints the gradient with the new colour. The name stored here is what
-        ' Configuraciones later passes to Color.FromName, so it must be a known colour name to
-        ' restore as chosen.
+        ' Configuraciones later passes to ColorDesdeNombre.
         Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -519,11 +518,11 @@ Public Class RangoGeografia
         For Each linkNode As XmlNode In documentoXml("configuration")("Usuario")
             If linkNode.Name = "add" Then
                 If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
-                    TopLeftColor.Color = Color.FromName(linkNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(linkNode.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor2" Then
-                    BottomRightColor.Color = Color.FromName(linkNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(linkNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
