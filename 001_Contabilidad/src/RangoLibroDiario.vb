@@ -276,7 +276,7 @@ Public Class RangoLibroDiario
 
     ''' <summary>
     ''' Repaints at once so the gradient shows the new colour. It also keeps the colour names for
-    ''' the Closing handler to save; Configuraciones reads them back with Color.FromName.
+    ''' the Closing handler to save; Configuraciones reads them back with ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
@@ -558,15 +558,15 @@ Public Class RangoLibroDiario
             If node.Name = "add" Then
                 If node.Attributes.GetNamedItem("key").Value = "LibroDiarioColor1" Then
 
-                    ' Color.FromName does not throw on an unknown name. It returns a colour whose
+                    ' ColorDesdeNombre does not throw on an unknown name. It returns a colour whose
                     ' ARGB value is zero.
-                    Me.TopLeftColor.Color = Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = "LibroDiarioColor2" Then
 
-                    Me.BottomRightColor.Color = Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
