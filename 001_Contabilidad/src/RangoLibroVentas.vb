@@ -562,12 +562,11 @@ Public Class RangoLibroVentas
         For Each oXmlNode In document("configuration")("Usuario")
             If oXmlNode.Name() = "add" Then
                 If oXmlNode.Attributes.GetNamedItem("key").Value = "RangoLibroVentasColor1" Then
-                    ' Colours are stored by name, so only named colours survive the round trip
-                    ' through Color.Name and Color.FromName.
-                    TopLeftColor.Color = Color.FromName(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
+                    ' Colours are stored by name (Color.Name) and read back with ColorDesdeNombre.
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If oXmlNode.Attributes.GetNamedItem("key").Value = "RangoLibroVentasColor2" Then
-                    BottomRightColor.Color = Color.FromName(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
