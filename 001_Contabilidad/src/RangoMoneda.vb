@@ -231,7 +231,7 @@ Public Class RangoMoneda
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
-        ' Color.Name is the form that Configuraciones later hands to Color.FromName. Color1 and
+        ' Color.Name is the form that Configuraciones later hands to ColorDesdeNombre. Color1 and
         ' Color2 are set only here.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -396,10 +396,10 @@ Public Class RangoMoneda
         For Each FSet As Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
             If FSet.Name = "add" Then
                 If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(FSet.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(FSet.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(FSet.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(FSet.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
