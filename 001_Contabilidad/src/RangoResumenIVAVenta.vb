@@ -108,12 +108,11 @@ Public Class RangoResumenIVAVenta
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor1" Then
-                    ' Colours are stored by name, so the value must be a name Color.FromName
-                    ' knows.
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    ' Colours are stored by name and read back with ColorDesdeNombre.
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "RangoResumenFacturasColor2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
