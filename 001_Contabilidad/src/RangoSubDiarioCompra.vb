@@ -242,7 +242,7 @@ Public Class RangoSubDiarioCompra
     End Function
     ''' <summary>
     ''' Color1 and Color2 hold the colour names that the Closing handler writes to the settings
-    ''' file. Configuraciones reads them back with Color.FromName.
+    ''' file. Configuraciones reads them back with ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
@@ -472,13 +472,13 @@ Public Class RangoSubDiarioCompra
             If node.Name = "add" Then
 
                 If node.Attributes.GetNamedItem("key").Value = "RangoSubDiarioCompraColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
 
 
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = "RangoSubDiarioCompraColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
 
 
                 End If
