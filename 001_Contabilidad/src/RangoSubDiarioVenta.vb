@@ -276,7 +276,7 @@ Partial Public Class RangoSubDiarioVenta
 
     ''' <summary>
     ''' Refresh repaints the gradient with the new colours. The stored names are what
-    ''' Configuraciones later passes to Color.FromName.
+    ''' Configuraciones later passes to ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         'set the invalidate flag, so the panel will be redrawn
@@ -526,10 +526,10 @@ Partial Public Class RangoSubDiarioVenta
             If node.Name = "add" Then
                 ' Recuperamos el valor de cada propiedad clave-valor
                 If node.Attributes.GetNamedItem("key").Value = "RangoSubDiarioVentaColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "RangoSubDiarioVentaColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
 
