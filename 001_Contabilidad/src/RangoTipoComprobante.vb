@@ -238,7 +238,7 @@ Public Class RangoTipoComprobante
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
         ' Colours are kept by name so they can be written to the settings file and later restored
-        ' with Color.FromName. For example, SteelBlue is stored as "SteelBlue".
+        ' with ColorDesdeNombre. For example, SteelBlue is stored as "SteelBlue".
         Color1 = Me.TopLeftColor.Color.Name.ToString
         Color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub
@@ -303,11 +303,11 @@ Public Class RangoTipoComprobante
                 End If
 
                 If xNode.Attributes.GetNamedItem("key").Value = "RangoTipoComprobanteColor1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If xNode.Attributes.GetNamedItem("key").Value = "RangoTipoComprobanteColor2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
 
