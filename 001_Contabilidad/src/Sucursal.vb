@@ -11,7 +11,7 @@ Public Class Sucursal
 
     ''' <summary>
     ''' Keeps the colour names for Sucursal_Closing to write back. They are read again with
-    ''' Color.FromName in Configuraciones.
+    ''' ColorDesdeNombre in Configuraciones.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
@@ -64,10 +64,10 @@ Public Class Sucursal
                     End If
                 End If
                 If lanode.Attributes.GetNamedItem("key").Value = "SucursalColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(lanode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(lanode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If lanode.Attributes.GetNamedItem("key").Value = "SucursalColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(lanode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(lanode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
