@@ -139,9 +139,9 @@ Public Class TipoGasto
                                 Me.WindowState = FormWindowState.Normal
                             End If
                         Case "TipoGastoColor1"
-                            TopLeftColor.Color = System.Drawing.Color.FromName(xNodo.Attributes.GetNamedItem("value").Value.ToString())
+                            TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNodo.Attributes.GetNamedItem("value").Value.ToString())
                         Case "TipoGastoColor2"
-                            BottomRightColor.Color = System.Drawing.Color.FromName(xNodo.Attributes.GetNamedItem("value").Value.ToString())
+                            BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNodo.Attributes.GetNamedItem("value").Value.ToString())
                         Case Else
 
                     End Select
