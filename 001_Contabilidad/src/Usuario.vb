@@ -93,8 +93,8 @@ Public Class Usuario
                 If node.Attributes.GetNamedItem("key").Value = "Usuario" Then
                     If node.Attributes.GetNamedItem("value").Value = "1" Then Me.WindowState = FormWindowState.Maximized Else Me.WindowState = FormWindowState.Normal
                 End If
-                If node.Attributes.GetNamedItem("key").Value = "UsuarioColor1" Then TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
-                If node.Attributes.GetNamedItem("key").Value = "UsuarioColor2" Then BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                If node.Attributes.GetNamedItem("key").Value = "UsuarioColor1" Then TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
+                If node.Attributes.GetNamedItem("key").Value = "UsuarioColor2" Then BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next
     End Sub
