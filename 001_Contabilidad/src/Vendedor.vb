@@ -33,7 +33,7 @@ Public Class Vendedor
     Dim color2 As String
     ''' <summary>
     ''' Colour names are kept so that Closing can write them and Configuraciones can restore them
-    ''' with Color.FromName.
+    ''' with ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         'El color de ambos controles a cambiado asi que forzamos a la forma a redibujarse
@@ -103,10 +103,10 @@ Public Class Vendedor
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "VendedorColor1" Then
-                    TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "VendedorColor2" Then
-                    BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
 
