@@ -19,8 +19,7 @@ Partial Public Class VentasContabilidad
         ' Repaint the background with the new color
         Me.Refresh()
         ' Color1 and Color2 are set only here, so Closing saves whatever this handler last
-        ' recorded. Only named colours round-trip, because Color.FromName on load resolves names
-        ' and not the hex text that Name gives for custom colours.
+        ' recorded.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -89,10 +88,10 @@ Partial Public Class VentasContabilidad
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "VentasContabilidadColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "VentasContabilidadColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
