@@ -616,8 +616,7 @@ Public Class Zona
     End Sub
 
     ''' <summary>
-    ''' Stores the picker colours by name for Zona_Closing to save. Only known colour names survive
-    ''' the round trip through Color.FromName.
+    ''' Stores the picker colours by name for Zona_Closing to save.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
@@ -671,10 +670,10 @@ Public Class Zona
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "ZonaColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "ZonaColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
