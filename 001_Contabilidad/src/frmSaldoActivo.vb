@@ -187,10 +187,10 @@ Partial Public Class frmSaldoActivo
                     End If
                 End If
                 If NODO.Attributes.GetNamedItem("key").Value = "SaldoActivoColor1" Then
-                    TopLeftColor.Color = Color.FromName(NODO.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(NODO.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If NODO.Attributes.GetNamedItem("key").Value = "SaldoActivoColor2" Then
-                    BottomRightColor.Color = Color.FromName(NODO.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(NODO.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
