@@ -105,4 +105,38 @@ Public Class ModeloDeInformeTests
                      Filas("SELECT LINEA, COLADECUACION, CUENTA FROM DET2ADECUACION WHERE CODADECUACION = @p0 ORDER BY LINEA, COLADECUACION", codigo).
                      Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0:0} {1:0} {2:0}", r(0), r(1), r(2))))
     End Sub
+
+    ''' <summary>
+    ''' Two lines, each taking its account: the first line deleted, the account of the line left
+    ''' is changed and Grabar stores the change on that line.
+    ''' </summary>
+    <Fact>
+    Public Sub TrasBorrarUnaLineaSeCambiaLaCuentaDeLaQueQueda()
+        Dim cuentas As Long() = {NuevaCuenta(E, "CAJA"), NuevaCuenta(E, "BANCO")}
+        Dim codigo As Long = New sentAdecuacion.Adecuacion().Insertar("BALANCE", 1, E.Usuario, E.Codigo)
+        Dim f = Abrir(Of Contabilidad.ABMDetAdecuacion)("ModeloDeInformeToolStripMenuItem", "ABMDetAdecuacion")
+        For l As Integer = 0 To 1
+            Clic(f, "Nuevo2")
+            C(f, "TextBox1").Text = {"ACTIVO", "PASIVO"}(l)
+            C(f, "TextBox2").Text = "+"
+            Clic(f, "Volcar2")
+            Fila(f, "dgAdecuacion", l)
+            Clic(f, "CmdNuevo1")
+            C(f, "TxtConta1").SetText(CStr(cuentas(l)))
+            C(f, "ComboBox2").SelectedIndex = 0
+            C(f, "TextBox4").Text = "+"
+            Clic(f, "Volcar4")
+        Next
+        Fila(f, "dgAdecuacion", 0)
+        Clic(f, "Borrar2")
+        Fila(f, "dgAdecuacion", 0)
+        Fila(f, "dgAdecuacion2", 0)
+        C(f, "TxtConta1").SetText(CStr(cuentas(0)))
+        Clic(f, "Volcar4")
+        Clic(f, "CmdGrabar1")
+        Assert.Equal("Se grabaron correctamento los datos", Aviso(f))
+        Assert.Equal({"1 PASIVO " & cuentas(0)},
+                     Filas("SELECT D.LINEA, RTRIM(D.DESCRIPCION), C.CUENTA FROM DETADECUACION D INNER JOIN DET2ADECUACION C ON C.CODADECUACION = D.CODADECUACION AND C.LINEA = D.LINEA AND C.COLADECUACION = D.COLADECUACION WHERE D.CODADECUACION = @p0", codigo).
+                     Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0:0} {1} {2:0}", r(0), r(1), r(2))))
+    End Sub
 End Class
