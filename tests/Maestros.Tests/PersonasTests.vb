@@ -85,6 +85,20 @@ Public Class PersonasTests
         Assert.Equal("A1", C(f, "TextBox2").Text)
     End Sub
 
+    ''' <summary>Changing only a collector's name keeps the user it works as.</summary>
+    <Fact>
+    Public Sub Cobrador_ModificarConservaSuUsuario()
+        Dim codigo As Long = Siguiente("CODCOBRADOR", "COBRADOR")
+        Ejecutar("INSERT INTO COBRADOR (CODCOBRADOR, CODEMPRESA, NUMCOBRADOR, DESCOBRADOR, CODUSUARIO) VALUES (@p0, @p1, 'A1', 'ANTERIOR', @p2)", codigo, E.Codigo, E.Usuario)
+        Dim f = Abrir(Of Contabilidad.Cobrador)("CobradorToolStripMenuItem", "Cobrador")
+        Assert.Equal("USU" & E.Usuario, C(f, "TextBox4").Text)
+        Clic(f, "cmdModificar")
+        Dejar(f, "TextBox3", "nuevo nombre")
+        Grabar(f)
+        Assert.Equal("Registro Modificado", Aviso(f))
+        Assert.Equal(E.Usuario, CLng(Valor("SELECT CODUSUARIO FROM COBRADOR WHERE CODCOBRADOR = @p0", codigo)))
+    End Sub
+
     <Fact>
     Public Sub Vendedor()
         Ejecutar("INSERT INTO VENDEDOR (CODVENDEDOR, CODEMPRESA, NUMVENDEDOR, DESVENDEDOR) VALUES (@p0, @p1, 'V1', 'ANTERIOR')", Siguiente("CODVENDEDOR", "VENDEDOR"), E.Codigo)
