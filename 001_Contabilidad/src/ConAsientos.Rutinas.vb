@@ -298,6 +298,7 @@ Partial Public Class ConAsientos
         If codCuenta = 0 Then
             Mensaje("La cuenta contable no existe...")
             txtAsiento1.Focus()
+            detalleAgregado = False
             Exit Sub
         End If
         txtAsiento2.Text = Trim(Descripcion_Tabla("DESPLANCUENTA", "PLANCUENTAS", "CODPLANCUENTA", codCuenta, EmpCodigo))
