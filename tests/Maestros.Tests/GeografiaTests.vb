@@ -62,6 +62,19 @@ Public Class GeografiaTests
     End Sub
 
     <Fact>
+    Public Sub DepartamentoNuevoSinPaisNoTomaElPaisDelMostrado()
+        Lugares(2)
+        Dim f = Abrir(Of Contabilidad.Departamento)("DepartamentoToolStripMenuItem", "Departamento")
+        Clic(f, "cmdUltimo")
+        Clic(f, "cmdNuevo")
+        Dejar(f, "TextBox3", "AL")
+        C(f, "TextBox4").Text = "ALTO PARANA"
+        Clic(f, "cmdGrabar")
+        Assert.Equal("Registro guardado correctamente", Aviso(f))
+        Assert.Equal(0L, CLng(Valor("SELECT CODPAIS FROM DEPARTAMENTO WHERE CODEMPRESA = @p0 AND NUMDEPARTAMENTO = 'AL'", E.Codigo)))
+    End Sub
+
+    <Fact>
     Public Sub Ciudad()
         Lugares(2)
         Dim f = Abrir(Of Contabilidad.Ciudad)("CiudadToolStripMenuItem", "Ciudad")
