@@ -189,13 +189,19 @@ Partial Public Class Departamento
         frmB.Cargar_Datos(fun.Buscar_Where("D.CODDEPARTAMENTO", "D.NUMDEPARTAMENTO", Sql, "DEPARTAMENTO D, PAIS P", Restric, EmpCodigo, 1))
         frmB.ShowDialog()
 
-        ' Only the displayed record changes. The browse position in ds stays where it was, so
-        ' Siguiente and Anterior continue from the previous row.
+        ' The browse position in ds moves to the found record, so Siguiente and Anterior continue
+        ' from it.
         If (frmB.DialogResult = Windows.Forms.DialogResult.OK) Then
 
             Dim R As Parametros = frmB.ResultadoBusqueda
             Me.TextBox1.Text = R.CodBuscar
             AsignarDataBindsBuscar(R.CodBuscar)
+            For i As Integer = 0 To ds.Tables("Table").Rows.Count - 1
+                If Val(ds.Tables("Table").Rows(i)("CODDEPARTAMENTO").ToString) = R.CodBuscar Then
+                    Me.BindingContext(ds, "Table").Position = i
+                    Exit For
+                End If
+            Next
 
         End If
 
@@ -296,8 +302,8 @@ Partial Public Class Departamento
     End Sub
     'Sub para mover entre los registros de la base "siguiente"
     Public Sub Siguiente()
-        ' If a save, delete or cancel marked the data stale, VerificarDatos reloads first, and the
-        ' step is then taken from the first row.
+        ' If an insert, delete or cancel marked the data stale, VerificarDatos reloads first, and
+        ' the step is then taken from the first row.
         VerificarDatos()
         With Me.BindingContext(ds, "Table")
             ' The CurrencyManager keeps Position within the rows, so Siguiente on the last row
@@ -412,6 +418,9 @@ Partial Public Class Departamento
                 Mensaje("El registro no se ha guardado")
                 Limpiar()
             End If
+            ' This only marks the list stale. The reload happens on the next navigation or cancel.
+            ' A modification leaves the list as it is, so browsing goes on from the edited record.
+            CargarDatos = True
 
         End If
         ' A modification also requires estado = 2, which only Modificar sets.
@@ -429,8 +438,6 @@ Partial Public Class Departamento
 
         TextBox2.ReadOnly = False
         TextBox3.ReadOnly = False
-        ' This only marks the list stale. The reload happens on the next navigation or cancel.
-        CargarDatos = True
         HabilitarBotones()
         Me.cmdNuevo.Focus()
     End Sub
