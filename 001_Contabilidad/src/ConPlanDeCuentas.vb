@@ -224,7 +224,7 @@ Public Class ConPlanDeCuentas
 
     ''' <summary>
     ''' Here TextBox1 is also bound to DsMover, and comboModelo is left unbound. The browsed list ds
-    ''' is flagged for reload instead of being repositioned.
+    ''' is moved to the found record, so Siguiente and Anterior continue from it.
     ''' </summary>
     Private Sub AsignarDataBindsBuscar(ByVal parametro_busqueda As Long)
         TextBox1.DataBindings.Clear()
@@ -259,7 +259,12 @@ Public Class ConPlanDeCuentas
         txtSiNo.Text = txtSiNo.Text.Trim
         TextBox4.Text = TextBox4.Text.Trim
         TextBox5.Text = TextBox5.Text.Trim
-        CargarDatos = True
+        For i As Integer = 0 To ds.Tables("Table").Rows.Count - 1
+            If Val(ds.Tables("Table").Rows(i)("CODPLANCUENTAMOD").ToString) = parametro_busqueda Then
+                BindingContext.Item(ds, "Table").Position = i
+                Exit For
+            End If
+        Next
         GuardarUnRatito()
     End Sub
 
@@ -432,7 +437,6 @@ Public Class ConPlanDeCuentas
             End If
             HabilitarBotones()
             cmdGrabar.Text = "&Grabar"
-            CargarDatos = True
             TxtConta1.Enabled = True
         End If
     End Sub
