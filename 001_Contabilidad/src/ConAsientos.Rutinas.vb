@@ -183,10 +183,18 @@ Partial Public Class ConAsientos
 
     Private Sub BuscarAsiento()
         Buscar_Tabla("ASIENTOS A", "(SELECT RTRIM(D.COMENTARIO) FROM DETASIENTO D WHERE D.CODDETASIENTO = 1 AND D.CODASIENTO = A.CODASIENTO)", "A.CODASIENTO", "RTRIM(A.NUMASIENTO)", "Buscar Asientos", "A.CODEMPRESA = ", "", "", "CONVERT(VARCHAR(10),A.FECHAASIENTO,103)", "Fecha", "", "", "", "", "", "", "")
-        ' Zero means the search was closed without a choice.
+        ' Zero means the search was closed without a choice. The browse position moves to the
+        ' found entry, so Siguiente and Anterior continue from it.
         If Campo_clave_tablas <> 0 Then
             txtCodAsiento.Text = Campo_clave_tablas
             AsignarDataBindsBuscar(Campo_clave_tablas)
+            VerificarDatos()
+            For i As Integer = 0 To dsRecorrer.Tables("Table").Rows.Count - 1
+                If Val(dsRecorrer.Tables("Table").Rows(i)("CODASIENTO").ToString) = Campo_clave_tablas Then
+                    Me.BindingContext(dsRecorrer, "Table").Position = i
+                    Exit For
+                End If
+            Next
         End If
     End Sub
 
