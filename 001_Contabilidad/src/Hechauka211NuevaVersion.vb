@@ -214,14 +214,13 @@ Public Class Hechauka211NuevaVersion
     End Sub
 
     ''' <summary>
-    ''' Reads day, month and year by fixed positions in the short date string. This assumes a
-    ''' dd/MM/yyyy layout and returns yyyyMM. Under any other culture format the pieces land in the
-    ''' wrong places.
+    ''' Reads day, month and year with explicit format patterns and returns yyyyMM, whatever the
+    ''' regional short date format is.
     ''' </summary>
     Public Function FechaExportacion()
-        Dim dia As String = Microsoft.VisualBasic.Mid(Now.ToShortDateString, 1, 2)
-        Dim mes As String = Microsoft.VisualBasic.Mid(Now.ToShortDateString, 4, 2)
-        Dim anio As String = Microsoft.VisualBasic.Mid(Now.ToShortDateString, 7)
+        Dim dia As String = Now.ToString("dd")
+        Dim mes As String = Now.ToString("MM")
+        Dim anio As String = Now.ToString("yyyy")
         Return anio & mes
     End Function
 
@@ -298,8 +297,9 @@ Public Class Hechauka211NuevaVersion
         End If
 
         ' A slash is appended once 2 or 5 characters are present, before the typed key is
-        ' inserted. This builds dd/MM/yyyy within the 10-character MaxLength.
-        If KeyAscii <> Keys.Back And (TextBox1.Text.Trim.Length = 2 Or TextBox1.Text.Trim.Length = 5) Then
+        ' inserted, unless that key is a slash or was rejected. This builds dd/MM/yyyy within the
+        ' 10-character MaxLength.
+        If KeyAscii <> Keys.Back And KeyAscii <> 0 And KeyAscii <> 47 And (TextBox1.Text.Trim.Length = 2 Or TextBox1.Text.Trim.Length = 5) Then
             TextBox1.AppendText("/")
         End If
 
@@ -310,8 +310,7 @@ Public Class Hechauka211NuevaVersion
             Exit Sub
         End If
 
-        ' A key rejected above is swallowed here, after the slash insertion has already been
-        ' applied.
+        ' A key rejected above is swallowed here.
         If KeyAscii = 0 Then
             e.Handled = True
         End If
@@ -330,7 +329,7 @@ Public Class Hechauka211NuevaVersion
 
         End If
 
-        If KeyAscii <> Keys.Back And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
+        If KeyAscii <> Keys.Back And KeyAscii <> 0 And KeyAscii <> 47 And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
             TextBox2.AppendText("/")
         End If
 
