@@ -624,16 +624,16 @@ Public Class Hechauka221NuevaVersion
     End Sub
 
     ''' <summary>
-    ''' Assumes the short date pattern is dd/MM/yyyy. Characters 4 and 5 give the month and 7 onward
-    ''' the year, so dd/MM/yyyy becomes yyyyMM. No return type is declared, so the result is an
+    ''' Takes the month and the year with explicit format patterns, so the result is yyyyMM
+    ''' whatever the regional short date format is. No return type is declared, so the result is an
     ''' Object.
     ''' </summary>
     Public Function FechaExportacion()
         Dim Dia, Mes, Año As String
         Dim Fechas As String
-        Dia = Mid(Now.ToShortDateString, 1, 2)
-        Mes = Mid(Now.ToShortDateString, 4, 2)
-        Año = Mid(Now.ToShortDateString, 7)
+        Dia = Now.ToString("dd")
+        Mes = Now.ToString("MM")
+        Año = Now.ToString("yyyy")
         Fechas = Año + Mes
         Return Fechas
     End Function
@@ -703,7 +703,7 @@ Public Class Hechauka221NuevaVersion
     ''' <summary>
     ''' Only digits, "*", "/", Enter, space and Backspace are accepted; any other key is swallowed.
     ''' A slash is appended before the typed key when the trimmed text has 2 or 5 characters,
-    ''' building dd/mm/yyyy within MaxLength 10.
+    ''' unless that key is a slash or was rejected, building dd/mm/yyyy within MaxLength 10.
     ''' </summary>
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
@@ -719,7 +719,7 @@ Public Class Hechauka221NuevaVersion
         End If
 
         'EVALUANDO DOS DIAGONALES
-        If (KeyAscii <> 8) And (TextBox1.Text.Trim.Length = 2 Or TextBox1.Text.Trim.Length = 5) Then
+        If (KeyAscii <> 8) And (KeyAscii <> 0) And (KeyAscii <> 47) And (TextBox1.Text.Trim.Length = 2 Or TextBox1.Text.Trim.Length = 5) Then
             TextBox1.AppendText("/")
         End If
 
@@ -747,7 +747,7 @@ Public Class Hechauka221NuevaVersion
         End If
 
         'EVALUANDO DOS DIAGONALES
-        If (KeyAscii <> 8) And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
+        If (KeyAscii <> 8) And (KeyAscii <> 0) And (KeyAscii <> 47) And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
             TextBox2.AppendText("/")
         End If
 
