@@ -366,14 +366,13 @@ Public Class Hechauka221
     Public Function FechaExportacion()
 
         Dim ms As String
-        ' Takes characters 1-2, 4-5 and 7 onward of the short date in the current culture, and
-        ' returns characters 7 onward followed by characters 4-5. The file name part therefore
-        ' depends on the regional date format.
-        ms = Mid(Now.ToShortDateString, 1, 2)
+        ' Takes day, month and year with explicit format patterns and returns the year followed
+        ' by the month (yyyyMM), whatever the regional date format is.
+        ms = Now.ToString("dd")
         Dim ds As String
-        ds = Mid(Now.ToShortDateString, 4, 2)
+        ds = Now.ToString("MM")
         Dim aa As String
-        aa = Mid(Now.ToShortDateString, 7)
+        aa = Now.ToString("yyyy")
 
         Return aa & ds
 
