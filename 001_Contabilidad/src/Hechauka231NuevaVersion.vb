@@ -252,7 +252,7 @@ Public Class Hechauka231NuevaVersion
         If ValorAscii = 13 Then TextBox2.Focus()
         ' A "/" is appended after the 2nd and 5th character to build dd/mm/yyyy, which fits the
         ' MaxLength of 10.
-        If ValorAscii <> Keys.Back And ValorAscii <> 47 And (TextBox1.Text.Trim().Length() = 2 Or TextBox1.Text.Trim().Length() = 5) Then
+        If ValorAscii <> Keys.Back And ValorAscii <> 0 And ValorAscii <> 47 And (TextBox1.Text.Trim().Length() = 2 Or TextBox1.Text.Trim().Length() = 5) Then
             TextBox1.AppendText("/")
         End If
         ' The "*" key fills in today's date.
@@ -271,7 +271,7 @@ Public Class Hechauka231NuevaVersion
         If InStr(Validos, e.KeyChar) = 0 Then ValorAscii = 0
         If ValorAscii = 13 Then Me.cmdCargar.Focus()
         ' This field follows the same date-entry rules as TextBox1.
-        If ValorAscii <> Keys.Back And ValorAscii <> 47 And (TextBox2.Text.Trim().Length() = 2 Or TextBox2.Text.Trim().Length() = 5) Then
+        If ValorAscii <> Keys.Back And ValorAscii <> 0 And ValorAscii <> 47 And (TextBox2.Text.Trim().Length() = 2 Or TextBox2.Text.Trim().Length() = 5) Then
             TextBox2.AppendText("/")
         End If
         If ValorAscii = 42 Then
