@@ -894,17 +894,14 @@ Public Class RangoResumenIVAVenta
         End If
     End Sub
     ''' <summary>
-    ''' Builds the date part of the export file name by cutting fixed positions out of
-    ''' Now.ToShortDateString, so the result depends on the machine's short date format. It returns
-    ''' characters 7 onward followed by characters 4 and 5: a ten-character date of the form
-    ''' aa/bb/cccc gives "ccccbb".
+    ''' Builds the date part of the export file name, the year followed by the month (yyyyMM),
+    ''' with explicit format patterns, whatever the machine's short date format is.
     ''' </summary>
     Function FechaExportacion()
-        Dim mes As String = Mid(Now.ToShortDateString, 1, 2)
-        Dim dia As String = Mid(Now.ToShortDateString, 4, 2)
-        Dim ano As String = Mid(Now.ToShortDateString, 7)
+        Dim mes As String = Now.ToString("MM")
+        Dim ano As String = Now.ToString("yyyy")
         Dim fecha As String
-        fecha = ano & dia
+        fecha = ano & mes
         Return (fecha)
     End Function
     ''' <summary>
