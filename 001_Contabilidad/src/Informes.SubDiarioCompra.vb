@@ -36,6 +36,7 @@ Partial Public Class Informes
 
         Dim Configuración As SentLibroComprasMultiCuentas.LibroComprasMultiCuentas = New SentLibroComprasMultiCuentas.LibroComprasMultiCuentas
         Dim Func As New Funcion.Funcion
+        Dim tempCotizacion2 As Decimal
 
         Try
             Dim dsMIVA As New DataSet
@@ -50,6 +51,7 @@ Partial Public Class Informes
         ds.ReadXml(Direccion)
 
         Dim Condicion As String = ""
+        RangoFecha = ""
 
         cnn = ser.Abrir
 
@@ -169,10 +171,8 @@ Partial Public Class Informes
         End Select
 
         sql = ""
-        ' COTIZACION3 is the average COTIZACION2 of all the company's purchases in the date range.
-        ' It is cast to NUMERIC with scale 0, so it is a whole number and is the same on every
-        ' row. For example, rates 6500, 6600 and 0 average 4366.67 and give 4367. It is the
-        ' fallback rate when a purchase has none.
+        ' COTIZACION3 is the average COTIZACION2 of all the company's purchases in the date range,
+        ' the same on every row. It is the fallback rate when a purchase has none.
         sql = " SELECT COM.NUMCOMPROBANTE, CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, " & _
               " COM.CODCONCOMPRA, COM.NUMCOMPRA, COM.CODIVA, " & _
               " COM.CUENTAD, RTRIM((SELECT PLA.NUMPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAD)) AS NUMPLANCUENTAD, " & _
@@ -181,12 +181,12 @@ Partial Public Class Informes
               " COM.CUENTAI, RTRIM((SELECT PLA.NUMPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAI)) AS NUMPLANCUENTAI, " & _
               " RTRIM((SELECT PLA.DESPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAI)) AS DESPLANCUENTAI, " & _
               " COM.IMPORTEIVA, COM.IMPORTEIVA * COM.COTIZACION1 AS IMPORTEIVAINF, " & _
-              " CAST (ISNULL ((select AVG (com.cotizacion2)  " & _
+              " ISNULL ((select AVG (com.cotizacion2)  " & _
               " FROM CONCOMPRAS COM " & _
-              " WHERE COM.CODEMPRESA = " & EmpCodigo & " " & RangoFecha & " ),0)AS NUMERIC) AS COTIZACION3 , " & _
+              " WHERE COM.CODEMPRESA = " & EmpCodigo & " " & RangoFecha & " ),0) AS COTIZACION3 , " & _
               " ((COM.IMPORTEEXENTA * COM.COTIZACION1) + (COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1)) AS IMPORTEHINF, " & _
               " ((COM.IMPORTEEXENTA * COM.COTIZACION1)  + (COM.COTIZACION1 * COM.IMPORTEBASEIMPO)) AS IMPORTEDINF, " & _
-              " ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " & _
+              " ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " & _
               " ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " & _
               " COM.CUENTAH, RTRIM((SELECT PLA.NUMPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAH)) AS NUMPLANCUENTAH, " & _
               " RTRIM((SELECT PLA.DESPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAH)) AS DESPLANCUENTAH, " & _
@@ -490,6 +490,10 @@ Partial Public Class Informes
 
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
