@@ -30,6 +30,7 @@ Partial Public Class Informes
         End If
         '---------------------------------------------'
         'Rango Fechas 
+        RangoFecha = ""
         If Desde_Fecha_Comprobante <> "" And Hasta_Fecha_Comprobante <> "" Then RangoFecha = RangoFecha + "AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN (cast(@DESDEFECCOMPROBANTE AS DATETIME)) AND (cast(@HASTAFECCOMPROBANTE AS DATETIME)) "
         'Rango de Fechas'
         If Desde_Fecha_Grabacion <> "" And Hasta_Fecha_Grabacion <> "" Then RangoFecha = RangoFecha + "AND CONVERT(DATETIME, COM.FECGRA, 103) BETWEEN (CAST(@DESDEFECGRA AS DATETIME)) AND (CAST(@HASTAFECGRA AS DATETIME)) "
