@@ -45,6 +45,7 @@ Partial Public Class Informes
             ' The date filters have to be built before the query text, because RangoFecha goes
             ' into both the COTIZACION3 subquery and the main WHERE clause. A filter applies only
             ' when both of its bounds are non-empty.
+            RangoFecha = ""
             If Desde_Fecha_Comprobante <> "" And Hasta_Fecha_Comprobante <> "" Then
                 RangoFecha = RangoFecha + "AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN (cast(@DesdeFechaComprobante" & _
                 " AS DATETIME)) AND (cast(@HastaFechaComprobante AS DATETIME)) "
@@ -223,12 +224,15 @@ Partial Public Class Informes
                     R1("Numero1") = NumAsiento
                     .Tables("Cabecera").Rows.Add(R1)
                 Catch
+                    Throw
                 Finally
                     _reader.Close()
                     _connection.Close()
                     _connectionManager.Cerrar(_connection)
                 End Try
             Finally
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
             End Try
         End With
 
