@@ -116,6 +116,34 @@ Public Class LibrosIvaTests
         Assert.Equal({35000D, 35000D}, {filas.Sum(Function(r) Dec(r("Numero2"))), filas.Sum(Function(r) Dec(r("Numero3")))})
     End Sub
 
+    ''' <summary>
+    ''' The Sub Diario de Ventas in the second currency (US$), with no factor, divides each sale by its own
+    ''' rate with its decimals: an exempt sale of 650040 Gs at 6500,40 is US$ 100.
+    ''' </summary>
+    <Fact>
+    Public Sub SubDiarioVentas_convierte_con_la_cotizacion_de_la_venta()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Ejecutar("UPDATE CONFIGURACION SET MONEDA2 = @p1 WHERE CODEMPRESA = @p0", e.Codigo, dolar)
+        Sesion()
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 6500.4, 0, 0, 650040, 0, 0, 0)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, iva10, #3/5/2024#)
+
+        Dim frm As Contabilidad.RangoSubDiarioVenta = Abrir(Of Contabilidad.RangoSubDiarioVenta)()
+        Control(Of CheckedListBox)(frm, "CheckedListBox1").SetSelected(1, True)
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBox5").Tag = CInt(dolar)
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim detalle As DataTable = Mostrado().Single(Function(t) t.TableName = "Detalle")
+        frm.Close()
+
+        Assert.Equal(100D, Math.Round(Dec(detalle.Rows(0)("Debito")), 2))
+    End Sub
+
     <Fact>
     Public Sub LibroCompras_separa_gravadas_e_impuestos_por_tasa()
         Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
