@@ -14,6 +14,7 @@ Partial Public Class Informes
         Ds.ReadXml(Direccion)
         Dim Dr As DataRow
         Dim cont As Long
+        Dim tempCotizacion2 As Decimal
         cnn = ser.Abrir
         'Manipular longitud de los Codigos de Cuentas '
         If Len(CodigoCuentaDesde) < 14 Then
@@ -37,7 +38,7 @@ Partial Public Class Informes
         sql = ""
         sql = " DECLARE @EMPRE AS NUMERIC(9) " & _
         " SET @EMPRE = " & EmpCodigo & "	 " & _
-        " SELECT COM.NUMCOMPROBANTE, COM.CODCOMPROBANTE, RTRIM(COMPRO.DESCOMPROBANTE) AS DESCOMPROBANTE,   ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA,   " & _
+        " SELECT COM.NUMCOMPROBANTE, COM.CODCOMPROBANTE, RTRIM(COMPRO.DESCOMPROBANTE) AS DESCOMPROBANTE,   ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (COM.COTIZACION2,0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA,   " & _
         " CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA, COM.NUMCOMPRA,  " & _
         " (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC, " & _
         " COM.IMPORTEGRABADA AS GRAVADAS, COM.IMPORTEIVA AS IMPUESTOS, COM.IMPORTEEXENTA AS EXENTAS,  (COM.IMPORTEGRABADA + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL,  " & _
@@ -45,10 +46,10 @@ Partial Public Class Informes
         " ISNULL (STR ((((COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1) + (COM.COTIZACION1 * COM.IMPORTEEXENTA))),15,3),0) AS TOTALINF, " & _
         " ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0) " & _
         " AS EXENTASINF,  " & _
-        " CAST (ISNULL ((select AVG (com.cotizacion2)  " & _
+        " ISNULL ((select AVG (com.cotizacion2)  " & _
         " FROM CONCOMPRAS COM, PROVEEDOR PRO  " & _
         " WHERE COM.CODEMPRESA = @EMPRE And PRO.CODPROVEEDOR = COM.CODPROVEEDOR   " & _
-        " " & RangoFecha & " ),0)AS NUMERIC) AS COTIZACION3 , " & _
+        " " & RangoFecha & " ),0) AS COTIZACION3 , " & _
         " ISNULL((SELECT PLA.NUMPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAD AND PLA.CODEMPRESA = @EMPRE),0) AS DEBITO, " & _
         " ISNULL((SELECT PLA.NUMPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAH AND PLA.CODEMPRESA = @EMPRE),0) AS CREDITO, " & _
         " RTRIM(COMENTARIOD) AS COMENTARIOD, " & _
@@ -121,11 +122,11 @@ Partial Public Class Informes
                         End If
                     Else
                         tempCODMONEDA = CInt(dar("CODMONEDA"))
-                        tempCotizacion2 = CInt(dar("COTIZACION2"))
+                        tempCotizacion2 = CDec(dar("COTIZACION2"))
                         ' A zero rate on the row falls back to COTIZACION3, the average
                         ' COTIZACION2 over the company's purchases that pass the same date
-                        ' filters, rounded to a whole number.
-                        If tempCotizacion2 = 0 Then tempCotizacion2 = CInt(dar("cotizacion3"))
+                        ' filters.
+                        If tempCotizacion2 = 0 Then tempCotizacion2 = CDec(dar("cotizacion3"))
                         If MonInforme = dar("CODMONEDA") Then
                             Dr.Item("Numero1") = dar("GRAVADAS")
                             Dr.Item("Numero2") = dar("IMPUESTOS")
