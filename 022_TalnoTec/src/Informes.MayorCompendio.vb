@@ -20,6 +20,7 @@ Partial Public Class Informes
         Dim Ds As New DataSet
         Dim R1 As DataRow
         Dim NumAsiento As Long
+        Dim tempCotizacion2 As Decimal
         Ds.ReadXml(Direccion)
         _connection = _connectionManager.Abrir
         With Ds
@@ -60,10 +61,9 @@ Partial Public Class Informes
             sql = ""
             ' STR turns the converted amounts into 15-character text with 3 decimals, or 0
             ' decimals for EXENTASINF. For example, IMPORTEBASEIMPO 1000 with COTIZACION1 7000
-            ' gives "    7000000.000". COTIZACION2 and COTIZACION3 are cast to NUMERIC with no
-            ' scale, so they are rounded to whole numbers.
+            ' gives "    7000000.000".
             sql = " DECLARE @EMPRE AS NUMERIC(9)  SET @EMPRE = " & EmpCodigo & vbTab & "  SELECT COM.NUMCOMPROBANTE, COM.CODCOMPROBANTE, RTRIM(COMPRO.DESCOMPROBANTE) AS DESCOMPROBANTE,  " & _
-            " ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA,   " & _
+            " ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (COM.COTIZACION2,0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA,   " & _
             " CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA, COM.NUMCOMPRA,  " & _
             " (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC, " & _
             " COM.IMPORTEGRABADA AS GRAVADAS, COM.IMPORTEIVA AS IMPUESTOS, COM.IMPORTEEXENTA AS EXENTAS, " & _
@@ -71,8 +71,8 @@ Partial Public Class Informes
             " ISNULL (STR ((COM.IMPORTEBASEIMPO * COM.COTIZACION1),15,3),0) AS GRAVADASINF,ISNULL (STR ((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF, " & _
             " ISNULL (STR ((((COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1) + (COM.COTIZACION1 * COM.IMPORTEEXENTA))),15,3),0) AS TOTALINF, " & _
             " ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF,  " & _
-            " CAST (ISNULL ((select AVG (com.cotizacion2)   FROM CONCOMPRAS COM, PROVEEDOR PRO   WHERE COM.CODEMPRESA = @EMPRE And PRO.CODPROVEEDOR = COM.CODPROVEEDOR    " & _
-           RangoFecha & " ),0)AS NUMERIC) AS COTIZACION3 , " & _
+            " ISNULL ((select AVG (com.cotizacion2)   FROM CONCOMPRAS COM, PROVEEDOR PRO   WHERE COM.CODEMPRESA = @EMPRE And PRO.CODPROVEEDOR = COM.CODPROVEEDOR    " & _
+           RangoFecha & " ),0) AS COTIZACION3 , " & _
             " ISNULL((SELECT PLA.NUMPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAD AND PLA.CODEMPRESA = @EMPRE),0) AS DEBITO, " & _
             " ISNULL((SELECT PLA.NUMPLANCUENTA FROM PLANCUENTAS PLA WHERE PLA.CODPLANCUENTA = COM.CUENTAH AND PLA.CODEMPRESA = @EMPRE),0) AS CREDITO, " & _
             " RTRIM(COMENTARIOD) AS COMENTARIOD, " & _
@@ -172,11 +172,11 @@ Partial Public Class Informes
                             End If
                         Else
                             tempCODMONEDA = CInt(_reader("CODMONEDA"))
-                            tempCotizacion2 = CInt(_reader("COTIZACION2"))
+                            tempCotizacion2 = CDec(_reader("COTIZACION2"))
                             ' If COTIZACION3 is also 0, the Double division below gives Infinity
                             ' or NaN and does not raise an error.
                             If tempCotizacion2 = 0 Then
-                                tempCotizacion2 = CInt(_reader("cotizacion3"))
+                                tempCotizacion2 = CDec(_reader("cotizacion3"))
                             End If
 
                             If (MonInforme) = (_reader("CODMONEDA")) Then
