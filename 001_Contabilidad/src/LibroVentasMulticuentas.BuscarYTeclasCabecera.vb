@@ -281,7 +281,7 @@ Partial Public Class LibroVentasMulticuentas
         If InStr(AUX, Chr(parar)) = 0 Then parar = 0
         ' KeyPress fires before the key is inserted. The slash is added first, so typing 1, 2, 3
         ' gives "12/3", and at length 5 the second slash comes before the next digit.
-        If parar <> 8 And (TextBox6.Text.Length = 2 Or TextBox6.Text.Length = 5) Then
+        If parar <> 8 And parar <> 0 And parar <> 47 And (TextBox6.Text.Length = 2 Or TextBox6.Text.Length = 5) Then
             TextBox6.AppendText("/")
         End If
         If parar = 13 Then TextBox7.Focus()
