@@ -277,8 +277,8 @@ Public Class RES90Compras : Inherits System.Windows.Forms.Form
 
         ' Typing appends the separator after the second and fifth characters, building dd/MM/yyyy
         ' within the MaxLength of 10. Backspace is excluded so that deleting does not add it
-        ' again.
-        If KeyAscii <> 8 And (TextBox1.Text.Trim.Length = 2 Or TextBox1.Text.Trim.Length = 5) Then
+        ' again, and so are a typed separator and a rejected key.
+        If KeyAscii <> 8 And KeyAscii <> 0 And KeyAscii <> 47 And (TextBox1.Text.Trim.Length = 2 Or TextBox1.Text.Trim.Length = 5) Then
             TextBox1.AppendText("/")
         End If
 
@@ -302,7 +302,7 @@ Public Class RES90Compras : Inherits System.Windows.Forms.Form
             cmdCargar.Focus()
         End If
 
-        If KeyAscii <> 8 And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
+        If KeyAscii <> 8 And KeyAscii <> 0 And KeyAscii <> 47 And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
             TextBox2.AppendText("/")
         End If
 
