@@ -242,7 +242,7 @@ Public Class RES90Ventas
             TextBox2.Focus()
         End If
         'verificar si es un día valido
-        If KeyAscii <> 8 And ((Me.TextBox1.Text.Trim.Length = 2) Or _
+        If KeyAscii <> 8 And KeyAscii <> 0 And KeyAscii <> 47 And ((Me.TextBox1.Text.Trim.Length = 2) Or _
                                           (Me.TextBox1.Text.Trim.Length = 5)) Then
             Me.TextBox1.AppendText("/")
         End If
@@ -267,7 +267,7 @@ Public Class RES90Ventas
             cmdCargar.Focus()
         End If
         'verificar si es un día valido
-        If KeyAscii <> 8 And ((Me.TextBox2.Text.Trim.Length = 2) Or _
+        If KeyAscii <> 8 And KeyAscii <> 0 And KeyAscii <> 47 And ((Me.TextBox2.Text.Trim.Length = 2) Or _
                                           (Me.TextBox2.Text.Trim.Length = 5)) Then
             Me.TextBox2.AppendText("/")
         End If
