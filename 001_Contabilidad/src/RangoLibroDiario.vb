@@ -796,7 +796,7 @@ Public Class RangoLibroDiario
 
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         Dim keyascii As Short = CShort(Asc(e.KeyChar))
-        If keyascii <> 8 Then
+        If keyascii <> 8 And keyascii <> 47 Then
             ' In the date modes a "/" is appended once two or five characters are typed. Typing
             ' 12345678 therefore gives "12/34/5678", which fits MaxLength 10. Backspace is
             ' excluded, so deleting never appends a slash.
@@ -827,7 +827,7 @@ Public Class RangoLibroDiario
 
     Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         Dim keyascii As Short = CShort(Asc(e.KeyChar))
-        If keyascii <> 8 Then
+        If keyascii <> 8 And keyascii <> 47 Then
             If (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) And Me.CheckedListBox1.SelectedIndex <> 0 Then
                 TextBox2.AppendText("/")
             End If
@@ -944,7 +944,7 @@ Public Class RangoLibroDiario
         If InStr(digitos, Chr(keyascii)) = 0 Then
             keyascii = 0
         Else
-            If keyascii <> 8 Then
+            If keyascii <> 8 And keyascii <> 47 Then
                 If (TextBox3.Text.Length = 2 Or TextBox3.Text.Length = 5) Then
                     TextBox3.AppendText("/")
                 End If
@@ -976,7 +976,7 @@ Public Class RangoLibroDiario
             keyascii = 0
         Else
 
-            If keyascii <> 8 Then
+            If keyascii <> 8 And keyascii <> 47 Then
                 If (TextBox4.Text.Length = 2 Or TextBox4.Text.Length = 5) Then
                     TextBox4.AppendText("/")
                 End If
