@@ -624,7 +624,7 @@ Public Class RangoLibroVentas
         If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
-            If Not KeyAscii = 8 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) Then
+            If Not KeyAscii = 8 And Not KeyAscii = 47 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) Then
                 TextBox1.AppendText("/")
             End If
             If KeyAscii = 13 Then
@@ -652,7 +652,7 @@ Public Class RangoLibroVentas
         If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
-            If Not KeyAscii = 8 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) Then
+            If Not KeyAscii = 8 And Not KeyAscii = 47 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) Then
                 TextBox2.AppendText("/")
             End If
             If KeyAscii = 13 Then
