@@ -734,7 +734,7 @@ Public Class RangoSubDiarioCompra
         ' goes in, so typing 01012024 gives 01/01/2024, the 10 characters MaxLength allows. The
         ' slashes land in the right place only when the caret is at the end of the text.
         If CheckedListBox1.SelectedIndex = 1 Or CheckedListBox1.SelectedIndex = 2 Or CheckedListBox1.SelectedIndex = 3 Then
-            If KeyAscii <> 8 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) Then
+            If KeyAscii <> 8 And KeyAscii <> 47 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) Then
                 TextBox1.AppendText("/")
             End If
         End If
@@ -769,7 +769,7 @@ Public Class RangoSubDiarioCompra
             End If
         End If
         If CheckedListBox1.SelectedIndex = 1 Or CheckedListBox1.SelectedIndex = 2 Or CheckedListBox1.SelectedIndex = 3 Then
-            If KeyAscii <> 8 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) Then
+            If KeyAscii <> 8 And KeyAscii <> 47 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) Then
                 TextBox2.AppendText("/")
             End If
         End If
@@ -866,7 +866,7 @@ Public Class RangoSubDiarioCompra
             ' In mode 0 TextBox3 holds a date and gets the automatic slashes. In supplier mode it
             ' holds a supplier number and does not.
             If CheckedListBox1.SelectedIndex = 0 Then
-                If KeyAscii <> 8 And (TextBox3.Text.Length = 2 Or TextBox3.Text.Length = 5) Then
+                If KeyAscii <> 8 And KeyAscii <> 47 And (TextBox3.Text.Length = 2 Or TextBox3.Text.Length = 5) Then
                     TextBox3.AppendText("/")
                 End If
             End If
@@ -910,7 +910,7 @@ Public Class RangoSubDiarioCompra
             KeyAscii = 0
         Else
             If CheckedListBox1.SelectedIndex = 0 Then
-                If KeyAscii <> 8 And (TextBox4.Text.Length = 2 Or TextBox4.Text.Length = 5) Then
+                If KeyAscii <> 8 And KeyAscii <> 47 And (TextBox4.Text.Length = 2 Or TextBox4.Text.Length = 5) Then
                     TextBox4.AppendText("/")
                 End If
             End If
