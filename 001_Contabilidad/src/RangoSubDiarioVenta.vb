@@ -830,7 +830,7 @@ Partial Public Class RangoSubDiarioVenta
         End If
 
         If CheckedListBox1.SelectedIndex = 1 Or CheckedListBox1.SelectedIndex = 2 Or CheckedListBox1.SelectedIndex = 3 Then
-            If keyAscii <> 8 Then
+            If keyAscii <> 8 And keyAscii <> 47 Then
                 ' KeyPress fires before the typed character is inserted. At length 2 or 5 the
                 ' slash goes in first, so typing eight digits produces dd/mm/yyyy in exactly the
                 ' ten characters MaxLength allows. Backspace is excluded so deleting past a slash
@@ -887,7 +887,7 @@ Partial Public Class RangoSubDiarioVenta
         If CheckedListBox1.SelectedIndex = 1 Or CheckedListBox1.SelectedIndex = 2 Or CheckedListBox1.SelectedIndex = 3 Then
 
 
-            If keyAscii <> 8 Then
+            If keyAscii <> 8 And keyAscii <> 47 Then
 
                 If TextBox2.Text.Length = 2 Or Me.TextBox2.Text.Length = 5 Then
                     TextBox2.AppendText("/")
@@ -1017,7 +1017,7 @@ Partial Public Class RangoSubDiarioVenta
             ' there.
             If CheckedListBox1.SelectedIndex = 0 Then
 
-                If keyAscii <> 8 Then
+                If keyAscii <> 8 And keyAscii <> 47 Then
 
                     If TextBox3.Text.Length = 2 Or Me.TextBox3.Text.Length = 5 Then
                         TextBox3.AppendText("/")
@@ -1080,7 +1080,7 @@ Partial Public Class RangoSubDiarioVenta
 
             ' TextBox4 holds a date only in the book-number report.
             If CheckedListBox1.SelectedIndex = 0 Then
-                If keyAscii <> 8 Then
+                If keyAscii <> 8 And keyAscii <> 47 Then
                     If TextBox4.Text.Length = 2 Or Me.TextBox4.Text.Length = 5 Then
                         TextBox4.AppendText("/")
                     End If
