@@ -148,7 +148,7 @@ Public Class RangoSubDiarioVentasCobranzas
         If InStr("0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*", Chr(KeyAscii)) = 0 Then
             e.Handled = True
         Else
-            If KeyAscii <> 8 And KeyAscii <> 13 And KeyAscii <> 42 And (caja.Text.Length = 2 Or caja.Text.Length = 5) Then
+            If KeyAscii <> 8 And KeyAscii <> 13 And KeyAscii <> 42 And KeyAscii <> 47 And (caja.Text.Length = 2 Or caja.Text.Length = 5) Then
                 caja.AppendText("/")
             End If
             If KeyAscii = 13 Then Me.SelectNextControl(caja, True, True, True, True)
