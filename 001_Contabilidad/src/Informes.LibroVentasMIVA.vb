@@ -264,6 +264,7 @@ Partial Public Class Informes
                                     ' below is built from converted amounts before the factor
                                     ' division.
                                     monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = dar("EXENTASINF")
@@ -329,6 +330,7 @@ Partial Public Class Informes
                                 Else
                                     dr("Numero2") = dar("IMPUESTOS")
                                     monto_letras = dar("GRAVADAS")
+                                    monto_iva_gs10 = dar("IMPUESTOS")
                                     dr("Numero7") = 0
                                 End If
                                 dr("Numero3") = dar("EXENTAS")
@@ -392,6 +394,7 @@ Partial Public Class Informes
                                 aux.TextoSQL(aux.Text)
                                 dr("Numero2") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
                                 monto_letras = Val(dar("GRAVADASINF"))
+                                monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                 dr("Numero7") = 0
                             End If
                             aux.Text = dar("EXENTASINF")
@@ -463,6 +466,7 @@ Partial Public Class Informes
                             Else
                                 dr("Numero2") = dar("IMPUESTOS")
                                 monto_letras = dar("GRAVADAS")
+                                monto_iva_gs10 = dar("IMPUESTOS")
                                 dr("Numero7") = 0
                             End If
                             dr("Numero3") = dar("EXENTAS")
@@ -526,6 +530,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = aux.Text
                                     monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = dar("EXENTASINF")
@@ -595,6 +600,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = Math.Round(CDbl(aux.Text) / tempCotizacion2, candecimales)
                                     monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = dar("EXENTASINF")
@@ -670,6 +676,7 @@ Partial Public Class Informes
                                     dr("Numero2") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
                                     dr("Numero7") = 0
                                     monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                 End If
                                 aux.Text = 0
                                 aux.Text = monto_letras
@@ -792,6 +799,7 @@ Partial Public Class Informes
                                 aux.TextoSQL(aux.Text)
                                 dr("Numero2") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
                                 monto_letras = Val(dar("GRAVADASINF"))
+                                monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                 dr("Numero7") = 0
                             End If
                             aux.Text = 0
@@ -864,6 +872,7 @@ Partial Public Class Informes
                             Else
                                 dr("Numero2") = dar("IMPUESTOS")
                                 monto_letras = dar("GRAVADAS")
+                                monto_iva_gs10 = dar("IMPUESTOS")
                                 dr("Numero7") = 0
                             End If
                             dr("Numero1") = monto_letras
@@ -923,6 +932,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = aux.Text
                                     monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = 0
@@ -991,6 +1001,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = Math.Round(CDbl(aux.Text) / tempCotizacion2, candecimales)
                                     monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = 0
