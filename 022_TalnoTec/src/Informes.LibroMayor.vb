@@ -639,7 +639,8 @@ Partial Public Class Informes
                 BD.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
+            _detailConnection.Close()
         End Try
 
         Return _dataSet
