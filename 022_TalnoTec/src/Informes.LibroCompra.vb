@@ -445,6 +445,8 @@ Partial Public Class Informes
         Catch ex As Exception
             ' Errors are shown to the user, and the dataset is returned with whatever rows were
             ' added before the failure.
+            If _reader IsNot Nothing AndAlso Not _reader.IsClosed Then _reader.Close()
+            If _connection IsNot Nothing Then _connection.Close()
             MsgBox(ex.ToString())
         End Try
         Return _dataSet
