@@ -71,14 +71,13 @@ Partial Public Class Informes
             ' strings, not numbers. A product that needs more than 15 characters (100000000000.000
             ' or more) comes back as asterisks. EXENTASINF uses STR with 0 decimals, so converted
             ' exempt amounts are whole units while the other INF columns keep three decimals. Each
-            ' INF column multiplies the raw COM.COTIZACION1. A NULL rate therefore makes the
-            ' product NULL and the outer ISNULL gives 0 there, even though the COTIZACION1 column
-            ' itself reads 1. CAST to NUMERIC without precision gives scale 0, so COTIZACION2 and
+            ' INF column takes a NULL COM.COTIZACION1 as 1, as the COTIZACION1 column itself
+            ' reads it. CAST to NUMERIC without precision gives scale 0, so COTIZACION2 and
             ' COTIZACION3 arrive rounded to whole numbers: 7350.6 becomes 7351. CONVERT style 103
             ' turns FECCOMPROBANTE into a dd/mm/yyyy string.
             ' A purchase with VAT lines (MAGICIVA), as every purchase book writes them, is read by its
             ' lines as one without CODIVA, so its total holds its VAT and a 5% VAT shows under 5%.
-            sql = "  SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(CHAR(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA, CASE WHEN EXISTS (SELECT 1 FROM MAGICIVA M WHERE M.CODCONCOMPRA = COM.CODCONCOMPRA) THEN NULL ELSE COM.CODIVA END AS CODIVA, COM.NUMCOMPRA,    (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC,  COM.IMPORTEBASEIMPO AS GRAVADAS, COM.IMPORTEIVA  AS IMPUESTOS, COM.IMPORTEEXENTA  AS EXENTAS,  (COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL, COM.ACCION , ISNULL (STR ((COM.IMPORTEBASEIMPO * COM.COTIZACION1),15,3),0) AS GRAVADASINF,ISNULL(STR((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF,   ISNULL (STR ((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1))),15,3),0) AS TOTALINF,   ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF, CAST (ISNULL ((SELECT AVG (COM.COTIZACION2)  FROM CONCOMPRAS COM, PROVEEDOR PRO, TIPOCOMPROBANTE T  WHERE COM.CODCOMPROBANTE=T.CODCOMPROBANTE AND COM.CODEMPRESA =" & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR  AND T.OTROS = 0  AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN   (CAST(@FechaDesde AS DATETIME)) AND   (CAST(@FechaHasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3 " &
+            sql = "  SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(CHAR(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA, CASE WHEN EXISTS (SELECT 1 FROM MAGICIVA M WHERE M.CODCONCOMPRA = COM.CODCONCOMPRA) THEN NULL ELSE COM.CODIVA END AS CODIVA, COM.NUMCOMPRA,    (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC,  COM.IMPORTEBASEIMPO AS GRAVADAS, COM.IMPORTEIVA  AS IMPUESTOS, COM.IMPORTEEXENTA  AS EXENTAS,  (COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL, COM.ACCION , ISNULL (STR ((COM.IMPORTEBASEIMPO * ISNULL(COM.COTIZACION1,1)),15,3),0) AS GRAVADASINF,ISNULL(STR((COM.IMPORTEIVA * ISNULL(COM.COTIZACION1,1)),15,3),0) AS IMPUESTOSINF,   ISNULL (STR ((((ISNULL(COM.COTIZACION1,1) * COM.IMPORTEBASEIMPO) + (ISNULL(COM.COTIZACION1,1) * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,1)))),15,3),0) AS TOTALINF,   ISNULL (STR ((COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,1)),15,0),0)  AS EXENTASINF, CAST (ISNULL ((SELECT AVG (COM.COTIZACION2)  FROM CONCOMPRAS COM, PROVEEDOR PRO, TIPOCOMPROBANTE T  WHERE COM.CODCOMPROBANTE=T.CODCOMPROBANTE AND COM.CODEMPRESA =" & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR  AND T.OTROS = 0  AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN   (CAST(@FechaDesde AS DATETIME)) AND   (CAST(@FechaHasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3 " &
                   "FROM CONCOMPRAS COM, PROVEEDOR PRO, TIPOCOMPROBANTE T   WHERE COM.CODCOMPROBANTE=T.CODCOMPROBANTE AND  COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR AND T.OTROS = 0 "
 
             ' Nulo 1 keeps only vouchers that have a CODASIENTO, and 2 keeps only those without
@@ -286,6 +285,7 @@ Partial Public Class Informes
                                 Else
 
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
                                     ' Without a breakdown, the whole converted tax goes into the
@@ -374,6 +374,7 @@ Partial Public Class Informes
 
                                 Else
                                     fr.Item("Numero2") = _reader("IMPUESTOS")
+                                    lgimponible10 = _reader("IMPUESTOS")
 
                                     gimporte1 = _reader("GRAVADAS")
                                     fr.Item("Numero7") = 0
@@ -447,6 +448,7 @@ Partial Public Class Informes
 
                             Else
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
+                                lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
                                 _currencyBox.Text = _reader("GRAVADASINF")
@@ -542,6 +544,7 @@ Partial Public Class Informes
 
                             Else
                                 fr.Item("Numero2") = _reader("IMPUESTOS")
+                                lgimponible10 = _reader("IMPUESTOS")
 
                                 gimporte1 = _reader("GRAVADAS")
                                 fr.Item("Numero7") = 0
@@ -619,6 +622,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = _currencyBox.Text
                                     _currencyBox.Text = _reader("GRAVADASINF")
@@ -706,6 +710,7 @@ Partial Public Class Informes
                                     End While
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
                                     _currencyBox.Text = _reader("GRAVADASINF")
@@ -800,6 +805,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
 
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -964,6 +970,7 @@ Partial Public Class Informes
 
                             Else
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
+                                lgimponible10 = Val(_reader("IMPUESTOSINF"))
 
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -1061,6 +1068,7 @@ Partial Public Class Informes
 
                             Else
                                 fr.Item("Numero2") = _reader("IMPUESTOS")
+                                lgimponible10 = _reader("IMPUESTOS")
 
                                 gimporte1 = _reader("GRAVADAS")
                                 fr.Item("Numero7") = 0
@@ -1135,6 +1143,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = _currencyBox.Text
 
@@ -1225,6 +1234,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
                                     _currencyBox.Text = _reader("GRAVADASINF")
@@ -1336,7 +1346,6 @@ Partial Public Class Informes
             ' Numero10 is 1 when MostrarCabecera is False and 0 when it is True.
             If MostrarCabecera = False Then fr.Item("Numero10") = 1 Else fr.Item("Numero10") = 0
 
-            ' The connection is closed here only on the normal path.
             _connection.Close()
             _connectionManager.Cerrar(_connection)
             _dataSet.Tables("Cabecera").Rows.Add(fr)
@@ -1346,6 +1355,8 @@ Partial Public Class Informes
         Catch ex As Exception
             ' Any failure in the voucher query or loop shows the full exception text in a message
             ' box, and execution continues to the Return.
+            If _reader IsNot Nothing Then _reader.Close()
+            _connection.Close()
             MsgBox(ex.ToString)
         End Try
 
