@@ -402,7 +402,11 @@ Partial Public Class Informes
             _dataSet.Tables("Cabecera").Rows.Add(row6)
         Catch ex As Exception
             ' Any failure shows the exception text and still returns the data set with the rows
-            ' added before the error.
+            ' added before the error. Closing each connection also closes any reader still open
+            ' on it.
+            _connectionManager.Cerrar(_connection)
+            _detailAccess.Cerrar(_detailConnection)
+            _accountAccess.Cerrar(_accountConnection)
             MsgBox(ex.ToString)
         End Try
         Return _dataSet
