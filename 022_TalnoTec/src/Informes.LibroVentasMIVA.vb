@@ -192,7 +192,7 @@ Partial Public Class Informes
                                             ' 100,000 and 5,000. Base and tax are rounded
                                             ' separately, so their sum can differ from IMPORTE in
                                             ' the last digit.
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -203,7 +203,7 @@ Partial Public Class Informes
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -221,7 +221,7 @@ Partial Public Class Informes
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                     ' Without a detail breakdown, the taxed base is GRAVADASINF,
                                     ' which SQL has already multiplied by COTIZACION1.
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 _currencyBox.Text = _reader("EXENTASINF")
@@ -261,7 +261,7 @@ Partial Public Class Informes
                                         vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             dr("Numero2") = Math.Round(vIva10, candecimales)
 
@@ -269,7 +269,7 @@ Partial Public Class Informes
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             dr("Numero7") = Math.Round(vIva5, candecimales)
 
@@ -312,7 +312,7 @@ Partial Public Class Informes
                                     vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                     vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                     If vTipoIVA = 10 Then
-                                        vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         _currencyBox.Text = Math.Round(vIva10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -320,7 +320,7 @@ Partial Public Class Informes
                                         If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         _currencyBox.Text = Math.Round(vIva5, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -334,7 +334,7 @@ Partial Public Class Informes
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
-                                Recorre = CDec(_reader("GRAVADASINF"))
+                                Recorre = Val(_reader("GRAVADASINF"))
                                 dr("Numero7") = 0
                             End If
                             _currencyBox.Text = _reader("EXENTASINF")
@@ -378,14 +378,14 @@ Partial Public Class Informes
                                     vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                     vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                     If vTipoIVA = 10 Then
-                                        vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         dr("Numero2") = Math.Round(vIva10, candecimales)
                                         If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
 
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         dr("Numero7") = Math.Round(vIva5, candecimales)
                                         If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
@@ -430,7 +430,7 @@ Partial Public Class Informes
                                         vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -439,7 +439,7 @@ Partial Public Class Informes
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -453,7 +453,7 @@ Partial Public Class Informes
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = _currencyBox.Text
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
 
@@ -493,7 +493,7 @@ Partial Public Class Informes
                                         vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
 
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
@@ -502,7 +502,7 @@ Partial Public Class Informes
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -516,7 +516,7 @@ Partial Public Class Informes
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 _currencyBox.Text = _reader("EXENTASINF")
@@ -562,7 +562,7 @@ Partial Public Class Informes
                                         vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -571,7 +571,7 @@ Partial Public Class Informes
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -586,7 +586,7 @@ Partial Public Class Informes
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                     dr("Numero7") = 0
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                 End If
                                 ' The taxed base goes through the same control round trip and
                                 ' FactorCambio division as the tax and exempt amounts, so Numero1
@@ -624,14 +624,14 @@ Partial Public Class Informes
                                         vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             dr("Numero2") = Math.Round(vIva10, candecimales)
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             dr("Numero7") = Math.Round(vIva5, candecimales)
                                             If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
@@ -674,7 +674,7 @@ Partial Public Class Informes
                                     vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                     vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                     If vTipoIVA = 10 Then
-                                        vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         _currencyBox.Text = Math.Round(vIva10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -683,7 +683,7 @@ Partial Public Class Informes
 
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         _currencyBox.Text = Math.Round(vIva5, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -697,7 +697,7 @@ Partial Public Class Informes
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
-                                Recorre = CDec(_reader("GRAVADASINF"))
+                                Recorre = Val(_reader("GRAVADASINF"))
                                 dr("Numero7") = 0
                             End If
                             _currencyBox.Text = 0
@@ -744,14 +744,14 @@ Partial Public Class Informes
                                         ' In the report's own currency no exchange rate is applied
                                         ' here. The ACCION 2 path for the same case still
                                         ' multiplies by COTIZACION1.
-                                        vIva10 = Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva10 = vIva10 + Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, candecimales)
                                         dr("Numero2") = Math.Round(vIva10, candecimales)
                                         If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
 
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva5 = vIva5 + Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, candecimales)
                                         dr("Numero7") = Math.Round(vIva5, candecimales)
                                         If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
@@ -798,7 +798,7 @@ Partial Public Class Informes
                                             ' and a base of 100.00 × 7300 = 730,000.
                                             vIvaOrigen = Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), 2)
                                             CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, 2)
-                                            vIva10 = vIvaOrigen * _reader("COTIZACION1")
+                                            vIva10 = vIva10 + vIvaOrigen * _reader("COTIZACION1")
                                             ' The rounded base is scaled by COTIZACION1 before it
                                             ' is added into Recorre, so Recorre ends up in the
                                             ' converted currency.
@@ -811,7 +811,7 @@ Partial Public Class Informes
                                         If vTipoIVA = 5 Then
                                             vIvaOrigen = Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), 2)
                                             CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, 2)
-                                            vIva5 = vIvaOrigen * _reader("COTIZACION1")
+                                            vIva5 = vIva5 + vIvaOrigen * _reader("COTIZACION1")
                                             CoheficienteAuxiliar = CoheficienteAuxiliar * _reader("COTIZACION1")
                                             _currencyBox.Text = vIva5
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -824,7 +824,7 @@ Partial Public Class Informes
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = _currencyBox.Text
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 _currencyBox.Text = 0
@@ -866,7 +866,7 @@ Partial Public Class Informes
                                             ' Example: IMPORTE 7,700,000, tempCotizacion2 7000 and
                                             ' COHEFICIENTE 1.1 give a base of 1000 and a 10% tax
                                             ' of 100.
-                                            vIva10 = Math.Round(((((Importeneto / tempCotizacion2) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto / tempCotizacion2) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto / tempCotizacion2) / vCondicion, candecimales)
                                             _currencyBox.Text = vIva10
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -874,7 +874,7 @@ Partial Public Class Informes
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto / tempCotizacion2) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto / tempCotizacion2) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto / tempCotizacion2) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -888,7 +888,7 @@ Partial Public Class Informes
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 _taxedAmountBox.Text = 0
@@ -978,8 +978,10 @@ Partial Public Class Informes
             _dataSet.Tables("Cabecera").Rows.Add(dr)
         Catch ex As Exception
             ' Any error in the voucher query or loop is shown in a message box. The dataset is
-            ' still returned, holding the Detalle rows added so far and no Cabecera row, and the
-            ' connection-closing lines above are not reached on this path.
+            ' still returned, holding the Detalle rows added so far and no Cabecera row. The
+            ' reader and the connection are closed here too.
+            If _reader IsNot Nothing AndAlso Not _reader.IsClosed Then _reader.Close()
+            _connection.Close()
             MsgBox(ex.ToString)
         End Try
         Return _dataSet
