@@ -217,6 +217,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                     ' Without a detail breakdown, the taxed base is GRAVADASINF,
@@ -280,6 +281,7 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     dr("Numero2") = _reader("IMPUESTOS")
+                                    vIva10 = _reader("IMPUESTOS")
                                     Recorre = CDec(_reader("GRAVADAS"))
                                     dr("Numero7") = 0
                                 End If
@@ -332,6 +334,7 @@ Partial Public Class Informes
 
                             Else
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
+                                vIva10 = Val(_reader("IMPUESTOSINF"))
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                 Recorre = Val(_reader("GRAVADASINF"))
@@ -395,6 +398,7 @@ Partial Public Class Informes
                                 Next
                             Else
                                 dr("Numero2") = _reader("IMPUESTOS")
+                                vIva10 = _reader("IMPUESTOS")
                                 Recorre = CDec(_reader("GRAVADAS"))
                                 dr("Numero7") = 0
                             End If
@@ -451,6 +455,7 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = _currencyBox.Text
                                     Recorre = Val(_reader("GRAVADASINF"))
@@ -514,6 +519,7 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
                                     Recorre = Val(_reader("GRAVADASINF"))
@@ -583,6 +589,7 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                     dr("Numero7") = 0
@@ -695,6 +702,7 @@ Partial Public Class Informes
                                 Next
                             Else
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
+                                vIva10 = Val(_reader("IMPUESTOSINF"))
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                 Recorre = Val(_reader("GRAVADASINF"))
@@ -762,6 +770,7 @@ Partial Public Class Informes
 
                             Else
                                 dr("Numero2") = _reader("IMPUESTOS")
+                                vIva10 = _reader("IMPUESTOS")
                                 Recorre = CDec(_reader("GRAVADAS"))
                                 dr("Numero7") = 0
                             End If
@@ -822,6 +831,7 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = _currencyBox.Text
                                     Recorre = Val(_reader("GRAVADASINF"))
@@ -886,6 +896,7 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
                                     Recorre = Val(_reader("GRAVADASINF"))
