@@ -168,16 +168,14 @@ Partial Public Class Informes
                                         ' Porcentaje_Bus is a String, so comparing it with 10 and
                                         ' 5 converts it to a number, and a stored 10.00 still
                                         ' matches. Rows with any other rate are not placed in any
-                                        ' column. If two rows share a rate, the later one
-                                        ' overwrites the earlier, because each match assigns
-                                        ' rather than adds.
+                                        ' column. Rows that share a rate are added up.
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
                                             ' Example: Impuesto 100 with COTIZACION1 7 gives 700.
                                             ' With FactorCambio 5, Numero2 becomes 140.
                                             ' Control_Monto_Iva1 keeps the converted 700 for the
                                             ' total built below.
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
@@ -191,7 +189,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text / FactorCambio
@@ -250,7 +248,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                             Fila_Datos.Item("Numero2") = Control_Monto_Iva1
                                             If IsDBNull(Fila_Datos.Item("Numero7")) Then
                                                 Fila_Datos.Item("Numero7") = 0
@@ -258,7 +256,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                             Fila_Datos.Item("Numero7") = Control_Monto_Iva
                                             If IsDBNull(Fila_Datos.Item("Numero2")) Then
                                                 Fila_Datos.Item("Numero2") = 0
@@ -301,7 +299,7 @@ Partial Public Class Informes
                                 While I <= M
                                     Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Porcentaje_Bus = 10 Then
-                                        Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                        Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                         aux.Text = Control_Monto_Iva1
                                         aux.TextoSQL(aux.Text)
                                         Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
@@ -311,7 +309,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje_Bus = 5 Then
-                                        Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                        Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                         aux.Text = Control_Monto_Iva
                                         aux.TextoSQL(aux.Text)
                                         Fila_Datos.Item("Numero7") = aux.Text / FactorCambio
@@ -369,7 +367,7 @@ Partial Public Class Informes
                                 While I <= M
                                     Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Porcentaje_Bus = 10 Then
-                                        Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                        Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                         Fila_Datos.Item("Numero2") = Control_Monto_Iva1
                                         If IsDBNull(Fila_Datos.Item("Numero7")) Then
                                             Fila_Datos.Item("Numero7") = 0
@@ -377,7 +375,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje_Bus = 5 Then
-                                        Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                        Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                         Fila_Datos.Item("Numero7") = Control_Monto_Iva
                                         If IsDBNull(Fila_Datos.Item("Numero2")) Then
                                             Fila_Datos.Item("Numero2") = 0
@@ -418,7 +416,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text
@@ -428,7 +426,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text
@@ -477,7 +475,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text / Cotizacion2
@@ -487,7 +485,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text / Cotizacion2
@@ -544,7 +542,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
@@ -554,7 +552,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text / FactorCambio
@@ -597,7 +595,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                             Fila_Datos.Item("Numero2") = Control_Monto_Iva1
                                             If IsDBNull(Fila_Datos.Item("Numero7")) Then
                                                 Fila_Datos.Item("Numero7") = 0
@@ -605,7 +603,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                             Fila_Datos.Item("Numero7") = Control_Monto_Iva
                                             If IsDBNull(Fila_Datos.Item("Numero2")) Then
                                                 Fila_Datos.Item("Numero2") = 0
@@ -641,7 +639,7 @@ Partial Public Class Informes
                                 While I <= M
                                     Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Porcentaje_Bus = 10 Then
-                                        Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                        Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                         aux.Text = Control_Monto_Iva1
                                         aux.TextoSQL(aux.Text)
                                         Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
@@ -651,7 +649,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje_Bus = 5 Then
-                                        Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                        Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                         aux.Text = Control_Monto_Iva
                                         aux.TextoSQL(aux.Text)
                                         Fila_Datos.Item("Numero7") = aux.Text / FactorCambio
@@ -707,7 +705,7 @@ Partial Public Class Informes
                                 While I <= M
                                     Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Porcentaje_Bus = 10 Then
-                                        Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                        Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                         Fila_Datos.Item("Numero2") = Control_Monto_Iva1
                                         If IsDBNull(Fila_Datos.Item("Numero7")) Then
                                             Fila_Datos.Item("Numero7") = 0
@@ -715,7 +713,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje_Bus = 5 Then
-                                        Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                        Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                         Fila_Datos.Item("Numero7") = Control_Monto_Iva
                                         If IsDBNull(Fila_Datos.Item("Numero2")) Then
                                             Fila_Datos.Item("Numero2") = 0
@@ -755,7 +753,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text
@@ -767,7 +765,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text
@@ -814,7 +812,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text / Cotizacion2
@@ -824,7 +822,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text / Cotizacion2
