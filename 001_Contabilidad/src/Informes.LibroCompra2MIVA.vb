@@ -213,12 +213,11 @@ Partial Public Class Informes
                                     Porcentaje = DsMIVA.Tables("Table").Rows.Item(Contador).Item("PORCENTAJEIVA")   'cargamos el prcentaje para realiza el cálculo de miva
                                     ' Porcentaje is a String, so VB compares it as a number, and
                                     ' "10.00000" matches 10. Rates other than 10 and 5 are not
-                                    ' shown. A later line with the same rate replaces the earlier
-                                    ' value rather than adding to it.
+                                    ' shown. Lines with the same rate are added up.
                                     If Porcentaje = 10 Then
                                         ' Example: Impuesto 100 with COTIZACION1 7 gives MIVA10
                                         ' 700.
-                                        MIVA10 = DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")  'calculamos el miva parcial segun el porcentaje de iva
+                                        MIVA10 = MIVA10 + DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")  'calculamos el miva parcial segun el porcentaje de iva
                                         aux.Text = MIVA10
                                         aux.TextoSQL(aux.Text)
                                         row("Numero2") = CDbl(aux.Text) / FactorCambio  'pasamos el MIVA del 10% al row correspondiente
@@ -231,7 +230,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje = 5 Then
-                                        MIVA5 = DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")
+                                        MIVA5 = MIVA5 + DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")
                                         aux.Text = MIVA5
                                         aux.TextoSQL(aux.Text)
                                         row("Numero7") = CDbl(aux.Text) / FactorCambio 'pasamos el MIVA del 5% al row correspondiente
@@ -282,7 +281,7 @@ Partial Public Class Informes
 
                                     Porcentaje = DsMIVA.Tables("Table").Rows.Item(Contador).Item("PORCENTAJEIVA")   'cargamos el prcentaje para realiza el cálculo de miva
                                     If Porcentaje = 10 Then
-                                        MIVA10 = DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")  'calculamos el miva parcial segun el porcentaje de iva
+                                        MIVA10 = MIVA10 + DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")  'calculamos el miva parcial segun el porcentaje de iva
                                         aux.Text = MIVA10
                                         aux.TextoSQL(aux.Text)
                                         row("Numero2") = CDbl(aux.Text) / FactorCambio  'pasamos el MIVA del 10% al row correspondiente
@@ -294,7 +293,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje = 5 Then
-                                        MIVA5 = DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")
+                                        MIVA5 = MIVA5 + DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")
                                         aux.Text = MIVA5
                                         aux.TextoSQL(aux.Text)
                                         row("Numero7") = CDbl(aux.Text) / FactorCambio 'pasamos el MIVA del 5% al row correspondiente
