@@ -255,7 +255,7 @@ Partial Public Class Informes
                                             ' results are rounded separately to candecimales, so
                                             ' their sum can differ from IMPORTE by the rounding
                                             ' step.
-                                            lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -266,7 +266,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -352,14 +352,14 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                             fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
 
                                             fr.Item("Numero7") = Round(lgimponible5, candecimales)
@@ -422,7 +422,7 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                         _currencyBox.Text = Round(lgimponible10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -432,7 +432,7 @@ Partial Public Class Informes
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                         _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -516,7 +516,7 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                         fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                         If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -527,7 +527,7 @@ Partial Public Class Informes
                                         ' Worked numbers: with IMPORTE 105, COHEFICIENTE 1.05 and
                                         ' PORCENTAJEIVA 5, Detalle_Iva is 100 and lgimponible5 is
                                         ' 5.
-                                        lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
 
                                         fr.Item("Numero7") = Round(lgimponible5, candecimales)
@@ -595,7 +595,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -605,7 +605,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -685,7 +685,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -695,7 +695,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -777,7 +777,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -787,7 +787,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
 
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
@@ -874,7 +874,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                             fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -882,7 +882,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
 
                                             fr.Item("Numero7") = Round(lgimponible5, candecimales)
@@ -943,7 +943,7 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                         _currencyBox.Text = Round(lgimponible10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -953,7 +953,7 @@ Partial Public Class Informes
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                         _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -1044,7 +1044,7 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                         fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                         If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -1052,7 +1052,7 @@ Partial Public Class Informes
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
 
                                         fr.Item("Numero7") = Round(lgimponible5, candecimales)
@@ -1116,7 +1116,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1126,7 +1126,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -1207,7 +1207,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1217,7 +1217,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
