@@ -181,7 +181,7 @@ Partial Public Class Informes
                 row.Item("Campo4") = _reader.Item("PROVEEDOR")
                 ' RUC is right-trimmed in the query, so a RUC made only of spaces also shows the
                 ' placeholder.
-                If _reader.Item("RUC") = "" Then
+                If IsDBNull(_reader.Item("RUC")) OrElse _reader.Item("RUC") = "" Then
                     row.Item("Campo5") = "XXXXX"
                 Else
                     row.Item("Campo5") = _reader.Item("RUC")
