@@ -89,6 +89,7 @@ Partial Public Class Informes
                                         ' accounts, where those columns stay empty.
                                         dr("Numero3") = 1
                                         ds.Tables("Detalle").Rows.Add(dr)
+                                        i = i + 1
                                         encontrodato = True
                                     End While
                                 End If
@@ -103,6 +104,7 @@ Partial Public Class Informes
                                     dr("Numero2") = Linea
                                     dr("Numero3") = 0
                                     ds.Tables("Detalle").Rows.Add(dr)
+                                    i = i + 1
                                 End If
                                 ' Must be closed before the next detail row, because the next
                                 ' ExecuteReader on _accountConnection needs the connection free of
@@ -134,6 +136,7 @@ Partial Public Class Informes
                 dr("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch
+                Throw
             Finally
                 ' Readers are closed before their connections, and each connection is closed
                 ' before it goes back to its manager through Cerrar.
@@ -154,8 +157,11 @@ Partial Public Class Informes
                 _accountAccess.Cerrar(_accountConnection)
             End Try
         Catch
+            Throw
         Finally
-
+            _connection.Close()
+            _detailConnection.Close()
+            _accountConnection.Close()
         End Try
         Return ds
     End Function
@@ -203,7 +209,7 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
         End Try
         Return ds
 
@@ -255,7 +261,7 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
         End Try
         Return ds
 
@@ -304,7 +310,7 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
         End Try
         Return ds
 
@@ -364,7 +370,7 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
         End Try
         Return ds
 
@@ -412,7 +418,7 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
         End Try
         Return ds
 
@@ -460,7 +466,7 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
         End Try
         Return ds
 
@@ -527,7 +533,7 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
         End Try
         Return ds
 
@@ -599,7 +605,7 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
         End Try
         Return ds
 
@@ -687,7 +693,7 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
         End Try
         Return ds
 
