@@ -32,6 +32,7 @@ Partial Public Class Informes
 
         Try
 
+            RangoFecha = ""
             ' FORMATEAR FECHAS
             If Desde_Fecha_Comprobante <> "" And Hasta_Fecha_Comprobante <> "" Then
                 ' RangoFecha is used twice: it is appended to the main WHERE, and it is placed
@@ -258,6 +259,9 @@ Partial Public Class Informes
             _dataSet.Tables("Cabecera").Rows.Add(cabeCN)
 
         Catch ex As Exception
+        Finally
+            If _reader IsNot Nothing Then _reader.Close()
+            _connection.Close()
         End Try
 
         Return _dataSet
@@ -273,7 +277,7 @@ Partial Public Class Informes
     ''' <summary>
     ''' The join to SUCURSAL gives one row per branch, and MAX collapses them into a single row.
     ''' Each column holds its own greatest value, which is not necessarily taken from the same
-    ''' branch. The reader and its connection are returned open, and the caller closes them.
+    ''' branch. The reader is returned open, and closing it closes its connection.
     ''' </summary>
     Public Function FormularioDeComunicacion(ByVal Codigo_De_Empresa As Long) As SqlDataReader
 
@@ -301,9 +305,12 @@ Partial Public Class Informes
 
         Try
             cmd = New SqlCommand(sql, _connection)
-            _formReader = cmd.ExecuteReader
+            _formReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
             Return _formReader
+        Catch
+            _connection.Close()
+            Throw
         Finally
         End Try
 
@@ -413,6 +420,7 @@ Partial Public Class Informes
                 _saldoConnection = _connectionManager.Abrir
             End If
         Catch ex As Exception
+            Throw
         End Try
 
         Try
