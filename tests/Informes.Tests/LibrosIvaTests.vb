@@ -165,6 +165,28 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
+    ''' The Libro de Compras MIVA adds up the VAT lines of one rate: 110000 and 55000 at 10% give
+    ''' 15000 VAT on a 150000 base.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroComprasMultiIva_suma_las_lineas_de_una_misma_tasa()
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, '002-001-0000010', @p7, 1, 1, 0, 0, 165000, 15000, 150000)",
+                 cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, #3/12/2024#)
+        For Each importe In {110000, 55000}
+            Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, @p3, @p4)", Siguiente("CODMAGICIVA", "MAGICIVA"), cc, iva10, importe, importe / 11)
+        Next
+
+        Dim r As DataRow = Mostrar(Of Contabilidad.RangoLibroCompras)("01/03/2024", "31/03/2024", "Libro de Compras MIVA").Single()
+
+        ' Taxed, VAT 10%, VAT 5%, exempt, total.
+        Assert.Equal({150000D, 15000D, 0D, 0D, 165000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero7")), Dec(r("Numero3")), Dec(r("Numero4"))})
+    End Sub
+
+    ''' <summary>
     ''' The purchase book by expense type divides every amount by the factor, which the
     ''' form loads as the day's rate of the currency: two rent vouchers and one stationery voucher.
     ''' </summary>
