@@ -446,6 +446,10 @@ Partial Public Class Informes
             End Try
 
 
+        Catch
+            cnnTemp.Close()
+            cn.Cerrar(cnnTemp)
+            Throw
         Finally
 
         End Try
@@ -611,8 +615,9 @@ Partial Public Class Informes
                 RowAux.Item("Numero6") = total
                 RowAux.Item("Numero7") = total
                 ' The row goes in one place before the first income or expense row. If that row is
-                ' at index 5, the result line is inserted at index 4.
-                dsTemp.Tables("Detalle").Rows.InsertAt(RowAux, PosTotal - 1)
+                ' at index 5, the result line is inserted at index 4. With no such row it goes in at
+                ' index 0.
+                dsTemp.Tables("Detalle").Rows.InsertAt(RowAux, Math.Max(PosTotal - 1, 0))
 
                 ' This runs even when the loop throws, so the result row is always attempted and
                 ' the reader and connection are closed.
@@ -620,6 +625,10 @@ Partial Public Class Informes
                 cnnTemp.Close()
                 cn.Cerrar(cnnTemp)
             End Try
+        Catch
+            cnnTemp.Close()
+            cn.Cerrar(cnnTemp)
+            Throw
         Finally
 
         End Try
