@@ -249,6 +249,26 @@ Public Class LibroInventarioYRevaluoTests
     End Sub
 
     <Fact>
+    Public Sub CargaDeSaldos_lista_solo_los_activos_de_la_empresa()
+        Dim otra As Empresa = NuevaEmpresa()
+        For Each a In {New With {.Empresa = e.Codigo, .Nombre = "CAMIONETA"}, New With {.Empresa = otra.Codigo, .Nombre = "DE OTRA EMPRESA"}}
+            Dim activo As Long = Siguiente("CODACTIVO", "ACTIVOFIJO")
+            Ejecutar("INSERT INTO ACTIVOFIJO (CODACTIVO, CODEMPRESA, DESACTIVO) VALUES (@p0, @p1, @p2)", activo, a.Empresa, a.Nombre)
+            Ejecutar("INSERT INTO REVALUO (CODREVALUO, ACCION, CODEMPRESA, CODACTIVO, INICIO, FIN, RAVALUOANTERIOR, DEPRECIAACUMULADA, CUOTADEPRE) VALUES (@p0, 1, @p1, @p2, @p3, @p4, 1000000, 200000, 200000)",
+                     Siguiente("CODREVALUO", "REVALUO"), a.Empresa, activo, #1/1/2024#, #12/31/2024#)
+        Next
+        Dim sistema As Long = Siguiente("CODSISTEMAS", "SISTEMAS"), modulo As Long = Siguiente("CODMODULO", "MODULOS")
+        Ejecutar("INSERT INTO SISTEMAS (CODSISTEMAS, CODEMPRESA, NUMSISTEMAS, DESSISTEMAS) VALUES (@p0, @p1, '1', 'CONTABILIDAD')", sistema, e.Codigo)
+        Ejecutar("INSERT INTO MODULOS (CODMODULO, CODEMPRESA, CODSISTEMAS, DESMODULO) VALUES (@p0, @p1, @p2, 'SaldoActivo')", modulo, e.Codigo, sistema)
+        Ejecutar("INSERT INTO MODULOUSUARIO (CODUSUARIO, CODMODULO, CODEMPRESA, [SELECT], [PRINT]) VALUES (@p0, @p1, @p2, 1, 1)", e.Usuario, modulo, e.Codigo)
+        ' Informes > Revaluo > Carga de Saldo del Activo Fijo.
+        GetType(Contabilidad.MDIContabilidad).GetMethod("Listado", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {"SaldoActivo", "CargaDeSaldosActivo"})
+        Dim detalle As DataTable = Mostrado()(1)
+
+        Assert.Equal({"CAMIONETA"}, detalle.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2"))).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub Revaluo_rechaza_una_fecha_sin_anio()
         Dim frm As Contabilidad.RangoRevaluo = Abrir(Of Contabilidad.RangoRevaluo)("Revaluo Impositivo")
         Control(Of TextBox)(frm, "TextBox1").Text = "31/12"
