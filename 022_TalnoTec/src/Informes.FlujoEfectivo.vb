@@ -83,6 +83,7 @@ Partial Public Class Informes
 
         _connection = _connectionManager.Abrir
         _detailConnection = _connectionManager.Abrir
+        Try
 
         dr_C = _dataSet.Tables("Cabecera").NewRow
 
@@ -110,6 +111,7 @@ Partial Public Class Informes
             ContCol += 1
             NumColumnas += 1
         Loop
+        _reader.Close()
 
 
         Cuenta = ""
@@ -187,6 +189,8 @@ Partial Public Class Informes
 
             Catch
 
+            Finally
+                _reader.Close()
             End Try
 
         Catch
@@ -780,6 +784,7 @@ Partial Public Class Informes
                         End If
 
                     Loop
+                    _reader.Close()
 
                 Else
 
@@ -812,6 +817,7 @@ Partial Public Class Informes
             Next
         Next
 
+        Finally
         ' Both layout connections and, when one is open, the personal connection are closed before
         ' the DataSet is returned.
         If _saldoConnection.Database <> "" Then
@@ -823,6 +829,7 @@ Partial Public Class Informes
         _detailConnection.Close()
         _connectionManager.Cerrar(_connection)
         _connectionManager.Cerrar(_detailConnection)
+        End Try
 
         Return _dataSet
 
