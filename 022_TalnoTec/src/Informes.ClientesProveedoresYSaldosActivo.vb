@@ -153,6 +153,7 @@ Partial Public Class Informes
                 DS.Tables("Cabecera").Rows.Add(drow)
 
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -161,7 +162,9 @@ Partial Public Class Informes
 
 
         Catch
-
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
+            Throw
         Finally
 
         End Try
@@ -217,6 +220,7 @@ Partial Public Class Informes
                 drow.Item("Numero1") = j
                 DS.Tables("Cabecera").Rows.Add(drow)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -224,6 +228,10 @@ Partial Public Class Informes
             End Try
 
 
+        Catch
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
+            Throw
         Finally
 
         End Try
