@@ -279,6 +279,9 @@ Sigueeeeeeeeeee:
                 ser.Cerrar(_accountConnection)
             End Try
         Finally
+            _connection.Close()
+            _detailConnection.Close()
+            _accountConnection.Close()
         End Try
         Return _dataSet
     End Function
