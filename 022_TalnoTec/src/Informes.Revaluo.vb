@@ -55,6 +55,7 @@ Partial Public Class Informes
         sql = sql & "ORDER BY CUENTAACTIVO, ANHO, MES, DIA "
         INSERT2 = " update revaluo set "
         ' If the company has no row, RUC, FORMULARIODNRO and NROORDEN2 stay Nothing in the header.
+        Try
         dar2 = Funcion.DatosEmpresa(EmpCodigo, SucCodigo)
         Dim RUC, FORMULARIODNRO, NROORDEN2 As Object
         If dar2.Read Then
@@ -63,7 +64,6 @@ Partial Public Class Informes
             NROORDEN2 = dar2("NROORDEN2")
         End If
         dar2.Close()
-        Try
             cmd = New SqlClient.SqlCommand(sql, _connection)
             cmd.Parameters.AddWithValue("@pfecini", fecini)
             cmd.Parameters.AddWithValue("@pfecfin", fecfin)
@@ -267,8 +267,11 @@ Partial Public Class Informes
                     ' Every statement in the batch shares these two parameters.
                     _detailCommand.Parameters.AddWithValue("@fecini", fecini)
                     _detailCommand.Parameters.AddWithValue("@fecfin", fecfin)
-                    _detailCommand.ExecuteNonQuery()
-                    _detailConnection.Close()
+                    Try
+                        _detailCommand.ExecuteNonQuery()
+                    Finally
+                        _detailConnection.Close()
+                    End Try
                 End If
             Catch myerror As SqlClient.SqlException
                 MsgBox(myerror.Message)
@@ -277,6 +280,7 @@ Partial Public Class Informes
                 _connection.Close()
             End Try
         Finally
+            _connection.Close()
         End Try
 
         Return Ds
