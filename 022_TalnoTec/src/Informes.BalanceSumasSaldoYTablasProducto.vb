@@ -55,12 +55,12 @@ Partial Public Class Informes
             sql3 = " DECLARE @TransporteDebe decimal(13,5), @TransporteHaber decimal(13,5), "
             sql3 = sql3 + "  @TransporteSaldoDebe decimal(13,5), @Desde datetime, @Hasta datetime, @TransporteSaldoHaber decimal(13,5), "
             sql3 = sql3 + " @CuentaDesde varchar(25), @CuentaHasta varchar(25), @Empre  numeric(9) "
-            ' Dates go into the script as text after a round trip through Date in the current
-            ' culture, so the server must read that format. The account bounds cover every padded
+            ' Dates go into the script as text in the form yyyyMMdd, which the server reads the same
+            ' under any date setting. The account bounds cover every padded
             ' 13-digit number starting 1 to 8, plus 9000000000000 itself.
             sql3 = sql3 + " set @Empre " & vbTab & vbTab & "= " & EmpCodigo _
-            & vbTab & vbTab & " set @Desde" & vbTab & vbTab & "= '" & CDate(Desde) _
-            & "' " & vbTab & vbTab & " set @Hasta" & vbTab & vbTab & "= '" & CDate(Hasta) _
+            & vbTab & vbTab & " set @Desde" & vbTab & vbTab & "= '" & CDate(Desde).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) _
+            & "' " & vbTab & vbTab & " set @Hasta" & vbTab & vbTab & "= '" & CDate(Hasta).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) _
             & "'" & vbTab & vbTab & " set @CuentaDesde" & vbTab & "= '1000000000000'" & vbTab & "     set @CuentaHasta" & vbTab & "= '9000000000000'        "
             ' The CASE pads plan numbers of length 1, 3, 5, 7 or 10 to 13 characters so they
             ' compare with the 13-digit bounds and sort by level, e.g. '110' becomes
@@ -188,7 +188,7 @@ Partial Public Class Informes
                             sumCof = 0
                             GoTo Sigueeeeeeeeeee
                         End If
-                        Orden = Val(OrdenCuenta.Substring(0, Len(Egresos)))
+                        Orden = Val(OrdenCuenta.Substring(0, Len(Resultados)))
                         If Orden = Val(Resultados) Then
                             sumCof = sumCof - sum
                             sumOtraMaHab = (sumCof + sumSaldoHaber) - sumSaldoDebe
