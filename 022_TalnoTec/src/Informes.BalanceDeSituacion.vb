@@ -78,6 +78,7 @@ Partial Public Class Informes
         _connection = co.Abrir
         co = New BD.ABD
         _detailConnection = co.Abrir
+        Try
 
         '--------------------------------------------------------------------------------------------------------------------------------
         Dim CantidadNiveles As Integer = 0
@@ -441,10 +442,12 @@ Bloque1:
         '--------------------------------------------------------------------------------------------------------------------------------
         'Fin Ciclo Activo ,Pasivo y Patrimonio
         '--------------------------------------------------------------------------------------------------------------------------------
+        Finally
         _connection.Close()
         co.Cerrar(_connection)
         _detailConnection.Close()
         co.Cerrar(_detailConnection)
+        End Try
 
         Return _dataSet
 
