@@ -243,22 +243,23 @@ Public Class GeneracionLibroVentas
             If KeyAscii = 42 Then
                 Dim DsTemporal As New DataSet
 
+                campo_clave_tablas = ""
                 buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
                 ' A property can hold only one binding, so the old one is cleared before adding a
                 ' new binding on Text.
-                Me.TextBox3.DataBindings.Clear()
+                If campo_clave_tablas <> "" Then
+                    Me.TextBox3.DataBindings.Clear()
 
-                DsTemporal.Dispose()
-                DsTemporal.Clear()
+                    DsTemporal.Dispose()
+                    DsTemporal.Clear()
 
-                ' If the search was cancelled, campo_clave_tablas keeps its previous value; when
-                ' it was never set, Val gives 0.
-                DsTemporal = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
+                    DsTemporal = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
 
 
-                ' This binding fills only Text; the key in Tag is set when the box is validated on
-                ' leaving.
-                Me.TextBox3.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                    ' This binding fills only Text; the key in Tag is set when the box is validated on
+                    ' leaving.
+                    Me.TextBox3.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                End If
                 e.Handled = True
             End If
         End If
@@ -339,12 +340,15 @@ Public Class GeneracionLibroVentas
 
             If KeyAscii = 42 Then
                 Dim DsTemporal As New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-                Me.TextBox6.DataBindings.Clear()
-                DsTemporal.Dispose()
-                DsTemporal.Clear()
-                DsTemporal = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
-                Me.TextBox6.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    Me.TextBox6.DataBindings.Clear()
+                    DsTemporal.Dispose()
+                    DsTemporal.Clear()
+                    DsTemporal = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+                    Me.TextBox6.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                End If
                 ' Trims the padding the bound code may carry before it is validated.
                 Me.TextBox6.Text = Me.TextBox6.Text.Trim
                 e.Handled = True
@@ -405,16 +409,19 @@ Public Class GeneracionLibroVentas
             If KeyAscii = 42 Then
                 Dim DsTemporal As New DataSet
 
+                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
-                Me.TextBox7.DataBindings.Clear()
+                If campo_clave_tablas <> "" Then
+                    Me.TextBox7.DataBindings.Clear()
 
-                DsTemporal.Dispose()
-                DsTemporal.Clear()
+                    DsTemporal.Dispose()
+                    DsTemporal.Clear()
 
-                DsTemporal = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+                    DsTemporal = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
 
 
-                Me.TextBox7.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                    Me.TextBox7.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                End If
                 e.Handled = True
             End If
         End If
