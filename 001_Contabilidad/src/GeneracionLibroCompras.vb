@@ -397,13 +397,16 @@ Public Class GeneracionLibroCompras
             If KeyAscii = 42 Then
 
                 Dim dsBuscarDatos As New DataSet()
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
 
-                TextBox6.DataBindings.Clear()
-                dsBuscarDatos.Dispose()
-                dsBuscarDatos.Clear()
-                dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
-                TextBox6.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox6.DataBindings.Clear()
+                    dsBuscarDatos.Dispose()
+                    dsBuscarDatos.Clear()
+                    dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox6.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                End If
 
                 TextBox6.Text = TextBox6.Text.Trim
 
@@ -470,13 +473,16 @@ Public Class GeneracionLibroCompras
             If KeyAscii = 42 Then
 
                 Dim dsBuscarDatos As New DataSet()
+                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
 
-                TextBox7.DataBindings.Clear()
-                dsBuscarDatos.Dispose()
-                dsBuscarDatos.Clear()
-                dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
-                TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox7.DataBindings.Clear()
+                    dsBuscarDatos.Dispose()
+                    dsBuscarDatos.Clear()
+                    dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                End If
 
                 e.Handled = True
 
@@ -1174,13 +1180,16 @@ Public Class GeneracionLibroCompras
         If KeyAscii = 42 Then
 
             Dim dsBuscarDatos As New DataSet()
+            campo_clave_tablas = ""
             buscar_tabla("TIPOCOMPROBANTE", "DESCOMPROBANTE", "CODCOMPROBANTE", "NUMTIPOCOMPRO")
 
-            TextBox8.DataBindings.Clear()
-            dsBuscarDatos.Dispose()
-            dsBuscarDatos.Clear()
-            dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
-            TextBox8.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+            If campo_clave_tablas <> "" Then
+                TextBox8.DataBindings.Clear()
+                dsBuscarDatos.Dispose()
+                dsBuscarDatos.Clear()
+                dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
+                TextBox8.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+            End If
 
             TextBox8.Text = TextBox8.Text.Trim
 
