@@ -325,14 +325,17 @@ Public Class GeneracionLibroComprasMIVA
          End If
          If tecla = 42 Then
             Dim DsBusqueda As New DataSet
+            campo_clave_tablas = ""
             buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-            TextBox6.DataBindings.Clear()
-            DsBusqueda.Dispose()
-            DsBusqueda.Clear()
-            ' Label12 and the exchange rates are not refreshed here; they follow when
-            ' TextBox6_Validated runs on leaving the box.
-            DsBusqueda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
-            TextBox6.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            If campo_clave_tablas <> "" Then
+               TextBox6.DataBindings.Clear()
+               DsBusqueda.Dispose()
+               DsBusqueda.Clear()
+               ' Label12 and the exchange rates are not refreshed here; they follow when
+               ' TextBox6_Validated runs on leaving the box.
+               DsBusqueda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+               TextBox6.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            End If
             TextBox6.Text = TextBox6.Text.Trim
             e.Handled = True
          End If
@@ -384,12 +387,15 @@ Public Class GeneracionLibroComprasMIVA
          End If
          If tecla = 42 Then
             Dim DsBusqueda As New DataSet
+            campo_clave_tablas = ""
             buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
-            TextBox7.DataBindings.Clear()
-            DsBusqueda.Dispose()
-            DsBusqueda.Clear()
-            DsBusqueda = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
-            TextBox7.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            If campo_clave_tablas <> "" Then
+               TextBox7.DataBindings.Clear()
+               DsBusqueda.Dispose()
+               DsBusqueda.Clear()
+               DsBusqueda = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+               TextBox7.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            End If
             e.Handled = True
          End If
       End If
@@ -900,6 +906,7 @@ Public Class GeneracionLibroComprasMIVA
             ' is not read. For example, 15, 16, 17, 0 gives the text "Nros.:  15  16  17",
             ' DesdeDiario 15 and HastaDiario 17. A -1 or 0 in res(1) replaces the whole text with
             ' the no-entries or the error message.
+            DesdeDiario = 0
             Do While hay = True
 
                 If res(1) = -1 Then
@@ -916,9 +923,9 @@ Public Class GeneracionLibroComprasMIVA
 
 
             If res(cont) <> 0 And res(cont) <> -1 Then
-               ' DesdeDiario is set only while it is still 0, and the field lives as long as the
-               ' form. After several runs it keeps the first number of the first run, while
-               ' HastaDiario follows the latest one.
+               ' DesdeDiario is set only while it is still 0 and is reset before each run, so
+               ' it holds the first number of the latest run, while HastaDiario follows the
+               ' latest one.
                If DesdeDiario = 0 Then DesdeDiario = res(cont)
                textoMensaje = textoMensaje & res(cont) & "  "
                HastaDiario = res(cont)
@@ -1048,12 +1055,15 @@ Public Class GeneracionLibroComprasMIVA
          Dim DsBusqueda As New DataSet
          ' On OK, TextBox8.Tag receives the voucher type code; Label15 is filled by
          ' TextBox8_Validated.
+         campo_clave_tablas = ""
          buscar_tabla("TIPOCOMPROBANTE", "DESCOMPROBANTE", "CODCOMPROBANTE", "NUMTIPOCOMPRO")
-         TextBox8.DataBindings.Clear()
-         DsBusqueda.Dispose()
-         DsBusqueda.Clear()
-         DsBusqueda = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
-         TextBox8.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+         If campo_clave_tablas <> "" Then
+            TextBox8.DataBindings.Clear()
+            DsBusqueda.Dispose()
+            DsBusqueda.Clear()
+            DsBusqueda = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
+            TextBox8.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+         End If
          TextBox8.Text = TextBox8.Text.Trim
          e.Handled = True
       End If
