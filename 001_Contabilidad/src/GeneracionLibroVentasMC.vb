@@ -1158,13 +1158,16 @@ Public Class GeneracionLibroVentasMC
                 'buscamos un código
                 Dim ds As New DataSet
 
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-                TextBox6.DataBindings.Clear()
+                If campo_clave_tablas <> "" Then
+                    TextBox6.DataBindings.Clear()
 
-                ds.Dispose()
-                ds.Clear()
-                ds = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
-                TextBox6.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+                    ds.Dispose()
+                    ds.Clear()
+                    ds = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox6.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+                End If
 
                 ' Trims the padded number that came from the binding.
                 TextBox6.Text = TextBox6.Text.Trim
@@ -1377,12 +1380,15 @@ Public Class GeneracionLibroVentasMC
             'buscamos un código
             Dim ds As New DataSet
 
+            campo_clave_tablas = ""
             buscar_tabla("TIPOCOMPROBANTE", "DESCOMPROBANTE", "CODCOMPROBANTE", "NUMTIPOCOMPRO")
-            TextBox8.DataBindings.Clear()
-            ds.Dispose()
-            ds.Clear()
-            ds = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
-            TextBox8.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+            If campo_clave_tablas <> "" Then
+                TextBox8.DataBindings.Clear()
+                ds.Dispose()
+                ds.Clear()
+                ds = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
+                TextBox8.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+            End If
 
             TextBox8.Text = TextBox8.Text.Trim
             e.Handled = True
