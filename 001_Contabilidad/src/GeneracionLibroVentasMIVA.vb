@@ -294,12 +294,15 @@ Public Class GeneracionLibroVentasMIVA
             End If
             If KeyAscii = 42 Then
                 Dim dstClienteCodigo As DataSet = New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-                TextBox6.DataBindings.Clear()
-                dstClienteCodigo.Dispose()
-                dstClienteCodigo.Clear()
-                dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
-                TextBox6.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox6.DataBindings.Clear()
+                    dstClienteCodigo.Dispose()
+                    dstClienteCodigo.Clear()
+                    dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox6.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                End If
                 ' The bound text is trimmed so the code compared in TextBox6_Validated has no
                 ' padding.
                 TextBox6.Text = TextBox6.Text.Trim
@@ -355,12 +358,15 @@ Public Class GeneracionLibroVentasMIVA
             End If
             If KeyAscii = 42 Then
                 Dim dstClienteCodigo As DataSet = New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
-                TextBox7.DataBindings.Clear()
-                dstClienteCodigo.Dispose()
-                dstClienteCodigo.Clear()
-                dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
-                TextBox7.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox7.DataBindings.Clear()
+                    dstClienteCodigo.Dispose()
+                    dstClienteCodigo.Clear()
+                    dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox7.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                End If
                 e.Handled = True
             End If
         End If
@@ -784,6 +790,7 @@ Public Class GeneracionLibroVentasMIVA
         ' Entry numbers are read from index 1 onward. The loop stops at the first element that is
         ' 0 or -1. A 0 or -1 at index 1 replaces the whole message. For example, if the returned
         ' elements 1 to 3 are 15, 16, 0, the message lists 15 and 16, and HastaDiario ends at 16.
+        DesdeDiario = 0
         While Error_Grabar = True
             If NumDiarioGenerado(1) = -1 Then
                 Error_Grabar = False
@@ -796,9 +803,9 @@ Public Class GeneracionLibroVentasMIVA
                 cmdDiario.Visible = False
             End If
             If Not (NumDiarioGenerado(Desde) = 0) And Not (NumDiarioGenerado(Desde) = -1) Then
-                ' DesdeDiario is only set while it is still 0. It is a form field, so a second run
-                ' on the same form keeps the first number from the earlier run. HastaDiario always
-                ' takes the last number read.
+                ' DesdeDiario is only set while it is still 0. It is reset before each run, so a
+                ' second run on the same form starts its own range. HastaDiario always takes the
+                ' last number read.
                 If DesdeDiario = 0 Then
                     DesdeDiario = NumDiarioGenerado(Desde)
                 End If
