@@ -656,6 +656,7 @@ Public Class GeneracionReapertura
         ' The returned array is read from index 1 up to the first zero element; index 0 is never
         ' read. If it returns "", "120", "121", "122", "0", the range is 120 to 122 and the
         ' message lists "120  121  122".
+        DesdeDiario = 0
         While Salir
             ' A zero in the first slot means nothing was generated, and the summary text is
             ' replaced with the error text.
@@ -665,8 +666,8 @@ Public Class GeneracionReapertura
                 cmdDiario.Visible = False
             End If
             If Not (CDbl(ActualizarAsientosProceso(I)) = 0) Then
-                ' Only the first non-zero number seen by this form instance is kept as the start
-                ' of the range for the journal review.
+                ' Only the first non-zero number of this run is kept as the start of the range
+                ' for the journal review.
                 If DesdeDiario = 0 Then
                     DesdeDiario = CLng(ActualizarAsientosProceso(I))
                 End If
