@@ -327,18 +327,19 @@ Public Class GeneracionRevaluo
 
         Dim ds As New DataSet
 
+        campo_clave_tablas = ""
         buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
 
         ' Clearing the bindings also drops the Tag binding to CODMONEDA. Tag keeps its last value
         ' until TextBox6_Validated sets it again.
-        TextBox6.DataBindings.Clear()
-        ds.Dispose()
-        ds.Clear()
-        ' If the search was cancelled, campo_clave_tablas keeps the previous pick. Before any
-        ' pick, Val gives 0.
-        ds = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+        If campo_clave_tablas <> "" Then
+          TextBox6.DataBindings.Clear()
+          ds.Dispose()
+          ds.Clear()
+          ds = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
 
-        TextBox6.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+          TextBox6.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+        End If
 
         TextBox6.Text = TextBox6.Text.Trim
 
@@ -961,16 +962,19 @@ Public Class GeneracionRevaluo
 
         Dim ds As New DataSet
 
+        campo_clave_tablas = ""
         buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
 
         ' As with the currency field, this removes the Tag binding to CODCENTRO.
         ' TextBox7_Validated sets Tag again.
-        TextBox7.DataBindings.Clear()
-        ds.Dispose()
-        ds.Clear()
-        ds = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+        If campo_clave_tablas <> "" Then
+          TextBox7.DataBindings.Clear()
+          ds.Dispose()
+          ds.Clear()
+          ds = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
 
-        TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+          TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+        End If
 
         TextBox7.Text = TextBox7.Text.Trim
 
