@@ -269,22 +269,24 @@ Public Class GeneracionCierre
             If keyAscii = 42 Then
 
                 Dim dscliente As New DataSet
-                ' buscar_tabla writes the chosen code into TextBox6 and campo_clave_tablas. If the
-                ' search is cancelled, campo_clave_tablas keeps its previous value for the lookup
-                ' below.
+                ' buscar_tabla writes the chosen code into TextBox6 and campo_clave_tablas. It is
+                ' emptied first, so a cancelled search leaves the box as it was.
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
 
                 ' Clearing the bindings also drops the Tag binding set in MonedaPredeterminada.
                 ' After a search, the currency code in Tag is refreshed by TextBox6_Validated.
-                TextBox6.DataBindings.Clear()
+                If campo_clave_tablas <> "" Then
+                    TextBox6.DataBindings.Clear()
 
-                dscliente.Dispose()
-                dscliente.Clear()
+                    dscliente.Dispose()
+                    dscliente.Clear()
 
-                ' The row for that key then replaces the box text through the NUMCODIGO binding.
-                dscliente = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), Principal.EmpCodigo)
+                    ' The row for that key then replaces the box text through the NUMCODIGO binding.
+                    dscliente = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), Principal.EmpCodigo)
 
-                TextBox6.DataBindings.Add(New Windows.Forms.Binding("Text", dscliente, "Table.NUMCODIGO"))
+                    TextBox6.DataBindings.Add(New Windows.Forms.Binding("Text", dscliente, "Table.NUMCODIGO"))
+                End If
                 TextBox6.Text = TextBox6.Text.Trim
                 e.Handled = True
             End If
@@ -342,16 +344,19 @@ Public Class GeneracionCierre
             If keyAscii = 42 Then
 
                 Dim dscliente As New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
 
-                TextBox7.DataBindings.Clear()
+                If campo_clave_tablas <> "" Then
+                    TextBox7.DataBindings.Clear()
 
-                dscliente.Dispose()
-                dscliente.Clear()
+                    dscliente.Dispose()
+                    dscliente.Clear()
 
-                dscliente = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), Principal.EmpCodigo)
+                    dscliente = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), Principal.EmpCodigo)
 
-                TextBox7.DataBindings.Add(New Windows.Forms.Binding("Text", dscliente, "Table.NUMCODIGO"))
+                    TextBox7.DataBindings.Add(New Windows.Forms.Binding("Text", dscliente, "Table.NUMCODIGO"))
+                End If
 
                 e.Handled = True
             End If
