@@ -112,4 +112,21 @@ Public Class ProcesosTests
         Assert.Equal(4, CInt(Valor("SELECT COUNT(*) FROM DETASIENTOELI D INNER JOIN ASIENTOSELI A ON A.CODASIENTOELI = D.CODASIENTOELI WHERE A.CODASIENTO = @p0 AND A.CODEMPRESA = @p1 AND A.MARCACIERRE = 2", cierre("CODASIENTO"), E.Codigo)))
         el.Close()
     End Sub
+
+    <Fact>
+    Public Sub LaCancelacionCorreUnaVezYDejaPasarAlCierre()
+        Ejecutar("INSERT INTO ORDENPLANDECUENTAS (CODEMPRESA, ACTIVO, PASIVO, PATRIMONIO, INGRESOS, EGRESOS, RESULTADO) VALUES (@p0, 1, 2, 3, 4, 5, 6)", E.Codigo)
+        Cuenta("10101", "CAJA") : Cuenta("40101", "VENTAS")
+        Dim resultado As Long = Cuenta("30201", "RESULTADO DEL EJERCICIO")
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTARESULTADO = @p0, CUENTAVENTA = @p0 WHERE CODEMPRESA = @p1", resultado, E.Codigo)
+        Clic(Asentar("15/03/2024", "10101", "200", "", "40101", "", "200"), "cmdGrabar")
+        Dim f = Abrir(Of GeneracionCierre)("CancelaciónToolStripMenuItem", "GeneracionCancelacion")
+        Clic(f, "cmdGenerar")
+        Assert.StartsWith("Asientos Generados", Aviso(f))
+        f.Close()
+
+        ' The cancellation is not offered again, the closing that follows it still is.
+        Assert.False(CType(C(Abrir(Of GeneracionCierre)("CancelaciónToolStripMenuItem", "GeneracionCancelacion"), "cmdGenerar"), Label).Visible)
+        Assert.True(CType(C(Abrir(Of GeneracionCierre)("CierreToolStripMenuItem", "GeneracionCierre"), "cmdGenerar"), Label).Visible)
+    End Sub
 End Class
