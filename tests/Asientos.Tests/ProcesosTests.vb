@@ -129,4 +129,11 @@ Public Class ProcesosTests
         Assert.False(CType(C(Abrir(Of GeneracionCierre)("CancelaciónToolStripMenuItem", "GeneracionCancelacion"), "cmdGenerar"), Label).Visible)
         Assert.True(CType(C(Abrir(Of GeneracionCierre)("CierreToolStripMenuItem", "GeneracionCierre"), "cmdGenerar"), Label).Visible)
     End Sub
+
+    <Fact>
+    Public Sub LaReaperturaRechazaUnaFechaDeAsientoQueNoExiste()
+        Dim r = Abrir(Of GeneracionReapertura)("ReaperturaToolStripMenuItem", "GeneracionReapertura")
+        Escribir(r, "TextBox4", "31/02/2025")
+        Assert.Equal("No ha ingresado una fecha correcta", Aviso(r))
+    End Sub
 End Class
