@@ -4,6 +4,7 @@ Public Class GeneracionCierre
     Private campo_clave_tablas As String
     Dim vInformes As New TalnoTec.Informes
     Private DesdeDiario As Long
+    Private FechaCotizacion As String
     Private HastaDiario As Long
     ' VARIABLES ENTEROS LARGOS
 
@@ -462,6 +463,7 @@ Public Class GeneracionCierre
         End Try
     End Sub
     Private Sub MonedaCotizacion()
+        FechaCotizacion = TextBox4.Text
         Try
             Dim DsCotizacion As New DataSet()
 
@@ -498,6 +500,10 @@ Public Class GeneracionCierre
             rbCotizacion2Compra.Checked = True
 
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
             'Para que no aparesca el error de inicio
         Finally
             ' An empty rate means no quote came back or the lookup failed into the empty Catch.
@@ -566,6 +572,7 @@ Public Class GeneracionCierre
                 Me.TextBox4.Focus()
             Else
                 Me.TextBox4.Text = CDate(Me.TextBox4.Text)
+                If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
             End If
         End If
     End Sub
