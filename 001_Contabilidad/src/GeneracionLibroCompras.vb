@@ -17,6 +17,7 @@ Public Class GeneracionLibroCompras
     ''' </summary>
     Dim DesdeDiario As Long
     Dim HastaDiario As Long
+    Dim FechaCotizacion As String
 
     Public Sub New()
         MyBase.New()
@@ -677,13 +678,13 @@ Public Class GeneracionLibroCompras
     End Sub
 
     Private Sub MonedaCotizacion()
+        FechaCotizacion = TextBox4.Text
         Try
 
             Dim dsMonedaCotizacion As New DataSet()
 
             ' The rates depend on both the currency code in TextBox6.Tag and the entry date in
-            ' TextBox4. They are reloaded at load and when TextBox6 validates. Changing TextBox4
-            ' afterwards does not reload them.
+            ' TextBox4. They are reloaded at load and when TextBox6 or TextBox4 validates.
             dsMonedaCotizacion = sentFuncion.Moneda_Cotizacion(EmpCodigo, TextBox6.Tag, Me.TextBox4.Text)
 
             TxtMoneda1.DataBindings.Clear()
@@ -712,6 +713,10 @@ Public Class GeneracionLibroCompras
             Me.rbCotizacion2Compra.Checked = True
 
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Finally
             If Me.TxtMoneda1.Text.Length = 0 Or _
                 Me.TxtMoneda2.Text.Length = 0 Then
@@ -786,7 +791,7 @@ Public Class GeneracionLibroCompras
                 Call Mensaje("La Fecha del Asiento está fuera del Periodo Fiscal Actual", 5000)
                 TextBox4.Focus()
             Else
-
+                If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
             End If
         End If
     End Sub
