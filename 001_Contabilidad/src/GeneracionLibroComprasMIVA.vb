@@ -36,6 +36,7 @@ Public Class GeneracionLibroComprasMIVA
    ''' </summary>
    Dim DesdeDiario As Long
    Dim HastaDiario As Long
+   Dim FechaCotizacion As String
 
    Dim sentGenerar As New sentGenerar.Generar
 
@@ -563,11 +564,11 @@ Public Class GeneracionLibroComprasMIVA
         End Try
     End Sub
    Private Sub MonedaCotizacion()
+      FechaCotizacion = TextBox4.Text
       Try
          Dim DsCotizacion As New DataSet
          ' Rates are looked up for the currency code in TextBox6.Tag at the entry date in
-         ' TextBox4, so both must be set before this runs. They are reloaded only when this method
-         ' runs, not when TextBox4 changes later.
+         ' TextBox4, so both must be set before this runs. They are reloaded when either changes.
          DsCotizacion = sentFuncion.Moneda_Cotizacion(EmpCodigo, CLng(TextBox6.Tag), TextBox4.Text)
          TxtMoneda1.DataBindings.Clear()
          TxtMoneda2.DataBindings.Clear()
@@ -596,6 +597,10 @@ Public Class GeneracionLibroComprasMIVA
          rbCotizacion2Compra.Checked = True
 
       Catch
+         TxtMoneda1.Text = ""
+         TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+         TxtMoneda2.Text = ""
+         TxtMoneda2.TextoSQL(TxtMoneda2.Text)
       Finally
          If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
             Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una", 5000)
@@ -665,6 +670,8 @@ Public Class GeneracionLibroComprasMIVA
          If sentFuncion.FechaEnPeriodo(TextBox4.Text, EmpCodigo) = False Then
             Mensaje("La Fecha del Asiento está fuera del Periodo Fiscal Actual", 5000)
             TextBox4.Focus()
+         Else
+            If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
          End If
       End If
    End Sub
