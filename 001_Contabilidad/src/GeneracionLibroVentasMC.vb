@@ -11,6 +11,7 @@ Public Class GeneracionLibroVentasMC
     ''' Generar has converted them.
     ''' </summary>
     Dim DesdeDiario, HastaDiario As Long
+    Dim FechaCotizacion As String
 
     Dim sentGenerarMC As New sentGenerarMC.GenerarMC
     Dim CanDecimales As Integer
@@ -308,6 +309,7 @@ Public Class GeneracionLibroVentasMC
     ''' and the entry date in TextBox4, so both must be filled before this runs.
     ''' </summary>
     Private Sub MonedaCotizacion()
+        FechaCotizacion = TextBox4.Text
 
         Dim dr As SqlClient.SqlDataReader
         Dim ds As New DataSet
@@ -337,6 +339,10 @@ Public Class GeneracionLibroVentasMC
             rbCotizacion2Compra.Checked = True
 
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
 
         Finally
             ' This also runs when an exception was swallowed above, so a failed lookup reports a
@@ -861,7 +867,8 @@ Public Class GeneracionLibroVentasMC
             If Not sentFuncion.FechaEnPeriodo(TextBox4.Text, EmpCodigo) Then
                 Mensaje("La Fecha del Asiento está fuera del Periodo Fiscal Actual", 5000)
                 TextBox4.Focus()
-
+            Else
+                If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
             End If
         End If
 
