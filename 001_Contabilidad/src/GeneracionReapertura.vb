@@ -14,6 +14,7 @@ Public Class GeneracionReapertura
     Dim campo_clave_tablas As String
     Dim DesdeDiario As Long
     Dim HastaDiario As Long
+    Dim FechaCotizacion As String
 
     ''' <summary>
     ''' tiempo is passed as the auto-hide speed. Errors use 5000, and the list of generated numbers
@@ -403,6 +404,7 @@ Public Class GeneracionReapertura
         End Try
     End Sub
     Private Sub MonedaCotizacion()
+        FechaCotizacion = TextBox4.Text
         Try
             Dim dtsetCot As DataSet = New DataSet
             'Cotizacion
@@ -435,6 +437,10 @@ Public Class GeneracionReapertura
 
             rbCotizacion2Compra.Checked = True
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Finally
             ' The message fires when either rate is empty, including when the lookup threw.
             If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
@@ -504,6 +510,7 @@ Public Class GeneracionReapertura
                 TextBox4.Text = CDate(TextBox2.Text).AddDays(1)
                 TextBox4.Focus()
             End If
+            If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
         Else
             ' An empty entry date is refused, and focus returns to the box.
             Call Mensaje("Debe ingresar la fecha del Asiento", 5000)
