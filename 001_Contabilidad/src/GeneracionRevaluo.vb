@@ -15,6 +15,7 @@ Public Class GeneracionRevaluo
 
   Dim DesdeDiario As Long
   Dim HastaDiario As Long
+  Dim FechaCotizacion As String
 
     Public Sub New()
         MyBase.New()
@@ -520,6 +521,7 @@ Public Class GeneracionRevaluo
   End Sub
 
   Private Sub MonedaCotizacion()
+    FechaCotizacion = TextBox4.Text
     Try
       Dim ds As New DataSet
 
@@ -564,6 +566,10 @@ Public Class GeneracionRevaluo
       rbCotizacion2Compra.Checked = True
 
     Catch
+      TxtMoneda1.Text = ""
+      TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+      TxtMoneda2.Text = ""
+      TxtMoneda2.TextoSQL(TxtMoneda2.Text)
 
     Finally
       ' This runs after a caught failure as well, so a missing quote and a failed lookup give the
@@ -646,6 +652,7 @@ Public Class GeneracionRevaluo
       TextBox4.Focus()
     Else
       TextBox4.Text = CDate(TextBox4.Text)
+      If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
     End If
   End Sub
 
