@@ -125,6 +125,7 @@ Public Class GeneracionLibroComprasMIvaMCuenta
         If tecla <> 42 Then Exit Sub
         Dim caja As TextBox = CType(sender, TextBox)
         Dim tabla, campoNum As String
+        campo_clave_tablas = ""
         If caja Is TextBox3 Then
             tabla = "PROVEEDOR" : campoNum = "NUMPROVEEDOR"
             buscar_tabla(tabla, "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", campoNum)
@@ -138,9 +139,11 @@ Public Class GeneracionLibroComprasMIvaMCuenta
             tabla = "TIPOCOMPROBANTE" : campoNum = "NUMTIPOCOMPRO"
             buscar_tabla(tabla, "DESCOMPROBANTE", "CODCOMPROBANTE", campoNum)
         End If
-        Dim DsBusqueda As DataSet = sentFuncion.DsRecorrerTabla(campoNum, tabla, CodigoDe(tabla), Val(campo_clave_tablas), EmpCodigo)
-        caja.DataBindings.Clear()
-        caja.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+        If campo_clave_tablas <> "" Then
+            Dim DsBusqueda As DataSet = sentFuncion.DsRecorrerTabla(campoNum, tabla, CodigoDe(tabla), Val(campo_clave_tablas), EmpCodigo)
+            caja.DataBindings.Clear()
+            caja.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+        End If
         caja.Text = caja.Text.Trim
         e.Handled = True
     End Sub
