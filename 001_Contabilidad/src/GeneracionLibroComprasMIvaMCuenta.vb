@@ -20,6 +20,7 @@ Public Class GeneracionLibroComprasMIvaMCuenta
     Dim sentFuncion As New Funcion.Funcion
     Dim campo_clave_tablas As String
     Dim DesdeDiario As Long
+    Dim FechaCotizacion As String
     Dim HastaDiario As Long
     Dim sentGenerar As New sentGenerar.Generar
 
@@ -209,6 +210,7 @@ Public Class GeneracionLibroComprasMIvaMCuenta
     End Sub
 
     Private Sub MonedaCotizacion()
+        FechaCotizacion = TextBox4.Text
         Try
             Dim DsCotizacion As DataSet = sentFuncion.Moneda_Cotizacion(EmpCodigo, CLng(TextBox6.Tag), TextBox4.Text)
             For Each rb As RadioButton In New RadioButton() {rbCotizacion1Compra, rbCotizacion1Venta, rbCotizacion2Compra, rbCotizacion2Venta}
@@ -225,6 +227,10 @@ Public Class GeneracionLibroComprasMIvaMCuenta
             TxtMoneda2.Text = CStr(rbCotizacion2Compra.Tag)
             TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Finally
             If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una", 5000)
@@ -265,6 +271,8 @@ Public Class GeneracionLibroComprasMIvaMCuenta
             If sentFuncion.FechaEnPeriodo(TextBox4.Text, EmpCodigo) = False Then
                 Mensaje("La Fecha del Asiento está fuera del Periodo Fiscal Actual", 5000)
                 TextBox4.Focus()
+            Else
+                If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
             End If
         End If
     End Sub
