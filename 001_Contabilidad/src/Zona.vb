@@ -284,20 +284,22 @@ Public Class Zona
         If KeyAscii = 42 And TextBox2.ReadOnly = False Then
 
             Dim ds As New DataSet
+            campo_clave_tablas = ""
             Buscar_tabla("CIUDAD C, DEPARTAMENTO D, PAIS P", "RTRIM(C.DESCIUDAD)+' / '+RTRIM(P.DESPAIS)+' / '+RTRIM(D.DESDEPARTAMENTO)", "C.CODCIUDAD", "C.NUMCIUDAD", "D.CODPAIS = P.CODPAIS AND C.CODDEPARTAMENTO = D.CODDEPARTAMENTO AND C.CODDEPARTAMENTO = " & TextBox5.Tag & " AND D.CODEMPRESA =")
 
-            TextBox2.DataBindings.Clear()
+            If campo_clave_tablas <> "" Then
+                TextBox2.DataBindings.Clear()
 
-            ds.Dispose()
-            ds.Clear()
-            ' Rebinds the box to a one-row lookup of the picked city. Val of an empty pick gives
-            ' 0.
-            ds = sentFuncion.DsRecorrerTabla("NUMCIUDAD", "CIUDAD", "CODCIUDAD", Val(campo_clave_tablas), cod_Empresa)
-            TextBox2.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
-            TextBox2.Tag = Val(campo_clave_tablas)
+                ds.Dispose()
+                ds.Clear()
+                ' Rebinds the box to a one-row lookup of the picked city.
+                ds = sentFuncion.DsRecorrerTabla("NUMCIUDAD", "CIUDAD", "CODCIUDAD", Val(campo_clave_tablas), cod_Empresa)
+                TextBox2.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+                TextBox2.Tag = Val(campo_clave_tablas)
 
 
-            Label4.Text = sentFuncion.Descripcion_Tabla("DESCIUDAD", "CIUDAD", "CODCIUDAD", Val(campo_clave_tablas), EmpCodigo)
+                Label4.Text = sentFuncion.Descripcion_Tabla("DESCIUDAD", "CIUDAD", "CODCIUDAD", Val(campo_clave_tablas), EmpCodigo)
+            End If
             TextBox2.Text = TextBox2.Text.Trim()
             ' Marks the '*' as handled so it is not typed into the box.
             e.Handled = True
@@ -341,16 +343,19 @@ Public Class Zona
         ' '*' opens the department lookup, unfiltered apart from the company.
         If KeyAscii = 42 And TextBox5.ReadOnly = False Then
             Dim ds As New DataSet
+            campo_clave_tablas = ""
             Buscar_tabla("DEPARTAMENTO D, PAIS P", "RTRIM(P.DESPAIS)+' / '+RTRIM(D.DESDEPARTAMENTO)", "D.CODDEPARTAMENTO", "D.NUMDEPARTAMENTO", "D.CODPAIS = P.CODPAIS AND D.CODEMPRESA =")
 
-            TextBox5.DataBindings.Clear()
+            If campo_clave_tablas <> "" Then
+                TextBox5.DataBindings.Clear()
 
-            ds.Dispose()
-            ds.Clear()
-            ds = sentFuncion.DsRecorrerTabla("NUMDEPARTAMENTO", "DEPARTAMENTO", "CODDEPARTAMENTO", Val(campo_clave_tablas), cod_Empresa)
-            TextBox5.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
-            TextBox5.Tag = Val(campo_clave_tablas)
-            Label6.Text = sentFuncion.Descripcion_Tabla("DESDEPARTAMENTO", "DEPARTAMENTO", "CODDEPARTAMENTO", Val(campo_clave_tablas), EmpCodigo)
+                ds.Dispose()
+                ds.Clear()
+                ds = sentFuncion.DsRecorrerTabla("NUMDEPARTAMENTO", "DEPARTAMENTO", "CODDEPARTAMENTO", Val(campo_clave_tablas), cod_Empresa)
+                TextBox5.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+                TextBox5.Tag = Val(campo_clave_tablas)
+                Label6.Text = sentFuncion.Descripcion_Tabla("DESDEPARTAMENTO", "DEPARTAMENTO", "CODDEPARTAMENTO", Val(campo_clave_tablas), EmpCodigo)
+            End If
             TextBox5.Text = TextBox5.Text.Trim()
 
             e.Handled = True
