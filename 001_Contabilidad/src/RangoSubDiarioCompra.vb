@@ -880,16 +880,19 @@ Public Class RangoSubDiarioCompra
             If KeyAscii = 42 Then
                 If CheckedListBox1.SelectedIndex = 3 Then
                     Dim DsProveedor As New DataSet
-                    ' buscar_tabla sets campo_clave_tablas only when the search is confirmed. On
-                    ' cancel the previous key stays, and Val turns an unset key into 0.
+                    ' buscar_tabla sets campo_clave_tablas only when the search is confirmed. It is
+                    ' emptied first, so on cancel the box is left as it was.
+                    campo_clave_tablas = ""
                     buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
-                    TextBox3.DataBindings.Clear()
-                    DsProveedor.Dispose()
-                    DsProveedor.Clear()
-                    DsProveedor = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", CStr(Val(campo_clave_tablas)), EmpCodigo)
-                    ' The text is bound to the NUMCODIGO of the chosen row. Tag and Label5 are
-                    ' filled only when TextBox3 is validated.
-                    TextBox3.DataBindings.Add(New Binding("Text", DsProveedor, "Table.NUMCODIGO"))
+                    If campo_clave_tablas <> "" Then
+                        TextBox3.DataBindings.Clear()
+                        DsProveedor.Dispose()
+                        DsProveedor.Clear()
+                        DsProveedor = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", CStr(Val(campo_clave_tablas)), EmpCodigo)
+                        ' The text is bound to the NUMCODIGO of the chosen row. Tag and Label5 are
+                        ' filled only when TextBox3 is validated.
+                        TextBox3.DataBindings.Add(New Binding("Text", DsProveedor, "Table.NUMCODIGO"))
+                    End If
                     TextBox3.Text = TextBox3.Text.Trim
                     e.Handled = True
                 Else
@@ -1005,12 +1008,15 @@ Public Class RangoSubDiarioCompra
 
             If KeyAscii = 42 Then
                 Dim DsBusquedaMoneda As New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-                TextBox5.DataBindings.Clear()
-                DsBusquedaMoneda.Dispose()
-                DsBusquedaMoneda.Clear()
-                DsBusquedaMoneda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Val(campo_clave_tablas)), EmpCodigo)
-                TextBox5.DataBindings.Add(New Binding("Text", DsBusquedaMoneda, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox5.DataBindings.Clear()
+                    DsBusquedaMoneda.Dispose()
+                    DsBusquedaMoneda.Clear()
+                    DsBusquedaMoneda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Val(campo_clave_tablas)), EmpCodigo)
+                    TextBox5.DataBindings.Add(New Binding("Text", DsBusquedaMoneda, "Table.NUMCODIGO"))
+                End If
                 TextBox5.Text = TextBox5.Text.Trim
                 e.Handled = True
             End If
