@@ -1042,15 +1042,18 @@ Partial Public Class RangoSubDiarioVenta
 
                     Dim dscliente2 As New DataSet
 
+                    campo_clave_tablas = ""
                     buscar_tabla("CLIENTES", campo, "CODCLIENTE", "NUMCLIENTE")
                     ' Cleared for the same reason as in cargamoneda: a second "Text" binding on
                     ' TextBox3 would throw.
-                    TextBox3.DataBindings.Clear()
-                    dscliente2.Dispose()
-                    dscliente2.Clear()
-                    dscliente2 = sentFuncion.DsRecorrerTabla("NUMCLIENTE", "CLIENTES", "CODCLIENTE", Val(campo_clave_tablas), Principal.EmpCodigo)
+                    If campo_clave_tablas <> "" Then
+                        TextBox3.DataBindings.Clear()
+                        dscliente2.Dispose()
+                        dscliente2.Clear()
+                        dscliente2 = sentFuncion.DsRecorrerTabla("NUMCLIENTE", "CLIENTES", "CODCLIENTE", Val(campo_clave_tablas), Principal.EmpCodigo)
 
-                    TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Text", dscliente2, "Table.NUMCODIGO"))
+                        TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Text", dscliente2, "Table.NUMCODIGO"))
+                    End If
                     TextBox3.Text = TextBox3.Text.Trim
                     e.Handled = True
                 Else
@@ -1175,12 +1178,15 @@ Partial Public Class RangoSubDiarioVenta
             If keyAscii = 42 Then
 
                 Dim dscliente2 As New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-                TextBox5.DataBindings.Clear()
-                dscliente2.Dispose()
-                dscliente2.Clear()
-                dscliente2 = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), Principal.EmpCodigo)
-                TextBox5.DataBindings.Add(New System.Windows.Forms.Binding("Text", dscliente2, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox5.DataBindings.Clear()
+                    dscliente2.Dispose()
+                    dscliente2.Clear()
+                    dscliente2 = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), Principal.EmpCodigo)
+                    TextBox5.DataBindings.Add(New System.Windows.Forms.Binding("Text", dscliente2, "Table.NUMCODIGO"))
+                End If
                 TextBox5.Text = TextBox5.Text.Trim
                 e.Handled = True
                 Exit Sub
