@@ -642,7 +642,7 @@ Public Class GeneracionLibroVentas
             ' The rate check runs even when the lookup threw, so an empty rate always produces the
             ' message.
             If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
-                Mensaje("No existe una cotización cargada para la fecha " + TextBox6.Text + " , por favor ingrese una", 5000)
+                Mensaje("No existe una cotización cargada para la fecha " + TextBox4.Text + " , por favor ingrese una", 5000)
             End If
         End Try
     End Sub
