@@ -537,7 +537,7 @@ Public Class GeneracionLibroVentasMIVA
             TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Finally
             If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
-                Mensaje("No existe una cotización cargada para la fecha " & TextBox6.Text & " , por favor ingrese una", 5000)
+                Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una", 5000)
             End If
         End Try
 
