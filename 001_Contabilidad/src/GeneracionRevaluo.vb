@@ -575,7 +575,7 @@ Public Class GeneracionRevaluo
       ' This runs after a caught failure as well, so a missing quote and a failed lookup give the
       ' same message.
       If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
-        Mensaje("No existe una cotización cargada para la fecha " & TextBox6.Text & " , por favor ingrese una", 5000)
+        Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una", 5000)
       End If
     End Try
   End Sub
