@@ -242,9 +242,12 @@ Public Class ReversionLibroVentasMC
                 Me.Refresh()
                 Me.Enabled = False
                 Me.Cursor = Cursors.WaitCursor
-                Revertir()
-                Me.Enabled = True
-                Me.Cursor = Cursors.Default
+                Try
+                    Revertir()
+                Finally
+                    Me.Enabled = True
+                    Me.Cursor = Cursors.Default
+                End Try
             End If
             DlgMensaje.Dispose()
         End If
