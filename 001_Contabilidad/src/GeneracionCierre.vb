@@ -824,6 +824,7 @@ Public Class GeneracionCierre
         ' on its own.
         Me.Close()
         Rango.ShowDialog()
+        Rango.Dispose()
     End Sub
 
     Private Sub imgPie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgPie.Click
