@@ -1139,6 +1139,8 @@ Public Class GeneracionLibroCompras
 
         frmControlDeAsientos.ShowDialog()
 
+        frmControlDeAsientos.Dispose()
+
     End Sub
 
     Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged
