@@ -1018,6 +1018,7 @@ Public Class GeneracionLibroComprasMIVA
       frmrangodiarios.TextBox2.Text = HastaDiario
       Close()
       frmrangodiarios.ShowDialog()
+      frmrangodiarios.Dispose()
    End Sub
 
    Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged
