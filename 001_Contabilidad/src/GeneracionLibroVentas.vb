@@ -1008,6 +1008,7 @@ Public Class GeneracionLibroVentas
         frmRangoComprobantesVentas.TextBox2.Text = HastaDiario
         Me.Close()
         frmRangoComprobantesVentas.ShowDialog()
+        frmRangoComprobantesVentas.Dispose()
     End Sub
 
 
