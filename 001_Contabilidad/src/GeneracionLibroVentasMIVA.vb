@@ -893,6 +893,7 @@ Public Class GeneracionLibroVentasMIVA
         Diario.TextBox2.Text = HastaDiario
         Me.Close()
         Diario.ShowDialog()
+        Diario.Dispose()
     End Sub
 
     Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged
