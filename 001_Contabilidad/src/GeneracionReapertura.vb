@@ -728,6 +728,7 @@ Public Class GeneracionReapertura
         RangoDiario.TextBox2.Text = HastaDiario
         Me.Close()
         RangoDiario.ShowDialog()
+        RangoDiario.Dispose()
     End Sub
 
     Private Sub imgPie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgPie.Click
