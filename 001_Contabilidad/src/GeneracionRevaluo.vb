@@ -841,6 +841,7 @@ Public Class GeneracionRevaluo
     ' DesdeDiario and HastaDiario are copied into the dialog before this form closes.
     Me.Close()
     rangoDiario.ShowDialog()
+    rangoDiario.Dispose()
 
   End Sub
 
