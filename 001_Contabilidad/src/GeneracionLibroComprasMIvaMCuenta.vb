@@ -427,6 +427,7 @@ Public Class GeneracionLibroComprasMIvaMCuenta
         frmrangodiarios.TextBox2.Text = HastaDiario
         Close()
         frmrangodiarios.ShowDialog()
+        frmrangodiarios.Dispose()
     End Sub
 
     Private Sub cmdSalir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
