@@ -111,6 +111,7 @@ Public Class CatalogosTests
         reloj.Start()
         For Each nombre As String In {"primero.gr", "segundo.gr"}
             archivos.Add(Path.Combine(Path.GetTempPath(), E.Codigo & nombre))
+            File.Delete(archivos.Last())
             Clic(f, "cmdArchivo")
         Next
         reloj.Dispose()
