@@ -28,18 +28,6 @@ Partial Public Class ABMDetAdecuacion
     End Sub
 
     ''' <summary>
-    ''' Turns a saved Color.Name back into a colour: known names by name, others as ARGB hex.
-    ''' </summary>
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
-        Dim c As Color = Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
-
-    ''' <summary>
     ''' The base background painting is replaced by a diagonal gradient from TopLeftColor to
     ''' BottomRightColor across the whole client area.
     ''' </summary>
@@ -256,13 +244,13 @@ Partial Public Class ABMDetAdecuacion
 
                 If elemento.Attributes.GetNamedItem("key").Value = "ABMDetAdecuacionColor1" Then
 
-                    TopLeftColor.Color = ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
                 If elemento.Attributes.GetNamedItem("key").Value = "ABMDetAdecuacionColor2" Then
 
-                    BottomRightColor.Color = ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 

@@ -11,19 +11,6 @@ Partial Public Class Asientos
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
-
-    ''' <summary>
-    ''' Turns a stored colour name back into a colour. Custom colours are stored as their
-    ''' hexadecimal ARGB name, so an unknown name is read as hexadecimal ARGB.
-    ''' </summary>
-    Private Function ColorDesdeNombre(ByVal Nombre As String) As Color
-        Dim c As Color = Color.FromName(Nombre)
-        If Not c.IsKnownColor Then
-            Dim Argb As Integer
-            If Integer.TryParse(Nombre, Globalization.NumberStyles.HexNumber, Nothing, Argb) Then c = Color.FromArgb(Argb)
-        End If
-        Return c
-    End Function
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
 
         '--- defines the gradient beginning with the upper left corner TopLeftColor property
@@ -90,11 +77,11 @@ Partial Public Class Asientos
                     End If
                 End If
                 If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = ColorDesdeNombre(nx.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nx.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = ColorDesdeNombre(nx.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nx.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 

@@ -567,11 +567,11 @@ Friend Class Buscar
                 If node.Attributes.GetNamedItem("key").Value = "BuscarColor1" Then
                     ' FromName reads back the Name saved on close, so "SteelBlue" comes back as
                     ' Color.SteelBlue.
-                    Me.TopLeftColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = "BuscarColor2" Then
-                    Me.BottomRightColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -630,15 +630,6 @@ Friend Class Buscar
         doc.Save(fi.FullName)
 
     End Sub
-
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Drawing.Color
-        Dim c As Drawing.Color = Drawing.Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then
-            c = Drawing.Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     Private Sub lstDetalle1_Layout(ByVal sender As Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles lstDetalle1.Layout
 

@@ -231,7 +231,7 @@ Public Class BuscarCoeficiente
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh() 'Redibihuja el Formulario. 
-        ' Colours are stored by name and read back with Color.FromName. A known colour such as
+        ' Colours are stored by name and read back with ColorDesdeNombre. A known colour such as
         ' "SteelBlue" comes back the same. A custom colour's Name is its hexadecimal ARGB text,
         ' which ColorDesdeNombre reads back as that hexadecimal value.
         Color1 = TopLeftColor.Color.Name.ToString()
@@ -345,11 +345,11 @@ Public Class BuscarCoeficiente
             If node.Name = "add" Then
 
                 If node.Attributes.GetNamedItem("key").Value = "BuscarCoeficienteColor1" Then
-                    TopLeftColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = "BuscarCoeficienteColor2" Then
-                    BottomRightColor.Color = ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -357,15 +357,6 @@ Public Class BuscarCoeficiente
         Next
 
     End Sub
-
-    Private Function ColorDesdeNombre(ByVal nombre As String) As System.Drawing.Color
-        Dim argb As Integer
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(nombre)
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = System.Drawing.Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     Private Sub BuscarCoeficiente_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 

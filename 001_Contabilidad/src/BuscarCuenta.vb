@@ -578,10 +578,10 @@ Public Class BuscarCuenta
                 If Nodo.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor1" Then
                     ' ColorDesdeNombre rebuilds the colour from the name the closing handler stored
                     ' from Color.Name.
-                    TopLeftColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor2" Then
-                    BottomRightColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -687,17 +687,6 @@ Public Class BuscarCuenta
 
         Next
     End Sub
-
-    Private Function ColorDesdeNombre(ByVal nombre As String) As System.Drawing.Color
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(nombre)
-        If Not c.IsKnownColor Then
-            Try
-                c = System.Drawing.Color.FromArgb(Integer.Parse(nombre, System.Globalization.NumberStyles.HexNumber))
-            Catch
-            End Try
-        End If
-        Return c
-    End Function
 
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim KeyAscii As Short = Asc(e.KeyChar)

@@ -625,10 +625,10 @@ LstDetalle1.Click, LstDetalle2.Click, LstDetalle3.Click
                     End If
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = "BuscarLibroColor1" Then
-                    TopLeftColor.Color = Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = "BuscarLibroColor2" Then
-                    BottomRightColor.Color = Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

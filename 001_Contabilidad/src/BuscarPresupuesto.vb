@@ -350,20 +350,11 @@ Public Class BuscarPresupuesto
         ' designer colour in place.
         For Each item In doc.Item("configuration").Item("Usuario")
             If item.Name = "add" Then
-                If (item.Attributes.GetNamedItem("key").Value() = "BuscarPresupuestoColor1") Then TopLeftColor.Color = ColorDesdeNombre(item.Attributes.GetNamedItem("value").Value.ToString())
-                If (item.Attributes.GetNamedItem("key").Value() = "BuscarPresupuestoColor2") Then BottomRightColor.Color = ColorDesdeNombre(item.Attributes.GetNamedItem("value").Value.ToString())
+                If (item.Attributes.GetNamedItem("key").Value() = "BuscarPresupuestoColor1") Then TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(item.Attributes.GetNamedItem("value").Value.ToString())
+                If (item.Attributes.GetNamedItem("key").Value() = "BuscarPresupuestoColor2") Then BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(item.Attributes.GetNamedItem("value").Value.ToString())
             End If
         Next
     End Sub
-
-    Private Function ColorDesdeNombre(ByVal nombre As String) As System.Drawing.Color
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then
-            c = System.Drawing.Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     ''' <summary>
     ''' The result is decided here from encontrado, not by the code that closed the form. Enter or

@@ -52,7 +52,7 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
     ''' <summary>
     ''' Reads ElriVo.xml from the assembly folder, using the add nodes under configuration/Usuario.
     ''' Value "1" means maximized and any other value means normal. Colours are stored by name and
-    ''' restored with Color.FromName, or from the hex ARGB value when the name is not a known colour.
+    ''' restored with ColorDesdeNombre, or from the hex ARGB value when the name is not a known colour.
     ''' </summary>
     Sub Configuraciones()
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
@@ -76,22 +76,14 @@ BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "CargoContactoColor1" Then
-                    Me.TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "CargoContactoColor2" Then
-                    Me.BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
-    Private Function ColorDesdeNombre(ByVal nombre As String) As System.Drawing.Color
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then
-            c = System.Drawing.Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
     ''' <summary>
     ''' Only existing add nodes are updated; keys missing from the file are not created. The whole
     ''' file is then saved over.

@@ -618,24 +618,15 @@ Public Class Ciudad
                     End If
                 End If
                 If nodo_secundario.Attributes.GetNamedItem("key").Value = "CiudadColor1" Then
-                    TopLeftColor.Color = ColorDesdeNombre(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo_secundario.Attributes.GetNamedItem("key").Value = "CiudadColor2" Then
-                    BottomRightColor.Color = ColorDesdeNombre(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
         Next
     End Sub
-
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
-        Dim c As Color = Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
 
     ''' <summary>
     ''' Writes the window state and colours back into the existing add elements and saves the file.

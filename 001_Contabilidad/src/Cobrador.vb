@@ -43,7 +43,7 @@ Public Class Cobrador
 
     ''' <summary>
     ''' Refresh repaints the gradient with the new colour. The colour names are stored in the form
-    ''' Configuraciones reads back with Color.FromName.
+    ''' Configuraciones reads back with ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, _
            ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -52,14 +52,6 @@ Public Class Cobrador
         color2 = BottomRightColor.Color.Name.ToString()
 
     End Sub
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
-        Dim c As Color = System.Drawing.Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
     ''' <summary>
     ''' Paints the whole client area from the top-left colour to the bottom-right colour.
     ''' LinearGradientBrush throws for a zero-width or zero-height rectangle, such as a minimized
@@ -162,10 +154,10 @@ Public Class Cobrador
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "CobradorColor1" Then
-                    TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "CobradorColor2" Then
-                    BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next

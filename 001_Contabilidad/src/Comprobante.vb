@@ -211,8 +211,8 @@ Public Class Comprobante
     Dim color1, color2 As String
     ''' <summary>
     ''' color1 and color2 hold the names that the Closing handler writes back to the XML file.
-    ''' Configuraciones restores the colours with Color.FromName, so only names that FromName
-    ''' recognises come back as the same colour.
+    ''' Configuraciones restores the colours with ColorDesdeNombre, so a named or a custom colour
+    ''' comes back as the same colour.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
@@ -1082,11 +1082,11 @@ Public Class Comprobante
                 End If
 
                 If xmlNod.Attributes.GetNamedItem("key").Value = "ComprobanteColor1" Then
-                    TopLeftColor.Color = Color.FromName(xmlNod.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xmlNod.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If xmlNod.Attributes.GetNamedItem("key").Value = "ComprobanteColor2" Then
-                    BottomRightColor.Color = Color.FromName(xmlNod.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xmlNod.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

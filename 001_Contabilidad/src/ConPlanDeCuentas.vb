@@ -509,8 +509,8 @@ Public Class ConPlanDeCuentas
     End Sub
 
     ''' <summary>
-    ''' Color.FromName only parses named colours. A custom colour saved as its Name (for example
-    ''' "ff4682b4") comes back with ARGB 0, so only predefined colours survive a restart.
+    ''' ColorDesdeNombre reads a named colour by name and a custom colour saved as its Name (for
+    ''' example "ff4682b4") as that ARGB, so both survive a restart.
     ''' </summary>
     Public Sub Configuraciones()
         Dim aExe As System.Reflection.Assembly
@@ -532,10 +532,10 @@ Public Class ConPlanDeCuentas
                     End If
                 End If
                 If xNodito.Attributes.GetNamedItem("key").Value = "ConPlanModeloColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(xNodito.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNodito.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xNodito.Attributes.GetNamedItem("key").Value = "ConPlanModeloColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(xNodito.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNodito.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

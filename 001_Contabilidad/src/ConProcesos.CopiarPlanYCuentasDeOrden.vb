@@ -372,10 +372,10 @@ Partial Public Class ConProcesos
                 If node.Attributes.GetNamedItem("key").Value = "ConProcesosColor1" Then
                     ' A name that is not a known colour gives a colour with all components set to
                     ' zero.
-                    TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "ConProcesosColor2" Then
-                    BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 '*********************************************
             End If

@@ -116,7 +116,7 @@ Partial Public Class Departamento
 
     End Sub
     ''' <summary>
-    ''' Colours are kept as names because Configuraciones reads them back with Color.FromName, and
+    ''' Colours are kept as names because Configuraciones reads them back with ColorDesdeNombre, and
     ''' Departamento_Closing writes these two fields.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -655,10 +655,10 @@ Partial Public Class Departamento
                     End If
                 End If
                 If subnodo.Attributes.GetNamedItem("key").Value = "DepartamentoColor1" Then
-                    TopLeftColor.Color = Color.FromName(subnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(subnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If subnodo.Attributes.GetNamedItem("key").Value = "DepartamentoColor2" Then
-                    BottomRightColor.Color = Color.FromName(subnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(subnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -153,8 +153,8 @@ Public Class DetalleTipoOperacion
         For Each node As System.Xml.XmlNode In doc.Item("configuration").Item("Usuario")
             If node.Name = "add" Then
                 ' Only "add" entries with these two keys are read, and all others are ignored.
-                If node.Attributes.GetNamedItem("key").Value = "frmMensajeColor1" Then Me.TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
-                If node.Attributes.GetNamedItem("key").Value = "frmMensajeColor2" Then Me.BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                If node.Attributes.GetNamedItem("key").Value = "frmMensajeColor1" Then Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString())
+                If node.Attributes.GetNamedItem("key").Value = "frmMensajeColor2" Then Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString())
 
             End If
         Next
@@ -183,8 +183,8 @@ Public Class DetalleTipoOperacion
                     End If
                 End If
                 ' color1 and color2 hold whatever ColorChanged last recorded. Color.Name
-                ' round-trips through Color.FromName only for named colours; other colours are
-                ' saved as a hex ARGB name.
+                ' is a colour's name or, for other colours, its hex ARGB; ColorDesdeNombre reads
+                ' both back.
                 If node.Attributes.GetNamedItem("key").Value = "frmMensajeColor1" Then node.Attributes.GetNamedItem("value").Value = color1
                 If node.Attributes.GetNamedItem("key").Value = "frmMensajeColor2" Then node.Attributes.GetNamedItem("value").Value = color2
             End If

@@ -25,7 +25,7 @@ Public Class EliminarCierre
         'Refresh the background & status bar
         Me.Refresh()
         ' The colour names kept here are what _Closing writes back and Configuraciones reads with
-        ' Color.FromName, or as hex ARGB when the name is not a known colour.
+        ' ColorDesdeNombre, by name, or as hex ARGB when the name is not a known colour.
         color1 = TopLeftColor.Color.Name.ToString()
         color2 = BottomRightColor.Color.Name.ToString()
     End Sub
@@ -150,25 +150,14 @@ Public Class EliminarCierre
         For Each xmlNodo In xmlRoot
             If xmlNodo.Name = "add" Then
                 If xmlNodo.Attributes.GetNamedItem("key").Value = "MadreColor1" Then
-                    TopLeftColor.Color = ColorGuardado((xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre((xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
                 End If
                 If xmlNodo.Attributes.GetNamedItem("key").Value = "MadreColor2" Then
-                    BottomRightColor.Color = ColorGuardado(CStr(xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(CStr(xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
                 End If
             End If
         Next
     End Sub
-
-    Private Function ColorGuardado(ByVal valor As String) As System.Drawing.Color
-        Dim c As System.Drawing.Color = System.Drawing.Color.FromName(valor)
-        If Not c.IsKnownColor Then
-            Try
-                c = System.Drawing.Color.FromArgb(Convert.ToInt32(valor, 16))
-            Catch
-            End Try
-        End If
-        Return c
-    End Function
 
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()

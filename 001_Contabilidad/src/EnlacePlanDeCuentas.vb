@@ -24,8 +24,8 @@ Public Class EnlacePlanDeCuentas
         ' Repaints so the new gradient colours show at once.
         Me.Refresh()
         ' Color.Name is stored for the config file. A named colour round-trips (SteelBlue gives
-        ' "SteelBlue"). A custom colour's Name is its ARGB hex text, which Color.FromName does not
-        ' map back.
+        ' "SteelBlue"). A custom colour's Name is its ARGB hex text, which ColorDesdeNombre maps
+        ' back.
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
 
@@ -759,11 +759,11 @@ Public Class EnlacePlanDeCuentas
 
                     ' A hex ARGB name is read back as that colour. Any other name FromName does not
                     ' know yields a colour with ARGB 0.
-                    Me.TopLeftColor.Color = ColorDesdeNombre(childnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(childnode.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If childnode.Attributes.GetNamedItem("key").Value = "ConPlanModeloColor2" Then
-                    Me.BottomRightColor.Color = ColorDesdeNombre(childnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(childnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -771,14 +771,6 @@ Public Class EnlacePlanDeCuentas
         Next
 
     End Sub
-    Private Function ColorDesdeNombre(ByVal nombre As String) As Color
-        Dim c As Color = Color.FromName(nombre)
-        Dim argb As Integer
-        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then
-            c = Color.FromArgb(argb)
-        End If
-        Return c
-    End Function
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
 
         Dim ascii As Short = Asc(e.KeyChar)
