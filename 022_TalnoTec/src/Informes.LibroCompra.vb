@@ -36,6 +36,7 @@ Partial Public Class Informes
                           Optional ByVal MonInforme As Integer = 1,
                           Optional ByVal MonPrincipal As Integer = 0,
                           Optional ByVal MonSecundaria As Integer = 0) As DataSet
+        Dim tempCotizacion2 As Decimal
 
         ' The dataset is rebuilt on every call. ReadXml must supply the "Detalle" and "Cabecera"
         ' tables that the rows below are added to.
@@ -54,7 +55,7 @@ Partial Public Class Informes
             sql = "  SELECT " &
                   "COM.NUMCOMPROBANTE," &
                   "ISNULL (COM.COTIZACION1,0) AS COTIZACION1," &
-                  "ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " &
+                  "ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " &
                   "ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " &
                   "CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, " &
                   "COM.CODCONCOMPRA, " &
@@ -71,12 +72,12 @@ Partial Public Class Informes
                   "ISNULL (STR ((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1))),15,3),0) AS TOTALINF, " &
                   "   " &
                   "ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF, " &
-                  "CAST (ISNULL ((select AVG (com.cotizacion2) " &
+                  "ISNULL ((select AVG (com.cotizacion2) " &
                   " FROM CONCOMPRAS COM, PROVEEDOR PRO " &
                   " WHERE COM.CODEMPRESA = " & EmpCodigo & " And PRO.CODPROVEEDOR = COM.CODPROVEEDOR " &
                   " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN  " &
                   " (cast(@Fecha_Desde AS DATETIME)) AND  " &
-                  " (cast(@Fecha_Hasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3 " &
+                  " (cast(@Fecha_Hasta AS DATETIME))),0) AS COTIZACION3 " &
                   " FROM CONCOMPRAS COM, PROVEEDOR PRO " &
                   "    WHERE COM.CODEMPRESA = " & EmpCodigo & " And PRO.CODPROVEEDOR = COM.CODPROVEEDOR "
 
@@ -206,8 +207,7 @@ Partial Public Class Informes
                     Else
                         ' Documents with no rate of their own fall back to COTIZACION3. That is
                         ' the average rate over every purchase of the company in the date range,
-                        ' ignoring the status, cost centre and branch filters. Both rates are cast
-                        ' to NUMERIC in the query, so fractions are rounded away.
+                        ' ignoring the status, cost centre and branch filters.
                         tempCotizacion2 = _reader("COTIZACION2")
                         If tempCotizacion2 = 0 Then
                             tempCotizacion2 = _reader("cotizacion3")
