@@ -98,15 +98,15 @@ Partial Public Class Informes
                     " (COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL, " & _
                     " ((COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1) + (COM.IMPORTEEXENTA * COM.COTIZACION1)) AS TOTALINF,  " & _
                     " COM.ACCION, " & _
-                    " ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " & _
-                        "  CAST (ISNULL ((select AVG (com.cotizacion2)   " & _
+                    " ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (COM.COTIZACION2,0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " & _
+                        "  ISNULL ((select AVG (com.cotizacion2)   " & _
                         " FROM CONCOMPRAS COM, PROVEEDOR PRO  " & _
                         " WHERE COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR   " & _
                         " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN  " & _
                         " (cast(@FechaDesde AS DATETIME)) AND   " & _
                         " (cast(@FechaHasta AS DATETIME)) AND  " & _
                         " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & " AND  " & _
-                        " COM.CODTIPOGASTODET = " & TipoGastoDet & "  ),0)AS NUMERIC) AS COTIZACION3 ,  " & _
+                        " COM.CODTIPOGASTODET = " & TipoGastoDet & "  ),0) AS COTIZACION3 ,  " & _
                       " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " & _
                       " ISNULL((SELECT RTRIM(TIG.NUMTIPOGASTODET) AS NUMTIPOGASTODET FROM TIPOGASTODET TIG WHERE " & _
                       " COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET), '') AS NUMTIPOGASTODET,  " & _
