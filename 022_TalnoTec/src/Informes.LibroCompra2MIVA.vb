@@ -124,8 +124,8 @@ Partial Public Class Informes
                           "(COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL, " &
                           " ((COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1) + (COM.IMPORTEEXENTA * COM.COTIZACION1)) AS TOTALINF, " &
                           " COM.ACCION, " &
-                          " ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " &
-                          " CAST (ISNULL ((select AVG (com.cotizacion2) " &
+                          " ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (COM.COTIZACION2,0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " &
+                          " ISNULL ((select AVG (com.cotizacion2) " &
                           "  FROM CONCOMPRAS COM, PROVEEDOR PRO " &
                           "  WHERE COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR " &
                           "   AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN  " &
@@ -133,7 +133,7 @@ Partial Public Class Informes
                           "  (cast(@FechaHasta AS DATETIME)) AND  " &
                           " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Meses & " AND  " &
                           " COM.CODTIPOGASTODET = " & Compras & " " &
-                          " ),0)AS NUMERIC) AS COTIZACION3 , " &
+                          " ),0) AS COTIZACION3 , " &
                           " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " &
                           " ISNULL((SELECT RTRIM(TIG.NUMTIPOGASTODET) AS NUMTIPOGASTODET FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET), '') AS NUMTIPOGASTODET,  " &
                           " ISNULL((SELECT RTRIM(TIG.DESTIPOGASTODET) AS DESTIPOGASTODET FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET),'') AS DESTIPOGASTODET,  " &
