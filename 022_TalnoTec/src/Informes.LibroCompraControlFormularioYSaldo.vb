@@ -15,6 +15,7 @@ Partial Public Class Informes
     ''' whatever rows were added before it.
     ''' </summary>
     Public Function InfLibroCompraControl(ByVal Direccion As String, ByVal EmpCodigo As Long, ByVal EmpDescripcion As String, ByVal SucCodigo As Long, ByVal SucDescripcion As String, ByVal Desde_Fecha_Comprobante As String, ByVal Hasta_Fecha_Comprobante As String, ByVal Desde_Numero_Comprobante As Long, ByVal Hasta_Numero_Comprobante As Long, ByVal Desde_Numero_Compra As Long, ByVal Hasta_Numero_Compra As Long, ByVal Desde_Fecha_Grabacion As String, ByVal Hasta_Fecha_Grabacion As String, ByVal Nulo As Integer, ByVal NumeroDePagina As Boolean, ByVal Filtro_No_Generar As Integer, ByVal Mostrar_Marca_No_Generar As Boolean, ByVal Desde_Centro_De_Costos As Long, ByVal Hasta_Centro_De_Costos As Long, ByVal Desde_Sucursal As Long, ByVal Hasta_Sucursal As Long, ByVal Tamano_Titulo As String, Optional ByVal FactorCambio As Integer = 0, Optional ByVal MonInforme As Integer = 1, Optional ByVal MonPrincipal As Integer = 0, Optional ByVal MonSecundaria As Integer = 0) As DataSet
+        Dim tempCotizacion2 As Decimal
 
 
         ' Requires _dataSet to already hold a DataSet. The report built by an earlier call is
@@ -46,12 +47,10 @@ Partial Public Class Informes
 
             sql = ""
 
-            ' COTIZACION2 is cast to NUMERIC with scale 0, so only a whole rate is returned.
-            ' COTIZACION3 is also a whole number.
             sql = " DECLARE @EMPRE AS NUMERIC(9) " & _
                   " SET @EMPRE = " & EmpCodigo & "   " & _
                   "SELECT COM.NUMCOMPROBANTE, COM.CODCOMPROBANTE, RTRIM(COMPRO.DESCOMPROBANTE) AS DESCOMPROBANTE,  " & _
-                  "ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA,   " & _
+                  "ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (COM.COTIZACION2,0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA,   " & _
                   "CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA, COM.NUMCOMPRA,   " & _
                   "(RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC,  " & _
                   "COM.IMPORTEBASEIMPO AS GRAVADAS, COM.IMPORTEIVA AS IMPUESTOS, COM.IMPORTEEXENTA AS EXENTAS, " & _
@@ -63,7 +62,7 @@ Partial Public Class Informes
                   "ISNULL (STR ((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF,  " & _
                   "ISNULL (STR (((COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA)* (COM.COTIZACION1)),15,3),0) AS TOTALINF,  " & _
                   "ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF," & _
-                  " CAST (ISNULL ((select AVG (com.cotizacion2)   FROM CONCOMPRAS COM, PROVEEDOR PRO    WHERE COM.CODEMPRESA = @EMPRE And PRO.CODPROVEEDOR = COM.CODPROVEEDOR   " & RangoFecha & "  ),0)AS NUMERIC) AS COTIZACION3   " & _
+                  " ISNULL ((select AVG (com.cotizacion2)   FROM CONCOMPRAS COM, PROVEEDOR PRO    WHERE COM.CODEMPRESA = @EMPRE And PRO.CODPROVEEDOR = COM.CODPROVEEDOR   " & RangoFecha & "  ),0) AS COTIZACION3   " & _
                   "FROM CONCOMPRAS COM, PROVEEDOR PRO, TIPOCOMPROBANTE COMPRO	  " & _
                   "WHERE COM.CODEMPRESA = @EMPRE AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR	  " & _
                   "AND COM.CODCOMPROBANTE = COMPRO.CODCOMPROBANTE	"
@@ -171,7 +170,7 @@ Partial Public Class Informes
 
                 Else '---------- ORIGINAL ----------
                     ' Rows with no rate of their own fall back to the average rate over the date
-                    ' range (COTIZACION3). tempCotizacion2 is an Integer.
+                    ' range (COTIZACION3).
                     tempCotizacion2 = _reader.Item("COTIZACION2")
 
                     If tempCotizacion2 = 0 Then
