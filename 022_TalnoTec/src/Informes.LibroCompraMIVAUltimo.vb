@@ -82,21 +82,21 @@ Partial Public Class Informes
         '***************************************************************************
         Dim FechaAse As DateTime
         Dim skIva10, skIva5 As Decimal
+        Dim tempCotizacion2 As Decimal
 
         Try
 
             sql = ""
             ' The *INF columns multiply by the raw COM.COTIZACION1 and wrap the result in
             ' ISNULL(...,0). So a voucher with a NULL rate reads 1 in the COTIZACION1 column but 0
-            ' in every *INF column. COTIZACION2 and COTIZACION3 are cast to NUMERIC with no scale,
-            ' which rounds to whole units: 7350.6 becomes 7351. COTIZACION3 averages COTIZACION2
+            ' in every *INF column. COTIZACION3 averages COTIZACION2
             ' over all of the company's vouchers in the date range. It ignores the reconciliation,
             ' status, cost centre and branch filters, AVG skips NULLs, and the result is 0 when no
             ' voucher has a rate.
             sql = "  " & _
                   "SELECT COM.NUMCOMPROBANTE, " & _
             "ISNULL(COM.COTIZACION1,1) AS COTIZACION1, " & _
-            "ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " & _
+            "ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " & _
             "ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " & _
             "CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, " & _
             "COM.CODCONCOMPRA,COM.CODIVA, COM.NUMCOMPRA,    " & _
@@ -108,10 +108,10 @@ Partial Public Class Informes
             "ISNULL((COM.IMPORTEIVA * COM.COTIZACION1),0) AS IMPUESTOSINF,   " & _
             "ISNULL (((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1)))),0) AS TOTALINF,   " & _
             "ISNULL (((COM.IMPORTEEXENTA * COM.COTIZACION1)),0)  AS EXENTASINF, " & _
-            "CAST (ISNULL ((select AVG (com.cotizacion2)  " & _
+            "ISNULL ((select AVG (com.cotizacion2)  " & _
                   "FROM CONCOMPRAS COM, PROVEEDOR PRO           " & _
                   "WHERE COM.CODEMPRESA = " & EmpCodigo & " And PRO.CODPROVEEDOR = COM.CODPROVEEDOR " & _
-                  " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND   (cast(@FechaHasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3 " & _
+                  " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND   (cast(@FechaHasta AS DATETIME))),0) AS COTIZACION3 " & _
                   "FROM CONCOMPRAS COM, PROVEEDOR PRO  " & _
                   " WHERE COM.CODEMPRESA = " & EmpCodigo & " And PRO.CODPROVEEDOR = COM.CODPROVEEDOR "
 
