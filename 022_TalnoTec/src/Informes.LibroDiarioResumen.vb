@@ -164,8 +164,8 @@ Partial Public Class Informes
         ' Two SELECTs joined by UNION ALL: ORDEN 1 takes lines with only a debit and ORDEN 2 lines
         ' with only a credit, so a line with both amounts nonzero, or both zero, is left out. The
         ' ORDER BY applies to the whole union, so debits come before credits within a month.
-        ' COTIZACION3 and COTIZACION4 are single averages over the date filter, cast to NUMERIC
-        ' with no decimal places. COTIZACION3 counts only entries in MonPrincipal. Neither average
+        ' COTIZACION3 and COTIZACION4 are single averages over the date filter.
+        ' COTIZACION3 counts only entries in MonPrincipal. Neither average
         ' uses the entry-type filter. IMPORTEDINFORME and IMPORTEHINFORME are the amount times the
         ' entry's COTIZACION1.
         sql = " SELECT 1 AS ORDEN, MONTH(ASIE.FECHAASIENTO) AS MES, CONVERT(CHAR(10),ISNULL ((ASIE.FECHAASIENTO),0), 103) AS FECHAASIENTO, (D.CODASIENTO) AS CODASIENTO,  " & _
@@ -173,12 +173,12 @@ Partial Public Class Informes
 "ISNULL (ASIE.COTIZACION2,0) AS COTIZACION2, D.CODDETASIENTO,  RTRIM(P.NUMPLANCUENTA) AS NUMPLANCUENTA, " & _
 "ISNULL(P.SUBCUENTA,0) AS SUBCUENTA, ISNULL(RTRIM(P.DESSUBCUENTA),'') AS DESSUBCUENTA,  " & _
 "RTRIM(P.DESPLANCUENTA) AS DESPLANCUENTA," & _
-    "CAST (ISNULL ((SELECT AVG (COTIZACION1)  FROM DETASIENTO D, PLANCUENTAS P, ASIENTOS ASIE  " & _
+    "ISNULL ((SELECT AVG (COTIZACION1)  FROM DETASIENTO D, PLANCUENTAS P, ASIENTOS ASIE  " & _
                             "WHERE P.CODPLANCUENTA = D.CODPLANCUENTA AND D.CODASIENTO = ASIE.CODASIENTO " & _
-                            "AND ASIE.CODMONEDA = " & MonPrincipal & "  AND ASIE.CODEMPRESA = " & EmpCodigo & " " & sqlFecha & " ),0) AS NUMERIC) AS COTIZACION3,  " & _
-                            "CAST (ISNULL ((SELECT AVG (COTIZACION2) FROM DETASIENTO D, PLANCUENTAS P, ASIENTOS ASIE  " & _
+                            "AND ASIE.CODMONEDA = " & MonPrincipal & "  AND ASIE.CODEMPRESA = " & EmpCodigo & " " & sqlFecha & " ),0) AS COTIZACION3,  " & _
+                            "ISNULL ((SELECT AVG (COTIZACION2) FROM DETASIENTO D, PLANCUENTAS P, ASIENTOS ASIE  " & _
                             "WHERE P.CODPLANCUENTA = D.CODPLANCUENTA AND D.CODASIENTO = ASIE.CODASIENTO  " & _
-                            "AND ASIE.CODEMPRESA = " & EmpCodigo & " " & sqlFecha & " ),0)AS NUMERIC) AS COTIZACION4,  " & _
+                            "AND ASIE.CODEMPRESA = " & EmpCodigo & " " & sqlFecha & " ),0) AS COTIZACION4,  " & _
 "RTRIM(D.COMENTARIO) AS COMENTARIO, " & _
                             "ISNULL((D.IMPORTED * ASIE.COTIZACION1),0)   AS IMPORTEDINFORME, " & _
                             "ISNULL(D.IMPORTED,0) AS IMPORTED, " & _
@@ -192,12 +192,12 @@ Partial Public Class Informes
 "ISNULL (ASIE.COTIZACION2,0) AS COTIZACION2, D.CODDETASIENTO,  RTRIM(P.NUMPLANCUENTA) AS NUMPLANCUENTA, " & _
 "ISNULL(P.SUBCUENTA,0) AS SUBCUENTA, ISNULL(RTRIM(P.DESSUBCUENTA),'') AS DESSUBCUENTA,  " & _
 "RTRIM(P.DESPLANCUENTA) AS DESPLANCUENTA," & _
-    "CAST (ISNULL ((SELECT AVG (COTIZACION1)  FROM DETASIENTO D, PLANCUENTAS P, ASIENTOS ASIE  " & _
+    "ISNULL ((SELECT AVG (COTIZACION1)  FROM DETASIENTO D, PLANCUENTAS P, ASIENTOS ASIE  " & _
                             "WHERE P.CODPLANCUENTA = D.CODPLANCUENTA AND D.CODASIENTO = ASIE.CODASIENTO " & _
-                            "AND ASIE.CODMONEDA = " & MonPrincipal & "  AND ASIE.CODEMPRESA = " & EmpCodigo & " " & sqlFecha & " ),0) AS NUMERIC) AS COTIZACION3,  " & _
-                            "CAST (ISNULL ((SELECT AVG (COTIZACION2) FROM DETASIENTO D, PLANCUENTAS P, ASIENTOS ASIE  " & _
+                            "AND ASIE.CODMONEDA = " & MonPrincipal & "  AND ASIE.CODEMPRESA = " & EmpCodigo & " " & sqlFecha & " ),0) AS COTIZACION3,  " & _
+                            "ISNULL ((SELECT AVG (COTIZACION2) FROM DETASIENTO D, PLANCUENTAS P, ASIENTOS ASIE  " & _
                             "WHERE P.CODPLANCUENTA = D.CODPLANCUENTA AND D.CODASIENTO = ASIE.CODASIENTO  " & _
-                            "AND ASIE.CODEMPRESA = " & EmpCodigo & " " & sqlFecha & " ),0)AS NUMERIC) AS COTIZACION4,  " & _
+                            "AND ASIE.CODEMPRESA = " & EmpCodigo & " " & sqlFecha & " ),0) AS COTIZACION4,  " & _
                             "RTRIM(D.COMENTARIO) AS COMENTARIO, " & _
                             "ISNULL((D.IMPORTED * ASIE.COTIZACION1),0)   AS IMPORTEDINFORME, " & _
                             "ISNULL(D.IMPORTED,0) AS IMPORTED, " & _
