@@ -222,12 +222,12 @@ Partial Public Class Informes
                      " select d.coddetasiento, a.numasiento, a.fechaasiento, rtrim(d.comentario) as Comentario, d.ImporteD, d.ImporteH, a.codmoneda, a.Cotizacion1, a.cotizacion2,  " & _
                      " isnull (((d.ImporteD * a.cotizacion1" & ")),0) as ImporteDinforme, isnull(((d.ImporteH * a.cotizacion1" & ")),0) as ImporteHinforme, " & _
                      " case D.COMENTARIO when '' then (SELECT MAX(DT.COMENTARIO) AS CODMENT FROM DETASIENTO DT WHERE DT.COMENTARIO <> ''  AND DT.CODASIENTO = D.CODASIENTO ) else D.COMENTARIO end as COMENTARIO2, " & _
-                     " CAST (ISNULL ((select AVG (asie.cotizacion2) from detasiento d, plancuentas p, asientos asie  " & _
+                     " ISNULL ((select AVG (asie.cotizacion2) from detasiento d, plancuentas p, asientos asie  " & _
                      " where p.codplancuenta = d.codplancuenta " & _
                      " and d.codasiento = asie.codasiento " & _
                      " and asie.codempresa = " & EmpCodigo & " " & _
                      " and asie.codempresa = " & EmpCodigo & " " & _
-                     " " & FuncionBalanceGeneral & " ),0)AS NUMERIC) as cotizacion3 " & _
+                     " " & FuncionBalanceGeneral & " ),0) as cotizacion3 " & _
                      " from detasiento d, asientos a where a.codempresa = @empre and a.codasiento = d.codasiento AND d.codplancuenta = " & _reader("codPlanCuenta") & " " & _
                      " AND (a.fechaasiento between @Desde and @hasta) AND (a.fechaasiento between @Inicio and @Fin)      "
 
