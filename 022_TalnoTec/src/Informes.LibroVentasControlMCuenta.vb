@@ -25,6 +25,7 @@ Partial Public Class Informes
         _currencyBox.TxtMonedaDecimales = candecimales
         _taxedAmountBox.TxtMonedaDecimales = candecimales
         _exemptAmountBox.TxtMonedaDecimales = candecimales
+        Dim tempCotizacion2 As Decimal
 
         Try
 
@@ -50,7 +51,7 @@ Partial Public Class Informes
             ' (GRAVADAS, TOTAL, and so on) repeat on every line of the same voucher. Columns
             ' ending in INF are the amount times COTIZACION1, or 0 when the rate is null.
             sql = " DECLARE @EMPRE AS NUMERIC(9)   SET @EMPRE =   " & EmpCodigo & "     SELECT  VEN.NUMCOMPROBANTE, VEN.CODCOMPROBANTE, RTRIM(COMPRO.DESCOMPROBANTE) AS DESCOMPROBANTE,  " &
-    "ISNULL (VEN.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (VEN.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (VEN.CODMONEDA,0) AS CODMONEDA,  " &
+    "ISNULL (VEN.COTIZACION1,0) AS COTIZACION1,ISNULL (VEN.COTIZACION2,0) AS COTIZACION2, ISNULL (VEN.CODMONEDA,0) AS CODMONEDA,  " &
     "CONVERT(CHAR(10), VEN.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, VEN.CODCONVENTAS, VEN.NUMVENTA,   " & _
     "(RTRIM(CLI.APELLIDO) + ' ' + RTRIM(CLI.NOMBRE)) AS CLIENTE, CLI.RUC,  "
             sql = sql & "VEN.IMPORTEBASEIMPO AS GRAVADAS, VEN.IMPORTEIVA AS IMPUESTOS, VEN.IMPORTEEXENTA AS EXENTAS,   " & _
@@ -63,8 +64,8 @@ Partial Public Class Informes
                "ISNULL (((VEN.IMPORTEBASEIMPO * VEN.COTIZACION1)),0) AS GRAVADASINF,ISNULL (((VEN.IMPORTEIVA * VEN.COTIZACION1)),0) AS IMPUESTOSINF,  " & _
               "ISNULL ((((VEN.IMPORTEBASEIMPO + VEN.IMPORTEIVA + VEN.IMPORTEEXENTA)* (VEN.COTIZACION1))),0) AS TOTALINF,  " & _
           "ISNULL (((VEN.IMPORTEEXENTA * VEN.COTIZACION1)),0)  AS EXENTASINF,   " & _
-             "CAST (ISNULL ((SELECT AVG (VEN.COTIZACION2)FROM CONVENTAS VEN, CLIENTES CLI WHERE VEN.CODEMPRESA = @EMPRE " & _
-                   "AND VEN.CODCLIENTE = VEN.CODCLIENTE " & RangoFecha & " ),0)AS NUMERIC) AS COTIZACION3   " & _
+             "ISNULL ((SELECT AVG (VEN.COTIZACION2)FROM CONVENTAS VEN, CLIENTES CLI WHERE VEN.CODEMPRESA = @EMPRE " & _
+                   "AND VEN.CODCLIENTE = VEN.CODCLIENTE " & RangoFecha & " ),0) AS COTIZACION3   " & _
               "FROM CONVENTAS VEN, CLIENTES CLI, TIPOCOMPROBANTE COMPRO, PLANCUENTAS PLA, CONVENTASDETALLE CD  " & _
    "WHERE VEN.CODEMPRESA = @EMPRE AND CLI.CODCLIENTE = VEN.CODCLIENTE AND CD.CODCONVENTAS=VEN.CODCONVENTAS AND PLA.CODPLANCUENTA=CD.CODPLANCUENTA   " & _
    "AND COMPRO.CODCOMPROBANTE = VEN.CODCOMPROBANTE" & vbTab
@@ -207,8 +208,7 @@ Partial Public Class Informes
                     End If
                 Else
 
-                    ' COTIZACION2 arrives cast to NUMERIC, and this Integer field keeps only whole
-                    ' numbers. A voucher without its own rate falls back to COTIZACION3. If both
+                    ' A voucher without its own rate falls back to COTIZACION3. If both
                     ' are 0, the divisions below divide by zero.
                     tempCotizacion2 = _reader.Item("COTIZACION2")
                     If tempCotizacion2 = 0 Then
