@@ -62,14 +62,13 @@ Partial Public Class Informes
             ' fields. They carry three decimals, except EXENTASINF, which is rounded to whole
             ' units. A value wider than 15 characters comes back as asterisks. Example:
             ' IMPORTEBASEIMPO 100.5 with COTIZACION1 7000 gives GRAVADASINF "     703500.000".
-            ' COTIZACION2 and COTIZACION3 are cast to NUMERIC with no scale, so they arrive as
-            ' whole numbers. COTIZACION3 is the average COTIZACION2 of all the company's sales in
+            ' COTIZACION3 is the average COTIZACION2 of all the company's sales in
             ' the date range. It ignores the Nulo, ACCION, cost center and branch filters added
             ' below. AVG skips nulls, and ISNULL turns an empty set into 0.
             ' A sale with VAT lines (MAGICIVA), as every sales book writes them, is read by its lines
             ' as one without CODIVA; CODIVA is kept only for a sale without lines.
             sql = " SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, " & _
-                   " ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, COM.ANULADO, " & _
+                   " ISNULL (COM.COTIZACION2,0) AS COTIZACION2, COM.ANULADO, " & _
                    " ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(CHAR(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONVENTAS, " & _
                    " CASE WHEN EXISTS (SELECT 1 FROM MAGICIVA M WHERE M.CODCONVENTAS = COM.CODCONVENTAS) THEN NULL ELSE COM.CODIVA END AS CODIVA, COM.NUMVENTA, " & _
                    " (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS CLIENTE, PRO.RUC, " & _
@@ -81,13 +80,13 @@ Partial Public Class Informes
                    "(COM.IMPORTEEXENTA * COM.COTIZACION1))),15,3),0) AS TOTALINF, " & _
                    " ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0) " & _
                    " AS EXENTASINF, " & _
-                   " CAST (ISNULL ((SELECT AVG (COM.COTIZACION2) " & _
+                   " ISNULL ((SELECT AVG (COM.COTIZACION2) " & _
                    " FROM CONVENTAS COM, CLIENTES PRO " & _
                    " WHERE COM.CODEMPRESA = " & EmpCodigo & " " & _
                    " AND PRO.CODCLIENTE = COM.CODCLIENTE " & _
                    " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN " & _
                    " (CAST(@FechaDesde AS DATETIME)) AND " & _
-                   " (CAST(@FechaHasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3 " & _
+                   " (CAST(@FechaHasta AS DATETIME))),0) AS COTIZACION3 " & _
                    " FROM CONVENTAS COM, CLIENTES PRO " & _
                    " WHERE COM.CODEMPRESA = " & EmpCodigo & " " & _
                    " AND PRO.CODCLIENTE = COM.CODCLIENTE "
@@ -438,9 +437,8 @@ Partial Public Class Informes
                     Else
 
                         ' With no FactorCambio, each sale is converted by its own COTIZACION2. A
-                        ' sale with 0 falls back to COTIZACION3, the period average. The Integer
-                        ' holds whole rates only.
-                        Dim tempCotizacion2 As Integer
+                        ' sale with 0 falls back to COTIZACION3, the period average.
+                        Dim tempCotizacion2 As Decimal
                         tempCotizacion2 = _reader("COTIZACION2")
 
 
@@ -917,7 +915,7 @@ Partial Public Class Informes
                     Else
 
 
-                        Dim tempCODMONEDA, tempCotizacion2 As Integer
+                        Dim tempCODMONEDA As Integer, tempCotizacion2 As Decimal
                         tempCODMONEDA = _reader("CODMONEDA")
                         tempCotizacion2 = _reader("COTIZACION2")
 
