@@ -49,6 +49,7 @@ Partial Public Class Informes
         Dim Recorre As Decimal = 0
         Dim CoheficienteAuxiliar As Decimal = 0
         Dim Importeneto As Decimal = 0
+        Dim tempCotizacion2 As Decimal
         ' The decimals are set on all three formatter controls before any value is assigned to
         ' them.
         _currencyBox.TxtMonedaDecimales = candecimales
@@ -59,11 +60,9 @@ Partial Public Class Informes
             sql = ""
             ' COTIZACION1 defaults to 1 when null, so for vouchers without a rate the *INF columns
             ' equal the raw amounts. Each *INF product becomes 0 when any of its factors is null;
-            ' TOTAL has no ISNULL and stays null. COTIZACION2 and COTIZACION3 are cast to NUMERIC
-            ' without precision, which in SQL Server is NUMERIC(18,0), so fractional rates lose
-            ' their decimals. FECCOMPROBANTE is returned as dd/mm/yyyy text.
+            ' TOTAL has no ISNULL and stays null. FECCOMPROBANTE is returned as dd/mm/yyyy text.
             sql = " SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, " & _
-                  " ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " & _
+                  " ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " & _
                   " ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " & _
                   " CONVERT(CHAR(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, " & _
                   " COM.CODCONVENTAS,COM.CODIVA, " & _
@@ -78,13 +77,13 @@ Partial Public Class Informes
                   "ISNULL(((COM.IMPORTEIVA * COM.COTIZACION1)),0) AS IMPUESTOSINF, " & _
                   " ISNULL (((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1)))),0) AS TOTALINF, " & _
                   " ISNULL (((COM.IMPORTEEXENTA * COM.COTIZACION1)),0)  AS EXENTASINF, " & _
-                  " CAST (ISNULL ((SELECT AVG (COM.COTIZACION2) " & _
+                  " ISNULL ((SELECT AVG (COM.COTIZACION2) " & _
                   " FROM CONVENTAS COM, CLIENTES PRO " & _
                   " WHERE COM.CODEMPRESA = " & EmpCodigo & _
                   " AND PRO.CODCLIENTE = COM.CODCLIENTE " & _
                   " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN " & _
                   " (CAST(@FechaDesde AS DATETIME)) AND " & _
-                  " (CAST(@FechaHasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3 " & _
+                  " (CAST(@FechaHasta AS DATETIME))),0) AS COTIZACION3 " & _
                   " FROM CONVENTAS COM, CLIENTES PRO " & _
                   " WHERE COM.CODEMPRESA = " & EmpCodigo & " " & _
                   " AND PRO.CODCLIENTE = COM.CODCLIENTE "
