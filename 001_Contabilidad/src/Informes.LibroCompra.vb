@@ -19,6 +19,7 @@ Partial Public Class Informes
                                            ByVal Mostrar_Marca_No_Generar As Boolean, ByVal Desde_Centro_De_Costos As Long,
                                            ByVal Hasta_Centro_De_Costos As Long, ByVal Desde_Sucursal As Long, ByVal Hasta_Sucursal As Long, ByVal Tamano_Titulo As String,
                                Optional ByVal FactorCambio As Integer = 0, Optional ByVal MonInforme As Integer = 1, Optional ByVal MonPrincipal As Integer = 0, Optional ByVal MonSecundaria As Integer = 0) As DataSet
+        Dim tempCotizacion2 As Decimal
 
 
         ' Each call starts from a freshly loaded data set, so rows from an earlier report do not
@@ -35,9 +36,9 @@ Partial Public Class Informes
             ' characters and 3 decimals. EXENTASINF uses 0 decimals and so is rounded. For
             ' example, a base of 100 at a rate of 7000 gives "700000.000", padded on the left with
             ' spaces. If the product does not fit in 15 characters, STR returns asterisks.
-            ' COTIZACION2 is cast to NUMERIC with scale 0, which drops its decimals. COTIZACION3
-            ' is the average COTIZACION2 over the date range and is only used as a fallback rate.
-            sql = "  SELECT COM.NUMCOMPROBANTE,ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " _
+            ' COTIZACION3 is the average COTIZACION2 over the date range and is only used as a
+            ' fallback rate.
+            sql = "  SELECT COM.NUMCOMPROBANTE,ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " _
                 & "ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA, COM.NUMCOMPRA,  " _
                 & "  (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC, " _
                 & "  COM.IMPORTEBASEIMPO  AS GRAVADAS, COM.IMPORTEIVA  AS IMPUESTOS, COM.IMPORTEEXENTA  AS EXENTAS," _
@@ -46,9 +47,9 @@ Partial Public Class Informes
                 & "ISNULL (STR ((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF, " _
                  & "  ISNULL (STR ((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1))),15,3),0) AS TOTALINF, " _
                 & "   ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF, " _
-                 & "CAST (ISNULL ((select AVG (com.cotizacion2)  FROM CONCOMPRAS COM, PROVEEDOR PRO  WHERE COM.CODEMPRESA = " & EmpCodigo & " " _
+                 & "ISNULL ((select AVG (com.cotizacion2)  FROM CONCOMPRAS COM, PROVEEDOR PRO  WHERE COM.CODEMPRESA = " & EmpCodigo & " " _
                 & "And PRO.CODPROVEEDOR = COM.CODPROVEEDOR  AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND  " _
-                & " (cast(@FechaHasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3 " _
+                & " (cast(@FechaHasta AS DATETIME))),0) AS COTIZACION3 " _
                 & " FROM CONCOMPRAS COM, PROVEEDOR PRO   " _
                 & "  WHERE COM.CODEMPRESA = " & EmpCodigo & " " _
                 & "And PRO.CODPROVEEDOR = COM.CODPROVEEDOR "
@@ -186,12 +187,11 @@ Partial Public Class Informes
                     Else
 
                         'Si no, valida con la cotizacion del documento
-                        tempCotizacion2 = CInt(dar("COTIZACION2"))
+                        tempCotizacion2 = CDec(dar("COTIZACION2"))
                         ' If the document has no rate, the range average from COTIZACION3 is used
-                        ' instead. Both values pass through CInt, so only whole rates take part in
-                        ' the division.
+                        ' instead.
                         If (tempCotizacion2 = 0) Then
-                            tempCotizacion2 = CInt(dar("cotizacion3"))
+                            tempCotizacion2 = CDec(dar("cotizacion3"))
                         End If
 
                         If (MonInforme = dar("CODMONEDA")) Then
@@ -325,10 +325,10 @@ Partial Public Class Informes
                     Else
 
                         tempCODMONEDA = CInt(dar("CODMONEDA"))
-                        tempCotizacion2 = CInt(dar("COTIZACION2"))
+                        tempCotizacion2 = CDec(dar("COTIZACION2"))
 
                         If (tempCotizacion2 = 0) Then
-                            tempCotizacion2 = CInt(dar("cotizacion3"))
+                            tempCotizacion2 = CDec(dar("cotizacion3"))
                         End If
 
                         If (MonInforme = dar("CODMONEDA")) Then
