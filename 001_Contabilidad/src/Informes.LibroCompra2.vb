@@ -135,9 +135,9 @@ Partial Public Class Informes
                         & "COM.IMPORTEEXENTA  AS EXENTAS, (COM.IMPORTEEXENTA * COM.COTIZACION1) AS EXENTASINF, " _
                         & "(COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL,  " _
                         & "((COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1) + (COM.IMPORTEEXENTA * COM.COTIZACION1)) AS TOTALINF,  " _
-                        & " COM.ACCION,  ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " _
+                        & " COM.ACCION,  ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " _
                         & "ISNULL (COM.CODMONEDA,0) AS CODMONEDA,   " _
-                        & "CAST (ISNULL ((select AVG (com.cotizacion2) " _
+                        & "ISNULL ((select AVG (com.cotizacion2) " _
                         & "   FROM CONCOMPRAS COM, PROVEEDOR PRO  " _
                         & " WHERE COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR  " _
                         & "  AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN  " _
@@ -145,7 +145,7 @@ Partial Public Class Informes
                         & "  (cast(@FechaHasta AS DATETIME)) AND  " _
                         & " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & mes & " AND  " _
                         & " COM.CODTIPOGASTODET = " & tg & "  )," _
-                        & "0)AS NUMERIC) AS COTIZACION3 ,  " _
+                        & "0) AS COTIZACION3 ,  " _
                         & " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " _
                         & " ISNULL((SELECT RTRIM(TIG.NUMTIPOGASTODET) AS NUMTIPOGASTODET FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET), '') AS NUMTIPOGASTODET,  " _
                         & " ISNULL((SELECT RTRIM(TIG.DESTIPOGASTODET) AS DESTIPOGASTODET FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET),'') AS DESTIPOGASTODET,   " _
