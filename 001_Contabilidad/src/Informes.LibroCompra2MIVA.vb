@@ -111,12 +111,12 @@ Partial Public Class Informes
                           "((COM.IMPORTEBASEIMPO * ISNULL(COM.COTIZACION1,0)) + (COM.IMPORTEIVA * ISNULL(COM.COTIZACION1,0)) + (COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,0))) AS TOTALINF,  " &
                           "COM.ACCION,  " &
                           "ISNULL (COM.COTIZACION1,0) AS COTIZACION1," &
-                          "ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " &
+                          "ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " &
                           "ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " &
-                          " CAST (ISNULL ((select AVG (com.cotizacion2)   " &
+                          " ISNULL ((select AVG (com.cotizacion2)   " &
                           "FROM CONCOMPRAS COM, PROVEEDOR PRO   " &
                           "WHERE COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR   " &
-                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   COM.CODTIPOGASTODET = " & Grupo & "  ),0)AS NUMERIC) AS COTIZACION3 , " &
+                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   COM.CODTIPOGASTODET = " & Grupo & "  ),0) AS COTIZACION3 , " &
                           " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " &
                           " ISNULL((SELECT RTRIM(TIG.NUMTIPOGASTODET) AS NUMTIPOGASTODET " &
                           "FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET), '') AS NUMTIPOGASTODET,  " &
