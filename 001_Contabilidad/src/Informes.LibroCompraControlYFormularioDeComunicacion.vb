@@ -21,6 +21,7 @@ Partial Public Class Informes
                                       Optional ByVal FactorCambio As Integer = 0, Optional ByVal MonInforme As Integer = 1, _
                                       Optional ByVal MonPrincipal As Integer = 0, Optional ByVal MonSecundaria As Integer = 0 _
                                                                                                                         ) As DataSet
+        Dim tempCotizacion2 As Decimal
 
         ds.Dispose()
         ds = New DataSet
@@ -52,7 +53,7 @@ Partial Public Class Informes
             sql = " DECLARE @EMPRE AS NUMERIC(9) " & _
                   " SET @EMPRE = " & EmpCodigo & "  " & _
                   " SELECT COM.NUMCOMPROBANTE, COM.CODCOMPROBANTE, RTRIM(COMPRO.DESCOMPROBANTE) AS DESCOMPROBANTE, " & _
-                  " ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA,  " & _
+                  " ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (COM.COTIZACION2,0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA,  " & _
                   " CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA, COM.NUMCOMPRA,  " & _
                   " (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC, " & _
                   " COM.IMPORTEGRABADA AS GRAVADAS, COM.IMPORTEIVA AS IMPUESTOS, COM.IMPORTEEXENTA AS EXENTAS, " & _
@@ -70,11 +71,11 @@ Partial Public Class Informes
                   "ISNULL (STR ((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF, " & _
                   " ISNULL (STR (((COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA)* (COM.COTIZACION1)),15,3),0) AS TOTALINF, " & _
                   " ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF," & _
-                  " CAST (ISNULL ((select AVG (com.cotizacion2)  " & _
+                  " ISNULL ((select AVG (com.cotizacion2)  " & _
                   " FROM CONCOMPRAS COM, PROVEEDOR PRO   " & _
                   " WHERE COM.CODEMPRESA = @EMPRE And PRO.CODPROVEEDOR = COM.CODPROVEEDOR  " & _
                   " " & RangoFecha & " " & _
-                  " ),0)AS NUMERIC) AS COTIZACION3  " & _
+                  " ),0) AS COTIZACION3  " & _
                   " FROM CONCOMPRAS COM, PROVEEDOR PRO, TIPOCOMPROBANTE COMPRO	 " & _
                   " WHERE COM.CODEMPRESA = @EMPRE AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR	 " & _
                   " AND COM.CODCOMPROBANTE = COMPRO.CODCOMPROBANTE	"
@@ -170,8 +171,6 @@ Partial Public Class Informes
                         nFila.Item("Numero3") = CDbl(aux.Text) / FactorCambio
                     End If
                 Else
-                    ' tempCotizacion2 is an Integer and COTIZACION2 was already cast to NUMERIC
-                    ' with no decimals, so fractional rates reach the division as whole numbers.
                     tempCotizacion2 = dar.Item("COTIZACION2")
                     If tempCotizacion2 = 0 Then
                         tempCotizacion2 = dar.Item("cotizacion3")
