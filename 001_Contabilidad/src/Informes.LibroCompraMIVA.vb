@@ -42,24 +42,22 @@ Partial Public Class Informes
             ' That text is space padded to 15 characters with three decimals. EXENTASINF is the
             ' exception: STR(...,15,0) rounds it to whole units. Example: GRAVADAS 1000 with
             ' COTIZACION1 7 gives GRAVADASINF "       7000.000". These expressions take a missing
-            ' COTIZACION1 as 1, the same value the COTIZACION1 column itself reports. COTIZACION2
-            ' and COTIZACION3 are cast to NUMERIC
-            ' with no scale, so any decimals of the rate are rounded away before they reach the
-            ' code. COTIZACION3 is the average COTIZACION2 over the same date range. It is only
+            ' COTIZACION1 as 1, the same value the COTIZACION1 column itself reports.
+            ' COTIZACION3 is the average COTIZACION2 over the same date range. It is only
             ' used as a fallback when a voucher's own COTIZACION2 is 0. FECCOMPROBANTE comes back
             ' as dd/mm/yyyy text (style 103).
-            sql = "  SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA,COM.CODIVA, COM.NUMCOMPRA, " & _
+            sql = "  SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, ISNULL (COM.COTIZACION2,0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA,COM.CODIVA, COM.NUMCOMPRA, " & _
                     "   (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC,  COM.IMPORTEBASEIMPO AS GRAVADAS, COM.IMPORTEIVA  AS IMPUESTOS, COM.IMPORTEEXENTA  AS EXENTAS,  " & _
                     "(COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL, COM.ACCION ," & _
                     " ISNULL (STR ((COM.IMPORTEBASEIMPO * ISNULL(COM.COTIZACION1,1)),15,3),0) AS GRAVADASINF," & _
                     "ISNULL(STR((COM.IMPORTEIVA * ISNULL(COM.COTIZACION1,1)),15,3),0) AS IMPUESTOSINF,   " & _
                     "ISNULL (STR ((((ISNULL(COM.COTIZACION1,1) * COM.IMPORTEBASEIMPO) + (ISNULL(COM.COTIZACION1,1) * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,1)))),15,3),0) AS TOTALINF,   " & _
                     "ISNULL (STR ((COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,1)),15,0),0)  AS EXENTASINF, " & _
-                    "CAST (ISNULL ((select AVG (com.cotizacion2)  FROM CONCOMPRAS COM, PROVEEDOR PRO          " & _
+                    "ISNULL ((select AVG (com.cotizacion2)  FROM CONCOMPRAS COM, PROVEEDOR PRO          " & _
                     " WHERE COM.CODEMPRESA = " & EmpCodigo & " And PRO.CODPROVEEDOR = COM.CODPROVEEDOR " & _
                     " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN  " & _
                     " (cast(@Fecha_Desde AS DATETIME)) AND  " & _
-                    " (cast(@Fecha_Hasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3" & _
+                    " (cast(@Fecha_Hasta AS DATETIME))),0) AS COTIZACION3" & _
                     " FROM CONCOMPRAS COM, PROVEEDOR PRO  " & _
                     " WHERE COM.CODEMPRESA = " & EmpCodigo & _
                     " And PRO.CODPROVEEDOR = COM.CODPROVEEDOR "
@@ -340,9 +338,8 @@ Partial Public Class Informes
                         End If
                     Else
                         ' The voucher's own second rate is used first. The period average in
-                        ' COTIZACION3 replaces it only when it is 0. Both arrive without decimals
-                        ' because of the NUMERIC cast in the query.
-                        Dim Cotizacion2 As Integer
+                        ' COTIZACION3 replaces it only when it is 0.
+                        Dim Cotizacion2 As Decimal
                         Cotizacion2 = dar.Item("COTIZACION2")
                         If Cotizacion2 = 0 Then
                             Cotizacion2 = dar.Item("cotizacion3")
@@ -680,7 +677,7 @@ Partial Public Class Informes
                     Else
                         Dim CODMONEDA As Integer
                         CODMONEDA = dar.Item("CODMONEDA")
-                        Dim Cotizacion2 As Integer
+                        Dim Cotizacion2 As Decimal
                         Cotizacion2 = dar.Item("COTIZACION2")
                         If Cotizacion2 = 0 Then
                             Cotizacion2 = dar.Item("cotizacion3")
