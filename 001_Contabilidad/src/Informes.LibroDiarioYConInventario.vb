@@ -134,15 +134,15 @@ Partial Public Class Informes
                 & " ISNULL (asie.cotizacion1,0) AS cotizacion1," _
                 & " ISNULL (asie.cotizacion2,0) AS cotizacion2," _
                 & " d.coddetasiento, p.numplancuenta, isnull(p.subcuenta,0) as subcuenta, isnull(rtrim(p.dessubcuenta),'') as dessubcuenta, " _
-                & " rtrim(p.desplancuenta) as desplancuenta,CAST (ISNULL ((select AVG (cotizacion1) " _
+                & " rtrim(p.desplancuenta) as desplancuenta,ISNULL ((select AVG (cotizacion1) " _
                 & " from detasiento d, plancuentas p, asientos asie " _
                 & " where p.codplancuenta = d.codplancuenta and d.codasiento = asie.codasiento" _
                 & " and asie.codmoneda = " & MonPrincipal & " " _
-                & " and asie.codempresa = " & EmpCodigo & " " & Rango_Fecha_Asiento & " ),0) AS NUMERIC) as cotizacion3, " _
-                & " CAST (ISNULL ((select AVG (cotizacion2)" _
+                & " and asie.codempresa = " & EmpCodigo & " " & Rango_Fecha_Asiento & " ),0) as cotizacion3, " _
+                & " ISNULL ((select AVG (cotizacion2)" _
                 & " from detasiento d, plancuentas p, asientos asie " _
                 & " where p.codplancuenta = d.codplancuenta and d.codasiento = asie.codasiento " _
-                & " and asie.codempresa = " & EmpCodigo & " " & Rango_Fecha_Asiento & " ),0)AS NUMERIC) as cotizacion4, " _
+                & " and asie.codempresa = " & EmpCodigo & " " & Rango_Fecha_Asiento & " ),0) as cotizacion4, " _
                 & " rtrim(d.comentario) as comentario, (d.imported * asie.cotizacion1)  as importedinforme, d.imported, (d.importeh * asie.cotizacion1) " _
                 & " as importehinforme ,d.importeh " _
                 & " from detasiento d, plancuentas p, asientos asie " _
@@ -239,8 +239,7 @@ Partial Public Class Informes
                         coti1 = dar.Item("CODMONEDA")
 
                         ' Use the entry's own cotizacion2. When it is 0, use cotizacion4, the
-                        ' period's average cotizacion2 for the company. That average is cast to
-                        ' NUMERIC with no scale, so it loses its decimals. If it is also 0, the
+                        ' period's average cotizacion2 for the company. If it is also 0, the
                         ' divisor below is 0.
                         cotiselecc = dar.Item("COTIZACION2")
                         ' Si la base es 0 se usa el promedio de cotizaciones
