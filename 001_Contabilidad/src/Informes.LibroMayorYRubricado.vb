@@ -216,11 +216,11 @@ Partial Public Class Informes
                                     "a.codmoneda, a.Cotizacion1, a.cotizacion2,   " &
                                     "str ((d.ImporteD * a.cotizacion1),12,0) as ImporteDinforme, " &
                                     "str ((d.ImporteH * a.cotizacion1),12,0) as ImporteHinforme,  " &
-                                    "CAST (ISNULL ((select AVG (asie.cotizacion2) from detasiento d, plancuentas p, asientos asie  " &
+                                    "ISNULL ((select AVG (asie.cotizacion2) from detasiento d, plancuentas p, asientos asie  " &
                                     "where p.codplancuenta = d.codplancuenta and d.codasiento = asie.codasiento " &
                                     "and asie.codmoneda = " & MonPrincipal & "  " &
                                     "and asie.codempresa = " & EmpCodigo & " " & Str_cotizacion2 &
-                                    " ),0)AS NUMERIC) as cotizacion3  " &
+                                    " ),0) as cotizacion3  " &
                                     "from detasiento d, asientos a where a.codempresa = @empre and a.codasiento = d.codasiento " &
                                     "AND d.codplancuenta = " & dar("codPlanCuenta") & " " & Str_Asientos
                     ' A range filter applies only when both of its bounds are non-zero; a zero on
