@@ -17,6 +17,7 @@ Partial Public Class Informes
                                        ByVal Desde_Centro_De_Costos As Long, ByVal Hasta_Centro_De_Costos As Long, ByVal Desde_Sucursal As Long, ByVal Hasta_Sucursal As Long, ByVal Tamano_Titulo As String,
                                         Optional ByVal FactorCambio As Integer = 0, Optional ByVal MonInforme As Integer = 1, Optional ByVal MonPrincipal As Integer = 0,
                                           Optional ByVal MonSecundaria As Integer = 0, Optional ByVal Redondeo As Integer = 0) As DataSet
+        Dim tempCotizacion2 As Decimal
         ds.Dispose()
         ds = New DataSet
         ' The file must define the "Detalle" and "Cabecera" tables, because rows are created from
@@ -29,8 +30,8 @@ Partial Public Class Informes
             ' The *INF columns hold each amount times COTIZACION1 as text from STR. Taxed, tax and
             ' total keep 3 decimals; exempt keeps none. COTIZACION3 averages COTIZACION2 over all
             ' of the company's vouchers in the date range, ignoring the status, center and branch
-            ' filters below. Casting to NUMERIC with no scale leaves no decimals.
-            sql = " SELECT COM.NUMCOMPROBANTE,ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " &
+            ' filters below.
+            sql = " SELECT COM.NUMCOMPROBANTE,ISNULL (COM.COTIZACION1,0) AS COTIZACION1,ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " &
                                 "ISNULL (COM.CODMONEDA,0) AS CODMONEDA,CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE," &
                                 " COM.CODCONVENTAS, COM.NUMVENTA,    COM.DESDETICKET, COM.HASTATICKET, " &
                                 "(RTRIM(CLI.APELLIDO) + ' ' + RTRIM(CLI.NOMBRE)) AS CLIENTES, RTRIM(CLI.RUC) AS RUC, RTRIM(CLI.NUMCEDULA) AS NUMCEDULA, " &
@@ -40,10 +41,10 @@ Partial Public Class Informes
                                 "ISNULL (STR ((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF, " &
                                 " ISNULL (STR (((COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA)* (COM.COTIZACION1)),15,3),0) AS TOTALINF, " &
                                 "  ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF, " &
-                                " CAST (ISNULL ((select AVG (com.cotizacion2)  FROM CONVENTAS COM, CLIENTES CLI  " &
+                                " ISNULL ((select AVG (com.cotizacion2)  FROM CONVENTAS COM, CLIENTES CLI  " &
                                 " WHERE COM.CODEMPRESA = " & EmpCodigo & "  AND CLI.CODCLIENTE = COM.CODCLIENTE " &
                                 " AND cast(COM.FECCOMPROBANTE as datetime) BETWEEN cast(@FechaDesde as datetime) AND cast(@FechaHasta as datetime) " &
-                                "),0)AS NUMERIC) AS COTIZACION3  " &
+                                "),0) AS COTIZACION3  " &
                                 " FROM CONVENTAS COM, CLIENTES CLI  " &
                                 " WHERE COM.CODEMPRESA = " & EmpCodigo & "  AND CLI.CODCLIENTE = COM.CODCLIENTE "
             ' Nulo 1 keeps only vouchers with a CODASIENTO and 2 only those without. Any other
@@ -153,7 +154,6 @@ Partial Public Class Informes
                         End If
                     Else
                         ' A voucher without its own COTIZACION2 falls back to the period average.
-                        ' Both are whole numbers here.
                         tempCotizacion2 = dar.Item("COTIZACION2")
                         If tempCotizacion2 = 0 Then
                             tempCotizacion2 = dar.Item("cotizacion3")
