@@ -59,6 +59,7 @@ Partial Public Class Informes
         aux2.TxtMonedaDecimales = CStr(candecimales)
 
         Dim monto_iva_gs10, monto_iva_gs5, cohef, pori As Decimal
+        Dim tempCotizacion2 As Decimal
 
         Try
 
@@ -68,9 +69,8 @@ Partial Public Class Informes
             ' to 15 characters, always writes a period as the decimal separator, and returns
             ' asterisks when a value does not fit. EXENTASINF keeps no decimals, so 1234.6 becomes
             ' 1235. A null COTIZACION1 reads as 1 in its own column but makes the *INF columns 0.
-            ' COTIZACION2 is cast to NUMERIC with no scale, so 6987.6 becomes 6988.
             sql = " SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, " &
-            " ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " & _
+            " ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " & _
                             " ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " & _
                             " CONVERT(CHAR(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, " & _
                             "COM.CODCONVENTAS," & _
@@ -84,13 +84,13 @@ Partial Public Class Informes
                             "ISNULL(STR((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF, " & _
                             " ISNULL (STR ((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1))),15,3),0) AS TOTALINF, " & _
                             " ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF, " & _
-                            " CAST (ISNULL ((SELECT AVG (COM.COTIZACION2) " & _
+                            " ISNULL ((SELECT AVG (COM.COTIZACION2) " & _
                             " FROM CONVENTAS COM, CLIENTES PRO " & _
                             " WHERE COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODCLIENTE = COM.CODCLIENTE " & _
                             " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN " & _
                             " (CAST(@FechaDesde AS DATETIME)) AND " & _
                             " (CAST(@FechaHasta AS DATETIME))" & _
-                            "),0)AS NUMERIC) AS COTIZACION3 " & _
+                            "),0) AS COTIZACION3 " & _
                             " FROM CONVENTAS COM, CLIENTES PRO " & _
                             " WHERE COM.CODEMPRESA = " & EmpCodigo & " " & _
                             " AND PRO.CODCLIENTE = COM.CODCLIENTE "
@@ -410,12 +410,11 @@ Partial Public Class Informes
 
                     Else
                         ' Without a factor the voucher's own COTIZACION2 is the divisor, or the
-                        ' period average COTIZACION3 when it is 0. Both are already whole numbers
-                        ' because of the NUMERIC cast in the query.
-                        tempCotizacion2 = CInt(dar("COTIZACION2"))
+                        ' period average COTIZACION3 when it is 0.
+                        tempCotizacion2 = CDec(dar("COTIZACION2"))
 
                         If tempCotizacion2 = 0 Then
-                            tempCotizacion2 = CInt(dar("cotizacion3"))
+                            tempCotizacion2 = CDec(dar("cotizacion3"))
                         End If
                         ' The voucher is in the report currency, so stored amounts go in
                         ' unconverted.
@@ -821,9 +820,9 @@ Partial Public Class Informes
                         ' The same rate fallback applies: COTIZACION2, or COTIZACION3 when it is
                         ' 0.
                         tempCODMONEDA = dar("CODMONEDA")
-                        tempCotizacion2 = CInt(dar("COTIZACION2"))
+                        tempCotizacion2 = CDec(dar("COTIZACION2"))
                         If tempCotizacion2 = 0 Then
-                            tempCotizacion2 = CInt(dar("cotizacion3"))
+                            tempCotizacion2 = CDec(dar("cotizacion3"))
                         End If
                         ' The voucher is in the report currency, so stored amounts go in
                         ' unconverted.
