@@ -301,9 +301,8 @@ Partial Public Class Informes
 
         ' cotizacion3 and cotizacion4 average the rates over every detail line of main-currency
         ' entries for the company inside the same date condition, ignoring cost center and branch.
-        ' CAST AS NUMERIC has scale 0, so the averages lose their decimals. STR(x,12,0) returns
-        ' the product as right-aligned text rounded to whole units; a value needing more than 12
-        ' characters comes back as asterisks.
+        ' STR(x,12,0) returns the product as right-aligned text rounded to whole units; a value
+        ' needing more than 12 characters comes back as asterisks.
         sql = " SELECT CONVERT(char(10),ISNULL ((ASIE.FECHAASIENTO),0), 103) AS FECHAASIENTO, " & _
         "  (d.codasiento) as codasiento, " & _
         " (asie.numasiento) as numasiento, " & _
@@ -315,16 +314,16 @@ Partial Public Class Informes
         "isnull(p.subcuenta,0) as subcuenta, " & _
         "isnull(rtrim(p.dessubcuenta),'') as dessubcuenta, " & _
         " rtrim(p.desplancuenta) as desplancuenta," & _
-        "CAST (ISNULL ((select AVG (cotizacion1) " & _
+        "ISNULL ((select AVG (cotizacion1) " & _
         " from detasiento d, plancuentas p, asientos asie " & _
         " where p.codplancuenta = d.codplancuenta and d.codasiento = asie.codasiento " & _
         "and asie.codmoneda = " & MonPrincipal & " " & _
-        " and asie.codempresa = " & EmpCodigo & " " & Criterio_Fecha & " ),0) AS NUMERIC) as cotizacion3, " & _
-        " CAST (ISNULL ((select AVG (cotizacion2) from detasiento d, plancuentas p, asientos asie " & _
+        " and asie.codempresa = " & EmpCodigo & " " & Criterio_Fecha & " ),0) as cotizacion3, " & _
+        " ISNULL ((select AVG (cotizacion2) from detasiento d, plancuentas p, asientos asie " & _
         " where p.codplancuenta = d.codplancuenta and d.codasiento = asie.codasiento " & _
         "and asie.codmoneda = " & MonPrincipal & " " & _
         " and asie.codempresa = " & EmpCodigo & " " & Criterio_Fecha & " ),0)" & _
-        "AS NUMERIC) as cotizacion4, " & _
+        " as cotizacion4, " & _
         " rtrim(d.comentario) as comentario," & _
         "str((d.imported * asie.cotizacion1),12,0)  as importedinforme," & _
         " d.imported," & _
