@@ -21,6 +21,7 @@ Partial Public Class Informes
         Dim dr As DataRow
         Dim i As Long
         Dim num As Long
+        Dim tempCotizacion2 As Decimal
         ' This local ser hides the class field of the same name, and the connection for this
         ' method is opened through it.
         Dim ser As New ABD
@@ -143,12 +144,11 @@ Partial Public Class Informes
                             Next
                         End If
                     Else
-                        ' Without a factor, the row's own rate is used. CInt rounds it to a whole
-                        ' number, so 7350.6 becomes 7351. When the highest rate is zero, the
-                        ' average rate is used instead.
-                        tempCotizacion2 = CInt(dar.Item("COTIZACION2"))
+                        ' Without a factor, the row's own rate is used. When the highest rate is
+                        ' zero, the average rate is used instead.
+                        tempCotizacion2 = CDec(dar.Item("COTIZACION2"))
                         If tempCotizacion2 = 0 Then
-                            tempCotizacion2 = CInt(dar.Item("cotizacion3"))
+                            tempCotizacion2 = CDec(dar.Item("cotizacion3"))
                         End If
                         ' A row already in the report currency keeps the raw month amounts.
                         If MonInforme = tempCODMONEDA Then
@@ -171,7 +171,7 @@ Partial Public Class Informes
                                     dr(numero) = aux.Text
                                 Next
                             Else
-                                ' Other currencies: mesInf divided by the rounded rate. With
+                                ' Other currencies: mesInf divided by the rate. With
                                 ' amount 100, cotizacion1 7000 and cotizacion2 7000, this gives
                                 ' 700000 / 7000 = 100.
                                 aux2 = 0
