@@ -94,6 +94,39 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
+    ''' The Libro de Ventas MIMC in the second currency (US$), with no factor, divides a sale by its
+    ''' own rate of 0,4 with its decimals: 20000 taxed at 5% (1000 VAT) and 5000 exempt are
+    ''' US$ 50000, 2500 and 12500.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroVentasMultiIva_convierte_con_una_cotizacion_menor_que_uno()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Poner("MONEDA2", "2")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 0.4, 0, 0, 5000, 21000, 1000, 20000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, iva5, #3/5/2024#)
+        Ejecutar("INSERT INTO MAGICIVA (CODIVA, IMPORTE, IMPUESTO, CODCONVENTAS) VALUES (@p0, 21000, 1000, @p1)", iva5, cv)
+
+        Dim frm As Contabilidad.RangoLibroVentas = Abrir(Of Contabilidad.RangoLibroVentas)("Libro de Ventas MIMC")
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBox10").Tag = CInt(dolar)
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim r As DataRow = Mostrado()(1).Rows(0)
+        frm.Close()
+
+        ' Taxed, VAT 10%, VAT 5%, exempt, total.
+        Assert.Equal({50000D, 0D, 2500D, 12500D, 65000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero7")), Dec(r("Numero3")), Dec(r("Numero4"))})
+    End Sub
+
+    ''' <summary>
     ''' The Sub Diario de Ventas y Cobranzas credits the sales account with the taxed and
     ''' the exempt amount of a multi-account sale: 35000 debited, 30000 taxed + 2000 exempt + 3000 VAT.
     ''' </summary>
