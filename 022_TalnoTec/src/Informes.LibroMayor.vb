@@ -97,7 +97,7 @@ Partial Public Class Informes
             ' prefix is reused at the start of the detail query as well.
             STRrptDoc = " " & _
                         "DECLARE @TransporteDebe decimal(13,5), @TransporteHaber decimal(13,5),   @Inicio datetime, @Fin datetime,  @TransporteSaldoDebe decimal(13,5), @Desde datetime, @Hasta datetime, @TransporteSaldoHaber decimal(13,5), " & _
-                        " @CuentaDesde varchar(25), @CuentaHasta varchar(25), @Empre  numeric(9),@cot as numeric " & _
+                        " @CuentaDesde varchar(25), @CuentaHasta varchar(25), @Empre  numeric(9),@cot as numeric(18,5) " & _
                         " set @Empre 		= " & EmpCodigo & _
                         " set @Inicio		= @pInicio " & _
                         " set @Fin		    = @pFin " & _
