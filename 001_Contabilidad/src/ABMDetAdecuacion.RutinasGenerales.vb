@@ -21,7 +21,7 @@ Partial Public Class ABMDetAdecuacion
         Me.Refresh()
 
         ' Color.Name is what the Closing handler writes to ElriVo.xml, and Configuraciones turns
-        ' it back into a colour with Color.FromName.
+        ' it back into a colour with ColorDesdeNombre.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
 
@@ -244,13 +244,13 @@ Partial Public Class ABMDetAdecuacion
 
                 If elemento.Attributes.GetNamedItem("key").Value = "ABMDetAdecuacionColor1" Then
 
-                    TopLeftColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
                 If elemento.Attributes.GetNamedItem("key").Value = "ABMDetAdecuacionColor2" Then
 
-                    BottomRightColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(elemento.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
@@ -552,8 +552,9 @@ Partial Public Class ABMDetAdecuacion
 
         Finally
 
-            ' A zero rate means no quote is loaded for today, so the user is asked to enter one.
-            If txtFC.Text = 0 Then
+            ' An empty or zero rate means no quote is loaded for today, so the user is asked to enter one.
+            Dim cotizacion As Double
+            If Not Double.TryParse(txtFC.Text, cotizacion) OrElse cotizacion = 0 Then
 
                 Me.Mensaje("No existe una cotización cargada para la fecha  , por favor ingrese una")
 

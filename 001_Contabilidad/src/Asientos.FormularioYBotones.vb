@@ -77,11 +77,11 @@ Partial Public Class Asientos
                     End If
                 End If
                 If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(nx.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nx.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(nx.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nx.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
@@ -516,6 +516,7 @@ Partial Public Class Asientos
         TxtMoneda7.ReadOnly = False
         TxtMoneda9.ReadOnly = False
         TxtMoneda10.ReadOnly = False
+        CheckBox3.Enabled = True
         CheckBox4.Enabled = True
         CheckBox5.Enabled = True
         Call HabilitarBotones()
@@ -542,6 +543,7 @@ Partial Public Class Asientos
         TxtMoneda7.ReadOnly = False
         TxtMoneda9.ReadOnly = False
         TxtMoneda10.ReadOnly = False
+        CheckBox3.Enabled = True
         CheckBox4.Enabled = True
         CheckBox5.Enabled = True
         cmdNuevo.Focus()

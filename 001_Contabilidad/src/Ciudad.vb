@@ -398,6 +398,7 @@ Public Class Ciudad
                 Mensaje("Registro no fue Eliminado")
             End If
         End If
+        frm.Dispose()
     End Sub
 
     ''' <summary>
@@ -425,6 +426,7 @@ Public Class Ciudad
                 cmdGrabar.Text = "&Grabar"
             Else
                 Mensaje("Registro no se ha modificado")
+                cmdGrabar.Text = "&Grabar"
             End If
         End If
         TextBox2.ReadOnly = False
@@ -537,8 +539,11 @@ Public Class Ciudad
     End Sub
 
     Private Sub TextBox2_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.Leave
-        ' An empty field is not validated, so codDepartamento keeps its last value.
-        If TextBox2.Text.Length = 0 Then Exit Sub
+        ' An empty field is not validated, and codDepartamento becomes "0" as for an unknown department.
+        If TextBox2.Text.Length = 0 Then
+            codDepartamento = "0"
+            Exit Sub
+        End If
         Dim var As Long
         Dim desc As String
 
@@ -613,10 +618,10 @@ Public Class Ciudad
                     End If
                 End If
                 If nodo_secundario.Attributes.GetNamedItem("key").Value = "CiudadColor1" Then
-                    TopLeftColor.Color = Color.FromName(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo_secundario.Attributes.GetNamedItem("key").Value = "CiudadColor2" Then
-                    BottomRightColor.Color = Color.FromName(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo_secundario.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

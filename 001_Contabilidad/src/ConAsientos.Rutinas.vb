@@ -60,10 +60,10 @@ Partial Public Class ConAsientos
                     End If
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = "ConAsientosColor1" Then
-                    TopLeftColor.Color = Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xmlnode.Attributes.GetNamedItem("value").Value)
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = "ConAsientosColor2" Then
-                    BottomRightColor.Color = Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xmlnode.Attributes.GetNamedItem("value").Value)
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = "ConAsientosMesDeTrabajo" Then
                     CheckBox1.Checked = (Val(xmlnode.Attributes.GetNamedItem("value").Value) <> 0)
@@ -183,10 +183,18 @@ Partial Public Class ConAsientos
 
     Private Sub BuscarAsiento()
         Buscar_Tabla("ASIENTOS A", "(SELECT RTRIM(D.COMENTARIO) FROM DETASIENTO D WHERE D.CODDETASIENTO = 1 AND D.CODASIENTO = A.CODASIENTO)", "A.CODASIENTO", "RTRIM(A.NUMASIENTO)", "Buscar Asientos", "A.CODEMPRESA = ", "", "", "CONVERT(VARCHAR(10),A.FECHAASIENTO,103)", "Fecha", "", "", "", "", "", "", "")
-        ' Zero means the search was closed without a choice.
+        ' Zero means the search was closed without a choice. The browse position moves to the
+        ' found entry, so Siguiente and Anterior continue from it.
         If Campo_clave_tablas <> 0 Then
             txtCodAsiento.Text = Campo_clave_tablas
             AsignarDataBindsBuscar(Campo_clave_tablas)
+            VerificarDatos()
+            For i As Integer = 0 To dsRecorrer.Tables("Table").Rows.Count - 1
+                If Val(dsRecorrer.Tables("Table").Rows(i)("CODASIENTO").ToString) = Campo_clave_tablas Then
+                    Me.BindingContext(dsRecorrer, "Table").Position = i
+                    Exit For
+                End If
+            Next
         End If
     End Sub
 
@@ -298,6 +306,7 @@ Partial Public Class ConAsientos
         If codCuenta = 0 Then
             Mensaje("La cuenta contable no existe...")
             txtAsiento1.Focus()
+            detalleAgregado = False
             Exit Sub
         End If
         txtAsiento2.Text = Trim(Descripcion_Tabla("DESPLANCUENTA", "PLANCUENTAS", "CODPLANCUENTA", codCuenta, EmpCodigo))

@@ -224,7 +224,7 @@ Public Class ConPlanDeCuentas
 
     ''' <summary>
     ''' Here TextBox1 is also bound to DsMover, and comboModelo is left unbound. The browsed list ds
-    ''' is flagged for reload instead of being repositioned.
+    ''' is moved to the found record, so Siguiente and Anterior continue from it.
     ''' </summary>
     Private Sub AsignarDataBindsBuscar(ByVal parametro_busqueda As Long)
         TextBox1.DataBindings.Clear()
@@ -259,7 +259,12 @@ Public Class ConPlanDeCuentas
         txtSiNo.Text = txtSiNo.Text.Trim
         TextBox4.Text = TextBox4.Text.Trim
         TextBox5.Text = TextBox5.Text.Trim
-        CargarDatos = True
+        For i As Integer = 0 To ds.Tables("Table").Rows.Count - 1
+            If Val(ds.Tables("Table").Rows(i)("CODPLANCUENTAMOD").ToString) = parametro_busqueda Then
+                BindingContext.Item(ds, "Table").Position = i
+                Exit For
+            End If
+        Next
         GuardarUnRatito()
     End Sub
 
@@ -432,7 +437,6 @@ Public Class ConPlanDeCuentas
             End If
             HabilitarBotones()
             cmdGrabar.Text = "&Grabar"
-            CargarDatos = True
             TxtConta1.Enabled = True
         End If
     End Sub
@@ -466,6 +470,7 @@ Public Class ConPlanDeCuentas
                 Mensaje("El registro no se ha eliminado para proteger datos relacionados")
             End If
         End If
+        msg.Dispose()
     End Sub
 
     ''' <summary>
@@ -504,8 +509,8 @@ Public Class ConPlanDeCuentas
     End Sub
 
     ''' <summary>
-    ''' Color.FromName only parses named colours. A custom colour saved as its Name (for example
-    ''' "ff4682b4") comes back with ARGB 0, so only predefined colours survive a restart.
+    ''' ColorDesdeNombre reads a named colour by name and a custom colour saved as its Name (for
+    ''' example "ff4682b4") as that ARGB, so both survive a restart.
     ''' </summary>
     Public Sub Configuraciones()
         Dim aExe As System.Reflection.Assembly
@@ -527,10 +532,10 @@ Public Class ConPlanDeCuentas
                     End If
                 End If
                 If xNodito.Attributes.GetNamedItem("key").Value = "ConPlanModeloColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(xNodito.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNodito.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xNodito.Attributes.GetNamedItem("key").Value = "ConPlanModeloColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(xNodito.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNodito.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

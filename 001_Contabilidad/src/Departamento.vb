@@ -116,7 +116,7 @@ Partial Public Class Departamento
 
     End Sub
     ''' <summary>
-    ''' Colours are kept as names because Configuraciones reads them back with Color.FromName, and
+    ''' Colours are kept as names because Configuraciones reads them back with ColorDesdeNombre, and
     ''' Departamento_Closing writes these two fields.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -189,13 +189,19 @@ Partial Public Class Departamento
         frmB.Cargar_Datos(fun.Buscar_Where("D.CODDEPARTAMENTO", "D.NUMDEPARTAMENTO", Sql, "DEPARTAMENTO D, PAIS P", Restric, EmpCodigo, 1))
         frmB.ShowDialog()
 
-        ' Only the displayed record changes. The browse position in ds stays where it was, so
-        ' Siguiente and Anterior continue from the previous row.
+        ' The browse position in ds moves to the found record, so Siguiente and Anterior continue
+        ' from it.
         If (frmB.DialogResult = Windows.Forms.DialogResult.OK) Then
 
             Dim R As Parametros = frmB.ResultadoBusqueda
             Me.TextBox1.Text = R.CodBuscar
             AsignarDataBindsBuscar(R.CodBuscar)
+            For i As Integer = 0 To ds.Tables("Table").Rows.Count - 1
+                If Val(ds.Tables("Table").Rows(i)("CODDEPARTAMENTO").ToString) = R.CodBuscar Then
+                    Me.BindingContext(ds, "Table").Position = i
+                    Exit For
+                End If
+            Next
 
         End If
 
@@ -296,8 +302,8 @@ Partial Public Class Departamento
     End Sub
     'Sub para mover entre los registros de la base "siguiente"
     Public Sub Siguiente()
-        ' If a save, delete or cancel marked the data stale, VerificarDatos reloads first, and the
-        ' step is then taken from the first row.
+        ' If an insert, delete or cancel marked the data stale, VerificarDatos reloads first, and
+        ' the step is then taken from the first row.
         VerificarDatos()
         With Me.BindingContext(ds, "Table")
             ' The CurrencyManager keeps Position within the rows, so Siguiente on the last row
@@ -392,6 +398,7 @@ Partial Public Class Departamento
                 Mensaje("Registro no fue Eliminado")
             End If
         End If
+        frmM.Dispose()
     End Sub
     'Sub que graba u modifica un registro
     Private Sub Grabar()
@@ -400,6 +407,7 @@ Partial Public Class Departamento
         ' either caption changes which branch runs. After an insert the text is still "&Grabar",
         ' so the modify block below does not run in the same call.
         If Me.cmdGrabar.Text = "&Grabar" Then
+            codPais = CStr(sentFuncion.Validar_Tabla("CODPAIS", "PAIS", "NUMPAIS", TextBox2.Text, cod_Empresa))
             TextBox1.Text = sentDepartamento.Insertar(1, UsuCodigo, cod_Empresa, _
                                                 TextBox3.Text, TextBox4.Text, codPais)
             ' Insertar's result becomes the new code. A value of 0 or less means nothing was
@@ -410,6 +418,9 @@ Partial Public Class Departamento
                 Mensaje("El registro no se ha guardado")
                 Limpiar()
             End If
+            ' This only marks the list stale. The reload happens on the next navigation or cancel.
+            ' A modification leaves the list as it is, so browsing goes on from the edited record.
+            CargarDatos = True
 
         End If
         ' A modification also requires estado = 2, which only Modificar sets.
@@ -420,14 +431,13 @@ Partial Public Class Departamento
                 Me.cmdGrabar.Text = "&Grabar"
             Else
                 Mensaje("El registro no se ha modificado")
+                Me.cmdGrabar.Text = "&Grabar"
             End If
 
         End If
 
         TextBox2.ReadOnly = False
         TextBox3.ReadOnly = False
-        ' This only marks the list stale. The reload happens on the next navigation or cancel.
-        CargarDatos = True
         HabilitarBotones()
         Me.cmdNuevo.Focus()
     End Sub
@@ -645,10 +655,10 @@ Partial Public Class Departamento
                     End If
                 End If
                 If subnodo.Attributes.GetNamedItem("key").Value = "DepartamentoColor1" Then
-                    TopLeftColor.Color = Color.FromName(subnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(subnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If subnodo.Attributes.GetNamedItem("key").Value = "DepartamentoColor2" Then
-                    BottomRightColor.Color = Color.FromName(subnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(subnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -24,8 +24,8 @@ Public Class EnlacePlanDeCuentas
         ' Repaints so the new gradient colours show at once.
         Me.Refresh()
         ' Color.Name is stored for the config file. A named colour round-trips (SteelBlue gives
-        ' "SteelBlue"). A custom colour's Name is its ARGB hex text, which Color.FromName does not
-        ' map back.
+        ' "SteelBlue"). A custom colour's Name is its ARGB hex text, which ColorDesdeNombre maps
+        ' back.
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
 
@@ -128,12 +128,13 @@ Public Class EnlacePlanDeCuentas
     Public Sub Siguiente()
 
         ' A reload inside VerificarDatos replaces ds. BindingContext then returns a manager for
-        ' the new DataSet, starting at position 0, and the step below is taken from there.
+        ' the new DataSet, so the position is read before and the step is taken from it.
+        Dim posicion As Integer = Me.BindingContext(Me.ds, "Table").Position
         Me.VerificarDatos()
         Dim administrador As BindingManagerBase = Me.BindingContext(Me.ds, "Table")
         ' The manager clamps Position to the row range, so pressing Siguiente on the last row
         ' stays on it.
-        administrador.Position = administrador.Position + 1
+        administrador.Position = posicion + 1
         Me.AsignarDataBinds(Me.ds)
         If Me.TextBox1.Text = "" Then
             Me.TextBox2.Text = ""
@@ -143,9 +144,10 @@ Public Class EnlacePlanDeCuentas
     End Sub
     Public Sub Anterior()
 
+        Dim posicion As Integer = Me.BindingContext(Me.ds, "Table").Position
         Me.VerificarDatos()
         Dim administrador As BindingManagerBase = Me.BindingContext(Me.ds, "Table")
-        administrador.Position = administrador.Position - 1
+        administrador.Position = posicion - 1
         Me.AsignarDataBinds(Me.ds)
 
 
@@ -670,6 +672,8 @@ Public Class EnlacePlanDeCuentas
             Else
                 Me.Mensaje("El registro no se ha eliminado para proteger datos relacionados")
             End If
+        Else
+            ew.Dispose()
         End If
 
     End Sub
@@ -753,12 +757,13 @@ Public Class EnlacePlanDeCuentas
 
                 If childnode.Attributes.GetNamedItem("key").Value = "ConPlanModeloColor1" Then
 
-                    ' A name FromName does not know yields a colour with ARGB 0.
-                    Me.TopLeftColor.Color = Color.FromName(childnode.Attributes.GetNamedItem("value").Value.ToString)
+                    ' A hex ARGB name is read back as that colour. Any other name FromName does not
+                    ' know yields a colour with ARGB 0.
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(childnode.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If childnode.Attributes.GetNamedItem("key").Value = "ConPlanModeloColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(childnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(childnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

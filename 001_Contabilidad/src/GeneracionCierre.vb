@@ -4,6 +4,7 @@ Public Class GeneracionCierre
     Private campo_clave_tablas As String
     Dim vInformes As New TalnoTec.Informes
     Private DesdeDiario As Long
+    Private FechaCotizacion As String
     Private HastaDiario As Long
     ' VARIABLES ENTEROS LARGOS
 
@@ -110,9 +111,10 @@ Public Class GeneracionCierre
         sql = "ASIENTOS WHERE CODEMPRESA = " & Principal.EmpCodigo & " AND fechaasiento between '" & FechaInicioDePeriodo & "' and '" & FechaCierreDePeriodo & "' and MARCACIERRE = 2 AND GENERADO = 1"
 
         rscantidad = sentFuncion.Cantidad_De_Registros_Sin_Empresa("CODASIENTO", sql)
-        ' Generar is hidden only when more than one such entry is found. The message is still
+        ' Cancellation and closing each write one such entry, cancellation first. Cancellation
+        ' mode hides Generar once one is found, closing mode once both are. The message is still
         ' shown and the rest of the form loads.
-        If rscantidad > 1 Then
+        If rscantidad > 1 Or (rscantidad = 1 And Me.Text = "Generación Asiento Cancelacion") Then
             Mensaje("Ya se corrió el proceso de Cierre para este periodo", 5000)
             Me.cmdGenerar.Visible = False
         End If
@@ -268,22 +270,24 @@ Public Class GeneracionCierre
             If keyAscii = 42 Then
 
                 Dim dscliente As New DataSet
-                ' buscar_tabla writes the chosen code into TextBox6 and campo_clave_tablas. If the
-                ' search is cancelled, campo_clave_tablas keeps its previous value for the lookup
-                ' below.
+                ' buscar_tabla writes the chosen code into TextBox6 and campo_clave_tablas. It is
+                ' emptied first, so a cancelled search leaves the box as it was.
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
 
                 ' Clearing the bindings also drops the Tag binding set in MonedaPredeterminada.
                 ' After a search, the currency code in Tag is refreshed by TextBox6_Validated.
-                TextBox6.DataBindings.Clear()
+                If campo_clave_tablas <> "" Then
+                    TextBox6.DataBindings.Clear()
 
-                dscliente.Dispose()
-                dscliente.Clear()
+                    dscliente.Dispose()
+                    dscliente.Clear()
 
-                ' The row for that key then replaces the box text through the NUMCODIGO binding.
-                dscliente = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), Principal.EmpCodigo)
+                    ' The row for that key then replaces the box text through the NUMCODIGO binding.
+                    dscliente = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), Principal.EmpCodigo)
 
-                TextBox6.DataBindings.Add(New Windows.Forms.Binding("Text", dscliente, "Table.NUMCODIGO"))
+                    TextBox6.DataBindings.Add(New Windows.Forms.Binding("Text", dscliente, "Table.NUMCODIGO"))
+                End If
                 TextBox6.Text = TextBox6.Text.Trim
                 e.Handled = True
             End If
@@ -341,16 +345,19 @@ Public Class GeneracionCierre
             If keyAscii = 42 Then
 
                 Dim dscliente As New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
 
-                TextBox7.DataBindings.Clear()
+                If campo_clave_tablas <> "" Then
+                    TextBox7.DataBindings.Clear()
 
-                dscliente.Dispose()
-                dscliente.Clear()
+                    dscliente.Dispose()
+                    dscliente.Clear()
 
-                dscliente = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), Principal.EmpCodigo)
+                    dscliente = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), Principal.EmpCodigo)
 
-                TextBox7.DataBindings.Add(New Windows.Forms.Binding("Text", dscliente, "Table.NUMCODIGO"))
+                    TextBox7.DataBindings.Add(New Windows.Forms.Binding("Text", dscliente, "Table.NUMCODIGO"))
+                End If
 
                 e.Handled = True
             End If
@@ -456,6 +463,7 @@ Public Class GeneracionCierre
         End Try
     End Sub
     Private Sub MonedaCotizacion()
+        FechaCotizacion = TextBox4.Text
         Try
             Dim DsCotizacion As New DataSet()
 
@@ -492,6 +500,10 @@ Public Class GeneracionCierre
             rbCotizacion2Compra.Checked = True
 
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
             'Para que no aparesca el error de inicio
         Finally
             ' An empty rate means no quote came back or the lookup failed into the empty Catch.
@@ -560,6 +572,7 @@ Public Class GeneracionCierre
                 Me.TextBox4.Focus()
             Else
                 Me.TextBox4.Text = CDate(Me.TextBox4.Text)
+                If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
             End If
         End If
     End Sub
@@ -640,6 +653,7 @@ Public Class GeneracionCierre
                 If Me.TextBox3.Text.Trim = "" Then
                     Mensaje("Cargue una descripción para el asiento!!", 5000)
                     Me.TextBox3.Focus()
+                    frmMsg.Dispose()
                     Exit Sub
                 End If
                 GenerarCierre()
@@ -648,6 +662,7 @@ Public Class GeneracionCierre
                 If Me.TextBox5.Text.Trim = "" Then
                     Mensaje("Cargue una descripción para el asiento!!", 5000)
                     Me.TextBox5.Focus()
+                    frmMsg.Dispose()
                     Exit Sub
                 End If
                 GenerarCancelacion()
@@ -666,8 +681,10 @@ Public Class GeneracionCierre
                 Dim CuentaResultado As String = rs.Item("CUENTARESULTADO")
                 If CuentaResultado = 0 Then
                     Mensaje("Debe cargar la cuenta de resultados del ejercicio en Parametros del Sistema", 5000)
+                    rs.Close()
                     Return False
                 Else
+                    rs.Close()
                     Return True
                 End If
             Catch ex As Exception
@@ -686,8 +703,10 @@ Public Class GeneracionCierre
                 Dim CuentaResultado As String = rs.Item("CUENTAVENTA")
                 If CuentaResultado = 0 Then
                     Mensaje("Debe cargar la cuenta de resultados del ejercicio en Parametros del Sistema", 5000)
+                    rs.Close()
                     Return False
                 Else
+                    rs.Close()
                     Return True
                 End If
             Catch ex As Exception
@@ -739,12 +758,13 @@ Public Class GeneracionCierre
                 Continua = False
             End If
             Renglon = Renglon + 1
-            cmdDiario.Visible = True
         End While
         If Diarios = "Ha ocurrido un Error al Generar los Asientos" Then
             Mensaje(Diarios, 5000)
             Exit Sub
         End If
+        cmdDiario.Visible = True
+        cmdGenerar.Visible = False
         ' The list of numbers stays up with a display time six times that of the error message.
         Mensaje(Diarios, 30000)
     End Sub
@@ -782,12 +802,13 @@ Public Class GeneracionCierre
                 Continua = False
             End If
             Renglon = Renglon + 1
-            cmdDiario.Visible = True
         End While
         If Diarios = "Ha ocurrido un Error al Generar los Asientos" Then
             Mensaje(Diarios, 5000)
             Exit Sub
         End If
+        cmdDiario.Visible = True
+        cmdGenerar.Visible = False
         Mensaje(Diarios, 30000)
     End Sub
 
@@ -803,6 +824,7 @@ Public Class GeneracionCierre
         ' on its own.
         Me.Close()
         Rango.ShowDialog()
+        Rango.Dispose()
     End Sub
 
     Private Sub imgPie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgPie.Click

@@ -17,6 +17,7 @@ Public Class GeneracionLibroCompras
     ''' </summary>
     Dim DesdeDiario As Long
     Dim HastaDiario As Long
+    Dim FechaCotizacion As String
 
     Public Sub New()
         MyBase.New()
@@ -294,17 +295,20 @@ Public Class GeneracionLibroCompras
             If KeyAscii = 42 Then
 
                 Dim dsBuscarDatos As New DataSet()
+                campo_clave_tablas = ""
                 buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
 
                 ' A property can hold only one binding, so the old one is cleared before the new
                 ' one is added. buscar_tabla updates campo_clave_tablas only when the dialog
-                ' returns OK. On cancel the lookup runs with whatever an earlier search left
-                ' there. The bound NUMCODIGO then replaces what was typed.
-                TextBox3.DataBindings.Clear()
-                dsBuscarDatos.Dispose()
-                dsBuscarDatos.Clear()
-                dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
-                TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                ' returns OK. It is emptied first, so on cancel the box keeps what was typed.
+                ' After a choice the bound NUMCODIGO replaces what was typed.
+                If campo_clave_tablas <> "" Then
+                    TextBox3.DataBindings.Clear()
+                    dsBuscarDatos.Dispose()
+                    dsBuscarDatos.Clear()
+                    dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                End If
 
                 e.Handled = True
 
@@ -394,13 +398,16 @@ Public Class GeneracionLibroCompras
             If KeyAscii = 42 Then
 
                 Dim dsBuscarDatos As New DataSet()
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
 
-                TextBox6.DataBindings.Clear()
-                dsBuscarDatos.Dispose()
-                dsBuscarDatos.Clear()
-                dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
-                TextBox6.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox6.DataBindings.Clear()
+                    dsBuscarDatos.Dispose()
+                    dsBuscarDatos.Clear()
+                    dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox6.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                End If
 
                 TextBox6.Text = TextBox6.Text.Trim
 
@@ -467,13 +474,16 @@ Public Class GeneracionLibroCompras
             If KeyAscii = 42 Then
 
                 Dim dsBuscarDatos As New DataSet()
+                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
 
-                TextBox7.DataBindings.Clear()
-                dsBuscarDatos.Dispose()
-                dsBuscarDatos.Clear()
-                dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
-                TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox7.DataBindings.Clear()
+                    dsBuscarDatos.Dispose()
+                    dsBuscarDatos.Clear()
+                    dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+                End If
 
                 e.Handled = True
 
@@ -668,13 +678,13 @@ Public Class GeneracionLibroCompras
     End Sub
 
     Private Sub MonedaCotizacion()
+        FechaCotizacion = TextBox4.Text
         Try
 
             Dim dsMonedaCotizacion As New DataSet()
 
             ' The rates depend on both the currency code in TextBox6.Tag and the entry date in
-            ' TextBox4. They are reloaded at load and when TextBox6 validates. Changing TextBox4
-            ' afterwards does not reload them.
+            ' TextBox4. They are reloaded at load and when TextBox6 or TextBox4 validates.
             dsMonedaCotizacion = sentFuncion.Moneda_Cotizacion(EmpCodigo, TextBox6.Tag, Me.TextBox4.Text)
 
             TxtMoneda1.DataBindings.Clear()
@@ -703,6 +713,10 @@ Public Class GeneracionLibroCompras
             Me.rbCotizacion2Compra.Checked = True
 
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Finally
             If Me.TxtMoneda1.Text.Length = 0 Or _
                 Me.TxtMoneda2.Text.Length = 0 Then
@@ -777,7 +791,7 @@ Public Class GeneracionLibroCompras
                 Call Mensaje("La Fecha del Asiento está fuera del Periodo Fiscal Actual", 5000)
                 TextBox4.Focus()
             Else
-
+                If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
             End If
         End If
     End Sub
@@ -1010,6 +1024,7 @@ Public Class GeneracionLibroCompras
             ' Otherwise numbers are taken in order until the first element equal to 0 or -1. For
             ' example, elements 1 to 3 holding 120, 121 and 0 give DesdeDiario 120, HastaDiario
             ' 121 and the text "Nros.:  120  121  ".
+            DesdeDiario = 0
             While band
                 If diario(1) = -1 Then
                     band = False
@@ -1022,9 +1037,9 @@ Public Class GeneracionLibroCompras
                 End If
 
                 If diario(i) <> 0 And diario(i) <> -1 Then
-                    ' DesdeDiario is set only while it is still 0 and is never reset. After
-                    ' several runs in the same window it keeps the first number of the first run,
-                    ' while HastaDiario follows the latest one.
+                    ' DesdeDiario is set only while it is still 0 and is reset before each run,
+                    ' so it holds the first number of the latest run, while HastaDiario follows
+                    ' the latest one.
                     If DesdeDiario = 0 Then
                         DesdeDiario = diario(i)
                     End If
@@ -1037,7 +1052,7 @@ Public Class GeneracionLibroCompras
 
 
                 i = i + 1
-                Me.cmdDiario.Visible = True
+                Me.cmdDiario.Visible = (diario(1) <> 0 And diario(1) <> -1)
             End While
 
 
@@ -1124,6 +1139,8 @@ Public Class GeneracionLibroCompras
 
         frmControlDeAsientos.ShowDialog()
 
+        frmControlDeAsientos.Dispose()
+
     End Sub
 
     Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged
@@ -1170,13 +1187,16 @@ Public Class GeneracionLibroCompras
         If KeyAscii = 42 Then
 
             Dim dsBuscarDatos As New DataSet()
+            campo_clave_tablas = ""
             buscar_tabla("TIPOCOMPROBANTE", "DESCOMPROBANTE", "CODCOMPROBANTE", "NUMTIPOCOMPRO")
 
-            TextBox8.DataBindings.Clear()
-            dsBuscarDatos.Dispose()
-            dsBuscarDatos.Clear()
-            dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
-            TextBox8.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+            If campo_clave_tablas <> "" Then
+                TextBox8.DataBindings.Clear()
+                dsBuscarDatos.Dispose()
+                dsBuscarDatos.Clear()
+                dsBuscarDatos = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
+                TextBox8.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsBuscarDatos, "Table.NUMCODIGO"))
+            End If
 
             TextBox8.Text = TextBox8.Text.Trim
 

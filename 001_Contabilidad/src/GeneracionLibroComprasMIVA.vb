@@ -36,6 +36,7 @@ Public Class GeneracionLibroComprasMIVA
    ''' </summary>
    Dim DesdeDiario As Long
    Dim HastaDiario As Long
+   Dim FechaCotizacion As String
 
    Dim sentGenerar As New sentGenerar.Generar
 
@@ -241,14 +242,17 @@ Public Class GeneracionLibroComprasMIVA
          End If
          If tecla = 42 Then
             Dim DsBusqueda As New DataSet
+            campo_clave_tablas = ""
             buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
             ' The number shown comes from rebinding Text to the row for the code the search
             ' returned. Label14 is filled only when TextBox3_Validated runs.
-            TextBox3.DataBindings.Clear()
-            DsBusqueda.Dispose()
-            DsBusqueda.Clear()
-            DsBusqueda = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
-            TextBox3.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            If campo_clave_tablas <> "" Then
+               TextBox3.DataBindings.Clear()
+               DsBusqueda.Dispose()
+               DsBusqueda.Clear()
+               DsBusqueda = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
+               TextBox3.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            End If
             e.Handled = True
          End If
       End If
@@ -322,14 +326,17 @@ Public Class GeneracionLibroComprasMIVA
          End If
          If tecla = 42 Then
             Dim DsBusqueda As New DataSet
+            campo_clave_tablas = ""
             buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-            TextBox6.DataBindings.Clear()
-            DsBusqueda.Dispose()
-            DsBusqueda.Clear()
-            ' Label12 and the exchange rates are not refreshed here; they follow when
-            ' TextBox6_Validated runs on leaving the box.
-            DsBusqueda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
-            TextBox6.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            If campo_clave_tablas <> "" Then
+               TextBox6.DataBindings.Clear()
+               DsBusqueda.Dispose()
+               DsBusqueda.Clear()
+               ' Label12 and the exchange rates are not refreshed here; they follow when
+               ' TextBox6_Validated runs on leaving the box.
+               DsBusqueda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+               TextBox6.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            End If
             TextBox6.Text = TextBox6.Text.Trim
             e.Handled = True
          End If
@@ -381,12 +388,15 @@ Public Class GeneracionLibroComprasMIVA
          End If
          If tecla = 42 Then
             Dim DsBusqueda As New DataSet
+            campo_clave_tablas = ""
             buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
-            TextBox7.DataBindings.Clear()
-            DsBusqueda.Dispose()
-            DsBusqueda.Clear()
-            DsBusqueda = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
-            TextBox7.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            If campo_clave_tablas <> "" Then
+               TextBox7.DataBindings.Clear()
+               DsBusqueda.Dispose()
+               DsBusqueda.Clear()
+               DsBusqueda = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+               TextBox7.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+            End If
             e.Handled = True
          End If
       End If
@@ -554,11 +564,11 @@ Public Class GeneracionLibroComprasMIVA
         End Try
     End Sub
    Private Sub MonedaCotizacion()
+      FechaCotizacion = TextBox4.Text
       Try
          Dim DsCotizacion As New DataSet
          ' Rates are looked up for the currency code in TextBox6.Tag at the entry date in
-         ' TextBox4, so both must be set before this runs. They are reloaded only when this method
-         ' runs, not when TextBox4 changes later.
+         ' TextBox4, so both must be set before this runs. They are reloaded when either changes.
          DsCotizacion = sentFuncion.Moneda_Cotizacion(EmpCodigo, CLng(TextBox6.Tag), TextBox4.Text)
          TxtMoneda1.DataBindings.Clear()
          TxtMoneda2.DataBindings.Clear()
@@ -587,9 +597,13 @@ Public Class GeneracionLibroComprasMIVA
          rbCotizacion2Compra.Checked = True
 
       Catch
+         TxtMoneda1.Text = ""
+         TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+         TxtMoneda2.Text = ""
+         TxtMoneda2.TextoSQL(TxtMoneda2.Text)
       Finally
          If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
-            Mensaje("No existe una cotización cargada para la fecha " & TextBox6.Text & " , por favor ingrese una", 5000)
+            Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una", 5000)
 
          End If
       End Try
@@ -656,6 +670,8 @@ Public Class GeneracionLibroComprasMIVA
          If sentFuncion.FechaEnPeriodo(TextBox4.Text, EmpCodigo) = False Then
             Mensaje("La Fecha del Asiento está fuera del Periodo Fiscal Actual", 5000)
             TextBox4.Focus()
+         Else
+            If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
          End If
       End If
    End Sub
@@ -897,11 +913,13 @@ Public Class GeneracionLibroComprasMIVA
             ' is not read. For example, 15, 16, 17, 0 gives the text "Nros.:  15  16  17",
             ' DesdeDiario 15 and HastaDiario 17. A -1 or 0 in res(1) replaces the whole text with
             ' the no-entries or the error message.
+            DesdeDiario = 0
             Do While hay = True
 
                 If res(1) = -1 Then
                     hay = False
                     textoMensaje = "No hay Asientos para Generar"
+                    cmdDiario.Visible = False
                 End If
 
                 If res(1) = 0 Then
@@ -912,19 +930,19 @@ Public Class GeneracionLibroComprasMIVA
 
 
             If res(cont) <> 0 And res(cont) <> -1 Then
-               ' DesdeDiario is set only while it is still 0, and the field lives as long as the
-               ' form. After several runs it keeps the first number of the first run, while
-               ' HastaDiario follows the latest one.
+               ' DesdeDiario is set only while it is still 0 and is reset before each run, so
+               ' it holds the first number of the latest run, while HastaDiario follows the
+               ' latest one.
                If DesdeDiario = 0 Then DesdeDiario = res(cont)
                textoMensaje = textoMensaje & res(cont) & "  "
                HastaDiario = res(cont)
+               cmdDiario.Visible = True
             Else
                hay = False
             End If
 
 
             cont = cont + 1
-            cmdDiario.Visible = True
             Loop
             ' The error message stays 5000 and any other outcome 30000, so the entry list remains
             ' on screen longer.
@@ -1000,6 +1018,7 @@ Public Class GeneracionLibroComprasMIVA
       frmrangodiarios.TextBox2.Text = HastaDiario
       Close()
       frmrangodiarios.ShowDialog()
+      frmrangodiarios.Dispose()
    End Sub
 
    Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged
@@ -1044,12 +1063,15 @@ Public Class GeneracionLibroComprasMIVA
          Dim DsBusqueda As New DataSet
          ' On OK, TextBox8.Tag receives the voucher type code; Label15 is filled by
          ' TextBox8_Validated.
+         campo_clave_tablas = ""
          buscar_tabla("TIPOCOMPROBANTE", "DESCOMPROBANTE", "CODCOMPROBANTE", "NUMTIPOCOMPRO")
-         TextBox8.DataBindings.Clear()
-         DsBusqueda.Dispose()
-         DsBusqueda.Clear()
-         DsBusqueda = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
-         TextBox8.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+         If campo_clave_tablas <> "" Then
+            TextBox8.DataBindings.Clear()
+            DsBusqueda.Dispose()
+            DsBusqueda.Clear()
+            DsBusqueda = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
+            TextBox8.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+         End If
          TextBox8.Text = TextBox8.Text.Trim
          e.Handled = True
       End If

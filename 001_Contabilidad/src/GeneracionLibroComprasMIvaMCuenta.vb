@@ -20,6 +20,7 @@ Public Class GeneracionLibroComprasMIvaMCuenta
     Dim sentFuncion As New Funcion.Funcion
     Dim campo_clave_tablas As String
     Dim DesdeDiario As Long
+    Dim FechaCotizacion As String
     Dim HastaDiario As Long
     Dim sentGenerar As New sentGenerar.Generar
 
@@ -125,6 +126,7 @@ Public Class GeneracionLibroComprasMIvaMCuenta
         If tecla <> 42 Then Exit Sub
         Dim caja As TextBox = CType(sender, TextBox)
         Dim tabla, campoNum As String
+        campo_clave_tablas = ""
         If caja Is TextBox3 Then
             tabla = "PROVEEDOR" : campoNum = "NUMPROVEEDOR"
             buscar_tabla(tabla, "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", campoNum)
@@ -138,9 +140,11 @@ Public Class GeneracionLibroComprasMIvaMCuenta
             tabla = "TIPOCOMPROBANTE" : campoNum = "NUMTIPOCOMPRO"
             buscar_tabla(tabla, "DESCOMPROBANTE", "CODCOMPROBANTE", campoNum)
         End If
-        Dim DsBusqueda As DataSet = sentFuncion.DsRecorrerTabla(campoNum, tabla, CodigoDe(tabla), Val(campo_clave_tablas), EmpCodigo)
-        caja.DataBindings.Clear()
-        caja.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+        If campo_clave_tablas <> "" Then
+            Dim DsBusqueda As DataSet = sentFuncion.DsRecorrerTabla(campoNum, tabla, CodigoDe(tabla), Val(campo_clave_tablas), EmpCodigo)
+            caja.DataBindings.Clear()
+            caja.DataBindings.Add(New Binding("Text", DsBusqueda, "Table.NUMCODIGO"))
+        End If
         caja.Text = caja.Text.Trim
         e.Handled = True
     End Sub
@@ -206,6 +210,7 @@ Public Class GeneracionLibroComprasMIvaMCuenta
     End Sub
 
     Private Sub MonedaCotizacion()
+        FechaCotizacion = TextBox4.Text
         Try
             Dim DsCotizacion As DataSet = sentFuncion.Moneda_Cotizacion(EmpCodigo, CLng(TextBox6.Tag), TextBox4.Text)
             For Each rb As RadioButton In New RadioButton() {rbCotizacion1Compra, rbCotizacion1Venta, rbCotizacion2Compra, rbCotizacion2Venta}
@@ -222,6 +227,10 @@ Public Class GeneracionLibroComprasMIvaMCuenta
             TxtMoneda2.Text = CStr(rbCotizacion2Compra.Tag)
             TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Finally
             If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una", 5000)
@@ -262,6 +271,8 @@ Public Class GeneracionLibroComprasMIvaMCuenta
             If sentFuncion.FechaEnPeriodo(TextBox4.Text, EmpCodigo) = False Then
                 Mensaje("La Fecha del Asiento está fuera del Periodo Fiscal Actual", 5000)
                 TextBox4.Focus()
+            Else
+                If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
             End If
         End If
     End Sub
@@ -416,6 +427,7 @@ Public Class GeneracionLibroComprasMIvaMCuenta
         frmrangodiarios.TextBox2.Text = HastaDiario
         Close()
         frmrangodiarios.ShowDialog()
+        frmrangodiarios.Dispose()
     End Sub
 
     Private Sub cmdSalir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click

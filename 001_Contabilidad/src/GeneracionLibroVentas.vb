@@ -13,6 +13,10 @@ Public Class GeneracionLibroVentas
     ''' form.
     ''' </summary>
     Dim DesdeDiario, HastaDiario As Long
+    ''' <summary>
+    ''' The entry date whose rates were last loaded.
+    ''' </summary>
+    Dim FechaCotizacion As Date
 
 #Region "Mensajes"
     ''' <summary>
@@ -239,22 +243,23 @@ Public Class GeneracionLibroVentas
             If KeyAscii = 42 Then
                 Dim DsTemporal As New DataSet
 
+                campo_clave_tablas = ""
                 buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
                 ' A property can hold only one binding, so the old one is cleared before adding a
                 ' new binding on Text.
-                Me.TextBox3.DataBindings.Clear()
+                If campo_clave_tablas <> "" Then
+                    Me.TextBox3.DataBindings.Clear()
 
-                DsTemporal.Dispose()
-                DsTemporal.Clear()
+                    DsTemporal.Dispose()
+                    DsTemporal.Clear()
 
-                ' If the search was cancelled, campo_clave_tablas keeps its previous value; when
-                ' it was never set, Val gives 0.
-                DsTemporal = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
+                    DsTemporal = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
 
 
-                ' This binding fills only Text; the key in Tag is set when the box is validated on
-                ' leaving.
-                Me.TextBox3.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                    ' This binding fills only Text; the key in Tag is set when the box is validated on
+                    ' leaving.
+                    Me.TextBox3.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                End If
                 e.Handled = True
             End If
         End If
@@ -335,12 +340,15 @@ Public Class GeneracionLibroVentas
 
             If KeyAscii = 42 Then
                 Dim DsTemporal As New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-                Me.TextBox6.DataBindings.Clear()
-                DsTemporal.Dispose()
-                DsTemporal.Clear()
-                DsTemporal = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
-                Me.TextBox6.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    Me.TextBox6.DataBindings.Clear()
+                    DsTemporal.Dispose()
+                    DsTemporal.Clear()
+                    DsTemporal = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+                    Me.TextBox6.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                End If
                 ' Trims the padding the bound code may carry before it is validated.
                 Me.TextBox6.Text = Me.TextBox6.Text.Trim
                 e.Handled = True
@@ -401,16 +409,19 @@ Public Class GeneracionLibroVentas
             If KeyAscii = 42 Then
                 Dim DsTemporal As New DataSet
 
+                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
-                Me.TextBox7.DataBindings.Clear()
+                If campo_clave_tablas <> "" Then
+                    Me.TextBox7.DataBindings.Clear()
 
-                DsTemporal.Dispose()
-                DsTemporal.Clear()
+                    DsTemporal.Dispose()
+                    DsTemporal.Clear()
 
-                DsTemporal = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+                    DsTemporal = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
 
 
-                Me.TextBox7.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                    Me.TextBox7.DataBindings.Add(New Binding("Text", DsTemporal, "Table.NUMCODIGO"))
+                End If
                 e.Handled = True
             End If
         End If
@@ -542,7 +553,7 @@ Public Class GeneracionLibroVentas
     End Sub
 
     Private Sub Label14_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label14.TextChanged
-        If Label14.Text = "" And TextBox7.Visible = True Then
+        If Label14.Text = "" And TextBox3.Visible = True Then
             Label14.Visible = False
         Else
             Label14.Visible = True
@@ -621,12 +632,17 @@ Public Class GeneracionLibroVentas
             TxtMoneda2.Text = Me.rbCotizacion2Compra.Tag
             TxtMoneda2.TextoSQL(TxtMoneda2.Text)
             Me.rbCotizacion2Compra.Checked = True
+            FechaCotizacion = CDate(Me.TextBox4.Text)
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Finally
             ' The rate check runs even when the lookup threw, so an empty rate always produces the
             ' message.
             If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
-                Mensaje("No existe una cotización cargada para la fecha " + TextBox6.Text + " , por favor ingrese una", 5000)
+                Mensaje("No existe una cotización cargada para la fecha " + TextBox4.Text + " , por favor ingrese una", 5000)
             End If
         End Try
     End Sub
@@ -689,6 +705,7 @@ Public Class GeneracionLibroVentas
         Else
             ' Assigning CDate back rewrites the text in the current culture's short date format.
             Me.TextBox4.Text = CDate(Me.TextBox4.Text)
+            If CDate(Me.TextBox4.Text) <> FechaCotizacion Then MonedaCotizacion()
             ' The date is kept even when it falls outside the fiscal period; only focus is sent
             ' back.
             If sentFuncion.FechaEnPeriodo(Me.TextBox4.Text, EmpCodigo) = False Then
@@ -893,6 +910,7 @@ Public Class GeneracionLibroVentas
 
         Dim Mensajes As String = "Asientos Generados " + vbNewLine
         Mensajes = Mensajes + "Nros.:  "
+        DesdeDiario = 0
         ' Respuesta is read from index 1 until an element equals 0 or -1. If index 1 is -1, there
         ' is nothing to generate; if it is 0, generation failed. For example, 105, 106, 0 gives
         ' "Nros.:  105  106  ", DesdeDiario 105 and HastaDiario 106.
@@ -900,6 +918,7 @@ Public Class GeneracionLibroVentas
             If Respuesta(1) = -1 Then
                 hay = False
                 Mensajes = "No hay Asientos para Generar"
+                cmdDiario.Visible = False
             End If
             If Respuesta(1) = 0 Then
                 hay = False
@@ -989,6 +1008,7 @@ Public Class GeneracionLibroVentas
         frmRangoComprobantesVentas.TextBox2.Text = HastaDiario
         Me.Close()
         frmRangoComprobantesVentas.ShowDialog()
+        frmRangoComprobantesVentas.Dispose()
     End Sub
 
 

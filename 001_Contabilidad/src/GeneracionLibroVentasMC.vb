@@ -11,6 +11,7 @@ Public Class GeneracionLibroVentasMC
     ''' Generar has converted them.
     ''' </summary>
     Dim DesdeDiario, HastaDiario As Long
+    Dim FechaCotizacion As String
 
     Dim sentGenerarMC As New sentGenerarMC.GenerarMC
     Dim CanDecimales As Integer
@@ -308,6 +309,7 @@ Public Class GeneracionLibroVentasMC
     ''' and the entry date in TextBox4, so both must be filled before this runs.
     ''' </summary>
     Private Sub MonedaCotizacion()
+        FechaCotizacion = TextBox4.Text
 
         Dim dr As SqlClient.SqlDataReader
         Dim ds As New DataSet
@@ -337,6 +339,10 @@ Public Class GeneracionLibroVentasMC
             rbCotizacion2Compra.Checked = True
 
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
 
         Finally
             ' This also runs when an exception was swallowed above, so a failed lookup reports a
@@ -598,9 +604,12 @@ Public Class GeneracionLibroVentasMC
                     ' returns, and the form is re-enabled right after.
                     Me.Enabled = False
                     Me.Cursor = Cursors.WaitCursor
-                    Call Generar()
-                    Me.Enabled = True
-                    Me.Cursor = Cursors.Default
+                    Try
+                        Call Generar()
+                    Finally
+                        Me.Enabled = True
+                        Me.Cursor = Cursors.Default
+                    End Try
                 Else
                     Mensaje("Tiene que cargar las cuentas contables en IVA", 5000)
                 End If
@@ -674,6 +683,7 @@ Public Class GeneracionLibroVentasMC
         frmRangoControlDeAsientos.TextBox2.Text = HastaDiario
         Me.Close()
         frmRangoControlDeAsientos.ShowDialog()
+        frmRangoControlDeAsientos.Dispose()
 
     End Sub
 
@@ -784,7 +794,7 @@ Public Class GeneracionLibroVentasMC
     End Sub
 
     Private Sub TextBox6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox6.Validated
-        If TextBox7.Text.Length = 0 Then
+        If TextBox6.Text.Length = 0 Then
             Exit Sub
         End If
 
@@ -857,7 +867,8 @@ Public Class GeneracionLibroVentasMC
             If Not sentFuncion.FechaEnPeriodo(TextBox4.Text, EmpCodigo) Then
                 Mensaje("La Fecha del Asiento está fuera del Periodo Fiscal Actual", 5000)
                 TextBox4.Focus()
-
+            Else
+                If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
             End If
         End If
 
@@ -1066,13 +1077,16 @@ Public Class GeneracionLibroVentasMC
                 Dim ds As New DataSet
                 ' Only Text is rebound here. Tag is refreshed from that number by
                 ' TextBox7_Validated when focus leaves.
+                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
-                TextBox7.DataBindings.Clear()
-                ds.Dispose()
-                ds.Clear()
-                ds = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+                If campo_clave_tablas <> "" Then
+                    TextBox7.DataBindings.Clear()
+                    ds.Dispose()
+                    ds.Clear()
+                    ds = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
 
-                TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+                    TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+                End If
 
                 e.Handled = True
             End If
@@ -1151,13 +1165,16 @@ Public Class GeneracionLibroVentasMC
                 'buscamos un código
                 Dim ds As New DataSet
 
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-                TextBox6.DataBindings.Clear()
+                If campo_clave_tablas <> "" Then
+                    TextBox6.DataBindings.Clear()
 
-                ds.Dispose()
-                ds.Clear()
-                ds = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
-                TextBox6.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+                    ds.Dispose()
+                    ds.Clear()
+                    ds = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox6.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+                End If
 
                 ' Trims the padded number that came from the binding.
                 TextBox6.Text = TextBox6.Text.Trim
@@ -1370,12 +1387,15 @@ Public Class GeneracionLibroVentasMC
             'buscamos un código
             Dim ds As New DataSet
 
+            campo_clave_tablas = ""
             buscar_tabla("TIPOCOMPROBANTE", "DESCOMPROBANTE", "CODCOMPROBANTE", "NUMTIPOCOMPRO")
-            TextBox8.DataBindings.Clear()
-            ds.Dispose()
-            ds.Clear()
-            ds = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
-            TextBox8.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+            If campo_clave_tablas <> "" Then
+                TextBox8.DataBindings.Clear()
+                ds.Dispose()
+                ds.Clear()
+                ds = sentFuncion.DsRecorrerTabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Val(campo_clave_tablas), EmpCodigo)
+                TextBox8.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+            End If
 
             TextBox8.Text = TextBox8.Text.Trim
             e.Handled = True

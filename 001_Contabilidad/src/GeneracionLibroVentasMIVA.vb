@@ -5,6 +5,7 @@ Public Class GeneracionLibroVentasMIVA
     Private campo_clave_tablas As String
     Private DesdeDiario As Long
     Private HastaDiario As Long
+    Private FechaCotizacion As String
     Private sentGenerar As New sentGenerar.Generar
 
     Public Sub Mensaje(ByVal mensaje_desplegar As String, ByVal tiempo As Integer)
@@ -206,17 +207,20 @@ Public Class GeneracionLibroVentasMIVA
                 todos.Focus()
             End If
             ' The star key opens the search on PROVEEDOR and rebinds TextBox3 to the NUMCODIGO of
-            ' the chosen key. campo_clave_tablas is shared by all three lookups and only changes
-            ' when the search ends with OK. After a cancel, the key from the last accepted search
-            ' is used.
+            ' the chosen key. campo_clave_tablas is shared by all three lookups, is cleared before
+            ' this search and is set only when the search ends with OK. After a cancel, TextBox3
+            ' is left as it was.
             If KeyAscii = 42 Then
                 Dim dstClienteCodigo As DataSet = New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
-                TextBox3.DataBindings.Clear()
-                dstClienteCodigo.Dispose()
-                dstClienteCodigo.Clear()
-                dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
-                TextBox3.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox3.DataBindings.Clear()
+                    dstClienteCodigo.Dispose()
+                    dstClienteCodigo.Clear()
+                    dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox3.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                End If
                 e.Handled = True
             End If
         End If
@@ -290,12 +294,15 @@ Public Class GeneracionLibroVentasMIVA
             End If
             If KeyAscii = 42 Then
                 Dim dstClienteCodigo As DataSet = New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-                TextBox6.DataBindings.Clear()
-                dstClienteCodigo.Dispose()
-                dstClienteCodigo.Clear()
-                dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
-                TextBox6.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox6.DataBindings.Clear()
+                    dstClienteCodigo.Dispose()
+                    dstClienteCodigo.Clear()
+                    dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox6.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                End If
                 ' The bound text is trimmed so the code compared in TextBox6_Validated has no
                 ' padding.
                 TextBox6.Text = TextBox6.Text.Trim
@@ -351,12 +358,15 @@ Public Class GeneracionLibroVentasMIVA
             End If
             If KeyAscii = 42 Then
                 Dim dstClienteCodigo As DataSet = New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
-                TextBox7.DataBindings.Clear()
-                dstClienteCodigo.Dispose()
-                dstClienteCodigo.Clear()
-                dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
-                TextBox7.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox7.DataBindings.Clear()
+                    dstClienteCodigo.Dispose()
+                    dstClienteCodigo.Clear()
+                    dstClienteCodigo = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+                    TextBox7.DataBindings.Add(New Binding("Text", dstClienteCodigo, "Table.NUMCODIGO"))
+                End If
                 e.Handled = True
             End If
         End If
@@ -494,6 +504,7 @@ Public Class GeneracionLibroVentasMIVA
     ''' </summary>
     Private Sub MonedaCotizacion()
         Dim ds As DataSet = New DataSet
+        FechaCotizacion = TextBox4.Text
         Try
 
             ds = sentFuncion.Moneda_Cotizacion(EmpCodigo, TextBox6.Tag, TextBox4.Text)
@@ -520,9 +531,13 @@ Public Class GeneracionLibroVentasMIVA
             rbCotizacion2Compra.Checked = True
 
         Catch ex As Exception
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Finally
             If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
-                Mensaje("No existe una cotización cargada para la fecha " & TextBox6.Text & " , por favor ingrese una", 5000)
+                Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una", 5000)
             End If
         End Try
 
@@ -599,7 +614,7 @@ Public Class GeneracionLibroVentasMIVA
                 Mensaje("La Fecha del Asiento está fuera del Periodo Fiscal Actual", 5000)
                 TextBox4.Focus()
             Else
-
+                If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
             End If
         End If
     End Sub
@@ -775,10 +790,12 @@ Public Class GeneracionLibroVentasMIVA
         ' Entry numbers are read from index 1 onward. The loop stops at the first element that is
         ' 0 or -1. A 0 or -1 at index 1 replaces the whole message. For example, if the returned
         ' elements 1 to 3 are 15, 16, 0, the message lists 15 and 16, and HastaDiario ends at 16.
+        DesdeDiario = 0
         While Error_Grabar = True
             If NumDiarioGenerado(1) = -1 Then
                 Error_Grabar = False
                 MENSAJE_GENERACION = "No hay Asientos para Generar"
+                cmdDiario.Visible = False
             End If
             If NumDiarioGenerado(1) = 0 Then
                 Error_Grabar = False
@@ -786,19 +803,19 @@ Public Class GeneracionLibroVentasMIVA
                 cmdDiario.Visible = False
             End If
             If Not (NumDiarioGenerado(Desde) = 0) And Not (NumDiarioGenerado(Desde) = -1) Then
-                ' DesdeDiario is only set while it is still 0. It is a form field, so a second run
-                ' on the same form keeps the first number from the earlier run. HastaDiario always
-                ' takes the last number read.
+                ' DesdeDiario is only set while it is still 0. It is reset before each run, so a
+                ' second run on the same form starts its own range. HastaDiario always takes the
+                ' last number read.
                 If DesdeDiario = 0 Then
                     DesdeDiario = NumDiarioGenerado(Desde)
                 End If
                 MENSAJE_GENERACION = MENSAJE_GENERACION + NumDiarioGenerado(Desde) + "  "
                 HastaDiario = NumDiarioGenerado(Desde)
+                cmdDiario.Visible = True
             Else
                 Error_Grabar = False
             End If
             Desde += 1
-            cmdDiario.Visible = True
         End While
         ' Only the error text gets the short display time. The list of entry numbers and the
         ' no-entries text both stay up for 30000.
@@ -876,6 +893,7 @@ Public Class GeneracionLibroVentasMIVA
         Diario.TextBox2.Text = HastaDiario
         Me.Close()
         Diario.ShowDialog()
+        Diario.Dispose()
     End Sub
 
     Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged

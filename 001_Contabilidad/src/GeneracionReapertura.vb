@@ -14,6 +14,7 @@ Public Class GeneracionReapertura
     Dim campo_clave_tablas As String
     Dim DesdeDiario As Long
     Dim HastaDiario As Long
+    Dim FechaCotizacion As String
 
     ''' <summary>
     ''' tiempo is passed as the auto-hide speed. Errors use 5000, and the list of generated numbers
@@ -403,6 +404,7 @@ Public Class GeneracionReapertura
         End Try
     End Sub
     Private Sub MonedaCotizacion()
+        FechaCotizacion = TextBox4.Text
         Try
             Dim dtsetCot As DataSet = New DataSet
             'Cotizacion
@@ -435,10 +437,14 @@ Public Class GeneracionReapertura
 
             rbCotizacion2Compra.Checked = True
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+            TxtMoneda2.Text = ""
+            TxtMoneda2.TextoSQL(TxtMoneda2.Text)
         Finally
             ' The message fires when either rate is empty, including when the lookup threw.
             If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
-                Call Mensaje("No existe una cotización cargada para la fecha " & TextBox6.Text & " , por favor ingrese una", 5000)
+                Call Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una", 5000)
             End If
         End Try
     End Sub
@@ -493,6 +499,7 @@ Public Class GeneracionReapertura
             If Not IsDate(TextBox4.Text) Then
                 Call Mensaje("No ha ingresado una fecha correcta", 5000)
                 TextBox4.Focus()
+                Exit Sub
             Else
                 TextBox4.Text = CDate(TextBox4.Text)
             End If
@@ -503,6 +510,7 @@ Public Class GeneracionReapertura
                 TextBox4.Text = CDate(TextBox2.Text).AddDays(1)
                 TextBox4.Focus()
             End If
+            If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
         Else
             ' An empty entry date is refused, and focus returns to the box.
             Call Mensaje("Debe ingresar la fecha del Asiento", 5000)
@@ -543,9 +551,10 @@ Public Class GeneracionReapertura
 
         If tabla_buscar.DialogResult = DialogResult.OK Then
             Dim resultado_busqueda As Parametros = tabla_buscar.ResultadoBusqueda
-            TextBox1.Text = resultado_busqueda.CodBuscar
-            ' campo_clave_tablas keeps its old value when the search is cancelled.
+            ' campo_clave_tablas is cleared when the search is cancelled.
             campo_clave_tablas = resultado_busqueda.CodBuscar
+        Else
+            campo_clave_tablas = ""
         End If
 
         tabla_buscar.Dispose()
@@ -593,11 +602,15 @@ Public Class GeneracionReapertura
                 cuentaResultado = dr.Item("CUENTARESULTADO")
                 If cuentaResultado = 0 Then
                     Call Mensaje("Debe cargar la cuenta de resultados del ejercicio en Parametros del Sistema", 5000)
+                    dr.Close()
                     Return False
                 Else
+                    dr.Close()
                     Return True
                 End If
             Catch eEndOfReader As Exception
+                Call Mensaje("Debe cargar la cuenta de resultados del ejercicio en Parametros del Sistema", 5000)
+                Exit While
             End Try
         End While
         dr.Close()
@@ -634,6 +647,7 @@ Public Class GeneracionReapertura
             Call Mensaje("No tiene definidos los parametros de contabilidad, imposible ocntinuar", 5000)
             Exit Sub
         End If
+        Try
         'Proceso para cargar el Asiento
         Dim sentGenerar As New sentGenerar.Generar
         Dim ActualizarAsientosProceso(0 To 999999) As String
@@ -649,6 +663,7 @@ Public Class GeneracionReapertura
         ' The returned array is read from index 1 up to the first zero element; index 0 is never
         ' read. If it returns "", "120", "121", "122", "0", the range is 120 to 122 and the
         ' message lists "120  121  122".
+        DesdeDiario = 0
         While Salir
             ' A zero in the first slot means nothing was generated, and the summary text is
             ' replaced with the error text.
@@ -658,18 +673,18 @@ Public Class GeneracionReapertura
                 cmdDiario.Visible = False
             End If
             If Not (CDbl(ActualizarAsientosProceso(I)) = 0) Then
-                ' Only the first non-zero number seen by this form instance is kept as the start
-                ' of the range for the journal review.
+                ' Only the first non-zero number of this run is kept as the start of the range
+                ' for the journal review.
                 If DesdeDiario = 0 Then
                     DesdeDiario = CLng(ActualizarAsientosProceso(I))
                 End If
                 ResultadoAsientos = ResultadoAsientos & ActualizarAsientosProceso(I) & "  "
                 HastaDiario = CLng(ActualizarAsientosProceso(I))
+                cmdDiario.Visible = True
             Else
                 Salir = False
             End If
             I = I + 1
-            cmdDiario.Visible = True
         End While
         ' This comparison has to match the literal assigned in the loop character for character.
         ' Otherwise an error would be shown for 30000 instead of 5000.
@@ -679,6 +694,7 @@ Public Class GeneracionReapertura
             Call Mensaje(ResultadoAsientos, 30000)
         End If
 
+        Finally
         ' These lines rebuild the current-year dates from the boxes. They restore the stored
         ' period whether or not any entries were generated.
         vFfecha = Format(CDate(TextBox1.Text), "dd")
@@ -697,6 +713,7 @@ Public Class GeneracionReapertura
         Else
             Call Mensaje("No tiene definidos los parametros de contabilidad, imposible ocntinuar", 5000)
         End If
+        End Try
     End Sub
 
 
@@ -711,6 +728,7 @@ Public Class GeneracionReapertura
         RangoDiario.TextBox2.Text = HastaDiario
         Me.Close()
         RangoDiario.ShowDialog()
+        RangoDiario.Dispose()
     End Sub
 
     Private Sub imgPie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgPie.Click

@@ -15,6 +15,7 @@ Public Class GeneracionRevaluo
 
   Dim DesdeDiario As Long
   Dim HastaDiario As Long
+  Dim FechaCotizacion As String
 
     Public Sub New()
         MyBase.New()
@@ -327,18 +328,19 @@ Public Class GeneracionRevaluo
 
         Dim ds As New DataSet
 
+        campo_clave_tablas = ""
         buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
 
         ' Clearing the bindings also drops the Tag binding to CODMONEDA. Tag keeps its last value
         ' until TextBox6_Validated sets it again.
-        TextBox6.DataBindings.Clear()
-        ds.Dispose()
-        ds.Clear()
-        ' If the search was cancelled, campo_clave_tablas keeps the previous pick. Before any
-        ' pick, Val gives 0.
-        ds = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
+        If campo_clave_tablas <> "" Then
+          TextBox6.DataBindings.Clear()
+          ds.Dispose()
+          ds.Clear()
+          ds = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), EmpCodigo)
 
-        TextBox6.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+          TextBox6.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+        End If
 
         TextBox6.Text = TextBox6.Text.Trim
 
@@ -519,6 +521,7 @@ Public Class GeneracionRevaluo
   End Sub
 
   Private Sub MonedaCotizacion()
+    FechaCotizacion = TextBox4.Text
     Try
       Dim ds As New DataSet
 
@@ -563,12 +566,16 @@ Public Class GeneracionRevaluo
       rbCotizacion2Compra.Checked = True
 
     Catch
+      TxtMoneda1.Text = ""
+      TxtMoneda1.TextoSQL(TxtMoneda1.Text)
+      TxtMoneda2.Text = ""
+      TxtMoneda2.TextoSQL(TxtMoneda2.Text)
 
     Finally
       ' This runs after a caught failure as well, so a missing quote and a failed lookup give the
       ' same message.
       If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
-        Mensaje("No existe una cotización cargada para la fecha " & TextBox6.Text & " , por favor ingrese una", 5000)
+        Mensaje("No existe una cotización cargada para la fecha " & TextBox4.Text & " , por favor ingrese una", 5000)
       End If
     End Try
   End Sub
@@ -645,6 +652,7 @@ Public Class GeneracionRevaluo
       TextBox4.Focus()
     Else
       TextBox4.Text = CDate(TextBox4.Text)
+      If TextBox4.Text <> FechaCotizacion Then MonedaCotizacion()
     End If
   End Sub
 
@@ -774,6 +782,8 @@ Public Class GeneracionRevaluo
     mensajeAsientos = "Asientos Generados " & vbCrLf
     mensajeAsientos = mensajeAsientos & "Nros.:  "
 
+    DesdeDiario = 0
+
     While seguir
 
       ' A zero in the first slot means nothing was posted. The message text is replaced by the
@@ -786,8 +796,8 @@ Public Class GeneracionRevaluo
 
       If Not CDbl(Asientos(i)) = 0 Then
 
-        ' For a Long, Nothing is 0, so only the first nonzero number is kept. DesdeDiario is never
-        ' reset inside this method, so a value from an earlier run on the same form stays.
+        ' For a Long, Nothing is 0, so only the first nonzero number is kept. DesdeDiario is reset
+        ' before the loop, so each run starts its own range.
         If DesdeDiario = Nothing Then
           DesdeDiario = Asientos(i)
         End If
@@ -831,6 +841,7 @@ Public Class GeneracionRevaluo
     ' DesdeDiario and HastaDiario are copied into the dialog before this form closes.
     Me.Close()
     rangoDiario.ShowDialog()
+    rangoDiario.Dispose()
 
   End Sub
 
@@ -959,16 +970,19 @@ Public Class GeneracionRevaluo
 
         Dim ds As New DataSet
 
+        campo_clave_tablas = ""
         buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
 
         ' As with the currency field, this removes the Tag binding to CODCENTRO.
         ' TextBox7_Validated sets Tag again.
-        TextBox7.DataBindings.Clear()
-        ds.Dispose()
-        ds.Clear()
-        ds = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
+        If campo_clave_tablas <> "" Then
+          TextBox7.DataBindings.Clear()
+          ds.Dispose()
+          ds.Clear()
+          ds = sentFuncion.DsRecorrerTabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", Val(campo_clave_tablas), EmpCodigo)
 
-        TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+          TextBox7.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+        End If
 
         TextBox7.Text = TextBox7.Text.Trim
 

@@ -172,7 +172,6 @@ Public Class Hechauka221
 
                             If dt.Rows(i).Item("NUMVENTA") = "003001341414" Then
                                 Dim prueba As String = "prueba"
-                                Mensaje("Se han exportado los " & dt.Rows(i).Item("NUMVENTA") & " Registros cargados ", 50000)
                             End If
 
                             temp14 = dt.Rows(i).Item("TIPODOCUMENTO")
@@ -367,14 +366,13 @@ Public Class Hechauka221
     Public Function FechaExportacion()
 
         Dim ms As String
-        ' Takes characters 1-2, 4-5 and 7 onward of the short date in the current culture, and
-        ' returns characters 7 onward followed by characters 4-5. The file name part therefore
-        ' depends on the regional date format.
-        ms = Mid(Now.ToShortDateString, 1, 2)
+        ' Takes day, month and year with explicit format patterns and returns the year followed
+        ' by the month (yyyyMM), whatever the regional date format is.
+        ms = Now.ToString("dd")
         Dim ds As String
-        ds = Mid(Now.ToShortDateString, 4, 2)
+        ds = Now.ToString("MM")
         Dim aa As String
-        aa = Mid(Now.ToShortDateString, 7)
+        aa = Now.ToString("yyyy")
 
         Return aa & ds
 
@@ -454,7 +452,7 @@ Public Class Hechauka221
 
         ' KeyPress fires before the typed character is inserted, so the slash goes in first. After
         ' "12", typing 0 gives "12/0".
-        If (tecla <> 8) And (TextBox1.Text.Trim.Length = 2 Or TextBox1.Text.Trim.Length = 5) Then
+        If (tecla <> 8) And (tecla <> 0) And (tecla <> 47) And (TextBox1.Text.Trim.Length = 2 Or TextBox1.Text.Trim.Length = 5) Then
             TextBox1.AppendText("/")
         End If
         ' "*" replaces the whole field with today's short date.
@@ -479,7 +477,7 @@ Public Class Hechauka221
             cmdCargar.Focus()
         End If
 
-        If (tecla <> 8) And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
+        If (tecla <> 8) And (tecla <> 0) And (tecla <> 47) And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
             TextBox2.AppendText("/")
         End If
 

@@ -92,8 +92,8 @@ Partial Public Class Informes
                     sql = ""
                     ' Each *INF column is the amount times COTIZACION1. For example, a base of
                     ' 1,000 with COTIZACION1 = 7 gives GRAVADASINF 7,000, and dividing by a
-                    ' FactorCambio of 7 prints 1,000. A null COTIZACION1 makes every *INF column
-                    ' null, because ISNULL covers only the plain COTIZACION1 column.
+                    ' FactorCambio of 7 prints 1,000. A null COTIZACION1 counts as 0 in every *INF
+                    ' column, as in the plain COTIZACION1 column.
                     sql = " /*Datos*/   SELECT COM.NUMCOMPROBANTE, " &
                           "CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, " &
                           "COM.CODCONCOMPRA, " &
@@ -102,21 +102,21 @@ Partial Public Class Informes
                           "RTRIM(PRO.NOMBRE)) AS PROVEEDOR, " &
                           "PRO.RUC,  " &
                           "COM.IMPORTEBASEIMPO  AS GRAVADAS, " &
-                          "(COM.COTIZACION1 * COM.IMPORTEBASEIMPO)  AS GRAVADASINF, " &
+                          "(ISNULL(COM.COTIZACION1,0) * COM.IMPORTEBASEIMPO)  AS GRAVADASINF, " &
                           "COM.IMPORTEIVA  AS IMPUESTOS, " &
-                          "(COM.IMPORTEIVA * COM.COTIZACION1) AS IMPUESTOSINF, " &
+                          "(COM.IMPORTEIVA * ISNULL(COM.COTIZACION1,0)) AS IMPUESTOSINF, " &
                           "COM.IMPORTEEXENTA  AS EXENTAS, " &
-                          "(COM.IMPORTEEXENTA * COM.COTIZACION1) AS EXENTASINF, " &
+                          "(COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,0)) AS EXENTASINF, " &
                           "(COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL,  " &
-                          "((COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1) + (COM.IMPORTEEXENTA * COM.COTIZACION1)) AS TOTALINF,  " &
+                          "((COM.IMPORTEBASEIMPO * ISNULL(COM.COTIZACION1,0)) + (COM.IMPORTEIVA * ISNULL(COM.COTIZACION1,0)) + (COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,0))) AS TOTALINF,  " &
                           "COM.ACCION,  " &
                           "ISNULL (COM.COTIZACION1,0) AS COTIZACION1," &
-                          "ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " &
+                          "ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " &
                           "ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " &
-                          " CAST (ISNULL ((select AVG (com.cotizacion2)   " &
+                          " ISNULL ((select AVG (com.cotizacion2)   " &
                           "FROM CONCOMPRAS COM, PROVEEDOR PRO   " &
                           "WHERE COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR   " &
-                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   COM.CODTIPOGASTODET = " & Grupo & "  ),0)AS NUMERIC) AS COTIZACION3 , " &
+                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   COM.CODTIPOGASTODET = " & Grupo & "  ),0) AS COTIZACION3 , " &
                           " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " &
                           " ISNULL((SELECT RTRIM(TIG.NUMTIPOGASTODET) AS NUMTIPOGASTODET " &
                           "FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET), '') AS NUMTIPOGASTODET,  " &
@@ -213,12 +213,11 @@ Partial Public Class Informes
                                     Porcentaje = DsMIVA.Tables("Table").Rows.Item(Contador).Item("PORCENTAJEIVA")   'cargamos el prcentaje para realiza el cálculo de miva
                                     ' Porcentaje is a String, so VB compares it as a number, and
                                     ' "10.00000" matches 10. Rates other than 10 and 5 are not
-                                    ' shown. A later line with the same rate replaces the earlier
-                                    ' value rather than adding to it.
+                                    ' shown. Lines with the same rate are added up.
                                     If Porcentaje = 10 Then
                                         ' Example: Impuesto 100 with COTIZACION1 7 gives MIVA10
                                         ' 700.
-                                        MIVA10 = DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")  'calculamos el miva parcial segun el porcentaje de iva
+                                        MIVA10 = MIVA10 + DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")  'calculamos el miva parcial segun el porcentaje de iva
                                         aux.Text = MIVA10
                                         aux.TextoSQL(aux.Text)
                                         row("Numero2") = CDbl(aux.Text) / FactorCambio  'pasamos el MIVA del 10% al row correspondiente
@@ -231,7 +230,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje = 5 Then
-                                        MIVA5 = DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")
+                                        MIVA5 = MIVA5 + DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")
                                         aux.Text = MIVA5
                                         aux.TextoSQL(aux.Text)
                                         row("Numero7") = CDbl(aux.Text) / FactorCambio 'pasamos el MIVA del 5% al row correspondiente
@@ -248,6 +247,7 @@ Partial Public Class Informes
                                 aux.Text = dar3("IMPUESTOSINF")
                                 aux.TextoSQL(aux.Text)
                                 row("Numero2") = CDbl(aux.Text) / FactorCambio
+                                MIVA10 = CDec(aux.Text)
                                 row("Numero7") = 0
                             End If
                             aux.Text = 0
@@ -255,9 +255,9 @@ Partial Public Class Informes
                             aux.TextoSQL(aux.Text)
                             row("Numero3") = CDbl(aux.Text) / FactorCambio
                             aux.Text = 0
-                            ' MIVA10 and MIVA5 are already converted by COTIZACION1 here, and they
-                            ' stay 0 when CODIVA is set. In that case the total is the exempt
-                            ' amount alone. Example: exempt 100 and MIVA10 50 give 150 before the
+                            ' MIVA10 and MIVA5 are already converted by COTIZACION1 here. When
+                            ' CODIVA is set, MIVA10 holds the whole IMPUESTOSINF and MIVA5 stays 0.
+                            ' Example: exempt 100 and MIVA10 50 give 150 before the
                             ' FactorCambio division.
                             aux.Text = (MIVA10 + MIVA5 + dar3("EXENTASINF"))
                             aux.TextoSQL(aux.Text)
@@ -281,7 +281,7 @@ Partial Public Class Informes
 
                                     Porcentaje = DsMIVA.Tables("Table").Rows.Item(Contador).Item("PORCENTAJEIVA")   'cargamos el prcentaje para realiza el cálculo de miva
                                     If Porcentaje = 10 Then
-                                        MIVA10 = DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")  'calculamos el miva parcial segun el porcentaje de iva
+                                        MIVA10 = MIVA10 + DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")  'calculamos el miva parcial segun el porcentaje de iva
                                         aux.Text = MIVA10
                                         aux.TextoSQL(aux.Text)
                                         row("Numero2") = CDbl(aux.Text) / FactorCambio  'pasamos el MIVA del 10% al row correspondiente
@@ -293,7 +293,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje = 5 Then
-                                        MIVA5 = DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")
+                                        MIVA5 = MIVA5 + DsMIVA.Tables("Table").Rows.Item(Contador).Item("Impuesto") * dar3("COTIZACION1")
                                         aux.Text = MIVA5
                                         aux.TextoSQL(aux.Text)
                                         row("Numero7") = CDbl(aux.Text) / FactorCambio 'pasamos el MIVA del 5% al row correspondiente
@@ -364,12 +364,13 @@ Partial Public Class Informes
                       "  )), '') AS DESTIPOGASTO,   " &
                       "SUM(COM.IMPORTEBASEIMPO) AS GRAVADAS,SUM(COM.IMPORTEBASEIMPO * COM.COTIZACION1) AS GRAVADASINF,  " &
                       "SUM(COM.IMPORTEIVA)  AS IMPUESTOS, SUM(COM.IMPORTEIVA * COM.COTIZACION1)  AS IMPUESTOSINF,  " &
-                      "ISNULL((SELECT SUM(M.IMPUESTO) FROM MAGICIVA M, IVA I WHERE M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 10.00000)  AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET)),0) AS MIVA10,  " &
-                      "ISNULL((SELECT SUM(M.IMPUESTO) FROM MAGICIVA M, IVA I WHERE M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 5.00000)  AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET)),0) AS MIVA5,  " &
+                      "ISNULL(SUM(MI.MIVA10 * COM.COTIZACION1),0) AS MIVA10,  " &
+                      "ISNULL(SUM(MI.MIVA5 * COM.COTIZACION1),0) AS MIVA5,  " &
                       "SUM(COM.IMPORTEEXENTA) AS EXENTAS, SUM(COM.IMPORTEEXENTA * COM.COTIZACION1) AS EXENTASINF,   " &
                       "SUM((COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA)) AS TOTAL,   " &
                       "SUM(((COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1) + (COM.IMPORTEEXENTA * COM.COTIZACION1))) AS TOTALINF   " &
                       "FROM CONCOMPRAS COM   " &
+                      "LEFT JOIN (SELECT M.CODCONCOMPRA, SUM(CASE WHEN I.PORCENTAJEIVA = 10.00000 THEN M.IMPUESTO ELSE 0 END) AS MIVA10, SUM(CASE WHEN I.PORCENTAJEIVA = 5.00000 THEN M.IMPUESTO ELSE 0 END) AS MIVA5 FROM MAGICIVA M, IVA I WHERE M.CODIVA = I.CODIVA GROUP BY M.CODCONCOMPRA) MI ON MI.CODCONCOMPRA = COM.CODCONCOMPRA   " &
                       "WHERE COM.CODEMPRESA = " & EmpCodigo & "  " &
                       " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Codempresa & " "
                 Select Case Nulo
@@ -470,10 +471,6 @@ Partial Public Class Informes
             End While
             dar.Close()
 
-            ser.Cerrar(cnn)
-            ser2.Cerrar(cnn2)
-            ser3.Cerrar(cnn3)
-
             Dim fila5 As DataRow = ds.Tables("Cabecera").NewRow
 
             fila5("Campo1") = EmpDescripcion
@@ -495,6 +492,10 @@ Partial Public Class Informes
         Catch ex As Exception
             ' On any error the message is shown and the partly filled ds is still returned.
             MsgBox(ex.ToString)
+        Finally
+            ser.Cerrar(cnn)
+            ser2.Cerrar(cnn2)
+            ser3.Cerrar(cnn3)
         End Try
         Return ds
 

@@ -41,25 +41,23 @@ Partial Public Class Informes
             ' The *INF columns are the amounts multiplied by COTIZACION1, returned as text by STR.
             ' That text is space padded to 15 characters with three decimals. EXENTASINF is the
             ' exception: STR(...,15,0) rounds it to whole units. Example: GRAVADAS 1000 with
-            ' COTIZACION1 7 gives GRAVADASINF "       7000.000". These expressions multiply by the
-            ' raw COTIZACION1, so a voucher with no rate gets '0' in every *INF column while the
-            ' COTIZACION1 column itself reports 1. COTIZACION2 and COTIZACION3 are cast to NUMERIC
-            ' with no scale, so any decimals of the rate are rounded away before they reach the
-            ' code. COTIZACION3 is the average COTIZACION2 over the same date range. It is only
+            ' COTIZACION1 7 gives GRAVADASINF "       7000.000". These expressions take a missing
+            ' COTIZACION1 as 1, the same value the COTIZACION1 column itself reports.
+            ' COTIZACION3 is the average COTIZACION2 over the same date range. It is only
             ' used as a fallback when a voucher's own COTIZACION2 is 0. FECCOMPROBANTE comes back
             ' as dd/mm/yyyy text (style 103).
-            sql = "  SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA,COM.CODIVA, COM.NUMCOMPRA, " & _
+            sql = "  SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, ISNULL (COM.COTIZACION2,0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(char(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA,COM.CODIVA, COM.NUMCOMPRA, " & _
                     "   (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC,  COM.IMPORTEBASEIMPO AS GRAVADAS, COM.IMPORTEIVA  AS IMPUESTOS, COM.IMPORTEEXENTA  AS EXENTAS,  " & _
                     "(COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL, COM.ACCION ," & _
-                    " ISNULL (STR ((COM.IMPORTEBASEIMPO * COM.COTIZACION1),15,3),0) AS GRAVADASINF," & _
-                    "ISNULL(STR((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF,   " & _
-                    "ISNULL (STR ((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1))),15,3),0) AS TOTALINF,   " & _
-                    "ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF, " & _
-                    "CAST (ISNULL ((select AVG (com.cotizacion2)  FROM CONCOMPRAS COM, PROVEEDOR PRO          " & _
-                    " WHERE COM.CODEMPRESA = 1 And PRO.CODPROVEEDOR = COM.CODPROVEEDOR " & _
+                    " ISNULL (STR ((COM.IMPORTEBASEIMPO * ISNULL(COM.COTIZACION1,1)),15,3),0) AS GRAVADASINF," & _
+                    "ISNULL(STR((COM.IMPORTEIVA * ISNULL(COM.COTIZACION1,1)),15,3),0) AS IMPUESTOSINF,   " & _
+                    "ISNULL (STR ((((ISNULL(COM.COTIZACION1,1) * COM.IMPORTEBASEIMPO) + (ISNULL(COM.COTIZACION1,1) * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,1)))),15,3),0) AS TOTALINF,   " & _
+                    "ISNULL (STR ((COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,1)),15,0),0)  AS EXENTASINF, " & _
+                    "ISNULL ((select AVG (com.cotizacion2)  FROM CONCOMPRAS COM, PROVEEDOR PRO          " & _
+                    " WHERE COM.CODEMPRESA = " & EmpCodigo & " And PRO.CODPROVEEDOR = COM.CODPROVEEDOR " & _
                     " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN  " & _
                     " (cast(@Fecha_Desde AS DATETIME)) AND  " & _
-                    " (cast(@Fecha_Hasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3" & _
+                    " (cast(@Fecha_Hasta AS DATETIME))),0) AS COTIZACION3" & _
                     " FROM CONCOMPRAS COM, PROVEEDOR PRO  " & _
                     " WHERE COM.CODEMPRESA = " & EmpCodigo & _
                     " And PRO.CODPROVEEDOR = COM.CODPROVEEDOR "
@@ -168,16 +166,14 @@ Partial Public Class Informes
                                         ' Porcentaje_Bus is a String, so comparing it with 10 and
                                         ' 5 converts it to a number, and a stored 10.00 still
                                         ' matches. Rows with any other rate are not placed in any
-                                        ' column. If two rows share a rate, the later one
-                                        ' overwrites the earlier, because each match assigns
-                                        ' rather than adds.
+                                        ' column. Rows that share a rate are added up.
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
                                             ' Example: Impuesto 100 with COTIZACION1 7 gives 700.
                                             ' With FactorCambio 5, Numero2 becomes 140.
                                             ' Control_Monto_Iva1 keeps the converted 700 for the
                                             ' total built below.
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
@@ -191,7 +187,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text / FactorCambio
@@ -206,6 +202,7 @@ Partial Public Class Informes
                                     ' A voucher with a CODIVA puts its whole converted VAT in
                                     ' Numero2. The code does not check which rate that CODIVA
                                     ' stands for.
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                     aux.Text = dar.Item("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
@@ -217,7 +214,7 @@ Partial Public Class Informes
                                 aux.TextoSQL(aux.Text)
                                 Fila_Datos.Item("Numero3") = aux.Text / FactorCambio
 
-                                ' The total is rebuilt from converted parts: the breakdown VAT
+                                ' The total is rebuilt from converted parts: the VAT
                                 ' plus GRAVADASINF plus EXENTASINF, then divided like the other
                                 ' amounts. Example: 700 + 0 + 7000 = 7700, and 7700 / 5 = 1540.
                                 ' Val takes '.' as the only decimal separator and skips leading
@@ -249,7 +246,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                             Fila_Datos.Item("Numero2") = Control_Monto_Iva1
                                             If IsDBNull(Fila_Datos.Item("Numero7")) Then
                                                 Fila_Datos.Item("Numero7") = 0
@@ -257,7 +254,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                             Fila_Datos.Item("Numero7") = Control_Monto_Iva
                                             If IsDBNull(Fila_Datos.Item("Numero2")) Then
                                                 Fila_Datos.Item("Numero2") = 0
@@ -268,6 +265,7 @@ Partial Public Class Informes
 
                                 Else
                                     Fila_Datos.Item("Numero2") = dar.Item("IMPUESTOS")
+                                    Control_Monto_Iva1 = dar.Item("IMPUESTOS")
                                     Fila_Datos.Item("Numero7") = 0
                                 End If
 
@@ -299,7 +297,7 @@ Partial Public Class Informes
                                 While I <= M
                                     Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Porcentaje_Bus = 10 Then
-                                        Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                        Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                         aux.Text = Control_Monto_Iva1
                                         aux.TextoSQL(aux.Text)
                                         Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
@@ -309,7 +307,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje_Bus = 5 Then
-                                        Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                        Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                         aux.Text = Control_Monto_Iva
                                         aux.TextoSQL(aux.Text)
                                         Fila_Datos.Item("Numero7") = aux.Text / FactorCambio
@@ -325,6 +323,7 @@ Partial Public Class Informes
                                 aux.TextoSQL(aux.Text)
                                 Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
                                 Fila_Datos.Item("Numero7") = 0
+                                Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                             End If
                             aux.Text = dar.Item("EXENTASINF")
                             aux.TextoSQL(aux.Text)
@@ -339,9 +338,8 @@ Partial Public Class Informes
                         End If
                     Else
                         ' The voucher's own second rate is used first. The period average in
-                        ' COTIZACION3 replaces it only when it is 0. Both arrive without decimals
-                        ' because of the NUMERIC cast in the query.
-                        Dim Cotizacion2 As Integer
+                        ' COTIZACION3 replaces it only when it is 0.
+                        Dim Cotizacion2 As Decimal
                         Cotizacion2 = dar.Item("COTIZACION2")
                         If Cotizacion2 = 0 Then
                             Cotizacion2 = dar.Item("cotizacion3")
@@ -366,7 +364,7 @@ Partial Public Class Informes
                                 While I <= M
                                     Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Porcentaje_Bus = 10 Then
-                                        Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                        Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                         Fila_Datos.Item("Numero2") = Control_Monto_Iva1
                                         If IsDBNull(Fila_Datos.Item("Numero7")) Then
                                             Fila_Datos.Item("Numero7") = 0
@@ -374,7 +372,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje_Bus = 5 Then
-                                        Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                        Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                         Fila_Datos.Item("Numero7") = Control_Monto_Iva
                                         If IsDBNull(Fila_Datos.Item("Numero2")) Then
                                             Fila_Datos.Item("Numero2") = 0
@@ -384,6 +382,7 @@ Partial Public Class Informes
                                 End While
                             Else
                                 Fila_Datos.Item("Numero2") = dar.Item("IMPUESTOS")
+                                Control_Monto_Iva1 = dar.Item("IMPUESTOS")
                                 Fila_Datos.Item("Numero7") = 0
                             End If
                             Fila_Datos.Item("Numero3") = dar.Item("EXENTAS")
@@ -414,7 +413,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text
@@ -424,7 +423,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text
@@ -439,6 +438,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text
                                     Fila_Datos.Item("Numero7") = 0
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                 End If
                                 aux.Text = dar.Item("EXENTASINF")
                                 aux.TextoSQL(aux.Text)
@@ -472,7 +472,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text / Cotizacion2
@@ -482,7 +482,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text / Cotizacion2
@@ -497,6 +497,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text / Cotizacion2
                                     Fila_Datos.Item("Numero7") = 0
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                 End If
                                 aux.Text = dar.Item("EXENTASINF")
                                 aux.TextoSQL(aux.Text)
@@ -538,7 +539,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
@@ -548,7 +549,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text / FactorCambio
@@ -563,6 +564,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
                                     Fila_Datos.Item("Numero7") = 0
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                 End If
                                 aux.Text = dar.Item("EXENTASINF")
                                 aux.TextoSQL(aux.Text)
@@ -590,7 +592,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                             Fila_Datos.Item("Numero2") = Control_Monto_Iva1
                                             If IsDBNull(Fila_Datos.Item("Numero7")) Then
                                                 Fila_Datos.Item("Numero7") = 0
@@ -598,7 +600,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                             Fila_Datos.Item("Numero7") = Control_Monto_Iva
                                             If IsDBNull(Fila_Datos.Item("Numero2")) Then
                                                 Fila_Datos.Item("Numero2") = 0
@@ -634,7 +636,7 @@ Partial Public Class Informes
                                 While I <= M
                                     Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Porcentaje_Bus = 10 Then
-                                        Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                        Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                         aux.Text = Control_Monto_Iva1
                                         aux.TextoSQL(aux.Text)
                                         Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
@@ -644,7 +646,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje_Bus = 5 Then
-                                        Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                        Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                         aux.Text = Control_Monto_Iva
                                         aux.TextoSQL(aux.Text)
                                         Fila_Datos.Item("Numero7") = aux.Text / FactorCambio
@@ -659,6 +661,7 @@ Partial Public Class Informes
                                 aux.TextoSQL(aux.Text)
                                 Fila_Datos.Item("Numero2") = aux.Text / FactorCambio
                                 Fila_Datos.Item("Numero7") = 0
+                                Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                             End If
                             aux.Text = dar.Item("EXENTASINF")
                             aux.TextoSQL(aux.Text)
@@ -674,7 +677,7 @@ Partial Public Class Informes
                     Else
                         Dim CODMONEDA As Integer
                         CODMONEDA = dar.Item("CODMONEDA")
-                        Dim Cotizacion2 As Integer
+                        Dim Cotizacion2 As Decimal
                         Cotizacion2 = dar.Item("COTIZACION2")
                         If Cotizacion2 = 0 Then
                             Cotizacion2 = dar.Item("cotizacion3")
@@ -699,7 +702,7 @@ Partial Public Class Informes
                                 While I <= M
                                     Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Porcentaje_Bus = 10 Then
-                                        Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                        Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                         Fila_Datos.Item("Numero2") = Control_Monto_Iva1
                                         If IsDBNull(Fila_Datos.Item("Numero7")) Then
                                             Fila_Datos.Item("Numero7") = 0
@@ -707,7 +710,7 @@ Partial Public Class Informes
                                     End If
 
                                     If Porcentaje_Bus = 5 Then
-                                        Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
+                                        Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto")
                                         Fila_Datos.Item("Numero7") = Control_Monto_Iva
                                         If IsDBNull(Fila_Datos.Item("Numero2")) Then
                                             Fila_Datos.Item("Numero2") = 0
@@ -717,6 +720,7 @@ Partial Public Class Informes
                                 End While
                             Else
                                 Fila_Datos.Item("Numero2") = dar.Item("IMPUESTOS")
+                                Control_Monto_Iva1 = dar.Item("IMPUESTOS")
                                 Fila_Datos.Item("Numero7") = 0
                             End If
                             Fila_Datos.Item("Numero3") = dar.Item("EXENTAS")
@@ -746,7 +750,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text
@@ -758,7 +762,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text
@@ -773,6 +777,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text
                                     Fila_Datos.Item("Numero7") = 0
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                 End If
                                 aux.Text = dar.Item("EXENTASINF")
                                 aux.TextoSQL(aux.Text)
@@ -804,7 +809,7 @@ Partial Public Class Informes
                                     While I <= M
                                         Porcentaje_Bus = ds_Impuestos.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Porcentaje_Bus = 10 Then
-                                            Control_Monto_Iva1 = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva1 = Control_Monto_Iva1 + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva1
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero2") = aux.Text / Cotizacion2
@@ -814,7 +819,7 @@ Partial Public Class Informes
                                         End If
 
                                         If Porcentaje_Bus = 5 Then
-                                            Control_Monto_Iva = ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
+                                            Control_Monto_Iva = Control_Monto_Iva + ds_Impuestos.Tables("Table").Rows(I).Item("Impuesto") * dar.Item("COTIZACION1")
                                             aux.Text = Control_Monto_Iva
                                             aux.TextoSQL(aux.Text)
                                             Fila_Datos.Item("Numero7") = aux.Text / Cotizacion2
@@ -829,6 +834,7 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     Fila_Datos.Item("Numero2") = aux.Text / Cotizacion2
                                     Fila_Datos.Item("Numero7") = 0
+                                    Control_Monto_Iva1 = Val(dar.Item("IMPUESTOSINF"))
                                 End If
                                 aux.Text = dar.Item("EXENTASINF")
                                 aux.TextoSQL(aux.Text)
@@ -921,6 +927,9 @@ Partial Public Class Informes
             ' Any failure is shown in a message box and ds is still returned. Detail rows already
             ' added stay in it, and the Cabecera row is absent if the failure came before it was
             ' added.
+            If dar IsNot Nothing Then dar.Close()
+            cnn.Close()
+            ser.Cerrar(cnn)
             MsgBox(ex.ToString)
         End Try
         Return ds

@@ -59,6 +59,7 @@ Partial Public Class Informes
         aux2.TxtMonedaDecimales = CStr(candecimales)
 
         Dim monto_iva_gs10, monto_iva_gs5, cohef, pori As Decimal
+        Dim tempCotizacion2 As Decimal
 
         Try
 
@@ -68,9 +69,8 @@ Partial Public Class Informes
             ' to 15 characters, always writes a period as the decimal separator, and returns
             ' asterisks when a value does not fit. EXENTASINF keeps no decimals, so 1234.6 becomes
             ' 1235. A null COTIZACION1 reads as 1 in its own column but makes the *INF columns 0.
-            ' COTIZACION2 is cast to NUMERIC with no scale, so 6987.6 becomes 6988.
             sql = " SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, " &
-            " ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " & _
+            " ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " & _
                             " ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " & _
                             " CONVERT(CHAR(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, " & _
                             "COM.CODCONVENTAS," & _
@@ -84,13 +84,13 @@ Partial Public Class Informes
                             "ISNULL(STR((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF, " & _
                             " ISNULL (STR ((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1))),15,3),0) AS TOTALINF, " & _
                             " ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF, " & _
-                            " CAST (ISNULL ((SELECT AVG (COM.COTIZACION2) " & _
+                            " ISNULL ((SELECT AVG (COM.COTIZACION2) " & _
                             " FROM CONVENTAS COM, CLIENTES PRO " & _
                             " WHERE COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODCLIENTE = COM.CODCLIENTE " & _
                             " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN " & _
                             " (CAST(@FechaDesde AS DATETIME)) AND " & _
                             " (CAST(@FechaHasta AS DATETIME))" & _
-                            "),0)AS NUMERIC) AS COTIZACION3 " & _
+                            "),0) AS COTIZACION3 " & _
                             " FROM CONVENTAS COM, CLIENTES PRO " & _
                             " WHERE COM.CODEMPRESA = " & EmpCodigo & " " & _
                             " AND PRO.CODCLIENTE = COM.CODCLIENTE "
@@ -179,7 +179,7 @@ Partial Public Class Informes
                                 aux.Text = 0
                                 aux.Text = dar("GRAVADASINF")
                                 aux.TextoSQL(aux.Text)
-                                dr("Numero6") = CDbl(aux.Text) / FactorCambio
+                                dr("Numero6") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
                                 dr("Numero1") = 0
                                 monto_iva_gs5 = 0
                                 monto_iva_gs10 = 0
@@ -229,7 +229,7 @@ Partial Public Class Informes
                                             ' decimals IMPORTE 1000 gives 909 and 91. A zero
                                             ' COHEFICIENTE throws DivideByZeroException, which
                                             ' ends the report in the outer Catch.
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -242,7 +242,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -260,10 +260,11 @@ Partial Public Class Informes
                                     aux.Text = dar("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
-                                    ' monto_letras takes the converted text here, so the total
+                                    ' monto_letras takes the converted amount here, so the total
                                     ' below is built from converted amounts before the factor
                                     ' division.
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = dar("EXENTASINF")
@@ -309,7 +310,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             dr("Numero2") = Math.Round(monto_iva_gs10, candecimales)
                                             If IsDBNull(dr("Numero7")) Then
@@ -317,7 +318,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             dr("Numero7") = Math.Round(monto_iva_gs5, candecimales)
                                             If IsDBNull(dr("Numero2")) Then
@@ -329,6 +330,7 @@ Partial Public Class Informes
                                 Else
                                     dr("Numero2") = dar("IMPUESTOS")
                                     monto_letras = dar("GRAVADAS")
+                                    monto_iva_gs10 = dar("IMPUESTOS")
                                     dr("Numero7") = 0
                                 End If
                                 dr("Numero3") = dar("EXENTAS")
@@ -365,7 +367,7 @@ Partial Public Class Informes
                                     pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                     If porcentajeiva = 10 Then
-                                        monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                         aux.TextoSQL(aux.Text)
@@ -375,7 +377,7 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If porcentajeiva = 5 Then
-                                        monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                         aux.TextoSQL(aux.Text)
@@ -391,7 +393,8 @@ Partial Public Class Informes
                                 aux.Text = dar("IMPUESTOSINF")
                                 aux.TextoSQL(aux.Text)
                                 dr("Numero2") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
-                                monto_letras = dar("GRAVADASINF")
+                                monto_letras = Val(dar("GRAVADASINF"))
+                                monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                 dr("Numero7") = 0
                             End If
                             aux.Text = dar("EXENTASINF")
@@ -407,12 +410,11 @@ Partial Public Class Informes
 
                     Else
                         ' Without a factor the voucher's own COTIZACION2 is the divisor, or the
-                        ' period average COTIZACION3 when it is 0. Both are already whole numbers
-                        ' because of the NUMERIC cast in the query.
-                        tempCotizacion2 = CInt(dar("COTIZACION2"))
+                        ' period average COTIZACION3 when it is 0.
+                        tempCotizacion2 = CDec(dar("COTIZACION2"))
 
                         If tempCotizacion2 = 0 Then
-                            tempCotizacion2 = CInt(dar("cotizacion3"))
+                            tempCotizacion2 = CDec(dar("cotizacion3"))
                         End If
                         ' The voucher is in the report currency, so stored amounts go in
                         ' unconverted.
@@ -443,7 +445,7 @@ Partial Public Class Informes
                                     pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                     If porcentajeiva = 10 Then
-                                        monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         dr("Numero2") = Math.Round(monto_iva_gs10, candecimales)
                                         If IsDBNull(dr("Numero7")) Then
@@ -451,7 +453,7 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If porcentajeiva = 5 Then
-                                        monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         dr("Numero7") = Math.Round(monto_iva_gs5, candecimales)
                                         If IsDBNull(dr("Numero2")) Then
@@ -463,6 +465,7 @@ Partial Public Class Informes
                             Else
                                 dr("Numero2") = dar("IMPUESTOS")
                                 monto_letras = dar("GRAVADAS")
+                                monto_iva_gs10 = dar("IMPUESTOS")
                                 dr("Numero7") = 0
                             End If
                             dr("Numero3") = dar("EXENTAS")
@@ -499,7 +502,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -509,7 +512,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -525,7 +528,8 @@ Partial Public Class Informes
                                     aux.Text = dar("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = aux.Text
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = dar("EXENTASINF")
@@ -568,7 +572,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -578,7 +582,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -594,7 +598,8 @@ Partial Public Class Informes
                                     aux.Text = dar("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = Math.Round(CDbl(aux.Text) / tempCotizacion2, candecimales)
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = dar("EXENTASINF")
@@ -643,7 +648,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -653,7 +658,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -669,7 +674,8 @@ Partial Public Class Informes
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
                                     dr("Numero7") = 0
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                 End If
                                 aux.Text = 0
                                 aux.Text = monto_letras
@@ -711,7 +717,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             dr("Numero2") = Math.Round(monto_iva_gs10, candecimales)
                                             If IsDBNull(dr("Numero7")) Then
@@ -719,7 +725,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             dr("Numero7") = Math.Round(monto_iva_gs5, candecimales)
                                             If IsDBNull(dr("Numero2")) Then
@@ -766,7 +772,7 @@ Partial Public Class Informes
                                     pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                     If porcentajeiva = 10 Then
-                                        monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                         aux.TextoSQL(aux.Text)
@@ -776,7 +782,7 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If porcentajeiva = 5 Then
-                                        monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                         aux.TextoSQL(aux.Text)
@@ -791,7 +797,8 @@ Partial Public Class Informes
                                 aux.Text = dar("IMPUESTOSINF")
                                 aux.TextoSQL(aux.Text)
                                 dr("Numero2") = Math.Round(CDbl(aux.Text) / FactorCambio, candecimales)
-                                monto_letras = dar("GRAVADASINF")
+                                monto_letras = Val(dar("GRAVADASINF"))
+                                monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                 dr("Numero7") = 0
                             End If
                             aux.Text = 0
@@ -813,9 +820,9 @@ Partial Public Class Informes
                         ' The same rate fallback applies: COTIZACION2, or COTIZACION3 when it is
                         ' 0.
                         tempCODMONEDA = dar("CODMONEDA")
-                        tempCotizacion2 = CInt(dar("COTIZACION2"))
+                        tempCotizacion2 = CDec(dar("COTIZACION2"))
                         If tempCotizacion2 = 0 Then
-                            tempCotizacion2 = CInt(dar("cotizacion3"))
+                            tempCotizacion2 = CDec(dar("cotizacion3"))
                         End If
                         ' The voucher is in the report currency, so stored amounts go in
                         ' unconverted.
@@ -844,7 +851,7 @@ Partial Public Class Informes
                                     pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                     If porcentajeiva = 10 Then
-                                        monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         dr("Numero2") = Math.Round(monto_iva_gs10, candecimales)
                                         If IsDBNull(dr("Numero7")) Then
@@ -852,7 +859,7 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If porcentajeiva = 5 Then
-                                        monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                        monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                         monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                         dr("Numero7") = Math.Round(monto_iva_gs5, candecimales)
                                         If IsDBNull(dr("Numero2")) Then
@@ -864,6 +871,7 @@ Partial Public Class Informes
                             Else
                                 dr("Numero2") = dar("IMPUESTOS")
                                 monto_letras = dar("GRAVADAS")
+                                monto_iva_gs10 = dar("IMPUESTOS")
                                 dr("Numero7") = 0
                             End If
                             dr("Numero1") = monto_letras
@@ -897,7 +905,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -907,7 +915,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -922,7 +930,8 @@ Partial Public Class Informes
                                     aux.Text = dar("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = aux.Text
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = 0
@@ -965,7 +974,7 @@ Partial Public Class Informes
                                         pori = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
 
                                         If porcentajeiva = 10 Then
-                                            monto_iva_gs10 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs10 = monto_iva_gs10 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs10, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -975,7 +984,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If porcentajeiva = 5 Then
-                                            monto_iva_gs5 = Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
+                                            monto_iva_gs5 = monto_iva_gs5 + Math.Round(((((monto_ivaDetalle * dar("COTIZACION1")) / cohef) * pori) / 100), candecimales)
                                             monto_iva = Math.Round(((monto_ivaDetalle * dar("COTIZACION1")) / cohef), candecimales)
                                             aux.Text = Math.Round(monto_iva_gs5, candecimales)
                                             aux.TextoSQL(aux.Text)
@@ -990,7 +999,8 @@ Partial Public Class Informes
                                     aux.Text = dar("IMPUESTOSINF")
                                     aux.TextoSQL(aux.Text)
                                     dr("Numero2") = Math.Round(CDbl(aux.Text) / tempCotizacion2, candecimales)
-                                    monto_letras = dar("GRAVADASINF")
+                                    monto_letras = Val(dar("GRAVADASINF"))
+                                    monto_iva_gs10 = Val(dar("IMPUESTOSINF"))
                                     dr("Numero7") = 0
                                 End If
                                 aux.Text = 0
@@ -1096,6 +1106,11 @@ Partial Public Class Informes
 
             ' Any error here shows the full exception text. The function still returns ds, holding
             ' the detail rows added so far.
+            If dar IsNot Nothing AndAlso Not dar.IsClosed Then dar.Close()
+            If cnn IsNot Nothing AndAlso cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
             MsgBox(ex2.ToString)
 
         End Try

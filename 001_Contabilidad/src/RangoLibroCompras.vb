@@ -73,10 +73,10 @@ Public Class RangoLibroCompras
         For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
                 If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -157,7 +157,7 @@ Public Class RangoLibroCompras
         If InStr("0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*", Chr(KeyAscii)) = 0 Then
             e.Handled = True
         Else
-            If KeyAscii <> 8 And KeyAscii <> 13 And KeyAscii <> 42 And (caja.Text.Length = 2 Or caja.Text.Length = 5) Then
+            If KeyAscii <> 8 And KeyAscii <> 13 And KeyAscii <> 42 And KeyAscii <> 47 And (caja.Text.Length = 2 Or caja.Text.Length = 5) Then
                 caja.AppendText("/")
             End If
             If KeyAscii = 13 Then Me.SelectNextControl(caja, True, True, True, True)

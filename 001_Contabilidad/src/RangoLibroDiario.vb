@@ -241,6 +241,7 @@ Public Class RangoLibroDiario
         Me.Controls.Add(Me.btnCerrar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Text = "Libro Diario"
+        Me.PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
     End Sub
 
@@ -275,7 +276,7 @@ Public Class RangoLibroDiario
 
     ''' <summary>
     ''' Repaints at once so the gradient shows the new colour. It also keeps the colour names for
-    ''' the Closing handler to save; Configuraciones reads them back with Color.FromName.
+    ''' the Closing handler to save; Configuraciones reads them back with ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
@@ -557,15 +558,15 @@ Public Class RangoLibroDiario
             If node.Name = "add" Then
                 If node.Attributes.GetNamedItem("key").Value = "LibroDiarioColor1" Then
 
-                    ' Color.FromName does not throw on an unknown name. It returns a colour whose
+                    ' ColorDesdeNombre does not throw on an unknown name. It returns a colour whose
                     ' ARGB value is zero.
-                    Me.TopLeftColor.Color = Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = "LibroDiarioColor2" Then
 
-                    Me.BottomRightColor.Color = Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
@@ -795,7 +796,7 @@ Public Class RangoLibroDiario
 
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         Dim keyascii As Short = CShort(Asc(e.KeyChar))
-        If keyascii <> 8 Then
+        If keyascii <> 8 And keyascii <> 47 Then
             ' In the date modes a "/" is appended once two or five characters are typed. Typing
             ' 12345678 therefore gives "12/34/5678", which fits MaxLength 10. Backspace is
             ' excluded, so deleting never appends a slash.
@@ -826,7 +827,7 @@ Public Class RangoLibroDiario
 
     Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         Dim keyascii As Short = CShort(Asc(e.KeyChar))
-        If keyascii <> 8 Then
+        If keyascii <> 8 And keyascii <> 47 Then
             If (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) And Me.CheckedListBox1.SelectedIndex <> 0 Then
                 TextBox2.AppendText("/")
             End If
@@ -943,7 +944,7 @@ Public Class RangoLibroDiario
         If InStr(digitos, Chr(keyascii)) = 0 Then
             keyascii = 0
         Else
-            If keyascii <> 8 Then
+            If keyascii <> 8 And keyascii <> 47 Then
                 If (TextBox3.Text.Length = 2 Or TextBox3.Text.Length = 5) Then
                     TextBox3.AppendText("/")
                 End If
@@ -975,7 +976,7 @@ Public Class RangoLibroDiario
             keyascii = 0
         Else
 
-            If keyascii <> 8 Then
+            If keyascii <> 8 And keyascii <> 47 Then
                 If (TextBox4.Text.Length = 2 Or TextBox4.Text.Length = 5) Then
                     TextBox4.AppendText("/")
                 End If

@@ -221,6 +221,7 @@ Public Class RangoLibroVentas
         Me.Controls.Add(btnCerrar)
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
         Me.Text = "Libro Mayor"
+        PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
@@ -561,12 +562,11 @@ Public Class RangoLibroVentas
         For Each oXmlNode In document("configuration")("Usuario")
             If oXmlNode.Name() = "add" Then
                 If oXmlNode.Attributes.GetNamedItem("key").Value = "RangoLibroVentasColor1" Then
-                    ' Colours are stored by name, so only named colours survive the round trip
-                    ' through Color.Name and Color.FromName.
-                    TopLeftColor.Color = Color.FromName(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
+                    ' Colours are stored by name (Color.Name) and read back with ColorDesdeNombre.
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If oXmlNode.Attributes.GetNamedItem("key").Value = "RangoLibroVentasColor2" Then
-                    BottomRightColor.Color = Color.FromName(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(oXmlNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
@@ -624,7 +624,7 @@ Public Class RangoLibroVentas
         If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
-            If Not KeyAscii = 8 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) Then
+            If Not KeyAscii = 8 And Not KeyAscii = 47 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) Then
                 TextBox1.AppendText("/")
             End If
             If KeyAscii = 13 Then
@@ -652,7 +652,7 @@ Public Class RangoLibroVentas
         If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
-            If Not KeyAscii = 8 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) Then
+            If Not KeyAscii = 8 And Not KeyAscii = 47 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) Then
                 TextBox2.AppendText("/")
             End If
             If KeyAscii = 13 Then

@@ -242,7 +242,7 @@ Public Class RangoSubDiarioCompra
     End Function
     ''' <summary>
     ''' Color1 and Color2 hold the colour names that the Closing handler writes to the settings
-    ''' file. Configuraciones reads them back with Color.FromName.
+    ''' file. Configuraciones reads them back with ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
@@ -472,13 +472,13 @@ Public Class RangoSubDiarioCompra
             If node.Name = "add" Then
 
                 If node.Attributes.GetNamedItem("key").Value = "RangoSubDiarioCompraColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
 
 
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = "RangoSubDiarioCompraColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
 
 
                 End If
@@ -734,7 +734,7 @@ Public Class RangoSubDiarioCompra
         ' goes in, so typing 01012024 gives 01/01/2024, the 10 characters MaxLength allows. The
         ' slashes land in the right place only when the caret is at the end of the text.
         If CheckedListBox1.SelectedIndex = 1 Or CheckedListBox1.SelectedIndex = 2 Or CheckedListBox1.SelectedIndex = 3 Then
-            If KeyAscii <> 8 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) Then
+            If KeyAscii <> 8 And KeyAscii <> 47 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) Then
                 TextBox1.AppendText("/")
             End If
         End If
@@ -769,7 +769,7 @@ Public Class RangoSubDiarioCompra
             End If
         End If
         If CheckedListBox1.SelectedIndex = 1 Or CheckedListBox1.SelectedIndex = 2 Or CheckedListBox1.SelectedIndex = 3 Then
-            If KeyAscii <> 8 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) Then
+            If KeyAscii <> 8 And KeyAscii <> 47 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) Then
                 TextBox2.AppendText("/")
             End If
         End If
@@ -866,7 +866,7 @@ Public Class RangoSubDiarioCompra
             ' In mode 0 TextBox3 holds a date and gets the automatic slashes. In supplier mode it
             ' holds a supplier number and does not.
             If CheckedListBox1.SelectedIndex = 0 Then
-                If KeyAscii <> 8 And (TextBox3.Text.Length = 2 Or TextBox3.Text.Length = 5) Then
+                If KeyAscii <> 8 And KeyAscii <> 47 And (TextBox3.Text.Length = 2 Or TextBox3.Text.Length = 5) Then
                     TextBox3.AppendText("/")
                 End If
             End If
@@ -880,16 +880,19 @@ Public Class RangoSubDiarioCompra
             If KeyAscii = 42 Then
                 If CheckedListBox1.SelectedIndex = 3 Then
                     Dim DsProveedor As New DataSet
-                    ' buscar_tabla sets campo_clave_tablas only when the search is confirmed. On
-                    ' cancel the previous key stays, and Val turns an unset key into 0.
+                    ' buscar_tabla sets campo_clave_tablas only when the search is confirmed. It is
+                    ' emptied first, so on cancel the box is left as it was.
+                    campo_clave_tablas = ""
                     buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
-                    TextBox3.DataBindings.Clear()
-                    DsProveedor.Dispose()
-                    DsProveedor.Clear()
-                    DsProveedor = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", CStr(Val(campo_clave_tablas)), EmpCodigo)
-                    ' The text is bound to the NUMCODIGO of the chosen row. Tag and Label5 are
-                    ' filled only when TextBox3 is validated.
-                    TextBox3.DataBindings.Add(New Binding("Text", DsProveedor, "Table.NUMCODIGO"))
+                    If campo_clave_tablas <> "" Then
+                        TextBox3.DataBindings.Clear()
+                        DsProveedor.Dispose()
+                        DsProveedor.Clear()
+                        DsProveedor = sentFuncion.DsRecorrerTabla("NUMPROVEEDOR", "PROVEEDOR", "CODPROVEEDOR", CStr(Val(campo_clave_tablas)), EmpCodigo)
+                        ' The text is bound to the NUMCODIGO of the chosen row. Tag and Label5 are
+                        ' filled only when TextBox3 is validated.
+                        TextBox3.DataBindings.Add(New Binding("Text", DsProveedor, "Table.NUMCODIGO"))
+                    End If
                     TextBox3.Text = TextBox3.Text.Trim
                     e.Handled = True
                 Else
@@ -910,7 +913,7 @@ Public Class RangoSubDiarioCompra
             KeyAscii = 0
         Else
             If CheckedListBox1.SelectedIndex = 0 Then
-                If KeyAscii <> 8 And (TextBox4.Text.Length = 2 Or TextBox4.Text.Length = 5) Then
+                If KeyAscii <> 8 And KeyAscii <> 47 And (TextBox4.Text.Length = 2 Or TextBox4.Text.Length = 5) Then
                     TextBox4.AppendText("/")
                 End If
             End If
@@ -1005,12 +1008,15 @@ Public Class RangoSubDiarioCompra
 
             If KeyAscii = 42 Then
                 Dim DsBusquedaMoneda As New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-                TextBox5.DataBindings.Clear()
-                DsBusquedaMoneda.Dispose()
-                DsBusquedaMoneda.Clear()
-                DsBusquedaMoneda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Val(campo_clave_tablas)), EmpCodigo)
-                TextBox5.DataBindings.Add(New Binding("Text", DsBusquedaMoneda, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox5.DataBindings.Clear()
+                    DsBusquedaMoneda.Dispose()
+                    DsBusquedaMoneda.Clear()
+                    DsBusquedaMoneda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Val(campo_clave_tablas)), EmpCodigo)
+                    TextBox5.DataBindings.Add(New Binding("Text", DsBusquedaMoneda, "Table.NUMCODIGO"))
+                End If
                 TextBox5.Text = TextBox5.Text.Trim
                 e.Handled = True
             End If

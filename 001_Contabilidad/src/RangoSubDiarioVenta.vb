@@ -243,6 +243,7 @@ Partial Public Class RangoSubDiarioVenta
         Me.Controls.Add(btnCerrar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Text = "Rango de Balances"
+        Me.PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
@@ -275,7 +276,7 @@ Partial Public Class RangoSubDiarioVenta
 
     ''' <summary>
     ''' Refresh repaints the gradient with the new colours. The stored names are what
-    ''' Configuraciones later passes to Color.FromName.
+    ''' Configuraciones later passes to ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         'set the invalidate flag, so the panel will be redrawn
@@ -525,10 +526,10 @@ Partial Public Class RangoSubDiarioVenta
             If node.Name = "add" Then
                 ' Recuperamos el valor de cada propiedad clave-valor
                 If node.Attributes.GetNamedItem("key").Value = "RangoSubDiarioVentaColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "RangoSubDiarioVentaColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
 
@@ -829,7 +830,7 @@ Partial Public Class RangoSubDiarioVenta
         End If
 
         If CheckedListBox1.SelectedIndex = 1 Or CheckedListBox1.SelectedIndex = 2 Or CheckedListBox1.SelectedIndex = 3 Then
-            If keyAscii <> 8 Then
+            If keyAscii <> 8 And keyAscii <> 47 Then
                 ' KeyPress fires before the typed character is inserted. At length 2 or 5 the
                 ' slash goes in first, so typing eight digits produces dd/mm/yyyy in exactly the
                 ' ten characters MaxLength allows. Backspace is excluded so deleting past a slash
@@ -886,7 +887,7 @@ Partial Public Class RangoSubDiarioVenta
         If CheckedListBox1.SelectedIndex = 1 Or CheckedListBox1.SelectedIndex = 2 Or CheckedListBox1.SelectedIndex = 3 Then
 
 
-            If keyAscii <> 8 Then
+            If keyAscii <> 8 And keyAscii <> 47 Then
 
                 If TextBox2.Text.Length = 2 Or Me.TextBox2.Text.Length = 5 Then
                     TextBox2.AppendText("/")
@@ -1016,7 +1017,7 @@ Partial Public Class RangoSubDiarioVenta
             ' there.
             If CheckedListBox1.SelectedIndex = 0 Then
 
-                If keyAscii <> 8 Then
+                If keyAscii <> 8 And keyAscii <> 47 Then
 
                     If TextBox3.Text.Length = 2 Or Me.TextBox3.Text.Length = 5 Then
                         TextBox3.AppendText("/")
@@ -1041,15 +1042,18 @@ Partial Public Class RangoSubDiarioVenta
 
                     Dim dscliente2 As New DataSet
 
+                    campo_clave_tablas = ""
                     buscar_tabla("CLIENTES", campo, "CODCLIENTE", "NUMCLIENTE")
                     ' Cleared for the same reason as in cargamoneda: a second "Text" binding on
                     ' TextBox3 would throw.
-                    TextBox3.DataBindings.Clear()
-                    dscliente2.Dispose()
-                    dscliente2.Clear()
-                    dscliente2 = sentFuncion.DsRecorrerTabla("NUMCLIENTE", "CLIENTES", "CODCLIENTE", Val(campo_clave_tablas), Principal.EmpCodigo)
+                    If campo_clave_tablas <> "" Then
+                        TextBox3.DataBindings.Clear()
+                        dscliente2.Dispose()
+                        dscliente2.Clear()
+                        dscliente2 = sentFuncion.DsRecorrerTabla("NUMCLIENTE", "CLIENTES", "CODCLIENTE", Val(campo_clave_tablas), Principal.EmpCodigo)
 
-                    TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Text", dscliente2, "Table.NUMCODIGO"))
+                        TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Text", dscliente2, "Table.NUMCODIGO"))
+                    End If
                     TextBox3.Text = TextBox3.Text.Trim
                     e.Handled = True
                 Else
@@ -1079,7 +1083,7 @@ Partial Public Class RangoSubDiarioVenta
 
             ' TextBox4 holds a date only in the book-number report.
             If CheckedListBox1.SelectedIndex = 0 Then
-                If keyAscii <> 8 Then
+                If keyAscii <> 8 And keyAscii <> 47 Then
                     If TextBox4.Text.Length = 2 Or Me.TextBox4.Text.Length = 5 Then
                         TextBox4.AppendText("/")
                     End If
@@ -1174,12 +1178,15 @@ Partial Public Class RangoSubDiarioVenta
             If keyAscii = 42 Then
 
                 Dim dscliente2 As New DataSet
+                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
-                TextBox5.DataBindings.Clear()
-                dscliente2.Dispose()
-                dscliente2.Clear()
-                dscliente2 = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), Principal.EmpCodigo)
-                TextBox5.DataBindings.Add(New System.Windows.Forms.Binding("Text", dscliente2, "Table.NUMCODIGO"))
+                If campo_clave_tablas <> "" Then
+                    TextBox5.DataBindings.Clear()
+                    dscliente2.Dispose()
+                    dscliente2.Clear()
+                    dscliente2 = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Val(campo_clave_tablas), Principal.EmpCodigo)
+                    TextBox5.DataBindings.Add(New System.Windows.Forms.Binding("Text", dscliente2, "Table.NUMCODIGO"))
+                End If
                 TextBox5.Text = TextBox5.Text.Trim
                 e.Handled = True
                 Exit Sub

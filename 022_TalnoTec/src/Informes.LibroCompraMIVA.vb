@@ -57,6 +57,7 @@ Partial Public Class Informes
         Dim gimporte1 As Decimal = 0
         Dim gimporte2 As Decimal = 0
         Dim gimporte As Decimal = 0
+        Dim tempCotizacion2 As Decimal
 
         ' The three formatters take candecimales so that their text matches the Round calls below.
         _currencyBox.TxtMonedaDecimales = candecimales
@@ -71,14 +72,11 @@ Partial Public Class Informes
             ' strings, not numbers. A product that needs more than 15 characters (100000000000.000
             ' or more) comes back as asterisks. EXENTASINF uses STR with 0 decimals, so converted
             ' exempt amounts are whole units while the other INF columns keep three decimals. Each
-            ' INF column multiplies the raw COM.COTIZACION1. A NULL rate therefore makes the
-            ' product NULL and the outer ISNULL gives 0 there, even though the COTIZACION1 column
-            ' itself reads 1. CAST to NUMERIC without precision gives scale 0, so COTIZACION2 and
-            ' COTIZACION3 arrive rounded to whole numbers: 7350.6 becomes 7351. CONVERT style 103
-            ' turns FECCOMPROBANTE into a dd/mm/yyyy string.
+            ' INF column takes a NULL COM.COTIZACION1 as 1, as the COTIZACION1 column itself
+            ' reads it. CONVERT style 103 turns FECCOMPROBANTE into a dd/mm/yyyy string.
             ' A purchase with VAT lines (MAGICIVA), as every purchase book writes them, is read by its
             ' lines as one without CODIVA, so its total holds its VAT and a 5% VAT shows under 5%.
-            sql = "  SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(CHAR(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA, CASE WHEN EXISTS (SELECT 1 FROM MAGICIVA M WHERE M.CODCONCOMPRA = COM.CODCONCOMPRA) THEN NULL ELSE COM.CODIVA END AS CODIVA, COM.NUMCOMPRA,    (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC,  COM.IMPORTEBASEIMPO AS GRAVADAS, COM.IMPORTEIVA  AS IMPUESTOS, COM.IMPORTEEXENTA  AS EXENTAS,  (COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL, COM.ACCION , ISNULL (STR ((COM.IMPORTEBASEIMPO * COM.COTIZACION1),15,3),0) AS GRAVADASINF,ISNULL(STR((COM.IMPORTEIVA * COM.COTIZACION1),15,3),0) AS IMPUESTOSINF,   ISNULL (STR ((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1))),15,3),0) AS TOTALINF,   ISNULL (STR ((COM.IMPORTEEXENTA * COM.COTIZACION1),15,0),0)  AS EXENTASINF, CAST (ISNULL ((SELECT AVG (COM.COTIZACION2)  FROM CONCOMPRAS COM, PROVEEDOR PRO, TIPOCOMPROBANTE T  WHERE COM.CODCOMPROBANTE=T.CODCOMPROBANTE AND COM.CODEMPRESA =" & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR  AND T.OTROS = 0  AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN   (CAST(@FechaDesde AS DATETIME)) AND   (CAST(@FechaHasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3 " &
+            sql = "  SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, ISNULL (COM.COTIZACION2,0) AS COTIZACION2, ISNULL (COM.CODMONEDA,0) AS CODMONEDA, CONVERT(CHAR(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, COM.CODCONCOMPRA, CASE WHEN EXISTS (SELECT 1 FROM MAGICIVA M WHERE M.CODCONCOMPRA = COM.CODCONCOMPRA) THEN NULL ELSE COM.CODIVA END AS CODIVA, COM.NUMCOMPRA,    (RTRIM(PRO.APELLIDO) + ' ' + RTRIM(PRO.NOMBRE)) AS PROVEEDOR, PRO.RUC,  COM.IMPORTEBASEIMPO AS GRAVADAS, COM.IMPORTEIVA  AS IMPUESTOS, COM.IMPORTEEXENTA  AS EXENTAS,  (COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA) AS TOTAL, COM.ACCION , ISNULL (STR ((COM.IMPORTEBASEIMPO * ISNULL(COM.COTIZACION1,1)),15,3),0) AS GRAVADASINF,ISNULL(STR((COM.IMPORTEIVA * ISNULL(COM.COTIZACION1,1)),15,3),0) AS IMPUESTOSINF,   ISNULL (STR ((((ISNULL(COM.COTIZACION1,1) * COM.IMPORTEBASEIMPO) + (ISNULL(COM.COTIZACION1,1) * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,1)))),15,3),0) AS TOTALINF,   ISNULL (STR ((COM.IMPORTEEXENTA * ISNULL(COM.COTIZACION1,1)),15,0),0)  AS EXENTASINF, ISNULL ((SELECT AVG (COM.COTIZACION2)  FROM CONCOMPRAS COM, PROVEEDOR PRO, TIPOCOMPROBANTE T  WHERE COM.CODCOMPROBANTE=T.CODCOMPROBANTE AND COM.CODEMPRESA =" & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR  AND T.OTROS = 0  AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN   (CAST(@FechaDesde AS DATETIME)) AND   (CAST(@FechaHasta AS DATETIME))),0) AS COTIZACION3 " &
                   "FROM CONCOMPRAS COM, PROVEEDOR PRO, TIPOCOMPROBANTE T   WHERE COM.CODCOMPROBANTE=T.CODCOMPROBANTE AND  COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR AND T.OTROS = 0 "
 
             ' Nulo 1 keeps only vouchers that have a CODASIENTO, and 2 keeps only those without
@@ -256,7 +254,7 @@ Partial Public Class Informes
                                             ' results are rounded separately to candecimales, so
                                             ' their sum can differ from IMPORTE by the rounding
                                             ' step.
-                                            lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -267,7 +265,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -286,6 +284,7 @@ Partial Public Class Informes
                                 Else
 
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
                                     ' Without a breakdown, the whole converted tax goes into the
@@ -352,14 +351,14 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                             fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
 
                                             fr.Item("Numero7") = Round(lgimponible5, candecimales)
@@ -374,6 +373,7 @@ Partial Public Class Informes
 
                                 Else
                                     fr.Item("Numero2") = _reader("IMPUESTOS")
+                                    lgimponible10 = _reader("IMPUESTOS")
 
                                     gimporte1 = _reader("GRAVADAS")
                                     fr.Item("Numero7") = 0
@@ -421,7 +421,7 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                         _currencyBox.Text = Round(lgimponible10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -431,7 +431,7 @@ Partial Public Class Informes
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                         _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -447,6 +447,7 @@ Partial Public Class Informes
 
                             Else
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
+                                lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
                                 _currencyBox.Text = _reader("GRAVADASINF")
@@ -514,7 +515,7 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                         fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                         If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -525,7 +526,7 @@ Partial Public Class Informes
                                         ' Worked numbers: with IMPORTE 105, COHEFICIENTE 1.05 and
                                         ' PORCENTAJEIVA 5, Detalle_Iva is 100 and lgimponible5 is
                                         ' 5.
-                                        lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
 
                                         fr.Item("Numero7") = Round(lgimponible5, candecimales)
@@ -542,6 +543,7 @@ Partial Public Class Informes
 
                             Else
                                 fr.Item("Numero2") = _reader("IMPUESTOS")
+                                lgimponible10 = _reader("IMPUESTOS")
 
                                 gimporte1 = _reader("GRAVADAS")
                                 fr.Item("Numero7") = 0
@@ -592,7 +594,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -602,7 +604,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -619,6 +621,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = _currencyBox.Text
                                     _currencyBox.Text = _reader("GRAVADASINF")
@@ -681,7 +684,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -691,7 +694,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -706,6 +709,7 @@ Partial Public Class Informes
                                     End While
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
                                     _currencyBox.Text = _reader("GRAVADASINF")
@@ -772,7 +776,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -782,7 +786,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
 
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
@@ -800,6 +804,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
 
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -868,7 +873,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                             fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -876,7 +881,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
 
                                             fr.Item("Numero7") = Round(lgimponible5, candecimales)
@@ -937,7 +942,7 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                         _currencyBox.Text = Round(lgimponible10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -947,7 +952,7 @@ Partial Public Class Informes
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                         _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -964,6 +969,7 @@ Partial Public Class Informes
 
                             Else
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
+                                lgimponible10 = Val(_reader("IMPUESTOSINF"))
 
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -1037,7 +1043,7 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
                                         fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                         If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -1045,7 +1051,7 @@ Partial Public Class Informes
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
+                                        lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
 
                                         fr.Item("Numero7") = Round(lgimponible5, candecimales)
@@ -1061,6 +1067,7 @@ Partial Public Class Informes
 
                             Else
                                 fr.Item("Numero2") = _reader("IMPUESTOS")
+                                lgimponible10 = _reader("IMPUESTOS")
 
                                 gimporte1 = _reader("GRAVADAS")
                                 fr.Item("Numero7") = 0
@@ -1108,7 +1115,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1118,7 +1125,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -1135,6 +1142,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = _currencyBox.Text
 
@@ -1198,7 +1206,7 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1208,7 +1216,7 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -1225,6 +1233,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
                                     _currencyBox.Text = _reader("GRAVADASINF")
@@ -1336,7 +1345,6 @@ Partial Public Class Informes
             ' Numero10 is 1 when MostrarCabecera is False and 0 when it is True.
             If MostrarCabecera = False Then fr.Item("Numero10") = 1 Else fr.Item("Numero10") = 0
 
-            ' The connection is closed here only on the normal path.
             _connection.Close()
             _connectionManager.Cerrar(_connection)
             _dataSet.Tables("Cabecera").Rows.Add(fr)
@@ -1346,6 +1354,8 @@ Partial Public Class Informes
         Catch ex As Exception
             ' Any failure in the voucher query or loop shows the full exception text in a message
             ' box, and execution continues to the Return.
+            If _reader IsNot Nothing Then _reader.Close()
+            _connection.Close()
             MsgBox(ex.ToString)
         End Try
 

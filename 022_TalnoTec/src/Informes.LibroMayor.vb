@@ -97,7 +97,7 @@ Partial Public Class Informes
             ' prefix is reused at the start of the detail query as well.
             STRrptDoc = " " & _
                         "DECLARE @TransporteDebe decimal(13,5), @TransporteHaber decimal(13,5),   @Inicio datetime, @Fin datetime,  @TransporteSaldoDebe decimal(13,5), @Desde datetime, @Hasta datetime, @TransporteSaldoHaber decimal(13,5), " & _
-                        " @CuentaDesde varchar(25), @CuentaHasta varchar(25), @Empre  numeric(9),@cot as numeric " & _
+                        " @CuentaDesde varchar(25), @CuentaHasta varchar(25), @Empre  numeric(9),@cot as numeric(18,5) " & _
                         " set @Empre 		= " & EmpCodigo & _
                         " set @Inicio		= @pInicio " & _
                         " set @Fin		    = @pFin " & _
@@ -222,12 +222,12 @@ Partial Public Class Informes
                      " select d.coddetasiento, a.numasiento, a.fechaasiento, rtrim(d.comentario) as Comentario, d.ImporteD, d.ImporteH, a.codmoneda, a.Cotizacion1, a.cotizacion2,  " & _
                      " isnull (((d.ImporteD * a.cotizacion1" & ")),0) as ImporteDinforme, isnull(((d.ImporteH * a.cotizacion1" & ")),0) as ImporteHinforme, " & _
                      " case D.COMENTARIO when '' then (SELECT MAX(DT.COMENTARIO) AS CODMENT FROM DETASIENTO DT WHERE DT.COMENTARIO <> ''  AND DT.CODASIENTO = D.CODASIENTO ) else D.COMENTARIO end as COMENTARIO2, " & _
-                     " CAST (ISNULL ((select AVG (asie.cotizacion2) from detasiento d, plancuentas p, asientos asie  " & _
+                     " ISNULL ((select AVG (asie.cotizacion2) from detasiento d, plancuentas p, asientos asie  " & _
                      " where p.codplancuenta = d.codplancuenta " & _
                      " and d.codasiento = asie.codasiento " & _
                      " and asie.codempresa = " & EmpCodigo & " " & _
                      " and asie.codempresa = " & EmpCodigo & " " & _
-                     " " & FuncionBalanceGeneral & " ),0)AS NUMERIC) as cotizacion3 " & _
+                     " " & FuncionBalanceGeneral & " ),0) as cotizacion3 " & _
                      " from detasiento d, asientos a where a.codempresa = @empre and a.codasiento = d.codasiento AND d.codplancuenta = " & _reader("codPlanCuenta") & " " & _
                      " AND (a.fechaasiento between @Desde and @hasta) AND (a.fechaasiento between @Inicio and @Fin)      "
 
@@ -639,7 +639,8 @@ Partial Public Class Informes
                 BD.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
+            _detailConnection.Close()
         End Try
 
         Return _dataSet

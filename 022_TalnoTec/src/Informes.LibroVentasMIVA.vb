@@ -49,6 +49,7 @@ Partial Public Class Informes
         Dim Recorre As Decimal = 0
         Dim CoheficienteAuxiliar As Decimal = 0
         Dim Importeneto As Decimal = 0
+        Dim tempCotizacion2 As Decimal
         ' The decimals are set on all three formatter controls before any value is assigned to
         ' them.
         _currencyBox.TxtMonedaDecimales = candecimales
@@ -59,11 +60,9 @@ Partial Public Class Informes
             sql = ""
             ' COTIZACION1 defaults to 1 when null, so for vouchers without a rate the *INF columns
             ' equal the raw amounts. Each *INF product becomes 0 when any of its factors is null;
-            ' TOTAL has no ISNULL and stays null. COTIZACION2 and COTIZACION3 are cast to NUMERIC
-            ' without precision, which in SQL Server is NUMERIC(18,0), so fractional rates lose
-            ' their decimals. FECCOMPROBANTE is returned as dd/mm/yyyy text.
+            ' TOTAL has no ISNULL and stays null. FECCOMPROBANTE is returned as dd/mm/yyyy text.
             sql = " SELECT COM.NUMCOMPROBANTE, ISNULL(COM.COTIZACION1,1) AS COTIZACION1, " & _
-                  " ISNULL (CAST (COM.COTIZACION2 AS NUMERIC),0) AS COTIZACION2, " & _
+                  " ISNULL (COM.COTIZACION2,0) AS COTIZACION2, " & _
                   " ISNULL (COM.CODMONEDA,0) AS CODMONEDA, " & _
                   " CONVERT(CHAR(10), COM.FECCOMPROBANTE, 103) AS FECCOMPROBANTE, " & _
                   " COM.CODCONVENTAS,COM.CODIVA, " & _
@@ -78,13 +77,13 @@ Partial Public Class Informes
                   "ISNULL(((COM.IMPORTEIVA * COM.COTIZACION1)),0) AS IMPUESTOSINF, " & _
                   " ISNULL (((((COM.COTIZACION1 * COM.IMPORTEBASEIMPO) + (COM.COTIZACION1 * COM.IMPORTEIVA) + (COM.IMPORTEEXENTA * COM.COTIZACION1)))),0) AS TOTALINF, " & _
                   " ISNULL (((COM.IMPORTEEXENTA * COM.COTIZACION1)),0)  AS EXENTASINF, " & _
-                  " CAST (ISNULL ((SELECT AVG (COM.COTIZACION2) " & _
+                  " ISNULL ((SELECT AVG (COM.COTIZACION2) " & _
                   " FROM CONVENTAS COM, CLIENTES PRO " & _
                   " WHERE COM.CODEMPRESA = " & EmpCodigo & _
                   " AND PRO.CODCLIENTE = COM.CODCLIENTE " & _
                   " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN " & _
                   " (CAST(@FechaDesde AS DATETIME)) AND " & _
-                  " (CAST(@FechaHasta AS DATETIME))),0)AS NUMERIC) AS COTIZACION3 " & _
+                  " (CAST(@FechaHasta AS DATETIME))),0) AS COTIZACION3 " & _
                   " FROM CONVENTAS COM, CLIENTES PRO " & _
                   " WHERE COM.CODEMPRESA = " & EmpCodigo & " " & _
                   " AND PRO.CODCLIENTE = COM.CODCLIENTE "
@@ -192,7 +191,7 @@ Partial Public Class Informes
                                             ' 100,000 and 5,000. Base and tax are rounded
                                             ' separately, so their sum can differ from IMPORTE in
                                             ' the last digit.
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -203,7 +202,7 @@ Partial Public Class Informes
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -217,11 +216,12 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                     ' Without a detail breakdown, the taxed base is GRAVADASINF,
                                     ' which SQL has already multiplied by COTIZACION1.
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 _currencyBox.Text = _reader("EXENTASINF")
@@ -261,7 +261,7 @@ Partial Public Class Informes
                                         vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             dr("Numero2") = Math.Round(vIva10, candecimales)
 
@@ -269,7 +269,7 @@ Partial Public Class Informes
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             dr("Numero7") = Math.Round(vIva5, candecimales)
 
@@ -280,6 +280,7 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     dr("Numero2") = _reader("IMPUESTOS")
+                                    vIva10 = _reader("IMPUESTOS")
                                     Recorre = CDec(_reader("GRAVADAS"))
                                     dr("Numero7") = 0
                                 End If
@@ -312,7 +313,7 @@ Partial Public Class Informes
                                     vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                     vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                     If vTipoIVA = 10 Then
-                                        vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         _currencyBox.Text = Math.Round(vIva10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -320,7 +321,7 @@ Partial Public Class Informes
                                         If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         _currencyBox.Text = Math.Round(vIva5, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -332,9 +333,10 @@ Partial Public Class Informes
 
                             Else
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
+                                vIva10 = Val(_reader("IMPUESTOSINF"))
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
-                                Recorre = CDec(_reader("GRAVADASINF"))
+                                Recorre = Val(_reader("GRAVADASINF"))
                                 dr("Numero7") = 0
                             End If
                             _currencyBox.Text = _reader("EXENTASINF")
@@ -378,14 +380,14 @@ Partial Public Class Informes
                                     vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                     vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                     If vTipoIVA = 10 Then
-                                        vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         dr("Numero2") = Math.Round(vIva10, candecimales)
                                         If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
 
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         dr("Numero7") = Math.Round(vIva5, candecimales)
                                         If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
@@ -395,6 +397,7 @@ Partial Public Class Informes
                                 Next
                             Else
                                 dr("Numero2") = _reader("IMPUESTOS")
+                                vIva10 = _reader("IMPUESTOS")
                                 Recorre = CDec(_reader("GRAVADAS"))
                                 dr("Numero7") = 0
                             End If
@@ -430,7 +433,7 @@ Partial Public Class Informes
                                         vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -439,7 +442,7 @@ Partial Public Class Informes
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -451,9 +454,10 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = _currencyBox.Text
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
 
@@ -493,7 +497,7 @@ Partial Public Class Informes
                                         vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
 
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
@@ -502,7 +506,7 @@ Partial Public Class Informes
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -514,9 +518,10 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 _currencyBox.Text = _reader("EXENTASINF")
@@ -562,7 +567,7 @@ Partial Public Class Informes
                                         vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -571,7 +576,7 @@ Partial Public Class Informes
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -583,10 +588,11 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                     dr("Numero7") = 0
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                 End If
                                 ' The taxed base goes through the same control round trip and
                                 ' FactorCambio division as the tax and exempt amounts, so Numero1
@@ -624,14 +630,14 @@ Partial Public Class Informes
                                         vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             dr("Numero2") = Math.Round(vIva10, candecimales)
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                             dr("Numero7") = Math.Round(vIva5, candecimales)
                                             If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
@@ -674,7 +680,7 @@ Partial Public Class Informes
                                     vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                     vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                     If vTipoIVA = 10 Then
-                                        vIva10 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         _currencyBox.Text = Math.Round(vIva10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -683,7 +689,7 @@ Partial Public Class Informes
 
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
                                         _currencyBox.Text = Math.Round(vIva5, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -695,9 +701,10 @@ Partial Public Class Informes
                                 Next
                             Else
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
+                                vIva10 = Val(_reader("IMPUESTOSINF"))
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
-                                Recorre = CDec(_reader("GRAVADASINF"))
+                                Recorre = Val(_reader("GRAVADASINF"))
                                 dr("Numero7") = 0
                             End If
                             _currencyBox.Text = 0
@@ -744,14 +751,14 @@ Partial Public Class Informes
                                         ' In the report's own currency no exchange rate is applied
                                         ' here. The ACCION 2 path for the same case still
                                         ' multiplies by COTIZACION1.
-                                        vIva10 = Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva10 = vIva10 + Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, candecimales)
                                         dr("Numero2") = Math.Round(vIva10, candecimales)
                                         If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
 
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), candecimales)
+                                        vIva5 = vIva5 + Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), candecimales)
                                         CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, candecimales)
                                         dr("Numero7") = Math.Round(vIva5, candecimales)
                                         If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
@@ -762,6 +769,7 @@ Partial Public Class Informes
 
                             Else
                                 dr("Numero2") = _reader("IMPUESTOS")
+                                vIva10 = _reader("IMPUESTOS")
                                 Recorre = CDec(_reader("GRAVADAS"))
                                 dr("Numero7") = 0
                             End If
@@ -798,7 +806,7 @@ Partial Public Class Informes
                                             ' and a base of 100.00 × 7300 = 730,000.
                                             vIvaOrigen = Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), 2)
                                             CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, 2)
-                                            vIva10 = vIvaOrigen * _reader("COTIZACION1")
+                                            vIva10 = vIva10 + vIvaOrigen * _reader("COTIZACION1")
                                             ' The rounded base is scaled by COTIZACION1 before it
                                             ' is added into Recorre, so Recorre ends up in the
                                             ' converted currency.
@@ -811,7 +819,7 @@ Partial Public Class Informes
                                         If vTipoIVA = 5 Then
                                             vIvaOrigen = Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), 2)
                                             CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, 2)
-                                            vIva5 = vIvaOrigen * _reader("COTIZACION1")
+                                            vIva5 = vIva5 + vIvaOrigen * _reader("COTIZACION1")
                                             CoheficienteAuxiliar = CoheficienteAuxiliar * _reader("COTIZACION1")
                                             _currencyBox.Text = vIva5
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -822,9 +830,10 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = _currencyBox.Text
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 _currencyBox.Text = 0
@@ -866,7 +875,7 @@ Partial Public Class Informes
                                             ' Example: IMPORTE 7,700,000, tempCotizacion2 7000 and
                                             ' COHEFICIENTE 1.1 give a base of 1000 and a 10% tax
                                             ' of 100.
-                                            vIva10 = Math.Round(((((Importeneto / tempCotizacion2) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto / tempCotizacion2) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto / tempCotizacion2) / vCondicion, candecimales)
                                             _currencyBox.Text = vIva10
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -874,7 +883,7 @@ Partial Public Class Informes
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = Math.Round(((((Importeneto / tempCotizacion2) / vCondicion) * vPorcentaje) / 100), candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto / tempCotizacion2) / vCondicion) * vPorcentaje) / 100), candecimales)
                                             CoheficienteAuxiliar = Math.Round((Importeneto / tempCotizacion2) / vCondicion, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -886,9 +895,10 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
+                                    vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
-                                    Recorre = CDec(_reader("GRAVADASINF"))
+                                    Recorre = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 _taxedAmountBox.Text = 0
@@ -978,8 +988,10 @@ Partial Public Class Informes
             _dataSet.Tables("Cabecera").Rows.Add(dr)
         Catch ex As Exception
             ' Any error in the voucher query or loop is shown in a message box. The dataset is
-            ' still returned, holding the Detalle rows added so far and no Cabecera row, and the
-            ' connection-closing lines above are not reached on this path.
+            ' still returned, holding the Detalle rows added so far and no Cabecera row. The
+            ' reader and the connection are closed here too.
+            If _reader IsNot Nothing AndAlso Not _reader.IsClosed Then _reader.Close()
+            _connection.Close()
             MsgBox(ex.ToString)
         End Try
         Return _dataSet

@@ -120,6 +120,28 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub Resolucion173_da_resultado_cero_en_un_periodo_sin_ingresos_ni_gastos()
+        CotizacionDeHoy(1)
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTARESULTADO = @p0 WHERE CODEMPRESA = @p1", Cuenta("6010101", "RESULTADO DEL EJERCICIO"), e.Codigo)
+        Dim modelo As Long = New sentAdecuacion.Adecuacion().Insertar("SITUACION", 1, e.Usuario, e.Codigo)
+        Ejecutar("INSERT INTO COLUMNASADECUACION (CODADECUACION, COLUMNA, DESCRIPCION) VALUES (@p0, 1, 'IMPORTE')", modelo)
+        Ejecutar("INSERT INTO DETADECUACION (CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) VALUES (@p0, 1, 1, 'RESULTADO', '+')", modelo)
+        Ejecutar("INSERT INTO DET2ADECUACION (CODADECUACION, LINEA, SUBLINEA, COLADECUACION, CUENTA, DESCRIPCION, ACCION, SIMBOLO) VALUES (@p0, 1, 1, 1, 0, '#RESULTADO', 'Actual', 'F')", modelo)
+        Dim frm As Contabilidad.RangoFlujo = Abrir(Of Contabilidad.RangoFlujo)()
+        Dim fechas() As String = {"01/02/2024", "29/02/2024", "01/01/2024", "31/01/2024", "01/01/2024", "31/01/2024"}
+        For i As Integer = 0 To 5
+            Control(Of TextBox)(frm, "TextBox" & (i + 1)).Text = fechas(i)
+        Next
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim detalle As DataTable = Mostrado().Single(Function(t) t.TableName = "Detalle")
+        frm.Close()
+
+        ' February has no income or expense entry: its result is 0; January's sales give 1000.
+        Assert.Equal({"RESULTADO 0 1000"},
+                     detalle.Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", CStr(r("Campo1")), Dec(r("Numero1")).ToString("0"), Dec(r("Numero2")).ToString("0"))).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub Sin_cotizacion_del_dia_los_informes_que_dividen_por_el_factor_lo_piden()
         Call New sentAdecuacion.Adecuacion().Insertar("SITUACION", 1, e.Usuario, e.Codigo)
         Dim formularios() As Form = {Abrir(Of Contabilidad.RangoBalances)(), Abrir(Of Contabilidad.RangoFlujo)(), Abrir(Of Contabilidad.RangoLibroCompras)("Libro de Compras - Tipo de Gasto"),
@@ -224,6 +246,26 @@ Public Class LibroInventarioYRevaluoTests
         Assert.Equal("CAMIONETA RODADOS", CStr(fila("Campo1")) & " " & CStr(fila("Campo2")))
         Assert.Equal({1050000D, 50000D, 210000D, 252000D, 798000D}, {Dec(fila("Numero9")), Dec(fila("Numero10")), Dec(fila("Numero13")), Dec(fila("Numero14")), Dec(fila("Numero16"))})
         Assert.Equal(798000D, CDec(Valor("SELECT NETO FROM REVALUO WHERE CODACTIVO = @p0", activo)))
+    End Sub
+
+    <Fact>
+    Public Sub CargaDeSaldos_lista_solo_los_activos_de_la_empresa()
+        Dim otra As Empresa = NuevaEmpresa()
+        For Each a In {New With {.Empresa = e.Codigo, .Nombre = "CAMIONETA"}, New With {.Empresa = otra.Codigo, .Nombre = "DE OTRA EMPRESA"}}
+            Dim activo As Long = Siguiente("CODACTIVO", "ACTIVOFIJO")
+            Ejecutar("INSERT INTO ACTIVOFIJO (CODACTIVO, CODEMPRESA, DESACTIVO) VALUES (@p0, @p1, @p2)", activo, a.Empresa, a.Nombre)
+            Ejecutar("INSERT INTO REVALUO (CODREVALUO, ACCION, CODEMPRESA, CODACTIVO, INICIO, FIN, RAVALUOANTERIOR, DEPRECIAACUMULADA, CUOTADEPRE) VALUES (@p0, 1, @p1, @p2, @p3, @p4, 1000000, 200000, 200000)",
+                     Siguiente("CODREVALUO", "REVALUO"), a.Empresa, activo, #1/1/2024#, #12/31/2024#)
+        Next
+        Dim sistema As Long = Siguiente("CODSISTEMAS", "SISTEMAS"), modulo As Long = Siguiente("CODMODULO", "MODULOS")
+        Ejecutar("INSERT INTO SISTEMAS (CODSISTEMAS, CODEMPRESA, NUMSISTEMAS, DESSISTEMAS) VALUES (@p0, @p1, '1', 'CONTABILIDAD')", sistema, e.Codigo)
+        Ejecutar("INSERT INTO MODULOS (CODMODULO, CODEMPRESA, CODSISTEMAS, DESMODULO) VALUES (@p0, @p1, @p2, 'SaldoActivo')", modulo, e.Codigo, sistema)
+        Ejecutar("INSERT INTO MODULOUSUARIO (CODUSUARIO, CODMODULO, CODEMPRESA, [SELECT], [PRINT]) VALUES (@p0, @p1, @p2, 1, 1)", e.Usuario, modulo, e.Codigo)
+        ' Informes > Revaluo > Carga de Saldo del Activo Fijo.
+        GetType(Contabilidad.MDIContabilidad).GetMethod("Listado", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {"SaldoActivo", "CargaDeSaldosActivo"})
+        Dim detalle As DataTable = Mostrado()(1)
+
+        Assert.Equal({"CAMIONETA"}, detalle.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2"))).ToArray())
     End Sub
 
     <Fact>

@@ -94,6 +94,39 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
+    ''' The Libro de Ventas MIMC in the second currency (US$), with no factor, divides a sale by its
+    ''' own rate of 0,4 with its decimals: 20000 taxed at 5% (1000 VAT) and 5000 exempt are
+    ''' US$ 50000, 2500 and 12500.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroVentasMultiIva_convierte_con_una_cotizacion_menor_que_uno()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Poner("MONEDA2", "2")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 0.4, 0, 0, 5000, 21000, 1000, 20000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, iva5, #3/5/2024#)
+        Ejecutar("INSERT INTO MAGICIVA (CODIVA, IMPORTE, IMPUESTO, CODCONVENTAS) VALUES (@p0, 21000, 1000, @p1)", iva5, cv)
+
+        Dim frm As Contabilidad.RangoLibroVentas = Abrir(Of Contabilidad.RangoLibroVentas)("Libro de Ventas MIMC")
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBox10").Tag = CInt(dolar)
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim r As DataRow = Mostrado()(1).Rows(0)
+        frm.Close()
+
+        ' Taxed, VAT 10%, VAT 5%, exempt, total.
+        Assert.Equal({50000D, 0D, 2500D, 12500D, 65000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero7")), Dec(r("Numero3")), Dec(r("Numero4"))})
+    End Sub
+
+    ''' <summary>
     ''' The Sub Diario de Ventas y Cobranzas credits the sales account with the taxed and
     ''' the exempt amount of a multi-account sale: 35000 debited, 30000 taxed + 2000 exempt + 3000 VAT.
     ''' </summary>
@@ -116,6 +149,34 @@ Public Class LibrosIvaTests
         Assert.Equal({35000D, 35000D}, {filas.Sum(Function(r) Dec(r("Numero2"))), filas.Sum(Function(r) Dec(r("Numero3")))})
     End Sub
 
+    ''' <summary>
+    ''' The Sub Diario de Ventas in the second currency (US$), with no factor, divides each sale by its own
+    ''' rate with its decimals: an exempt sale of 650040 Gs at 6500,40 is US$ 100.
+    ''' </summary>
+    <Fact>
+    Public Sub SubDiarioVentas_convierte_con_la_cotizacion_de_la_venta()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Ejecutar("UPDATE CONFIGURACION SET MONEDA2 = @p1 WHERE CODEMPRESA = @p0", e.Codigo, dolar)
+        Sesion()
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 6500.4, 0, 0, 650040, 0, 0, 0)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, iva10, #3/5/2024#)
+
+        Dim frm As Contabilidad.RangoSubDiarioVenta = Abrir(Of Contabilidad.RangoSubDiarioVenta)()
+        Control(Of CheckedListBox)(frm, "CheckedListBox1").SetSelected(1, True)
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBox5").Tag = CInt(dolar)
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim detalle As DataTable = Mostrado().Single(Function(t) t.TableName = "Detalle")
+        frm.Close()
+
+        Assert.Equal(100D, Math.Round(Dec(detalle.Rows(0)("Debito")), 2))
+    End Sub
+
     <Fact>
     Public Sub LibroCompras_separa_gravadas_e_impuestos_por_tasa()
         Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
@@ -134,6 +195,28 @@ Public Class LibrosIvaTests
         Assert.Equal({"002-001-0000010"}, filas.Select(Function(r) CStr(r("Campo7"))).ToArray())
         Assert.Equal({136000D, 100000D, 10000D, 20000D, 1000D, 5000D}, Columnas(filas(0)))
         Assert.Equal({"80099999-2", "DISTRIBUIDORA SA", "12/03/2024"}, {CStr(filas(0)("Campo4")).Trim, CStr(filas(0)("Campo5")), CStr(filas(0)("Campo3")).Trim})
+    End Sub
+
+    ''' <summary>
+    ''' The Libro de Compras MIVA adds up the VAT lines of one rate: 110000 and 55000 at 10% give
+    ''' 15000 VAT on a 150000 base.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroComprasMultiIva_suma_las_lineas_de_una_misma_tasa()
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, '002-001-0000010', @p7, 1, 1, 0, 0, 165000, 15000, 150000)",
+                 cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, #3/12/2024#)
+        For Each importe In {110000, 55000}
+            Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, @p3, @p4)", Siguiente("CODMAGICIVA", "MAGICIVA"), cc, iva10, importe, importe / 11)
+        Next
+
+        Dim r As DataRow = Mostrar(Of Contabilidad.RangoLibroCompras)("01/03/2024", "31/03/2024", "Libro de Compras MIVA").Single()
+
+        ' Taxed, VAT 10%, VAT 5%, exempt, total.
+        Assert.Equal({150000D, 15000D, 0D, 0D, 165000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero7")), Dec(r("Numero3")), Dec(r("Numero4"))})
     End Sub
 
     ''' <summary>
