@@ -270,9 +270,8 @@ Public Class GeneracionCierre
             If keyAscii = 42 Then
 
                 Dim dscliente As New DataSet
-                ' buscar_tabla writes the chosen code into TextBox6 and campo_clave_tablas. It is
-                ' emptied first, so a cancelled search leaves the box as it was.
-                campo_clave_tablas = ""
+                ' buscar_tabla writes the chosen code into TextBox6 and campo_clave_tablas, and empties
+                ' campo_clave_tablas on cancel, so a cancelled search leaves the box as it was.
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
 
                 ' Clearing the bindings also drops the Tag binding set in MonedaPredeterminada.
@@ -345,7 +344,6 @@ Public Class GeneracionCierre
             If keyAscii = 42 Then
 
                 Dim dscliente As New DataSet
-                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
 
                 If campo_clave_tablas <> "" Then
@@ -610,6 +608,7 @@ Public Class GeneracionCierre
 
 
         frm.ShowDialog()
+        campo_clave_tablas = ""
         If frm.DialogResult = DialogResult.OK Then
             Dim resultado As Parametros
             resultado = frm.ResultadoBusqueda

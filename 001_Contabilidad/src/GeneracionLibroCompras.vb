@@ -295,12 +295,11 @@ Public Class GeneracionLibroCompras
             If KeyAscii = 42 Then
 
                 Dim dsBuscarDatos As New DataSet()
-                campo_clave_tablas = ""
                 buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
 
                 ' A property can hold only one binding, so the old one is cleared before the new
-                ' one is added. buscar_tabla updates campo_clave_tablas only when the dialog
-                ' returns OK. It is emptied first, so on cancel the box keeps what was typed.
+                ' one is added. buscar_tabla empties campo_clave_tablas when the dialog
+                ' is cancelled, so on cancel the box keeps what was typed.
                 ' After a choice the bound NUMCODIGO replaces what was typed.
                 If campo_clave_tablas <> "" Then
                     TextBox3.DataBindings.Clear()
@@ -398,7 +397,6 @@ Public Class GeneracionLibroCompras
             If KeyAscii = 42 Then
 
                 Dim dsBuscarDatos As New DataSet()
-                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
 
                 If campo_clave_tablas <> "" Then
@@ -474,7 +472,6 @@ Public Class GeneracionLibroCompras
             If KeyAscii = 42 Then
 
                 Dim dsBuscarDatos As New DataSet()
-                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
 
                 If campo_clave_tablas <> "" Then
@@ -831,7 +828,7 @@ Public Class GeneracionLibroCompras
 
     ''' <summary>
     ''' Opens the search dialog for nombre_tabla. On OK the chosen code goes to the Tag of the box
-    ''' for that table and to campo_clave_tablas; on cancel nothing changes. The table name must
+    ''' for that table and to campo_clave_tablas; on cancel only campo_clave_tablas is emptied. The table name must
     ''' match one of the four literals exactly.
     ''' </summary>
     Public Sub buscar_tabla(ByVal nombre_tabla As String, _
@@ -852,6 +849,7 @@ Public Class GeneracionLibroCompras
 
 
         frmBuscar.ShowDialog()
+        campo_clave_tablas = ""
         If frmBuscar.DialogResult = DialogResult.OK Then
 
             resultadoBusqueda = frmBuscar.ResultadoBusqueda
@@ -1187,7 +1185,6 @@ Public Class GeneracionLibroCompras
         If KeyAscii = 42 Then
 
             Dim dsBuscarDatos As New DataSet()
-            campo_clave_tablas = ""
             buscar_tabla("TIPOCOMPROBANTE", "DESCOMPROBANTE", "CODCOMPROBANTE", "NUMTIPOCOMPRO")
 
             If campo_clave_tablas <> "" Then

@@ -242,7 +242,6 @@ Public Class GeneracionLibroComprasMIVA
          End If
          If tecla = 42 Then
             Dim DsBusqueda As New DataSet
-            campo_clave_tablas = ""
             buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
             ' The number shown comes from rebinding Text to the row for the code the search
             ' returned. Label14 is filled only when TextBox3_Validated runs.
@@ -326,7 +325,6 @@ Public Class GeneracionLibroComprasMIVA
          End If
          If tecla = 42 Then
             Dim DsBusqueda As New DataSet
-            campo_clave_tablas = ""
             buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
             If campo_clave_tablas <> "" Then
                TextBox6.DataBindings.Clear()
@@ -388,7 +386,6 @@ Public Class GeneracionLibroComprasMIVA
          End If
          If tecla = 42 Then
             Dim DsBusqueda As New DataSet
-            campo_clave_tablas = ""
             buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
             If campo_clave_tablas <> "" Then
                TextBox7.DataBindings.Clear()
@@ -711,7 +708,7 @@ Public Class GeneracionLibroComprasMIVA
    ''' <summary>
    ''' Opens the modal search over nombre_tabla. Only on OK is the chosen code stored, both in the
    ''' Tag of the box matching the table name and in campo_clave_tablas, which callers read right
-   ''' after to fetch the number for display. On cancel both keep their previous values. The table
+   ''' after to fetch the number for display. On cancel the Tag keeps its value and campo_clave_tablas is emptied. The table
    ''' name must equal one of the four literals below, or no Tag is set.
    ''' </summary>
    Sub buscar_tabla(ByVal nombre_tabla As String, _
@@ -728,6 +725,7 @@ Public Class GeneracionLibroComprasMIVA
       FormBuscar.Cargar_Datos(odbc.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campos_busqueda, nombre_tabla, EmpCodigo, 1, ""))
       FormBuscar.ShowDialog()
 
+      campo_clave_tablas = ""
       If FormBuscar.DialogResult = Windows.Forms.DialogResult.OK Then
          Dim devuelto As Parametros
          devuelto = FormBuscar.ResultadoBusqueda
@@ -1063,7 +1061,6 @@ Public Class GeneracionLibroComprasMIVA
          Dim DsBusqueda As New DataSet
          ' On OK, TextBox8.Tag receives the voucher type code; Label15 is filled by
          ' TextBox8_Validated.
-         campo_clave_tablas = ""
          buscar_tabla("TIPOCOMPROBANTE", "DESCOMPROBANTE", "CODCOMPROBANTE", "NUMTIPOCOMPRO")
          If campo_clave_tablas <> "" Then
             TextBox8.DataBindings.Clear()

@@ -126,7 +126,6 @@ Public Class GeneracionLibroComprasMIvaMCuenta
         If tecla <> 42 Then Exit Sub
         Dim caja As TextBox = CType(sender, TextBox)
         Dim tabla, campoNum As String
-        campo_clave_tablas = ""
         If caja Is TextBox3 Then
             tabla = "PROVEEDOR" : campoNum = "NUMPROVEEDOR"
             buscar_tabla(tabla, "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", campoNum)
@@ -164,6 +163,7 @@ Public Class GeneracionLibroComprasMIvaMCuenta
         FormBuscar.Text = nombre_tabla
         FormBuscar.Cargar_Datos(odbc.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campo_para_busqueda, nombre_tabla, EmpCodigo, 1, ""))
         FormBuscar.ShowDialog()
+        campo_clave_tablas = ""
         If FormBuscar.DialogResult = Windows.Forms.DialogResult.OK Then
             Dim devuelto As Parametros
             devuelto = FormBuscar.ResultadoBusqueda

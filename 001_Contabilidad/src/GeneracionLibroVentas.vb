@@ -243,7 +243,6 @@ Public Class GeneracionLibroVentas
             If KeyAscii = 42 Then
                 Dim DsTemporal As New DataSet
 
-                campo_clave_tablas = ""
                 buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
                 ' A property can hold only one binding, so the old one is cleared before adding a
                 ' new binding on Text.
@@ -340,7 +339,6 @@ Public Class GeneracionLibroVentas
 
             If KeyAscii = 42 Then
                 Dim DsTemporal As New DataSet
-                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
                 If campo_clave_tablas <> "" Then
                     Me.TextBox6.DataBindings.Clear()
@@ -409,7 +407,6 @@ Public Class GeneracionLibroVentas
             If KeyAscii = 42 Then
                 Dim DsTemporal As New DataSet
 
-                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
                 If campo_clave_tablas <> "" Then
                     Me.TextBox7.DataBindings.Clear()
@@ -762,11 +759,10 @@ Public Class GeneracionLibroVentas
         Buscar.Cargar_Datos(Funcion.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, cadena_buscar, nombre_tabla, CStr(EmpCodigo), 1, ""))
 
         Buscar.ShowDialog()
+        campo_clave_tablas = ""
         If Buscar.DialogResult = Windows.Forms.DialogResult.OK Then
             Dim Resultado As Parametros
             Resultado = Buscar.ResultadoBusqueda
-            ' campo_clave_tablas changes only on OK, so a cancelled search leaves the last chosen
-            ' key.
             campo_clave_tablas = Resultado.CodBuscar
         End If
 

@@ -361,8 +361,8 @@ Public Class GeneracionLibroVentasMC
 
     ''' <summary>
     ''' Opens the generic search form. On OK, the chosen code is written to TextBox8 and to
-    ''' campo_clave_tablas for whatever table was searched. On cancel, both keep their previous
-    ''' values.
+    ''' campo_clave_tablas for whatever table was searched. On cancel, TextBox8 keeps its value and
+    ''' campo_clave_tablas is emptied.
     ''' </summary>
     Public Sub buscar_tabla(ByVal nombre_tabla As String, ByVal campo_para_busqueda As String, ByVal nombre_campo_codigo As String, ByVal nombre_campo_numcodigo As String)
 
@@ -377,6 +377,7 @@ Public Class GeneracionLibroVentasMC
         dr = sentFunciones.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campo, nombre_tabla, EmpCodigo, 1, "")
         frmBuscar.Cargar_Datos(dr)
         frmBuscar.ShowDialog()
+        campo_clave_tablas = ""
         If frmBuscar.DialogResult = Windows.Forms.DialogResult.OK Then
             Dim result As Parametros
             result = frmBuscar.ResultadoBusqueda
@@ -1077,7 +1078,6 @@ Public Class GeneracionLibroVentasMC
                 Dim ds As New DataSet
                 ' Only Text is rebound here. Tag is refreshed from that number by
                 ' TextBox7_Validated when focus leaves.
-                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
                 If campo_clave_tablas <> "" Then
                     TextBox7.DataBindings.Clear()
@@ -1165,7 +1165,6 @@ Public Class GeneracionLibroVentasMC
                 'buscamos un código
                 Dim ds As New DataSet
 
-                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
                 If campo_clave_tablas <> "" Then
                     TextBox6.DataBindings.Clear()
@@ -1387,7 +1386,6 @@ Public Class GeneracionLibroVentasMC
             'buscamos un código
             Dim ds As New DataSet
 
-            campo_clave_tablas = ""
             buscar_tabla("TIPOCOMPROBANTE", "DESCOMPROBANTE", "CODCOMPROBANTE", "NUMTIPOCOMPRO")
             If campo_clave_tablas <> "" Then
                 TextBox8.DataBindings.Clear()

@@ -207,12 +207,11 @@ Public Class GeneracionLibroVentasMIVA
                 todos.Focus()
             End If
             ' The star key opens the search on PROVEEDOR and rebinds TextBox3 to the NUMCODIGO of
-            ' the chosen key. campo_clave_tablas is shared by all three lookups, is cleared before
-            ' this search and is set only when the search ends with OK. After a cancel, TextBox3
+            ' the chosen key. campo_clave_tablas is shared by all three lookups, is set by this
+            ' search when it ends with OK and emptied when it is cancelled. After a cancel, TextBox3
             ' is left as it was.
             If KeyAscii = 42 Then
                 Dim dstClienteCodigo As DataSet = New DataSet
-                campo_clave_tablas = ""
                 buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
                 If campo_clave_tablas <> "" Then
                     TextBox3.DataBindings.Clear()
@@ -294,7 +293,6 @@ Public Class GeneracionLibroVentasMIVA
             End If
             If KeyAscii = 42 Then
                 Dim dstClienteCodigo As DataSet = New DataSet
-                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
                 If campo_clave_tablas <> "" Then
                     TextBox6.DataBindings.Clear()
@@ -358,7 +356,6 @@ Public Class GeneracionLibroVentasMIVA
             End If
             If KeyAscii = 42 Then
                 Dim dstClienteCodigo As DataSet = New DataSet
-                campo_clave_tablas = ""
                 buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
                 If campo_clave_tablas <> "" Then
                     TextBox7.DataBindings.Clear()
@@ -651,7 +648,7 @@ Public Class GeneracionLibroVentasMIVA
     End Sub
 
     ''' <summary>
-    ''' The search dialog is modal. Its result is kept only on OK, in campo_clave_tablas, and read
+    ''' The search dialog is modal. Its result is kept in campo_clave_tablas on OK (emptied on cancel), and read
     ''' by the KeyPress handler that called it.
     ''' </summary>
     Public Sub buscar_tabla(ByVal nombre_tabla As String, ByVal campo_para_busqueda As String, ByVal nombre_campo_codigo As String, ByVal nombre_campo_numcodigo As String)
@@ -664,6 +661,7 @@ Public Class GeneracionLibroVentasMIVA
             .Cargar_Datos(sentFuncion.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, CampoBuscar, nombre_tabla, EmpCodigo, 1, ""))
         End With
         frmCla.ShowDialog()
+        campo_clave_tablas = ""
         If frmCla.DialogResult = DialogResult.OK Then
             With frmCla.ResultadoBusqueda
                 campo_clave_tablas = .CodBuscar

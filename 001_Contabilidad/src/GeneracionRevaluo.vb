@@ -328,7 +328,6 @@ Public Class GeneracionRevaluo
 
         Dim ds As New DataSet
 
-        campo_clave_tablas = ""
         buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
 
         ' Clearing the bindings also drops the Tag binding to CODMONEDA. Tag keeps its last value
@@ -697,6 +696,7 @@ Public Class GeneracionRevaluo
 
     frmBuscar.ShowDialog()
 
+    campo_clave_tablas = ""
     If frmBuscar.DialogResult = Windows.Forms.DialogResult.OK Then
       Dim Res_BUS As Parametros
       Res_BUS = frmBuscar.ResultadoBusqueda
@@ -970,7 +970,6 @@ Public Class GeneracionRevaluo
 
         Dim ds As New DataSet
 
-        campo_clave_tablas = ""
         buscar_tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO")
 
         ' As with the currency field, this removes the Tag binding to CODCENTRO.

@@ -880,9 +880,8 @@ Public Class RangoSubDiarioCompra
             If KeyAscii = 42 Then
                 If CheckedListBox1.SelectedIndex = 3 Then
                     Dim DsProveedor As New DataSet
-                    ' buscar_tabla sets campo_clave_tablas only when the search is confirmed. It is
-                    ' emptied first, so on cancel the box is left as it was.
-                    campo_clave_tablas = ""
+                    ' buscar_tabla sets campo_clave_tablas when the search is confirmed and empties it
+                    ' on cancel, so on cancel the box is left as it was.
                     buscar_tabla("PROVEEDOR", "RTRIM(APELLIDO)+', '+ RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR")
                     If campo_clave_tablas <> "" Then
                         TextBox3.DataBindings.Clear()
@@ -948,6 +947,7 @@ Public Class RangoSubDiarioCompra
         frm.Text = nombre_tabla
         frm.Cargar_Datos(Fun.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campo_busqueda, nombre_tabla, CStr(EmpCodigo), 1, ""))
         frm.ShowDialog()
+        campo_clave_tablas = ""
         If frm.DialogResult = DialogResult.OK Then
             b = frm.ResultadoBusqueda
             campo_clave_tablas = b.CodBuscar
@@ -1008,7 +1008,6 @@ Public Class RangoSubDiarioCompra
 
             If KeyAscii = 42 Then
                 Dim DsBusquedaMoneda As New DataSet
-                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
                 If campo_clave_tablas <> "" Then
                     TextBox5.DataBindings.Clear()

@@ -28,8 +28,8 @@ Partial Public Class RangoSubDiarioVenta
     Private Linea3 As Object = New System.Windows.Forms.Label
     Private CodProveedor As Long
     ''' <summary>
-    ''' Code chosen in the last lookup dialog. buscar_tabla assigns it only on OK, so after a cancel
-    ''' it keeps the previous lookup's code.
+    ''' Code chosen in the last lookup dialog. buscar_tabla assigns it on OK and empties it on
+    ''' cancel.
     ''' </summary>
     Private campo_clave_tablas As String
     ''' <summary>
@@ -1042,7 +1042,6 @@ Partial Public Class RangoSubDiarioVenta
 
                     Dim dscliente2 As New DataSet
 
-                    campo_clave_tablas = ""
                     buscar_tabla("CLIENTES", campo, "CODCLIENTE", "NUMCLIENTE")
                     ' Cleared for the same reason as in cargamoneda: a second "Text" binding on
                     ' TextBox3 would throw.
@@ -1111,7 +1110,7 @@ Partial Public Class RangoSubDiarioVenta
 
     ''' <summary>
     ''' Opens the lookup modally. On OK, CodBuscar goes into TextBox3 and campo_clave_tablas; on
-    ''' cancel, neither changes.
+    ''' cancel, TextBox3 is unchanged and campo_clave_tablas is emptied.
     ''' </summary>
     Sub buscar_tabla(ByVal nombre_tabla As String, ByVal campo_para_busqueda As String, ByVal nombre_campo_codigo As String, ByVal nombre_campo_numcodigo As String)
 
@@ -1125,6 +1124,7 @@ Partial Public Class RangoSubDiarioVenta
 
         End With
         objbuscar.ShowDialog()
+        campo_clave_tablas = ""
         If objbuscar.DialogResult = DialogResult.OK Then
             resultadobuscar = objbuscar.ResultadoBusqueda()
             TextBox3.Text = resultadobuscar.CodBuscar
@@ -1178,7 +1178,6 @@ Partial Public Class RangoSubDiarioVenta
             If keyAscii = 42 Then
 
                 Dim dscliente2 As New DataSet
-                campo_clave_tablas = ""
                 buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
                 If campo_clave_tablas <> "" Then
                     TextBox5.DataBindings.Clear()
