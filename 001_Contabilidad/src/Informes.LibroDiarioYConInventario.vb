@@ -167,7 +167,7 @@ Partial Public Class Informes
 
         Select Case Criterio
             Case 1 'Numero de Constante
-                Condicion_Where = " AND ASIE.NUMASIENTO BETWEEN @Desde AND @Hasta "
+                Condicion_Where = Condicion_Where & " AND ASIE.NUMASIENTO BETWEEN @Desde AND @Hasta "
                 ordenamiento = ordenamiento & _
                     "  ORDER BY asie.numasiento, CONVERT(DATETIME, asie.fechaasiento, 103), d.coddetasiento"
 
@@ -278,15 +278,19 @@ Partial Public Class Informes
                     cant_registro += 1
                 End While
             Catch ex As Exception
-
+                Throw
             Finally
-                ' Errors while reading rows are swallowed. The DataSet is returned with the rows
-                ' added up to that point.
+                ' Errors while reading rows are passed on to the caller once the reader and
+                ' connection are closed.
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            If cnn.State <> ConnectionState.Closed Then
+                cnn.Close()
+                ser.Cerrar(cnn)
+            End If
         End Try
 
         Return ds
@@ -387,7 +391,7 @@ Partial Public Class Informes
             Catch ex As Exception
 
             Finally
-                ' As in the journal, read errors are swallowed and the rows loaded so far are
+                ' Read errors are swallowed and the rows loaded so far are
                 ' returned.
                 dar.Close()
                 cnn.Close()
