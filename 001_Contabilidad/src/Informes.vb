@@ -224,7 +224,7 @@ Partial Public Class Informes
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            cnn.Close()         ' Cerramos la conexión.
         End Try
 
         Return ds
@@ -310,8 +310,8 @@ Partial Public Class Informes
             Dim codigoimprime As String
             Dim importe As Decimal
             Dim cantidad As Decimal
-            Dim sumcantidad As Integer
-            Dim sumimporte As Integer
+            Dim sumcantidad As Decimal
+            Dim sumimporte As Decimal
             Dim precioventabruto As Decimal
             Dim imptotal As Decimal
             Dim impletras As String
@@ -427,10 +427,12 @@ Partial Public Class Informes
 
                     i = i + 1
                 End While
-                cargaDetalleNotaDebitoUltimo(FechaVenta, nombrecliente, tipo_fact, direccion, telefono, numvendedor, _
+                If i > 0 Then
+                    cargaDetalleNotaDebitoUltimo(FechaVenta, nombrecliente, tipo_fact, direccion, telefono, numvendedor, _
                                             ruc, codigoimprime, desproducto, sumcantidad, precioventabruto, _
                                             sumimporte, totaliva, totalexenta, totalgravada, imptotal, impletras, _
                                             numventa, cantdecimalesporproducto, codventaanterior, numcliente, grupo)
+                End If
 
                 drow = ds.Tables("Cabecera").NewRow()
 
@@ -438,7 +440,7 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(drow)
                 dar.Close()
             Catch ex As Exception          ' Capturamos el error.
-
+                Throw
             Finally
                 dar.Close()         ' Cerramos el "datareader".
                 cnn.Close()         ' Cerramos la conexión.
@@ -446,7 +448,7 @@ Partial Public Class Informes
         Catch ex As Exception
             MsgBox("Error" + vbNewLine + ex.Message)
         Finally
-
+            cnn.Close()         ' Cerramos la conexión.
         End Try
 
         Return ds
@@ -527,13 +529,14 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(oRow)
 
             Catch ex As Exception          ' Capturamos el error.
+                MsgBox(ex.ToString)
             Finally
                 dar.Close()         ' Cerramos el "datareader".
                 cnn.Close()         ' Cerramos la conexión.
                 ser.Cerrar(cnn)
             End Try
         Finally
-
+            cnn.Close()         ' Cerramos la conexión.
         End Try
 
         Return ds
