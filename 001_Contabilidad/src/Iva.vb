@@ -438,7 +438,9 @@ Partial Public Class Iva
         Dim F As New frmMensaje
         F.lblMensaje.Text = "Esta seguro de eliminar?"
         F.ShowDialog()
-        If F.DialogResult = DialogResult.Yes Then
+        Dim Respuesta As DialogResult = F.DialogResult
+        F.Dispose()
+        If Respuesta = DialogResult.Yes Then
             ' Deletion is by the hidden internal id in TextBox1, not by the visible code.
             If sentIva.Eliminar(Me.TextBox1.Text) Then
                 Limpiar()
@@ -501,6 +503,7 @@ Partial Public Class Iva
                 Me.cmdGrabar.Text = "&Grabar"
             Else
                 Mensaje("Registro no se ha modificado")
+                Me.cmdGrabar.Text = "&Grabar"
             End If
         End If
         ' The next navigation reloads ds so the saved row appears. Until then the fields keep the
@@ -745,7 +748,7 @@ Partial Public Class Iva
 
     Private Sub TxtMoneda1_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TxtMoneda1.Validating
         If Me.cmdGrabar.Enabled Then
-            If Me.TxtMoneda1.Text.Trim <> "" Then
+            If IsNumeric(Me.TxtMoneda1.Text) Then
                 ' The coefficient is derived from the percentage as (100 + percentage) / 100, so
                 ' 21 gives 1.21 and 5 gives 1.05. The text is converted to a number before the
                 ' addition. In edit mode the result overwrites any typed coefficient each time the
