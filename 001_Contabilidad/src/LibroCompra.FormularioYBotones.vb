@@ -546,10 +546,11 @@ Partial Public Class LibroCompra
         CheckBox5.Enabled = True
         cmdNuevo.Focus()
         CargarDatos = True
-        ' When modifying, only the caption is restored and the shown record stays. When inserting,
-        ' the form is cleared and the list reloaded.
+        ' When modifying, the caption is restored and the purchase shown again as it is stored.
+        ' When inserting, the form is cleared and the list reloaded.
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(Val(Label1.Tag))
         Else
             Limpiar()
             VerificarDatos()
