@@ -318,7 +318,7 @@ Partial Public Class LibroCompra
     Private Sub TxtConta1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtConta1.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
-                Fecha1.Focus()
+                TxtMoneda1.Focus()
                 e.Handled = True
             Case Keys.Down
                 FlatComboBox2.Focus()
