@@ -109,6 +109,7 @@ Partial Public Class LibroCompra
         End If
         MostrarDataGrid()
         MakeTotales()
+        MakeTotalesCompra()
         AgregarNuevoDetalle()
     End Sub
 
@@ -122,8 +123,18 @@ Partial Public Class LibroCompra
 
         TextBox3.Text = dtDetalle.Rows(Linea - 1)("COMENTARIO")
 
-        TxtMoneda3.TextoSQL(CDec(dtDetalle.Rows(Linea - 1)("DEBE")))
-        TxtMoneda4.TextoSQL(CDec(dtDetalle.Rows(Linea - 1)("HABER")))
+        ' The combo holds the VAT query's Decimal codes and the line a Long one, so the code is
+        ' converted before it is looked up. A line without a VAT code leaves none chosen.
+        Dim codIva As Object = dtDetalle.Rows(Linea - 1)("CODIVA")
+        FlatComboBox2.SelectedValue = If(IsDBNull(codIva), codIva, CDec(codIva))
+        FlatComboBox1.SelectedIndex = CInt(dtDetalle.Rows(Linea - 1)("TIPOMOVIMIENTO"))
+        TextBox9.Tag = dtDetalle.Rows(Linea - 1)("CODTIPOGASTO")
+        TextBox9.Text = dtDetalle.Rows(Linea - 1)("NUMTIPOGASTO")
+        Label28.Text = dtDetalle.Rows(Linea - 1)("DESTIPOGASTO")
+
+        TxtMoneda3.TextoSQL(CDec(dtDetalle.Rows(Linea - 1)("EXENTA")))
+        TxtMoneda4.TextoSQL(CDec(dtDetalle.Rows(Linea - 1)("GRAVADA")))
+        TxtMoneda12.TextoSQL(CDec(dtDetalle.Rows(Linea - 1)("IVA")))
 
         MakeTotales()
         TxtConta1.Focus()
