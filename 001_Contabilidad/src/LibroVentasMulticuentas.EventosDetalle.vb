@@ -375,8 +375,8 @@ Partial Public Class LibroVentasMulticuentas
         If e.KeyCode = Keys.Right Then TxtMoneda14.Focus()
         ' Tag holds the side, 1 for H and 0 for D. The other handlers read Tag, not Text.
         If e.KeyCode = Keys.H Then ComboBox1.Text = "ABER" : ComboBox1.Tag = 1
-        If e.KeyCode = Keys.D Then ComboBox1.Text = "EBE" : ComboBox1.Tag = 0
-        ' Ctrl+D also passes the plain D test above, so Tag is already 0 here and Label22 is
+        If e.KeyCode = Keys.D And Not e.Control Then ComboBox1.Text = "EBE" : ComboBox1.Tag = 0
+        ' Ctrl+D skips the plain D test above, so Tag keeps the current side and its remainder is
         ' copied.
         If e.Control And e.KeyCode = Keys.D Then
             If ComboBox1.Tag = 0 Then
