@@ -30,7 +30,7 @@ Partial Public Class LibroVentasMulticuentas
     Private Sub TextBox9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox9.KeyPress
         Dim keyCode As Short = Asc(e.KeyChar)
         Dim cValido As Object
-        If InStr(cValido, Chr(keyCode)) = 0 Then
+        If cValido IsNot Nothing AndAlso InStr(cValido, Chr(keyCode)) = 0 Then
             keyCode = 0
         Else
             ' Enter moves on only when it passed the filter above.
