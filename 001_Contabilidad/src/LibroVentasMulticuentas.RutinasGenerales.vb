@@ -42,7 +42,7 @@ Partial Public Class LibroVentasMulticuentas
                     ctlTextos.ForeColor = Color.FromArgb(CByte(sentFuncion.ColorRed(CONCOLOR2)), CByte(sentFuncion.ColorGreen(CONCOLOR2)), CByte(sentFuncion.ColorBlue(CONCOLOR2)))
 
                 Case "CheckBox"
-                    ctlTextos.Font = New Font("Microsoft Sans Serif", sngTamanoDefault, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                    ctlTextos.Font = New Font("Microsoft Sans Serif", sngTamanoDefault4, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                     ctlTextos.ForeColor = Color.FromArgb(CByte(sentFuncion.ColorRed(CONCOLOR4)), CByte(sentFuncion.ColorGreen(CONCOLOR4)), CByte(sentFuncion.ColorBlue(CONCOLOR4)))
 
                 Case "Button"
