@@ -193,8 +193,8 @@ Partial Public Class LibroVentasMulticuentas
             TxtConta2.Cuenta = TxtConta2.Tag
 
             CodMoneda = TextBox7.Tag
-            CodProveedor = TextBox2.Tag
-            CodComprobante = TextBox3.Tag
+            CodProveedor = TextBox4.Tag
+            CodComprobante = TextBox2.Tag
             'cargaremos cuentas si es que existen
             Dim cuenta As String
 
