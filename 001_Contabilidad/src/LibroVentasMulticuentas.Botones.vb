@@ -8,10 +8,10 @@ Partial Public Class LibroVentasMulticuentas
         fechaFin = sentFuncion.Periodo_Fecha_Fin(EmpCodigo)
 
         ' The dates are pasted into the filter text as quoted literals, so the quotes and times
-        ' are added here. Ending at 23:59:59.999 keeps sales from the last day of the period
+        ' are added here. Ending at 23:59:59.997 keeps sales from the last day of the period
         ' inside the BETWEEN range.
         fechaInicio = "'" & fechaInicio & " 00:00:00.000'"
-        fechaFin = "'" & fechaFin & " 23:59:59.999'"
+        fechaFin = "'" & fechaFin & " 23:59:59.997'"
         Buscar_Tabla("CONVENTAS V, CLIENTES C, TIPOCOMPROBANTE TC", "RTRIM(C.APELLIDO) + ' '+ RTRIM(C.NOMBRE)", "V.CODCONVENTAS", "RTRIM(TC.NUMTIPOCOMPRO) + ' ' + RTRIM(V.NUMCOMPROBANTE)", "Buscar Ventas", "V.CODCOMPROBANTE = TC.CODCOMPROBANTE AND V.CODCLIENTE = C.CODCLIENTE  AND V.FECCOMPROBANTE BETWEEN CAST(" & fechaInicio & " AS DATETIME) AND CAST(" & fechaFin & " AS DATETIME) AND V.CODEMPRESA = ", "", "", "CONVERT(VARCHAR(10), V.FECCOMPROBANTE,103) ", "Fecha", "", "", "", "", "", "", "")
         ' Only a nonzero key from the search loads a record. Zero leaves the screen unchanged.
         If Not Campo_clave_tablas = 0 Then
@@ -112,8 +112,10 @@ Partial Public Class LibroVentasMulticuentas
                     Else
                         tempGenerar = 0
                     End If
+                    objMensaje.Dispose()
                 End If
-                ' Answering No saves the entry as not voided, even though the box was checked.
+                ' Answering No saves the entry as not voided, once currency, cost centre and amounts
+                ' are filled in.
                 If CheckBox1.Checked = True Then
                     Dim objMensaje As New frmMensaje
                     objMensaje.lblMensaje.Text = "Desea marcar como Anulado?"
@@ -124,6 +126,11 @@ Partial Public Class LibroVentasMulticuentas
                     Else
                         TextBox22.Text = 0
                         CheckBox1.Checked = False
+                    End If
+                    objMensaje.Dispose()
+                    If CheckBox1.Checked = False And (TextBox7.Text.Length = 0 Or TextBox17.Text.Length = 0 Or TxtMoneda6.TxtMonedaBase = "0") Then
+                        Mensaje("Ingrese Moneda, Centro de costo e Importes para Grabar")
+                        Exit Sub
                     End If
                 End If
 
@@ -241,7 +248,9 @@ Partial Public Class LibroVentasMulticuentas
             cbTicket.Enabled = True
             TextBox5.Enabled = True
 
-        Catch
+        Catch ex As Exception
+            Mensaje(ex.Message)
+            HabilitarBotones()
         Finally
         End Try
 
