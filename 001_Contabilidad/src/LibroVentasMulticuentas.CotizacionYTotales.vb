@@ -48,6 +48,8 @@ Partial Public Class LibroVentasMulticuentas
             rbCotizacion2Compra.Checked = True
         
         Catch
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
         Finally
             ' Finally runs even after an exception from the lookup, so a failed or empty lookup
             ' still warns that no rate exists for the date.
@@ -302,7 +304,7 @@ Partial Public Class LibroVentasMulticuentas
         ' ignored.
         For Each nodo In raiz("Usuario")
             If nodo.Name = "add" Then
-                If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaEstado" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaMCEstado" Then
                     If nodo.Attributes.GetNamedItem("value").Value = "1" Then
                         WindowState = FormWindowState.Maximized
                     Else
@@ -310,22 +312,22 @@ Partial Public Class LibroVentasMulticuentas
                     End If
                 End If
 
-                If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaColor1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaMCColor1" Then
                     ' ColorDesdeNombre gives an empty color with alpha 0 for an unknown name instead
                     ' of throwing.
                     TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
-                If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaCargar" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaMCCargar" Then
                     ' CInt throws if the stored value is not numeric.
                     CargarUltimo = CInt(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
-                If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaColor2" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaMCColor2" Then
                     BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
-                If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaMesDeTrabajo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "LibroVentaMCMesDeTrabajo" Then
                     If nodo.Attributes.GetNamedItem("value").Value.ToString = 1 Then
                         CheckBox5.Checked = True
                     Else
