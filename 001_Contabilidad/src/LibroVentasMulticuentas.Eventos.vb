@@ -24,9 +24,9 @@ Partial Public Class LibroVentasMulticuentas
                 Caracter = 0
             Case Else
                 If (Caracter = 13) Then
-                    ' Both fields must already hold numeric text. At least one of the two amounts
-                    ' has to be non-zero before Enter moves on.
-                    If CDbl(TxtMoneda3.Text) = 0 And CDbl(TxtMoneda8.Text) = 0 Then
+                    ' A blank TxtMoneda3 counts as no amount. At least one of the two amounts has
+                    ' to be non-zero before Enter moves on.
+                    If TxtMoneda3.Text.Trim = "" OrElse (CDbl(TxtMoneda3.Text) = 0 And CDbl(TxtMoneda8.Text) = 0) Then
                         Mensaje("Debe ingresar un monto..verifique!!")
                         TxtMoneda3.Focus()
                         Exit Sub
@@ -606,7 +606,7 @@ Partial Public Class LibroVentasMulticuentas
     End Sub
 
     Private Sub cbTicket_CheckedChanged(sender As Object, e As EventArgs) Handles cbTicket.CheckedChanged
-        Select Case cbTicket.CheckState
+        Select Case cbTicket.Checked
             Case True
                 TextBox18.Enabled = True
                 TextBox19.Enabled = True
