@@ -547,7 +547,7 @@ Partial Public Class LibroVentasMulticuentas
             Try
                 If detCuenta.Rows.Count <> 0 Then
 
-                    dgDetalle.DataSource = myDataSet.tables("detCuenta")
+                    dgDetalle.DataSource = detCuenta
 
                     Dim numRow As Integer = detCuenta.Rows.Count - 1
                     ' Puts the cursor on the last loaded line.
