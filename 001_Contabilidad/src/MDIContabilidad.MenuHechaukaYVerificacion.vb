@@ -42,6 +42,7 @@ Partial Public Class MDIContabilidad
 
         Dim ArchivoUrl As String = ""
         Dim ArchivoLocal As String = ""
+        Dim Descargando As Boolean = False
 
         Try
             Me.Refresh()
@@ -83,6 +84,7 @@ Partial Public Class MDIContabilidad
                         MsgBoxStyle.Information, "Update")
                         Me.Refresh()
                         Me.WindowState = FormWindowState.Minimized
+                        Descargando = True
                         WC = New System.Net.WebClient
                         WC.DownloadFile(ArchivoUrl, ArchivoLocal)
                         Me.WindowState = FormWindowState.Maximized
@@ -104,7 +106,12 @@ Partial Public Class MDIContabilidad
                     MsgBox("No existen actualizaciones disponibles")
                 End If
             Catch wex As System.Net.WebException
-                MsgBox("No existen actualizaciones disponibles")
+                If Descargando Then
+                    Me.WindowState = FormWindowState.Maximized
+                    MsgBox("No se pudo completar la descarga de la actualización.", MsgBoxStyle.Information, "Update")
+                Else
+                    MsgBox("No existen actualizaciones disponibles")
+                End If
             Finally
                 request.Abort()
             End Try
