@@ -220,10 +220,11 @@ Partial Public Class MDIContabilidad
         Me.IsMdiContainer = True
         Principal.MdiParent = Me
         ModuloCodigo = "ConAsientosEstado"
-        ' The child form is built and parented before the check. On a 0 result it is never shown,
-        ' and the handler leaves before the permission step.
+        ' The child form is built and parented before the check. On a 0 result it is disposed
+        ' unshown, and the handler leaves before the permission step.
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -248,6 +249,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "MonedaEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -270,6 +272,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Empresa"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -292,6 +295,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Sucursal"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -322,6 +326,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "ConPlan"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -344,6 +349,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "ConModeloEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -366,6 +372,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "ConPlanModelo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -388,6 +395,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "ConProcesos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -409,6 +417,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "ConProcesos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             ' This selects the second tab before Show, so the window opens on it. Otherwise this
