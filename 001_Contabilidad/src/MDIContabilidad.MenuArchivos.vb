@@ -69,11 +69,12 @@ Partial Public Class MDIContabilidad
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
         Else
-            Conf.ShowDialog()
             If sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Conf.cmdGrabar, EmpCodigo) = False Then
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
             End If
+            Conf.ShowDialog()
         End If
+        Conf.Dispose()
     End Sub
     ''' <summary>
     ''' Opens the country screen with the same access check and eight-button permission call as the
