@@ -43,6 +43,8 @@ Partial Public Class MDIContabilidad
     Private Sub MenuUsuario_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuUsuario.Click
 
         Dim cc As New Usuario ' Form1 para abrir
+        Me.IsMdiContainer = True
+        cc.MdiParent = Me
         Dim i As Long
         ModuloCodigo = "Usuario"
         ' Users with level 1 skip both the access check and the permission call in this handler.
@@ -52,11 +54,12 @@ Partial Public Class MDIContabilidad
                 MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
                 Exit Sub
             End If
+            cc.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, CStr(NumSistemas), UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", cc.cmdAnterior, cc.cmdPrimero, cc.cmdSiguiente, cc.cmdUltimo, cc.cmdEliminar, cc.cmdBuscarCodigo, cc.cmdNuevo, cc.cmdModificar, EmpCodigo) = False Then
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             End If
         Else
-
+            cc.Show()
         End If
     End Sub
 
@@ -100,6 +103,7 @@ Partial Public Class MDIContabilidad
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
 
     End Sub
