@@ -221,6 +221,7 @@ Partial Public Class MDIContabilidad
                     MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
                     Exit Sub
                 End If
+                UsuarioFrm.Show()
             End If
         Else
             UsuarioFrm.Show()
