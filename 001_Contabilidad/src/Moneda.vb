@@ -208,11 +208,11 @@ Public Class Moneda
         Me.TextBox4.DataBindings.Add(New Binding("Text", DsMover, "Table.PRIORIDAD"))
         Me.TextBox9.DataBindings.Add(New Binding("Text", DsMover, "Table.DECIMALES"))
         Me.TextBox5.DataBindings.Add(New Binding("Text", DsMover, "Table.SIMBOLO"))
-        Me.TextBox1.Text.Trim()
-        Me.TextBox2.Text.Trim()
-        Me.TextBox3.Text.Trim()
-        Me.TextBox4.Text.Trim()
-        Me.TextBox5.Text.Trim()
+        Me.TextBox1.Text = Me.TextBox1.Text.Trim()
+        Me.TextBox2.Text = Me.TextBox2.Text.Trim()
+        Me.TextBox3.Text = Me.TextBox3.Text.Trim()
+        Me.TextBox4.Text = Me.TextBox4.Text.Trim()
+        Me.TextBox5.Text = Me.TextBox5.Text.Trim()
 
     End Sub
 
@@ -888,11 +888,13 @@ Public Class Moneda
         If opcion.DialogResult = DialogResult.Yes Then
             If Me.TextBox6.Text = "" Then
                 Mensaje("No ha elegido una cotización a eliminar")
+                opcion.Dispose()
                 Exit Sub
             End If
 
             If Me.TextBox1.Text = "" Then
                 Mensaje("No ha seleccionado una moneda válida")
+                opcion.Dispose()
                 Exit Sub
             End If
 
@@ -972,7 +974,7 @@ Public Class Moneda
             Me.TxtMoneda2.Text = Me.dGCotizacion.Item(hti.Row, 2) 'Valor de venta
             Me.TxtMoneda2.TextoSQL(Me.TxtMoneda2.Text)
             dGCotizacion.Select(hti.Row)
-            Me.cmdSiguiente.Enabled = True
+            Me.cmdSiguiente.Enabled = Not Me.cmdGrabar.Enabled
 
         Catch
             'hubo error
