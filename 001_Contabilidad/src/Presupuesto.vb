@@ -1024,6 +1024,7 @@ Public Class Presupuesto
             buscador.ShowDialog()
             If buscador.DialogResult = Windows.Forms.DialogResult.OK Then
                 Dim res1 As Parametros = buscador.ResultadoBusqueda
+                campo_clave_tablas = Val(res1.CodBuscar)
 
 
             End If
@@ -1155,9 +1156,10 @@ Public Class Presupuesto
             TextBox3.DataBindings.Add(New Binding("Text", DsRecorrido, "Table.NUMMONEDA"))
             TextBox3.DataBindings.Add(New Binding("Tag", DsRecorrido, "Table.CODMONEDA"))
 
+            Label19.DataBindings.Clear()
             Label19.DataBindings.Add(New Binding("Text", DsRecorrido, "Table.DESMONEDA"))
             codmoneda = TextBox3.Tag
-            TextBox3.DataBindings.Add(New Binding("ToolTip", DsRecorrido, "Table.SIMBOLO"))
+            If DsRecorrido.Tables("Table").Rows.Count > 0 Then Tool.SetToolTip(TextBox3, DsRecorrido.Tables("Table").Rows(0)("SIMBOLO").ToString)
             rbcotizacion1compra.Checked = True
             rbcotizacion2compra.Checked = True
 
