@@ -141,7 +141,7 @@ Public Class RES90Compras : Inherits System.Windows.Forms.Form
                 Label3.Visible = False
                 ProgressBar1.Visible = False
 
-                If dt.Rows.Count > 1 Then
+                If dt.Rows.Count <> 1 Then
                     If Cont - 1 = dt.Rows.Count Then
                         Mensaje("Se han exportado los " & dt.Rows.Count & " Registros cargados ", 50000)
                     ElseIf Cont - 1 < dt.Rows.Count Then
@@ -346,7 +346,7 @@ Public Class RES90Compras : Inherits System.Windows.Forms.Form
             TextBox3.Text = dlExportar.SelectedPath
         End If
 
-        If TextBox3.Text Is Nothing Then
+        If TextBox3.Text.Trim.Length = 0 Then
             Mensaje("No ha Seleccionado directorio para exportar", 5000)
             Exit Sub
         End If
@@ -440,7 +440,7 @@ Public Class RES90Compras : Inherits System.Windows.Forms.Form
             Exit Sub
         End If
 
-        DataGrid1 = New DataGrid
+        DataGrid1.SetDataBinding(Nothing, "")
         DataGrid1.DataSource = Nothing
         dt.Rows.Clear()
 
