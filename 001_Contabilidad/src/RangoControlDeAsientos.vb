@@ -217,7 +217,7 @@ Public Class RangoControlDeAsientos
         Me.Controls.Add(Me.ImagenEncabezado)
         Me.Controls.Add(Me.btnCerrar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
-        Me.Text = "Rango de Balances"
+        Me.Text = "Control de Asientos"
         PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
         '------------------FIN INICIALIZACION DE CONTROLES DEL SKIN-------------------------
