@@ -14,7 +14,7 @@ Imports System.Reflection
 Public Class RangoGeografia
     ''' <summary>
     ''' These hold colour names (Color.Name) that are written back to the settings file on close.
-    ''' Only ColorChanged assigns them.
+    ''' Configuraciones and ColorChanged assign them.
     ''' </summary>
     Private Color1 As String, Color2 As String
     Private sentFuncion As New Funcion.Funcion, sentPais As New SentPais.Pais, sentDepartamento As New SentDepartamento.Departamento, sentCiudad As New SentCiudad.Ciudad, sentZona As New SentZona.Zona
@@ -460,13 +460,15 @@ Public Class RangoGeografia
     Sub Cargar_Pais()
         ComboBox1.DataBindings.Clear()
 
-        ' This throws if the country list is empty. Setting SelectedIndex from code does not raise
+        ' An empty country list leaves no selection. Setting SelectedIndex from code does not raise
         ' SelectionChangeCommitted, so departments are not loaded until the user picks a country.
         ComboBox1.DataSource = sentPais.CargarPais(Principal.EmpCodigo).Tables("Table")
         ' Binding to .Tables("Table") assumes the returned DataSet holds a table named Table.
         ComboBox1.DisplayMember = "DESPAIS"
         ComboBox1.ValueMember = "CODPAIS"
-        ComboBox1.SelectedIndex = 0
+        If ComboBox1.Items.Count > 0 Then
+            ComboBox1.SelectedIndex = 0
+        End If
 
     End Sub
 
@@ -527,6 +529,8 @@ Public Class RangoGeografia
 
             End If
         Next
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
     End Sub
 
     ''' <summary>
@@ -597,12 +601,14 @@ Public Class RangoGeografia
         ' with the programmatic SelectedIndex set.
         ComboBox2.Enabled = True
         Cargar_Departamento()
+        ComboBox3.Enabled = False
+        ComboBox3.DataSource = Nothing
 
     End Sub
 
     Private Sub ComboBox2_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectionChangeCommitted
-        ' Committing a new department reloads the cities. A city list loaded before a later
-        ' country change stays as it was.
+        ' Committing a new department reloads the cities. A later country change clears the
+        ' city list.
         ComboBox3.Enabled = True
         Cargar_Ciudad()
 
