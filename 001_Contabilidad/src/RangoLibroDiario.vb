@@ -1367,6 +1367,8 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         Else
             Dim Nomrepo As String = "infLibroDiarioResumenMatricial"
@@ -1400,6 +1402,8 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         End If
 
@@ -1461,6 +1465,8 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         Else
             Dim Nomrepo As String = "infLibroDiarioResumenMatricial"
@@ -1494,6 +1500,8 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         End If
 
@@ -1553,6 +1561,8 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         Else
             Dim Nomrepo As String = "infLibroDiarioResumenMatricial"
@@ -1586,16 +1596,18 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         End If
 
     End Sub
 
     ''' <summary>
-    ''' Runs on a right-button press over cmdRango. It also runs on any mouse move over Button1
-    ''' while the right button is held.
+    ''' Runs on a right-button press over cmdRango. It also runs on a right-button press over
+    ''' Button1.
     ''' </summary>
-    Private Sub cmdRango_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdRango.MouseDown, Button1.MouseMove
+    Private Sub cmdRango_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdRango.MouseDown, Button1.MouseDown
         If e.Button = MouseButtons.Right Then
 
 

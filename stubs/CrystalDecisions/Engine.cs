@@ -58,6 +58,12 @@ namespace CrystalDecisions.CrystalReports.Engine
                 throw new ArgumentException("Tipo de origen de datos no admitido: " + dataSet.GetType().FullName);
         }
 
+        /// <summary>Releases the loaded data; the report is empty until the next SetDataSource.</summary>
+        public void Close()
+        {
+            tablas.Clear();
+        }
+
         /// <summary>The report as rows of cells: title, text objects, then each table's header and rows.</summary>
         public IList<string[]> Rows()
         {
