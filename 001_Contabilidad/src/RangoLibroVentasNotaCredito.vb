@@ -935,7 +935,7 @@ Partial Public Class RangoLibroVentasNotaCredito
     Private Sub cmdMatricial_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdMatricial.Click
         frm = New VerInformes
         Dim reporte As ReportDocument = New InfLibroVentasMatri_2
-        frm.CrystalReportViewer1.DisplayGroupTree = frm.CrystalReportViewer1.DisplayGroupTree
+        frm.CrystalReportViewer1.DisplayGroupTree = False
         reporte.SetDataSource(New Informes().InfLibroVenta(Me.Direccion, Principal.EmpCodigo, _
                                           Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, _
                                           Me.Fecha1.Text.Trim, Me.Fecha2.Text.Trim, Me.ComboBox1.SelectedIndex, Me.CheckBox3.Checked, (Me.ComboBox3.SelectedIndex + 1), Me.CheckBox4.Checked, _
