@@ -455,11 +455,11 @@ Public Class RangoMoneda
         If (FCMONDESDE.SelectedValue <> 0 And FCMONHASTA.SelectedValue <> 0) Then
             condiciones = condiciones & "AND M.CODMONEDA >= '" & FCMONDESDE.SelectedValue & "' AND M.CODMONEDA <= '" & FCMONHASTA.SelectedValue & "' "
         End If
-        If FCMONDESDE.Text.Trim.Length <> 0 And FCMONHASTA.Text.Trim.Length = 0 Then
-            condiciones = condiciones & "AND M.CODMONEDA >= '" & FCMONDESDE.SelectedValue & "'"
+        If FCMONDESDE.SelectedValue <> 0 And FCMONHASTA.SelectedValue = 0 Then
+            condiciones = condiciones & "AND M.CODMONEDA >= '" & FCMONDESDE.SelectedValue & "' "
         End If
-        If FCMONDESDE.Text.Trim.Length = 0 And FCMONHASTA.Text.Trim.Length <> 0 Then
-            condiciones = condiciones & "' AND M.CODMONEDA <= '" & FCMONHASTA.SelectedValue & "' "
+        If FCMONDESDE.SelectedValue = 0 And FCMONHASTA.SelectedValue <> 0 Then
+            condiciones = condiciones & "AND M.CODMONEDA <= '" & FCMONHASTA.SelectedValue & "' "
         End If
 
         ' Dates go into the filter as the text left in the boxes, which Validaciones has already
@@ -646,7 +646,7 @@ Public Class RangoMoneda
 
     Private Sub FCMONDESDE_KeyPress(sender As Object, e As KeyPressEventArgs) Handles FCMONDESDE.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        Dim strValidos As Object
+        Dim strValidos As Object = Chr(13)
         If InStr(strValidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         ElseIf KeyAscii = 13 Then
@@ -659,7 +659,7 @@ Public Class RangoMoneda
 
     Private Sub FCMONHASTA_KeyPress(sender As Object, e As KeyPressEventArgs) Handles FCMONHASTA.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        Dim strValidos As Object
+        Dim strValidos As Object = Chr(13)
         If InStr(strValidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         ElseIf KeyAscii = 13 Then
