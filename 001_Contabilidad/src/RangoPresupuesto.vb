@@ -702,8 +702,9 @@ Public Class RangoPresupuesto
     End Sub
 
     Private Sub TxtMoneda1_Validated(sender As Object, e As EventArgs) Handles TxtMoneda1.Validated
-        ' An empty box or a lone separator counts as a factor of 0.
-        If Me.TxtMoneda1.Text.Trim = "" Or Me.TxtMoneda1.Text.Trim = "." Or Me.TxtMoneda1.Text.Trim = "," Then
+        ' An empty box, a lone separator or any other text that is not a number counts as a
+        ' factor of 0.
+        If Me.TxtMoneda1.Text.Trim = "" Or Me.TxtMoneda1.Text.Trim = "." Or Me.TxtMoneda1.Text.Trim = "," Or Not IsNumeric(Me.TxtMoneda1.Text) Then
             Me.TxtMoneda1.Text = 0
         End If
 
