@@ -23,7 +23,7 @@ Public Class RangoResumenIVAVenta
     Private Color2 As String
     Private condiciones As String = ""
     ''' <summary>
-    ''' Stays 0 until a currency or rate box is validated and DecimalMoneda runs.
+    ''' Set by DecimalMoneda when the default currency is loaded or a currency or rate box is validated.
     ''' </summary>
     Dim canDecimales As Integer
     Dim orden As String = ""
@@ -116,6 +116,8 @@ Public Class RangoResumenIVAVenta
                 End If
             End If
         Next
+        Color1 = Me.TopLeftColor.Color.Name.ToString
+        Color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub
     ''' <summary>
     ''' Updates only add nodes that already exist; missing keys are not created. A minimised form is
@@ -230,6 +232,7 @@ Public Class RangoResumenIVAVenta
             Me.TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsMoneda, "Table.NUMMONEDA"))
             Me.TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Tag", dsMoneda, "Table.CODMONEDA"))
             MonedaCotizacion()
+            DecimalMoneda()
         Catch
         Finally
             ' Finally runs even when the lookup throws, so an empty currency always produces the
