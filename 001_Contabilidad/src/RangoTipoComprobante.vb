@@ -537,10 +537,10 @@ Public Class RangoTipoComprobante
                 Dim RegSelected As Parametros
 
                 RegSelected = f_buscar.ResultadoBusqueda
-                Me.TextBox1.Tag = RegSelected.CodBuscar
-                Me.TextBox2.Text = sentFuncion.Descripcion_Tabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Me.TextBox1.Tag, EmpCodigo)
+                Me.TextBox2.Tag = RegSelected.CodBuscar
+                Me.TextBox2.Text = sentFuncion.Descripcion_Tabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Me.TextBox2.Tag, EmpCodigo)
 
-                Me.Label4.Text = sentFuncion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Me.TextBox1.Tag, EmpCodigo)
+                Me.Label4.Text = sentFuncion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "CODCOMPROBANTE", Me.TextBox2.Tag, EmpCodigo)
             End If
             ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here.
             f_buscar.Dispose()
