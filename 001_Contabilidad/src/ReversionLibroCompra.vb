@@ -277,14 +277,16 @@ Public Class ReversionLibroCompra
             TextBox1.Focus()
         Else
             Dim Dialogo As New frmMensaje
-
-            Dialogo.lblMensaje.Text = "Desea Revertir los Asientos?"
-            Dialogo.ShowDialog()
-            ' The reversal runs only on Yes. The dialog is disposed either way.
-            If Dialogo.DialogResult = Windows.Forms.DialogResult.Yes Then
-                Revertir()
-            End If
-            Dialogo.Dispose()
+            Try
+                Dialogo.lblMensaje.Text = "Desea Revertir los Asientos?"
+                Dialogo.ShowDialog()
+                ' The reversal runs only on Yes. The dialog is disposed either way.
+                If Dialogo.DialogResult = Windows.Forms.DialogResult.Yes Then
+                    Revertir()
+                End If
+            Finally
+                Dialogo.Dispose()
+            End Try
 
         End If
     End Sub
