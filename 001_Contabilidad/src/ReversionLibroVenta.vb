@@ -268,9 +268,8 @@ Public Class ReversionLibroVenta
             End If
         End If
 
-        ' The dates are checked here only when both are filled in. If only one is filled, it is
-        ' passed as typed, and only the Validated handlers have looked at it.
-        If TextBox1.Text <> "" And TextBox2.Text <> "" Then
+        ' Each date is checked here when it is filled in. An empty date is passed as it is.
+        If TextBox1.Text <> "" Then
             If Not (IsDate(TextBox1.Text)) Then
                 Mensaje("Debe cargar una fecha para Desde Fecha de Venta", 5000)
                 TextBox1.Focus()
@@ -280,7 +279,9 @@ Public Class ReversionLibroVenta
                 ' culture's short date format before it is sent.
                 TextBox1.Text = CDate(TextBox1.Text)
             End If
+        End If
 
+        If TextBox2.Text <> "" Then
             If Not (IsDate(TextBox2.Text)) Then
                 Mensaje("Debe cargar una fecha para Hasta Fecha de Venta", 5000)
                 TextBox2.Focus()
