@@ -341,7 +341,6 @@ Public Class Sucursal
             End If
         End If
 
-        If cmdGrabar.Text = "&Grabar Mod." Then cmdGrabar.Text = "&Grabar"
         TextBox2.ReadOnly = False
         HabilitarBotones()
         cmdNuevo.Focus()
@@ -395,6 +394,7 @@ Public Class Sucursal
                 Mensaje("El registro no se ha Eliminado")
             End If
         End If
+        frmM.Dispose()
 
     End Sub
     ''' <summary>
