@@ -478,9 +478,24 @@ Public Class TipoGasto
     End Sub
     Sub VerificarDatos()
         If CargarDatos Then
+            Dim CodActual As Double = Val(TextBox1.Text)
+            Dim PosActual As Integer = 0
+            If ds.Tables.Contains("Table") Then
+                PosActual = Me.BindingContext(ds, "Table").Position
+            End If
             ds.Clear()
             ds = sentTipoGasto.DsRecorrerCodigo(Principal.EmpCodigo)
             CargarDatos = False
+            If CodActual <> 0 Then
+                Dim i As Integer
+                For i = 0 To ds.Tables("Table").Rows.Count - 1
+                    If Val(ds.Tables("Table").Rows(i)("CODTIPOGASTO") & "") = CodActual Then
+                        PosActual = i
+                        Exit For
+                    End If
+                Next
+            End If
+            Me.BindingContext(ds, "Table").Position = PosActual
         End If
     End Sub
 
@@ -906,7 +921,7 @@ Public Class TipoGasto
                         i += 1
                     End While
                 ElseIf hti.Column < LastColumnSelected Then
-                    Dim i As Integer = LastColumnSelected + 1
+                    Dim i As Integer = LastColumnSelected - 1
                     While i >= hti.Column
                         If Not ColSelections.Contains(i) Then
                             ColSelections.Add(i)
@@ -1038,6 +1053,7 @@ Public Class TipoGasto
                 Loop
                 dataReaderDeTipoGasto.Close()
             Catch e As System.Exception
+                Mensaje("Ocurrió un error al cargar el detalle")
             End Try
 
         Catch
@@ -1067,8 +1083,10 @@ Public Class TipoGasto
             TextBox6.Focus()
         Else
             If Val(TextBox1.Text) <> 0 Then
+                Dim Grabado As Boolean = False
                 If EstadoDetalle = 0 Then
                     If sentTipoGasto.InsertarDet(Val(TextBox1.Text), TextBox5.Text, TextBox6.Text, Principal.UsuCodigo, Principal.EmpCodigo, TxtConta1.Tag) > 0 Then
+                        Grabado = True
                         Mensaje("Registro guardado correctamente")
                     Else
                         Mensaje("No se ha guardado el registro")
@@ -1077,6 +1095,7 @@ Public Class TipoGasto
 
                 If EstadoDetalle = 2 Then
                     If sentTipoGasto.ModificarDet(Val(TextBox1.Text), TextBox5.Text, TextBox6.Text, Principal.UsuCodigo, Principal.EmpCodigo, TxtConta1.Tag) Then
+                        Grabado = True
                         Mensaje("Registro modificado correctamente")
                     Else
                         Mensaje("El registro no se ha modificado")
@@ -1084,6 +1103,10 @@ Public Class TipoGasto
                 End If
 
                 If txtFocus.Text = "linea" Then
+                    If Not Grabado Then
+                        TextBox5.Focus()
+                        Exit Sub
+                    End If
                     agregarDetalle()
                     txtFocus.Text = "agregarNuevoDetalle()"
                     txtFocus.Focus()
