@@ -484,6 +484,7 @@ Public Class Usuario
         If Not Ubicacion = 0 Then
             Me.BindingContext(dsModulos, "Table").Position = Ubicacion - 1
             Ubicacion = 0
+            AsignarDataBindsModulos(dsModulos)
         Else
             Me.BindingContext(dsModulos, "Table").Position -= 1
             AsignarDataBindsModulos(dsModulos)
@@ -836,6 +837,7 @@ Public Class Usuario
         Try
             TextBox2.Focus()
             DeshabilitarBotones()
+            EstadoModificacion = False
             cmdGrabar.Text = "&Grabar Mod."
             Label2.Text = "Contraseña Actual"
             Label2.BackColor = Color.Red
@@ -872,7 +874,7 @@ Public Class Usuario
             CargarDatos = True
             CargarDatosSistemas = True
             CargarDatosModulos = True
-            If cmdGrabar.Text = "&Grabar Mod." Then
+            If cmdGrabar.Text = "&Grabar Mod." Or cmdGrabar.Text = "&Grabar Mod.." Then
                 cmdGrabar.Text = "&Grabar"
             Else
                 Call Limpiar()
@@ -910,6 +912,7 @@ Public Class Usuario
                 Mensaje("El registro no se ha Eliminado")
             End If
         End If
+        cuadromensaje.Dispose()
         cmdNuevo.Focus()
     End Sub
 
@@ -1233,13 +1236,13 @@ Public Class Usuario
                 If sentUsuario.ModificarModulosUsuario(j, TextBox1.Text, txtSelect.Text, txtInsert.Text, txtUpdate.Text, txtDelete.Text, txtImprimir.Text, txtVencidas.Text, txtLimiteCredito.Text, txtDescuentos.Text, txtAnular.Text, EmpCodigo) = True Then
                     Mensaje("Modificaciones Establecidas con éxito")
                     Call desabilitar_checkbox()
-                    Call AnteriorModulos()
                 Else
                     Mensaje("Ocurrió un error al establecer las modificaciones")
                 End If
             End If
 
         Next
+        Call AnteriorModulos()
         CargarDatos = True
         CargarDatosSistemas = True
         CargarDatosModulos = True
