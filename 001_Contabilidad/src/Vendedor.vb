@@ -389,7 +389,9 @@ Public Class Vendedor
         'Modificacion
         If cmdGrabar.Text = "&Grabar Mod." And estado = 2 Then
             ' The update key is the CODVENDEDOR held in TextBox1, so a record must be displayed.
-            If sentVendedor.Modificar(CInt(TextBox1.Text), Principal.UsuCodigo, TextBox2.Text, TextBox3.Text, TextBox4.Tag) = True Then
+            If TextBox1.Text.Length = 0 Then
+                Mensaje("Registro no se ha modificado")
+            ElseIf sentVendedor.Modificar(CInt(TextBox1.Text), Principal.UsuCodigo, TextBox2.Text, TextBox3.Text, TextBox4.Tag) = True Then
                 Mensaje("Registro Modificado")
             Else
                 Mensaje("Registro no se ha modificado")
@@ -439,6 +441,7 @@ Public Class Vendedor
                 Mensaje("Registro no fue Eliminado")
             End If
         End If
+        msg.Dispose()
     End Sub
     Public Sub Primero()
         VerificarDatos()
