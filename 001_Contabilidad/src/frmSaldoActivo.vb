@@ -396,10 +396,9 @@ Partial Public Class frmSaldoActivo
             ' so both strings must match exactly, ampersand included.
             If cmdGrabar.Text = "&Grabar" Then
 
-                ' The asset code goes through CBool, which gives True for any non-zero number, so
-                ' the success message needs the insert to return True for an existing asset. A
-                ' non-numeric or empty code throws before the insert is called.
-                If CBool(TextBox1.Text) = sentRevaluo.InsertarSaldoActivo(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Inicio, Fecha_Fin, TextBox4.Tag, TextBox4.Tag, True, CLng(TextBox1.Text), TxtMoneda1.TxtMonedaBase, TxtMoneda2.TxtMonedaBase, TxtMoneda3.TxtMonedaBase) Then
+                ' The success message needs the insert to return True. An empty or zero code (no
+                ' asset found for the number) is reported as not saved without calling the insert.
+                If Val(TextBox1.Text) <> 0 AndAlso sentRevaluo.InsertarSaldoActivo(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Inicio, Fecha_Fin, TextBox4.Tag, TextBox4.Tag, True, CLng(TextBox1.Text), TxtMoneda1.TxtMonedaBase, TxtMoneda2.TxtMonedaBase, TxtMoneda3.TxtMonedaBase) = True Then
                     Mensaje("Registro grabado correctamente")
                 Else
                     Mensaje("El registro no se ha grabado")
@@ -423,7 +422,8 @@ Partial Public Class frmSaldoActivo
                     TxtMoneda2.DataBindings.Clear()
                     TxtMoneda3.DataBindings.Clear()
 
-                    ' Same comparison as in new mode, but using the values copied above.
+                    ' The insert result is compared with CBool of the code, using the values
+                    ' copied above.
                     If CBool(TextBox1.Text) = sentRevaluo.InsertarSaldoActivo(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Inicio, Fecha_Fin, CodigoMonedaAnterior, CodigoMonedaAnterior, True, CLng(CodigoAnterior), RevalAnterior, DepredAnterior, CuotaDepreAnterior) Then
                         Mensaje("Registro modificado correctamente")
                     Else
