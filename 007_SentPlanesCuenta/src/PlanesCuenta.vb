@@ -118,9 +118,12 @@ Public Class PlanesCuenta
         ' Lists models for every company, with no CODEMPRESA filter.
         da = New SqlDataAdapter("SELECT CODMODELO, DESMODELO FROM MODELO", cnn)
         ds = New DataSet
-        da.Fill(ds)
-        cnn.Close()
-        ser.Cerrar(cnn)
+        Try
+            da.Fill(ds)
+        Finally
+            cnn.Close()
+            ser.Cerrar(cnn)
+        End Try
         ComBoBoxModelo = ds
     End Function
 
@@ -132,9 +135,12 @@ Public Class PlanesCuenta
         sql = "SELECT CODPLANCUENTA  FROM PLANCUENTAS WHERE CODEMPRESA = " & codigo_empresa & ""
         da = New SqlDataAdapter(sql, cnn)
         ds = New DataSet
-        da.Fill(ds)
-        cnn.Close()
-        ser.Cerrar(cnn)
+        Try
+            da.Fill(ds)
+        Finally
+            cnn.Close()
+            ser.Cerrar(cnn)
+        End Try
         DsRecorrerCodigo = ds
     End Function
 
@@ -146,8 +152,11 @@ Public Class PlanesCuenta
         sql = "SELECT * FROM PLANCUENTAS WHERE CODPLANCUENTA = " & codigo_de_busqueda & " AND CODEMPRESA = " & codigo_empresa & ""
         da = New SqlDataAdapter(sql, cnn)
         ds = New DataSet
-        da.Fill(ds)
-        cnn.Close()
+        Try
+            da.Fill(ds)
+        Finally
+            cnn.Close()
+        End Try
         DsRecorrerDescripcion = ds
     End Function
 
@@ -165,8 +174,11 @@ Public Class PlanesCuenta
         " FROM PLANCUENTAS WHERE CODEMPRESA = " & Codigo_De_Empresa & ""
         Try
             cmd = New SqlCommand(sql, cnn)
-            dr = cmd.ExecuteReader()
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
             Return dr
+        Catch
+            cnn.Close()
+            Throw
         Finally
         End Try
     End Function
