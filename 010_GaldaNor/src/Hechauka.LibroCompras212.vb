@@ -20,7 +20,7 @@ Partial Public Class Hechauka
               " DECLARE @FECHA1 DATETIME  DECLARE @FECHA2 DATETIME  " & _
               " SET @FECHA1 = CAST(@PFECHA1 AS DATETIME)  " & _
               " SET @FECHA2 = CAST(@PFECHA2 AS DATETIME)  " & _
-              " SET @TIPOREPORTE =   1  " & _
+              " SET @TIPOREPORTE = @PTIPOREPORTE  " & _
               " SET @TIPOINFORMACION = 912  " & _
               " SET @CODIGOFORMULARIO = 212  " & _
               " SET @CODEMPRESA = " & codempresa & "  " & _
@@ -396,6 +396,7 @@ Partial Public Class Hechauka
             ' cast to DATETIME inside the query.
             cmd.Parameters.AddWithValue("@PFECHA1", If(Fecha1, String.Empty))
             cmd.Parameters.AddWithValue("@PFECHA2", If(Fecha2, String.Empty))
+            cmd.Parameters.AddWithValue("@PTIPOREPORTE", Tiporeporte)
             da = New SqlDataAdapter(cmd)
             ' Fill builds the columns from the result, so column names and their order come from
             ' the SELECT aliases.
