@@ -39,7 +39,7 @@ Partial Public Class Hechauka
                 " SUBSTRING(RTRIM(LTRIM(RUCCONTRIBUYENTE)),1,LEN(RTRIM(LTRIM(RUCCONTRIBUYENTE))) - 2)  AS RUC, " & _
                 " SUBSTRING(RUCCONTRIBUYENTE,LEN(RTRIM(LTRIM(RUCCONTRIBUYENTE))),1) AS DIGITOVERIFICADOR, " & _
                 " SUBSTRING(RTRIM(LTRIM(NOMCONTRIBUYENTE)),0,80) AS NOMBRE, " & _
-                " SUBSTRING(RTRIM(LTRIM(RUCREPRESENTANTE)),0,15) AS RUCREPRESENTANTELEGAL, " & _
+                " SUBSTRING(RTRIM(LTRIM(RUCREPRESENTANTE)),1,LEN(RTRIM(LTRIM(RUCREPRESENTANTE))) - 1) AS RUCREPRESENTANTELEGAL, " & _
                 " SUBSTRING(RUCREPRESENTANTE,LEN(RTRIM(LTRIM(RUCREPRESENTANTE))),1) AS DIGITOVERIFICADORLEGAL, " & _
                 " SUBSTRING(RTRIM(LTRIM(NOMREPRESENTANTE)),0,80) AS NOMBREREPRESENTANTELEGAL, " & _
                 " 0 AS CANTIDADREGISTROS, " & _
@@ -170,7 +170,7 @@ Partial Public Class Hechauka
                 " 0 AS  VALORIVA " & _
                 " FROM PROVEEDOR PR INNER JOIN CONCOMPRAS C ON PR.CODPROVEEDOR = C.CODPROVEEDOR " & _
                 " WHERE C.CODCOMPRA IS NULL AND (ISNULL(C.TIPOOPERACION,0) = 2 OR ISNULL(C.TIPOOPERACION,0) = 3) " & _
-                " AND C.CODCOMPRA NOT IN(SELECT CODCOMPRA FROM PAGORETENFACTURA) " & _
+                " AND NOT EXISTS(SELECT 1 FROM PAGORETENFACTURA PRF WHERE PRF.CODCOMPRA = C.CODCOMPRA) " & _
                 " AND C.FECCOMPROBANTE BETWEEN @FECHA1 AND @FECHA2 " & _
                 " ORDER BY TIPO "
 
@@ -187,6 +187,7 @@ Partial Public Class Hechauka
             cnn.Close()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Throw
         Finally
             cnn.Close()
             ser.Cerrar(cnn)
@@ -253,12 +254,12 @@ Partial Public Class Hechauka
                 " + " & _
                 " ISNULL((SELECT COUNT(*) FROM DEVOLUCIONCOMPRA WHERE FECHADEVOLUCION BETWEEN @FECHA1 AND @FECHA2),0) " & _
                 " AS CANTIDADREGISTROS, " & _
-                " ISNULL((SELECT LTRIM(RTRIM(STR(SUM((IMPORTEGRABADA+IMPORTEEXENTA)*COTIZACION1),20,0)))  " & _
+                " LTRIM(RTRIM(STR(ISNULL((SELECT SUM((IMPORTEGRABADA+IMPORTEEXENTA)*COTIZACION1)  " & _
                 " FROM CONVENTAS V INNER JOIN TIPOCOMPROBANTE TC ON TC.CODCOMPROBANTE = V.CODCOMPROBANTE " & _
                 " WHERE ANULADO = 0 AND FECCOMPROBANTE BETWEEN @FECHA1 AND @FECHA2 " & ComprobantesVentas & " ),0) " & _
                 " + " & _
-                " ISNULL((SELECT LTRIM(RTRIM(STR(SUM((TOTALDEVOLUCION)* COTIZACION1),20,0)))  " & _
-                " FROM DEVOLUCIONCOMPRA WHERE FECHADEVOLUCION BETWEEN @FECHA1 AND @FECHA2),0) " & _
+                " ISNULL((SELECT SUM((TOTALDEVOLUCION)* COTIZACION1)  " & _
+                " FROM DEVOLUCIONCOMPRA WHERE FECHADEVOLUCION BETWEEN @FECHA1 AND @FECHA2),0),20,0))) " & _
                 " AS MONTOTOTAL, " & _
                 " 1 AS TIPOTRANSACCION, " & _
                 " 1 AS TIPODOCUMENTO, " & _
@@ -429,6 +430,7 @@ Partial Public Class Hechauka
             cnn.Close()
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Throw
         Finally
             cnn.Close()
             ser.Cerrar(cnn)
