@@ -22,8 +22,8 @@ Partial Public Class Hechauka
 
         sql = ""
         ' If the company has no customer '999', @CODCLIENTEGENERAL stays NULL. Comparisons with it
-        ' are then never true, so the count counts no sale, CANTIDADREGISTROS is 1, and no row
-        ' gets the consolidated-customer values.
+        ' are then never true, so no row gets the consolidated-customer values. CANTIDADREGISTROS
+        ' counts the detail rows.
         sql = " DECLARE @TIPOREPORTE INTEGER " &
               " DECLARE @TIPOINFORMACION INTEGER " &
               " DECLARE @CODIGOFORMULARIO INTEGER " &
@@ -49,10 +49,9 @@ Partial Public Class Hechauka
               " SUBSTRING(RTRIM(LTRIM(RUCREPRESENTANTE)),0,15) AS RUCREPRESENTANTELEGAL, " &
               " SUBSTRING(RUCREPRESENTANTE,LEN(RTRIM(LTRIM(RUCREPRESENTANTE))),1) AS DIGITOVERIFICADORLEGAL, " &
               " SUBSTRING(RTRIM(LTRIM(NOMREPRESENTANTE)),0,80) AS NOMBREREPRESENTANTELEGAL, " &
-              " ISNULL((SELECT COUNT(*) FROM CONVENTAS CV " &
+              " ISNULL((SELECT COUNT(*) FROM CLIENTES CLC INNER JOIN CONVENTAS CV ON CLC.CODCLIENTE = CV.CODCLIENTE " &
               " WHERE CV.ANULADO = 0 " &
-              " AND CV.CODCLIENTE <> @CODCLIENTEGENERAL " &
-              " AND CV.FECCOMPROBANTE BETWEEN @FECHA1 AND @FECHA2),0) + 1 AS CANTIDADREGISTROS, " &
+              " AND CV.FECCOMPROBANTE BETWEEN @FECHA1 AND @FECHA2),0) AS CANTIDADREGISTROS, " &
               " ISNULL((SELECT LTRIM(RTRIM(STR(SUM((IMPORTEGRABADA+IMPORTEEXENTA)*COTIZACION1),20,0))) FROM CONVENTAS WHERE ANULADO = 0 AND FECCOMPROBANTE BETWEEN @FECHA1 AND @FECHA2),0) AS MONTOTOTAL, " &
               " 1 AS TIPOTRANSACCION, " &
               " 1 AS TIPODOCUMENTO, " &
@@ -171,9 +170,10 @@ Partial Public Class Hechauka
 
         Catch ex As Exception
 
-            ' After an error the method still returns dt, empty or partly filled. Callers cannot
-            ' tell a failure from an empty range.
+            ' After an error is shown it is raised again, so callers can tell a failure from an
+            ' empty range.
             MsgBox(ex.ToString)
+            Throw
 
         Finally
             ' This runs even when Fill throws. Closing a SqlConnection that is already closed does
@@ -357,7 +357,7 @@ Partial Public Class Hechauka
               "'' AS NROTIMBRADO" &
               " FROM PROVEEDOR PR INNER JOIN CONCOMPRAS C ON PR.CODPROVEEDOR = C.CODPROVEEDOR " &
               " WHERE C.CODCOMPRA IS NULL AND (ISNULL(C.TIPOOPERACION,0) = 2 OR ISNULL(C.TIPOOPERACION,0) = 3) " &
-              " AND C.CODCOMPRA NOT IN(SELECT CODCOMPRA FROM PAGORETENFACTURA) " &
+              " AND (C.CODCOMPRA IS NULL OR C.CODCOMPRA NOT IN(SELECT CODCOMPRA FROM PAGORETENFACTURA)) " &
               " AND C.FECCOMPROBANTE BETWEEN @FECHA1 AND @FECHA2 " &
               " ORDER BY TIPO "
 
@@ -379,6 +379,7 @@ Partial Public Class Hechauka
         Catch ex As Exception
 
             MsgBox(ex.ToString)
+            Throw
 
         Finally
             cnn.Close()
@@ -422,10 +423,12 @@ Partial Public Class Hechauka
             da.SelectCommand.Parameters.AddWithValue("@PFECHA1", desde)
             da.SelectCommand.Parameters.AddWithValue("@PFECHA2", hasta)
 
-            ' Errors are swallowed. The caller gets an empty or partly filled table.
+            ' Errors are passed on to the caller.
             da.Fill(dt)
 
         Catch ex As Exception
+
+            Throw
 
         Finally
 
