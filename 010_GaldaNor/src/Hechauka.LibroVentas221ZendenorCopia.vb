@@ -57,14 +57,14 @@ Partial Public Class Hechauka
                             vbCrLf & " " & _
                             vbCrLf & " ),0) " & _
                             vbCrLf & " + " & _
-                            vbCrLf & " ISNULL((SELECT COUNT(*) FROM DEVOLUCIONCOMPRA WHERE FECHADEVOLUCION BETWEEN @FECHA1 AND @FECHA2),0) " & _
+                            vbCrLf & " ISNULL((SELECT COUNT(*) FROM DEVOLUCIONCOMPRA WHERE FECHADEVOLUCION BETWEEN @FECHA1 AND @FECHA2 AND CODEMPRESA = @CODEMPRESA),0) " & _
                             vbCrLf & " AS CANTIDADREGISTROS, " & _
-                            vbCrLf & " ISNULL((SELECT LTRIM(RTRIM(STR(SUM((IMPORTEGRABADA+IMPORTEEXENTA)*COTIZACION1),20,0)))  " & _
+                            vbCrLf & " LTRIM(RTRIM(STR(ISNULL((SELECT SUM((IMPORTEGRABADA+IMPORTEEXENTA)*COTIZACION1)  " & _
                             vbCrLf & " FROM CONVENTAS V INNER JOIN TIPOCOMPROBANTE TC ON TC.CODCOMPROBANTE = V.CODCOMPROBANTE " & _
                             vbCrLf & " WHERE ANULADO = 0 AND FECCOMPROBANTE BETWEEN @FECHA1 AND @FECHA2 " & ComprobantesVentas & " ),0) " & _
                             vbCrLf & " + " & _
-                            vbCrLf & " ISNULL((SELECT LTRIM(RTRIM(STR(SUM((TOTALDEVOLUCION)* COTIZACION1),20,0)))  " & _
-                            vbCrLf & " FROM DEVOLUCIONCOMPRA WHERE FECHADEVOLUCION BETWEEN @FECHA1 AND @FECHA2),0) " & _
+                            vbCrLf & " ISNULL((SELECT SUM((TOTALDEVOLUCION)* COTIZACION1)  " & _
+                            vbCrLf & " FROM DEVOLUCIONCOMPRA WHERE FECHADEVOLUCION BETWEEN @FECHA1 AND @FECHA2 AND CODEMPRESA = @CODEMPRESA),0),20,0))) " & _
                             vbCrLf & " AS MONTOTOTAL, " & _
                             vbCrLf & " 1 AS TIPOTRANSACCION, " & _
                             vbCrLf & " 1 AS TIPODOCUMENTO, " & _
