@@ -28,7 +28,7 @@ Declare @FECHA2 DATETIME, @CODCLIENTEGENERAL NUMERIC
 Set @TIPOREPORTE = 1  
 Set @TIPOINFORMACION = 911  
 Set @CODIGOFORMULARIO = 211 
-Set @CODEMPRESA = 1 
+Set @CODEMPRESA = @P_CODEMPRESA 
 Select 
  1 AS _1_TIPO,  
 CASE  
@@ -246,6 +246,7 @@ WHERE DV.FECHADEVOLUCION BETWEEN @FECHA1 And @FECHA2
             ' the parameter unsupplied and the command fails.
             cmd.Parameters.AddWithValue("@P_FECHA1", If(Fecha1, ""))
             cmd.Parameters.AddWithValue("@P_FECHA2", If(Fecha2, ""))
+            cmd.Parameters.AddWithValue("@P_CODEMPRESA", codempresa)
             da = New SqlDataAdapter(cmd)
             da.Fill(dt)
             cnn.Close()
