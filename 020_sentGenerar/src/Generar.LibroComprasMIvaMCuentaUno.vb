@@ -76,7 +76,7 @@ Partial Public Class Generar
                       "AND C.ACCION <> 1  " & vbCrLf &
                       "AND C.CODASIENTO IS NULL AND C.CODIVA IS NULL  " & vbCrLf &
                       "AND exists (SELECT CODCONCOMPRA FROM CONCOMPRASDETALLE WITH (NOLOCK) where CODCONCOMPRA = C.CODCONCOMPRA) " & condiciones & " " & vbCrLf &
-                      "ORDER BY C.NUMCOMPRA, C.CODCOMPROBANTE "
+                      "ORDER BY C.NUMCOMPRA, C.CODCOMPROBANTE, C.CODCONCOMPRA "
 
         Try
             Dim cmdPpal As New SqlClient.SqlCommand(sqlBusqueda, cnn2)
@@ -102,10 +102,13 @@ Partial Public Class Generar
 
                         If numcomdet.Trim <> CStr(.Item("NUMCOMPRA")).Trim _
                         Or CoddetAsientos <> .Item("CODCOMPROBANTE") _
+                        Or codconcompraDet <> .Item("CODCONCOMPRA") _
                         Then
 
 
                             numcomdet = CStr(.Item("NUMCOMPRA")).Trim
+
+                            codconcompraDet = .Item("CODCONCOMPRA")
 
                             CoddetAsientos = .Item("CODCOMPROBANTE")
 
@@ -347,6 +350,8 @@ Partial Public Class Generar
                 End Try
             End With
         Finally
+            cnn2.Close()
+            cnn3.Close()
         End Try
 
         Return vectorAsiento
@@ -388,10 +393,10 @@ Partial Public Class Generar
             Return False
         Finally
             ' Busy systems should close connections as quickly as possible.
-            cnn.Close()
+            cnnAsientos.Close()
             ' Enable the connection to be re-used before
             ' our last reference is garbage collected.
-            abd.Cerrar(cnn)
+            abd.Cerrar(cnnAsientos)
         End Try
     End Function
     Public Function Actualizar(ByVal sqlGeneral As String) As Boolean
