@@ -160,7 +160,7 @@ Partial Public Class Generar
                 ConexionBD.Close()
             End Try
         Finally
-
+            ConexionBD.Close()
         End Try
         Return Respuesta
     End Function
