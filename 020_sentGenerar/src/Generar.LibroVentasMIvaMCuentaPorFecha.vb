@@ -209,6 +209,9 @@ Partial Public Class Generar
                 NumeroFin = dr.Item("ASIENTOFIN")
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                reg(1) = -1 'Error en la generacion de asientos
+                reg(2) = -1 'Error en la generacion de asientos
+                Return reg
 
             Finally
                 dr.Close()
@@ -228,6 +231,8 @@ Partial Public Class Generar
                 trans.Commit()
 
             Catch ex As Exception
+                reg(1) = -1 'Error en la generacion de asientos
+                reg(2) = -1 'Error en la generacion de asientos
                 Try
                     trans.Rollback("GenerarAsiento")
                 Catch ex2 As SqlException
@@ -248,7 +253,7 @@ Partial Public Class Generar
         Catch ex As SqlException
             MsgBox(ex.ToString)
         Finally
-
+            cnn.Close()
         End Try
         Return reg
     End Function
@@ -370,6 +375,8 @@ Partial Public Class Generar
                 End While
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                a(1) = -1 'Error en la generacion de asientos
+                Return a
             Finally
                 dr.Close()
             End Try
@@ -398,7 +405,7 @@ Partial Public Class Generar
                 cnn.Close()
             End Try
         Finally
-
+            cnn.Close()
         End Try
         Return a
 
