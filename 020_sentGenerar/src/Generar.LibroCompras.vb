@@ -48,10 +48,6 @@ Partial Public Class Generar
                 detAsiento3 = New DataTable
                 Call MakeTable3()
                 Do While drLibro.Read
-                    If generarUNO Then
-                        ' With generarUNO, each row's own comment replaces the one passed in.
-                        Comentario_Asiento = dr.Item("COMENTARIOD")
-                    End If
                     ' VB's And binds tighter than Or, so each key counts only when its agrupar
                     ' flag is set, and any one changed key starts a new entry. Neither operator
                     ' short-circuits, so every field is read on every row.
@@ -129,6 +125,10 @@ Partial Public Class Generar
                         End If
                     End If
 
+                    If generarUNO Then
+                        ' With generarUNO, each row's own comment replaces the one passed in.
+                        Comentario_Asiento = dr.Item("COMENTARIOD")
+                    End If
                     ImpIVA += dr.Item("IMPORTEIVA")
                     ' Exempt and taxable base go to the row's account; VAT is kept apart and
                     ' posted to Cuenta_IVA_DEBE.
@@ -154,9 +154,6 @@ Partial Public Class Generar
                 ' order.
                 CanAsientos = 0
                 Do While drLibro.Read
-                    If generarUNO Then
-                        Comentario_Asiento = dr.Item("COMENTARIOH")
-                    End If
                     If CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or CotizacionGrupo1 <> dr.Item("Cotizacion1") And agruparFC Or CotizacionGrupo2 <> dr.Item("Cotizacion2") And agruparFC Then
                         If Total2 <> 0 Then
                             Call MakeDataSet(CanAsientos, "1010101001", "Pedro Alvarez", 0, Total2, Comentario_Asiento, Cuenta, 1)
@@ -178,6 +175,9 @@ Partial Public Class Generar
                         End If
                     End If
 
+                    If generarUNO Then
+                        Comentario_Asiento = dr.Item("COMENTARIOH")
+                    End If
                     ' The credit side carries exempt + base + VAT, which balances the two debit
                     ' lines. Example: exempt 100, base 1000, VAT 210 gives debits of 1100 and 210
                     ' and a credit of 1310.
@@ -186,6 +186,7 @@ Partial Public Class Generar
                 Call MakeDataSet(CanAsientos, "1010101001", "Pedro Alvarez", 0, Total2, Comentario_Asiento, Cuenta, 1)
                 drLibro.Close()
             Catch ex As Exception
+                Throw
             End Try
 
             x = 1
@@ -235,6 +236,7 @@ Partial Public Class Generar
             Return ArregloRetorno
         Finally
             cnn.Close()
+            cnn2.Close()
         End Try
     End Function
 
