@@ -67,7 +67,7 @@ Partial Public Class Generar
                 cmd.Parameters.AddWithValue("@FechaDesde", Fecha_Comprobante_Desde)
                 cmd.Parameters.AddWithValue("@FechaHasta", Fecha_Comprobante_Hasta)
             End If
-            dr = cmd.ExecuteReader()
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         Finally
 
@@ -124,12 +124,14 @@ Partial Public Class Generar
                 ' run are not stamped again.
                 detAsiento3 = New DataTable
                 MakeTable3()
+                ' CanAsientos is a field, so it still holds the previous run's count when the
+                ' form runs this again; the first row must open entry 1.
+                CanAsientos = 0
 
                 While drLibro.Read()
-                    If generarUNO Then Comentario_Asiento = dr("COMENTARIOD")
                     ' A change in any enabled grouping key closes the previous entry and opens the
                     ' next. Keys that are not enabled never cause a split.
-                    If (CentroAnt <> dr("CODCENTRO") And agruparCC) Or (ComprobanteAnt <> dr("CODCOMPROBANTE") And agruparTC) Or (MonedaAnt <> dr("CODMONEDA") And agruparM) Or (Cotiz1Ant <> dr("Cotizacion1") And agruparFC) Or (Cotiz2Ant <> dr("Cotizacion2") And agruparFC) Then
+                    If CanAsientos = 0 Or (CentroAnt <> dr("CODCENTRO") And agruparCC) Or (ComprobanteAnt <> dr("CODCOMPROBANTE") And agruparTC) Or (MonedaAnt <> dr("CODMONEDA") And agruparM) Or (Cotiz1Ant <> dr("Cotizacion1") And agruparFC) Or (Cotiz2Ant <> dr("Cotizacion2") And agruparFC) Then
                         ' Writes the finished group's net debit. The VAT amounts are written
                         ' separately from dtIVA, one line per tax code.
                         If TotalDebe <> 0 Then
@@ -230,6 +232,7 @@ Partial Public Class Generar
                             CuentaAnt = dr("CUENTAD")
                         End If
                     End If
+                    If generarUNO Then Comentario_Asiento = dr("COMENTARIOD")
                     TotalIVA = TotalIVA + dr("IMPORTEIVA")
                     ' Net debit = exempt + tax base. For example, exempt 100 and base 500 give a
                     ' debit of 600, and VAT of 105 goes to the VAT accounts.
@@ -255,8 +258,7 @@ Partial Public Class Generar
                 CuentaAnt = 0
                 CanAsientos = 0
                 While drLibro.Read()
-                    If generarUNO Then Comentario_Asiento = dr("COMENTARIOH")
-                    If (CentroAnt <> dr("CODCENTRO") And agruparCC) Or (ComprobanteAnt <> dr("CODCOMPROBANTE") And agruparTC) Or (MonedaAnt <> dr("CODMONEDA") And agruparM) Or (Cotiz1Ant <> dr("Cotizacion1") And agruparFC) Or (Cotiz2Ant <> dr("Cotizacion2") And agruparFC) Then
+                    If CanAsientos = 0 Or (CentroAnt <> dr("CODCENTRO") And agruparCC) Or (ComprobanteAnt <> dr("CODCOMPROBANTE") And agruparTC) Or (MonedaAnt <> dr("CODMONEDA") And agruparM) Or (Cotiz1Ant <> dr("Cotizacion1") And agruparFC) Or (Cotiz2Ant <> dr("Cotizacion2") And agruparFC) Then
                         If TotalHaber <> 0 Then
                             MakeDataSet(CanAsientos, "1010101001", "Juan Perez", "0", CStr(TotalHaber), Comentario_Asiento, CLng(CuentaAnt), 1)
                             TotalHaber = 0
@@ -276,6 +278,7 @@ Partial Public Class Generar
                             CuentaAnt = dr("CUENTAH")
                         End If
                     End If
+                    If generarUNO Then Comentario_Asiento = dr("COMENTARIOH")
                     ' Credit = exempt + base + VAT. With the figures above, 100 + 500 + 105 = 705,
                     ' which matches the debit of 600 + 105.
                     TotalHaber = TotalHaber + dr("IMPORTEEXENTA") + dr("IMPORTEBASEIMPO") + dr("IMPORTEIVA")
@@ -283,9 +286,9 @@ Partial Public Class Generar
                 MakeDataSet(CanAsientos, "1010101001", "Juan Perez", "0", CStr(TotalHaber), Comentario_Asiento, CLng(CuentaAnt), 1)
                 drLibro.Close()
             Catch exGenerar As Exception
-                ' The message is shown but the error is not raised again, so whatever entries were
-                ' built still go through the saving loop below.
+                ' The message is shown and none of the entries built so far is saved.
                 MsgBox(exGenerar.Message, MsgBoxStyle.OkOnly)
+                Throw
             End Try
 
             Actual = 1
@@ -302,7 +305,8 @@ Partial Public Class Generar
                 ' Fills detAsiento2 with the lines of entry number Actual.
                 CrearDataTable(Actual)
                 NumAsiento = sentAsientos.NuevoAsiento(EmpCodigo)
-                CodAsiento = CLng(sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, CLng(detAsiento3.Rows(CInt(Actual - 1))("Centro")), SucCodigo, NumAsiento, EmpCodigo, CDate(Fecha_Asiento), CDec(detAsiento3.Rows(CInt(Actual - 1))("Cotizacion1")), CDec(detAsiento3.Rows(CInt(Actual - 1))("Cotizacion2")), 0, 1, 0, detAsiento2)(0))
+                Dim filaGrupo As DataRow = detAsiento3.Select("Actual = " & Actual)(0)
+                CodAsiento = CLng(sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, CLng(filaGrupo("Centro")), SucCodigo, NumAsiento, EmpCodigo, CDate(Fecha_Asiento), CDec(filaGrupo("Cotizacion1")), CDec(filaGrupo("Cotizacion2")), 0, 1, 0, detAsiento2)(0))
                 ' A zero code means the entry was not saved. The whole transaction is rolled back,
                 ' and the numbers gathered so far are returned.
                 If CodAsiento = 0 Then
@@ -331,6 +335,8 @@ Partial Public Class Generar
             Return Resultado
         Finally
             cnn.Close()
+            cnn2.Close()
+            cnn3.Close()
         End Try
     End Function
 
