@@ -221,6 +221,7 @@ Partial Public Class Generar
         cnn = New SqlConnection
         Dim abd = New BD.ABD
         cnn = abd.Abrir()
+        Dim cnnAsiento As SqlConnection = cnn
         cnn2 = New SqlConnection
         abd = New BD.ABD
         cnn2 = abd.Abrir()
@@ -300,7 +301,7 @@ Partial Public Class Generar
                     ' This uses the same period and company filters as LeerRevaluoDebe, plus the
                     ' asset account and, when grouping, the cost center. The REVALUO rows found
                     ' are then the ones summed into the current line.
-                    sql = "SELECT R.CODREVALUO from REVALUO R, ACTIVOFIJO A, CONCOMPRAS C " &
+                    sql = "SELECT R.CODREVALUO from REVALUO R, ACTIVOFIJO A " &
                     "WHERE A.CUENTAACTIVO = " & elloDB & " " &
                     "AND R.CODASIENTO IS NULL "
                     If agruparCC = True Then
@@ -337,6 +338,7 @@ Partial Public Class Generar
                 End If
 
             Catch ex As Exception
+                Throw
             End Try
             ' Entries are numbered 1..CanAsientos, the same numbers tagged on the lines and on the
             ' REVALUO rows. ListaAsientos(j) follows that order.
@@ -394,6 +396,8 @@ Partial Public Class Generar
             Return ListaAsientos
         Finally
             cnn.Close()
+            cnnAsiento.Close()
+            cnn2.Close()
         End Try
     End Function
     ''' <summary>
