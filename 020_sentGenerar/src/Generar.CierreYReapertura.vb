@@ -121,6 +121,7 @@ Partial Public Class Generar
 
                 End If
             Catch ex As Exception
+                Throw
             End Try
 
             'GRABAR ASIENTOS EN DB
@@ -168,6 +169,9 @@ Partial Public Class Generar
 
         Finally
             cnn.Close()
+            cnn2.Close()
+            If dr IsNot Nothing Then dr.Close()
+            If dr2 IsNot Nothing Then dr2.Close()
 
         End Try
     End Function
@@ -183,7 +187,7 @@ Partial Public Class Generar
 
         Dim ABD As BD.ABD
         ABD = New BD.ABD
-        cnn = ABD.Abrir
+        Dim cnnLectura As SqlConnection = ABD.Abrir
         sql = ""
 
         ' BETWEEN includes both fecini and fecfin. With SinCierre set, entries marked with
@@ -196,12 +200,12 @@ Partial Public Class Generar
 
         Try
 
-            cmd = New SqlCommand(sql, cnn)
+            cmd = New SqlCommand(sql, cnnLectura)
             ' A Nothing argument is sent as an empty string.
             cmd.Parameters.AddWithValue("@empcodigo", If(EmpCodigo, ""))
             cmd.Parameters.AddWithValue("@fecini", If(fecini, ""))
             cmd.Parameters.AddWithValue("@fecfin", If(fecfin, ""))
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
 
         Finally
 
@@ -221,7 +225,7 @@ Partial Public Class Generar
 
         Dim ABD As BD.ABD
         ABD = New BD.ABD
-        cnn = ABD.Abrir
+        Dim cnnLectura As SqlConnection = ABD.Abrir
         sql = ""
 
         sql = "select d.codplancuenta, p.numplancuenta, p.desplancuenta, " & _
@@ -237,11 +241,11 @@ Partial Public Class Generar
 
         Try
 
-            cmd = New SqlCommand(sql, cnn)
+            cmd = New SqlCommand(sql, cnnLectura)
             cmd.Parameters.AddWithValue("@empcodigo", If(EmpCodigo, ""))
             cmd.Parameters.AddWithValue("@fecini", If(fecini, ""))
             cmd.Parameters.AddWithValue("@fecfin", If(fecfin, ""))
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
 
         Finally
 
@@ -359,7 +363,7 @@ Partial Public Class Generar
                 End If
 
             Catch ex As Exception
-
+                Throw
             End Try
 
             'GRABAR ASIENTOS EN DB
@@ -403,6 +407,9 @@ Partial Public Class Generar
 
         Finally
             cnn.Close()
+            cnn2.Close()
+            If dr IsNot Nothing Then dr.Close()
+            If dr2 IsNot Nothing Then dr2.Close()
 
         End Try
     End Function
