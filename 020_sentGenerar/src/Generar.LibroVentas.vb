@@ -200,6 +200,8 @@ Partial Public Class Generar
                 rdr.Close()
 
             Catch ex As Exception
+                sqlT.Rollback("GenerarAsientosLibroVentas")
+                Return asientos
             End Try
             Dim contador As Long = 1
             If CanAsientos = 0 Then
@@ -234,6 +236,7 @@ Partial Public Class Generar
             Return asientos
         Finally
             cnn.Close()
+            cnn2.Close()
         End Try
 
     End Function
@@ -246,16 +249,20 @@ Partial Public Class Generar
     ''' </summary>
     Public Function ControlarCuentasIVA(Codigo_De_Empresa As Integer) As Boolean
         Dim resultado As Boolean
+        Dim conexionAbierta As SqlConnection = Nothing
+        Dim lector As SqlDataReader = Nothing
         Try
             '*************************************************************************************************************************************
             ' SE FIJA QUE LAS CUENTAS DE IVA EN LA TABLA IVA ESTEN CORRECTAMENTE SELECCIONADAS
             '*************************************************************************************************************************************
             Dim cod As New BD.ABD
             cnn = cod.Abrir()
+            conexionAbierta = cnn
             sql = ""
             sql = "SELECT CODIVA, NUMIVA, DESIVA, ISNULL(CUENTADEBE, 0) AS CUENTADEBE, ISNULL(CUENTAHABER, 0) AS CUENTAHABER FROM IVA WHERE CODEMPRESA = " & Codigo_De_Empresa & ""
             cmd = New SqlCommand(sql, cnn)
             dr = cmd.ExecuteReader()
+            lector = dr
             resultado = True
             While dr.Read
                 If dr("CUENTADEBE") = 0 Or dr("CUENTAHABER") = 0 Then
@@ -264,6 +271,9 @@ Partial Public Class Generar
             End While
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            If lector IsNot Nothing Then lector.Close()
+            If conexionAbierta IsNot Nothing Then conexionAbierta.Close()
         End Try
         Return resultado
     End Function
