@@ -317,9 +317,10 @@ Partial Public Class Generar
                 dr2.Close()
 
             Catch ex As Exception
-                ' Errors while reading are shown to the user, and execution goes on to save
-                ' whatever entries were collected.
+                ' Errors while reading are shown to the user, and no entries are saved.
                 MsgBox(ex.Message)
+                MiTransaccion.Rollback("GenerarAsientosLibroVentas")
+                Return resultado
             End Try
 
             Actual = 1
@@ -344,9 +345,10 @@ Partial Public Class Generar
 
                 ' These values from detAsiento3 replace the centre and rate arguments. Currency
                 ' still comes from Codigo_De_Moneda.
-                Codigo_Centro_De_Costos = CStr(detAsiento3.Rows(Actual - 1)("Centro"))
-                Cotizacion1 = CStr(detAsiento3.Rows(Actual - 1)("Cotizacion1"))
-                Cotizacion2 = CStr(detAsiento3.Rows(Actual - 1)("Cotizacion2"))
+                Dim filaAsiento As DataRow = detAsiento3.Select("Actual = " & Actual)(0)
+                Codigo_Centro_De_Costos = CStr(filaAsiento("Centro"))
+                Cotizacion1 = CStr(filaAsiento("Cotizacion1"))
+                Cotizacion2 = CStr(filaAsiento("Cotizacion2"))
 
                 ' Element 0 of GrabarAsiento's result is the new entry id. An id of 0 stops the
                 ' run.
@@ -371,6 +373,7 @@ Partial Public Class Generar
 
         Finally
             cnn.Close()
+            cnn2.Close()
         End Try
 
     End Function
