@@ -215,7 +215,7 @@ Partial Public Class Generar
     ''' </summary>
     Public Function CrearDataTable(ByVal Actual As Long) As DataTable
 
-        Dim tabla As DataTable
+        Dim tabla As DataTable = detAsiento2
         Dim fila As Integer
 
         For fila = 1 To detAsiento.Rows.Count
@@ -293,7 +293,10 @@ Partial Public Class Generar
             End If
             ' The returned reader keeps cnn open while it is in use. cnn, cmd and dr are shared
             ' fields, so every call replaces the previous references.
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnn.Close()
+            Throw
         Finally
 
         End Try
@@ -348,7 +351,10 @@ Partial Public Class Generar
                 cmd.Parameters.AddWithValue("@FechaDesde", Fecha_Comprobante_Desde)
                 cmd.Parameters.AddWithValue("@FechaHasta", Fecha_Comprobante_Hasta)
             End If
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnn.Close()
+            Throw
         Finally
 
         End Try
