@@ -317,8 +317,8 @@ Partial Public Class Generar
             dr.Close()
 
             sql = ""
-            ' This query has no ACCION filter, unlike the first one, so it selects entries from
-            ' every voucher that matches the ranges.
+            ' Like the first one, this query selects only vouchers with ACCION 0 that match the
+            ' ranges.
             sql = " SELECT DISTINCT(C.CODASIENTO) " & _
                  " FROM CONCOMPRAS C" & _
                  " WHERE C.CODEMPRESA = " & CStr(EmpCodigo) & " AND C.CODIVA IS NULL AND C.CODASIENTO IS NOT NULL " & _
@@ -351,6 +351,7 @@ Partial Public Class Generar
                 sql = sql & " AND C.NUMCOMPROBANTE >=@DesdeC"
             End If
             sql = sql & " AND CONVERT(DATETIME, C.FECCOMPROBANTE, 103) BETWEEN (CAST(@FechaDesdeI  AS DATETIME)) AND (CAST(@FechaHastaF  AS DATETIME))   "
+            sql = sql & " AND C.ACCION = 0 "
             cmd = New SqlCommand(sql, cnn)
             cmd.Parameters.AddWithValue("@DesdeFecha", If(Desde_Fecha, ""))
             cmd.Parameters.AddWithValue("@HastaFecha", If(Hasta_Fecha, ""))
@@ -381,7 +382,7 @@ Partial Public Class Generar
         Finally
             ' The reader and connection are closed here even if a step above throws, and the
             ' exception still reaches the caller.
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             cnn.Close()
         End Try
         Return a
