@@ -7,7 +7,7 @@ Partial Public Class GenerarMC
     ''' Reverses entries linked to sales ledger rows that have CODASIENTO set and no CODIVA, CUENTAD
     ''' or CUENTAH. Rows are limited to the fiscal year and to any filter whose two ends are both
     ''' given. Returns the NUMASIENTO values from index 1. On error it shows the message, rolls back
-    ''' and returns whatever the array holds.
+    ''' and passes the error on.
     ''' </summary>
     Public Function RevertirLibroVentaMIVAMULTICUENTA(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, _
                                  ByVal Desde_Fecha As String, ByVal Hasta_Fecha As String, ByVal Desde_N As Long, ByVal Hasta_N As Long, _
@@ -143,20 +143,23 @@ Partial Public Class GenerarMC
             ' The batch order matters. Headers go to ASIENTOSELI first, because the lines archive
             ' joins on it. Lines are deleted and the ledger is unlinked last, because both earlier
             ' statements find entries through CV.CODASIENTO. GROUP BY gives one archive row per
-            ' entry even when several ledger rows share it. ELIMINADO is written as 3.
+            ' entry even when several ledger rows share it; in entry order, each takes the next key
+            ' after the highest one archived. ELIMINADO is written as 3.
             sql = " INSERT INTO ASIENTOSELI(CODASIENTOELI, CODASIENTO, CODSUCURSAL, CODCENTRO,  " & _
                 " CODUSUARIO, CODEMPRESA, CODMONEDA, NUMASIENTO,FECHAASIENTO, COTIZACION1, COTIZACION2, " & _
                 " MARCACIERRE,GENERADO, HISTORICO,FECGRA, FECELIMINADO, USUELIMINADO, ELIMINADO)  " & _
-                " SELECT (SELECT (ISNULL(MAX(AE.CODASIENTOELI),0)+1)  FROM  ASIENTOSELI AE), MAX(CA.CODASIENTO) AS CODASIENTO, " & _
+                " SELECT (SELECT ISNULL(MAX(AE.CODASIENTOELI),0)  FROM  ASIENTOSELI AE) + " & _
+                " (SELECT COUNT(DISTINCT CV.CODASIENTO) FROM CONVENTAS CV WHERE CV.CODEMPRESA = @CodEmpresa AND CV.CODIVA IS NULL AND CV.CUENTAD IS NULL " & _
+                " AND CV.CUENTAH IS NULL " & strWhereConVentas & " AND CV.CODASIENTO <= CA.CODASIENTO), MAX(CA.CODASIENTO) AS CODASIENTO, " & _
                 "MAX(CA.CODSUCURSAL) AS CODSUCURSAL, MAX(CA.CODCENTRO) AS CODCENTRO, " & _
                 " MAX(CA.CODUSUARIO) AS CODUSUARIO, MAX(CA.CODEMPRESA) AS CODEMPRESA, MAX(CA.CODMONEDA) AS CODMONEDA, " & _
                 "MAX(CA.NUMASIENTO) AS NUMASIENTO, MAX(CA.FECHAASIENTO) AS FECHAASIENTO, MAX(CA.COTIZACION1) AS COTIZACION1, " & _
                 "MAX(CA.COTIZACION2) AS COTIZACION1,  MAX(CA.MARCACIERRE) AS MARCACIERRE," & _
-                "MAX(CA.GENERADO) AS GENERADO, MAX(CA.HISTORICO) AS HISTORICO, MAX(CA.FECGRA) AS FECRA, GETDATE(), MAX(CA.CODUSUARIO) AS CODUSUARIO, 3  " & _
+                "MAX(CA.GENERADO) AS GENERADO, MAX(CA.HISTORICO) AS HISTORICO, MAX(CA.FECGRA) AS FECRA, GETDATE(), @UsuEliminado, 3  " & _
                 "from conventas CV, ASIENTOS CA  where CV.CODEMPRESA = " & EmpCodigo & "  " & _
                 "AND CV.CODASIENTO = CA.CODASIENTO AND CV.CODASIENTO IS NOT NULL AND CV.CODIVA IS NULL AND CV.CUENTAD IS NULL  " & _
                 " AND CV.CUENTAH IS NULL   " & strWhereConVentas & " " & _
-                "GROUP BY CV.CODASIENTO " & _
+                "GROUP BY CV.CODASIENTO, CA.CODASIENTO " & _
                 " INSERT INTO DETASIENTOELI (CODDETASIENTOELI, CODASIENTOELI,  CODASIENTO, CODPLANCUENTA, IMPORTED, IMPORTEH, COMENTARIO) " & _
                 " SELECT MAX(DA.CODDETASIENTO) AS CODDETASIENTO, MAX(AE.CODASIENTOELI) AS CODASIENTOELI,  MAX(DA.CODASIENTO) AS CODASIENTO, MAX(DA.CODPLANCUENTA) AS CODPLANCUENTA, " & _
                 "MAX(DA.IMPORTED) AS IMPORTED, MAX(DA.IMPORTEH) AS  IMPORTEH, MAX(DA.COMENTARIO) AS COMENTARIO  " & _
@@ -169,6 +172,8 @@ Partial Public Class GenerarMC
                 "CONVENTAS CV WHERE AE.CODASIENTO = CV.CODASIENTO " & strWhereConVentas & " ) " & _
                 " UPDATE CONVENTAS SET CODASIENTO = NULL where CODEMPRESA = " & EmpCodigo & _
                 " AND CODASIENTO IS NOT NULL AND CODIVA IS NULL AND CUENTAD IS NULL  AND CUENTAH IS NULL   " & strWhereVentas & " "
+            command.Parameters.Add("@CodEmpresa", SqlDbType.BigInt).Value = EmpCodigo
+            command.Parameters.Add("@UsuEliminado", SqlDbType.BigInt).Value = UsuCodigo
             command.CommandText = sql
             command.ExecuteNonQuery()
             ' Headers are deleted one by one from the list read at the start, since the ledger no
@@ -197,18 +202,18 @@ Partial Public Class GenerarMC
         Catch ex As Exception
             MsgBox(ex.Message)
             ' If the rollback itself fails while the transaction still has a connection, the
-            ' method returns without showing the message a second time.
+            ' method passes that error on without showing the message a second time.
             Try
                 transaction.Rollback("ReversionAsientosVentas")
             Catch ex2 As SqlException
                 If (Not transaction.Connection Is Nothing) Then
-                    Return nroAsientosRevertidos
+                    Throw
                 End If
             End Try
             MsgBox(ex.Message)
-            Return nroAsientosRevertidos
+            Throw
         Finally
-            ' Runs on every return path, including the returns inside Catch.
+            ' Runs on every exit, including an error passed on from Catch.
             cnn.Close()
             abd.Cerrar(cnn)
         End Try
@@ -334,13 +339,14 @@ Partial Public Class GenerarMC
                   " INSERT INTO ASIENTOSELI(CODASIENTOELI, CODASIENTO, CODSUCURSAL, CODCENTRO,  " & vbNewLine & _
                   " CODUSUARIO, CODEMPRESA, CODMONEDA, NUMASIENTO,FECHAASIENTO, COTIZACION1, COTIZACION2, " & vbNewLine & _
                   " MARCACIERRE,GENERADO, HISTORICO,FECGRA, FECELIMINADO, USUELIMINADO, ELIMINADO)  " & vbNewLine & _
-                  " SELECT (SELECT (ISNULL(MAX(AE.CODASIENTOELI),0)+1)  FROM  ASIENTOSELI AE), " & vbNewLine & _
+                  " SELECT (SELECT ISNULL(MAX(AE.CODASIENTOELI),0)  FROM  ASIENTOSELI AE) + " & vbNewLine & _
+                  " (SELECT COUNT(DISTINCT T.TCODASIENTO) FROM @ASIENTOS_ELIMINAR T WHERE T.TCODASIENTO <= CC.CODASIENTO), " & vbNewLine & _
                   " MAX(CA.CODASIENTO) AS CODASIENTO, MAX(CA.CODSUCURSAL) AS CODSUCURSAL, MAX(CA.CODCENTRO) AS CODCENTRO, " & vbNewLine & _
                   " MAX(CA.CODUSUARIO) AS CODUSUARIO, MAX(CA.CODEMPRESA) AS CODEMPRESA, MAX(CA.CODMONEDA) AS CODMONEDA, " & vbNewLine & _
                   " MAX(CA.NUMASIENTO) AS NUMASIENTO, MAX(CA.FECHAASIENTO) AS FECHAASIENTO, " & vbNewLine & _
                   " MAX(CA.COTIZACION1) AS COTIZACION1, MAX(CA.COTIZACION2) AS COTIZACION1, " & vbNewLine & _
                   " MAX(CA.MARCACIERRE) AS MARCACIERRE,MAX(CA.GENERADO) AS GENERADO, " & vbNewLine & _
-                  " MAX(CA.HISTORICO) AS HISTORICO, MAX(CA.FECGRA) AS FECRA, GETDATE(), MAX(CA.CODUSUARIO) AS CODUSUARIO, 3 " & vbNewLine & _
+                  " MAX(CA.HISTORICO) AS HISTORICO, MAX(CA.FECGRA) AS FECRA, GETDATE(), @UsuEliminado, 3 " & vbNewLine & _
                   " FROM CONCOMPRAS CC" & vbNewLine & _
                   " INNER JOIN ASIENTOS CA ON CC.CODASIENTO = CA.CODASIENTO " & vbNewLine & _
                   " WHERE CC.CODEMPRESA = " & EmpCodigo & " " & vbNewLine & _
@@ -381,6 +387,7 @@ Partial Public Class GenerarMC
                   " DELETE FROM ASIENTOS WHERE CODASIENTO IN (SELECT TCODASIENTO FROM @ASIENTOS_ELIMINAR)*/ "
 
             command.CommandText = sql
+            command.Parameters.Add("@UsuEliminado", SqlDbType.BigInt).Value = UsuCodigo
 
             ' The timeout is in seconds: 300000 s is about 83 hours.
             command.CommandTimeout = 300000
@@ -403,11 +410,11 @@ Partial Public Class GenerarMC
                 transaction.Rollback("ReversionAsientosCompras")
             Catch ex2 As SqlException
                 If (Not transaction.Connection Is Nothing) Then
-                    Return nroAsientosRevertidos
+                    Throw
                 End If
             End Try
             MsgBox(ex.Message)
-            Return nroAsientosRevertidos
+            Throw
         Finally
             cnn.Close()
             abd.Cerrar(cnn)
