@@ -66,6 +66,8 @@ Partial Public Class GenerarMC
 
         ' This named transaction on cnn is the one committed or rolled back at the end.
         trans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "GenerarAsientosLibroCompras")
+        ' The readers below replace cnn with their own connections, so this one is kept apart.
+        Dim cnnTrn As SqlConnection = cnn
 
         cmd.Connection = cnn
         cmd.Transaction = trans
@@ -147,7 +149,7 @@ Partial Public Class GenerarMC
                                         "EMPRESA MODELO S.A.",
                                         ImporteProductoTotal,
                                         0,
-                                        Comentario_Asiento,
+                                        ComentarioAux,
                                         CodCuenta_Aux,
                                         0,
                                         1)
@@ -168,7 +170,7 @@ Partial Public Class GenerarMC
                                             "EMPRESA MODELO S.A.",
                                             dtDescripcion.Rows(i).Item("Impuesto"),
                                             0,
-                                            Comentario_Asiento,
+                                            ComentarioAux,
                                             dtDescripcion.Rows(i).Item("CuentaDebe"),
                                             0,
                                             1)
@@ -291,7 +293,7 @@ Partial Public Class GenerarMC
                             If generarUNO = False And agruparM = False And agruparFC = False Then
                                 MakeDataSet3(dr2.Item("CODCONCOMPRA"), CanAsientos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, CodCentro, Fecha_Asiento)
                             Else
-                                MakeDataSet3(dr2.Item("CODCONCOMPRA"), CanAsientos, dr2.Item("CODMONEDA"), dr2.Item("COTIZACION1"), dr2.Item("COTIZACION2"), CodCentro, Codigo_Contable)
+                                MakeDataSet3(dr2.Item("CODCONCOMPRA"), CanAsientos, dr2.Item("CODMONEDA"), dr2.Item("COTIZACION1"), dr2.Item("COTIZACION2"), CodCentro, Fecha_Asiento)
                             End If
 
                             'Agregado para descomponer IVA
@@ -481,7 +483,7 @@ Partial Public Class GenerarMC
                                 If generarUNO = False And agruparM = False And agruparFC = False Then
                                     MakeDataSet3(dr2.Item("CODCONCOMPRA"), CanAsientos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, CodCentro, Fecha_Asiento)
                                 Else
-                                    MakeDataSet3(dr2.Item("CODCONCOMPRA"), CanAsientos, dr2.Item("CODMONEDA"), dr2.Item("COTIZACION1"), dr2.Item("COTIZACION2"), CodCentro, Codigo_Contable)
+                                    MakeDataSet3(dr2.Item("CODCONCOMPRA"), CanAsientos, dr2.Item("CODMONEDA"), dr2.Item("COTIZACION1"), dr2.Item("COTIZACION2"), CodCentro, Fecha_Asiento)
                                 End If
 
                                 'Agregado para descomponer IVA
@@ -679,6 +681,8 @@ Partial Public Class GenerarMC
                 Num_Comprobante = 0
                 eligio = False
 
+                dr.Close()
+                cnn.Close()
                 dr = LeerLibroComprasHaberMIvaMCuenta(UsuCodigo,
                                                         EmpCodigo,
                                                         Fecha_Comprobante_Desde,
@@ -736,7 +740,7 @@ Partial Public Class GenerarMC
                                         "EMPRESA MODELO S.A.",
                                         0,
                                         ImporteIvaTotal,
-                                        Comentario_Asiento,
+                                        ComentarioAux,
                                         CodCuenta_Aux,
                                         0,
                                         1)
@@ -795,6 +799,7 @@ Partial Public Class GenerarMC
                                         1)
 
                             CodCuenta_Aux = dr.Item("CODPLANCUENTA")
+                            CodCompra = dr.Item("CODCONCOMPRA")
 
                             ImporteIvaTotal = 0
                             ImporteIva2 = 0
@@ -853,9 +858,9 @@ Partial Public Class GenerarMC
                 dr.Close()
 
             Catch ex As Exception
-                ' A failure while building lines is only shown; saving then goes on with the
-                ' entries counted so far.
+                ' A failure while building lines is shown and passed on, so no entry is saved.
                 MsgBox(ex.Message)
+                Throw
             End Try
 
             Dim c1 As Long = 1
@@ -947,6 +952,9 @@ Partial Public Class GenerarMC
         Finally
 
             cnn.Close()
+            cnn2.Close()
+            cnn3.Close()
+            cnnTrn.Close()
 
         End Try
 
