@@ -25,6 +25,7 @@ Partial Public Class GenerarMC
 
         Dim cmd As SqlCommand = cnn.CreateCommand
         Dim trn As SqlTransaction = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "GenerarAsientoRevaluo")
+        Dim cnnTrn As SqlConnection = cnn
         cmd.Connection = cnn
         cmd.Transaction = trn
         Dim numasiento, i As Long
@@ -65,7 +66,7 @@ Partial Public Class GenerarMC
                         If codcentro <> dr("CODCENTRO") Then
                             ' Closes the previous center's entry with its balancing line for the
                             ' center total mont1 before the next entry begins.
-                            If mont <> 0 Then
+                            If mont1 <> 0 Then
                                 MakeDataSet(CanAsientos, "1010101001", "Pedro Alvarez", "0", mont1, Comentario_Asiento, cta, codcentro, 1)
                                 mont1 = 0
                             End If
@@ -95,7 +96,7 @@ Partial Public Class GenerarMC
                     ' Looks up the unlinked REVALUO records behind this summary row, with the same
                     ' period and value filters as LeerRevaluoDebe, so each can be tied to entry
                     ' CanAsientos.
-                    sql = "SELECT R.CODREVALUO from REVALUO R, ACTIVOFIJO A, CONCOMPRAS C WHERE A.CUENTAACTIVO = @cuenta AND R.CODASIENTO IS NULL "
+                    sql = "SELECT R.CODREVALUO from REVALUO R, ACTIVOFIJO A WHERE A.CUENTAACTIVO = @cuenta AND R.CODASIENTO IS NULL "
 
                     If agruparCC = True Then
                         codcentro = dr("CODCENTRO")
@@ -126,7 +127,7 @@ Partial Public Class GenerarMC
                     numasientos(1) = 0
                 End If
             Catch ex As Exception
-
+                Throw
             End Try
             For i = 1 To CanAsientos
                 Dim grabo As Long
@@ -173,6 +174,8 @@ Partial Public Class GenerarMC
             Return numasientos
         Finally
             cnn.Close()
+            cnn2.Close()
+            cnnTrn.Close()
         End Try
     End Function
     ''' <summary>
@@ -257,6 +260,7 @@ Partial Public Class GenerarMC
 
         Dim cmd As SqlCommand = cnn.CreateCommand
         Dim trn As SqlTransaction = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "GenerarAsientoDepreciacion")
+        Dim cnnTrn As SqlConnection = cnn
         cmd.Connection = cnn
         cmd.Transaction = trn
         Dim numasiento, i As Long
@@ -314,6 +318,8 @@ Partial Public Class GenerarMC
                 End If
 
                 'EMPIEZO DE NUEVO
+                drDepre.Close()
+                cnn.Close()
                 drDepre = Me.LeerDepreciacion(UsuCodigo, EmpCodigo, fecini, fecfin, agruparCC)
                 Dim act1 As String
 
@@ -394,7 +400,7 @@ Partial Public Class GenerarMC
                     act2 = dr("CUENTADEPRECIA")
                 End While
             Catch ex As Exception
-
+                Throw
             End Try
             For i = 1 To CanAsientos
                 Dim grabo As Long
@@ -432,6 +438,8 @@ Partial Public Class GenerarMC
             Return numasientos
         Finally
             cnn.Close()
+            cnn2.Close()
+            cnnTrn.Close()
         End Try
     End Function
     Function LeerDepreciacion(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal fecini As String, ByVal fecfin As String, ByVal agruparCC As Boolean) As SqlDataReader
@@ -451,7 +459,7 @@ Partial Public Class GenerarMC
         ' be a string SQL Server can cast to datetime, or the query fails.
         sql = sql & " SUM(CASE when V.cantidadanho > 0 then (CASE when V.cantidadanho  - (year(cast(@fecfin as datetime)) - year(A.fecadquisicion)) - ((12 - month(A.fecadquisicion)) / 12) > 0 then " & "(((R.ravaluoanterior*A.cohefiactual) / V.cantidadanho) * (12 - (month(A.fecadquisicion) + 1))) / 12 else 0 End) else 0 End) AS CUOTADEPRE "
         sql = sql & " FROM REVALUO R, ACTIVOFIJO A, VIDAUTIL V  "
-        sql = sql & " where R.INICIO = @fecini  AND R.FIN = @fecfin  AND (R.ravaluoanterior*A.cohefiactual) >0 AND R.CODACTIVO = A.CODACTIVO "
+        sql = sql & " where R.CODASIDEP IS NULL AND R.INICIO = @fecini  AND R.FIN = @fecfin  AND (R.ravaluoanterior*A.cohefiactual) >0 AND R.CODACTIVO = A.CODACTIVO "
         sql = sql & " AND A.CODVIDAUTIL = V.CODVIDAUTIL and V.cantidadanho > 0  AND R.CODEMPRESA = " & EmpCodigo & " "
 
         If agruparCC = True Then
