@@ -59,6 +59,8 @@ Partial Public Class GenerarMC
         Dim Transaccion As SqlTransaction
         'Comienzo Transaccion
         Transaccion = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "GenerarAsientosLibroVentas")
+        ' The readers below replace cnn with their own connections, so this one is kept apart.
+        Dim cnnTrn As SqlConnection = cnn
         comando.Connection = cnn
         comando.Transaction = Transaccion
         Dim i As Long 'indice para el arreglo de numeros de asientos
@@ -73,8 +75,8 @@ Partial Public Class GenerarMC
         Dim CuentaANT As String
 
         Try
-            ' Any exception while building lines is caught and dropped, so the saving loop below
-            ' still runs with whatever lines and count exist at that point.
+            ' Any exception while building lines is passed on, so the saving loop below never
+            ' runs with incomplete lines.
             Try
                 'AGRUPAR CENTROS DE COSTOS
                 '************************************************************************************************************************
@@ -197,6 +199,8 @@ Partial Public Class GenerarMC
                 '************************************** PARA PERSONAS FISICAS ***********************************************************
                 '************************************************************************************************************************
 
+                dr1.Close()
+                cnn.Close()
                 dr1 = LeerLibroVentasHaber(UsuCodigo, EmpCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Cliente, Todos, agruparCC, agruparTC, agruparM, agruparFC)
                 '**Agrupar Centro de costos
                 CCTMP = 0
@@ -238,6 +242,7 @@ Partial Public Class GenerarMC
                 Call MakeDataSet(CanAsientos, "1010101001", "Pedro Acosta", "0", HABERGUARANI, Comentario_Asiento, CuentaANT, 0, 1)
                 dr1.Close()
             Catch ex As Exception
+                Throw
             End Try
 
             ' Entries are numbered from 1, so slot 0 of the result is left unused. When no entry
@@ -283,6 +288,8 @@ Partial Public Class GenerarMC
         Finally
             'Cerrar
             cnn.Close()
+            cnn2.Close()
+            cnnTrn.Close()
         End Try
 
     End Function
@@ -324,7 +331,7 @@ Partial Public Class GenerarMC
         SQL1 = "SELECT C.NUMVENTA FROM CONVENTAS C "
         ' Only sales with no entry, no CODIVA, ACCION other than 1 and 2, and at least one detail
         ' row are taken.
-        SQL1 &= " WHERE C.ACCION <> 2 AND C.ACCION <> 1 AND C.CODASIENTO IS NULL AND C.CODIVA IS NULL AND C.CODCONVENTAIN(SELECT CODCONVENTA FROM CONVENTASDETALLE) AND C.CODEMPRESA = " & EmpCodigo & " "
+        SQL1 &= " WHERE C.ACCION <> 2 AND C.ACCION <> 1 AND C.CODASIENTO IS NULL AND C.CODIVA IS NULL AND C.CODCONVENTAS IN(SELECT CODCONVENTAS FROM CONVENTASDETALLE) AND C.CODEMPRESA = " & EmpCodigo & " "
         If Fecha_Comprobante_Desde <> "" And Fecha_Comprobante_Hasta <> "" Then
             ' Style 103 reads FECCOMPROBANTE text as dd/mm/yyyy.
             SQL1 &= " AND CONVERT(DATETIME, C.FECCOMPROBANTE, 103) BETWEEN (CAST(@FechaDesde  AS DATETIME)) AND (CAST(@FechaHasta  AS DATETIME))   "
@@ -343,7 +350,7 @@ Partial Public Class GenerarMC
             SQL1 &= " AND C.NUMVENTA between " & Numero_Comprobante_Desde & " AND " & Numero_Comprobante_Hasta & ""
         End If
         If Numero_Comprobante_Desde <> 0 And Numero_Comprobante_Hasta = 0 Then
-            SQL1 &= " AND C.NUVENTA >=" & Numero_Comprobante_Desde
+            SQL1 &= " AND C.NUMVENTA >=" & Numero_Comprobante_Desde
         End If
         If Numero_Comprobante_Desde = 0 And Numero_Comprobante_Hasta <> 0 Then
             SQL1 &= " AND C.NUMVENTA <=" & Numero_Comprobante_Hasta
@@ -355,8 +362,8 @@ Partial Public Class GenerarMC
         If Codigo_De_Comprobante <> 0 Then
             SQL1 &= " AND C.CODCOMPROBANTE = " & Codigo_De_Comprobante & " "
         End If
-        ' CODCONVENTA sorts first, so the grouping columns only order rows that share it.
-        SQL1 &= " ORDER BY CODCONVENTA"
+        ' CODCONVENTAS sorts first, so the grouping columns only order rows that share it.
+        SQL1 &= " ORDER BY CODCONVENTAS"
         If agruparCC Then SQL1 &= ",CODCENTRO "
         If agruparTC Then SQL1 &= ",CODCOMPROBANTE "
         If agruparM Then SQL1 &= ",CODMONEDA "
@@ -373,28 +380,28 @@ Partial Public Class GenerarMC
         ' Parameters are added only when the text references them.
         If Fecha_Comprobante_Desde <> "" Then cmdVentas.Parameters.AddWithValue("@FechaDesde", Fecha_Comprobante_Desde)
         If Fecha_Comprobante_Hasta <> "" Then cmdVentas.Parameters.AddWithValue("@FechaHasta", Fecha_Comprobante_Hasta)
-        dr = cmdVentas.ExecuteReader
         Try
+            dr = cmdVentas.ExecuteReader
             While dr.Read
                 Dim gVentas As New sentGenerar.Generar
-                CodVenta = dr.Item("NUMCOMPRA")
+                CodVenta = dr.Item("NUMVENTA")
                 Numero_Comprobante_Desde = CodVenta
                 Numero_Comprobante_Hasta = CodVenta
                 If primero = True Then
                     CodAsiento = gVentas.GenerarAsientosLibroComprasMIvaMCuenta(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Proveedor, Fecha_Asiento, Comentario_Asiento, Codigo_Centro_De_Costos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante, candecimal)(1)
                     ArregloAsientos(1) = CodAsiento
-                    primero = True
+                    primero = False
                 Else
                     CodAsiento = gVentas.GenerarAsientosLibroComprasMIvaMCuenta(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Proveedor, Fecha_Asiento, Comentario_Asiento, Codigo_Centro_De_Costos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante, candecimal)(1)
                     ArregloAsientos(2) = CodAsiento
                 End If
             End While
         Catch ex As Exception
-            ' On an error the array is returned as filled so far. The Finally block still closes
+            ' On an error the exception is passed on to the caller. The Finally block still closes
             ' the reader and the connection.
-            Return ArregloAsientos
+            Throw
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             cnnVentas.Close()
         End Try
         Return ArregloAsientos
@@ -424,6 +431,9 @@ Partial Public Class GenerarMC
             ' After showing the message the method returns the flag as it stood. That is False if
             ' the error came before the read started.
             MsgBox(ex.Message)
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            If cnn IsNot Nothing Then cnn.Close()
         End Try
         Return ControlIva
     End Function
