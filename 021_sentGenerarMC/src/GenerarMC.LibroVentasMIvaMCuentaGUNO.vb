@@ -99,12 +99,13 @@ Partial Public Class GenerarMC
                     End If
                 End While
             Catch
-                Return resultado
+                Throw
             Finally
                 drData.Close()
                 cn.Close()
             End Try
         Finally
+            cn.Close()
         End Try
         Return resultado
     End Function
