@@ -68,7 +68,7 @@ Partial Public Class GenerarMC
             sql = " select distinct(CV.CODASIENTO)  from conventas CV " &
                   "WHERE CV.CODEMPRESA = " & EmpCodigo &
                   " AND  CV.CODASIENTO IS NOT NULL AND  " &
-                  " CV.CUENTAD IS NULL AND CV.CODIVA IS NULL "
+                  " CV.CUENTAD IS NULL AND CV.CUENTAH IS NULL AND CV.CODIVA IS NULL "
 
             If Desde_Fecha <> "" And Hasta_Fecha <> "" Then
                 sql = sql &
@@ -106,7 +106,7 @@ Partial Public Class GenerarMC
             End If
 
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             cnn.Close()
         End Try
 
