@@ -69,32 +69,32 @@ Partial Public Class GenerarMC
             ' The bounds are Long, so the concatenated text holds only digits and an optional
             ' minus sign.
             sql = sql + " AND C.NUMVENTA between " & Numero_Comprobante_Desde & " AND " & Numero_Comprobante_Hasta & ""
-            condicionFecha2 = condicionFecha2 + " AND C.NUMVENTA between " & Numero_Comprobante_Desde & " AND " & Numero_Comprobante_Hasta & ""
+            condicionFecha2 = condicionFecha2 + " AND CD.NUMVENTA between " & Numero_Comprobante_Desde & " AND " & Numero_Comprobante_Hasta & ""
         End If
 
         ''Numero_Comprobante_Desde
         If Not Numero_Comprobante_Desde = 0 And Numero_Comprobante_Hasta = 0 Then
             sql = sql + " AND C.NUMVENTA >=" + Numero_Comprobante_Desde.ToString
-            condicionFecha2 = condicionFecha2 + " AND C.NUMVENTA >=" + Numero_Comprobante_Desde.ToString
+            condicionFecha2 = condicionFecha2 + " AND CD.NUMVENTA >=" + Numero_Comprobante_Desde.ToString
         End If
 
         ''Numero_Comprobante_Hasta
         If Numero_Comprobante_Desde = 0 And Not Numero_Comprobante_Hasta = 0 Then
             sql = sql + " AND C.NUMVENTA <=" + Numero_Comprobante_Hasta.ToString
-            condicionFecha2 = condicionFecha2 + " AND C.NUMVENTA <=" + Numero_Comprobante_Hasta.ToString
+            condicionFecha2 = condicionFecha2 + " AND CD.NUMVENTA <=" + Numero_Comprobante_Hasta.ToString
         End If
 
         ''cliente
         If Not todos Then
             sql = sql + " AND C.CODCLIENTE= " + Codigo_Cliente.ToString + " "
-            condicionFecha2 = condicionFecha2 + " AND C.CODCLIENTE = " + Codigo_Cliente.ToString + " "
+            condicionFecha2 = condicionFecha2 + " AND CD.CODCLIENTE = " + Codigo_Cliente.ToString + " "
         End If
 
         ''Comprobante
         If Not Codigo_De_Comprobante = 0 Then
             ' A voucher type of 0 means all types.
             sql = sql + " AND C.CODCOMPROBANTE = " + Codigo_De_Comprobante.ToString + " "
-            condicionFecha2 = condicionFecha2 + " AND C.CODCOMPROBANTE = " + Codigo_De_Comprobante.ToString + " "
+            condicionFecha2 = condicionFecha2 + " AND CD.CODCOMPROBANTE = " + Codigo_De_Comprobante.ToString + " "
         End If
 
 
@@ -112,8 +112,8 @@ Partial Public Class GenerarMC
                       "SUM(C.IMPORTEIVA)      AS IMPORTEIVA,   " + _
                       "SUM(C.IMPORTERETENCION)AS IMPORTERETENCION,   " + _
                      "SUM(C.IMPORTEBASEIMPO) AS IMPORTEBASEIMPO, " + _
-                      " ISNULL((SELECT AVG(CD.COTIZACION1) FROM CONVENTAS CD, CONVENTASDETALLE CDE WHERE CD.CODCONVENTAS=CDE.CODCONVENTAS AND CDE.TIPOMOVIMIENTO=0 AND CD.ACCION <> 2 AND CD.ACCION <> 1 AND CD.CODASIENTO IS NULL AND CD.CODEMPRESA =" + EmpCodigo.ToString + " AND C.CODMONEDA=CD.CODMONEDA AND CD.CODIVA IS NULL AND CD.CODCONVENTAS IN(SELECT CODCONVENTAS FROM CONVENTASDETALLE) " + condicionFecha2 + "),0) AS COTI1, " + _
-                      " ISNULL((SELECT AVG(CD.COTIZACION2) FROM CONVENTAS CD, CONVENTASDETALLE CDE WHERE CD.CODCONVENTAS=CDE.CODCONVENTAS AND CDE.TIPOMOVIMIENTO=0 AND CD.ACCION <> 2 AND CD.ACCION <> 1 AND CD.CODASIENTO IS NULL AND CD.CODEMPRESA =" + EmpCodigo.ToString + " AND C.CODMONEDA=CD.CODMONEDA AND CD.CODIVA IS NULL AND CD.CODCONVENTAS IN(SELECT CODCONVENTAS FROM CONVENTASDETALLE) " + condicionFecha2 + "),0) AS COTI2 " + _
+                      " ISNULL((SELECT AVG(CD.COTIZACION1) FROM CONVENTAS CD, CONVENTASDETALLE CDE WHERE CD.CODCONVENTAS=CDE.CODCONVENTAS AND CDE.TIPOMOVIMIENTO=0 AND CD.ACCION <> 2 AND CD.ACCION <> 1 AND CD.ANULADO = 0 AND CD.CODASIENTO IS NULL AND CD.CODEMPRESA =" + EmpCodigo.ToString + " AND C.CODMONEDA=CD.CODMONEDA AND CD.CODIVA IS NULL AND CD.CODCONVENTAS IN(SELECT CODCONVENTAS FROM CONVENTASDETALLE) " + condicionFecha2 + "),0) AS COTI1, " + _
+                      " ISNULL((SELECT AVG(CD.COTIZACION2) FROM CONVENTAS CD, CONVENTASDETALLE CDE WHERE CD.CODCONVENTAS=CDE.CODCONVENTAS AND CDE.TIPOMOVIMIENTO=0 AND CD.ACCION <> 2 AND CD.ACCION <> 1 AND CD.ANULADO = 0 AND CD.CODASIENTO IS NULL AND CD.CODEMPRESA =" + EmpCodigo.ToString + " AND C.CODMONEDA=CD.CODMONEDA AND CD.CODIVA IS NULL AND CD.CODCONVENTAS IN(SELECT CODCONVENTAS FROM CONVENTASDETALLE) " + condicionFecha2 + "),0) AS COTI2 " + _
                  " FROM CONVENTAS C, CONVENTASDETALLE CD  " + _
               " WHERE C.CODCONVENTAS = CD.CODCONVENTAS AND CD.TIPOMOVIMIENTO=0 AND C.ACCION <> 2 AND C.ACCION <> 1 AND C.ANULADO = 0 AND C.CODIVA IS NULL AND C.CODCONVENTAS IN(SELECT CODCONVENTAS FROM CONVENTASDETALLE)  AND C.CODASIENTO IS NULL AND C.CODEMPRESA = " + EmpCodigo.ToString + " "
         ' The outer WHERE keeps lines with TIPOMOVIMIENTO 0 on vouchers with ACCION other than 1
@@ -157,6 +157,9 @@ Partial Public Class GenerarMC
             cmd.Parameters.AddWithValue("@FechaDesde", If(Fecha_Comprobante_Desde, ""))
             cmd.Parameters.AddWithValue("@FechaHasta", If(Fecha_Comprobante_Hasta, ""))
             dr = cmd.ExecuteReader()
+        Catch ex As Exception
+            cnn.Close()
+            Throw
         Finally
 
         End Try
@@ -213,31 +216,31 @@ Partial Public Class GenerarMC
         ''Comprobante
         If Not Numero_Comprobante_Desde = 0 And Not Numero_Comprobante_Hasta = 0 Then
             sql = sql + " AND C.NUMVENTA between " & Numero_Comprobante_Desde & " AND " & Numero_Comprobante_Hasta & ""
-            condicionFecha2 = condicionFecha2 + " AND C.NUMVENTA between " & Numero_Comprobante_Desde & " AND " & Numero_Comprobante_Hasta & ""
+            condicionFecha2 = condicionFecha2 + " AND CD.NUMVENTA between " & Numero_Comprobante_Desde & " AND " & Numero_Comprobante_Hasta & ""
         End If
 
         ''Numero_Comprobante_Desde
         If Not Numero_Comprobante_Desde = 0 And Numero_Comprobante_Hasta = 0 Then
             sql = sql + " AND C.NUMVENTA >=" + Numero_Comprobante_Desde.ToString
-            condicionFecha2 = condicionFecha2 + " AND C.NUMVENTA >=" + Numero_Comprobante_Desde.ToString
+            condicionFecha2 = condicionFecha2 + " AND CD.NUMVENTA >=" + Numero_Comprobante_Desde.ToString
         End If
 
         ''Numero_Comprobante_Hasta
         If Numero_Comprobante_Desde = 0 And Not Numero_Comprobante_Hasta = 0 Then
             sql = sql + " AND C.NUMVENTA <=" + Numero_Comprobante_Hasta.ToString
-            condicionFecha2 = condicionFecha2 + " AND C.NUMVENTA <=" + Numero_Comprobante_Hasta.ToString
+            condicionFecha2 = condicionFecha2 + " AND CD.NUMVENTA <=" + Numero_Comprobante_Hasta.ToString
         End If
 
         ''cliente
         If Not todos Then
             sql = sql + " AND C.CODCLIENTE= " + Codigo_Cliente.ToString + " "
-            condicionFecha2 = condicionFecha2 + " AND C.CODCLIENTE = " + Codigo_Cliente.ToString + " "
+            condicionFecha2 = condicionFecha2 + " AND CD.CODCLIENTE = " + Codigo_Cliente.ToString + " "
         End If
 
         ''Comprobante
         If Not Codigo_De_Comprobante = 0 Then
             sql = sql + " AND C.CODCOMPROBANTE = " + Codigo_De_Comprobante.ToString + " "
-            condicionFecha2 = condicionFecha2 + " AND C.CODCOMPROBANTE = " + Codigo_De_Comprobante.ToString + " "
+            condicionFecha2 = condicionFecha2 + " AND CD.CODCOMPROBANTE = " + Codigo_De_Comprobante.ToString + " "
         End If
 
 
@@ -253,8 +256,8 @@ Partial Public Class GenerarMC
                       "SUM(C.IMPORTEIVA)      AS IMPORTEIVA,   " + _
                       "SUM(C.IMPORTERETENCION)AS IMPORTERETENCION,   " + _
                      "SUM(C.IMPORTEBASEIMPO) AS IMPORTEBASEIMPO, " + _
-                      " ISNULL((SELECT AVG(CD.COTIZACION1) FROM CONVENTAS CD, CONVENTASDETALLE CDE WHERE CD.CODCONVENTAS=CDE.CODCONVENTAS AND CDE.TIPOMOVIMIENTO=0 AND CD.ACCION <> 2 AND CD.ACCION <> 1 AND CD.CODASIENTO IS NULL AND CD.CODEMPRESA =" + EmpCodigo.ToString + " AND C.CODMONEDA=CD.CODMONEDA AND CD.CODIVA IS NULL AND CD.CODCONVENTAS IN(SELECT CODCONVENTAS FROM CONVENTASDETALLE) " + condicionFecha2 + "),0) AS COTI1, " + _
-                      " ISNULL((SELECT AVG(CD.COTIZACION2) FROM CONVENTAS CD, CONVENTASDETALLE CDE WHERE CD.CODCONVENTAS=CDE.CODCONVENTAS AND CDE.TIPOMOVIMIENTO=0 AND CD.ACCION <> 2 AND CD.ACCION <> 1 AND CD.CODASIENTO IS NULL AND CD.CODEMPRESA =" + EmpCodigo.ToString + " AND C.CODMONEDA=CD.CODMONEDA AND CD.CODIVA IS NULL AND CD.CODCONVENTAS IN(SELECT CODCONVENTAS FROM CONVENTASDETALLE) " + condicionFecha2 + "),0) AS COTI2 " + _
+                      " ISNULL((SELECT AVG(CD.COTIZACION1) FROM CONVENTAS CD, CONVENTASDETALLE CDE WHERE CD.CODCONVENTAS=CDE.CODCONVENTAS AND CDE.TIPOMOVIMIENTO=0 AND CD.ACCION <> 2 AND CD.ACCION <> 1 AND CD.ANULADO = 0 AND CD.CODASIENTO IS NULL AND CD.CODEMPRESA =" + EmpCodigo.ToString + " AND C.CODMONEDA=CD.CODMONEDA AND CD.CODIVA IS NULL AND CD.CODCONVENTAS IN(SELECT CODCONVENTAS FROM CONVENTASDETALLE) " + condicionFecha2 + "),0) AS COTI1, " + _
+                      " ISNULL((SELECT AVG(CD.COTIZACION2) FROM CONVENTAS CD, CONVENTASDETALLE CDE WHERE CD.CODCONVENTAS=CDE.CODCONVENTAS AND CDE.TIPOMOVIMIENTO=0 AND CD.ACCION <> 2 AND CD.ACCION <> 1 AND CD.ANULADO = 0 AND CD.CODASIENTO IS NULL AND CD.CODEMPRESA =" + EmpCodigo.ToString + " AND C.CODMONEDA=CD.CODMONEDA AND CD.CODIVA IS NULL AND CD.CODCONVENTAS IN(SELECT CODCONVENTAS FROM CONVENTASDETALLE) " + condicionFecha2 + "),0) AS COTI2 " + _
                  " FROM CONVENTAS C, CONVENTASDETALLE CD  " + _
               " WHERE C.CODCONVENTAS = CD.CODCONVENTAS AND CD.TIPOMOVIMIENTO=1 AND C.ACCION <> 2 AND C.ACCION <> 1  AND C.ANULADO  = 0  AND C.CODIVA IS NULL AND C.CODCONVENTAS IN(SELECT CODCONVENTAS FROM CONVENTASDETALLE)  AND C.CODASIENTO IS NULL AND C.CODEMPRESA = " + EmpCodigo.ToString + " "
         sql = sql + condicionFecha
@@ -282,6 +285,9 @@ Partial Public Class GenerarMC
             cmd.Parameters.AddWithValue("@FechaDesde", If(Fecha_Comprobante_Desde, ""))
             cmd.Parameters.AddWithValue("@FechaHasta", If(Fecha_Comprobante_Hasta, ""))
             dr = cmd.ExecuteReader()
+        Catch ex As Exception
+            cnn.Close()
+            Throw
         Finally
 
         End Try
@@ -367,6 +373,9 @@ Partial Public Class GenerarMC
             cmd.Parameters.AddWithValue("@FechaDesde", If(Fecha_Comprobante_Desde, ""))
             cmd.Parameters.AddWithValue("@FechaHasta", If(Fecha_Comprobante_Hasta, ""))
             dr = cmd.ExecuteReader()
+        Catch ex As Exception
+            cnn.Close()
+            Throw
         Finally
 
         End Try
@@ -389,23 +398,26 @@ Partial Public Class GenerarMC
 
         ' DataTable rows are 0-based, so the 1-based loop reads i - 1. An empty table runs no
         ' statement.
-        For i As Integer = 1 To detAsiento3.Rows.Count
+        Try
+            For i As Integer = 1 To detAsiento3.Rows.Count
 
-            If detAsiento3.Rows(i - 1).Item("Actual") = actual Then
-                If Quien = 0 Then
-                    sql = "UPDATE CONVENTAS SET CODASIENTO = " + asiento + " WHERE CODCONVENTAS = " & detAsiento3.Rows(i - 1).Item("Boletas") & ""
+                If detAsiento3.Rows(i - 1).Item("Actual") = actual Then
+                    If Quien = 0 Then
+                        sql = "UPDATE CONVENTAS SET CODASIENTO = " + asiento + " WHERE CODCONVENTAS = " & detAsiento3.Rows(i - 1).Item("Boletas") & ""
+                    End If
+
+                    If Quien = 1 Then
+                        sql = "UPDATE CONVENTAS SET CODASIENTO = " + asiento + " WHERE CODASIENTO = " & CodAsiento & ""
+                    End If
+                    cmd = New SqlCommand(sql, cnn)
+                    cmd.ExecuteNonQuery()
                 End If
 
-                If Quien = 1 Then
-                    sql = "UPDATE CONVENTAS SET CODASIENTO = " + asiento + " WHERE CODASIENTO = " & CodAsiento & ""
-                End If
-                cmd = New SqlCommand(sql, cnn)
-                cmd.ExecuteNonQuery()
-            End If
+            Next i
 
-        Next i
-
-        cnn.Close()
+        Finally
+            cnn.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -622,6 +634,9 @@ Partial Public Class GenerarMC
             cmd.Parameters.AddWithValue("@FechaDesde", If(Fecha_Comprobante_Desde, ""))
             cmd.Parameters.AddWithValue("@FechaHasta", If(Fecha_Comprobante_Hasta, ""))
             dr = cmd.ExecuteReader()
+        Catch ex As Exception
+            cnn.Close()
+            Throw
         Finally
 
         End Try
