@@ -34,6 +34,9 @@ Partial Public Class Informes
         Dim impuesto As Decimal
         Dim cohe As Decimal
         Dim poriva As Decimal
+        If FactorCambio = 0 Then
+            FactorCambio = 1
+        End If
 
         ' Each call replaces the shared _dataSet, so a dataset returned by an earlier call is no
         ' longer what the field holds.
@@ -65,7 +68,7 @@ Partial Public Class Informes
         Try
             ' FECCOMPROBANTE is read with style 103 (dd/mm/yyyy) in every query. Fecha_Desde and
             ' Fecha_Hasta must be in a form the server's CAST to DATETIME accepts.
-            sql = " /*MESES*/  select distinct(month(CONVERT(datetime, FECCOMPROBANTE, 103))) as Meses from concompras where" &
+            sql = " /*MESES*/  select distinct year(CONVERT(datetime, FECCOMPROBANTE, 103)) as Anios, month(CONVERT(datetime, FECCOMPROBANTE, 103)) as Meses from concompras where" &
                 " CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN (cast(@FechaDesde AS DATETIME)) AND" &
                 " (cast(@FechaHasta AS DATETIME)) AND " &
                 " CODEMPRESA = " & EmpCodigo & " "
@@ -77,15 +80,17 @@ Partial Public Class Informes
                 Case 2 : sql = sql & " AND CODASIENTO IS NULL "
             End Select
 
+            sql = sql & " ORDER BY Anios, Meses "
             cmd = New SqlClient.SqlCommand(sql, _connection)
             cmd.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
             cmd.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
-            ' Outer loop, one pass per month number. Detail rows, the month summary and the
+            ' Outer loop, one pass per month of each year. Detail rows, the month summary and the
             ' withholdings are written in that order for each month.
             _reader = cmd.ExecuteReader
 
             While _reader.Read
                 Dim Meses As Integer = _reader.Item("Meses")
+                Dim Anios As Integer = _reader.Item("Anios")
                 sql = ""
                 ' The type list applies neither Filtro_No_Generar nor the cost centre or branch
                 ' ranges, so a type can come back here and still produce no voucher rows.
@@ -94,6 +99,7 @@ Partial Public Class Informes
                       " (CAST(@FechaDesde AS DATETIME)) AND " &
                       " (CAST(@FechaHasta AS DATETIME)) AND " &
                       " (MONTH(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Meses & " " &
+                      " AND (YEAR(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio " &
                       " AND CODEMPRESA = " & EmpCodigo & " "
 
                 Select Case Nulo
@@ -106,6 +112,7 @@ Partial Public Class Informes
                 _detailCommand.CommandTimeout = 300000
                 _detailCommand.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                 _detailCommand.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                _detailCommand.Parameters.AddWithValue("@Anio", Anios)
                 _detailReader = _detailCommand.ExecuteReader
 
                 While _detailReader.Read
@@ -132,6 +139,7 @@ Partial Public Class Informes
                           " (cast(@FechaDesde AS DATETIME)) AND  " &
                           "  (cast(@FechaHasta AS DATETIME)) AND  " &
                           " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Meses & " AND  " &
+                          " (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio AND  " &
                           " COM.CODTIPOGASTODET = " & Compras & " " &
                           " ),0) AS COTIZACION3 , " &
                           " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " &
@@ -144,6 +152,7 @@ Partial Public Class Informes
                           "(cast(@FechaDesde AS DATETIME)) AND   " &
                           " (cast(@FechaHasta AS DATETIME)) AND   " &
                           "(month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Meses & " AND   " &
+                          "(year(CONVERT(datetime, COM.FECCOMPROBANTE, 103))) = @Anio AND   " &
                           "COM.CODTIPOGASTODET = " & Compras & " "
 
                     Select Case Nulo
@@ -174,6 +183,7 @@ Partial Public Class Informes
                     _accountCommand.CommandTimeout = 300000
                     _accountCommand.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                     _accountCommand.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                    _accountCommand.Parameters.AddWithValue("@Anio", Anios)
                     _accountReader = _accountCommand.ExecuteReader
 
                     While _accountReader.Read
@@ -393,24 +403,24 @@ Partial Public Class Informes
                       " ISNULL((SELECT SUM(M.IMPUESTO*C.COTIZACION1) FROM MAGICIVA M, IVA I,CONCOMPRAS C WHERE C.CODCONCOMPRA=M.CODCONCOMPRA AND M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 10.00000) " &
                       " AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET " &
                       " AND CONVERT(DATETIME, CO.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND " &
-                      " (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & " )),0) AS MIVA10, " &
+                      " (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & " AND (YEAR(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = @Anio )),0) AS MIVA10, " &
                       " ISNULL((SELECT SUM(M.IMPORTE*C.COTIZACION1/I.COHEFICIENTE) FROM MAGICIVA M, IVA I,CONCOMPRAS C WHERE C.CODCONCOMPRA=M.CODCONCOMPRA AND M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 10.00000) " &
                       " AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET " &
                       " AND CONVERT(DATETIME, CO.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND " &
-                      " (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & " )),0) AS GRAVADAINFRECALCULADO10, " &
+                      " (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & " AND (YEAR(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = @Anio )),0) AS GRAVADAINFRECALCULADO10, " &
                       " ISNULL((SELECT SUM(M.IMPUESTO*C.COTIZACION1) FROM MAGICIVA M, IVA I, CONCOMPRAS C WHERE C.CODCONCOMPRA=M.CODCONCOMPRA AND M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 5.00000) " &
                       " AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET AND CONVERT(DATETIME, CO.FECCOMPROBANTE, 103) BETWEEN " &
-                      " (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & ")),0) AS MIVA5, " &
+                      " (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & " AND (YEAR(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = @Anio)),0) AS MIVA5, " &
                       " ISNULL((SELECT SUM(M.IMPORTE*C.COTIZACION1/I.COHEFICIENTE) FROM MAGICIVA M, IVA I, CONCOMPRAS C WHERE C.CODCONCOMPRA=M.CODCONCOMPRA AND M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 5.00000) " &
                       " AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET AND CONVERT(DATETIME, CO.FECCOMPROBANTE, 103) BETWEEN " &
-                      " (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & ")),0) AS GRAVADAINFRECALCULADO5, " &
+                      " (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & " AND (YEAR(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = @Anio)),0) AS GRAVADAINFRECALCULADO5, " &
                       " SUM(COM.IMPORTEEXENTA) AS EXENTAS, SUM(COM.IMPORTEEXENTA * COM.COTIZACION1) AS EXENTASINF,  " &
                       " SUM((COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA)) AS TOTAL,  " &
                       " SUM(((COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1) + (COM.IMPORTEEXENTA * COM.COTIZACION1))) AS TOTALINF  " &
                       " FROM CONCOMPRAS COM  " &
                       " WHERE COM.CODEMPRESA = " & EmpCodigo & "  " &
                      " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND " &
-                      " (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Meses & " "
+                      " (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Meses & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = @Anio "
 
 
                 Select Case Nulo
@@ -440,6 +450,7 @@ Partial Public Class Informes
                 _detailCommand.CommandTimeout = 300000
                 _detailCommand.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                 _detailCommand.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                _detailCommand.Parameters.AddWithValue("@Anio", Anios)
                 _detailReader = _detailCommand.ExecuteReader
 
                 Dim cuenta As String = Nothing
@@ -516,7 +527,7 @@ Partial Public Class Informes
                 sql = "SELECT isnull(SUM(COM.IMPORTERETENCION* COM.COTIZACION1),0) AS IMPORTERETENCION, " &
                       "ISNULL(SUM(COM.IMPORTERETENCIONRENTA * COM.COTIZACION1),0) AS IMPORTERETENCIONRENTA " &
                       "FROM CONCOMPRAS COM " &
-                      "WHERE COM.CODEMPRESA = " & EmpCodigo & "  AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN (CAST(@FechaDesde AS DATETIME)) AND (CAST(@FechaHasta AS DATETIME)) AND (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Meses & " "
+                      "WHERE COM.CODEMPRESA = " & EmpCodigo & "  AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN (CAST(@FechaDesde AS DATETIME)) AND (CAST(@FechaHasta AS DATETIME)) AND (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Meses & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = @Anio "
 
                 Select Case Nulo
                     Case 1 : sql = sql & " AND COM.CODASIENTO IS NOT NULL "
@@ -540,6 +551,7 @@ Partial Public Class Informes
                 _detailCommand.CommandTimeout = 300000
                 _detailCommand.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                 _detailCommand.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                _detailCommand.Parameters.AddWithValue("@Anio", Anios)
                 _detailReader = _detailCommand.ExecuteReader
 
                 Dim Contador1 As Integer = 0
@@ -604,6 +616,12 @@ Partial Public Class Informes
             ' Any failure ends the run here, and the caller still receives whatever rows were
             ' added before it.
             MsgBox(ex.ToString)
+            If _reader IsNot Nothing AndAlso Not _reader.IsClosed Then _reader.Close()
+            If _detailReader IsNot Nothing AndAlso Not _detailReader.IsClosed Then _detailReader.Close()
+            If _accountReader IsNot Nothing AndAlso Not _accountReader.IsClosed Then _accountReader.Close()
+            _connection.Close()
+            _detailConnection.Close()
+            _accountConnection.Close()
         End Try
 
         Return _dataSet
