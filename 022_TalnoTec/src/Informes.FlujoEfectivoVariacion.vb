@@ -107,6 +107,7 @@ Partial Public Class Informes
         'ABRIR - OK
         _connection = _connectionManager.Abrir
         _detailConnection = _connectionManager.Abrir
+        Try
 
         'NUEVA FILA - OK
         dr = _dataSet.Tables("Cabecera").NewRow()
@@ -129,6 +130,7 @@ Partial Public Class Informes
             posicionColumna += 1
             UltimoContador += 1
         End While
+        _reader.Close()
         '----------------------------------------------------------------------------------------
         '----------------------------------------------------------------------------------------
         '--------------------------
@@ -416,8 +418,9 @@ Partial Public Class Informes
                             If Simbolo.Trim() = "F" Then
                                 Try
                                     ' Substring(0, 10) throws on descriptions shorter than 10
-                                    ' characters. The empty Catch absorbs that, so short F
-                                    ' descriptions go on to the #LINEA check.
+                                    ' characters. The Catch absorbs only that, so short F
+                                    ' descriptions go on to the #LINEA check, while a failure of
+                                    ' CalculoResultado ends the report.
                                     If Descripcion.Substring(0, 10).ToUpper = "#RESULTADO" Then
                                         'Mostramos el Total de resultado
                                         _SaldoCta2 = CalculoResultado(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, Desde1, Hasta1, Activo, Pasivo, Patrimonio, Ingresos, Egresos, Resultados, 1, 1, Desde_Centro_De_Costos, Hasta_Centro_De_Costos, Desde_Sucursal, Hasta_Sucursal, Tamano_Titulo)
@@ -439,12 +442,13 @@ Partial Public Class Informes
                                         Simbolo = "+"
 
                                     End If
-                                Catch : End Try
+                                Catch ex As ArgumentOutOfRangeException
+                                End Try
 
                                 '------------------
                                 'CAPTURAR LINEAS
                                 '------------------
-                                If Descripcion.Substring(0, 6).ToUpper = "#LINEA" Then
+                                If Descripcion.ToUpper.StartsWith("#LINEA", StringComparison.Ordinal) Then
                                     NumeroCuenta = ""
                                     DescripcionCuenta = ""
                                     CuentaLinea = ""
@@ -800,6 +804,7 @@ Partial Public Class Informes
                             End If
                         End If
                     End While
+                    _reader.Close()
                 Else
                     Dim TotalColumna As Decimal = 0
 
@@ -868,6 +873,7 @@ Partial Public Class Informes
             _saldoConnection.Close()
         End If
 
+        Finally
         '***************************************
         'CERRAR CONEXIONES
         '***************************************
@@ -879,6 +885,7 @@ Partial Public Class Informes
         '***************************************
         _connectionManager.Cerrar(_connection)
         _connectionManager.Cerrar(_detailConnection)
+        End Try
         '************************************************
         'RETORNAR FLUJO DE EFECTIVO VARIACION
         '************************************************
