@@ -143,9 +143,9 @@ Partial Public Class Informes
         Dim Campo2 As String
 
 
-        ' Only adequacy 1 is read, with no ORDER BY. The action markers below act as a sequence,
+        ' Only adequacy 1 is read, ordered by line. The action markers below act as a sequence,
         ' so they depend on the order the rows arrive in.
-        ssQL = "SELECT * FROM DETADECUACION WHERE CODADECUACION = 1"
+        ssQL = "SELECT * FROM DETADECUACION WHERE CODADECUACION = 1 ORDER BY LINEA"
         cmd = New SqlCommand(ssQL, _connection)
         _reader = cmd.ExecuteReader
 
@@ -164,9 +164,11 @@ Partial Public Class Informes
             _detailCommand.Parameters.AddWithValue("@Linea", _reader.Item("LINEA"))
             _detailCommand.Parameters.AddWithValue("@CodAdecuacion", _reader.Item("CODADECUACION"))
             _detailCommand.Parameters.AddWithValue("@ColAdecuacion", _reader.Item("COLADECUACION"))
+            AccionLetra = ""
+            Cuenta2 = ""
             _detailReader = _detailCommand.ExecuteReader
             ' When several DET2ADECUACION rows match, the last one wins. When none match,
-            ' AccionLetra and Cuenta2 keep the previous line's values.
+            ' AccionLetra and Cuenta2 are left empty.
             While _detailReader.Read
                 AccionLetra = _detailReader.Item("ACCION")
                 Cuenta2 = _detailReader.Item("CUENTA")
@@ -200,9 +202,11 @@ Partial Public Class Informes
                 _accountCommand.Parameters.AddWithValue("@pFin", If(Fin, ""))
                 _accountCommand.Parameters.AddWithValue("@pDesde", If(Desde, ""))
                 _accountCommand.Parameters.AddWithValue("@pHasta", If(Hasta, ""))
-                _accountCommand.Parameters.AddWithValue("@pCuenta", If(Cuenta2, ""))
+                _accountCommand.Parameters.AddWithValue("@pCuenta", If(If(Cuenta2, "").StartsWith("(-)"), Cuenta2.Substring(3), If(Cuenta2, "")))
                 _accountReader = _accountCommand.ExecuteReader
-                ' If no entries match, Monto2A and Monto3A keep the values from an earlier line.
+                Monto2A = 0
+                Monto3A = 0
+                ' If no entries match, Monto2A and Monto3A stay at zero.
                 While _accountReader.Read
                     Monto2A = _accountReader.Item("SumasDebe")
                     Monto3A = _accountReader.Item("SumasHaber")
@@ -251,8 +255,8 @@ Partial Public Class Informes
                 Case "S"
                     OrdenCuenta = Cuenta2
                     ' The leading characters of Cuenta2 are compared numerically with each group
-                    ' code. Cuenta2 must be at least as long as each group code and at least three
-                    ' characters, or Substring throws outside any Try.
+                    ' code. Cuenta2 must be at least as long as each group code, or Substring
+                    ' throws outside any Try.
                     Orden = Val(OrdenCuenta.Substring(0, Len(Activo)))
 
                     If Orden = Val(Activo) Then
@@ -283,7 +287,7 @@ Partial Public Class Informes
                     linea = _dataSet.Tables("Detalle").NewRow
                     ' A "(-)" prefix flips the sign and is stripped before the code is stored in
                     ' Campo1.
-                    If Cuenta2.Substring(0, 3) = "(-)" Then
+                    If Cuenta2.StartsWith("(-)") Then
                         linea.Item("Numero1") = -Importe3
                         Cuenta2 = Cuenta2.Substring(3, Len(Cuenta2) - 3)
                     Else
