@@ -178,7 +178,7 @@ Partial Public Class Informes
 
             Case 3 'Fecha de Grabación
                 ordenamiento = ordenamiento & _
-                    "  ORDER BY CONVERT(char(10), ASIE.FECGRA, 103), asie.numasiento, d.coddetasiento"
+                    "  ORDER BY CONVERT(char(10), ASIE.FECGRA, 112), asie.numasiento, d.coddetasiento"
         End Select
 
         ' The order must stay as filters, then date range, then ORDER BY, because the ORDER BY
