@@ -150,7 +150,7 @@ Partial Public Class Informes
         Orden = ""
         Select Case Criterio
             Case 1
-                sqlNumero = " AND ASIE.NUMASIENTO BETWEEN @Desde AND @Hasta "
+                sqlNumero = sqlNumero & " AND ASIE.NUMASIENTO BETWEEN @Desde AND @Hasta "
                 Orden = Orden & "  ORDER BY MONTH(FECHAASIENTO), FECHAASIENTO, ORDEN, NUMPLANCUENTA "
             Case 2
                 Orden = Orden & "  ORDER BY MES, ORDEN, NUMPLANCUENTA "
