@@ -113,7 +113,7 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
         End Try
         Return ds
     End Function
@@ -233,8 +233,8 @@ Partial Public Class Informes
                 Dim imptotal As Decimal = 0
                 Dim codigoimprime As String = " "
                 Dim numveces As Integer = 0
-                Dim sumcantidad As Integer = 0
-                Dim sumprecioventabruto As Integer = 0
+                Dim sumcantidad As Decimal = 0
+                Dim sumprecioventabruto As Decimal = 0
                 Dim sumImporte As Decimal = 0
                 Dim codventa As Long = 0
                 Do While _reader.Read()
@@ -321,16 +321,19 @@ Partial Public Class Informes
                     cont = cont + 1
                 Loop
                 ' carga el detalle
-                cargaDetalleNotaDebitoUltimo(fechaventa, nombrecliente, descomprobante, Direccion, telefono, numvendedor, ruc, _
+                If cont > 0 Then
+                    cargaDetalleNotaDebitoUltimo(fechaventa, nombrecliente, descomprobante, Direccion, telefono, numvendedor, ruc, _
                         codigocorto, desproducto, sumcantidad, precioventabruto, _
                    sumprecioventabruto, totaliva, totalexenta, totalgravada, imptotal, _
                   impletras, numventa, candecimales, codventa, numcliente, grupo)
+                End If
 
                 drow = _dataSet.Tables("Cabecera").NewRow
                 drow.Item("Campo1") = EmpDescripcion
                 _dataSet.Tables("Cabecera").Rows.Add(drow)
                 _reader.Close()
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -338,6 +341,7 @@ Partial Public Class Informes
         Catch ex As Exception
             MsgBox("Error" & vbCrLf & ex.Message)
         Finally
+            _connection.Close()
         End Try
 
         Return _dataSet
@@ -417,14 +421,15 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(dr)
 
 
-            Catch
+            Catch ex As Exception
+                MsgBox(ex.ToString)
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            _connection.Close()
         End Try
         Return ds
     End Function
