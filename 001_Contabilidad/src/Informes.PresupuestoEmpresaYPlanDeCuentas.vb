@@ -50,6 +50,8 @@ Partial Public Class Informes
                 dar = cmd.ExecuteReader
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                cnn.Close()
+                Return ds
             End Try
             Try
                 i = 0
@@ -258,13 +260,15 @@ Partial Public Class Informes
                 dr("Numero15") = Val(Tamano_Titulo)
                 dr("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(dr)
-            Catch
+            Catch ex As Exception
+                MsgBox(ex.ToString)
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            cnn.Close()
         End Try
         Return ds
     End Function
@@ -328,13 +332,15 @@ Partial Public Class Informes
                     ds.Tables(1).Rows.Add(dr)
                     num = num + 1
                 End While
-            Catch
+            Catch ex As Exception
+                MsgBox(ex.ToString)
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            cnn.Close()
         End Try
         j = 0
         ' Levels 2 to 5 are indented by 3, 7, 11 and 15 spaces, so the report shows the tree.
@@ -413,13 +419,15 @@ Partial Public Class Informes
                     ds.Tables(1).Rows.Add(dr)
                     num = num + 1
                 End While
-            Catch
+            Catch ex As Exception
+                MsgBox(ex.ToString)
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            cnn.Close()
         End Try
         j = 0
         For j = 0 To ds.Tables(1).Rows.Count - 1
