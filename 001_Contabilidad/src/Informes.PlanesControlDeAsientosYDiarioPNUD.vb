@@ -345,12 +345,12 @@ Partial Public Class Informes
         criterio_ordenamiento = ""
         Select Case Criterio
             Case 1
-                k = " AND ASIE.NUMASIENTO BETWEEN CAST(@Desde AS BIGINT) AND CAST(@Hasta AS BIGINT) "
+                k = k & " AND ASIE.NUMASIENTO BETWEEN CAST(@Desde AS BIGINT) AND CAST(@Hasta AS BIGINT) "
                 criterio_ordenamiento = criterio_ordenamiento & "  ORDER BY asie.numasiento, CONVERT(DATETIME, asie.fechaasiento, 103), d.coddetasiento"
             Case 2
                 criterio_ordenamiento = criterio_ordenamiento & "  ORDER BY CONVERT(DATETIME, asie.fechaasiento, 103), asie.numasiento, d.coddetasiento"
             Case 3
-                criterio_ordenamiento = criterio_ordenamiento & "  ORDER BY CONVERT(char(10), ASIE.FECGRA, 103), asie.numasiento, d.coddetasiento"
+                criterio_ordenamiento = criterio_ordenamiento & "  ORDER BY CONVERT(char(10), ASIE.FECGRA, 112), asie.numasiento, d.coddetasiento"
         End Select
 
         ' The filters and the date condition must precede the ORDER BY, which has to stay last.
@@ -432,13 +432,14 @@ Partial Public Class Informes
                     i = i + 1
                 End While
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            cnn.Close()
         End Try
 
         Return ds
@@ -593,9 +594,7 @@ Partial Public Class Informes
             Case 2
                 sql = sql & "  ORDER BY CONVERT(DATETIME, asie.fechaasiento, 103), asie.numasiento, d.coddetasiento"
             Case 3
-                ' The recording date is ordered as dd/mm/yyyy text, so within one month the days
-                ' sort correctly but months and years do not.
-                sql = sql & "  ORDER BY CONVERT(char(10), ASIE.FECGRA, 103), asie.numasiento, d.coddetasiento"
+                sql = sql & "  ORDER BY CONVERT(char(10), ASIE.FECGRA, 112), asie.numasiento, d.coddetasiento"
         End Select
 
         Try
@@ -642,13 +641,14 @@ Partial Public Class Informes
                     i = i + 1
                 End While
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            cnn.Close()
         End Try
 
         Return ds
