@@ -78,16 +78,16 @@ Partial Public Class Informes
                     ds.Tables(1).Rows.Add(dr)
                     k = k + 1
                 End While
-            Catch
-
+            Catch ex As Exception
+                MsgBox(ex.ToString)
             Finally
-                ' The reader and connection are closed whether or not reading ends early; rows
-                ' already added are still returned.
+                ' The reader and connection are closed whether or not reading ends early.
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            cnn.Close()
         End Try
 
         i = 0
@@ -187,14 +187,15 @@ Partial Public Class Informes
                     ds.Tables(1).Rows.Add(dr)
                     k = k + 1
                 End While
-            Catch
-
+            Catch ex As Exception
+                MsgBox(ex.ToString)
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            cnn.Close()
         End Try
 
         i = 0
