@@ -86,8 +86,8 @@ Partial Public Class Informes
                     dr("Hasta") = Hasta_Fecha_Grabacion
                 Case 4
                     dr("Criterio") = "Proveedor"
-                    dr("Desde") = Desde_Fecha_Grabacion
-                    dr("Hasta") = Desde_Fecha_Grabacion
+                    dr("Desde") = Desde_Fecha_Comprobante
+                    dr("Hasta") = Hasta_Fecha_Comprobante
 
             End Select
 
@@ -288,8 +288,8 @@ Partial Public Class Informes
                     Else
                         tempCODMONEDA = dar("CODMONEDA")
                         ' COTIZACION2 comes back as 0 when the purchase has no rate, and then the
-                        ' period average COTIZACION3 is used instead. The field is an Integer, so
-                        ' any fraction is dropped on assignment.
+                        ' period average COTIZACION3 is used instead. When that is 0 too, the
+                        ' amount shows as 0.
                         tempCotizacion2 = dar("COTIZACION2")
 
                         If tempCotizacion2 = 0 Then
@@ -303,7 +303,7 @@ Partial Public Class Informes
                             aux.Text = 0
                             aux.Text = dar("IMPORTEDINF")
                             aux.TextoSQL(aux.Text)
-                            dr6("Debito") = CDbl(aux.Text) / tempCotizacion2
+                            dr6("Debito") = If(tempCotizacion2 = 0, 0, CDbl(aux.Text) / tempCotizacion2)
                         End If
                     End If
 
@@ -374,7 +374,7 @@ Partial Public Class Informes
                                     aux.Text = 0
                                     aux.Text = imp * dar("COTIZACION1")
                                     aux.TextoSQL(aux.Text)
-                                    dr6("Debito") = CDbl(aux.Text) / tempCotizacion2
+                                    dr6("Debito") = If(tempCotizacion2 = 0, 0, CDbl(aux.Text) / tempCotizacion2)
                                 End If
                             End If
                             contador = contador + 1
@@ -423,7 +423,7 @@ Partial Public Class Informes
                                     aux.Text = 0
                                     aux.Text = dar("IMPORTEIVAINF")
                                     aux.TextoSQL(aux.Text)
-                                    dr6("Debito") = CDbl(aux.Text) / tempCotizacion2
+                                    dr6("Debito") = If(tempCotizacion2 = 0, 0, CDbl(aux.Text) / tempCotizacion2)
                                 End If
                             End If
 
@@ -469,7 +469,7 @@ Partial Public Class Informes
                             aux.Text = dar("IMPORTEHINF")
                             aux.TextoSQL(aux.Text)
                             dr6("Debito") = 0
-                            dr6("Haber") = CDbl(aux.Text) / tempCotizacion2
+                            dr6("Haber") = If(tempCotizacion2 = 0, 0, CDbl(aux.Text) / tempCotizacion2)
                         End If
                     End If
 
