@@ -179,6 +179,29 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub LibroDiario_por_numero_lista_solo_la_sucursal_elegida()
+        ' Entry 4 (20/01) of a second branch, within the numbers and dates asked for.
+        Dim otra As Long = Siguiente("CODSUCURSAL", "SUCURSAL")
+        Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, CODEMPRESA, CODUSUARIO, NUMSUCURSAL, DESSUCURSAL) VALUES (@p0, @p1, 1, '2', 'SUCURSAL 2')", otra, e.Codigo)
+        Ejecutar("UPDATE ASIENTOS SET CODSUCURSAL = @p0 WHERE CODASIENTO = @p1", otra, Asiento(4, #1/20/2024#, caja, 300D, 0D, ventas, 0D, 300D))
+        Dim frm As Contabilidad.RangoLibroDiario = Abrir(Of Contabilidad.RangoLibroDiario)()
+        Control(Of CheckedListBox)(frm, "CheckedListBox1").SelectedIndex = 0
+        Application.DoEvents()
+        Control(Of TextBox)(frm, "TextBox1").Text = "1"
+        Control(Of TextBox)(frm, "TextBox2").Text = "4"
+        Control(Of TextBox)(frm, "TextBox3").Text = "01/01/2024"
+        Control(Of TextBox)(frm, "TextBox4").Text = "31/01/2024"
+        Control(Of ComboBox)(frm, "ComboDS").SelectedValue = e.Sucursal
+        Control(Of ComboBox)(frm, "ComboHS").SelectedValue = e.Sucursal
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim tablas As IList(Of DataTable) = Mostrado()
+        frm.Close()
+
+        ' Entries 1 and 2 of the first branch; entry 4 is of the other branch, entry 3 outside the dates.
+        Assert.Equal({"1", "1", "2", "2"}, tablas(1).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NroAsiento")).Trim).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub PlanDeCuentas_lista_las_cuentas_de_la_empresa()
         Ejecutar("INSERT INTO PLANCUENTAS (CODPLANCUENTA, CODEMPRESA, NUMPLANCUENTA, DESPLANCUENTA, ASENTABLE, NIVELCUENTA) VALUES (@p0, @p1, 1, 'ACTIVO', 0, 1)", Siguiente("CODPLANCUENTA", "PLANCUENTAS"), e.Codigo)
         Dim sistema As Long = Siguiente("CODSISTEMAS", "SISTEMAS"), modulo As Long = Siguiente("CODMODULO", "MODULOS")
