@@ -194,6 +194,22 @@ Public Class ExportesTests
                      lineas.Skip(1).OrderBy(Function(l) l))
     End Sub
 
+    ''' <summary>The 221 by the shipped loader (OpcionHechauka 1) counts in its header, beside the sale, this company's purchase return of the period and not another company's.</summary>
+    <Fact>
+    Public Sub ElHechauka221CuentaSoloLasDevolucionesDeComprasDeLaEmpresa()
+        Compra()
+        Venta()
+        Global_("OPCIONHECHAUKA", "1")
+        For Each empresa As Long In {e.Codigo, e.Codigo + 1000}
+            Ejecutar("INSERT INTO DEVOLUCIONCOMPRA (CODDEVOLUCION, CODEMPRESA, FECHADEVOLUCION, TOTALDEVOLUCION, COTIZACION1) VALUES (@p0, @p1, @p2, 5000, 1)", Siguiente("CODDEVOLUCION", "DEVOLUCIONCOMPRA"), empresa, #3/22/2024#)
+        Next
+        Dim f As Form = Abrir(Of Contabilidad.Hechauka221)()
+        Escribir(f, "TextBox1", "01/03/2024")
+        Escribir(f, "TextBox2", "31/03/2024")
+        Llamar(Ctl(Of Control)(f, "cmdCargar"), "OnClick", EventArgs.Empty)
+        Assert.Equal("2", Ctl(Of Control)(f, "TxtMoneda1").Text)
+    End Sub
+
     ''' <summary>The 221 of the company of a new install, whose VENTASCONFIG comes with the schema, counts in its header the lines it loads.</summary>
     <Fact>
     Public Sub ElHechauka221DeLaEmpresaInicialCuentaSusLineas()
