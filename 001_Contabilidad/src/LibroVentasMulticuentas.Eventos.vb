@@ -527,7 +527,7 @@ Partial Public Class LibroVentasMulticuentas
         ' The period bounds are dates only. Adding the time parts puts the whole first and last
         ' days inside the BETWEEN range.
         desde = "'" & desde & " 00:00:00.000'"
-        hasta = "'" & hasta & " 23:59:59.999'"
+        hasta = "'" & hasta & " 23:59:59.997'"
 
 
         MdBuscador.Buscar_Tabla("CONVENTAS",
@@ -559,7 +559,7 @@ Partial Public Class LibroVentasMulticuentas
         Dim hasta As String = sentFuncion.Periodo_Fecha_Fin(Contabilidad.Principal.EmpCodigo)
         '  colocar entre comillas simples las fechas
         desde = "'" & desde & " 00:00:00.000'"
-        hasta = "'" & hasta & " 23:59:59.999'"
+        hasta = "'" & hasta & " 23:59:59.997'"
         '  generar la condición que debe cumplir el campo fecha
         SqlWhere = Contabilidad.Principal.EmpCodigo
         ' Only entries of the current fiscal period with CODIVA, CUENTAH and CUENTAD all null are
