@@ -130,11 +130,12 @@ Partial Public Class LibroVentasMulticuentas
             TxtMoneda6.TextoSQL(0)
             TxtMoneda7.TextoSQL(0)
             TxtMoneda8.TextoSQL(0)
+            TxtMoneda9.TextoSQL(0)
         End If
         ' TextBox11.Tag is bound to CODSUCURSAL in both branches, so the branch number is always
         ' looked up from the loaded row's code.
         TextBox11.Text = sentFuncion.Descripcion_Tabla("NUMSUCURSAL", "SUCURSAL", "CODSUCURSAL", TextBox11.Tag, EmpCodigo)
-        Label40.Text = sentFuncion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", TextBox11.Text, EmpCodigo)
+        Label40.Text = sentFuncion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", TextBox11.Tag, EmpCodigo)
         ' Removing a binding leaves the last value it pushed in the control. Binding and then
         ' clearing keeps the loaded values as a snapshot, and later edits no longer write into
         ' DsMover.
@@ -146,8 +147,8 @@ Partial Public Class LibroVentasMulticuentas
         TxtConta1.Cuenta = TxtConta1.Tag
         TxtConta2.Cuenta = TxtConta2.Tag
         CodMoneda = CLng(TextBox7.Tag)
-        CodProveedor = CLng(TextBox2.Tag)
-        CodComprobante = CLng(TextBox3.Tag)
+        CodProveedor = CLng(TextBox4.Tag)
+        CodComprobante = CLng(TextBox2.Tag)
         Dim mivalortemporal As String = TxtConta1.Text
         TxtConta1.SetText(mivalortemporal)
         mivalortemporal = TxtConta2.Text
@@ -281,7 +282,7 @@ Partial Public Class LibroVentasMulticuentas
         If InStr(AUX, Chr(parar)) = 0 Then parar = 0
         ' KeyPress fires before the key is inserted. The slash is added first, so typing 1, 2, 3
         ' gives "12/3", and at length 5 the second slash comes before the next digit.
-        If parar <> 8 And parar <> 0 And parar <> 47 And (TextBox6.Text.Length = 2 Or TextBox6.Text.Length = 5) Then
+        If parar <> 8 And parar <> 0 And parar <> 47 And parar <> 13 And parar <> 42 And (TextBox6.Text.Length = 2 Or TextBox6.Text.Length = 5) Then
             TextBox6.AppendText("/")
         End If
         If parar = 13 Then TextBox7.Focus()
