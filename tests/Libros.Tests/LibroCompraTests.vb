@@ -117,6 +117,28 @@ Public Class LibroCompraTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
+    ''' <summary>
+    ''' A line picked in the grid comes back into the line's boxes and, changed, is changed in its place:
+    ''' the purchase is saved with its two lines, the credit one with its new amount.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaLineaElegidaEnLaGrillaSeCorrigeEnSuLugar()
+        Dim f As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
+        Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
+        Linea(f, proveedores, 0, "100000", "0", Nothing, 1)
+        Dim grilla As DataGrid = Ctl(Of DataGrid)(f, "dgDetalle")
+        Dim celda As Drawing.Rectangle = grilla.GetCellBounds(1, 0)
+        Llamar(f, "dgDetalle_MouseUp", grilla, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+        Assert.Equal("100.000", Ctl(Of Control)(f, "TxtMoneda3").Text)
+        Ctl(Of Control)(f, "TxtMoneda3").Text = "110000"
+        Llamar(f, "AgregarDetalle")
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Assert.StartsWith("Registro guardado correctamente", Aviso(f))
+        Dim l As DataTable = Filas("SELECT D.TIPOMOVIMIENTO, D.IMPORTEEXENTO FROM CONCOMPRASDETALLE D INNER JOIN CONCOMPRAS C ON C.CODCONCOMPRA = D.CODCONCOMPRA WHERE C.CODEMPRESA = @p0 ORDER BY D.CONLINEA", e.Codigo)
+        Assert.Equal(2, l.Rows.Count)
+        Assert.Equal(110000D, CDec(l.Rows(1)("IMPORTEEXENTO")))
+    End Sub
+
     ''' <summary>The Detalle rows of a report of March from its form opened with the menu's caption, in the currency given (factor: its rate of the day).</summary>
     Private Function Informe(Of T As {Form, New})(ByVal titulo As String, Optional ByVal moneda As String = "1") As DataRow()
         Dim r As New T With {.Text = titulo}
