@@ -139,6 +139,24 @@ Public Class LibroCompraTests
         Assert.Equal(110000D, CDec(l.Rows(1)("IMPORTEEXENTO")))
     End Sub
 
+    ''' <summary>
+    ''' Cancelling a modification shows the purchase again as it is stored: the changed voucher number
+    ''' and the added line are gone.
+    ''' </summary>
+    <Fact>
+    Public Sub CancelarUnaModificacionMuestraLaCompraGrabada()
+        Dim f As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
+        Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
+        Linea(f, proveedores, 0, "110000", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Ctl(Of Button)(f, "cmdModificar").PerformClick()
+        Ctl(Of TextBox)(f, "TextBox7").Text = "001-001-0000999"
+        Linea(f, mercaderias, 2, "0", "55000", "5000", 0)
+        Ctl(Of Button)(f, "cmdCancelar").PerformClick()
+        Assert.Equal("001-001-0000123", Ctl(Of TextBox)(f, "TextBox7").Text)
+        Assert.Equal(2, CType(GetType(Contabilidad.LibroCompra).GetField("dtDetalle", Todo).GetValue(f), DataTable).Rows.Count)
+    End Sub
+
     ''' <summary>The Detalle rows of a report of March from its form opened with the menu's caption, in the currency given (factor: its rate of the day).</summary>
     Private Function Informe(Of T As {Form, New})(ByVal titulo As String, Optional ByVal moneda As String = "1") As DataRow()
         Dim r As New T With {.Text = titulo}
