@@ -554,7 +554,7 @@ Partial Public Class GenerarMC
         Finally
             ' Closes the second reader and the connection on every exit path, including an
             ' exception from EliminarAsiento.
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             cnn.Close()
         End Try
         ' a is a field, so the returned array is the same object that later calls write into.
