@@ -42,6 +42,8 @@ Partial Public Class GenerarMC
         Dim trans As SqlClient.SqlTransaction
         ' The transaction name must match the one given to Rollback further down.
         trans = cnn.BeginTransaction(IsolationLevel.ReadCommitted, "GenerarAsientosLibroVentas")
+        ' The readers below replace cnn with their own connections, so this one is kept apart.
+        Dim cnnTrn As SqlClient.SqlConnection = cnn
         cmd.Connection = cnn
         cmd.Transaction = trans
 
@@ -554,6 +556,8 @@ Partial Public Class GenerarMC
                 '==========================================================================================
                 contadorCC = 0
                 estacargado = False
+                DRLibro.Close()
+                cnn.Close()
                 DRLibro = LeerLibroVentasDebeMIvaMCuenta(UsuCodigo, EmpCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Cliente, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante)
                 ' Assigning 0 to these String variables stores "0". The first row still opens
                 ' exactly one entry, either through a key change or through the Else branch.
@@ -659,9 +663,9 @@ Partial Public Class GenerarMC
 
                 DRLibro.Close()
             Catch ex As Exception
-                ' An error while building lines is only shown. The saving loop below still
-                ' runs for the entries counted up to that point.
+                ' An error while building lines is shown and passed on, so no entry is saved.
                 MsgBox(ex.Message)
+                Throw
             End Try
 
             ' Slot 1 holds -1 when no entry was built, which tells the caller there is nothing
@@ -737,6 +741,9 @@ Partial Public Class GenerarMC
         Finally
             ' Runs on every exit, including the early returns.
             cnn.Close()
+            cnn2.Close()
+            cnn3.Close()
+            cnnTrn.Close()
         End Try
     End Function
 
