@@ -327,8 +327,8 @@ Public Class PlanCuentas
         End If
         cad = Len(TxtConta1.Cuenta)
         ' Parent code is the account code minus its last two characters, e.g. "10101" gives "101".
-        ' Codes shorter than two characters fall outside this rule.
-        cadena = TxtConta1.Cuenta.Substring(0, cad - 2)
+        ' A one-character code has no parent.
+        cadena = TxtConta1.Cuenta.Substring(0, Math.Max(cad - 2, 0))
         cod = Principal.funcion.Validar_Tabla("CODPLANCUENTA", "PLANCUENTAS", "NUMPLANCUENTA", cadena, Principal.EmpCodigo)
         If cod <> 0 Then
             ' A result of 1 means the parent is postable, and no child may be created under a
