@@ -406,6 +406,7 @@ Public Class PlanCuentas
                     Principal.Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            f.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub
