@@ -337,6 +337,7 @@ Public Class TipoCliente
             DeshabilitarBotones()
             ' This overrides the 1 that Limpiar just set.
             estado = 0
+            cmdGrabar.Text = "&Grabar"
             TextBox2.Focus()
         Catch
         Finally
