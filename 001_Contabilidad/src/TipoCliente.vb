@@ -310,7 +310,9 @@ Public Class TipoCliente
             ' An update also needs estado = 2, which only Modificar sets. Limpiar resets it to 1
             ' and Nuevo to 0.
             If cmdGrabar.Text = "&Grabar Mod." And estado = 2 Then
-                If objTipoCliente.Modificar(CInt(TextBox1.Text), UsuCodigo, TextBox2.Text, TextBox3.Text) Then
+                If TextBox1.Text.Length = 0 Then
+                    Mensaje("El registro no se ha modificado")
+                ElseIf objTipoCliente.Modificar(CInt(TextBox1.Text), UsuCodigo, TextBox2.Text, TextBox3.Text) Then
                     Mensaje("Registro Modificado")
                     ' Restores insert mode so the next save creates a record.
                     cmdGrabar.Text = "&Grabar"
