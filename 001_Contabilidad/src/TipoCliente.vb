@@ -286,6 +286,7 @@ Public Class TipoCliente
                 Mensaje("El registro no se ha Eliminado")
             End If
         End If
+        frmConfirmar.Dispose()
     End Sub
 
     Private Sub Grabar()
