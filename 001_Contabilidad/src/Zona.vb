@@ -585,6 +585,7 @@ Public Class Zona
                 Mensaje("Registro no fue Eliminado")
             End If
         End If
+        bus.Dispose()
         Me.cmdNuevo.Focus()
     End Sub
 
