@@ -527,6 +527,7 @@ Public Class Presupuesto
                     Mensaje("El registro no se ha eliminado")
                 End If
             End If
+            deleMess.Dispose()
         End If
     End Sub
 
