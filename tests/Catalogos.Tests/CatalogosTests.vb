@@ -92,6 +92,14 @@ Public Class CatalogosTests
         Clic(f, "cmdEliminar")
         Assert.Equal({"¿Está seguro de eliminar este registro?", "Registro Eliminado"}, Avisos.Skip(Avisos.Count - 2))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PLANCUENTAS WHERE CODPLANCUENTA = @p0", fila("CODPLANCUENTA"))))
+
+        ' A one-digit code has no parent to look up either.
+        Clic(f, "cmdNuevo")
+        Escribir(f, "TxtConta1", "8")
+        C(f, "TextBox2").Text = "CUENTAS DE ORDEN"
+        Clic(f, "cmdGrabar")
+        Assert.Equal("Registro guardado correctamente", Avisos.Last())
+        Assert.Equal(1L, CLng(Valor("SELECT NIVELCUENTA FROM PLANCUENTAS WHERE CODEMPRESA = @p0 AND NUMPLANCUENTA = 8", E.Codigo)))
     End Sub
 
     <Fact>
