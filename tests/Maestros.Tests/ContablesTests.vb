@@ -281,6 +281,8 @@ Public Class ContablesTests
         Escribir(f, "TxtConta1", CStr(sueldos))
         C(f, "TxtMoneda1").Text = "1.000.000"
         Clic(f, "cmdGrabar")
+        ' A new budget takes the buying rates of the day of its currency and the second one.
+        Assert.Equal({1D, 1D}, Filas("SELECT COTIZACION1, COTIZACION2 FROM PRESUPUESTO WHERE CODPRESUPUESTO = @p0 AND CODANHO = 2024", sueldos).Rows(0).ItemArray.Select(Function(v) CDec(v)))
         Clic(f, "cmdPrimero")
         Assert.Equal("SUELDOS", C(f, "Label18").Text)
 
