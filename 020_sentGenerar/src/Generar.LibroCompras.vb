@@ -208,10 +208,13 @@ Partial Public Class Generar
                 Call MakeTable2()
                 Call CrearDataTable(x)
                 NuevoCodigo = sentAsientos.NuevoAsiento(EmpCodigo)
+                ' detAsiento3 holds one row per purchase, so the entry's centre and rates come
+                ' from the first purchase linked to entry x.
+                Dim filaGrupo As DataRow = detAsiento3.Select("Actual = " & x)(0)
                 ' Only the first element returned by GrabarAsiento is used, as the entry code.
-                CodigoAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, detAsiento3.Rows(x - 1)("Centro"), SucCodigo, _
-                                                            NuevoCodigo, EmpCodigo, Fecha_Asiento, detAsiento3.Rows(x - 1)("Cotizacion1"), _
-                                                            detAsiento3.Rows(x - 1)("Cotizacion2"), 0, 1, 0, detAsiento2)(0)
+                CodigoAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, filaGrupo("Centro"), SucCodigo, _
+                                                            NuevoCodigo, EmpCodigo, Fecha_Asiento, filaGrupo("Cotizacion1"), _
+                                                            filaGrupo("Cotizacion2"), 0, 1, 0, detAsiento2)(0)
                 ' A zero code rolls back tx and ends the run.
                 If CodigoAsiento = 0 Then
                     tx.Rollback("GenerarAsientosLibroCompras")
