@@ -217,8 +217,11 @@ Partial Public Class Generar
                 MakeTable2()
                 CrearDataTable(contador)
                 numeroAsiento = sentAsientos.NuevoAsiento(EmpCodigo)
+                ' detAsiento3 holds one row per sale, so the entry's centre and rates come from the
+                ' first sale linked to entry contador.
+                Dim filaGrupo As DataRow = detAsiento3.Select("Actual = " & contador)(0)
                 ' The first element returned is the new entry code; 0 means saving failed.
-                codAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, detAsiento3.Rows(contador - 1).Item("Centro"), SucCodigo, numeroAsiento, EmpCodigo, Fecha_Asiento, detAsiento3.Rows(contador - 1).Item("Cotizacion1"), detAsiento3.Rows(contador - 1).Item("Cotizacion2"), 0, 1, 0, detAsiento2)(0)
+                codAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, filaGrupo.Item("Centro"), SucCodigo, numeroAsiento, EmpCodigo, Fecha_Asiento, filaGrupo.Item("Cotizacion1"), filaGrupo.Item("Cotizacion2"), 0, 1, 0, detAsiento2)(0)
                 If codAsiento = 0 Then
                     ' One failed entry rolls back the whole run. The array returned still holds
                     ' numbers from earlier iterations.
