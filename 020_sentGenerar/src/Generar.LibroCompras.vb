@@ -49,9 +49,10 @@ Partial Public Class Generar
                 Call MakeTable3()
                 Do While drLibro.Read
                     ' VB's And binds tighter than Or, so each key counts only when its agrupar
-                    ' flag is set, and any one changed key starts a new entry. Neither operator
-                    ' short-circuits, so every field is read on every row.
-                    If CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or CotizacionGrupo1 <> dr.Item("Cotizacion1") And agruparFC Or CotizacionGrupo2 <> dr.Item("Cotizacion2") And agruparFC Then
+                    ' flag is set, and any one changed key starts a new entry. The first row always
+                    ' starts one, so with no flag set every row goes into a single entry. Neither
+                    ' operator short-circuits, so every field is read on every row.
+                    If CanAsientos = 0 Or CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or CotizacionGrupo1 <> dr.Item("Cotizacion1") And agruparFC Or CotizacionGrupo2 <> dr.Item("Cotizacion2") And agruparFC Then
                         ' Pending totals belong to the group that just ended, so they are written
                         ' under CanAsientos before it is incremented below.
                         If Total1 <> 0 Then
@@ -154,7 +155,7 @@ Partial Public Class Generar
                 ' order.
                 CanAsientos = 0
                 Do While drLibro.Read
-                    If CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or CotizacionGrupo1 <> dr.Item("Cotizacion1") And agruparFC Or CotizacionGrupo2 <> dr.Item("Cotizacion2") And agruparFC Then
+                    If CanAsientos = 0 Or CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or CotizacionGrupo1 <> dr.Item("Cotizacion1") And agruparFC Or CotizacionGrupo2 <> dr.Item("Cotizacion2") And agruparFC Then
                         If Total2 <> 0 Then
                             Call MakeDataSet(CanAsientos, "1010101001", "Pedro Alvarez", 0, Total2, Comentario_Asiento, Cuenta, 1)
                             Total2 = 0
