@@ -74,8 +74,9 @@ Partial Public Class Generar
                 MakeTable3()
                 While rdr.Read()
                     ' And binds tighter than Or, so a field only starts a new entry when its
-                    ' grouping flag is set. With no flag set, no new entry number is ever started.
-                    If centro <> dr("CODCENTRO") And agruparCC = True Or comprobante <> dr("CODCOMPROBANTE") And agruparTC = True Or moneda <> dr("CODMONEDA") And agruparM = True Or cotiza1 <> dr("Cotizacion1") And agruparFC = True Or cotiza2 <> dr("Cotizacion2") And agruparFC = True Then
+                    ' grouping flag is set. The first row always starts one, so with no flag set
+                    ' every row goes into a single entry.
+                    If CanAsientos = 0 Or centro <> dr("CODCENTRO") And agruparCC = True Or comprobante <> dr("CODCOMPROBANTE") And agruparTC = True Or moneda <> dr("CODMONEDA") And agruparM = True Or cotiza1 <> dr("Cotizacion1") And agruparFC = True Or cotiza2 <> dr("Cotizacion2") And agruparFC = True Then
                         ' Closes the previous group's running debit line before the key values
                         ' change.
                         If Debe <> 0 Then
@@ -171,7 +172,7 @@ Partial Public Class Generar
                 cuentaAnterior = 0
                 CanAsientos = 0
                 While rdr.Read()
-                    If centro <> dr("CODCENTRO") And agruparCC = True Or comprobante <> dr("CODCOMPROBANTE") And agruparTC = True Or moneda <> dr("CODMONEDA") And agruparM = True Or cotiza1 <> dr("Cotizacion1") And agruparFC = True Or cotiza2 <> dr("Cotizacion2") And agruparFC = True Then
+                    If CanAsientos = 0 Or centro <> dr("CODCENTRO") And agruparCC = True Or comprobante <> dr("CODCOMPROBANTE") And agruparTC = True Or moneda <> dr("CODMONEDA") And agruparM = True Or cotiza1 <> dr("Cotizacion1") And agruparFC = True Or cotiza2 <> dr("Cotizacion2") And agruparFC = True Then
                         If Haber <> 0 Then
                             MakeDataSet(CanAsientos, "1010101001", "Juan Perez", 0, Haber, Comentario_Asiento, cuentaAnterior, 1)
                             Haber = 0
