@@ -68,10 +68,10 @@ Partial Public Class Generar
 
                 While dr2.Read()
 
-                    ' A new entry starts when any grouping key that is switched on differs from
-                    ' the previous row. With all four flags off this is never true, so CanAsientos
-                    ' stays 0 and nothing is saved.
-                    If ((codcentro2 <> dr2("CODCENTRO") And agruparCC) Or
+                    ' A new entry starts on the first row and when any grouping key that is
+                    ' switched on differs from the previous row, so with all four flags off every
+                    ' row goes into a single entry.
+                    If (CanAsientos = 0 Or (codcentro2 <> dr2("CODCENTRO") And agruparCC) Or
                         (codcomprobante2 <> dr2("CODCOMPROBANTE") And agruparTC) Or
                         (codmoneda2 <> dr2("CODMONEDA") And agruparM) Or
                         (Cotizacion12 <> dr2("Cotizacion1") And agruparFC) Or
@@ -271,7 +271,7 @@ Partial Public Class Generar
 
                 While dr2.Read()
 
-                    If ((codcentro2 <> dr2("CODCENTRO") And agruparCC) Or
+                    If (CanAsientos = 0 Or (codcentro2 <> dr2("CODCENTRO") And agruparCC) Or
                              (codcomprobante2 <> dr2("CODCOMPROBANTE") And agruparTC) Or
                              (codmoneda2 <> dr2("CODMONEDA") And agruparM) Or
                              (Cotizacion12 <> dr2("Cotizacion1") And agruparFC) Or
