@@ -65,6 +65,9 @@ Partial Public Class Generar
                 detAsiento3 = New DataTable
 
                 MakeTable3()
+                ' CanAsientos is a field, so it still holds the previous run's count when the
+                ' form runs this again; the first row must open entry 1.
+                CanAsientos = 0
 
                 While dr2.Read()
 
