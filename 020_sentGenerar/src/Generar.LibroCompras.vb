@@ -248,8 +248,8 @@ Partial Public Class Generar
     ''' <summary>
     ''' Grouped debit totals of unposted purchase records with no VAT code, a debit account and ACCION
     ''' not 1 or 2.
-    ''' Each call replaces the cnn and dr fields. The reader is returned open, and the caller must
-    ''' close it and its connection.
+    ''' Each call replaces the cnn and dr fields. The reader is returned open, and closing it
+    ''' closes its connection.
     ''' </summary>
     Function LeerLibroComprasDebeMIVA(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal Fecha_Comprobante_Desde As String, ByVal Fecha_Comprobante_Hasta As String, ByVal Numero_Comprobante_Desde As Long, ByVal Numero_Comprobante_Hasta As Long, ByVal Codigo_Proveedor As Long, ByVal todos As Boolean, ByVal agruparCC As Boolean, ByVal agruparTC As Boolean, ByVal agruparM As Boolean, ByVal agruparFC As Boolean, ByVal generarUNO As Boolean, ByVal Codigo_De_Comprobante As Long) As SqlDataReader
         Dim DBD As New BD.ABD
@@ -302,7 +302,7 @@ Partial Public Class Generar
                 cmd.Parameters.AddWithValue("@FechaDesde", Fecha_Comprobante_Desde)
                 cmd.Parameters.AddWithValue("@FechaHasta", Fecha_Comprobante_Hasta)
             End If
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Finally
         End Try
         Return dr
@@ -357,7 +357,7 @@ Partial Public Class Generar
                 cmd.Parameters.AddWithValue("@FechaDesde", Fecha_Comprobante_Desde)
                 cmd.Parameters.AddWithValue("@FechaHasta", Fecha_Comprobante_Hasta)
             End If
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Finally
         End Try
         Return dr
@@ -419,7 +419,7 @@ Partial Public Class Generar
                 cmd.Parameters.AddWithValue("@FechaDesde", Fecha_Comprobante_Desde)
                 cmd.Parameters.AddWithValue("@FechaHasta", Fecha_Comprobante_Hasta)
             End If
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Finally
         End Try
         Return dr
