@@ -384,8 +384,8 @@ Partial Public Class Generar
     ''' <summary>
     ''' Reads unposted debit totals: CODASIENTO is NULL, a tax code is set, ACCION is neither 1 nor
     ''' 2, and a debit account is set. Totals are grouped per centre, voucher type, currency, rates
-    ''' and debit account. Replaces the cnn field, and the returned reader stays open on it, so the
-    ''' caller must close it.
+    ''' and debit account. Replaces the cnn field, and the returned reader stays open on it;
+    ''' closing it closes the connection.
     ''' </summary>
     Public Function LeerLibroVentasDebe(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal Fecha_Comprobante_Desde As String, ByVal Fecha_Comprobante_Hasta As String, ByVal Numero_Comprobante_Desde As Long, ByVal Numero_Comprobante_Hasta As Long, ByVal Codigo_Cliente As Long, ByVal todos As Boolean, ByVal agruparCC As Boolean, ByVal agruparTC As Boolean, ByVal agruparM As Boolean, ByVal agruparFC As Boolean) As SqlDataReader
 
@@ -438,7 +438,7 @@ Partial Public Class Generar
             ' in place of Nothing.
             cmd.Parameters.AddWithValue("@FDesde", If(Fecha_Comprobante_Desde, ""))
             cmd.Parameters.AddWithValue("@FHasta", If(Fecha_Comprobante_Hasta, ""))
-            dr = cmd.ExecuteReader()
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         Finally
 
@@ -496,7 +496,7 @@ Partial Public Class Generar
             cmd = New SqlCommand(Sql, cnn)
             cmd.Parameters.AddWithValue("@FDesde", If(Fecha_Comprobante_Desde, ""))
             cmd.Parameters.AddWithValue("@FHasta", If(Fecha_Comprobante_Hasta, ""))
-            dr = cmd.ExecuteReader()
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         Finally
 
