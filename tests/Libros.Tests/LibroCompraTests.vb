@@ -280,6 +280,40 @@ Public Class LibroCompraTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
+    ''' <summary>
+    ''' With every grouping option off, Libro de Compras MIVA posts the month's purchases into one balanced entry,
+    ''' and a second run of the same form posts a purchase entered since into its own balanced entry.
+    ''' </summary>
+    <Fact>
+    Public Sub SinAgruparCadaGeneracionDelFormularioAsientaLasComprasEnUnAsiento()
+        Dim f As Form = Nueva(Of Contabilidad.frmLibroCompraMIva)("LibroCompraMIVA")
+        Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
+        Linea(f, mercaderias, 1, "0", "52500", "2500", 0)
+        Linea(f, proveedores, 0, "162500", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Dim g As Form = Abrir(Of Contabilidad.GeneracionLibroComprasMIVA)()
+        For Each opcion As String In {"agruparCC", "agruparTC", "agruparM", "agruparFC"}
+            Ctl(Of CheckBox)(g, opcion).Checked = False
+        Next
+        Ctl(Of TextBox)(g, "TextBox1").Text = "01/03/2024"
+        Ctl(Of TextBox)(g, "TextBox2").Text = "31/03/2024"
+        Escribir(g, "TextBox4", "31/03/2024")
+        Ctl(Of TextBox)(g, "TextBox5").Text = "COMPRAS DE MARZO"
+        ConDialogos(Sub() Llamar(g, "cmdGenerar_Click", g, EventArgs.Empty))
+        Assert.StartsWith("Asientos Generados", Aviso(g))
+        Assert.Equal({162500D, 162500D}, Totales("001-001-0000123"))
+
+        Dim h As Form = Nueva(Of Contabilidad.frmLibroCompraMIva)("LibroCompraMIVA")
+        Ctl(Of TextBox)(h, "TextBox7").Text = "001-001-0000124"
+        Linea(h, mercaderias, 2, "0", "22000", "2000", 0)
+        Linea(h, proveedores, 0, "22000", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(h, "cmdGrabar").PerformClick())
+        ConDialogos(Sub() Llamar(g, "cmdGenerar_Click", g, EventArgs.Empty))
+        Assert.StartsWith("Asientos Generados", Aviso(g))
+        Assert.Equal({22000D, 22000D}, Totales("001-001-0000124"))
+        Assert.NotEqual(Asiento("001-001-0000123"), Asiento("001-001-0000124"))
+    End Sub
+
     ''' <summary>The entry a purchase (by its voucher number) is posted to; DBNull while it is not.</summary>
     Private Function Asiento(ByVal comprobante As String) As Object
         Return Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODEMPRESA = @p0 AND NUMCOMPROBANTE = @p1", e.Codigo, comprobante)
