@@ -117,6 +117,25 @@ Public Class VentasTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
+    ''' <summary>Grouped by cost centre, two sales of one centre and one of another give one entry per centre, each in its own sales' centre.</summary>
+    <Fact>
+    Public Sub CadaAsientoDeLaGeneracionLlevaElCentroDeSusVentas()
+        CargarVenta("15/03/2024")
+        Dim primera As Object = Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Dim otro As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", otro, e.Codigo)
+        For Each centro As Object In {Valor("SELECT CODCENTRO FROM CONVENTAS WHERE CODCONVENTAS = @p0", primera), otro}
+            Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, CODIVA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, CUENTAD, CUENTAH) " &
+                     "SELECT @p0, CODEMPRESA, @p1, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, 0, CODIVA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, CUENTAD, CUENTAH FROM CONVENTAS WHERE CODCONVENTAS = @p2",
+                     Siguiente("CODCONVENTAS", "CONVENTAS"), centro, primera)
+        Next
+        Assert.StartsWith("Asientos Generados", Generar("01/03/2024", "31/03/2024"))
+        Dim asentadas As DataTable = Filas("SELECT V.CODCENTRO, A.CODCENTRO AS CENTROASIENTO FROM CONVENTAS V INNER JOIN ASIENTOS A ON A.CODASIENTO = V.CODASIENTO WHERE V.CODEMPRESA = @p0", e.Codigo)
+        Assert.Equal(3, asentadas.Rows.Count)
+        Assert.All(asentadas.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(CDec(r("CODCENTRO")), CDec(r("CENTROASIENTO"))))
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
     ''' <summary>A journal entry of a sale (VENTAS, CONVENTAS) with the given debit and credit, commented with its company and amounts.</summary>
     Private Function AsientoDeVenta(ByVal debe As Decimal, ByVal haber As Decimal) As String
         Dim codAsiento As Long = Siguiente("CODASIENTO", "ASIENTOS"), codVenta As Long = Siguiente("CODVENTA", "VENTAS")
