@@ -17,6 +17,7 @@ Partial Public Class Generar
         Dim CodigoAsiento As Long
         Dim DBD As New BD.ABD
         cnn = DBD.Abrir
+        Dim cnnAsiento As SqlConnection = cnn
         cnn2 = New SqlConnection
         DBD = New BD.ABD
         cnn2 = DBD.Abrir
@@ -240,6 +241,7 @@ Partial Public Class Generar
             Return ArregloRetorno
         Finally
             cnn.Close()
+            cnnAsiento.Close()
             cnn2.Close()
         End Try
     End Function
