@@ -93,6 +93,7 @@ Partial Public Class Generar
         Dim CodAsiento As Long
         Dim ABD As New BD.ABD
         cnn = ABD.Abrir()
+        Dim cnnAsiento As SqlConnection = cnn
         cnn2 = New SqlConnection
         ABD = New BD.ABD
         cnn2 = ABD.Abrir()
@@ -335,6 +336,7 @@ Partial Public Class Generar
             Return Resultado
         Finally
             cnn.Close()
+            cnnAsiento.Close()
             cnn2.Close()
             cnn3.Close()
         End Try
