@@ -38,6 +38,7 @@ Partial Public Class Generar
         cnn = New SqlConnection
         Dim cod As New BD.ABD
         cnn = cod.Abrir()
+        Dim cnnAsiento As SqlConnection = cnn
         cnn2 = New SqlConnection
         cod = New BD.ABD
         ' The voucher query at 133 runs on cnn2, so it sits outside the transaction opened on cnn.
@@ -240,6 +241,7 @@ Partial Public Class Generar
             Return asientos
         Finally
             cnn.Close()
+            cnnAsiento.Close()
             cnn2.Close()
         End Try
 
