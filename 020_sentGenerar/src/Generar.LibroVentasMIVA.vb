@@ -19,6 +19,7 @@ Partial Public Class Generar
         cnn = New SqlConnection
         Dim oBD As New BD.ABD
         cnn = oBD.Abrir
+        Dim cnnAsiento As SqlConnection = cnn
 
         cnn2 = New SqlConnection
         oBD = New BD.ABD
@@ -376,6 +377,7 @@ Partial Public Class Generar
 
         Finally
             cnn.Close()
+            cnnAsiento.Close()
             cnn2.Close()
         End Try
 
