@@ -375,7 +375,8 @@ Partial Public Class Informes
                                     ' "#RESULTADO" computes the result for period 1 as the prior
                                     ' value and for period 2 as the current value. A description
                                     ' shorter than 10 characters throws here, and the catch lets
-                                    ' it continue to the #LINEA check.
+                                    ' it continue to the #LINEA check; a failure of
+                                    ' CalculoResultado ends the report.
                                     If Descripcion3.Substring(0, 10).ToUpper = "#RESULTADO" Then
 
                                         TotalSaldoAnterior = CalculoResultado(Direccion, EmpCodigo, EmpDescripcion, SucCodigo, SucDescripcion, Desde1, Hasta1, Activo, Pasivo, Patrimonio, Ingresos, Egresos, Resultados, 1, 1, Desde_Centro_De_Costos, Hasta_Centro_De_Costos, Desde_Sucursal, Hasta_Sucursal, Tamano_Titulo)
@@ -395,7 +396,7 @@ Partial Public Class Informes
 
                                     End If
 
-                                Catch
+                                Catch ex As ArgumentOutOfRangeException
 
                                 End Try
 
@@ -405,7 +406,7 @@ Partial Public Class Informes
                                 ' "#LINEA3*2", ValorOp is "3" and the operand comes from "*2", so
                                 ' prior = RegistrosColumna(3) * operand. Only lines already
                                 ' processed in this column hold values; later indexes are still 0.
-                                If Descripcion3.Substring(0, 6).ToUpper = "#LINEA" Then
+                                If Descripcion3.ToUpper.StartsWith("#LINEA", StringComparison.Ordinal) Then
 
                                     Dim Texto2, Texto2L As String
                                     Texto2 = ""
