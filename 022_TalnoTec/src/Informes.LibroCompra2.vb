@@ -33,7 +33,7 @@ Partial Public Class Informes
         Try
 
             '++++++++++++++++++++++ MESES ++++++++++++++++++++++++++++++++++
-            sql = " /*MESES*/  select distinct(month(CONVERT(datetime, FECCOMPROBANTE, 103))) as Meses from concompras " &
+            sql = " /*MESES*/  select distinct year(CONVERT(datetime, FECCOMPROBANTE, 103)) as Anios, month(CONVERT(datetime, FECCOMPROBANTE, 103)) as Meses from concompras " &
                "where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN (cast(@FechaDesde AS DATETIME)) AND " &
                "(cast(@FechaHasta AS DATETIME)) AND  CODEMPRESA = " & EmpCodigo & " "
 
@@ -48,15 +48,18 @@ Partial Public Class Informes
                     sql &= " AND CODASIENTO IS NULL "
             End Select
 
+            sql &= " ORDER BY Anios, Meses "
             cmd = New SqlCommand(sql, _connection)
             ' A Nothing date is sent as an empty string, not as DBNull.
             cmd.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
             cmd.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
             _reader = cmd.ExecuteReader
             Dim Mes As Integer
+            Dim Anio As Integer
 
             While _reader.Read = True
                 Mes = _reader("Meses")
+                Anio = _reader("Anios")
 
                 '++++++++++++++++++++++ TIPOS DE COMPROBANTES ++++++++++++++++++++++++++++++++++
                 sql = ""
@@ -65,7 +68,7 @@ Partial Public Class Informes
                 ' still produce no rows.
                 sql = " /*Tipos de comprobantes*/  " &
                "select distinct(codtipogastodet) from concompras " &
-               "where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & "  AND CODEMPRESA = " & EmpCodigo & " "
+               "where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & "  AND (YEAR(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & "  AND CODEMPRESA = " & EmpCodigo & " "
 
                 '// NULO //
                 Select Case Nulo
@@ -105,7 +108,7 @@ Partial Public Class Informes
                         " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN  " & _
                         " (cast(@FechaDesde AS DATETIME)) AND   " & _
                         " (cast(@FechaHasta AS DATETIME)) AND  " & _
-                        " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & " AND  " & _
+                        " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & " AND (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & " AND  " & _
                         " COM.CODTIPOGASTODET = " & TipoGastoDet & "  ),0) AS COTIZACION3 ,  " & _
                       " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " & _
                       " ISNULL((SELECT RTRIM(TIG.NUMTIPOGASTODET) AS NUMTIPOGASTODET FROM TIPOGASTODET TIG WHERE " & _
@@ -119,7 +122,7 @@ Partial Public Class Informes
                     " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN  " & _
                     " (cast(@FechaDesde AS DATETIME)) AND   " & _
                     " (cast(@FechaHasta AS DATETIME)) AND  " & _
-                    " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & " AND  " & _
+                    " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & " AND (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & " AND  " & _
                     " COM.CODTIPOGASTODET = " & TipoGastoDet & "  " & _
                     " "
 
@@ -274,7 +277,7 @@ Partial Public Class Informes
                         " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN " & _
                         " (CAST(@FechaDesde AS DATETIME)) AND " & _
                         " (CAST(@FechaHasta AS DATETIME)) AND " & _
-                        " (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Mes & " "
+                        " (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Mes & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Anio & " "
 
                 '// NULO //
                 Select Case Nulo
