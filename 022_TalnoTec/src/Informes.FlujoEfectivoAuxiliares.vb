@@ -208,8 +208,11 @@ Partial Public Class Informes
         Dim varD2 As Decimal
         Dim total As Decimal
         Dim total2 As Decimal
-        ' Adds the amounts to every row in detalle, not only the last one.
+        ' Adds the amounts to every row in detalle, not only the last one. A row whose cells are
+        ' still DBNull starts from zero.
         For i = 0 To detalle.Rows.Count - 1
+            total = 0
+            total2 = 0
             Try
                 total = detalle.Rows(i).Item("Total")
                 total2 = detalle.Rows(i).Item("Total2")
@@ -503,8 +506,10 @@ Partial Public Class Informes
                     Column1 = darTemp.Item("numplancuenta")
                     Column2 = darTemp.Item("desplancuenta")
 
-                    ColumnA = darTemp.Item("SumasDebe")
-                    ColumnB = darTemp.Item("SumasHaber")
+                    ' The sums and the two balances that make the result are kept as invariant
+                    ' text, which Val reads with its decimals whatever the culture.
+                    ColumnA = Convert.ToString(darTemp.Item("SumasDebe"), System.Globalization.CultureInfo.InvariantCulture)
+                    ColumnB = Convert.ToString(darTemp.Item("SumasHaber"), System.Globalization.CultureInfo.InvariantCulture)
 
                     Dim SaldoA As String
                     Dim SaldoB As String
@@ -549,11 +554,11 @@ Partial Public Class Informes
 
                     If PrimerDigito = Val(Ingresos) Then
                         SaldoB = Val(ColumnB) - Val(ColumnA)
-                        SaldoF = Val(ColumnB) - Val(ColumnA)
+                        SaldoF = Convert.ToString(Val(ColumnB) - Val(ColumnA), System.Globalization.CultureInfo.InvariantCulture)
                     End If
 
                     If PrimerDigito = Val(Egresos) Then
-                        SaldoE = Val(ColumnA) - Val(ColumnB)
+                        SaldoE = Convert.ToString(Val(ColumnA) - Val(ColumnB), System.Globalization.CultureInfo.InvariantCulture)
                     End If
 
 
