@@ -406,6 +406,7 @@ Partial Public Class Informes
 
 
         Dim sumas As Decimal() = {0, 0, 0, 0, 0, 0}
+        If FC = 0 Then FC = 1
 
         Dim cont As Integer = 0
         Dim drCN As SqlDataReader
@@ -479,8 +480,9 @@ Partial Public Class Informes
                     numplancuenta = CStr(drCN.Item("numplancuenta"))
                     desplancuenta = CStr(drCN.Item("desplancuenta"))
 
-                    ' Each row is divided by FC before it is added, so FC is the divisor that
-                    ' converts the amounts, which are already multiplied by cotizacion1.
+                    ' Each row is divided by FC (1 when none is given) before it is added, so FC
+                    ' is the divisor that converts the amounts, which are already multiplied by
+                    ' cotizacion1.
                     Debe += drCN.Item("debe") / FC
                     Haber += drCN.Item("haber") / FC
 
