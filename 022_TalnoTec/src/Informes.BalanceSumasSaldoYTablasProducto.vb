@@ -145,7 +145,8 @@ Partial Public Class Informes
                             End If
                         Else
                             ' Without a factor, entries in the report currency or the secondary
-                            ' currency are added unconverted.
+                            ' currency are added unconverted, and the others are converted with
+                            ' their own rates, amount times COTIZACION1 divided by COTIZACION2.
                             tempCODMONEDA = _accountReader.Item("CODMONEDA")
                             tempCotizacion2 = _accountReader.Item("COTIZACION2")
                             If MonInforme = _accountReader.Item("CODMONEDA") Then
@@ -156,8 +157,8 @@ Partial Public Class Informes
                                     sumSaldoDebe = sumSaldoDebe + _accountReader.Item("ImporteD")
                                     sumSaldoHaber = sumSaldoHaber + _accountReader.Item("ImporteH")
                                 Else
-                                    sumSaldoDebe = sumSaldoDebe + (_accountReader.Item("ImporteDinf") / FactorCambio)
-                                    sumSaldoHaber = sumSaldoHaber + (_accountReader.Item("ImporteHinf") / FactorCambio)
+                                    sumSaldoDebe = sumSaldoDebe + (_accountReader.Item("ImporteDinf") / _accountReader.Item("COTIZACION2"))
+                                    sumSaldoHaber = sumSaldoHaber + (_accountReader.Item("ImporteHinf") / _accountReader.Item("COTIZACION2"))
                                 End If
                             End If
                         End If
@@ -338,12 +339,14 @@ Sigueeeeeeeeeee:
                 dr1.Item("Numero1") = cont
                 ds.Tables("Cabecera").Rows.Add(dr1)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
+            _connection.Close()
         End Try
         Return ds
     End Function
@@ -392,12 +395,14 @@ Sigueeeeeeeeeee:
                 dr1.Item("Numero1") = cont
                 ds.Tables("Cabecera").Rows.Add(dr1)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
+            _connection.Close()
         End Try
         Return ds
     End Function
@@ -447,12 +452,14 @@ Sigueeeeeeeeeee:
                 dr1.Item("Numero1") = cont
                 ds.Tables("Cabecera").Rows.Add(dr1)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
+            _connection.Close()
         End Try
         Return ds
     End Function
@@ -500,12 +507,14 @@ Sigueeeeeeeeeee:
                 dr1.Item("Numero1") = cont
                 ds.Tables("Cabecera").Rows.Add(dr1)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
+            _connection.Close()
         End Try
         Return ds
     End Function
@@ -554,12 +563,14 @@ Sigueeeeeeeeeee:
                 dr1.Item("Numero1") = cont
                 ds.Tables("Cabecera").Rows.Add(dr1)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
+            _connection.Close()
         End Try
         Return ds
     End Function
