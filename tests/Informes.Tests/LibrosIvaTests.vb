@@ -249,4 +249,32 @@ Public Class LibrosIvaTests
         Assert.Equal({"ALQUILERES 1000000 100000 0 1100000", "ALQUILERES 500000 50000 0 550000", "PAPELERIA 200000 20000 50000 270000",
                       "ALQUILERES 1500000 150000 0 1650000", "PAPELERIA 200000 20000 50000 270000"}, importes.ToArray())
     End Sub
+
+    ''' <summary>
+    ''' Over a range of thirteen months, March of each year is a month of its own in the purchase
+    ''' book by expense type: its vouchers, its banner and its summary.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroComprasTipoDeGasto_no_junta_el_mismo_mes_de_dos_anios()
+        CotizacionDeHoy(1)
+        Dim tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO"), alquiler As Long = Siguiente("CODTIPOGASTODET", "TIPOGASTODET")
+        Ejecutar("INSERT INTO TIPOGASTO (CODTIPOGASTO, CODEMPRESA, NUMTIPOGASTO, DESTIPOGASTO) VALUES (@p0, @p1, '1', 'ADMINISTRATIVOS')", tipo, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '1', 'ALQUILERES')", alquiler, e.Codigo, tipo)
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'INMOBILIARIA', 'SUR', '80000001-1')", proveedor, e.Codigo)
+        For Each c In {New With {.Fecha = #3/5/2023#, .Base = 1000000D, .Iva = 100000D}, New With {.Fecha = #3/5/2024#, .Base = 500000D, .Iva = 50000D}}
+            Dim cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+            Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODTIPOGASTODET, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                     "COTIZACION1, COTIZACION2, ACCION, IMPORTEBASEIMPO, IMPORTEIVA, IMPORTEEXENTA) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, @p0, @p7, 1, 1, 0, @p8, @p9, 0)",
+                     cc, e.Codigo, e.Sucursal, e.Centro, proveedor, alquiler, e.Moneda, c.Fecha, c.Base, c.Iva)
+        Next
+
+        Dim filas() As DataRow = Mostrar(Of Contabilidad.RangoLibroCompras)("01/03/2023", "31/03/2024", "Libro de Compras - Tipo de Gasto")
+
+        ' The banners, then taxed, VAT and total of each voucher and each month's summary, in order.
+        Assert.Equal({"*** RESUMEN MES DE MARZO 2023***", "*** RESUMEN MES DE MARZO 2024***"},
+                     filas.Where(Function(r) CStr(If(IsDBNull(r("Campo10")), "", r("Campo10"))).StartsWith("***")).Select(Function(r) CStr(r("Campo10"))).ToArray())
+        Dim importes = filas.Where(Function(r) Not IsDBNull(r("Numero4"))).Select(Function(r) String.Join(" ", Dec(r("Numero1")).ToString("0"), Dec(r("Numero2")).ToString("0"), Dec(r("Numero4")).ToString("0")))
+        Assert.Equal({"1000000 100000 1100000", "1000000 100000 1100000", "500000 50000 550000", "500000 50000 550000"}, importes.ToArray())
+    End Sub
 End Class
