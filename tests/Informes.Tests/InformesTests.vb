@@ -142,6 +142,28 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub Resolucion173_da_el_resultado_con_sus_decimales()
+        CotizacionDeHoy(1)
+        Asiento(4, #1/20/2024#, caja, 250.75D, 0D, ventas, 0D, 250.75D)
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTARESULTADO = @p0 WHERE CODEMPRESA = @p1", Cuenta("6010101", "RESULTADO DEL EJERCICIO"), e.Codigo)
+        Dim modelo As Long = New sentAdecuacion.Adecuacion().Insertar("SITUACION", 1, e.Usuario, e.Codigo)
+        Ejecutar("INSERT INTO COLUMNASADECUACION (CODADECUACION, COLUMNA, DESCRIPCION) VALUES (@p0, 1, 'IMPORTE')", modelo)
+        Ejecutar("INSERT INTO DETADECUACION (CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) VALUES (@p0, 1, 1, 'RESULTADO', '+')", modelo)
+        Ejecutar("INSERT INTO DET2ADECUACION (CODADECUACION, LINEA, SUBLINEA, COLADECUACION, CUENTA, DESCRIPCION, ACCION, SIMBOLO) VALUES (@p0, 1, 1, 1, 0, '#RESULTADO', 'Actual', 'F')", modelo)
+        Dim frm As Contabilidad.RangoFlujo = Abrir(Of Contabilidad.RangoFlujo)()
+        Dim fechas() As String = {"01/02/2024", "29/02/2024", "01/01/2024", "31/01/2024", "01/01/2024", "31/01/2024"}
+        For i As Integer = 0 To 5
+            Control(Of TextBox)(frm, "TextBox" & (i + 1)).Text = fechas(i)
+        Next
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim detalle As DataTable = Mostrado().Single(Function(t) t.TableName = "Detalle")
+        frm.Close()
+
+        ' January's sales of 1000 and 250,75 give a result of 1250,75.
+        Assert.Equal(1250.75D, Dec(detalle.Rows.Cast(Of DataRow).Single()("Numero2")))
+    End Sub
+
+    <Fact>
     Public Sub Sin_cotizacion_del_dia_los_informes_que_dividen_por_el_factor_lo_piden()
         Call New sentAdecuacion.Adecuacion().Insertar("SITUACION", 1, e.Usuario, e.Codigo)
         Dim formularios() As Form = {Abrir(Of Contabilidad.RangoBalances)(), Abrir(Of Contabilidad.RangoFlujo)(), Abrir(Of Contabilidad.RangoLibroCompras)("Libro de Compras - Tipo de Gasto"),
