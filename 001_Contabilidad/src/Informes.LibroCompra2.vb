@@ -65,6 +65,7 @@ Partial Public Class Informes
             Dim MesDesc, AnnoDesc As String
             Dim Moneda As Long
             Dim mes As Integer
+            Dim anio As Integer
             Dim tg As Integer
             Dim fecha As Date
             Dim accion As Integer
@@ -72,7 +73,7 @@ Partial Public Class Informes
 
             'sacamos el mes de las fechas
             sql = " /*MESES*/  " _
-                    & "select distinct(month(CONVERT(datetime, FECCOMPROBANTE, 103))) as Meses " _
+                    & "select distinct year(CONVERT(datetime, FECCOMPROBANTE, 103)) as Anios, month(CONVERT(datetime, FECCOMPROBANTE, 103)) as Meses " _
                     & "from concompras " _
                     & "where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN (cast(@FechaDesde AS DATETIME)) AND (cast(@FechaHasta AS DATETIME)) AND  " _
                     & "CODEMPRESA = " & EmpCodigo & " "
@@ -87,18 +88,18 @@ Partial Public Class Informes
                     sql = sql & " AND CODASIENTO IS NULL "
             End Select
 
+            sql = sql & " ORDER BY Anios, Meses "
             cmd = New SqlClient.SqlCommand(sql, cnn)
             ' The dates are cast to DATETIME on the server from text, so they must match the
             ' session's date format.
             cmd.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
             cmd.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
-            ' Months are keyed by number only, with no ORDER BY. A range longer than a year merges
-            ' the same month of different years into one pass, and the month order is left to the
-            ' server.
+            ' One pass per month of each year, in calendar order.
             dar = cmd.ExecuteReader()
 
             While dar.Read
                 mes = CType(dar("Meses"), Integer)
+                anio = CType(dar("Anios"), Integer)
                 sql = ""
                 'sacamos los tipos de comprobantes
                 sql = " /*Tipos de comprobantes*/  " _
@@ -108,6 +109,7 @@ Partial Public Class Informes
                     & " (CAST(@FechaDesde AS DATETIME)) AND " _
                     & " (CAST(@FechaHasta AS DATETIME)) AND " _
                     & " (MONTH(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & mes & "  " _
+                    & " AND (YEAR(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & anio & "  " _
                     & "AND CODEMPRESA = " & EmpCodigo & " "
 
                 Select Case Nulo
@@ -144,6 +146,7 @@ Partial Public Class Informes
                         & " (cast(@FechaDesde AS DATETIME)) AND  " _
                         & "  (cast(@FechaHasta AS DATETIME)) AND  " _
                         & " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & mes & " AND  " _
+                        & " (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & anio & " AND  " _
                         & " COM.CODTIPOGASTODET = " & tg & "  )," _
                         & "0) AS COTIZACION3 ,  " _
                         & " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " _
@@ -156,6 +159,7 @@ Partial Public Class Informes
                         & " (cast(@FechaDesde AS DATETIME)) AND   " _
                         & " (cast(@FechaHasta AS DATETIME)) AND  " _
                         & " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & mes & " AND  " _
+                        & " (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & anio & " AND  " _
                         & " COM.CODTIPOGASTODET = " & tg & "   "
 
                     Select Case Nulo
@@ -316,7 +320,8 @@ Partial Public Class Informes
                         & " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN " _
                         & " (CAST(@FechaDesde AS DATETIME)) AND " _
                         & " (CAST(@FechaHasta AS DATETIME)) AND " _
-                        & " (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & mes & " "
+                        & " (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & mes & " " _
+                        & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & anio & " "
 
                 Select Case Nulo
                     Case 1
