@@ -18,6 +18,7 @@ Partial Public Class Informes
         Dim DsMIVA As DataSet 'declaro un DataSet para el MIVA
         Dim MIVA5, MIVA10 As Decimal
         Dim Codempresa As Integer
+        Dim Anio As Integer
         Dim Grupo As Integer
         Dim row As DataRow
         Try
@@ -26,6 +27,7 @@ Partial Public Class Informes
         End Try
         MIVA5 = 0
         MIVA10 = 0
+        If FactorCambio = 0 Then FactorCambio = 1
         ' ds must already hold a DataSet before the first call. It is replaced so that each call
         ' starts from the XML schema with empty Detalle and Cabecera tables.
         ds.Dispose()
@@ -46,10 +48,8 @@ Partial Public Class Informes
         Dim Fecha As Date
         Try
 
-            ' Months are distinct by number only, and there is no ORDER BY. A range longer than a
-            ' year therefore merges, for example, March of both years into one section, and months
-            ' come in whatever order the server returns them.
-            sql = " /*MESES*/  select distinct(month(CONVERT(datetime, FECCOMPROBANTE, 103))) as Meses from concompras where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN (cast(@FechaDesde AS DATETIME)) AND (cast(@FechaHasta AS DATETIME)) AND  CODEMPRESA = " & EmpCodigo & " "
+            ' One section per month of each year, in calendar order.
+            sql = " /*MESES*/  select distinct year(CONVERT(datetime, FECCOMPROBANTE, 103)) as Anios, month(CONVERT(datetime, FECCOMPROBANTE, 103)) as Meses from concompras where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN (cast(@FechaDesde AS DATETIME)) AND (cast(@FechaHasta AS DATETIME)) AND  CODEMPRESA = " & EmpCodigo & " "
             ' Nulo 1 keeps only rows with CODASIENTO, and 2 keeps only rows without it. Any other
             ' value adds no filter. All four queries apply the same rule so that months, types,
             ' details and summary agree.
@@ -61,6 +61,7 @@ Partial Public Class Informes
                     'NO
                     sql = sql & " AND CODASIENTO IS NULL "
             End Select
+            sql = sql & " ORDER BY Anios, Meses "
             cmd = New SqlClient.SqlCommand(sql, cnn)
             cmd.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
             cmd.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
@@ -69,9 +70,10 @@ Partial Public Class Informes
                 ' Codempresa holds the month number from Meses here, not a company code. It feeds
                 ' every inner query.
                 Codempresa = dar("Meses")
+                Anio = dar("Anios")
 
                 sql = ""
-                sql = " /*Tipos de comprobantes*/  select distinct(codtipogastodet) from concompras where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & "  AND CODEMPRESA = " & EmpCodigo & " "
+                sql = " /*Tipos de comprobantes*/  select distinct(codtipogastodet) from concompras where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & "  AND (YEAR(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & "  AND CODEMPRESA = " & EmpCodigo & " "
 
                 Select Case Nulo
                     Case 1
@@ -116,7 +118,7 @@ Partial Public Class Informes
                           " ISNULL ((select AVG (com.cotizacion2)   " &
                           "FROM CONCOMPRAS COM, PROVEEDOR PRO   " &
                           "WHERE COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR   " &
-                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   COM.CODTIPOGASTODET = " & Grupo & "  ),0) AS COTIZACION3 , " &
+                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & " AND   COM.CODTIPOGASTODET = " & Grupo & "  ),0) AS COTIZACION3 , " &
                           " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " &
                           " ISNULL((SELECT RTRIM(TIG.NUMTIPOGASTODET) AS NUMTIPOGASTODET " &
                           "FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET), '') AS NUMTIPOGASTODET,  " &
@@ -126,7 +128,7 @@ Partial Public Class Informes
                           "FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET), '') AS CODTIPOGASTO  " &
                           " FROM CONCOMPRAS COM, PROVEEDOR PRO " &
                           " WHERE COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR   " &
-                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   COM.CODTIPOGASTODET = " & Grupo & " "
+                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & " AND   COM.CODTIPOGASTODET = " & Grupo & " "
                     Select Case Nulo
                         Case 1
                             'SI
@@ -194,8 +196,7 @@ Partial Public Class Informes
                             aux.Text = 0
                             aux.Text = dar3("GRAVADASINF")
                             aux.TextoSQL(aux.Text)
-                            ' Callers must pass a nonzero FactorCambio. With the default 0, the
-                            ' Double division gives Infinity or NaN instead of raising an error.
+                            ' A FactorCambio of 0, the default, is taken as 1 above.
                             row("Numero6") = CDbl(aux.Text) / FactorCambio
                             MIVA5 = 0
                             MIVA10 = 0
@@ -372,7 +373,7 @@ Partial Public Class Informes
                       "FROM CONCOMPRAS COM   " &
                       "LEFT JOIN (SELECT M.CODCONCOMPRA, SUM(CASE WHEN I.PORCENTAJEIVA = 10.00000 THEN M.IMPUESTO ELSE 0 END) AS MIVA10, SUM(CASE WHEN I.PORCENTAJEIVA = 5.00000 THEN M.IMPUESTO ELSE 0 END) AS MIVA5 FROM MAGICIVA M, IVA I WHERE M.CODIVA = I.CODIVA GROUP BY M.CODCONCOMPRA) MI ON MI.CODCONCOMPRA = COM.CODCONCOMPRA   " &
                       "WHERE COM.CODEMPRESA = " & EmpCodigo & "  " &
-                      " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Codempresa & " "
+                      " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Codempresa & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Anio & " "
                 Select Case Nulo
                     Case 1
                         'SI
