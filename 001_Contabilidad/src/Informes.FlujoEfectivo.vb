@@ -290,7 +290,8 @@ Partial Public Class Informes
                             Simbolo = dar2.Item("Simbolo")
                             If Simbolo.Trim = "F" Then
                                 ' Descriptions shorter than 10 characters make Substring throw,
-                                ' and the Catch lets them go on to the "#LINEA" check.
+                                ' and the Catch lets them go on to the "#LINEA" check; a failure
+                                ' of CalculoResultado ends the report.
                                 Try
                                     If Descripcion.Substring(0, 10).ToUpper = "#RESULTADO" Then
                                         ' The result line value is CalculoResultado for each
@@ -306,14 +307,14 @@ Partial Public Class Informes
                                         Descripcion = DesPlanCuenta
                                         Simbolo = "+"
                                     End If
-                                Catch
+                                Catch ex As ArgumentOutOfRangeException
                                 End Try
                                 ' The format is "#LINEA<n><op><k>": n is a line slot, op is one of
                                 ' * % / + -, and k is a constant. For example, "#LINEA3%15" with
                                 ' 1000 in slot 3 gives 150. The first operator found ends n. A
                                 ' formula replaces numero1 and numero2 instead of adding to them,
                                 ' and with no operator they keep their value.
-                                If Descripcion.Substring(0, 6).ToUpper = "#LINEA" Then
+                                If Descripcion.ToUpper.StartsWith("#LINEA", StringComparison.Ordinal) Then
                                     Dim Cadena As String = ""
                                     Dim CadenaAux As String = ""
                                     Dim CadenaFinal As String = ""
