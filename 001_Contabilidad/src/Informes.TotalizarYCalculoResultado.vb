@@ -109,6 +109,9 @@ Partial Public Class Informes
         Dim Total2 As Decimal
         Dim x As Long
         For x = 0 To detalle.Rows.Count() - 1
+            ' A row whose cells are still DBNull starts from zero.
+            Total = 0
+            Total2 = 0
             Try
                 Total = CType(detalle.Rows(x).Item("Total"), Decimal)
 
@@ -352,8 +355,10 @@ Partial Public Class Informes
                 While darTemp.Read()
                     numplancuenta = darTemp.Item("numplancuenta")
                     desplancuenta = darTemp.Item("desplancuenta")
-                    SumasDebe = darTemp.Item("SumasDebe")
-                    SumasHaber = darTemp.Item("SumasHaber")
+                    ' The sums and the two balances that make the result are kept as invariant
+                    ' text, which Val reads with its decimals whatever the culture.
+                    SumasDebe = Convert.ToString(darTemp.Item("SumasDebe"), System.Globalization.CultureInfo.InvariantCulture)
+                    SumasHaber = Convert.ToString(darTemp.Item("SumasHaber"), System.Globalization.CultureInfo.InvariantCulture)
                     Saldosdebe = ""
                     SaldosHaber = ""
 
@@ -387,11 +392,11 @@ Partial Public Class Informes
 
                     If TipoCuenta = Val(Ingresos) Then
                         SaldosHaber = Val(SumasHaber) - Val(SumasDebe)
-                        numero8 = Val(SumasHaber) - Val(SumasDebe)
+                        numero8 = Convert.ToString(Val(SumasHaber) - Val(SumasDebe), System.Globalization.CultureInfo.InvariantCulture)
                     End If
 
                     If TipoCuenta = Val(Egresos) Then
-                        numero7 = Val(SumasDebe) - Val(SumasHaber)
+                        numero7 = Convert.ToString(Val(SumasDebe) - Val(SumasHaber), System.Globalization.CultureInfo.InvariantCulture)
                     End If
 
                     ' Expense and result accounts both get a debit balance, while assets,
