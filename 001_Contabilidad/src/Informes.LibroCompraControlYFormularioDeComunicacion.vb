@@ -412,6 +412,7 @@ Partial Public Class Informes
         Dim HaberGs As Decimal
         Dim SaldoEnTabla As Decimal()
         ReDim SaldoEnTabla(5)
+        If FC = 0 Then FC = 1
 
         Dim Primer_Nro_Plan_Cuenta As Integer
         Dim dr As SqlClient.SqlDataReader
@@ -481,8 +482,7 @@ Partial Public Class Informes
 
                     NumeroPlanCuenta = CStr(dr.Item("numplancuenta"))
                     DescripPlanCuenta = CStr(dr.Item("desplancuenta"))
-                    ' FC divides every amount, so callers must pass a value other than its default
-                    ' of 0.
+                    ' FC divides every amount; its default of 0 is taken as 1 above.
                     DebeGs = DebeGs + (dr.Item("debe") / FC)
                     HaberGs = HaberGs + (dr.Item("haber") / FC)
 
