@@ -215,7 +215,7 @@ Partial Public Class Informes
         cnn = ser.Abrir
         cnn2 = ser.Abrir
 
-        Dim Str As String = "SELECT * FROM DETADECUACION WHERE CODADECUACION = 1"
+        Dim Str As String = "SELECT * FROM DETADECUACION WHERE CODADECUACION = 1 ORDER BY LINEA"
 
         cmd = New SqlCommand(Str, cnn)
         dar = cmd.ExecuteReader
@@ -232,8 +232,10 @@ Partial Public Class Informes
             cmd2.Parameters.AddWithValue("@ColAdecuacion", dar("COLADECUACION"))
             dar2 = cmd2.ExecuteReader
 
-            ' If several rows match, the last one wins. If none match, Simbolo and Texto keep the
-            ' values from the previous line.
+            ' If several rows match, the last one wins. If none match, Simbolo and Texto are left
+            ' empty.
+            Simbolo = ""
+            Texto = ""
             Do While dar2.Read
                 Simbolo = dar2("ACCION")
                 Texto = dar2("CUENTA")
@@ -347,8 +349,7 @@ Partial Public Class Informes
                     Arr3 = ds.Tables("Detalle").NewRow()
 
                     ' A leading "(-)" negates the amount and is stripped from the stored text.
-                    ' Texts shorter than three characters throw here.
-                    If Texto.Substring(0, 3) = "(-)" Then
+                    If Texto.StartsWith("(-)") Then
                         Arr3.Item("Numero1") = -TotalRestando
                         Texto = Texto.Substring(3, Len(Texto) - 3)
                     Else
