@@ -374,7 +374,7 @@ Partial Public Class Informes
                     linea.Item("Numero9") = NivelCuentaN
                     linea.Item("Campo10") = texto1
                     linea.Item("Campo11") = texto2
-                    linea.Item("Numero1") = 1
+                    If IsDBNull(linea.Item("Numero1")) Then linea.Item("Numero1") = 1
                     linea.Item("Numero2") = 2
                 End If
             Catch ex As Exception
