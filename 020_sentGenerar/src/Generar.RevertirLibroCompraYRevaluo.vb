@@ -268,11 +268,11 @@ Partial Public Class Generar
                         ' Cost-center change is found by comparing consecutive rows. This works
                         ' only because LeerRevaluoDebe orders by CODCENTRO when grouping.
                         If ccActual <> dr.Item("CODCENTRO") Then
-                            ' debe is still 0 before the first row, so no closing line is written
+                            ' haber is still 0 before the first row, so no closing line is written
                             ' for a cost center that had no rows. Otherwise this credits the
                             ' previous center's accumulated haber to the revaluation account and
-                            ' restarts the sum.
-                            If debe <> 0 Then
+                            ' restarts the sum, also when that center's last row was 0.
+                            If haber <> 0 Then
                                 MakeDataSet(CanAsientos, "1010101001", "Pedro Gomez", "0", haber, Comentario_Asiento, cuentaRevaluo, ccActual)
                                 haber = 0
                             End If
