@@ -155,7 +155,7 @@ Partial Public Class Generar
                         MakeDataSet(CanAsientos, "1010101001", "Marta Quiroga", 0, HaberGlosa, Comentario_Asiento, dr1.Item("CUENTADEPRECIA"), CentroDeCostos)
                     End If
                     CuentaDeprecia = dr1.Item("CUENTADEPRECIA")
-                    ' The filters repeat those of LeerDepreciacion, plus CODASIDEP IS NULL, so
+                    ' The filters repeat those of LeerDepreciacion, CODASIDEP IS NULL included, so
                     ' only records not yet posted are collected for this account and center.
                     sql = "SELECT R.CODREVALUO from REVALUO R, ACTIVOFIJO A, VIDAUTIL V WHERE " & _
                             "A.CUENTADEPRECIA = @cuenta AND R.CODASIDEP IS NULL "
@@ -242,7 +242,7 @@ Partial Public Class Generar
 
     ''' <summary>
     ''' Returns one row per depreciation account, or per center and account when grouping, with the
-    ''' summed period quota in CUOTADEPRE.
+    ''' summed period quota in CUOTADEPRE of the records not yet posted (CODASIDEP IS NULL).
     ''' </summary>
     Public Function LeerDepreciacion(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, _
                                 ByVal fecini As String, _
@@ -268,7 +268,7 @@ Partial Public Class Generar
               "else 0 End) " & _
               "else 0 End) AS CUOTADEPRE " & _
               " FROM REVALUO R, ACTIVOFIJO A, VIDAUTIL V  " & _
-              " where R.INICIO = @fecini " & _
+              " where R.CODASIDEP IS NULL AND R.INICIO = @fecini " & _
               " AND R.FIN = @fecfin " & _
               " AND (R.ravaluoanterior*A.cohefiactual) >0 " & _
               "AND R.CODACTIVO = A.CODACTIVO " & _
