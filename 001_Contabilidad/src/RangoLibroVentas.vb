@@ -783,9 +783,9 @@ Public Class RangoLibroVentas
             Case Keys.Up
                 TextBox1.Focus()
             Case Keys.Down
-                ' "Libro de Ventas" hides TextBox3 to TextBox8, so Down skips to the currency
-                ' code.
-                If Text = "Libro de Ventas" Then
+                ' "Libro de Ventas" and its MIVA and MIMC titles hide TextBox3 to TextBox8, so
+                ' Down skips to the currency code.
+                If Text = "Libro de Ventas" Or Text = "Libro de Ventas MIVA" Or Text = "Libro de Ventas MIMC" Then
                     TextBox10.Focus()
                 Else
                     TextBox3.Focus()
@@ -924,7 +924,7 @@ Public Class RangoLibroVentas
         Select Case e.KeyCode
             Case Keys.Up
                 TextBox2.Focus()
-                Me.SeleccionaTexto(TextBox8)
+                Me.SeleccionaTexto(TextBox2)
             Case Keys.Down
                 TxtMoneda1.Focus()
                 Me.SeleccionaTexto(TxtMoneda1)
@@ -1019,9 +1019,9 @@ Public Class RangoLibroVentas
         If KeyAscii = 0 Then e.Handled = True
     End Sub
     Private Sub TxtMoneda1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda1.Validated
-        ' Blank text or a lone separator becomes 0, so the numeric comparison below has a number
-        ' to convert.
-        If TxtMoneda1.Text.Trim = "" Or TxtMoneda1.Text.Trim = "." Or TxtMoneda1.Text.Trim = "," Then
+        ' Blank text, a lone separator or any other text that is not a number becomes 0, so the
+        ' numeric comparison below has a number to convert.
+        If TxtMoneda1.Text.Trim = "" Or TxtMoneda1.Text.Trim = "." Or TxtMoneda1.Text.Trim = "," Or Not IsNumeric(TxtMoneda1.Text) Then
             TxtMoneda1.Text = 0
         End If
         If TextBox10.Text.Trim() <> "" Then
