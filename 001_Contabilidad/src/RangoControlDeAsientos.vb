@@ -904,8 +904,9 @@ Public Class RangoControlDeAsientos
 
     Private Sub TxtMoneda1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda1.Validated
 
-        ' An empty box or a lone separator is taken as a factor of 0.
-        If TxtMoneda1.Text.Trim = "" Or TxtMoneda1.Text.Trim = "." Or TxtMoneda1.Text.Trim = "," Then TxtMoneda1.Text = 0
+        ' An empty box, a lone separator or any other text that is not a number is taken as a
+        ' factor of 0.
+        If TxtMoneda1.Text.Trim = "" Or TxtMoneda1.Text.Trim = "." Or TxtMoneda1.Text.Trim = "," Or Not IsNumeric(TxtMoneda1.Text) Then TxtMoneda1.Text = 0
         If TextBox5.Text.Trim <> "" Then
             ' A factor of zero is accepted only for the currencies Mon1 and Mon2 looked up in
             ' Load. Any other currency brings the user back to this box with a message.
