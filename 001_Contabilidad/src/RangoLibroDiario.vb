@@ -1145,8 +1145,9 @@ Public Class RangoLibroDiario
 
     Private Sub TxtMoneda1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda1.Validated
 
-        ' A blank box or a lone separator counts as a factor of 0.
-        If TxtMoneda1.Text.Trim() = "" Or TxtMoneda1.Text.Trim() = "." Or TxtMoneda1.Text.Trim() = "," Then
+        ' A blank box, a lone separator or any other text that is not a number counts as a factor
+        ' of 0.
+        If TxtMoneda1.Text.Trim() = "" Or TxtMoneda1.Text.Trim() = "." Or TxtMoneda1.Text.Trim() = "," Or Not IsNumeric(TxtMoneda1.Text) Then
             TxtMoneda1.Text = 0
         End If
 
