@@ -1093,9 +1093,9 @@ Partial Public Class RangoLibroVentasNotaCredito
 
 
     Private Sub TxtMoneda1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda1.Validated
-        ' An empty or lone-separator factor is stored as 0, which keeps the later numeric
-        ' comparison and CInt from failing on it.
-        If Me.TxtMoneda1.Text.Trim = "" Or Me.TxtMoneda1.Text.Trim = "." Or Me.TxtMoneda1.Text.Trim = "," Then
+        ' An empty, lone-separator or otherwise non-numeric factor is stored as 0, which keeps the
+        ' later numeric comparison and CInt from failing on it.
+        If Me.TxtMoneda1.Text.Trim = "" Or Me.TxtMoneda1.Text.Trim = "." Or Me.TxtMoneda1.Text.Trim = "," Or Not IsNumeric(Me.TxtMoneda1.Text) Then
             Me.TxtMoneda1.Text = 0
         End If
         If Me.TextBox10.Text.Trim <> "" Then
