@@ -5,7 +5,8 @@ Imports Funcion
 Partial Public Class RangoSubDiarioVenta
     Inherits System.Windows.Forms.Form
     ''' <summary>
-    ''' Assigned only in ColorChanged. The closing handler writes whatever these hold.
+    ''' Assigned in Configuraciones and in ColorChanged. The closing handler writes whatever these
+    ''' hold.
     ''' </summary>
     Private Color1 As String
     Private Color2 As String
@@ -396,7 +397,8 @@ Partial Public Class RangoSubDiarioVenta
 
 
     ''' <summary>
-    ''' TextBox3.Tag is not reset here, so a previously validated customer code remains in the Tag.
+    ''' TextBox3.Tag is reset with its text, so a previously validated customer code does not
+    ''' remain in the Tag.
     ''' </summary>
     Public Sub Limpiar()
 
@@ -404,6 +406,7 @@ Partial Public Class RangoSubDiarioVenta
         Me.TextBox1.Text = ""
         Me.TextBox2.Text = ""
         Me.TextBox3.Text = ""
+        Me.TextBox3.Tag = Nothing
         Me.TextBox4.Text = ""
         TextBox5.Text = ""
         TxtMoneda1.Text = ""
@@ -535,6 +538,8 @@ Partial Public Class RangoSubDiarioVenta
 
             End If
         Next
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
     End Sub
 
     ''' <summary>
@@ -611,6 +616,7 @@ Partial Public Class RangoSubDiarioVenta
         Call Limpiar()
 
         If CheckedListBox1.SelectedIndex = 0 Then
+            Call Texto()
             Label5.Visible() = False
             Label5.Text = ""
             Label2.Visible = True
@@ -703,8 +709,9 @@ Partial Public Class RangoSubDiarioVenta
     Private Sub cmdRango_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdRango.Click
         Call DecimalMoneda()
 
-        ' Empty text or a lone separator counts as a factor of 0.
-        If TxtMoneda1.Text.Trim = "" Or TxtMoneda1.Text.Trim = "." Or TxtMoneda1.Text.Trim = "," Then TxtMoneda1.Text = 0
+        ' Empty text, a lone separator or any other text that is not a number counts as a factor
+        ' of 0.
+        If TxtMoneda1.Text.Trim = "" Or TxtMoneda1.Text.Trim = "." Or TxtMoneda1.Text.Trim = "," Or Not IsNumeric(TxtMoneda1.Text) Then TxtMoneda1.Text = 0
         If TextBox5.Text.Trim <> "" Then
             ' VB converts the text to a number for this comparison. Any other currency must have a
             ' non-zero factor; cmdRango_Click and TxtMoneda1_Validated must apply the same rule.
@@ -1249,7 +1256,7 @@ Partial Public Class RangoSubDiarioVenta
     ''' Same factor rule as cmdRango_Click; keep the two in step.
     ''' </summary>
     Private Sub TxtMoneda1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda1.Validated
-        If TxtMoneda1.Text.Trim = "" Or TxtMoneda1.Text.Trim = "." Or TxtMoneda1.Text.Trim = "," Then TxtMoneda1.Text = 0
+        If TxtMoneda1.Text.Trim = "" Or TxtMoneda1.Text.Trim = "." Or TxtMoneda1.Text.Trim = "," Or Not IsNumeric(TxtMoneda1.Text) Then TxtMoneda1.Text = 0
         If TextBox5.Text.Trim <> "" Then
             If TxtMoneda1.Text = 0 Then
                 If Not TextBox5.Tag = Mon1 Then
