@@ -217,8 +217,9 @@ Public Class RangoConInventario
 Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Repaints first, because OnPaintBackground reads the pickers directly.
         Me.Refresh()
-        ' Color1 and Color2 are only assigned here. The Closing handler writes exactly these two
-        ' strings back to ElriVo.xml. Configuraciones rebuilds them with ColorDesdeNombre.
+        ' Color1 and Color2 are assigned here and in Configuraciones. The Closing handler writes
+        ' exactly these two strings back to ElriVo.xml. Configuraciones rebuilds them with
+        ' ColorDesdeNombre.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
 
@@ -355,6 +356,8 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
                 End If
             End If
         Next nodo
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
     End Sub
 
 #End Region
