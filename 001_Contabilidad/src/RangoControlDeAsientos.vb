@@ -462,6 +462,8 @@ Public Class RangoControlDeAsientos
                 End If
             End If
         Next
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
     End Sub
     ''' <summary>
     ''' Writes Color1 and Color2 into the existing keys and saves the file. Keys missing from the
