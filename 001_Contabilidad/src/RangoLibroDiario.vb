@@ -574,13 +574,15 @@ Public Class RangoLibroDiario
 
         Next
 
+        Color1 = Me.TopLeftColor.Color.Name.ToString
+        Color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub
 
 
     ''' <summary>
     ''' Writes the colours back to the same settings file on every close. Only existing
     ''' LibroDiarioColor1 and LibroDiarioColor2 entries are updated, and none are created. The
-    ''' values come from Color1 and Color2, which only ColorChanged assigns.
+    ''' values come from Color1 and Color2, which Configuraciones and ColorChanged assign.
     ''' </summary>
     Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
