@@ -570,6 +570,8 @@ Public Class RangoLibroVentas
                 End If
             End If
         Next
+        color1 = TopLeftColor.Color.Name.ToString
+        color2 = BottomRightColor.Color.Name.ToString
     End Sub
 
     ''' <summary>
