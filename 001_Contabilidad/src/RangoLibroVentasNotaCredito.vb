@@ -598,6 +598,8 @@ Partial Public Class RangoLibroVentasNotaCredito
 
             End If
         Next
+        color1 = TopLeftColor.Color.Name.ToString
+        color2 = BottomRightColor.Color.Name.ToString
     End Sub
 
     ''' <summary>
