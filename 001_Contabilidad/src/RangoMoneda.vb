@@ -232,7 +232,7 @@ Public Class RangoMoneda
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
         ' Color.Name is the form that Configuraciones later hands to ColorDesdeNombre. Color1 and
-        ' Color2 are set only here.
+        ' Color2 are set here and in Configuraciones.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -403,6 +403,8 @@ Public Class RangoMoneda
                 End If
             End If
         Next
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
     End Sub
 
     ''' <summary>
