@@ -527,6 +527,8 @@ Public Class RangoPresupuesto
                 End If
             End If
         Next
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
     End Sub
 
     Private Sub RangoPresupuesto_Closing(sender As Object, e As ComponentModel.CancelEventArgs) Handles Me.Closing
