@@ -486,6 +486,8 @@ Public Class RangoSubDiarioCompra
             End If
 
         Next
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
     End Sub
     ''' <summary>
     ''' Writes the colour names back only into keys that already exist; missing keys are not added.
