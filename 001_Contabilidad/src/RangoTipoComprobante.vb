@@ -312,6 +312,8 @@ Public Class RangoTipoComprobante
             End If
 
         Next
+        Color1 = Me.TopLeftColor.Color.Name.ToString
+        Color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub
 
 
