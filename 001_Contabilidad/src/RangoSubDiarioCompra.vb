@@ -555,6 +555,7 @@ Public Class RangoSubDiarioCompra
     Private Sub CheckedListBox1_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles CheckedListBox1.ItemCheck
         Limpiar()
         If CheckedListBox1.SelectedIndex = 0 Then
+            Texto()
             Label5.Visible = False
             Label5.Text = ""
             Label2.Visible = True
@@ -609,12 +610,12 @@ Public Class RangoSubDiarioCompra
     Private Sub cmdRango_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRango.Click
         ' candecimales must be refreshed from the chosen currency before the report runs.
         DecimalMoneda()
-        If TextBox6.Text.Trim = "" Or TextBox6.Text.Trim = "." Or TextBox6.Text.Trim = "," Then
+        If TextBox6.Text.Trim = "" Or TextBox6.Text.Trim = "." Or TextBox6.Text.Trim = "," Or Not IsNumeric(TextBox6.Text) Then
             TextBox6.Text = CStr(0)
         End If
         ' A factor of 0 is accepted only for the two system currencies. TextBox5.Tag holds the
-        ' CODMONEDA set by Limpiar or TextBox5_Validated. Blank, "." or "," is first turned into 0
-        ' so CDbl does not throw.
+        ' CODMONEDA set by Limpiar or TextBox5_Validated. Blank, "." or "," or any other text that
+        ' is not a number is first turned into 0 so CDbl does not throw.
         If TextBox5.Text.Trim <> "" Then
             If CDbl(TextBox6.Text) = 0 Then
                 If Not TextBox5.Tag = Mon1 Then
@@ -709,8 +710,8 @@ Public Class RangoSubDiarioCompra
                 End If
                 ' Tag is set only by TextBox3_Validated. An unset Tag is Nothing, which compares
                 ' equal to 0 here, so a supplier code that was never validated also stops the
-                ' report.
-                If TextBox3.Tag = 0 Then
+                ' report, as does an empty supplier field.
+                If TextBox3.Text.Trim = "" Or TextBox3.Tag = 0 Then
                     Mensaje("El campo Código Proveedor no es válido")
                     TextBox3.Focus()
                     Exit Sub
@@ -969,7 +970,11 @@ Public Class RangoSubDiarioCompra
         Select Case e.KeyCode
             Case Keys.Up
                 TextBox2.Focus()
-                SeleccionaTexto(TextBox4)
+                If TextBox4.Visible Then
+                    SeleccionaTexto(TextBox4)
+                Else
+                    SeleccionaTexto(TextBox2)
+                End If
             Case Keys.Down
                 TextBox6.Focus()
                 SeleccionaTexto(TextBox6)
@@ -979,7 +984,7 @@ Public Class RangoSubDiarioCompra
     ''' Same factor rule as the Show button, checked as soon as the field is left.
     ''' </summary>
     Private Sub TextBox6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox6.Validated
-        If TextBox6.Text.Trim = "" Or TextBox6.Text.Trim = "." Or TextBox6.Text.Trim = "," Then
+        If TextBox6.Text.Trim = "" Or TextBox6.Text.Trim = "." Or TextBox6.Text.Trim = "," Or Not IsNumeric(TextBox6.Text) Then
             TextBox6.Text = CStr(0)
         End If
         If TextBox5.Text.Trim <> "" Then
