@@ -224,6 +224,22 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub Cotizaciones_desde_una_moneda_lista_solo_las_monedas_desde_ella()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 1, 0)", dolar, e.Codigo)
+        CotizacionDeHoy(1)
+        Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, CODUSUARIO, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, @p2, 7300, 7350, @p3)", e.Codigo, dolar, e.Usuario, Today)
+        Dim frm As Contabilidad.RangoMoneda = Abrir(Of Contabilidad.RangoMoneda)("Cotizaciones")
+        ' Desde: the dollar (the list is in code order, "-- TODOS --" last); Hasta stays on all.
+        Control(Of ComboBox)(frm, "FCMONDESDE").SelectedIndex = 1
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim detalle As DataTable = Mostrado().Single(Function(t) t.TableName = "Detalle")
+        frm.Close()
+
+        Assert.Equal({"2 7350"}, detalle.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1")) & " " & Dec(r("Numero1")).ToString("0")).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub PlanDeCuentas_lista_las_cuentas_de_la_empresa()
         Ejecutar("INSERT INTO PLANCUENTAS (CODPLANCUENTA, CODEMPRESA, NUMPLANCUENTA, DESPLANCUENTA, ASENTABLE, NIVELCUENTA) VALUES (@p0, @p1, 1, 'ACTIVO', 0, 1)", Siguiente("CODPLANCUENTA", "PLANCUENTAS"), e.Codigo)
         Dim sistema As Long = Siguiente("CODSISTEMAS", "SISTEMAS"), modulo As Long = Siguiente("CODMODULO", "MODULOS")
