@@ -240,6 +240,22 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub Geografia_abre_sin_paises_cargados()
+        ' An error in Load reaches Application.ThreadException, as in the menu's tests.
+        Dim errores As New List(Of Exception)
+        Dim anotar As Threading.ThreadExceptionEventHandler = Sub(s, ev) errores.Add(ev.Exception)
+        AddHandler Application.ThreadException, anotar
+        Try
+            Dim frm As Contabilidad.RangoGeografia = Abrir(Of Contabilidad.RangoGeografia)("RangoGeografia - Departamentos")
+            Assert.Equal(0, Control(Of ComboBox)(frm, "ComboBox1").Items.Count)
+            frm.Close()
+        Finally
+            RemoveHandler Application.ThreadException, anotar
+        End Try
+        Assert.Empty(errores)
+    End Sub
+
+    <Fact>
     Public Sub PlanDeCuentas_lista_las_cuentas_de_la_empresa()
         Ejecutar("INSERT INTO PLANCUENTAS (CODPLANCUENTA, CODEMPRESA, NUMPLANCUENTA, DESPLANCUENTA, ASENTABLE, NIVELCUENTA) VALUES (@p0, @p1, 1, 'ACTIVO', 0, 1)", Siguiente("CODPLANCUENTA", "PLANCUENTAS"), e.Codigo)
         Dim sistema As Long = Siguiente("CODSISTEMAS", "SISTEMAS"), modulo As Long = Siguiente("CODMODULO", "MODULOS")
