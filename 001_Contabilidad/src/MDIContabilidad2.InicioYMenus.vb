@@ -227,11 +227,12 @@ Partial Public Class MDIContabilidad2
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
         Else
-            Conf.ShowDialog()
             If sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Conf.cmdGrabar, EmpCodigo) = False Then
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
             End If
+            Conf.ShowDialog()
         End If
+        Conf.Dispose()
     End Sub
 
     ' ElriVo > Configuraciones > Madre: as MenuMadre_Click (MDIContabilidad.MenuRevaluoYMultiIVA.vb).
