@@ -195,6 +195,7 @@ Partial Public Class MDIContabilidad2
                     MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
                     Exit Sub
                 End If
+                UsuarioFrm.Show()
             End If
         Else
             UsuarioFrm.Show()
