@@ -155,6 +155,7 @@ Partial Public Class MDIContabilidad2
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
 
