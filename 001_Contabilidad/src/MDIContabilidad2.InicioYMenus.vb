@@ -1517,7 +1517,7 @@ Partial Public Class MDIContabilidad2
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
         Else
-            Proveedores.Text = "RangoGeografia - Zonas"
+            Proveedores.Text = "Proveedores"
             Proveedores.Show()
             If Not sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo _
                                                             , "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Proveedores.cmdMostrar, EmpCodigo) Then
@@ -1535,7 +1535,7 @@ Partial Public Class MDIContabilidad2
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
         Else
-            Clientes.Text = "RangoGeografia - Zonas"
+            Clientes.Text = "Clientes"
             Clientes.Show()
             If Not sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo _
                                                             , "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Clientes.cmdMostrar, EmpCodigo) Then
