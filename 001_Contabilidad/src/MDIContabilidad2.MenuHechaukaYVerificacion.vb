@@ -51,6 +51,7 @@ Partial Public Class MDIContabilidad2
             Dim request As Net.HttpWebRequest
             Dim URLDownload As String = ""
             Dim LocalDownload As String = ""
+            Dim Descargando As Boolean = False
             Try
                 Me.Refresh()
                 Cursor = Cursors.WaitCursor
@@ -83,6 +84,7 @@ Partial Public Class MDIContabilidad2
                             Me.Refresh()
 
                             Me.WindowState = FormWindowState.Minimized
+                            Descargando = True
                             Dim WC As New Net.WebClient
                             WC.DownloadFile(URLDownload, LocalDownload)
                             Me.WindowState = FormWindowState.Maximized
@@ -104,7 +106,12 @@ Partial Public Class MDIContabilidad2
                         MsgBox("No existen actualizaciones disponibles")
                     End If
                 Catch ex As Net.WebException
-                    MsgBox("No existen actualizaciones disponibles")
+                    If Descargando Then
+                        Me.WindowState = FormWindowState.Maximized
+                        MsgBox("No se pudo completar la descarga de la actualización.", MsgBoxStyle.Information, "Update")
+                    Else
+                        MsgBox("No existen actualizaciones disponibles")
+                    End If
                 Finally
                     request.Abort()
                 End Try
