@@ -243,14 +243,17 @@ Public Class ReversionLibroVenta
             Exit Sub
         Else
             Dim frm As New frmMensaje
-            frm.lblMensaje.Text = "Desea Revertir los Asientos?"
-            frm.ShowDialog()
-            ' The reversal runs only on Yes. The dialog is disposed on every answer, because a
-            ' form shown with ShowDialog is not disposed when it closes.
-            If frm.DialogResult = DialogResult.Yes Then
-                Revertir()
-            End If
-            frm.Dispose()
+            Try
+                frm.lblMensaje.Text = "Desea Revertir los Asientos?"
+                frm.ShowDialog()
+                ' The reversal runs only on Yes. The dialog is disposed on every answer, because a
+                ' form shown with ShowDialog is not disposed when it closes.
+                If frm.DialogResult = DialogResult.Yes Then
+                    Revertir()
+                End If
+            Finally
+                frm.Dispose()
+            End Try
         End If
 
     End Sub
