@@ -302,9 +302,9 @@ Public Class ReversionLibroCompra
                 Exit Sub
             End If
         End If
-        ' Dates are checked and reformatted only when both are filled. A single date is passed on
-        ' as typed.
-        If TextBox1.Text <> "" And TextBox2.Text <> "" Then
+        ' Each date is checked and reformatted when it is filled in. An empty date is passed as
+        ' it is.
+        If TextBox1.Text <> "" Then
             If IsDate(TextBox1.Text) = False Then
                 Mensaje("Debe cargar una fecha para Desde Fecha de Compra", 5000)
                 TextBox1.Focus()
@@ -314,7 +314,9 @@ Public Class ReversionLibroCompra
                 ' format before it is sent.
                 TextBox1.Text = CDate(TextBox1.Text)
             End If
+        End If
 
+        If TextBox2.Text <> "" Then
             If IsDate(TextBox2.Text) = False Then
                 Mensaje("Debe cargar una fecha para Hasta Fecha de Compra", 5000)
                 TextBox2.Focus()
