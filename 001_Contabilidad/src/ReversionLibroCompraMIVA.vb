@@ -279,9 +279,8 @@ Public Class ReversionLibroCompraMIVA
 
         End If
 
-        ' Dates are checked here only when both are filled. A single date goes through as typed
-        ' and relies on the Validated handlers.
-        If TextBox1.Text <> "" And TextBox2.Text <> "" Then
+        ' Each date is checked here when it is filled in. An empty date is passed as it is.
+        If TextBox1.Text <> "" Then
 
             If Not IsDate(TextBox1.Text) Then
                 Mensaje("Debe cargar una fecha para Desde Fecha de Compra", 5000)
@@ -292,6 +291,10 @@ Public Class ReversionLibroCompraMIVA
                 ' culture's short date format, and that normalised text is what gets sent.
                 TextBox1.Text = CDate(TextBox1.Text)
             End If
+
+        End If
+
+        If TextBox2.Text <> "" Then
 
             If Not IsDate(TextBox2.Text) Then
                 Mensaje("Debe cargar una fecha para Hasta Fecha de Compra", 5000)
