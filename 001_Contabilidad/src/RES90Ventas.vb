@@ -306,7 +306,7 @@ Public Class RES90Ventas
         If dlExportar.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             TextBox3.Text = dlExportar.SelectedPath
         End If
-        If TextBox3.Text Is Nothing Then
+        If TextBox3.Text.Trim.Length = 0 Then
             Call Mensaje("No ha Seleccionado directorio para exportar", 5000)
         End If
     End Sub
@@ -402,7 +402,7 @@ Public Class RES90Ventas
                 Dim tmp1a As String = "0"
                 Dim tmp1b As String = "0"
                 'Limpiando el control
-                DataGrid1 = New DataGrid
+                DataGrid1.SetDataBinding(Nothing, "")
                 'desconectado del origen de datos
                 DataGrid1.DataSource = Nothing
                 'Limpiando los datos del datatable
@@ -648,7 +648,7 @@ Public Class RES90Ventas
                 ProgressBar1.Visible = False
                 ' The wording depends on how many rows were loaded. A shortfall is reported when
                 ' fewer lines were written than loaded.
-                If dt.Rows.Count > 1 Then
+                If dt.Rows.Count <> 1 Then
                     If Cont = dt.Rows.Count Then
                         Mensaje("Se han exportado los " & dt.Rows.Count & " Registros cargados ", 50000)
                     ElseIf Cont < dt.Rows.Count Then
