@@ -18,10 +18,11 @@ Partial Public Class MDIContabilidad
         ' ModuloCodigo is shared state, so it is set right before the two calls that read it as
         ' the module key.
         ModuloCodigo = "ConProcesos"
-        ' Zero means no access and the new form is never shown; any other value lets the screen
+        ' Zero means no access and the new form is disposed unshown; any other value lets the screen
         ' open.
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Concon.Dispose()
         Else
             ' The index is zero-based, so this selects the third tab. The form needs at least
             ' three tabs or the assignment throws.
@@ -48,6 +49,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "ConCentroCostoEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            CenCos.Dispose()
         Else
             CenCos.Show()
             ' The buttons are positional: previous, first, next, last, delete, search, new,
@@ -87,6 +89,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Pais"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            paises.Dispose()
         Else
             paises.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", paises.cmdAnterior, paises.cmdPrimero, paises.cmdSiguiente, paises.cmdUltimo, paises.cmdEliminar, paises.cmdbuscar, paises.cmdNuevo, paises.cmdModificar, EmpCodigo) = False Then
@@ -107,6 +110,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Ciudad"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Ciudad.Dispose()
         Else
             Ciudad.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Ciudad.cmdAnterior, Ciudad.cmdPrimero, Ciudad.cmdSiguiente, Ciudad.cmdUltimo, Ciudad.cmdEliminar, Ciudad.cmdbuscar, Ciudad.cmdNuevo, Ciudad.cmdModificar, EmpCodigo) = False Then
@@ -128,6 +132,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Departamento"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Dept.Dispose()
         Else
             Dept.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Dept.cmdAnterior, Dept.cmdPrimero, Dept.cmdSiguiente, Dept.cmdUltimo, Dept.cmdEliminar, Dept.cmdbuscar, Dept.cmdNuevo, Dept.cmdModificar, EmpCodigo) = False Then
@@ -149,6 +154,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Zona"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Zona.Dispose()
         Else
             Zona.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Zona.cmdAnterior, Zona.cmdPrimero, Zona.cmdSiguiente, Zona.cmdUltimo, Zona.cmdEliminar, Zona.cmdBuscar, Zona.cmdNuevo, Zona.cmdModificar, EmpCodigo) = False Then
@@ -168,6 +174,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Proveedor"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Prove.Dispose()
         Else
             Prove.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Prove.cmdAnterior, Prove.cmdPrimero, Prove.cmdSiguiente, Prove.cmdUltimo, Prove.cmdEliminar, Prove.cmdbuscar, Prove.cmdNuevo, Prove.cmdModificar, EmpCodigo) = False Then
@@ -187,6 +194,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "CargoContacto"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            CargoC.Dispose()
         Else
             CargoC.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", CargoC.cmdAnterior, CargoC.cmdPrimero, CargoC.cmdSiguiente, CargoC.cmdUltimo, CargoC.cmdEliminar, CargoC.cmdBuscar, CargoC.cmdNuevo, CargoC.cmdModificar, EmpCodigo) = False Then
@@ -206,6 +214,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "TipoCliente"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            TipoClientes.Dispose()
         Else
             TipoClientes.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", TipoClientes.cmdAnterior, TipoClientes.cmdPrimero, TipoClientes.cmdSiguiente, TipoClientes.cmdUltimo, TipoClientes.cmdEliminar, TipoClientes.cmdbuscar, TipoClientes.cmdNuevo, TipoClientes.cmdModificar, EmpCodigo) = False Then
@@ -228,6 +237,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Clientes"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Client.Dispose()
         Else
             Client.Show()
             ' cmdBuscarCodigo fills the search position, the sixth button, for this screen.
@@ -248,6 +258,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Cobrador"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            cobra.Dispose()
         Else
             cobra.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", cobra.cmdAnterior, cobra.cmdPrimero, cobra.cmdSiguiente, cobra.cmdUltimo, cobra.cmdEliminar, cobra.cmdbuscar, cobra.cmdNuevo, cobra.cmdModificar, EmpCodigo) = False Then
@@ -266,6 +277,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Vendedor"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            vende.Dispose()
         Else
             vende.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", vende.cmdAnterior, vende.cmdPrimero, vende.cmdSiguiente, vende.cmdUltimo, vende.cmdEliminar, vende.cmdbuscar, vende.cmdNuevo, vende.cmdModificar, EmpCodigo) = False Then
