@@ -23,6 +23,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoTipoGasto"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             Ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", form.cmdMostrar, EmpCodigo)
@@ -135,6 +136,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Text = "SubDiario de Libro de Ventas y Cobranzas"
             form.Show()
@@ -154,6 +156,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             Dim Boton As New Button
@@ -173,6 +176,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             Dim Boton As New Button
@@ -192,6 +196,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             Dim Boton As New Button
@@ -211,6 +216,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Text = "Libro de Compras"
             form.Show()
@@ -231,6 +237,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Text = "Libro de Ventas"
             form.Show()
@@ -256,6 +263,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", form.cmdConsulta, EmpCodigo)
@@ -273,6 +281,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Verificacion de Asientos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", form.cmdConsulta, EmpCodigo)
@@ -292,6 +301,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", form.cmdConsulta, EmpCodigo)
@@ -310,6 +320,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Nothing, EmpCodigo)
@@ -328,6 +339,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Nothing, EmpCodigo)
