@@ -3,7 +3,7 @@ Partial Public Class MDIContabilidad
 
     Private Sub MenuOrdenCuentas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuOrdenCuentas.Click
         ' The form is created before the access check. When access is denied, this instance is
-        ' never shown.
+        ' disposed unshown.
         Dim vista As New OrdenCuentas
         ' IsMdiContainer must be True before MdiParent is set; Windows Forms rejects a parent that
         ' is not an MDI container. It is set on every click, so no handler depends on another
@@ -19,6 +19,7 @@ Partial Public Class MDIContabilidad
             ' other value lets the screen open. The 0 + 16 style is OK-only with the critical
             ' icon.
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin 
@@ -40,6 +41,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin 
@@ -58,6 +60,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin 
@@ -77,6 +80,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin 
@@ -94,6 +98,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -123,6 +128,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -143,6 +149,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -161,6 +168,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -183,6 +191,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -203,6 +212,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -221,6 +231,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -239,6 +250,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -259,6 +271,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -277,6 +290,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -295,6 +309,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -314,6 +329,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -331,6 +347,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin 
@@ -352,6 +369,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
@@ -370,6 +388,7 @@ Partial Public Class MDIContabilidad
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         'Fin
