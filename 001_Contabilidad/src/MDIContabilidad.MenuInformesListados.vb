@@ -15,9 +15,10 @@ Partial Public Class MDIContabilidad
         ' both calls below must read it before another handler runs.
         ModuloCodigo = "InformesAuxiliares"
         ' A result of 0 means access is denied. Any other value opens the form. On denial the form
-        ' has already been built and parented but is never shown.
+        ' has already been built and parented, and it is disposed unshown.
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            DetallesxCta.Dispose()
         Else
             ' The form is shown before its buttons are adjusted, so the permission call works on a
             ' form that is already visible.
@@ -40,6 +41,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoActivoFijo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ActivosFijos.Dispose()
         Else
             ActivosFijos.Show()
             If Not sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo _
@@ -60,6 +62,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            HojaTrabajo.Dispose()
         Else
             ' The caption is the only thing that tells this screen apart from the other
             ' RangoRevaluo screens.
@@ -79,6 +82,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Revaluo.Dispose()
         Else
             Revaluo.Show()
             If Not sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo _
@@ -95,6 +99,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            RevaluoImp.Dispose()
         Else
             RevaluoImp.Text = "Revaluo Impositivo"
             RevaluoImp.Show()
@@ -116,6 +121,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoPresupuesto"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Presupuesto.Dispose()
         Else
             ' The caption is the only difference from the Ejecución screen opened by
             ' MenuInfEjecucion.
@@ -135,6 +141,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoPresupuesto"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Ejecucion.Dispose()
         Else
             Ejecucion.Text = "Ejecución Presupuestaria"
             Ejecucion.Show()
@@ -156,6 +163,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoGeografia"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Departamento.Dispose()
         Else
             Departamento.Text = "RangoGeografia - Departamentos"
             Departamento.Show()
@@ -173,6 +181,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoGeografia"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Ciudad.Dispose()
         Else
             Ciudad.Text = "RangoGeografia - Ciudades"
             Ciudad.Show()
@@ -190,6 +199,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoGeografia"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Zona.Dispose()
         Else
             Zona.Text = "RangoGeografia - Zonas"
             Zona.Show()
@@ -207,6 +217,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoClientes"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Clientes.Dispose()
         Else
             Clientes.Text = "Clientes"
             Clientes.Show()
@@ -224,6 +235,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoProveedores"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Proveedores.Dispose()
         Else
             Proveedores.Text = "Proveedores"
             Proveedores.Show()
@@ -244,6 +256,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "IvaEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            CIva.Dispose()
         Else
             CIva.Show()
             ' The buttons are passed by position in this order: anterior, primero, siguiente,
@@ -265,6 +278,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "ComprobanteEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            comprobantes.Dispose()
         Else
             comprobantes.Show()
             ' Comprobante has no cmdBuscar, so cmdBuscarCodigo fills the search position.
@@ -296,6 +310,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "LibroCompraEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frmLC.Dispose()
         Else
             frmLC.Show()
             ' The button order matches the Iva and Comprobante calls. Only the form instance
@@ -317,6 +332,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "LibroVentaEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frmLV.Dispose()
         Else
             frmLV.Show()
             If Not sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo _
