@@ -28,9 +28,10 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ' The window is shown first and its buttons are restricted afterwards. On denial the
-            ' form is created and parented but never shown.
+            ' form is created and parented, then disposed unshown.
             ModuloForm.Show()
             ' The single button passed here is the form's AcceptButton. The permission result
             ' applies to that one control only.
@@ -54,6 +55,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             ' The eight buttons must stay in this order: Anterior, Primero, Siguiente, Ultimo,
@@ -77,6 +79,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.cmdAnterior, ModuloForm.cmdPrimero, ModuloForm.cmdSiguiente, ModuloForm.cmdUltimo, ModuloForm.cmdEliminar, ModuloForm.cmdBuscar, ModuloForm.cmdNuevo, ModuloForm.cmdModificar, EmpCodigo)
@@ -95,6 +98,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
 
@@ -121,6 +125,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             ' These are the same eight buttons in the same order as the other record-browsing
@@ -149,6 +154,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             ' The multi-account purchase book uses the full navigation and edit button set. Any
@@ -171,6 +177,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.cmdAnterior, ModuloForm.cmdPrimero, ModuloForm.cmdSiguiente, ModuloForm.cmdUltimo, ModuloForm.cmdEliminar, ModuloForm.cmdBuscar, ModuloForm.cmdNuevo, ModuloForm.cmdModificar, EmpCodigo)
@@ -189,6 +196,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
 
@@ -211,6 +219,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.cmdAnterior, ModuloForm.cmdPrimero, ModuloForm.cmdSiguiente, ModuloForm.cmdUltimo, ModuloForm.cmdEliminar, ModuloForm.cmdbuscar, ModuloForm.cmdNuevo, ModuloForm.cmdModificar, EmpCodigo)
@@ -229,6 +238,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             ' The reversal window is restricted through its AcceptButton only.
@@ -250,6 +260,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.AcceptButton, EmpCodigo)
@@ -270,6 +281,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.AcceptButton, EmpCodigo)
@@ -289,6 +301,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ' The caption is set before Show so the window appears with it already in place.
             ModuloForm.Text = "Cotizaciones"
@@ -313,6 +326,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ' The caption is set here because it replaces whatever title the form carries by
             ' default, and it is set before Show.
@@ -336,6 +350,7 @@ Partial Public Class MDIContabilidad
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
 
             ModuloForm.Show()
