@@ -29,6 +29,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -52,6 +53,7 @@ Partial Public Class MDIContabilidad
             i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
             If i = 0 Then
                 MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+                cc.Dispose()
                 Exit Sub
             End If
             cc.Show()
@@ -73,6 +75,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
 
@@ -94,6 +97,7 @@ Partial Public Class MDIContabilidad
             i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
             If i = 0 Then
                 MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+                frm.Dispose()
                 Exit Sub
             End If
             frm.Show()
@@ -117,6 +121,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -137,6 +142,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -158,6 +164,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -176,6 +183,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -198,6 +206,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -219,6 +228,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -236,6 +246,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         ' The caption is set before Show, so the window opens with this title rather than the
@@ -258,6 +269,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Text = "Generación Asiento Cancelacion"
@@ -282,6 +294,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Text = "Generación Asiento Cierre"
@@ -307,6 +320,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
 
@@ -335,6 +349,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
