@@ -15,10 +15,11 @@ Partial Public Class MDIContabilidad
         ' Both the access check and the permission call are keyed on this code. Menus that set the
         ' same code share the same rights.
         ModuloCodigo = "ActivoFijo"
-        ' A result of 0 means the user may not enter this module. The form has been created but is
-        ' never shown.
+        ' A result of 0 means the user may not enter this module. The form has been created and is
+        ' disposed unshown.
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ActivoFijoFrm.Dispose()
             Exit Sub
         Else
             ActivoFijoFrm.Show()
@@ -42,6 +43,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoProcRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Show()
@@ -59,6 +61,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoProcRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Text = "Anulación de Revaluo"
@@ -82,6 +85,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "GeneracionRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Text = "Generación Asiento Revaluo"
@@ -99,6 +103,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "GeneracionRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Text = "Generación Asiento Depreciación"
@@ -120,6 +125,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "GeneracionLibroVentas"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            GeneracionLibroVentas.Dispose()
             Exit Sub
         Else
             GeneracionLibroVentas.Show()
@@ -136,6 +142,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "ReversionLibroVenta"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ReversionLibroVenta.Dispose()
             Exit Sub
         Else
             ReversionLibroVenta.Show()
@@ -156,6 +163,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "LibroVentaMIVA"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroVentaMIVA.Dispose()
             Exit Sub
         Else
             LibroVentaMIVA.Show()
@@ -172,6 +180,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "GeneracionLibroVentasMIVA"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            GeneracionLibroVentasMIVA.Dispose()
             Exit Sub
         Else
             GeneracionLibroVentasMIVA.Show()
@@ -188,6 +197,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "ReversionLibroVentaMIVA"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ReversionsLibroVentaMIVA.Dispose()
             Exit Sub
         Else
             ReversionsLibroVentaMIVA.Show()
@@ -213,6 +223,7 @@ Partial Public Class MDIContabilidad
         If UsuNivel <> 1 Then
             If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
                 MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+                UsuarioFrm.Dispose()
                 Exit Sub
             Else
                 ' The user screen names its search button cmdBuscarCodigo, so that button fills
@@ -234,6 +245,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Madre"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            MadreFrm.Dispose()
             Exit Sub
         Else
             MadreFrm.Show()
@@ -250,6 +262,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "TipoGasto"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            TipoGasto.Dispose()
             Exit Sub
         Else
             TipoGasto.Show()
@@ -272,6 +285,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "LibroCompraMIVA"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Show()
@@ -292,6 +306,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "GeneracionLibroComprasMIVA"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Show()
