@@ -123,6 +123,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "Empresa"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -148,6 +149,7 @@ Partial Public Class MDIContabilidad2
             i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
             If i = 0 Then
                 MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+                frm.Dispose()
                 Exit Sub
             End If
             frm.Show()
@@ -167,6 +169,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "Sucursal"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -190,6 +193,7 @@ Partial Public Class MDIContabilidad2
         If UsuNivel <> 1 Then
             If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
                 MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+                UsuarioFrm.Dispose()
                 Exit Sub
             Else
                 If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", UsuarioFrm.cmdAnterior, UsuarioFrm.cmdPrimero, UsuarioFrm.cmdSiguiente, UsuarioFrm.cmdUltimo, UsuarioFrm.cmdEliminar, UsuarioFrm.cmdBuscarCodigo, UsuarioFrm.cmdNuevo, UsuarioFrm.cmdModificar, EmpCodigo) = False Then
@@ -213,6 +217,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -245,6 +250,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "Madre"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            MadreFrm.Dispose()
             Exit Sub
         Else
             MadreFrm.Show()
@@ -265,6 +271,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
 
@@ -297,6 +304,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "Proveedor"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Prove.Dispose()
         Else
             Prove.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Prove.cmdAnterior, Prove.cmdPrimero, Prove.cmdSiguiente, Prove.cmdUltimo, Prove.cmdEliminar, Prove.cmdbuscar, Prove.cmdNuevo, Prove.cmdModificar, EmpCodigo) = False Then
@@ -315,6 +323,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "Clientes"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Client.Dispose()
         Else
             Client.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Client.cmdAnterior, Client.cmdPrimero, Client.cmdSiguiente, Client.cmdUltimo, Client.cmdEliminar, Client.cmdBuscarCodigo, Client.cmdNuevo, Client.cmdModificar, EmpCodigo) = False Then
@@ -332,6 +341,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "TipoCliente"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            TipoClientes.Dispose()
         Else
             TipoClientes.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", TipoClientes.cmdAnterior, TipoClientes.cmdPrimero, TipoClientes.cmdSiguiente, TipoClientes.cmdUltimo, TipoClientes.cmdEliminar, TipoClientes.cmdbuscar, TipoClientes.cmdNuevo, TipoClientes.cmdModificar, EmpCodigo) = False Then
@@ -349,6 +359,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "CargoContacto"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            CargoC.Dispose()
         Else
             CargoC.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", CargoC.cmdAnterior, CargoC.cmdPrimero, CargoC.cmdSiguiente, CargoC.cmdUltimo, CargoC.cmdEliminar, CargoC.cmdBuscar, CargoC.cmdNuevo, CargoC.cmdModificar, EmpCodigo) = False Then
@@ -367,6 +378,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -384,6 +396,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "Cobrador"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            cobra.Dispose()
         Else
             cobra.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", cobra.cmdAnterior, cobra.cmdPrimero, cobra.cmdSiguiente, cobra.cmdUltimo, cobra.cmdEliminar, cobra.cmdbuscar, cobra.cmdNuevo, cobra.cmdModificar, EmpCodigo) = False Then
@@ -400,6 +413,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "Pais"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            paises.Dispose()
         Else
             paises.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", paises.cmdAnterior, paises.cmdPrimero, paises.cmdSiguiente, paises.cmdUltimo, paises.cmdEliminar, paises.cmdbuscar, paises.cmdNuevo, paises.cmdModificar, EmpCodigo) = False Then
@@ -419,6 +433,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "Departamento"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Dept.Dispose()
         Else
             Dept.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Dept.cmdAnterior, Dept.cmdPrimero, Dept.cmdSiguiente, Dept.cmdUltimo, Dept.cmdEliminar, Dept.cmdbuscar, Dept.cmdNuevo, Dept.cmdModificar, EmpCodigo) = False Then
@@ -436,6 +451,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "Ciudad"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Ciudad.Dispose()
         Else
             Ciudad.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Ciudad.cmdAnterior, Ciudad.cmdPrimero, Ciudad.cmdSiguiente, Ciudad.cmdUltimo, Ciudad.cmdEliminar, Ciudad.cmdbuscar, Ciudad.cmdNuevo, Ciudad.cmdModificar, EmpCodigo) = False Then
@@ -454,6 +470,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "Zona"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Zona.Dispose()
         Else
             Zona.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Zona.cmdAnterior, Zona.cmdPrimero, Zona.cmdSiguiente, Zona.cmdUltimo, Zona.cmdEliminar, Zona.cmdBuscar, Zona.cmdNuevo, Zona.cmdModificar, EmpCodigo) = False Then
@@ -470,6 +487,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ConAsientosEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -494,6 +512,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.cmdAnterior, ModuloForm.cmdPrimero, ModuloForm.cmdSiguiente, ModuloForm.cmdUltimo, ModuloForm.cmdEliminar, ModuloForm.cmdBuscar, ModuloForm.cmdNuevo, ModuloForm.cmdModificar, EmpCodigo)
@@ -513,6 +532,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
 
@@ -534,6 +554,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.AcceptButton, EmpCodigo)
@@ -553,6 +574,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.cmdAnterior, ModuloForm.cmdPrimero, ModuloForm.cmdSiguiente, ModuloForm.cmdUltimo, ModuloForm.cmdEliminar, ModuloForm.cmdbuscar, ModuloForm.cmdNuevo, ModuloForm.cmdModificar, EmpCodigo)
@@ -572,6 +594,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.cmdAnterior, ModuloForm.cmdPrimero, ModuloForm.cmdSiguiente, ModuloForm.cmdUltimo, ModuloForm.cmdEliminar, ModuloForm.cmdBuscar, ModuloForm.cmdNuevo, ModuloForm.cmdModificar, EmpCodigo)
@@ -591,6 +614,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.AcceptButton, EmpCodigo)
@@ -610,6 +634,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.AcceptButton, EmpCodigo)
@@ -627,6 +652,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "LibroCompraMIVA"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Show()
@@ -645,6 +671,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "GeneracionLibroComprasMIVA"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Show()
@@ -665,6 +692,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.AcceptButton, EmpCodigo)
@@ -684,6 +712,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.cmdAnterior, ModuloForm.cmdPrimero, ModuloForm.cmdSiguiente, ModuloForm.cmdUltimo, ModuloForm.cmdEliminar, ModuloForm.cmdbuscar, ModuloForm.cmdNuevo, ModuloForm.cmdModificar, EmpCodigo)
@@ -701,6 +730,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "LibroVentaMIVA"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroVentaMIVA.Dispose()
             Exit Sub
         Else
             LibroVentaMIVA.Show()
@@ -719,6 +749,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "GeneracionLibroVentasMIVA"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            GeneracionLibroVentasMIVA.Dispose()
             Exit Sub
         Else
             GeneracionLibroVentasMIVA.Show()
@@ -737,6 +768,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ReversionLibroVentaMIVA"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ReversionsLibroVentaMIVA.Dispose()
             Exit Sub
         Else
             ReversionsLibroVentaMIVA.Show()
@@ -755,6 +787,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "LibroCompraEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frmLC.Dispose()
         Else
             frmLC.Show()
             If Not sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo _
@@ -776,6 +809,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -795,6 +829,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -811,6 +846,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "TipoGasto"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            TipoGasto.Dispose()
             Exit Sub
         Else
             TipoGasto.Show()
@@ -829,6 +865,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "LibroVentaEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frmLV.Dispose()
         Else
             frmLV.Show()
             If Not sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo _
@@ -848,6 +885,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "GeneracionLibroVentas"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            GeneracionLibroVentas.Dispose()
             Exit Sub
         Else
             GeneracionLibroVentas.Show()
@@ -866,6 +904,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ReversionLibroVenta"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ReversionLibroVenta.Dispose()
             Exit Sub
         Else
             ReversionLibroVenta.Show()
@@ -884,6 +923,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ConPlan"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -906,6 +946,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ConModeloEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -928,6 +969,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ConPlanModelo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -950,6 +992,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ConProcesos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -970,6 +1013,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ConProcesos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.TabControl1.SelectedIndex = 1
@@ -991,6 +1035,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ConProcesos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            Concon.Dispose()
         Else
             Concon.TabControl1.SelectedIndex = 2
             Concon.Show()
@@ -1010,6 +1055,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -1028,6 +1074,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Text = "Generación Asiento Cancelacion"
@@ -1050,6 +1097,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Text = "Generación Asiento Cierre"
@@ -1074,6 +1122,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Text = "Generación Asiento Reapertura"
@@ -1091,6 +1140,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ActivoFijo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ActivoFijoFrm.Dispose()
             Exit Sub
         Else
             ActivoFijoFrm.Show()
@@ -1111,6 +1161,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.cmdAnterior, ModuloForm.cmdPrimero, ModuloForm.cmdSiguiente, ModuloForm.cmdUltimo, ModuloForm.cmdEliminar, ModuloForm.cmdBuscar, ModuloForm.cmdNuevo, ModuloForm.cmdModificar, EmpCodigo)
@@ -1130,6 +1181,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -1148,6 +1200,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -1165,6 +1218,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoProcRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Show()
@@ -1183,6 +1237,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoProcRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Text = "Anulación de Revaluo"
@@ -1202,6 +1257,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "GeneracionRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Text = "Generación Asiento Revaluo"
@@ -1221,6 +1277,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "GeneracionRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         Else
             frm.Text = "Generación Asiento Depreciación"
@@ -1242,6 +1299,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
 
@@ -1259,6 +1317,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "MonedaEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Principal.Dispose()
             Exit Sub
         Else
             Principal.Show()
@@ -1281,6 +1340,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ConCentroCostoEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            CenCos.Dispose()
         Else
             CenCos.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", CenCos.cmdAnterior, CenCos.cmdPrimero, CenCos.cmdSiguiente, CenCos.cmdUltimo, CenCos.cmdEliminar, CenCos.cmdBuscar, CenCos.cmdNuevo, CenCos.cmdModificar, EmpCodigo) = False Then
@@ -1297,6 +1357,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "IvaEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            CIva.Dispose()
         Else
             CIva.Show()
             If Not sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo _
@@ -1316,6 +1377,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ComprobanteEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            comprobantes.Dispose()
         Else
             comprobantes.Show()
             If Not sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo _
@@ -1337,6 +1399,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Show()
             Dim resp1 As Boolean = sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", ModuloForm.cmdAnterior, ModuloForm.cmdPrimero, ModuloForm.cmdSiguiente, ModuloForm.cmdUltimo, ModuloForm.cmdEliminar, ModuloForm.cmdBuscar, ModuloForm.cmdNuevo, ModuloForm.cmdModificar, EmpCodigo)
@@ -1356,6 +1419,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Text = "Control de Libro de Ventas Multi Cuentas"
             ModuloForm.Show()
@@ -1374,6 +1438,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoFlujo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         vista.Show()
@@ -1390,6 +1455,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "InformesAuxiliares"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            DetallesxCta.Dispose()
         Else
             DetallesxCta.Show()
             If Not sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo _
@@ -1407,6 +1473,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoActivoFijo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ActivosFijos.Dispose()
         Else
             ActivosFijos.Show()
             If Not sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo _
@@ -1424,6 +1491,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            HojaTrabajo.Dispose()
         Else
             HojaTrabajo.Text = "Hoja de Trabajo"
             HojaTrabajo.Show()
@@ -1442,6 +1510,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoRevaluo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            RevaluoImp.Dispose()
         Else
             RevaluoImp.Text = "Revaluo Impositivo"
             RevaluoImp.Show()
@@ -1460,6 +1529,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoPresupuesto"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Presupuesto.Dispose()
         Else
             Presupuesto.Text = "Presupuesto"
             Presupuesto.Show()
@@ -1478,6 +1548,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoPresupuesto"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Ejecucion.Dispose()
         Else
             Ejecucion.Text = "Ejecución Presupuestaria"
             Ejecucion.Show()
@@ -1498,6 +1569,7 @@ Partial Public Class MDIContabilidad2
         resp = sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas)
         If resp = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ModuloForm.Dispose()
         Else
             ModuloForm.Text = "Cotizaciones"
             ModuloForm.Show()
@@ -1516,6 +1588,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoProveedores"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Proveedores.Dispose()
         Else
             Proveedores.Text = "Proveedores"
             Proveedores.Show()
@@ -1534,6 +1607,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoClientes"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Clientes.Dispose()
         Else
             Clientes.Text = "Clientes"
             Clientes.Show()
@@ -1552,6 +1626,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoGeografia"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Departamento.Dispose()
         Else
             Departamento.Text = "RangoGeografia - Departamentos"
             Departamento.Show()
@@ -1570,6 +1645,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoGeografia"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Ciudad.Dispose()
         Else
             Ciudad.Text = "RangoGeografia - Ciudades"
             Ciudad.Show()
@@ -1588,6 +1664,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoGeografia"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            Zona.Dispose()
         Else
             Zona.Text = "RangoGeografia - Zonas"
             Zona.Show()
@@ -1614,6 +1691,7 @@ Partial Public Class MDIContabilidad2
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -1630,6 +1708,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ABMDetAdecuacion"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            vista.Dispose()
             Exit Sub
         End If
         vista.Show()
