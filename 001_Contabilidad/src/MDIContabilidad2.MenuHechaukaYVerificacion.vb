@@ -11,6 +11,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "COA"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Show()
             obj.Text = "Confrontación de Operaciones Autodeclaradas (C.O.A)"
@@ -37,6 +38,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "RangoTipoGasto"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Show()
 
@@ -129,6 +131,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "SubDiario de Ventas y Cobranzas"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Text = "SubDiario de Libro de Ventas y Cobranzas"
             obj.Show()
@@ -143,6 +146,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Hechauka 211"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
 
             obj.Show()
@@ -159,6 +163,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Hechauka 221"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
 
             obj.Show()
@@ -176,6 +181,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Hechauka 231"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
 
             obj.Show()
@@ -193,6 +199,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "RangoLibroCompras"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Text = "Libro de Compras"
             obj.Show()
@@ -208,6 +215,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "RangoLibroVentas"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Text = "Libro de Ventas"
             obj.Show()
@@ -226,6 +234,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Verificacion de Asientos"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Show()
 
@@ -240,6 +249,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Verificacion de Asientos"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Show()
 
@@ -254,6 +264,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Verificacion de Asientos"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Show()
 
@@ -287,6 +298,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Resolución 90"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
 
             Dim cmdAbrir As Button
@@ -306,6 +318,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Resolución 90"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
 
             Dim cmdAbrir As Button
