@@ -32,6 +32,7 @@ Partial Public Class MDIContabilidad2
         ' already created is left unshown.
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            vendedor.Dispose()
             Exit Sub
         End If
         vendedor.Show()
@@ -50,6 +51,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "OrdenCuentas"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            ordenCuentas.Dispose()
             Exit Sub
         End If
         ordenCuentas.Show()
@@ -70,6 +72,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoLibroMayor"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            sentImportador.Dispose()
             Exit Sub
         End If
         sentImportador.Show()
@@ -91,6 +94,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoLibroMayor"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            libro_Mayor.Dispose()
             Exit Sub
         End If
         libro_Mayor.Show()
@@ -108,6 +112,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "LibroDiario"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            libro_diario.Dispose()
             Exit Sub
         End If
         libro_diario.Show()
@@ -129,6 +134,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoControlDeAsientos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            control_de_asientos.Dispose()
             Exit Sub
         End If
         ' These presets are applied before Show, so they are already in place when the form first
@@ -157,6 +163,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoLibroCompras"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroComprasIva.Dispose()
             Exit Sub
         End If
         ' The caption distinguishes this IVA purchase book from the other purchase-book windows
@@ -181,6 +188,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoLibroCompras"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroCompras.Dispose()
             Exit Sub
         End If
         LibroCompras.Text = "Libro de Compras MIVA"
@@ -198,6 +206,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoLibroCompras"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroCompras.Dispose()
             Exit Sub
         End If
         LibroCompras.Text = "Libro de Compras - Tipo de Gasto"
@@ -216,6 +225,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoLibroCompras"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroCompras.Dispose()
             Exit Sub
         End If
         LibroCompras.Text = "Libro de Compras - Tipo de Gasto"
@@ -234,6 +244,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoSubDiarioCompra"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroSubDiario.Dispose()
             Exit Sub
         End If
         ' The purchase sub-journal has its own module code, separate from the purchase books.
@@ -253,6 +264,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoLibroCompras"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroCompras.Dispose()
             Exit Sub
         End If
         LibroCompras.Text = "Control de Libro de Compras Multi Cuentas"
@@ -270,6 +282,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoLibroCompras"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroCompras.Dispose()
             Exit Sub
         End If
         LibroCompras.Text = "Libro Mayor Compendio"
@@ -289,6 +302,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoLibroVentas"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroVentasIva.Dispose()
             Exit Sub
         End If
         LibroVentasIva.Text = "Libro de Ventas"
@@ -306,6 +320,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoLibroVentas"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroVentas.Dispose()
             Exit Sub
         End If
         LibroVentas.Text = "Libro de Ventas MIMC"
@@ -323,6 +338,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "RangoSubDiarioVenta"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroSubDiario.Dispose()
             Exit Sub
         End If
         ' The sales sub-journal has its own module code, separate from the sales books.
@@ -342,6 +358,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "ConInventario"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            LibroInve.Dispose()
             Exit Sub
         End If
         LibroInve.Show()
@@ -361,6 +378,7 @@ Partial Public Class MDIContabilidad2
         ModuloCodigo = "Balances"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            balance.Dispose()
             Exit Sub
         End If
         balance.Show()
