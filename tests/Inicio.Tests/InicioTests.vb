@@ -165,7 +165,7 @@ Public Class InicioTests
             End Sub)
 
         Assert.Equal({"Acceso Denegado"}, avisos)
-        Assert.Equal({"Empresa = OTRA " & e.Codigo & " - Sucursal = CASA CENTRAL|OTRA " & e.Codigo & "|USU" & e.Usuario & "|CASA CENTRAL", "Zona:False",
+        Assert.Equal({"Empresa = OTRA " & e.Codigo & " - Sucursal = CASA CENTRAL|OTRA " & e.Codigo & "|USU" & e.Usuario & "|CASA CENTRAL", "",
                       "Empresa = EMPRESA - Sucursal = CASA CENTRAL|EMPRESA|ADMIN|CASA CENTRAL", "Zona:True"}, vistas)
         Assert.True(ventanas(0).IsDisposed)
         Assert.Equal(1L, Leer("EmpCodigo"))
@@ -206,8 +206,8 @@ Public Class InicioTests
         Using m As New Mensajes
             Dim mdi As Contabilidad.MDIContabilidad2 = AbrirZona()
             Assert.Equal({"Acceso Denegado"}, m.Textos)
-            ' The handler makes the form a child before the check; refused, it is never shown.
-            Assert.False(mdi.MdiChildren.OfType(Of Contabilidad.Zona).Single().Visible)
+            ' The handler makes the form a child before the check; refused, it disposes it unshown.
+            Assert.Empty(mdi.MdiChildren.OfType(Of Contabilidad.Zona))
             mdi.Close()
         End Using
     End Sub
