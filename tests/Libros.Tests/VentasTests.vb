@@ -188,4 +188,14 @@ Public Class VentasTests
         Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
+
+    ''' <summary>A mistyped Desde date with Hasta left empty is refused, and the entry stays: unchecked, the reversal would drop the date filter and revert every entry.</summary>
+    <Fact>
+    Public Sub LaReversionConUnaFechaMalEscritaSeRechaza()
+        CargarVenta("15/03/2024")
+        Assert.StartsWith("Asientos Generados", Generar("01/03/2024", "31/03/2024"))
+        Assert.Equal("Debe cargar una fecha para Desde Fecha de Venta", Revertir(Of Contabilidad.ReversionLibroVenta)("32/03/2024", ""))
+        Assert.False(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
 End Class
