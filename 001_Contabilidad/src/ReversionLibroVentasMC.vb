@@ -72,7 +72,7 @@ Public Class ReversionLibroVentasMC
         If InStr(elTexto, Chr(aKey)) = 0 Then
             aKey = 0
         Else
-            If aKey <> 8 And aKey <> 47 And (Me.TextBox1.Text.Length = 2 Or Me.TextBox1.Text.Length = 5) Then
+            If aKey <> 8 And aKey <> 47 And aKey <> 13 And (Me.TextBox1.Text.Length = 2 Or Me.TextBox1.Text.Length = 5) Then
                 Me.TextBox1.AppendText("/")
             End If
             If aKey = 13 Then
@@ -96,7 +96,7 @@ Public Class ReversionLibroVentasMC
         If InStr(elTexto, Chr(aKey)) = 0 Then
             aKey = 0
         Else
-            If aKey <> 8 And aKey <> 47 And (Me.TextBox2.Text.Length = 2 Or Me.TextBox2.Text.Length = 5) Then
+            If aKey <> 8 And aKey <> 47 And aKey <> 13 And (Me.TextBox2.Text.Length = 2 Or Me.TextBox2.Text.Length = 5) Then
                 Me.TextBox2.AppendText("/")
             End If
             If aKey = 13 Then
