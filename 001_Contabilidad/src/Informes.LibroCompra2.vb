@@ -109,7 +109,7 @@ Partial Public Class Informes
                     & " (CAST(@FechaDesde AS DATETIME)) AND " _
                     & " (CAST(@FechaHasta AS DATETIME)) AND " _
                     & " (MONTH(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & mes & "  " _
-                    & " AND (YEAR(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & anio & "  " _
+                    & " AND (YEAR(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio  " _
                     & "AND CODEMPRESA = " & EmpCodigo & " "
 
                 Select Case Nulo
@@ -122,6 +122,7 @@ Partial Public Class Informes
                 cmd2 = New SqlClient.SqlCommand(sql, cnn2)
                 cmd2.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                 cmd2.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                cmd2.Parameters.AddWithValue("@Anio", anio)
                 dar2 = cmd2.ExecuteReader()
 
                 While dar2.Read
@@ -146,7 +147,7 @@ Partial Public Class Informes
                         & " (cast(@FechaDesde AS DATETIME)) AND  " _
                         & "  (cast(@FechaHasta AS DATETIME)) AND  " _
                         & " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & mes & " AND  " _
-                        & " (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & anio & " AND  " _
+                        & " (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio AND  " _
                         & " COM.CODTIPOGASTODET = " & tg & "  )," _
                         & "0) AS COTIZACION3 ,  " _
                         & " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " _
@@ -159,7 +160,7 @@ Partial Public Class Informes
                         & " (cast(@FechaDesde AS DATETIME)) AND   " _
                         & " (cast(@FechaHasta AS DATETIME)) AND  " _
                         & " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & mes & " AND  " _
-                        & " (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & anio & " AND  " _
+                        & " (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio AND  " _
                         & " COM.CODTIPOGASTODET = " & tg & "   "
 
                     Select Case Nulo
@@ -192,6 +193,7 @@ Partial Public Class Informes
                     cmd3 = New SqlClient.SqlCommand(sql, cnn3)
                     cmd3.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                     cmd3.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                    cmd3.Parameters.AddWithValue("@Anio", anio)
                     dar3 = cmd3.ExecuteReader()
 
                     While dar3.Read
@@ -321,7 +323,7 @@ Partial Public Class Informes
                         & " (CAST(@FechaDesde AS DATETIME)) AND " _
                         & " (CAST(@FechaHasta AS DATETIME)) AND " _
                         & " (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & mes & " " _
-                        & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & anio & " "
+                        & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = @Anio "
 
                 Select Case Nulo
                     Case 1
@@ -357,6 +359,7 @@ Partial Public Class Informes
                 cmd2 = New SqlClient.SqlCommand(sql, cnn2)
                 cmd2.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                 cmd2.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                cmd2.Parameters.AddWithValue("@Anio", anio)
                 dar2 = cmd2.ExecuteReader()
 
                 Dim tgd As String = Nothing

@@ -73,7 +73,7 @@ Partial Public Class Informes
                 Anio = dar("Anios")
 
                 sql = ""
-                sql = " /*Tipos de comprobantes*/  select distinct(codtipogastodet) from concompras where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & "  AND (YEAR(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & "  AND CODEMPRESA = " & EmpCodigo & " "
+                sql = " /*Tipos de comprobantes*/  select distinct(codtipogastodet) from concompras where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & "  AND (YEAR(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio  AND CODEMPRESA = " & EmpCodigo & " "
 
                 Select Case Nulo
                     Case 1
@@ -87,6 +87,7 @@ Partial Public Class Informes
                 cmd2 = New SqlClient.SqlCommand(sql, cnn2)
                 cmd2.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                 cmd2.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                cmd2.Parameters.AddWithValue("@Anio", Anio)
                 dar2 = cmd2.ExecuteReader()
                 While dar2.Read
                     Grupo = dar2("codtipogastodet")
@@ -118,7 +119,7 @@ Partial Public Class Informes
                           " ISNULL ((select AVG (com.cotizacion2)   " &
                           "FROM CONCOMPRAS COM, PROVEEDOR PRO   " &
                           "WHERE COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR   " &
-                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & " AND   COM.CODTIPOGASTODET = " & Grupo & "  ),0) AS COTIZACION3 , " &
+                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio AND   COM.CODTIPOGASTODET = " & Grupo & "  ),0) AS COTIZACION3 , " &
                           " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " &
                           " ISNULL((SELECT RTRIM(TIG.NUMTIPOGASTODET) AS NUMTIPOGASTODET " &
                           "FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET), '') AS NUMTIPOGASTODET,  " &
@@ -128,7 +129,7 @@ Partial Public Class Informes
                           "FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET), '') AS CODTIPOGASTO  " &
                           " FROM CONCOMPRAS COM, PROVEEDOR PRO " &
                           " WHERE COM.CODEMPRESA = " & EmpCodigo & " AND PRO.CODPROVEEDOR = COM.CODPROVEEDOR   " &
-                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & " AND   COM.CODTIPOGASTODET = " & Grupo & " "
+                          " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN   (cast(@FechaDesde AS DATETIME)) AND    (cast(@FechaHasta AS DATETIME)) AND   (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Codempresa & " AND   (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio AND   COM.CODTIPOGASTODET = " & Grupo & " "
                     Select Case Nulo
                         Case 1
                             'SI
@@ -169,6 +170,7 @@ Partial Public Class Informes
                     cmd3 = New SqlClient.SqlCommand(sql, cnn3)
                     cmd3.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                     cmd3.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                    cmd3.Parameters.AddWithValue("@Anio", Anio)
                     dar3 = cmd3.ExecuteReader()
 
                     While dar3.Read
@@ -373,7 +375,7 @@ Partial Public Class Informes
                       "FROM CONCOMPRAS COM   " &
                       "LEFT JOIN (SELECT M.CODCONCOMPRA, SUM(CASE WHEN I.PORCENTAJEIVA = 10.00000 THEN M.IMPUESTO ELSE 0 END) AS MIVA10, SUM(CASE WHEN I.PORCENTAJEIVA = 5.00000 THEN M.IMPUESTO ELSE 0 END) AS MIVA5 FROM MAGICIVA M, IVA I WHERE M.CODIVA = I.CODIVA GROUP BY M.CODCONCOMPRA) MI ON MI.CODCONCOMPRA = COM.CODCONCOMPRA   " &
                       "WHERE COM.CODEMPRESA = " & EmpCodigo & "  " &
-                      " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Codempresa & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Anio & " "
+                      " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Codempresa & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = @Anio "
                 Select Case Nulo
                     Case 1
                         'SI
@@ -407,6 +409,7 @@ Partial Public Class Informes
                 cmd2 = New SqlClient.SqlCommand(sql, cnn2)
                 cmd2.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                 cmd2.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                cmd2.Parameters.AddWithValue("@Anio", Anio)
                 dar2 = cmd2.ExecuteReader()
                 Dim GrupoAux As String = Nothing
                 ' numeroAux starts at the same value every month. Each new DESTIPOGASTO takes the

@@ -68,7 +68,7 @@ Partial Public Class Informes
                 ' still produce no rows.
                 sql = " /*Tipos de comprobantes*/  " &
                "select distinct(codtipogastodet) from concompras " &
-               "where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & "  AND (YEAR(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & "  AND CODEMPRESA = " & EmpCodigo & " "
+               "where CONVERT(datetime, FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & "  AND (YEAR(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio  AND CODEMPRESA = " & EmpCodigo & " "
 
                 '// NULO //
                 Select Case Nulo
@@ -81,6 +81,7 @@ Partial Public Class Informes
                 _detailCommand = New SqlCommand(sql, _detailConnection)
                 _detailCommand.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                 _detailCommand.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                _detailCommand.Parameters.AddWithValue("@Anio", Anio)
                 ' CommandTimeout is in seconds, so 300000 allows about 83 hours. The month query
                 ' keeps the default.
                 _detailCommand.CommandTimeout = 300000
@@ -108,7 +109,7 @@ Partial Public Class Informes
                         " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN  " & _
                         " (cast(@FechaDesde AS DATETIME)) AND   " & _
                         " (cast(@FechaHasta AS DATETIME)) AND  " & _
-                        " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & " AND (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & " AND  " & _
+                        " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & " AND (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio AND  " & _
                         " COM.CODTIPOGASTODET = " & TipoGastoDet & "  ),0) AS COTIZACION3 ,  " & _
                       " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " & _
                       " ISNULL((SELECT RTRIM(TIG.NUMTIPOGASTODET) AS NUMTIPOGASTODET FROM TIPOGASTODET TIG WHERE " & _
@@ -122,7 +123,7 @@ Partial Public Class Informes
                     " AND CONVERT(datetime, COM.FECCOMPROBANTE, 103) BETWEEN  " & _
                     " (cast(@FechaDesde AS DATETIME)) AND   " & _
                     " (cast(@FechaHasta AS DATETIME)) AND  " & _
-                    " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & " AND (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Anio & " AND  " & _
+                    " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Mes & " AND (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio AND  " & _
                     " COM.CODTIPOGASTODET = " & TipoGastoDet & "  " & _
                     " "
 
@@ -166,6 +167,7 @@ Partial Public Class Informes
                     _accountCommand = New SqlCommand(sql, _accountConnection)
                     _accountCommand.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                     _accountCommand.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                    _accountCommand.Parameters.AddWithValue("@Anio", Anio)
                     _accountCommand.CommandTimeout = 300000
                     _accountReader = _accountCommand.ExecuteReader
                     Dim AccFecha As Integer
@@ -277,7 +279,7 @@ Partial Public Class Informes
                         " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN " & _
                         " (CAST(@FechaDesde AS DATETIME)) AND " & _
                         " (CAST(@FechaHasta AS DATETIME)) AND " & _
-                        " (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Mes & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Anio & " "
+                        " (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Mes & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = @Anio "
 
                 '// NULO //
                 Select Case Nulo
@@ -315,6 +317,7 @@ Partial Public Class Informes
                 _detailCommand = New SqlCommand(sql, _detailConnection)
                 _detailCommand.Parameters.AddWithValue("@FechaDesde", If(Fecha_Desde, ""))
                 _detailCommand.Parameters.AddWithValue("@FechaHasta", If(Fecha_Hasta, ""))
+                _detailCommand.Parameters.AddWithValue("@Anio", Anio)
                 _detailCommand.CommandTimeout = 300000
                 _detailReader = _detailCommand.ExecuteReader
 
