@@ -78,16 +78,16 @@ Partial Public Class Informes
                     ds.Tables(1).Rows.Add(dr)
                     k = k + 1
                 End While
-            Catch
-
+            Catch ex As Exception
+                MsgBox(ex.ToString)
             Finally
-                ' The reader and connection are closed whether or not reading ends early; rows
-                ' already added are still returned.
+                ' The reader and connection are closed whether or not reading ends early.
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            cnn.Close()
         End Try
 
         i = 0
@@ -187,14 +187,15 @@ Partial Public Class Informes
                     ds.Tables(1).Rows.Add(dr)
                     k = k + 1
                 End While
-            Catch
-
+            Catch ex As Exception
+                MsgBox(ex.ToString)
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            cnn.Close()
         End Try
 
         i = 0
@@ -345,12 +346,12 @@ Partial Public Class Informes
         criterio_ordenamiento = ""
         Select Case Criterio
             Case 1
-                k = " AND ASIE.NUMASIENTO BETWEEN CAST(@Desde AS BIGINT) AND CAST(@Hasta AS BIGINT) "
+                k = k & " AND ASIE.NUMASIENTO BETWEEN CAST(@Desde AS BIGINT) AND CAST(@Hasta AS BIGINT) "
                 criterio_ordenamiento = criterio_ordenamiento & "  ORDER BY asie.numasiento, CONVERT(DATETIME, asie.fechaasiento, 103), d.coddetasiento"
             Case 2
                 criterio_ordenamiento = criterio_ordenamiento & "  ORDER BY CONVERT(DATETIME, asie.fechaasiento, 103), asie.numasiento, d.coddetasiento"
             Case 3
-                criterio_ordenamiento = criterio_ordenamiento & "  ORDER BY CONVERT(char(10), ASIE.FECGRA, 103), asie.numasiento, d.coddetasiento"
+                criterio_ordenamiento = criterio_ordenamiento & "  ORDER BY CONVERT(char(10), ASIE.FECGRA, 112), asie.numasiento, d.coddetasiento"
         End Select
 
         ' The filters and the date condition must precede the ORDER BY, which has to stay last.
@@ -432,13 +433,14 @@ Partial Public Class Informes
                     i = i + 1
                 End While
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            cnn.Close()
         End Try
 
         Return ds
@@ -593,9 +595,7 @@ Partial Public Class Informes
             Case 2
                 sql = sql & "  ORDER BY CONVERT(DATETIME, asie.fechaasiento, 103), asie.numasiento, d.coddetasiento"
             Case 3
-                ' The recording date is ordered as dd/mm/yyyy text, so within one month the days
-                ' sort correctly but months and years do not.
-                sql = sql & "  ORDER BY CONVERT(char(10), ASIE.FECGRA, 103), asie.numasiento, d.coddetasiento"
+                sql = sql & "  ORDER BY CONVERT(char(10), ASIE.FECGRA, 112), asie.numasiento, d.coddetasiento"
         End Select
 
         Try
@@ -642,13 +642,14 @@ Partial Public Class Informes
                     i = i + 1
                 End While
             Catch
-
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
                 ser.Cerrar(cnn)
             End Try
         Finally
+            cnn.Close()
         End Try
 
         Return ds

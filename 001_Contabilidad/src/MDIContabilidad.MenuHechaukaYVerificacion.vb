@@ -23,6 +23,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoTipoGasto"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             Ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", form.cmdMostrar, EmpCodigo)
@@ -42,6 +43,7 @@ Partial Public Class MDIContabilidad
 
         Dim ArchivoUrl As String = ""
         Dim ArchivoLocal As String = ""
+        Dim Descargando As Boolean = False
 
         Try
             Me.Refresh()
@@ -83,6 +85,7 @@ Partial Public Class MDIContabilidad
                         MsgBoxStyle.Information, "Update")
                         Me.Refresh()
                         Me.WindowState = FormWindowState.Minimized
+                        Descargando = True
                         WC = New System.Net.WebClient
                         WC.DownloadFile(ArchivoUrl, ArchivoLocal)
                         Me.WindowState = FormWindowState.Maximized
@@ -104,7 +107,12 @@ Partial Public Class MDIContabilidad
                     MsgBox("No existen actualizaciones disponibles")
                 End If
             Catch wex As System.Net.WebException
-                MsgBox("No existen actualizaciones disponibles")
+                If Descargando Then
+                    Me.WindowState = FormWindowState.Maximized
+                    MsgBox("No se pudo completar la descarga de la actualización.", MsgBoxStyle.Information, "Update")
+                Else
+                    MsgBox("No existen actualizaciones disponibles")
+                End If
             Finally
                 request.Abort()
             End Try
@@ -128,6 +136,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Text = "SubDiario de Libro de Ventas y Cobranzas"
             form.Show()
@@ -147,6 +156,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             Dim Boton As New Button
@@ -166,6 +176,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             Dim Boton As New Button
@@ -185,6 +196,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             Dim Boton As New Button
@@ -204,6 +216,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Text = "Libro de Compras"
             form.Show()
@@ -224,6 +237,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Text = "Libro de Ventas"
             form.Show()
@@ -249,6 +263,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", form.cmdConsulta, EmpCodigo)
@@ -266,6 +281,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Verificacion de Asientos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", form.cmdConsulta, EmpCodigo)
@@ -285,6 +301,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", form.cmdConsulta, EmpCodigo)
@@ -303,6 +320,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Nothing, EmpCodigo)
@@ -321,6 +339,7 @@ Partial Public Class MDIContabilidad
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
+            form.Dispose()
         Else
             form.Show()
             ok = sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Nothing, EmpCodigo)

@@ -29,6 +29,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -43,6 +44,8 @@ Partial Public Class MDIContabilidad
     Private Sub MenuUsuario_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuUsuario.Click
 
         Dim cc As New Usuario ' Form1 para abrir
+        Me.IsMdiContainer = True
+        cc.MdiParent = Me
         Dim i As Long
         ModuloCodigo = "Usuario"
         ' Users with level 1 skip both the access check and the permission call in this handler.
@@ -50,13 +53,15 @@ Partial Public Class MDIContabilidad
             i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
             If i = 0 Then
                 MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+                cc.Dispose()
                 Exit Sub
             End If
+            cc.Show()
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, CStr(NumSistemas), UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", cc.cmdAnterior, cc.cmdPrimero, cc.cmdSiguiente, cc.cmdUltimo, cc.cmdEliminar, cc.cmdBuscarCodigo, cc.cmdNuevo, cc.cmdModificar, EmpCodigo) = False Then
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             End If
         Else
-
+            cc.Show()
         End If
     End Sub
 
@@ -70,6 +75,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
 
@@ -91,6 +97,7 @@ Partial Public Class MDIContabilidad
             i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
             If i = 0 Then
                 MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+                frm.Dispose()
                 Exit Sub
             End If
             frm.Show()
@@ -100,6 +107,7 @@ Partial Public Class MDIContabilidad
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
 
     End Sub
@@ -113,6 +121,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -133,6 +142,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -154,6 +164,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -172,6 +183,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -194,6 +206,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -215,6 +228,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()
@@ -232,6 +246,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         ' The caption is set before Show, so the window opens with this title rather than the
@@ -254,6 +269,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Text = "Generación Asiento Cancelacion"
@@ -278,6 +294,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Text = "Generación Asiento Cierre"
@@ -303,6 +320,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
 
@@ -331,6 +349,7 @@ Partial Public Class MDIContabilidad
         i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
         If i = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            frm.Dispose()
             Exit Sub
         End If
         frm.Show()

@@ -11,6 +11,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "COA"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Show()
             obj.Text = "Confrontación de Operaciones Autodeclaradas (C.O.A)"
@@ -37,6 +38,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "RangoTipoGasto"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Show()
 
@@ -51,6 +53,7 @@ Partial Public Class MDIContabilidad2
             Dim request As Net.HttpWebRequest
             Dim URLDownload As String = ""
             Dim LocalDownload As String = ""
+            Dim Descargando As Boolean = False
             Try
                 Me.Refresh()
                 Cursor = Cursors.WaitCursor
@@ -83,6 +86,7 @@ Partial Public Class MDIContabilidad2
                             Me.Refresh()
 
                             Me.WindowState = FormWindowState.Minimized
+                            Descargando = True
                             Dim WC As New Net.WebClient
                             WC.DownloadFile(URLDownload, LocalDownload)
                             Me.WindowState = FormWindowState.Maximized
@@ -104,7 +108,12 @@ Partial Public Class MDIContabilidad2
                         MsgBox("No existen actualizaciones disponibles")
                     End If
                 Catch ex As Net.WebException
-                    MsgBox("No existen actualizaciones disponibles")
+                    If Descargando Then
+                        Me.WindowState = FormWindowState.Maximized
+                        MsgBox("No se pudo completar la descarga de la actualización.", MsgBoxStyle.Information, "Update")
+                    Else
+                        MsgBox("No existen actualizaciones disponibles")
+                    End If
                 Finally
                     request.Abort()
                 End Try
@@ -122,6 +131,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "SubDiario de Ventas y Cobranzas"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Text = "SubDiario de Libro de Ventas y Cobranzas"
             obj.Show()
@@ -136,6 +146,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Hechauka 211"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
 
             obj.Show()
@@ -152,6 +163,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Hechauka 221"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
 
             obj.Show()
@@ -169,6 +181,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Hechauka 231"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
 
             obj.Show()
@@ -186,6 +199,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "RangoLibroCompras"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Text = "Libro de Compras"
             obj.Show()
@@ -201,6 +215,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "RangoLibroVentas"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Text = "Libro de Ventas"
             obj.Show()
@@ -219,6 +234,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Verificacion de Asientos"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Show()
 
@@ -233,6 +249,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Verificacion de Asientos"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Show()
 
@@ -247,6 +264,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Verificacion de Asientos"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
             obj.Show()
 
@@ -280,6 +298,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Resolución 90"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
 
             Dim cmdAbrir As Button
@@ -299,6 +318,7 @@ Partial Public Class MDIContabilidad2
         Principal.ModuloCodigo = "Resolución 90"
         If sentFuncion.Entrar_OpciondeMenu(Principal.UsuCodigo, Principal.ModuloCodigo, Principal.EmpCodigo, Principal.NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
+            obj.Dispose()
         Else
 
             Dim cmdAbrir As Button

@@ -217,7 +217,7 @@ Public Class RangoControlDeAsientos
         Me.Controls.Add(Me.ImagenEncabezado)
         Me.Controls.Add(Me.btnCerrar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
-        Me.Text = "Rango de Balances"
+        Me.Text = "Control de Asientos"
         PanBtn.ResumeLayout(False)
         Me.ResumeLayout(False)
         '------------------FIN INICIALIZACION DE CONTROLES DEL SKIN-------------------------
@@ -462,6 +462,8 @@ Public Class RangoControlDeAsientos
                 End If
             End If
         Next
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
     End Sub
     ''' <summary>
     ''' Writes Color1 and Color2 into the existing keys and saves the file. Keys missing from the
@@ -904,8 +906,9 @@ Public Class RangoControlDeAsientos
 
     Private Sub TxtMoneda1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda1.Validated
 
-        ' An empty box or a lone separator is taken as a factor of 0.
-        If TxtMoneda1.Text.Trim = "" Or TxtMoneda1.Text.Trim = "." Or TxtMoneda1.Text.Trim = "," Then TxtMoneda1.Text = 0
+        ' An empty box, a lone separator or any other text that is not a number is taken as a
+        ' factor of 0.
+        If TxtMoneda1.Text.Trim = "" Or TxtMoneda1.Text.Trim = "." Or TxtMoneda1.Text.Trim = "," Or Not IsNumeric(TxtMoneda1.Text) Then TxtMoneda1.Text = 0
         If TextBox5.Text.Trim <> "" Then
             ' A factor of zero is accepted only for the currencies Mon1 and Mon2 looked up in
             ' Load. Any other currency brings the user back to this box with a message.

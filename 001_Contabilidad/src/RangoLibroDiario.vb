@@ -574,13 +574,15 @@ Public Class RangoLibroDiario
 
         Next
 
+        Color1 = Me.TopLeftColor.Color.Name.ToString
+        Color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub
 
 
     ''' <summary>
     ''' Writes the colours back to the same settings file on every close. Only existing
     ''' LibroDiarioColor1 and LibroDiarioColor2 entries are updated, and none are created. The
-    ''' values come from Color1 and Color2, which only ColorChanged assigns.
+    ''' values come from Color1 and Color2, which Configuraciones and ColorChanged assign.
     ''' </summary>
     Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
@@ -1145,8 +1147,9 @@ Public Class RangoLibroDiario
 
     Private Sub TxtMoneda1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda1.Validated
 
-        ' A blank box or a lone separator counts as a factor of 0.
-        If TxtMoneda1.Text.Trim() = "" Or TxtMoneda1.Text.Trim() = "." Or TxtMoneda1.Text.Trim() = "," Then
+        ' A blank box, a lone separator or any other text that is not a number counts as a factor
+        ' of 0.
+        If TxtMoneda1.Text.Trim() = "" Or TxtMoneda1.Text.Trim() = "." Or TxtMoneda1.Text.Trim() = "," Or Not IsNumeric(TxtMoneda1.Text) Then
             TxtMoneda1.Text = 0
         End If
 
@@ -1367,6 +1370,8 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         Else
             Dim Nomrepo As String = "infLibroDiarioResumenMatricial"
@@ -1400,6 +1405,8 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         End If
 
@@ -1461,6 +1468,8 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         Else
             Dim Nomrepo As String = "infLibroDiarioResumenMatricial"
@@ -1494,6 +1503,8 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         End If
 
@@ -1553,6 +1564,8 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         Else
             Dim Nomrepo As String = "infLibroDiarioResumenMatricial"
@@ -1586,16 +1599,18 @@ Public Class RangoLibroDiario
                 rpDoc.PrintToPrinter(1, False, aPg, zPg)
 
             End If
+            rpDoc.Close()
+            rpDoc.Dispose()
             ''''''''''''''''''''''''''''''''''''''''''''''''''
         End If
 
     End Sub
 
     ''' <summary>
-    ''' Runs on a right-button press over cmdRango. It also runs on any mouse move over Button1
-    ''' while the right button is held.
+    ''' Runs on a right-button press over cmdRango. It also runs on a right-button press over
+    ''' Button1.
     ''' </summary>
-    Private Sub cmdRango_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdRango.MouseDown, Button1.MouseMove
+    Private Sub cmdRango_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdRango.MouseDown, Button1.MouseDown
         If e.Button = MouseButtons.Right Then
 
 

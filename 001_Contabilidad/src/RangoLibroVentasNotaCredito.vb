@@ -598,6 +598,8 @@ Partial Public Class RangoLibroVentasNotaCredito
 
             End If
         Next
+        color1 = TopLeftColor.Color.Name.ToString
+        color2 = BottomRightColor.Color.Name.ToString
     End Sub
 
     ''' <summary>
@@ -935,7 +937,7 @@ Partial Public Class RangoLibroVentasNotaCredito
     Private Sub cmdMatricial_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdMatricial.Click
         frm = New VerInformes
         Dim reporte As ReportDocument = New InfLibroVentasMatri_2
-        frm.CrystalReportViewer1.DisplayGroupTree = frm.CrystalReportViewer1.DisplayGroupTree
+        frm.CrystalReportViewer1.DisplayGroupTree = False
         reporte.SetDataSource(New Informes().InfLibroVenta(Me.Direccion, Principal.EmpCodigo, _
                                           Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, _
                                           Me.Fecha1.Text.Trim, Me.Fecha2.Text.Trim, Me.ComboBox1.SelectedIndex, Me.CheckBox3.Checked, (Me.ComboBox3.SelectedIndex + 1), Me.CheckBox4.Checked, _
@@ -1093,9 +1095,9 @@ Partial Public Class RangoLibroVentasNotaCredito
 
 
     Private Sub TxtMoneda1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda1.Validated
-        ' An empty or lone-separator factor is stored as 0, which keeps the later numeric
-        ' comparison and CInt from failing on it.
-        If Me.TxtMoneda1.Text.Trim = "" Or Me.TxtMoneda1.Text.Trim = "." Or Me.TxtMoneda1.Text.Trim = "," Then
+        ' An empty, lone-separator or otherwise non-numeric factor is stored as 0, which keeps the
+        ' later numeric comparison and CInt from failing on it.
+        If Me.TxtMoneda1.Text.Trim = "" Or Me.TxtMoneda1.Text.Trim = "." Or Me.TxtMoneda1.Text.Trim = "," Or Not IsNumeric(Me.TxtMoneda1.Text) Then
             Me.TxtMoneda1.Text = 0
         End If
         If Me.TextBox10.Text.Trim <> "" Then

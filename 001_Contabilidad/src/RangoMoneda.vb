@@ -232,7 +232,7 @@ Public Class RangoMoneda
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
         ' Color.Name is the form that Configuraciones later hands to ColorDesdeNombre. Color1 and
-        ' Color2 are set only here.
+        ' Color2 are set here and in Configuraciones.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -403,6 +403,8 @@ Public Class RangoMoneda
                 End If
             End If
         Next
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
     End Sub
 
     ''' <summary>
@@ -455,11 +457,11 @@ Public Class RangoMoneda
         If (FCMONDESDE.SelectedValue <> 0 And FCMONHASTA.SelectedValue <> 0) Then
             condiciones = condiciones & "AND M.CODMONEDA >= '" & FCMONDESDE.SelectedValue & "' AND M.CODMONEDA <= '" & FCMONHASTA.SelectedValue & "' "
         End If
-        If FCMONDESDE.Text.Trim.Length <> 0 And FCMONHASTA.Text.Trim.Length = 0 Then
-            condiciones = condiciones & "AND M.CODMONEDA >= '" & FCMONDESDE.SelectedValue & "'"
+        If FCMONDESDE.SelectedValue <> 0 And FCMONHASTA.SelectedValue = 0 Then
+            condiciones = condiciones & "AND M.CODMONEDA >= '" & FCMONDESDE.SelectedValue & "' "
         End If
-        If FCMONDESDE.Text.Trim.Length = 0 And FCMONHASTA.Text.Trim.Length <> 0 Then
-            condiciones = condiciones & "' AND M.CODMONEDA <= '" & FCMONHASTA.SelectedValue & "' "
+        If FCMONDESDE.SelectedValue = 0 And FCMONHASTA.SelectedValue <> 0 Then
+            condiciones = condiciones & "AND M.CODMONEDA <= '" & FCMONHASTA.SelectedValue & "' "
         End If
 
         ' Dates go into the filter as the text left in the boxes, which Validaciones has already
@@ -646,7 +648,7 @@ Public Class RangoMoneda
 
     Private Sub FCMONDESDE_KeyPress(sender As Object, e As KeyPressEventArgs) Handles FCMONDESDE.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        Dim strValidos As Object
+        Dim strValidos As Object = Chr(13)
         If InStr(strValidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         ElseIf KeyAscii = 13 Then
@@ -659,7 +661,7 @@ Public Class RangoMoneda
 
     Private Sub FCMONHASTA_KeyPress(sender As Object, e As KeyPressEventArgs) Handles FCMONHASTA.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        Dim strValidos As Object
+        Dim strValidos As Object = Chr(13)
         If InStr(strValidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         ElseIf KeyAscii = 13 Then

@@ -243,14 +243,17 @@ Public Class ReversionLibroVenta
             Exit Sub
         Else
             Dim frm As New frmMensaje
-            frm.lblMensaje.Text = "Desea Revertir los Asientos?"
-            frm.ShowDialog()
-            ' The reversal runs only on Yes. The dialog is disposed on every answer, because a
-            ' form shown with ShowDialog is not disposed when it closes.
-            If frm.DialogResult = DialogResult.Yes Then
-                Revertir()
-            End If
-            frm.Dispose()
+            Try
+                frm.lblMensaje.Text = "Desea Revertir los Asientos?"
+                frm.ShowDialog()
+                ' The reversal runs only on Yes. The dialog is disposed on every answer, because a
+                ' form shown with ShowDialog is not disposed when it closes.
+                If frm.DialogResult = DialogResult.Yes Then
+                    Revertir()
+                End If
+            Finally
+                frm.Dispose()
+            End Try
         End If
 
     End Sub
@@ -268,9 +271,8 @@ Public Class ReversionLibroVenta
             End If
         End If
 
-        ' The dates are checked here only when both are filled in. If only one is filled, it is
-        ' passed as typed, and only the Validated handlers have looked at it.
-        If TextBox1.Text <> "" And TextBox2.Text <> "" Then
+        ' Each date is checked here when it is filled in. An empty date is passed as it is.
+        If TextBox1.Text <> "" Then
             If Not (IsDate(TextBox1.Text)) Then
                 Mensaje("Debe cargar una fecha para Desde Fecha de Venta", 5000)
                 TextBox1.Focus()
@@ -280,7 +282,9 @@ Public Class ReversionLibroVenta
                 ' culture's short date format before it is sent.
                 TextBox1.Text = CDate(TextBox1.Text)
             End If
+        End If
 
+        If TextBox2.Text <> "" Then
             If Not (IsDate(TextBox2.Text)) Then
                 Mensaje("Debe cargar una fecha para Hasta Fecha de Venta", 5000)
                 TextBox2.Focus()

@@ -286,6 +286,7 @@ Public Class TipoCliente
                 Mensaje("El registro no se ha Eliminado")
             End If
         End If
+        frmConfirmar.Dispose()
     End Sub
 
     Private Sub Grabar()
@@ -310,7 +311,9 @@ Public Class TipoCliente
             ' An update also needs estado = 2, which only Modificar sets. Limpiar resets it to 1
             ' and Nuevo to 0.
             If cmdGrabar.Text = "&Grabar Mod." And estado = 2 Then
-                If objTipoCliente.Modificar(CInt(TextBox1.Text), UsuCodigo, TextBox2.Text, TextBox3.Text) Then
+                If TextBox1.Text.Length = 0 Then
+                    Mensaje("El registro no se ha modificado")
+                ElseIf objTipoCliente.Modificar(CInt(TextBox1.Text), UsuCodigo, TextBox2.Text, TextBox3.Text) Then
                     Mensaje("Registro Modificado")
                     ' Restores insert mode so the next save creates a record.
                     cmdGrabar.Text = "&Grabar"
@@ -337,6 +340,7 @@ Public Class TipoCliente
             DeshabilitarBotones()
             ' This overrides the 1 that Limpiar just set.
             estado = 0
+            cmdGrabar.Text = "&Grabar"
             TextBox2.Focus()
         Catch
         Finally

@@ -17,6 +17,7 @@ Partial Public Class Generar
         Dim CodigoAsiento As Long
         Dim DBD As New BD.ABD
         cnn = DBD.Abrir
+        Dim cnnAsiento As SqlConnection = cnn
         cnn2 = New SqlConnection
         DBD = New BD.ABD
         cnn2 = DBD.Abrir
@@ -48,14 +49,11 @@ Partial Public Class Generar
                 detAsiento3 = New DataTable
                 Call MakeTable3()
                 Do While drLibro.Read
-                    If generarUNO Then
-                        ' With generarUNO, each row's own comment replaces the one passed in.
-                        Comentario_Asiento = dr.Item("COMENTARIOD")
-                    End If
                     ' VB's And binds tighter than Or, so each key counts only when its agrupar
-                    ' flag is set, and any one changed key starts a new entry. Neither operator
-                    ' short-circuits, so every field is read on every row.
-                    If CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or CotizacionGrupo1 <> dr.Item("Cotizacion1") And agruparFC Or CotizacionGrupo2 <> dr.Item("Cotizacion2") And agruparFC Then
+                    ' flag is set, and any one changed key starts a new entry. The first row always
+                    ' starts one, so with no flag set every row goes into a single entry. Neither
+                    ' operator short-circuits, so every field is read on every row.
+                    If CanAsientos = 0 Or CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or CotizacionGrupo1 <> dr.Item("Cotizacion1") And agruparFC Or CotizacionGrupo2 <> dr.Item("Cotizacion2") And agruparFC Then
                         ' Pending totals belong to the group that just ended, so they are written
                         ' under CanAsientos before it is incremented below.
                         If Total1 <> 0 Then
@@ -129,6 +127,10 @@ Partial Public Class Generar
                         End If
                     End If
 
+                    If generarUNO Then
+                        ' With generarUNO, each row's own comment replaces the one passed in.
+                        Comentario_Asiento = dr.Item("COMENTARIOD")
+                    End If
                     ImpIVA += dr.Item("IMPORTEIVA")
                     ' Exempt and taxable base go to the row's account; VAT is kept apart and
                     ' posted to Cuenta_IVA_DEBE.
@@ -154,10 +156,7 @@ Partial Public Class Generar
                 ' order.
                 CanAsientos = 0
                 Do While drLibro.Read
-                    If generarUNO Then
-                        Comentario_Asiento = dr.Item("COMENTARIOH")
-                    End If
-                    If CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or CotizacionGrupo1 <> dr.Item("Cotizacion1") And agruparFC Or CotizacionGrupo2 <> dr.Item("Cotizacion2") And agruparFC Then
+                    If CanAsientos = 0 Or CentroCostos <> dr.Item("CODCENTRO") And agruparCC Or TipoComprobante <> dr.Item("CODCOMPROBANTE") And agruparTC Or Moneda <> dr.Item("CODMONEDA") And agruparM Or CotizacionGrupo1 <> dr.Item("Cotizacion1") And agruparFC Or CotizacionGrupo2 <> dr.Item("Cotizacion2") And agruparFC Then
                         If Total2 <> 0 Then
                             Call MakeDataSet(CanAsientos, "1010101001", "Pedro Alvarez", 0, Total2, Comentario_Asiento, Cuenta, 1)
                             Total2 = 0
@@ -178,6 +177,9 @@ Partial Public Class Generar
                         End If
                     End If
 
+                    If generarUNO Then
+                        Comentario_Asiento = dr.Item("COMENTARIOH")
+                    End If
                     ' The credit side carries exempt + base + VAT, which balances the two debit
                     ' lines. Example: exempt 100, base 1000, VAT 210 gives debits of 1100 and 210
                     ' and a credit of 1310.
@@ -186,6 +188,7 @@ Partial Public Class Generar
                 Call MakeDataSet(CanAsientos, "1010101001", "Pedro Alvarez", 0, Total2, Comentario_Asiento, Cuenta, 1)
                 drLibro.Close()
             Catch ex As Exception
+                Throw
             End Try
 
             x = 1
@@ -207,10 +210,13 @@ Partial Public Class Generar
                 Call MakeTable2()
                 Call CrearDataTable(x)
                 NuevoCodigo = sentAsientos.NuevoAsiento(EmpCodigo)
+                ' detAsiento3 holds one row per purchase, so the entry's centre and rates come
+                ' from the first purchase linked to entry x.
+                Dim filaGrupo As DataRow = detAsiento3.Select("Actual = " & x)(0)
                 ' Only the first element returned by GrabarAsiento is used, as the entry code.
-                CodigoAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, detAsiento3.Rows(x - 1)("Centro"), SucCodigo, _
-                                                            NuevoCodigo, EmpCodigo, Fecha_Asiento, detAsiento3.Rows(x - 1)("Cotizacion1"), _
-                                                            detAsiento3.Rows(x - 1)("Cotizacion2"), 0, 1, 0, detAsiento2)(0)
+                CodigoAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, filaGrupo("Centro"), SucCodigo, _
+                                                            NuevoCodigo, EmpCodigo, Fecha_Asiento, filaGrupo("Cotizacion1"), _
+                                                            filaGrupo("Cotizacion2"), 0, 1, 0, detAsiento2)(0)
                 ' A zero code rolls back tx and ends the run.
                 If CodigoAsiento = 0 Then
                     tx.Rollback("GenerarAsientosLibroCompras")
@@ -235,6 +241,8 @@ Partial Public Class Generar
             Return ArregloRetorno
         Finally
             cnn.Close()
+            cnnAsiento.Close()
+            cnn2.Close()
         End Try
     End Function
 
@@ -242,8 +250,8 @@ Partial Public Class Generar
     ''' <summary>
     ''' Grouped debit totals of unposted purchase records with no VAT code, a debit account and ACCION
     ''' not 1 or 2.
-    ''' Each call replaces the cnn and dr fields. The reader is returned open, and the caller must
-    ''' close it and its connection.
+    ''' Each call replaces the cnn and dr fields. The reader is returned open, and closing it
+    ''' closes its connection.
     ''' </summary>
     Function LeerLibroComprasDebeMIVA(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal Fecha_Comprobante_Desde As String, ByVal Fecha_Comprobante_Hasta As String, ByVal Numero_Comprobante_Desde As Long, ByVal Numero_Comprobante_Hasta As Long, ByVal Codigo_Proveedor As Long, ByVal todos As Boolean, ByVal agruparCC As Boolean, ByVal agruparTC As Boolean, ByVal agruparM As Boolean, ByVal agruparFC As Boolean, ByVal generarUNO As Boolean, ByVal Codigo_De_Comprobante As Long) As SqlDataReader
         Dim DBD As New BD.ABD
@@ -296,7 +304,7 @@ Partial Public Class Generar
                 cmd.Parameters.AddWithValue("@FechaDesde", Fecha_Comprobante_Desde)
                 cmd.Parameters.AddWithValue("@FechaHasta", Fecha_Comprobante_Hasta)
             End If
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Finally
         End Try
         Return dr
@@ -351,7 +359,7 @@ Partial Public Class Generar
                 cmd.Parameters.AddWithValue("@FechaDesde", Fecha_Comprobante_Desde)
                 cmd.Parameters.AddWithValue("@FechaHasta", Fecha_Comprobante_Hasta)
             End If
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Finally
         End Try
         Return dr
@@ -413,7 +421,7 @@ Partial Public Class Generar
                 cmd.Parameters.AddWithValue("@FechaDesde", Fecha_Comprobante_Desde)
                 cmd.Parameters.AddWithValue("@FechaHasta", Fecha_Comprobante_Hasta)
             End If
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Finally
         End Try
         Return dr

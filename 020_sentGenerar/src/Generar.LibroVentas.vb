@@ -38,6 +38,7 @@ Partial Public Class Generar
         cnn = New SqlConnection
         Dim cod As New BD.ABD
         cnn = cod.Abrir()
+        Dim cnnAsiento As SqlConnection = cnn
         cnn2 = New SqlConnection
         cod = New BD.ABD
         ' The voucher query at 133 runs on cnn2, so it sits outside the transaction opened on cnn.
@@ -74,8 +75,9 @@ Partial Public Class Generar
                 MakeTable3()
                 While rdr.Read()
                     ' And binds tighter than Or, so a field only starts a new entry when its
-                    ' grouping flag is set. With no flag set, no new entry number is ever started.
-                    If centro <> dr("CODCENTRO") And agruparCC = True Or comprobante <> dr("CODCOMPROBANTE") And agruparTC = True Or moneda <> dr("CODMONEDA") And agruparM = True Or cotiza1 <> dr("Cotizacion1") And agruparFC = True Or cotiza2 <> dr("Cotizacion2") And agruparFC = True Then
+                    ' grouping flag is set. The first row always starts one, so with no flag set
+                    ' every row goes into a single entry.
+                    If CanAsientos = 0 Or centro <> dr("CODCENTRO") And agruparCC = True Or comprobante <> dr("CODCOMPROBANTE") And agruparTC = True Or moneda <> dr("CODMONEDA") And agruparM = True Or cotiza1 <> dr("Cotizacion1") And agruparFC = True Or cotiza2 <> dr("Cotizacion2") And agruparFC = True Then
                         ' Closes the previous group's running debit line before the key values
                         ' change.
                         If Debe <> 0 Then
@@ -171,7 +173,7 @@ Partial Public Class Generar
                 cuentaAnterior = 0
                 CanAsientos = 0
                 While rdr.Read()
-                    If centro <> dr("CODCENTRO") And agruparCC = True Or comprobante <> dr("CODCOMPROBANTE") And agruparTC = True Or moneda <> dr("CODMONEDA") And agruparM = True Or cotiza1 <> dr("Cotizacion1") And agruparFC = True Or cotiza2 <> dr("Cotizacion2") And agruparFC = True Then
+                    If CanAsientos = 0 Or centro <> dr("CODCENTRO") And agruparCC = True Or comprobante <> dr("CODCOMPROBANTE") And agruparTC = True Or moneda <> dr("CODMONEDA") And agruparM = True Or cotiza1 <> dr("Cotizacion1") And agruparFC = True Or cotiza2 <> dr("Cotizacion2") And agruparFC = True Then
                         If Haber <> 0 Then
                             MakeDataSet(CanAsientos, "1010101001", "Juan Perez", 0, Haber, Comentario_Asiento, cuentaAnterior, 1)
                             Haber = 0
@@ -200,6 +202,8 @@ Partial Public Class Generar
                 rdr.Close()
 
             Catch ex As Exception
+                sqlT.Rollback("GenerarAsientosLibroVentas")
+                Return asientos
             End Try
             Dim contador As Long = 1
             If CanAsientos = 0 Then
@@ -215,8 +219,11 @@ Partial Public Class Generar
                 MakeTable2()
                 CrearDataTable(contador)
                 numeroAsiento = sentAsientos.NuevoAsiento(EmpCodigo)
+                ' detAsiento3 holds one row per sale, so the entry's centre and rates come from the
+                ' first sale linked to entry contador.
+                Dim filaGrupo As DataRow = detAsiento3.Select("Actual = " & contador)(0)
                 ' The first element returned is the new entry code; 0 means saving failed.
-                codAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, detAsiento3.Rows(contador - 1).Item("Centro"), SucCodigo, numeroAsiento, EmpCodigo, Fecha_Asiento, detAsiento3.Rows(contador - 1).Item("Cotizacion1"), detAsiento3.Rows(contador - 1).Item("Cotizacion2"), 0, 1, 0, detAsiento2)(0)
+                codAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, filaGrupo.Item("Centro"), SucCodigo, numeroAsiento, EmpCodigo, Fecha_Asiento, filaGrupo.Item("Cotizacion1"), filaGrupo.Item("Cotizacion2"), 0, 1, 0, detAsiento2)(0)
                 If codAsiento = 0 Then
                     ' One failed entry rolls back the whole run. The array returned still holds
                     ' numbers from earlier iterations.
@@ -234,6 +241,8 @@ Partial Public Class Generar
             Return asientos
         Finally
             cnn.Close()
+            cnnAsiento.Close()
+            cnn2.Close()
         End Try
 
     End Function
@@ -246,16 +255,20 @@ Partial Public Class Generar
     ''' </summary>
     Public Function ControlarCuentasIVA(Codigo_De_Empresa As Integer) As Boolean
         Dim resultado As Boolean
+        Dim conexionAbierta As SqlConnection = Nothing
+        Dim lector As SqlDataReader = Nothing
         Try
             '*************************************************************************************************************************************
             ' SE FIJA QUE LAS CUENTAS DE IVA EN LA TABLA IVA ESTEN CORRECTAMENTE SELECCIONADAS
             '*************************************************************************************************************************************
             Dim cod As New BD.ABD
             cnn = cod.Abrir()
+            conexionAbierta = cnn
             sql = ""
             sql = "SELECT CODIVA, NUMIVA, DESIVA, ISNULL(CUENTADEBE, 0) AS CUENTADEBE, ISNULL(CUENTAHABER, 0) AS CUENTAHABER FROM IVA WHERE CODEMPRESA = " & Codigo_De_Empresa & ""
             cmd = New SqlCommand(sql, cnn)
             dr = cmd.ExecuteReader()
+            lector = dr
             resultado = True
             While dr.Read
                 If dr("CUENTADEBE") = 0 Or dr("CUENTAHABER") = 0 Then
@@ -264,6 +277,9 @@ Partial Public Class Generar
             End While
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            If lector IsNot Nothing Then lector.Close()
+            If conexionAbierta IsNot Nothing Then conexionAbierta.Close()
         End Try
         Return resultado
     End Function

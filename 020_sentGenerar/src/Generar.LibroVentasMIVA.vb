@@ -19,6 +19,7 @@ Partial Public Class Generar
         cnn = New SqlConnection
         Dim oBD As New BD.ABD
         cnn = oBD.Abrir
+        Dim cnnAsiento As SqlConnection = cnn
 
         cnn2 = New SqlConnection
         oBD = New BD.ABD
@@ -65,13 +66,16 @@ Partial Public Class Generar
                 detAsiento3 = New DataTable
 
                 MakeTable3()
+                ' CanAsientos is a field, so it still holds the previous run's count when the
+                ' form runs this again; the first row must open entry 1.
+                CanAsientos = 0
 
                 While dr2.Read()
 
-                    ' A new entry starts when any grouping key that is switched on differs from
-                    ' the previous row. With all four flags off this is never true, so CanAsientos
-                    ' stays 0 and nothing is saved.
-                    If ((codcentro2 <> dr2("CODCENTRO") And agruparCC) Or
+                    ' A new entry starts on the first row and when any grouping key that is
+                    ' switched on differs from the previous row, so with all four flags off every
+                    ' row goes into a single entry.
+                    If (CanAsientos = 0 Or (codcentro2 <> dr2("CODCENTRO") And agruparCC) Or
                         (codcomprobante2 <> dr2("CODCOMPROBANTE") And agruparTC) Or
                         (codmoneda2 <> dr2("CODMONEDA") And agruparM) Or
                         (Cotizacion12 <> dr2("Cotizacion1") And agruparFC) Or
@@ -271,7 +275,7 @@ Partial Public Class Generar
 
                 While dr2.Read()
 
-                    If ((codcentro2 <> dr2("CODCENTRO") And agruparCC) Or
+                    If (CanAsientos = 0 Or (codcentro2 <> dr2("CODCENTRO") And agruparCC) Or
                              (codcomprobante2 <> dr2("CODCOMPROBANTE") And agruparTC) Or
                              (codmoneda2 <> dr2("CODMONEDA") And agruparM) Or
                              (Cotizacion12 <> dr2("Cotizacion1") And agruparFC) Or
@@ -317,9 +321,10 @@ Partial Public Class Generar
                 dr2.Close()
 
             Catch ex As Exception
-                ' Errors while reading are shown to the user, and execution goes on to save
-                ' whatever entries were collected.
+                ' Errors while reading are shown to the user, and no entries are saved.
                 MsgBox(ex.Message)
+                MiTransaccion.Rollback("GenerarAsientosLibroVentas")
+                Return resultado
             End Try
 
             Actual = 1
@@ -344,9 +349,10 @@ Partial Public Class Generar
 
                 ' These values from detAsiento3 replace the centre and rate arguments. Currency
                 ' still comes from Codigo_De_Moneda.
-                Codigo_Centro_De_Costos = CStr(detAsiento3.Rows(Actual - 1)("Centro"))
-                Cotizacion1 = CStr(detAsiento3.Rows(Actual - 1)("Cotizacion1"))
-                Cotizacion2 = CStr(detAsiento3.Rows(Actual - 1)("Cotizacion2"))
+                Dim filaAsiento As DataRow = detAsiento3.Select("Actual = " & Actual)(0)
+                Codigo_Centro_De_Costos = CStr(filaAsiento("Centro"))
+                Cotizacion1 = CStr(filaAsiento("Cotizacion1"))
+                Cotizacion2 = CStr(filaAsiento("Cotizacion2"))
 
                 ' Element 0 of GrabarAsiento's result is the new entry id. An id of 0 stops the
                 ' run.
@@ -371,6 +377,8 @@ Partial Public Class Generar
 
         Finally
             cnn.Close()
+            cnnAsiento.Close()
+            cnn2.Close()
         End Try
 
     End Function
@@ -378,8 +386,8 @@ Partial Public Class Generar
     ''' <summary>
     ''' Reads unposted debit totals: CODASIENTO is NULL, a tax code is set, ACCION is neither 1 nor
     ''' 2, and a debit account is set. Totals are grouped per centre, voucher type, currency, rates
-    ''' and debit account. Replaces the cnn field, and the returned reader stays open on it, so the
-    ''' caller must close it.
+    ''' and debit account. Replaces the cnn field, and the returned reader stays open on it;
+    ''' closing it closes the connection.
     ''' </summary>
     Public Function LeerLibroVentasDebe(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal Fecha_Comprobante_Desde As String, ByVal Fecha_Comprobante_Hasta As String, ByVal Numero_Comprobante_Desde As Long, ByVal Numero_Comprobante_Hasta As Long, ByVal Codigo_Cliente As Long, ByVal todos As Boolean, ByVal agruparCC As Boolean, ByVal agruparTC As Boolean, ByVal agruparM As Boolean, ByVal agruparFC As Boolean) As SqlDataReader
 
@@ -432,7 +440,7 @@ Partial Public Class Generar
             ' in place of Nothing.
             cmd.Parameters.AddWithValue("@FDesde", If(Fecha_Comprobante_Desde, ""))
             cmd.Parameters.AddWithValue("@FHasta", If(Fecha_Comprobante_Hasta, ""))
-            dr = cmd.ExecuteReader()
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         Finally
 
@@ -490,7 +498,7 @@ Partial Public Class Generar
             cmd = New SqlCommand(Sql, cnn)
             cmd.Parameters.AddWithValue("@FDesde", If(Fecha_Comprobante_Desde, ""))
             cmd.Parameters.AddWithValue("@FHasta", If(Fecha_Comprobante_Hasta, ""))
-            dr = cmd.ExecuteReader()
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         Finally
 

@@ -94,9 +94,9 @@ Partial Public Class Generar
         sql = " SELECT C.CODCONCOMPRA, C.CODCENTRO, C.CODCOMPROBANTE, C.CODMONEDA, C.COTIZACION1, C.COTIZACION2, RTRIM(CD.COMENTARIO) AS COMENTARIO, CD.CODPLANCUENTA AS CODPLANCUENTA, " & _
               "  SUM(CD.IMPORTEEXENTO)   AS IMPORTEEXENTA, " & _
               " SUM(CD.IMPORTENETOGRAVADO)  AS IMPORTEGRABADA, " & _
-              " SUM(C.IMPORTEIVA)      AS IMPORTEIVA, " & _
-              "  SUM(C.IMPORTERETENCION)AS IMPORTERETENCION, " & _
-              "  SUM(C.IMPORTEBASEIMPO) AS IMPORTEBASEIMPO, " & _
+              " MAX(C.IMPORTEIVA)      AS IMPORTEIVA, " & _
+              "  MAX(C.IMPORTERETENCION)AS IMPORTERETENCION, " & _
+              "  MAX(C.IMPORTEBASEIMPO) AS IMPORTEBASEIMPO, " & _
             " ISNULL((SELECT AVG(CD.COTIZACION1) FROM CONCOMPRAS CD, CONCOMPRASDETALLE CDE WHERE CD.CODCONCOMPRA=CDE.CODCONCOMPRA AND CDE.TIPOMOVIMIENTO=0 AND CD.ACCION <> 2 AND CD.ACCION <> 1 AND CD.CODASIENTO IS NULL AND CD.CODEMPRESA =" & CStr(EmpCodigo) & " AND C.CODMONEDA=CD.CODMONEDA AND CD.CODIVA IS NULL AND CD.CODCONCOMPRA IN(SELECT CODCONCOMPRA FROM CONCOMPRASDETALLE) " & sCotizacionDetalle & "),0) AS COTI1, " & _
             " ISNULL((SELECT AVG(CD.COTIZACION2) FROM CONCOMPRAS CD, CONCOMPRASDETALLE CDE WHERE CD.CODCONCOMPRA=CDE.CODCONCOMPRA AND CDE.TIPOMOVIMIENTO=0 AND CD.ACCION <> 2 AND CD.ACCION <> 1 AND CD.CODASIENTO IS NULL AND CD.CODEMPRESA =" & CStr(EmpCodigo) & " AND C.CODMONEDA=CD.CODMONEDA AND CD.CODIVA IS NULL AND CD.CODCONCOMPRA IN(SELECT CODCONCOMPRA FROM CONCOMPRASDETALLE) " & sCotizacionDetalle & "),0) AS COTI2 " & _
              " FROM CONCOMPRAS C, CONCOMPRASDETALLE CD  " & _
@@ -168,9 +168,9 @@ Partial Public Class Generar
         sql = " SELECT C.CODCONCOMPRA, C.CODCENTRO, C.CODCOMPROBANTE, C.CODMONEDA, C.COTIZACION1, C.COTIZACION2, RTRIM(CD.COMENTARIO) AS COMENTARIO, CD.CODPLANCUENTA, " & _
               "  SUM(CD.IMPORTEEXENTO)   AS IMPORTEEXENTA, " & _
               " SUM(CD.IMPORTENETOGRAVADO)  AS IMPORTEGRABADA, " & _
-              " SUM(C.IMPORTEIVA)      AS IMPORTEIVA, " & _
-              "  SUM(C.IMPORTERETENCION)AS IMPORTERETENCION, " & _
-              "  SUM(C.IMPORTEBASEIMPO) AS IMPORTEBASEIMPO " & _
+              " MAX(C.IMPORTEIVA)      AS IMPORTEIVA, " & _
+              "  MAX(C.IMPORTERETENCION)AS IMPORTERETENCION, " & _
+              "  MAX(C.IMPORTEBASEIMPO) AS IMPORTEBASEIMPO " & _
              " FROM CONCOMPRAS C, CONCOMPRASDETALLE CD  " & _
               " WHERE C.CODCONCOMPRA=CD.CODCONCOMPRA AND CD.TIPOMOVIMIENTO = 1 AND C.ACCION <> 2 AND C.ACCION <> 1  " & _
                 " AND C.CODIVA IS NULL AND C.CODCONCOMPRA IN(SELECT CODCONCOMPRA FROM CONCOMPRASDETALLE)  AND C.CODASIENTO IS NULL AND C.CODEMPRESA = " & CStr(EmpCodigo) & " "
@@ -317,8 +317,8 @@ Partial Public Class Generar
             dr.Close()
 
             sql = ""
-            ' This query has no ACCION filter, unlike the first one, so it selects entries from
-            ' every voucher that matches the ranges.
+            ' Like the first one, this query selects only vouchers with ACCION 0 that match the
+            ' ranges.
             sql = " SELECT DISTINCT(C.CODASIENTO) " & _
                  " FROM CONCOMPRAS C" & _
                  " WHERE C.CODEMPRESA = " & CStr(EmpCodigo) & " AND C.CODIVA IS NULL AND C.CODASIENTO IS NOT NULL " & _
@@ -351,6 +351,7 @@ Partial Public Class Generar
                 sql = sql & " AND C.NUMCOMPROBANTE >=@DesdeC"
             End If
             sql = sql & " AND CONVERT(DATETIME, C.FECCOMPROBANTE, 103) BETWEEN (CAST(@FechaDesdeI  AS DATETIME)) AND (CAST(@FechaHastaF  AS DATETIME))   "
+            sql = sql & " AND C.ACCION = 0 "
             cmd = New SqlCommand(sql, cnn)
             cmd.Parameters.AddWithValue("@DesdeFecha", If(Desde_Fecha, ""))
             cmd.Parameters.AddWithValue("@HastaFecha", If(Hasta_Fecha, ""))
@@ -381,7 +382,7 @@ Partial Public Class Generar
         Finally
             ' The reader and connection are closed here even if a step above throws, and the
             ' exception still reaches the caller.
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
             cnn.Close()
         End Try
         Return a

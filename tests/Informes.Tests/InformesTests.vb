@@ -142,6 +142,28 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub Resolucion173_da_el_resultado_con_sus_decimales()
+        CotizacionDeHoy(1)
+        Asiento(4, #1/20/2024#, caja, 250.75D, 0D, ventas, 0D, 250.75D)
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTARESULTADO = @p0 WHERE CODEMPRESA = @p1", Cuenta("6010101", "RESULTADO DEL EJERCICIO"), e.Codigo)
+        Dim modelo As Long = New sentAdecuacion.Adecuacion().Insertar("SITUACION", 1, e.Usuario, e.Codigo)
+        Ejecutar("INSERT INTO COLUMNASADECUACION (CODADECUACION, COLUMNA, DESCRIPCION) VALUES (@p0, 1, 'IMPORTE')", modelo)
+        Ejecutar("INSERT INTO DETADECUACION (CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) VALUES (@p0, 1, 1, 'RESULTADO', '+')", modelo)
+        Ejecutar("INSERT INTO DET2ADECUACION (CODADECUACION, LINEA, SUBLINEA, COLADECUACION, CUENTA, DESCRIPCION, ACCION, SIMBOLO) VALUES (@p0, 1, 1, 1, 0, '#RESULTADO', 'Actual', 'F')", modelo)
+        Dim frm As Contabilidad.RangoFlujo = Abrir(Of Contabilidad.RangoFlujo)()
+        Dim fechas() As String = {"01/02/2024", "29/02/2024", "01/01/2024", "31/01/2024", "01/01/2024", "31/01/2024"}
+        For i As Integer = 0 To 5
+            Control(Of TextBox)(frm, "TextBox" & (i + 1)).Text = fechas(i)
+        Next
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim detalle As DataTable = Mostrado().Single(Function(t) t.TableName = "Detalle")
+        frm.Close()
+
+        ' January's sales of 1000 and 250,75 give a result of 1250,75.
+        Assert.Equal(1250.75D, Dec(detalle.Rows.Cast(Of DataRow).Single()("Numero2")))
+    End Sub
+
+    <Fact>
     Public Sub Sin_cotizacion_del_dia_los_informes_que_dividen_por_el_factor_lo_piden()
         Call New sentAdecuacion.Adecuacion().Insertar("SITUACION", 1, e.Usuario, e.Codigo)
         Dim formularios() As Form = {Abrir(Of Contabilidad.RangoBalances)(), Abrir(Of Contabilidad.RangoFlujo)(), Abrir(Of Contabilidad.RangoLibroCompras)("Libro de Compras - Tipo de Gasto"),
@@ -176,6 +198,61 @@ Public Class InformesContablesTests
         Assert.Equal({"1", "1", "2", "2"}, detalle.Select(Function(r) CStr(r("NroAsiento")).Trim).ToArray())
         Assert.Equal(1400D, detalle.Sum(Function(r) Dec(r("Debito"))))
         Assert.Equal(1400D, detalle.Sum(Function(r) Dec(r("Haber"))))
+    End Sub
+
+    <Fact>
+    Public Sub LibroDiario_por_numero_lista_solo_la_sucursal_elegida()
+        ' Entry 4 (20/01) of a second branch, within the numbers and dates asked for.
+        Dim otra As Long = Siguiente("CODSUCURSAL", "SUCURSAL")
+        Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, CODEMPRESA, CODUSUARIO, NUMSUCURSAL, DESSUCURSAL) VALUES (@p0, @p1, 1, '2', 'SUCURSAL 2')", otra, e.Codigo)
+        Ejecutar("UPDATE ASIENTOS SET CODSUCURSAL = @p0 WHERE CODASIENTO = @p1", otra, Asiento(4, #1/20/2024#, caja, 300D, 0D, ventas, 0D, 300D))
+        Dim frm As Contabilidad.RangoLibroDiario = Abrir(Of Contabilidad.RangoLibroDiario)()
+        Control(Of CheckedListBox)(frm, "CheckedListBox1").SelectedIndex = 0
+        Application.DoEvents()
+        Control(Of TextBox)(frm, "TextBox1").Text = "1"
+        Control(Of TextBox)(frm, "TextBox2").Text = "4"
+        Control(Of TextBox)(frm, "TextBox3").Text = "01/01/2024"
+        Control(Of TextBox)(frm, "TextBox4").Text = "31/01/2024"
+        Control(Of ComboBox)(frm, "ComboDS").SelectedValue = e.Sucursal
+        Control(Of ComboBox)(frm, "ComboHS").SelectedValue = e.Sucursal
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim tablas As IList(Of DataTable) = Mostrado()
+        frm.Close()
+
+        ' Entries 1 and 2 of the first branch; entry 4 is of the other branch, entry 3 outside the dates.
+        Assert.Equal({"1", "1", "2", "2"}, tablas(1).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("NroAsiento")).Trim).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub Cotizaciones_desde_una_moneda_lista_solo_las_monedas_desde_ella()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 1, 0)", dolar, e.Codigo)
+        CotizacionDeHoy(1)
+        Ejecutar("INSERT INTO COTIZACION (CODEMPRESA, CODMONEDA, CODUSUARIO, FACTORCOBRO, FACTORVENTA, FECHAMOVIMIENTO) VALUES (@p0, @p1, @p2, 7300, 7350, @p3)", e.Codigo, dolar, e.Usuario, Today)
+        Dim frm As Contabilidad.RangoMoneda = Abrir(Of Contabilidad.RangoMoneda)("Cotizaciones")
+        ' Desde: the dollar (the list is in code order, "-- TODOS --" last); Hasta stays on all.
+        Control(Of ComboBox)(frm, "FCMONDESDE").SelectedIndex = 1
+        Control(Of Button)(frm, "cmdRango").PerformClick()
+        Dim detalle As DataTable = Mostrado().Single(Function(t) t.TableName = "Detalle")
+        frm.Close()
+
+        Assert.Equal({"2 7350"}, detalle.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1")) & " " & Dec(r("Numero1")).ToString("0")).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub Geografia_abre_sin_paises_cargados()
+        ' An error in Load reaches Application.ThreadException, as in the menu's tests.
+        Dim errores As New List(Of Exception)
+        Dim anotar As Threading.ThreadExceptionEventHandler = Sub(s, ev) errores.Add(ev.Exception)
+        AddHandler Application.ThreadException, anotar
+        Try
+            Dim frm As Contabilidad.RangoGeografia = Abrir(Of Contabilidad.RangoGeografia)("RangoGeografia - Departamentos")
+            Assert.Equal(0, Control(Of ComboBox)(frm, "ComboBox1").Items.Count)
+            frm.Close()
+        Finally
+            RemoveHandler Application.ThreadException, anotar
+        End Try
+        Assert.Empty(errores)
     End Sub
 
     <Fact>

@@ -165,7 +165,7 @@ Public Class InicioTests
             End Sub)
 
         Assert.Equal({"Acceso Denegado"}, avisos)
-        Assert.Equal({"Empresa = OTRA " & e.Codigo & " - Sucursal = CASA CENTRAL|OTRA " & e.Codigo & "|USU" & e.Usuario & "|CASA CENTRAL", "Zona:False",
+        Assert.Equal({"Empresa = OTRA " & e.Codigo & " - Sucursal = CASA CENTRAL|OTRA " & e.Codigo & "|USU" & e.Usuario & "|CASA CENTRAL", "",
                       "Empresa = EMPRESA - Sucursal = CASA CENTRAL|EMPRESA|ADMIN|CASA CENTRAL", "Zona:True"}, vistas)
         Assert.True(ventanas(0).IsDisposed)
         Assert.Equal(1L, Leer("EmpCodigo"))
@@ -206,9 +206,31 @@ Public Class InicioTests
         Using m As New Mensajes
             Dim mdi As Contabilidad.MDIContabilidad2 = AbrirZona()
             Assert.Equal({"Acceso Denegado"}, m.Textos)
-            ' The handler makes the form a child before the check; refused, it is never shown.
-            Assert.False(mdi.MdiChildren.OfType(Of Contabilidad.Zona).Single().Visible)
+            ' The handler makes the form a child before the check; refused, it disposes it unshown.
+            Assert.Empty(mdi.MdiChildren.OfType(Of Contabilidad.Zona))
             mdi.Close()
+        End Using
+    End Sub
+
+    ''' <summary>ElriVo > Usuario > Usuario clicked by a user of level 2 who holds the module Usuario.</summary>
+    <Fact>
+    Public Sub Menu_Usuario_abre_el_formulario_al_usuario_de_nivel_2_con_el_modulo()
+        Dim e As Empresa = NuevaEmpresa()
+        Dim sistema As Long = Siguiente("CODSISTEMAS", "SISTEMAS"), modulo As Long = Siguiente("CODMODULO", "MODULOS")
+        Ejecutar("INSERT INTO SISTEMAS (CODSISTEMAS, CODEMPRESA, NUMSISTEMAS, DESSISTEMAS) VALUES (@p0, @p1, '1', 'CONTABILIDAD')", sistema, e.Codigo)
+        Ejecutar("INSERT INTO MODULOS (CODMODULO, CODEMPRESA, CODSISTEMAS, DESMODULO) VALUES (@p0, @p1, @p2, 'Usuario')", modulo, e.Codigo, sistema)
+        Ejecutar("INSERT INTO MODULOUSUARIO (CODUSUARIO, CODMODULO, CODEMPRESA, [SELECT]) VALUES (@p0, @p1, @p2, 1)", e.Usuario, modulo, e.Codigo)
+        Sesion(e.Codigo, e.Sucursal, e.Usuario, 2)
+        Llamar("CargarConfiguraciones")
+        Using m As New Mensajes
+            Dim mdi As New Contabilidad.MDIContabilidad2
+            mdi.Show()
+            Application.DoEvents()
+            Miembro(Of ToolStripMenuItem)(mdi, "UsuarioToolStripMenuItem1").PerformClick()
+            Application.DoEvents()
+            Assert.True(mdi.MdiChildren.OfType(Of Contabilidad.Usuario).Single().Visible)
+            Assert.Empty(m.Textos)
+            mdi.Dispose()
         End Using
     End Sub
 End Class

@@ -117,6 +117,46 @@ Public Class LibroCompraTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
+    ''' <summary>
+    ''' A line picked in the grid comes back into the line's boxes and, changed, is changed in its place:
+    ''' the purchase is saved with its two lines, the credit one with its new amount.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaLineaElegidaEnLaGrillaSeCorrigeEnSuLugar()
+        Dim f As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
+        Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
+        Linea(f, proveedores, 0, "100000", "0", Nothing, 1)
+        Dim grilla As DataGrid = Ctl(Of DataGrid)(f, "dgDetalle")
+        Dim celda As Drawing.Rectangle = grilla.GetCellBounds(1, 0)
+        Llamar(f, "dgDetalle_MouseUp", grilla, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+        Assert.Equal("100.000", Ctl(Of Control)(f, "TxtMoneda3").Text)
+        Ctl(Of Control)(f, "TxtMoneda3").Text = "110000"
+        Llamar(f, "AgregarDetalle")
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Assert.StartsWith("Registro guardado correctamente", Aviso(f))
+        Dim l As DataTable = Filas("SELECT D.TIPOMOVIMIENTO, D.IMPORTEEXENTO FROM CONCOMPRASDETALLE D INNER JOIN CONCOMPRAS C ON C.CODCONCOMPRA = D.CODCONCOMPRA WHERE C.CODEMPRESA = @p0 ORDER BY D.CONLINEA", e.Codigo)
+        Assert.Equal(2, l.Rows.Count)
+        Assert.Equal(110000D, CDec(l.Rows(1)("IMPORTEEXENTO")))
+    End Sub
+
+    ''' <summary>
+    ''' Cancelling a modification shows the purchase again as it is stored: the changed voucher number
+    ''' and the added line are gone.
+    ''' </summary>
+    <Fact>
+    Public Sub CancelarUnaModificacionMuestraLaCompraGrabada()
+        Dim f As Form = Nueva(Of Contabilidad.LibroCompra)("LibroCompraEstado")
+        Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
+        Linea(f, proveedores, 0, "110000", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Ctl(Of Button)(f, "cmdModificar").PerformClick()
+        Ctl(Of TextBox)(f, "TextBox7").Text = "001-001-0000999"
+        Linea(f, mercaderias, 2, "0", "55000", "5000", 0)
+        Ctl(Of Button)(f, "cmdCancelar").PerformClick()
+        Assert.Equal("001-001-0000123", Ctl(Of TextBox)(f, "TextBox7").Text)
+        Assert.Equal(2, CType(GetType(Contabilidad.LibroCompra).GetField("dtDetalle", Todo).GetValue(f), DataTable).Rows.Count)
+    End Sub
+
     ''' <summary>The Detalle rows of a report of March from its form opened with the menu's caption, in the currency given (factor: its rate of the day).</summary>
     Private Function Informe(Of T As {Form, New})(ByVal titulo As String, Optional ByVal moneda As String = "1") As DataRow()
         Dim r As New T With {.Text = titulo}
@@ -238,6 +278,40 @@ Public Class LibroCompraTests
         Assert.StartsWith("Asientos Revertidos", Revertir(Of Contabilidad.ReversionLibroCompraMIVA)())
         Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODCONCOMPRA = @p0", cod)))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    ''' <summary>
+    ''' With every grouping option off, Libro de Compras MIVA posts the month's purchases into one balanced entry,
+    ''' and a second run of the same form posts a purchase entered since into its own balanced entry.
+    ''' </summary>
+    <Fact>
+    Public Sub SinAgruparCadaGeneracionDelFormularioAsientaLasComprasEnUnAsiento()
+        Dim f As Form = Nueva(Of Contabilidad.frmLibroCompraMIva)("LibroCompraMIVA")
+        Linea(f, mercaderias, 2, "0", "110000", "10000", 0)
+        Linea(f, mercaderias, 1, "0", "52500", "2500", 0)
+        Linea(f, proveedores, 0, "162500", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Dim g As Form = Abrir(Of Contabilidad.GeneracionLibroComprasMIVA)()
+        For Each opcion As String In {"agruparCC", "agruparTC", "agruparM", "agruparFC"}
+            Ctl(Of CheckBox)(g, opcion).Checked = False
+        Next
+        Ctl(Of TextBox)(g, "TextBox1").Text = "01/03/2024"
+        Ctl(Of TextBox)(g, "TextBox2").Text = "31/03/2024"
+        Escribir(g, "TextBox4", "31/03/2024")
+        Ctl(Of TextBox)(g, "TextBox5").Text = "COMPRAS DE MARZO"
+        ConDialogos(Sub() Llamar(g, "cmdGenerar_Click", g, EventArgs.Empty))
+        Assert.StartsWith("Asientos Generados", Aviso(g))
+        Assert.Equal({162500D, 162500D}, Totales("001-001-0000123"))
+
+        Dim h As Form = Nueva(Of Contabilidad.frmLibroCompraMIva)("LibroCompraMIVA")
+        Ctl(Of TextBox)(h, "TextBox7").Text = "001-001-0000124"
+        Linea(h, mercaderias, 2, "0", "22000", "2000", 0)
+        Linea(h, proveedores, 0, "22000", "0", Nothing, 1)
+        ConDialogos(Sub() Ctl(Of Button)(h, "cmdGrabar").PerformClick())
+        ConDialogos(Sub() Llamar(g, "cmdGenerar_Click", g, EventArgs.Empty))
+        Assert.StartsWith("Asientos Generados", Aviso(g))
+        Assert.Equal({22000D, 22000D}, Totales("001-001-0000124"))
+        Assert.NotEqual(Asiento("001-001-0000123"), Asiento("001-001-0000124"))
     End Sub
 
     ''' <summary>The entry a purchase (by its voucher number) is posted to; DBNull while it is not.</summary>
