@@ -17,7 +17,7 @@ Partial Public Class Informes
         Dim Nregistro As Long
         ' The template at Direccion must define the Detalle and Cabecera tables with the CampoN
         ' and Numero1 columns used below. If a table is missing, NewRow fails inside the inner Try
-        ' and the error is dropped.
+        ' and the error is passed on to the caller.
         ds.ReadXml(Direccion)
         _connection = _connectionManager.Abrir
 
@@ -44,8 +44,8 @@ Partial Public Class Informes
                 cmd.Parameters.AddWithValue("@hastacodigo", If(hastacodigo, ""))
             End If
             _reader = cmd.ExecuteReader()
-            ' Any error while reading or filling rows is caught and dropped. The caller then gets
-            ' the dataset with the rows added so far, and possibly no Cabecera row.
+            ' Any error while reading or filling rows is passed on to the caller once the reader
+            ' and connection have been released.
             Try
                 Nregistro = 0
                 While _reader.Read
@@ -64,6 +64,7 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Nregistro
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 ' This block runs whether or not the filling succeeded, so the reader and
                 ' connection are released once ExecuteReader has returned.
@@ -72,7 +73,10 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            If _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
 
         Return ds
@@ -124,13 +128,17 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Nregistro
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            If _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
 
         Return ds
@@ -188,7 +196,10 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            If _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
 
         Return ds
@@ -246,7 +257,10 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            If _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
 
         Return ds
@@ -305,7 +319,10 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            If _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
 
         Return ds
@@ -368,7 +385,10 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            If _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
 
         Return ds
@@ -438,13 +458,17 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Nregistro
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            If _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
 
         Return ds
@@ -509,7 +533,10 @@ Partial Public Class Informes
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            If _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
 
         Return ds
@@ -577,13 +604,17 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Nregistro
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
-
+            If _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
 
         Return ds
