@@ -71,14 +71,15 @@ Partial Public Class Informes
                 dsReportes.Tables!Cabecera.Rows.Add(drFila)
 
             Catch
+                Throw
             Finally
                 _reader.Close()
-                _connection.Close()
-                _connectionManager.Cerrar(_connection)
             End Try
         Catch
-
+            Throw
         Finally
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         End Try
         Return dsReportes
     End Function
@@ -132,6 +133,7 @@ Partial Public Class Informes
                 dsReportes.Tables!Cabecera.Rows.Add(drFila)
 
             Catch
+                Throw
 
             Finally
                 _reader.Close()
@@ -216,7 +218,7 @@ Partial Public Class Informes
              "  AND CONVERT(DATETIME, O.FECORDEN, 103) BETWEEN (CAST(@Desde AS DATETIME)) AND (CAST(@Hasta AS DATETIME))"
         Select Case Orden
             Case 0
-                sql = sql & " ORDER BY FECORDEN"
+                sql = sql & " ORDER BY CONVERT(DATETIME, O.FECORDEN, 103)"
             Case 1
                 sql = sql & " ORDER BY NROORDEN"
         End Select
@@ -247,10 +249,10 @@ Partial Public Class Informes
             Catch
             Finally
                 _reader.Close()
-                _connection.Close()
-                _connectionManager.Cerrar(_connection)
             End Try
         Finally
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         End Try
         Return _dataSet
     End Function
@@ -279,12 +281,12 @@ Partial Public Class Informes
                 " COM.TOTALCOMPRA, COM.COTIZACION1, COM.COTIZACION2 " &
                 " FROM COMPRAS COM, MONEDA M, PROVEEDOR P, TIPOCOMPROBANTE C " &
                 " WHERE COM.CODMONEDA = M.CODMONEDA AND COM.CODPROVEEDOR = P.CODPROVEEDOR AND C.CODCOMPROBANTE = COM.CODCOMPROBANTE " &
-                " AND COM.CODEMPRESA = 1  " &
-                " AND CONVERT(DATETIME, COM.FECHACOMPRA, 103) BETWEEN (CAST('01/01/2005' AS DATETIME)) AND (CAST('31/12/2005' AS DATETIME))  " &
+                " AND COM.CODEMPRESA = @CodEmpresa  " &
+                " AND CONVERT(DATETIME, COM.FECHACOMPRA, 103) BETWEEN (CAST(@Desde AS DATETIME)) AND (CAST(@Hasta AS DATETIME))  " &
                 " AND COM.CODPROVEEDOR BETWEEN 1 AND 99999999999 " &
                 " AND COM.CODMONEDA BETWEEN 1 AND 3 " &
                 " AND COM.CODCOMPROBANTE BETWEEN 1 AND 9999 " &
-                " AND COM.CODSUCURSAL BETWEEN 1 AND 2 "
+                " AND COM.CODSUCURSAL = @CodSucursal "
         Select Case Orden
             Case 0
                 sql = sql & " ORDER BY COM.FECHACOMPRA"
@@ -293,6 +295,10 @@ Partial Public Class Informes
         End Select
         Try
             cmd = New SqlCommand(sql, _connection)
+            cmd.Parameters.AddWithValue("@CodEmpresa", EmpCodigo)
+            cmd.Parameters.AddWithValue("@CodSucursal", SucCodigo)
+            cmd.Parameters.AddWithValue("@Desde", If(Desde, ""))
+            cmd.Parameters.AddWithValue("@Hasta", If(Hasta, ""))
             _reader = cmd.ExecuteReader
             Try
                 Contador = 0
