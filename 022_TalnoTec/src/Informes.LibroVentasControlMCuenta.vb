@@ -95,7 +95,7 @@ Partial Public Class Informes
             End If
 
             If Desde_Sucursal <> 0 And Hasta_Sucursal <> 0 Then
-                sql = sql & " AND COM.CODSUCURSAL BETWEEN " & Desde_Sucursal & " AND " & Hasta_Sucursal & ""
+                sql = sql & " AND VEN.CODSUCURSAL BETWEEN " & Desde_Sucursal & " AND " & Hasta_Sucursal & ""
             End If
 
             If Desde_Numero_Comprobante <> 0 And Hasta_Numero_Comprobante <> 0 Then
@@ -337,6 +337,7 @@ Partial Public Class Informes
 
             _dataSet.Tables("Cabecera").Rows.Add(row)
         Catch ex As Exception
+            Throw
 
         End Try
         Return _dataSet
