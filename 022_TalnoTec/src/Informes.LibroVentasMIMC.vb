@@ -1124,7 +1124,7 @@ Partial Public Class Informes
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
-                                    TotalGravadas = _reader("GRAVADASINF")
+                                    TotalGravadas = Math.Round(Val(_reader("GRAVADASINF")) / tempCotizacion2, candecimales)
                                     dr("Numero7") = 0
                                 End If
 
@@ -1249,6 +1249,14 @@ Partial Public Class Informes
             ' row.
             MsgBox(ex.ToString)
 
+        Finally
+            If _reader IsNot Nothing AndAlso Not _reader.IsClosed Then
+                _reader.Close()
+            End If
+            If _connection IsNot Nothing AndAlso _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
 
         ' Returns the shared _dataSet field itself, which the next call disposes and replaces.
