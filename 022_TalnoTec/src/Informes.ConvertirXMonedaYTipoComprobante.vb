@@ -94,7 +94,7 @@ Partial Public Class Informes
 
             Case 3
                 'Pasar a Dólares
-                If cotizacion3 <> 0 And cotizacion3 <> 1 Then
+                If (cotizacion3 <> 0 And cotizacion3 <> 1) Or cotizacion2 = 0 Then
 
                     importe = importe / cotizacion3
                 Else
@@ -135,8 +135,9 @@ Partial Public Class Informes
         Try
             cmd = New SqlCommand(sql, _connection)
             cmd.Parameters.AddWithValue("@EmpCodigo", EmpCodigo)
-            _reader = cmd.ExecuteReader
+            _reader = Nothing
             Try
+                _reader = cmd.ExecuteReader
                 Do While _reader.Read
                     Dim drDetalle As DataRow
                     drDetalle = ds.Tables("Detalle").NewRow()
@@ -157,8 +158,9 @@ Partial Public Class Informes
                 drCabecera("Numero1") = CantDatos 'Totales además
                 ds.Tables("Cabecera").Rows.Add(drCabecera)
             Catch ex As Exception
+                Throw
             Finally
-                _reader.Close()
+                If _reader IsNot Nothing Then _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
