@@ -290,6 +290,7 @@ Partial Public Class Informes
                                 Else
                                     ' With CODIVA set, the converted tax goes wholly to the 10%
                                     ' column.
+                                    skIva10 = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.Text = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
 
@@ -353,6 +354,7 @@ Partial Public Class Informes
                                     End While
 
                                 Else
+                                    skIva10 = _reader.Item("IMPUESTOS")
                                     row.Item("Numero2") = _reader.Item("IMPUESTOS")
                                     row.Item("Numero7") = 0
                                 End If
@@ -416,6 +418,7 @@ Partial Public Class Informes
                                 End While
 
                             Else
+                                skIva10 = _reader.Item("IMPUESTOSINF")
                                 _currencyBox.Text = _reader.Item("IMPUESTOSINF")
                                 _currencyBox.TextoSQL(_currencyBox.Text)
 
@@ -488,6 +491,7 @@ Partial Public Class Informes
                                 End While
 
                             Else
+                                skIva10 = _reader.Item("IMPUESTOS")
                                 row.Item("Numero2") = _reader.Item("IMPUESTOS")
                                 row.Item("Numero7") = 0
                             End If
@@ -549,6 +553,7 @@ Partial Public Class Informes
                                     End While
 
                                 Else
+                                    skIva10 = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.Text = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
 
@@ -628,6 +633,7 @@ Partial Public Class Informes
                                     End While
 
                                 Else
+                                    skIva10 = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.Text = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
 
@@ -715,6 +721,7 @@ Partial Public Class Informes
                                     End While
 
                                 Else
+                                    skIva10 = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.Text = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
 
@@ -838,6 +845,7 @@ Partial Public Class Informes
                                 End While
 
                             Else
+                                skIva10 = _reader.Item("IMPUESTOSINF")
                                 _currencyBox.Text = _reader.Item("IMPUESTOSINF")
                                 _currencyBox.TextoSQL(_currencyBox.Text)
 
@@ -908,6 +916,7 @@ Partial Public Class Informes
                                 End While
 
                             Else
+                                skIva10 = _reader.Item("IMPUESTOS")
                                 row.Item("Numero2") = _reader.Item("IMPUESTOS")
                                 row.Item("Numero7") = 0
                             End If
@@ -970,6 +979,7 @@ Partial Public Class Informes
                                     End While
 
                                 Else
+                                    skIva10 = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.Text = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
 
@@ -1049,6 +1059,7 @@ Partial Public Class Informes
                                     End While
 
                                 Else
+                                    skIva10 = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.Text = _reader.Item("IMPUESTOSINF")
                                     _currencyBox.TextoSQL(_currencyBox.Text)
 
@@ -1071,8 +1082,7 @@ Partial Public Class Informes
 
                                 _currencyBox.Text = _reader.Item("EXENTASINF") + skIva5 + skIva10 + _reader.Item("GRAVADASINF")
                                 ' This runs only in this branch. When neither rate produced an
-                                ' amount, which includes every voucher with CODIVA set, the 10%
-                                ' column ends at 0.
+                                ' amount, the 10% column ends at 0.
                                 If (skIva5 + skIva10) = 0 Then row.Item("Numero2") = 0
                                 _currencyBox.TextoSQL(_currencyBox.Text)
 
@@ -1171,6 +1181,11 @@ Partial Public Class Informes
             ' Any failure in the detail query or loop is shown to the user. The method then still
             ' returns the DataSet with whatever rows were added before the failure.
             MsgBox(ex.ToString)
+            If _reader IsNot Nothing AndAlso Not _reader.IsClosed Then _reader.Close()
+            If _connection IsNot Nothing AndAlso _connection.State <> System.Data.ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
 
         End Try
 
