@@ -349,16 +349,14 @@ Partial Public Class Informes
                 ' This runs whether or not the reading succeeded.
                 _reader.Close()
 
-                _connection.Close()
-                _connection.Close()
-                _connectionManager.Cerrar(_connection)
-
 
             End Try
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
-
+            _connection.Close()
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         End Try
 
         ' The returned DataSet is the one held in the field, so the next call disposes and
