@@ -313,6 +313,8 @@ Partial Public Class Informes
 
             Catch ex As Exception
                 MsgBox(ex.ToString())
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
 
             End Try
 
@@ -541,6 +543,7 @@ Partial Public Class Informes
                     _dataSet.Tables("Cabecera").Rows.Add(dr)
 
                 Catch ex As Exception
+                    MsgBox(ex.ToString())
 
                 Finally
                     _reader.Close()
@@ -550,6 +553,9 @@ Partial Public Class Informes
                 End Try
 
             Catch ex As Exception
+                MsgBox(ex.ToString())
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
 
             End Try
 
