@@ -48,15 +48,15 @@ Partial Public Class Informes
         sql = sql & " from concompras cc where cc.codproveedor = max(p.codproveedor) "
         ' Accion 2 rows are summed as imports and accion 0 rows as national purchases; the
         ' 23:59:59 suffix keeps documents from the last day in range.
-        sql = sql & " and cc.accion = 2 and cc.FECCOMPROBANTE BETWEEN CAST(@desde + ' 00:00:00' AS DATETIME) AND CAST(@hasta + ' 23:59:59' AS DATETIME) "
+        sql = sql & " and cc.codempresa = @codempresa and cc.accion = 2 and cc.FECCOMPROBANTE BETWEEN CAST(@desde + ' 00:00:00' AS DATETIME) AND CAST(@hasta + ' 23:59:59' AS DATETIME) "
         sql = sql & " group by cc.codproveedor),0) as importacion, "
         sql = sql & " isnull((select sum(round(cc.importebaseimpo* cc.cotizacion1,0)) "
         sql = sql & " from concompras cc where cc.codproveedor = max(p.codproveedor)  "
-        sql = sql & " and cc.accion = 0 and cc.FECCOMPROBANTE BETWEEN CAST(@desde + ' 00:00:00' AS DATETIME) AND CAST(@hasta + ' 23:59:59' AS DATETIME)  "
+        sql = sql & " and cc.codempresa = @codempresa and cc.accion = 0 and cc.FECCOMPROBANTE BETWEEN CAST(@desde + ' 00:00:00' AS DATETIME) AND CAST(@hasta + ' 23:59:59' AS DATETIME)  "
         sql = sql & " group by cc.codproveedor),0) as NACIONALES, "
         sql = sql & "   isnull((select sum(round(i.impuesto* cc.cotizacion1,0)) "
         sql = sql & " from concompras cc, magiciva i where cc.codconcompra= i.codconcompra  and cc.codproveedor = max(p.codproveedor) "
-        sql = sql & " and cc.accion <> 1 and cc.feccomprobante BETWEEN CAST(@desde AS DATETIME) AND CAST(@hasta AS DATETIME)  "
+        sql = sql & " and cc.codempresa = @codempresa and cc.accion <> 1 and cc.feccomprobante BETWEEN CAST(@desde + ' 00:00:00' AS DATETIME) AND CAST(@hasta + ' 23:59:59' AS DATETIME)  "
         sql = sql & " group by cc.codproveedor),0) as iva,  "
         sql = sql & " MAX(C.COTIZACION1) AS COTIZACION1, MAX(C.COTIZACION2) AS COTIZACION2,  "
         sql = sql & " MAX(C.CODMONEDA) AS CODMONEDA, MAX(C.ACCION) AS ACCION  "
@@ -73,6 +73,7 @@ Partial Public Class Informes
             cmd = New SqlCommand(sql, _connection)
             cmd.Parameters.AddWithValue("@desde", If(desde, ""))
             cmd.Parameters.AddWithValue("@hasta", If(hasta, ""))
+            cmd.Parameters.AddWithValue("@codempresa", codigo_de_busqueda)
             ' Timeout is in seconds, so 6000 allows 100 minutes.
             cmd.CommandTimeout = 6000
             _reader = cmd.ExecuteReader
@@ -137,6 +138,10 @@ Partial Public Class Informes
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
+            If _connection IsNot Nothing AndAlso _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
         Return _dataSet
     End Function
