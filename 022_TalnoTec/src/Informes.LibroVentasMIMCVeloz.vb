@@ -294,7 +294,7 @@ Partial Public Class Informes
 
                         End If
 
-                    Else
+                    ElseIf MonInforme <> MonPrincipal Then
 
                         '***********************************
                         'se suman los importes en GUARANIES de ventas pagadas con 
@@ -336,9 +336,8 @@ Partial Public Class Informes
                         End If
 
 
-                    End If
                     '************************************************************************************************************************************************************************************************
-                    If MonInforme = MonPrincipal Then
+                    ElseIf MonInforme = MonPrincipal Then
 
                         If _reader("CODMONEDA") = MonInforme Then
 
@@ -529,6 +528,8 @@ Partial Public Class Informes
             End Try
         Catch ex As Exception
             MsgBox(ex.ToString)
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         End Try
         Return _dataSet
     End Function
