@@ -79,14 +79,19 @@ Partial Public Class Informes
 
 
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Catch
+            Throw
         Finally
-
+            If _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
         Return ds
 
