@@ -211,7 +211,7 @@ Partial Public Class Informes
                 ds.Tables("Cabecera").Rows.Add(filacab)
                 '**************************************************************************
             Catch ex As Exception
-                MsgBox(ex.ToString)
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -220,9 +220,12 @@ Partial Public Class Informes
 
 
         Catch ex As Exception
-            MsgBox(ex.ToString)
+            Throw
         Finally
-
+            If _connection IsNot Nothing AndAlso _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
         Return ds
 
