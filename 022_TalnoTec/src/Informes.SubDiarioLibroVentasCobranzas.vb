@@ -15,7 +15,6 @@ Partial Public Class Informes
         Dim Cotizacion1VentaEuro As String
         Dim Cotizacion2VentaUSD As String
         ds.ReadXml(Direccion)
-        _connection = _connectionManager.Abrir
         dtmoneda = New DataTable
         dtmoneda = Funcion.Moneda_Cotizacion(EmpCodigo, CodMonedaPrincipal, Now.ToShortDateString).Tables("Table")
         Cotizacion1VentaEuro = dtmoneda.Rows(0).Item("Cotizacion1venta")
@@ -464,6 +463,7 @@ Partial Public Class Informes
             & " GROUP BY V.CODCONVENTAS, V.CODVENTA, VD.CODPLANCUENTA " _
             & " ORDER BY COLUMNA, ORDENFECHA, NUMVENTA, DESPLANCUENTADEBE "
 
+        _connection = _connectionManager.Abrir
         Try
             cmd = New SqlClient.SqlCommand(sql, _connection)
             cmd.CommandTimeout = 600000000
@@ -540,6 +540,8 @@ Partial Public Class Informes
             End Try
         Catch ex As Exception
             MsgBox(ex.ToString)
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         Finally
         End Try
 
