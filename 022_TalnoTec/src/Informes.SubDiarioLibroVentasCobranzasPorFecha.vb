@@ -13,7 +13,6 @@ Partial Public Class Informes
 
         DSSubDiario.ReadXml(Direccion)
 
-        _connection = _connectionManager.Abrir()
         Dim tablafecha As New DataTable
 
         tablafecha = Funcion.Moneda_Cotizacion(EmpCodigo, CodMonedaPrincipal, Now.ToShortDateString).Tables("Table")
@@ -466,7 +465,7 @@ Partial Public Class Informes
              " @IMPORTEDEBE, @IMPORTEDEBEINF, @IVA10, @IVA10INF, @IVA5, @IVA5INF, @NUMASIENTO, @MODALIDADVENTA " & _
              " WHILE (@@fetch_status <> -1) " & _
              " BEGIN " & _
-             " SET @EXISTE = ISNULL((SELECT CODCONVENTAS FROM @TABLAVENTAS WHERE CODCONVENTAS = @CODCONVENTAS),0) " & _
+             " SET @EXISTE = ISNULL((SELECT MAX(CODCONVENTAS) FROM @TABLAVENTAS WHERE CODCONVENTAS = @CODCONVENTAS),0) " & _
              " IF  @EXISTE <> 0 " & _
              " BEGIN " & _
              " INSERT INTO @TABLAVENTAS(COLUMNA, MOVIMIENTO, CODCONVENTAS, NUMVENTA, NUMTIPOCOMPRO, " & _
@@ -560,6 +559,7 @@ Partial Public Class Informes
              " GROUP BY FECCOMPROBANTE, MODALIDADVENTA, CODMONEDAVENTA " & _
              " ORDER BY MOVIMIENTO DESC, ORDENFECHA, MODALIDADVENTA, COLUMNA, DESPLANCUENTA "
 
+        _connection = _connectionManager.Abrir()
         Try
             cmd = New SqlCommand(sql, _connection)
             cmd.CommandTimeout = 600000000
@@ -587,11 +587,11 @@ Partial Public Class Informes
                     Else
                         ' MOSTRAMOS EN LA MONEDA INFORMADA
                         If _reader("COLUMNA") = 1 Then
-                            row.Item("Numero2") = Math.Round((_reader("IMPORTE") / cotizacionMonedaInf), candecimales)
+                            row.Item("Numero2") = Math.Round((_reader("IMPORTEINF") / cotizacionMonedaInf), candecimales)
                             row.Item("Numero3") = 0
                         Else
                             row.Item("Numero2") = 0
-                            row.Item("Numero3") = Math.Round((_reader("IMPORTE") / cotizacionMonedaInf), candecimales)
+                            row.Item("Numero3") = Math.Round((_reader("IMPORTEINF") / cotizacionMonedaInf), candecimales)
                         End If
                     End If
                     DSSubDiario.Tables("Detalle").Rows.Add(row)
@@ -612,6 +612,8 @@ Partial Public Class Informes
             End Try
         Catch ex As Exception
             MsgBox(ex.ToString)
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         Finally
         End Try
 
