@@ -36,6 +36,10 @@ Partial Public Class Informes
         Dim NumPlanCuenta As String 'Variable que recibe el numero de plan de cuentas para que me sirva de Ordenamiento
         Dim sldo2, sldo3 As Decimal
 
+        If FactorCambio = 0 Then
+            FactorCambio = 1
+        End If
+
         _dataSet.Dispose()
         _dataSet = New DataSet
         ' The XML file supplies the Cabecera and Detalle tables that the report expects. Both are
@@ -48,6 +52,7 @@ Partial Public Class Informes
         ' A second connection is opened because the account reader stays open on the first while
         ' the detail queries run.
         _detailConnection = ABD_conexion.Abrir
+        Try
 
         Dim Fila As Integer
 
@@ -353,7 +358,7 @@ Partial Public Class Informes
                             End While
 
                         Catch
-
+                            Throw
                         Finally
                             _detailReader.Close()
                         End Try
@@ -374,10 +379,12 @@ Partial Public Class Informes
         '    |
         '    |__________________  Se Cierra el Switch
 
-        _connection.Close()
-        ABD_conexion.Cerrar(_connection)
-        _detailConnection.Close()
-        ABD_conexion.Cerrar(_detailConnection)
+        Finally
+            _connection.Close()
+            ABD_conexion.Cerrar(_connection)
+            _detailConnection.Close()
+            ABD_conexion.Cerrar(_detailConnection)
+        End Try
         Return _dataSet
     End Function
 
