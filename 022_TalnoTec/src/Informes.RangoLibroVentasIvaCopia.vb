@@ -107,7 +107,7 @@ Partial Public Class Informes
          " CAST(V.FECCOMPROBANTE AS DATETIME) AS ORDENFECHA, " & vbNewLine &
         " MONTH(V.FECCOMPROBANTE) AS MES, " & vbNewLine &
         " RTRIM(RUC) AS RUC, " & vbNewLine &
-        " RTRIM(CL.APELLIDO) +   + RTRIM(CL.NOMBRE) AS CLIENTE, " & vbNewLine &
+        " RTRIM(CL.APELLIDO) + ' ' + RTRIM(CL.NOMBRE) AS CLIENTE, " & vbNewLine &
         " V.CODMONEDA AS CODMONEDA, " & vbNewLine &
         " V.COTIZACION1 AS COTIZACION1, V.COTIZACION2 AS COTIZACION2, " & vbNewLine &
         " V.ANULADO AS ANULADO, " & vbNewLine &
@@ -291,6 +291,8 @@ Partial Public Class Informes
             End Try
         Catch ex As Exception
             MsgBox(ex.ToString)
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         End Try
         Return DsLibroVentas
     End Function
