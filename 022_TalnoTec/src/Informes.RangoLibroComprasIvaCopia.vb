@@ -174,9 +174,9 @@ Partial Public Class Informes
                     drrow("Campo3") = _reader("FECCOMPROBANTE")
                     drrow("Campo4") = _reader("RUC")
                     drrow("Campo5") = _reader("PROVEEDOR")
-                    drrow("Campo6") = sentFuncion.textomes(CType(_reader("FECCOMPROBANTE"), DateTime).Month) + "/" + CStr(CType(_reader("FECCOMPROBANTE"), DateTime).Year)
+                    drrow("Campo6") = sentFuncion.textomes(CType(_reader("ORDENFECHA"), DateTime).Month) + "/" + CStr(CType(_reader("ORDENFECHA"), DateTime).Year)
                     drrow("Campo7") = _reader("NUMCOMPROBANTE")
-                    drrow("Numero5") = CType(_reader("FECCOMPROBANTE"), DateTime).Month
+                    drrow("Numero5") = CType(_reader("ORDENFECHA"), DateTime).Month
                     drrow("Campo8") = _reader("NROTIMBRADO")
 
                     If codMoneda = _reader("CODMONEDA") Then
@@ -221,6 +221,8 @@ Partial Public Class Informes
             End Try
         Catch ex As Exception
             MsgBox(ex.ToString)
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         Finally
 
         End Try
