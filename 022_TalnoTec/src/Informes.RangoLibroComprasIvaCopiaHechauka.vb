@@ -305,7 +305,7 @@ Partial Public Class Informes
 
                     If codMoneda = _reader("CODMONEDA") Then
                         rowD("Numero1") = _reader("TOTAL")
-                        rowD("Numero2") = _reader("GRAVADA10INF")
+                        rowD("Numero2") = _reader("GRAVADA10")
                         rowD("Numero7") = _reader("IVA10")
                         rowD("Numero3") = _reader("GRAVADA5")
                         rowD("Numero4") = _reader("IVA5")
@@ -342,7 +342,10 @@ Partial Public Class Informes
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
-
+            If _connection.State <> System.Data.ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
         Return ds
     End Function
