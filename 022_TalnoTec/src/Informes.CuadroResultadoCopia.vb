@@ -65,6 +65,7 @@ Partial Public Class Informes
         Dim OrdenInforme As String
 
         ' The loop runs twice: i = 0 for the income range and i = 1 for the expense range.
+        Try
         Do
             Try
                 Select Case i
@@ -121,37 +122,37 @@ Partial Public Class Informes
                       " and ppp.codplancuenta = c.codplancuenta) as  Cuenta " & vbCrLf & _
                       ", (select  " & _
                       "/*SUM(D.IMPORTED * A.COTIZACION1),SUM(D.importeh * A.COTIZACION1), */" & _
-                      "SUM(D.importeh * A.COTIZACION1) - SUM(D.IMPORTED * A.COTIZACION1) from asientos  a " & vbCrLf & _
+                      "ISNULL(SUM(D.importeh * A.COTIZACION1) - SUM(D.IMPORTED * A.COTIZACION1), 0) from asientos  a " & vbCrLf & _
                       " inner join DETASIENTO d on a.CODASIENTO = d.CODASIENTO " & vbCrLf & _
                       " inner join PLANCUENTAS p on d.CODPLANCUENTA = p.CODPLANCUENTA " & vbCrLf & _
                       " where FECHAASIENTO between @Desde and @hasta " & vbCrLf & _
-                      " and substring(rtrim(ltrim(p.NUMPLANCUENTA)),1,1) = '3')  AS INGRESOS  " & vbCrLf & _
+                      " and substring(rtrim(ltrim(p.NUMPLANCUENTA)),1,1) = '3' and a.codempresa = @Empre)  AS INGRESOS  " & vbCrLf & _
                       " " & vbCrLf & _
                       ", (select " & _
                       "/* SUM(IMPORTED * A.COTIZACION1),SUM(importeh * A.COTIZACION1), */ " & _
-                      "SUM(IMPORTED * A.COTIZACION1) - SUM(importeh * A.COTIZACION1) from asientos  a " & vbCrLf & _
+                      "ISNULL(SUM(IMPORTED * A.COTIZACION1) - SUM(importeh * A.COTIZACION1), 0) from asientos  a " & vbCrLf & _
                       " inner join DETASIENTO d on a.CODASIENTO = d.CODASIENTO " & vbCrLf & _
                       " inner join PLANCUENTAS p on d.CODPLANCUENTA = p.CODPLANCUENTA " & vbCrLf & _
                       " where FECHAASIENTO between @Desde and @hasta  " & vbCrLf & _
-                      " and substring(rtrim(ltrim(p.NUMPLANCUENTA)),1,1) = '4')  AS EGRESOS " & vbCrLf & _
+                      " and substring(rtrim(ltrim(p.NUMPLANCUENTA)),1,1) = '4' and a.codempresa = @Empre)  AS EGRESOS " & vbCrLf & _
                       " " & vbCrLf & _
                       ", (select " & _
                       "/* SUM(IMPORTED * A.COTIZACION1),SUM(D.IMPORTEH * A.COTIZACION1),*/ " & _
-                      "(SUM(D.IMPORTED * A.COTIZACION1 ) - SUM(D.IMPORTEH * A.COTIZACION1)) " & _
+                      "ISNULL((SUM(D.IMPORTED * A.COTIZACION1 ) - SUM(D.IMPORTEH * A.COTIZACION1)), 0) " & _
                       " from asientos  a " & vbCrLf & _
                       " inner join DETASIENTO d on a.CODASIENTO = d.CODASIENTO " & vbCrLf & _
                       " inner join PLANCUENTAS p on d.CODPLANCUENTA = p.CODPLANCUENTA " & vbCrLf & _
                       " where FECHAASIENTO between  @Desde and @hasta  " & vbCrLf & _
-                      " and substring(rtrim(ltrim(p.NUMPLANCUENTA)),1,1) = '1') AS ACTIVO " & vbCrLf & _
+                      " and substring(rtrim(ltrim(p.NUMPLANCUENTA)),1,1) = '1' and a.codempresa = @Empre) AS ACTIVO " & vbCrLf & _
                       " " & vbCrLf & _
                       ", (select  " & _
                       "/*SUM(D.IMPORTED* A.COTIZACION1),SUM(importeh * A.COTIZACION1),*/ " & _
-                      "SUM(importeh * A.COTIZACION1) - SUM(IMPORTED * A.COTIZACION1) " & _
+                      "ISNULL(SUM(importeh * A.COTIZACION1) - SUM(IMPORTED * A.COTIZACION1), 0) " & _
                       " from asientos  a " & vbCrLf & _
                       " inner join DETASIENTO d on a.CODASIENTO = d.CODASIENTO " & vbCrLf & _
                       " inner join PLANCUENTAS p on d.CODPLANCUENTA = p.CODPLANCUENTA " & vbCrLf & _
                       "  Where FECHAASIENTO between  @Desde and @hasta " & vbCrLf & _
-                      " and substring(rtrim(ltrim(p.NUMPLANCUENTA)),1,1) = '2')  AS PASIVO " & vbCrLf & _
+                      " and substring(rtrim(ltrim(p.NUMPLANCUENTA)),1,1) = '2' and a.codempresa = @Empre)  AS PASIVO " & vbCrLf & _
                       vbCrLf & _
                       " from plancuentas c where c.codempresa = @Empre  " & vbCrLf & _
                       " and (select case len(p.numplancuenta) when 1 then cast(p.numplancuenta as varchar(18)) + '000000000000'" & _
@@ -221,7 +222,8 @@ Partial Public Class Informes
                                 Descripcion = _reader("DesPlanCuenta")
                                 Nivel = _reader("Nivel")
                                 ' FactorCambio divides both sums, so it must be nonzero; its
-                                ' default of Nothing makes it 0.
+                                ' default of Nothing makes it 0, which is taken as 1.
+                                If FactorCambio = 0 Then FactorCambio = 1
                                 SumaDebe = _detailReader("SumasDebe") / FactorCambio
                                 SumaHaber = _detailReader("SumasHaber") / FactorCambio
 
@@ -231,10 +233,9 @@ Partial Public Class Informes
                                 SumaDebe = Round(CDbl(SumaDebe), Redondeo)
                                 SumaHaber = Round(CDbl(SumaHaber), Redondeo)
 
-                                ' The empty Catch swallows any failure in this block, such as a
-                                ' NULL total or an account number shorter than the range prefix in
-                                ' Substring. Execution then continues at finsuma with MONTO as it
-                                ' was.
+                                ' The empty Catch swallows any failure in this block, such as an
+                                ' account number shorter than the range prefix in Substring.
+                                ' Execution then continues at finsuma with MONTO as it was.
                                 Try
                                     ' The totals pass through text with dots turned into commas
                                     ' and are parsed back with the current culture. This relies on
@@ -357,6 +358,12 @@ finsuma:
                                         End Select
 
                                         drCabecera("Campo1") = OrdenInforme
+                                        drCabecera("Campo10") = EmpDescripcion
+                                        drCabecera("Numero15") = Val(Tamano_Titulo)
+                                        drCabecera("Campo11") = Desde
+                                        drCabecera("Campo12") = Hasta
+                                        drCabecera("Campo13") = DesdeNivel
+                                        drCabecera("Campo14") = HastaNivel
                                         _dataSet.Tables("Detalle").Rows.Add(drCabecera)
                                         ' Under the same condition as for account 310, a level-3
                                         ' row for 31013 carrying the gap is appended right after
@@ -426,7 +433,7 @@ finsuma:
                                         ' drCabecera is already in the Detalle table, so these
                                         ' fields go into the last row added for this account. When
                                         ' a 31013 or 42004 row was just appended, that row gets
-                                        ' them, not the account's own row.
+                                        ' them as well.
                                         drCabecera("Campo10") = EmpDescripcion
                                         If Val(Tamano_Titulo) = 0 Then Tamano_Titulo = 14
                                         drCabecera("Numero15") = Val(Tamano_Titulo)
@@ -459,10 +466,12 @@ finsuma:
             i = i + 1
         Loop Until i > 1
 
+        Finally
         _connection.Close()
         abd.Cerrar(_connection)
         _detailConnection.Close()
         abd.Cerrar(_detailConnection)
+        End Try
         Return _dataSet
 
     End Function
