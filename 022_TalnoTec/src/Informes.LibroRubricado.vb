@@ -107,8 +107,7 @@ Partial Public Class Informes
             Try
                 cmd = New SqlCommand(sql, _connection)
                 _reader = cmd.ExecuteReader
-                ' Read errors are swallowed, so Cabecera may stay empty while the detail rows are
-                ' still built.
+                ' Read errors are passed on to the caller after the connection is closed.
                 Try
                     While _reader.Read
                         Dim row As DataRow
@@ -128,8 +127,12 @@ Partial Public Class Informes
                     End While
                     _reader.Close()
                 Catch
+                    Throw
                 End Try
             Catch
+                _connection.Close()
+                obj.Cerrar(_connection)
+                Throw
             End Try
             _connection.Close()
             obj.Cerrar(_connection)
@@ -152,6 +155,7 @@ Partial Public Class Informes
             End While
 
         Catch
+            Throw
         End Try
 
         Return _dataSet
