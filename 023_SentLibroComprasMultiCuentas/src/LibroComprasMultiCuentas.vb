@@ -44,6 +44,7 @@ Public Class LibroComprasMultiCuentas
         cnn = New SqlConnection
         cnn = ser.Abrir
         CodCompras = sentFuncion.MaximoMas1("CODCONCOMPRA", "CONCOMPRAS", cnn)
+        cnn.Close()
         ' NuevaCompra swaps cnn for its own connection. The INSERT below and the Close in Finally
         ' use that one.
         NumCompras = NuevaCompra(codEmpresa)
@@ -377,9 +378,9 @@ Public Class LibroComprasMultiCuentas
          "CD.CODCONCOMPRA =" & codigo_concompras & " "
         Try
             cmd = New SqlCommand(sql, cnn)
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
             ' The reader is returned open on the shared cnn. The caller owns it and must close it,
-            ' and closing it does not close cnn.
+            ' and closing it also closes cnn.
             Return dr
         Catch e As Exception
             ' On error a message box is shown and the function returns Nothing.
@@ -751,6 +752,7 @@ Public Class LibroComprasMultiCuentas
         cnn = New SqlConnection
         cnn = ser.Abrir
         CodCompras = sentFuncion.MaximoMas1("CODCONCOMPRA", "CONCOMPRAS", cnn)
+        cnn.Close()
         ' As in Insertar, NuevaCompra replaces cnn before the transaction begins, so NUMCOMPRA is
         ' read outside that transaction.
         NumCompras = NuevaCompra(codEmpresa)
@@ -824,9 +826,13 @@ Public Class LibroComprasMultiCuentas
                     myTrans.Commit()
                 Else
                     myTrans.Rollback("LibroComprasInsertarMCUENTAS")
+                    CodCompras = -1
+                    NumCompras = -1
                 End If
             Else
                 myTrans.Rollback("LibroComprasInsertarMCUENTAS")
+                CodCompras = -1
+                NumCompras = -1
             End If
         Catch ex As Exception
             resultado(0) = -1
@@ -839,6 +845,7 @@ Public Class LibroComprasMultiCuentas
                 End If
             End Try
             MsgBox(ex.Message)
+            Return resultado
         Finally
             cnn.Close()
         End Try
@@ -919,9 +926,11 @@ Public Class LibroComprasMultiCuentas
                     myTrans.Commit()
                 Else
                     myTrans.Rollback("LibroComprasModificarMIVACuentas")
+                    Return False
                 End If
             Else
                 myTrans.Rollback("LibroComprasModificarMIVACuentas")
+                Return False
             End If
 
         Catch ex As Exception
@@ -933,6 +942,7 @@ Public Class LibroComprasMultiCuentas
                 End If
             End Try
             MsgBox(ex.Message)
+            Return False
         Finally
             cnn.Close()
         End Try
@@ -959,6 +969,7 @@ Public Class LibroComprasMultiCuentas
                 dr.Close()
             End Try
         Finally
+            cnn.Close()
         End Try
     End Function
     ''' <summary>
