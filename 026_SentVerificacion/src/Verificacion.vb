@@ -352,7 +352,8 @@ Public Class Verificacion
             End Try
             Return 1
         Finally
-            ser.Cerrar(Me.sqlc)
+            cnn.Close()
+            ser.Cerrar(cnn)
         End Try
 
     End Function
@@ -361,7 +362,7 @@ Public Class Verificacion
         cnn2 = ser.Abrir
         Try
             sql = ""
-            sql = "CREATE VIEW FICHAARTICULO AS " & _
+            sql = "SELECT * INTO #FICHAARTICULO FROM ( " & _
                     " SELECT T.DESCOMPROBANTE AS DESCOMPROBANTE, V.NUMVENTA AS NUMMOVIMIENTO, V.FECHAVENTA AS FECHAMOVIMIENTO, " & _
                     " VD.CODPRODUCTO, VD.CANTIDADVENTA AS CANTIDADMOVIMIENTO, 0 AS TIPOMOVIMIENTO, 'VENTA' AS TIPOMOV " & _
                     " FROM VENTAS V, VENTASDETALLE VD, TIPOCOMPROBANTE T  " & _
@@ -404,20 +405,21 @@ Public Class Verificacion
                     " FROM TRANFERENCIA TRA, TRANSFERENCIASDETALLE TRAD, TIPOCOMPROBANTE T  " & _
                     " WHERE TRA.SUCURSALDESTINO = " & codigo_sucursal & " AND TRA.CODEMPRESA = " & codigo_empresa & " " & _
                     " AND TRA.CODTRANSFERENCIA = TRAD.CODTRANSFERENCIA  " & _
-                    " AND TRA.CODCOMPROBANTE = T.CODCOMPROBANTE  "
+                    " AND TRA.CODCOMPROBANTE = T.CODCOMPROBANTE  " & _
+                    " ) AS F "
             Dim sql2 As String = " SELECT CONVERT(DATETIME, (CONVERT(VARCHAR(10),FECHAMOVIMIENTO,103))) AS FECHAMOVIMIENTO, RTRIM(NUMMOVIMIENTO) AS NUMMOVIMIENTO,  " & _
                     " RTRIM(DESCOMPROBANTE) AS COMPROBANTE, CANTIDADMOVIMIENTO AS CANTIDAD, TIPOMOVIMIENTO, TIPOMOV  " & _
-                    " FROM FICHAARTICULO ORDER BY CONVERT(DATETIME, (CONVERT(VARCHAR(10),FECHAMOVIMIENTO,103)))  " & _
-                    " IF EXISTS (SELECT TABLE_NAME FROM INFORMATION_SCHEMA.VIEWS  " & _
-                    " WHERE TABLE_NAME = 'FICHAARTICULO')  " & _
-                    " DROP VIEW FICHAARTICULO "
+                    " FROM #FICHAARTICULO ORDER BY CONVERT(DATETIME, (CONVERT(VARCHAR(10),FECHAMOVIMIENTO,103)))  " & _
+                    " IF OBJECT_ID('tempdb..#FICHAARTICULO') IS NOT NULL  " & _
+                    " DROP TABLE #FICHAARTICULO "
             cmd = New SqlClient.SqlCommand(sql, cnn2)
             cmd.ExecuteNonQuery()
             cmd = New SqlClient.SqlCommand(sql2, cnn2)
-            dr = cmd.ExecuteReader
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
             Return dr
-        Finally
+        Catch
             cnn2.Close()
+            Throw
         End Try
     End Function
 End Class
