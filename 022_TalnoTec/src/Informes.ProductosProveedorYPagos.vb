@@ -137,10 +137,10 @@ Partial Public Class Informes
 
             Finally
                 _reader.Close()
-                _connection.Close()
-                _connectionManager.Cerrar(_connection)
             End Try
         Finally
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         End Try
         Return dsReportes
     End Function
@@ -192,12 +192,13 @@ Partial Public Class Informes
                 dsReportes.Tables!Cabecera.Rows.Add(drFila)
 
             Catch
+                Throw
             Finally
                 _reader.Close()
-                _connection.Close()
-                _connectionManager.Cerrar(_connection)
             End Try
         Finally
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         End Try
         Return dsReportes
     End Function
@@ -247,6 +248,7 @@ Partial Public Class Informes
                 _dataSet.Tables!Cabecera.Rows.Add(drFila)
 
             Catch
+                Throw
             Finally
                 _reader.Close()
             End Try
@@ -321,12 +323,13 @@ Partial Public Class Informes
                 _dataSet.Tables!Cabecera.Rows.Add(drFila)
 
             Catch
+                Throw
             Finally
                 _reader.Close()
-                _connection.Close()
-                _connectionManager.Cerrar(_connection)
             End Try
         Finally
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         End Try
         Return _dataSet
     End Function
