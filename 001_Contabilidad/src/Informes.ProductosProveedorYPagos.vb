@@ -206,7 +206,7 @@ Partial Public Class Informes
               " AND CONVERT(DATETIME, O.FECORDEN, 103) BETWEEN (CAST(@Desde AS DATETIME)) AND (CAST(@Hasta AS DATETIME))"
         Select Case Orden
             Case 0
-                sql = sql & " ORDER BY FECORDEN"
+                sql = sql & " ORDER BY CONVERT(DATETIME, O.FECORDEN, 103)"
             Case 1
                 sql = sql & " ORDER BY NROORDEN"
         End Select
