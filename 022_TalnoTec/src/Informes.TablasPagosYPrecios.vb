@@ -190,6 +190,7 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Nregistro
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -251,6 +252,7 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Nregistro
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -313,6 +315,7 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Nregistro
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -379,6 +382,7 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Nregistro
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -527,6 +531,7 @@ Partial Public Class Informes
                 dr.Item("Numero1") = Nregistro
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch ex As Exception
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
