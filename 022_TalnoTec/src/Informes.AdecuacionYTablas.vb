@@ -111,18 +111,13 @@ Partial Public Class Informes
                                 ' readers.
                                 _accountReader.Close()
                             End While
-                        Else
-                            ' When the adecuacion has no detail lines, the function leaves here
-                            ' and no Cabecera row is added; the Finally blocks still close the
-                            ' readers and connections.
-                            Exit Function
                         End If
                         _detailReader.Close()
                     End While
                 Else
-                    ' When no adecuacion matches the code, the function leaves the same way, with
-                    ' no Detalle or Cabecera rows.
-                    Exit Function
+                    ' When no adecuacion matches the code, ds goes back with no Detalle or
+                    ' Cabecera rows.
+                    Return ds
                 End If
 
                 dr = ds.Tables("Cabecera").NewRow
@@ -203,6 +198,7 @@ Partial Public Class Informes
                 dr("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -255,6 +251,7 @@ Partial Public Class Informes
                 dr("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -304,6 +301,7 @@ Partial Public Class Informes
                 dr("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -364,6 +362,7 @@ Partial Public Class Informes
                 dr("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -412,6 +411,7 @@ Partial Public Class Informes
                 dr("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -460,6 +460,7 @@ Partial Public Class Informes
                 dr("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -527,6 +528,7 @@ Partial Public Class Informes
                 dr("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -599,6 +601,7 @@ Partial Public Class Informes
                 dr("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -687,6 +690,7 @@ Partial Public Class Informes
                 dr("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(dr)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
