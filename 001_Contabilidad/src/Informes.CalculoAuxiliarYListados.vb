@@ -194,7 +194,7 @@ Partial Public Class Informes
                 "WHERE CodAdecuacion = @CodAdecuacion"
 
         ' With no Catch at this level, an error while building or running the command reaches the
-        ' caller. Errors while reading are swallowed by the inner Catch.
+        ' caller. Errors while reading reach it too, through the inner Catch.
         Try
             cmd = New SqlClient.SqlCommand(sql, cnn)
             cmd.Parameters.AddWithValue("@CodAdecuacion", Codigo_De_Adecuacion)
@@ -222,6 +222,7 @@ Partial Public Class Informes
                 fila.Item("Numero1") = Cantidad
                 Ds.Tables("Cabecera").Rows.Add(fila)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
@@ -277,6 +278,7 @@ Partial Public Class Informes
                 fila.Item("Numero1") = Cantidad
                 Ds.Tables("Cabecera").Rows.Add(fila)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
@@ -331,6 +333,7 @@ Partial Public Class Informes
                 fila.Item("Numero1") = Cantidad
                 Ds.Tables("Cabecera").Rows.Add(fila)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
@@ -391,6 +394,7 @@ Partial Public Class Informes
                 fila.Item("Numero1") = Cantidad
                 Ds.Tables("Cabecera").Rows.Add(fila)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
@@ -440,6 +444,7 @@ Partial Public Class Informes
                 fila.Item("Numero1") = Cantidad
                 Ds.Tables("Cabecera").Rows.Add(fila)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
@@ -489,6 +494,7 @@ Partial Public Class Informes
                 fila.Item("Numero1") = Cantidad
                 Ds.Tables("Cabecera").Rows.Add(fila)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
@@ -560,6 +566,7 @@ Partial Public Class Informes
                 fila.Item("Numero1") = Cantidad
                 Ds.Tables("Cabecera").Rows.Add(fila)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
@@ -638,6 +645,7 @@ Partial Public Class Informes
                 fila.Item("Numero1") = Cantidad
                 Ds.Tables("Cabecera").Rows.Add(fila)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
@@ -720,6 +728,7 @@ Partial Public Class Informes
                 fila.Item("Numero1") = Cantidad
                 Ds.Tables("Cabecera").Rows.Add(fila)
             Catch ex As Exception
+                Throw
             Finally
                 dar.Close()
                 cnn.Close()
