@@ -268,7 +268,7 @@ Partial Public Class Informes
 
         sql = sql + " FROM  REVALUO R, ACTIVOFIJO A "
 
-        sql = sql + " WHERE R.CODACTIVO = A.CODACTIVO AND ACCION = 1 "
+        sql = sql + " WHERE R.CODACTIVO = A.CODACTIVO AND ACCION = 1 AND R.CODEMPRESA = @CodEmpresa "
 
 
         Dim drow As DataRow
@@ -276,6 +276,7 @@ Partial Public Class Informes
         Dim vanio As Date
         Try
             cmd = New SqlCommand(sql, _connection)
+            cmd.Parameters.AddWithValue("@CodEmpresa", EmpCodigo)
             _reader = cmd.ExecuteReader()
 
             Try
@@ -301,6 +302,7 @@ Partial Public Class Informes
                 drow.Item("Numero1") = j
                 DS.Tables("Cabecera").Rows.Add(drow)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -308,6 +310,10 @@ Partial Public Class Informes
             End Try
 
 
+        Catch
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
+            Throw
         Finally
 
         End Try
