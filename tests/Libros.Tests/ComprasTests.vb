@@ -21,7 +21,7 @@ Public Class ComprasTests
     ''' frmLibroCompraMultiCuentas, a cash line entered by mistake deleted with the Delete key, and saves it;
     ''' returns the popup's notice.
     ''' </summary>
-    Private Function CargarCompra(ByVal fecha As String, ByVal numero As String) As String
+    Private Function CargarCompra(ByVal fecha As String, ByVal numero As String, Optional ByVal comentario As String = "") As String
         Dim f As Form = Abrir(Of Contabilidad.frmLibroCompraMultiCuentas)()
         Ctl(Of Button)(f, "cmdNuevo").PerformClick()
         Escribir(f, "TextBox2", "1")
@@ -31,7 +31,7 @@ Public Class ComprasTests
         Escribir(f, "TextBox7", "1")
         Escribir(f, "TextBox17", "1")
         Ctl(Of TextBox)(f, "TextBox18").Text = "1"
-        Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(mercaderias), "CodTipoMovimiento", "Debe", "Grabado", "100000"})
+        Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(mercaderias), "CodTipoMovimiento", "Debe", "Grabado", "100000", "Comentario", comentario})
         Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(caja), "CodTipoMovimiento", "Haber", "Grabado", "1"})
         Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(proveedores), "CodTipoMovimiento", "Haber", "Grabado", "110000"})
         Linea(f, "dgIva", "NumIVA", {"NumIVA", "10", "Importe", "110000", "Impuesto", "10000"})
@@ -77,6 +77,13 @@ Public Class ComprasTests
     <Fact>
     Public Sub UnaCompraFueraDelPeriodoFiscalSeRechaza()
         Assert.Equal("La Fecha del Comprobante está fuera del Periodo Fiscal Actual", CargarCompra("15/03/2023", "001-001-0000002"))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONCOMPRAS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    ''' <summary>A line whose comment is longer than its column (80 characters) can't be stored: the whole purchase is rolled back and the form says so.</summary>
+    <Fact>
+    Public Sub UnaCompraCuyaLineaNoSeGrabaNoSeAnunciaGuardada()
+        Assert.Equal("El Registro no se ha guardado", CargarCompra("15/03/2024", "001-001-0000003", New String("X"c, 100)))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONCOMPRAS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
