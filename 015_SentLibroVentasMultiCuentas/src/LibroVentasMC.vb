@@ -1001,9 +1001,13 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
                     myTrans.Commit()
                 Else
                     myTrans.Rollback("LibroVentasInsertarMC")
+                    CodVentas = -1
+                    NumVentas = -1
                 End If
             Else
                 myTrans.Rollback("LibroVentasInsertarMC")
+                CodVentas = -1
+                NumVentas = -1
             End If
 
         Catch ex As Exception
@@ -1139,9 +1143,11 @@ NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "
                     myTrans.Commit()
                 Else
                     myTrans.Rollback("LibroVentasModificarMC")
+                    Return False
                 End If
             Else
                 myTrans.Rollback("LibroVentasModificarMC")
+                Return False
             End If
 
         Catch ex As Exception
