@@ -250,7 +250,7 @@ Public Class LibroVentasMC
             End Try
 
         Finally
-
+            cnn.Close()
         End Try
 
     End Function ' Nuevo MC
