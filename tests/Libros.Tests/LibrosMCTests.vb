@@ -70,12 +70,12 @@ Public Class VentasMCTests
     End Sub
 
     ''' <summary>Enters an account line in the panel and closes it with Enter in its comment.</summary>
-    Private Shared Sub Linea(ByVal f As Form, ByVal cuenta As Long, ByVal lado As String, ByVal gravada As Decimal)
+    Private Shared Sub Linea(ByVal f As Form, ByVal cuenta As Long, ByVal lado As String, ByVal gravada As Decimal, Optional ByVal comentario As String = Nothing)
         EscribirCuenta(f, "TxtConta3", cuenta)
         Ctl(Of ComboBox)(f, "ComboBox1").SelectedItem = lado
         Ctl(Of TxtMoneda.TxtMoneda)(f, "TxtMoneda14").TextoSQL(0)
         Ctl(Of TxtMoneda.TxtMoneda)(f, "TxtMoneda13").TextoSQL(gravada)
-        Ctl(Of TextBox)(f, "TextBox10").Text = "VENTA " & lado
+        Ctl(Of TextBox)(f, "TextBox10").Text = If(comentario, "VENTA " & lado)
         Tecla(f, "TextBox10", ChrW(13))
     End Sub
 
@@ -178,6 +178,20 @@ Public Class VentasMCTests
     Public Sub UnaVentaConLasCuentasSinCompletarSeRechaza()
         Dim f As Form = CargarVenta(conHaber:=False)
         Assert.Equal("Existen diferencias a completar en las cuentas...verifique", Aviso(f))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    ''' <summary>A line whose comment is longer than its column (80 characters) can't be stored: the whole sale is rolled back and the form says so.</summary>
+    <Fact>
+    Public Sub UnaVentaCuyaLineaNoSeGrabaNoSeAnunciaGuardada()
+        Dim f As Form = AbrirVentas()
+        Cabecera(f, "001-001-0000001")
+        Tecla(f, "TxtMoneda6", ChrW(13))
+        Linea(f, clientes, "DEBE", 162500D, New String("X"c, 100))
+        Linea(f, ventasA, "HABER", 100000D)
+        Linea(f, ventasB, "HABER", 50000D)
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Assert.Equal("El Registro no se ha guardado", Aviso(f))
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
