@@ -190,6 +190,11 @@ Partial Public Class Informes
             _dataSet.Tables("Cabecera").Rows.Add(f)
 
         Catch
+            Throw
+        Finally
+            If _reader IsNot Nothing Then _reader.Close()
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         End Try
         Return _dataSet
     End Function
@@ -227,12 +232,17 @@ Partial Public Class Informes
                 f("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(f)
             Catch
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Finally
+            If _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
         Return ds
 
