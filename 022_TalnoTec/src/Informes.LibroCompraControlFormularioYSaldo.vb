@@ -258,6 +258,7 @@ Partial Public Class Informes
             _dataSet.Tables("Cabecera").Rows.Add(cabeCN)
 
         Catch ex As Exception
+            Throw
         Finally
             If _reader IsNot Nothing Then _reader.Close()
             _connection.Close()
