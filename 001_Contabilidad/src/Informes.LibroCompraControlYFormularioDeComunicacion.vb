@@ -248,6 +248,7 @@ Partial Public Class Informes
             ds.Tables("Cabecera").Rows.Add(Fila)
 
         Catch ex As Exception
+            Throw
         Finally
             If dar IsNot Nothing Then dar.Close()
             cnn.Close()
