@@ -213,16 +213,16 @@ Partial Public Class Informes
                 dt.Tables("Cabecera").Rows.Add(drrow)
 
             Catch ex As Exception
-                MsgBox(ex.ToString)
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Catch ex As Exception
-            MsgBox(ex.ToString)
             _connection.Close()
             _connectionManager.Cerrar(_connection)
+            Throw
         Finally
 
         End Try

@@ -333,14 +333,14 @@ Partial Public Class Informes
                 End If
                 ds.Tables("Cabecera").Rows.Add(rowD)
             Catch ex As Exception
-                MsgBox(ex.ToString)
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Catch ex As Exception
-            MsgBox(ex.ToString)
+            Throw
         Finally
             If _connection.State <> System.Data.ConnectionState.Closed Then
                 _connection.Close()
