@@ -179,9 +179,9 @@ Partial Public Class Informes
                     filadat("Campo3") = _reader("FECCOMPROBANTE")
                     filadat("Campo4") = _reader("RUC")
                     filadat("Campo5") = _reader("PROVEEDOR")
-                    filadat("Campo6") = sentFuncion.textomes(CDate(_reader("FECCOMPROBANTE")).Month) + "/" + CStr(CDate(_reader("FECCOMPROBANTE")).Year)
+                    filadat("Campo6") = sentFuncion.textomes(CDate(_reader("ORDENFECHA")).Month) + "/" + CStr(CDate(_reader("ORDENFECHA")).Year)
                     filadat("Campo7") = _reader("NUMCOMPROBANTE")
-                    filadat("Numero5") = CDate(_reader("FECCOMPROBANTE")).Month
+                    filadat("Numero5") = CDate(_reader("ORDENFECHA")).Month
 
                     'Si es la misma moneda del informe
                     If codMoneda = _reader("CODMONEDA") Then
