@@ -299,9 +299,9 @@ Partial Public Class Informes
                     rowD("Campo3") = _reader("FECCOMPROBANTE")
                     rowD("Campo4") = _reader("RUC")
                     rowD("Campo5") = _reader("PROVEEDOR")
-                    rowD("Campo6") = sentFuncion.textomes(CDate(_reader!FECCOMPROBANTE).Month) & "/" & CDate(_reader!FECCOMPROBANTE).Year
+                    rowD("Campo6") = sentFuncion.textomes(CDate(_reader!ORDENFECHA).Month) & "/" & CDate(_reader!ORDENFECHA).Year
                     rowD("Campo7") = _reader("NUMCOMPROBANTE")
-                    rowD("Numero5") = CDate(_reader!FECCOMPROBANTE).Month
+                    rowD("Numero5") = CDate(_reader!ORDENFECHA).Month
 
                     If codMoneda = _reader("CODMONEDA") Then
                         rowD("Numero1") = _reader("TOTAL")
