@@ -198,6 +198,38 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
+    ''' The Libro de Compras of the Hechauka menu in the voucher's own currency (US$, bought at 7000)
+    ''' shows the voucher's amounts as entered: 100 taxed at 10% and 10 VAT, not the taxed base
+    ''' converted to guaranies.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroComprasHechauka_en_la_moneda_del_comprobante_no_convierte_la_gravada()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, '002-001-0000010', @p7, 7000, 7000, 0, 0, 110, 10, 100)",
+                 cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, dolar, #3/12/2024#)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 110, 10)", Siguiente("CODMAGICIVA", "MAGICIVA"), cc, iva10)
+
+        Dim frm As Contabilidad.RangoLibroComprasIvaCOPIA = Abrir(Of Contabilidad.RangoLibroComprasIvaCOPIA)("Libro de Compras")
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBoxMon").Tag = dolar
+        Control(Of TextBox)(frm, "TextBoxFactor").Text = "7000"
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim r As DataRow = Mostrado()(1).Rows.Cast(Of DataRow).Single()
+        frm.Close()
+
+        Assert.Equal({110D, 100D, 10D, 0D, 0D, 0D}, Columnas(r))
+    End Sub
+
+    ''' <summary>
     ''' The Libro de Compras MIVA adds up the VAT lines of one rate: 110000 and 55000 at 10% give
     ''' 15000 VAT on a 150000 base.
     ''' </summary>
