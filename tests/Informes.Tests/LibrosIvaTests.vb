@@ -127,6 +127,37 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
+    ''' The same sale of US$ with no VAT line of its own (its one rate in CODIVA) in the Libro de
+    ''' Ventas MIMC: its taxed 20000 is divided by its rate of 0,4 as its VAT and exempt are.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroVentasMultiIva_convierte_la_gravada_de_una_venta_sin_lineas_de_iva()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Poner("MONEDA2", "2")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 0.4, 0, 0, 5000, 21000, 1000, 20000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, iva5, #3/5/2024#)
+
+        Dim frm As Contabilidad.RangoLibroVentas = Abrir(Of Contabilidad.RangoLibroVentas)("Libro de Ventas MIMC")
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBox10").Tag = CInt(dolar)
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim r As DataRow = Mostrado()(1).Rows(0)
+        frm.Close()
+
+        ' Taxed, VAT, exempt.
+        Assert.Equal({50000D, 2500D, 12500D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero3"))})
+    End Sub
+
+    ''' <summary>
     ''' The Sub Diario de Ventas y Cobranzas credits the sales account with the taxed and
     ''' the exempt amount of a multi-account sale: 35000 debited, 30000 taxed + 2000 exempt + 3000 VAT.
     ''' </summary>
