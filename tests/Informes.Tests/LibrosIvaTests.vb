@@ -158,6 +158,37 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
+    ''' The Control de Libro de Ventas Multi Cuentas of one branch lists that branch's sale, one
+    ''' row for each of its account lines.
+    ''' </summary>
+    <Fact>
+    Public Sub ControlLibroVentasMultiCuentas_lista_la_sucursal_elegida()
+        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, '001-001-0000001', @p7, 1, 1, 0, 0, 0, 33000, 3000, 30000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, #3/5/2024#)
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 1, @p1, 0, 33000, 0)", cv, Cuenta("1010101", "CLIENTES"))
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 2, @p1, 0, 30000, 1)", cv, Cuenta("4010101", "VENTAS"))
+
+        Dim frm As Contabilidad.RangoLibroVentas = Abrir(Of Contabilidad.RangoLibroVentas)("Control de Libro de Ventas Multi Cuentas")
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of ComboBox)(frm, "ComboDS").SelectedValue = e.Sucursal
+        Control(Of ComboBox)(frm, "ComboHS").SelectedValue = e.Sucursal
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim detalle As DataTable = Mostrado()(1)
+        frm.Close()
+
+        Assert.Equal({"001-001-0000001", "001-001-0000001"}, detalle.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1"))).ToArray())
+    End Sub
+
+    ''' <summary>
     ''' The Sub Diario de Ventas y Cobranzas credits the sales account with the taxed and
     ''' the exempt amount of a multi-account sale: 35000 debited, 30000 taxed + 2000 exempt + 3000 VAT.
     ''' </summary>
