@@ -189,6 +189,38 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
+    ''' A sale of the stock system (CODVENTA) of US$ 131000 at 7300 in the Libro de Ventas in US$
+    ''' keeps its taxed amounts in US$: 100000 at 10% and 20000 at 5%.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroVentas_deja_la_gravada_de_una_venta_del_stock_en_su_moneda()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 0, 2)", dolar, e.Codigo)
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODVENTA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, @p0, '001-001-0000001', @p7, 7300, 7300, 0, 0, 0, 131000, 11000, 120000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, dolar, #3/5/2024#)
+        Impuestos("CODCONVENTAS", cv)
+
+        Dim frm As Contabilidad.RangoLibroVentasIva = Abrir(Of Contabilidad.RangoLibroVentasIva)()
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBoxMon").Tag = dolar
+        Control(Of TextBox)(frm, "TextBoxFactor").Text = "7300"
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim r As DataRow = Mostrado()(1).Rows.Cast(Of DataRow).Single()
+        frm.Close()
+
+        ' Taxed 10%, VAT 10%, taxed 5%, VAT 5%.
+        Assert.Equal({100000D, 10000D, 20000D, 1000D}, {Dec(r("Numero2")), Dec(r("Numero7")), Dec(r("Numero3")), Dec(r("Numero4"))})
+    End Sub
+
+    ''' <summary>
     ''' The Sub Diario de Ventas y Cobranzas credits the sales account with the taxed and
     ''' the exempt amount of a multi-account sale: 35000 debited, 30000 taxed + 2000 exempt + 3000 VAT.
     ''' </summary>
