@@ -895,10 +895,10 @@ Partial Public Class Informes
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
-                                    vIva10 = Val(_reader("IMPUESTOSINF"))
+                                    vIva10 = Math.Round(Val(_reader("IMPUESTOSINF")) / tempCotizacion2, candecimales)
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
-                                    Recorre = Val(_reader("GRAVADASINF"))
+                                    Recorre = Math.Round(Val(_reader("GRAVADASINF")) / tempCotizacion2, candecimales)
                                     dr("Numero7") = 0
                                 End If
                                 _taxedAmountBox.Text = 0
