@@ -271,6 +271,7 @@ Partial Public Class Informes
 
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                ds.Tables("Detalle").Rows.Clear()
             Finally
                 _reader.Close()
                 _connection.Close()
