@@ -284,6 +284,7 @@ Partial Public Class Informes
 
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                DsLibroVentas.Tables("Detalle").Rows.Clear()
             Finally
                 _reader.Close()
                 _connection.Close()
