@@ -244,6 +244,31 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
+    ''' The Sub Diario de Ventas y Cobranzas by date lists a sale that credits three sales accounts:
+    ''' 33000 debited, 10000 + 11000 + 12000 exempt credited.
+    ''' </summary>
+    <Fact>
+    Public Sub SubDiarioVentasCobranzas_lista_una_venta_de_tres_cuentas()
+        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), venta As Long = Siguiente("CODVENTA", "VENTAS"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO VENTAS (CODVENTA, CODEMPRESA, CODCLIENTE, ESTADO) VALUES (@p0, @p1, @p2, 5)", venta, e.Codigo, cliente)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODVENTA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 1, 0, 0, 33000, 0, 0, 0)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, venta, #3/5/2024#)
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 1, @p1, 33000, 0, 0)", cv, Cuenta("1010101", "CLIENTES"))
+        For Each l In {New With {.Linea = 2, .Numero = "4010101", .Importe = 10000}, New With {.Linea = 3, .Numero = "4010102", .Importe = 11000},
+                       New With {.Linea = 4, .Numero = "4010103", .Importe = 12000}}
+            Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, @p1, @p2, @p3, 0, 1)",
+                     cv, l.Linea, Cuenta(l.Numero, "VENTAS " & l.Linea), l.Importe)
+        Next
+
+        Dim filas() As DataRow = Mostrar(Of Contabilidad.RangoSubDiarioVentasCobranzas)("01/03/2024", "31/03/2024")
+
+        Assert.Equal({33000D, 33000D}, {filas.Sum(Function(r) Dec(r("Numero2"))), filas.Sum(Function(r) Dec(r("Numero3")))})
+    End Sub
+
+    ''' <summary>
     ''' The Sub Diario de Ventas in the second currency (US$), with no factor, divides each sale by its own
     ''' rate with its decimals: an exempt sale of 650040 Gs at 6500,40 is US$ 100.
     ''' </summary>
