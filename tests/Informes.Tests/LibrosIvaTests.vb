@@ -269,6 +269,38 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
+    ''' The Sub Diario de Ventas y Cobranzas by date in the main currency, with factor 1, shows a
+    ''' sale of US$ 100 at 7000 as 700000 debited and credited.
+    ''' </summary>
+    <Fact>
+    Public Sub SubDiarioVentasCobranzas_muestra_una_venta_en_dolares_en_la_moneda_principal()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), venta As Long = Siguiente("CODVENTA", "VENTAS"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO VENTAS (CODVENTA, CODEMPRESA, CODCLIENTE, ESTADO) VALUES (@p0, @p1, @p2, 5)", venta, e.Codigo, cliente)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODVENTA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 7000, 1, 0, 0, 100, 0, 0, 0)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, dolar, venta, #3/5/2024#)
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 1, @p1, 100, 0, 0)", cv, Cuenta("1010101", "CLIENTES"))
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 2, @p1, 100, 0, 1)", cv, Cuenta("4010101", "VENTAS"))
+
+        Dim frm As Contabilidad.RangoSubDiarioVentasCobranzas = Abrir(Of Contabilidad.RangoSubDiarioVentasCobranzas)()
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBoxFactor").Text = "1"
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim filas() As DataRow = Mostrado()(1).Rows.Cast(Of DataRow).ToArray()
+        frm.Close()
+
+        Assert.Equal({700000D, 700000D}, {filas.Sum(Function(r) Dec(r("Numero2"))), filas.Sum(Function(r) Dec(r("Numero3")))})
+    End Sub
+
+    ''' <summary>
     ''' The Sub Diario de Ventas in the second currency (US$), with no factor, divides each sale by its own
     ''' rate with its decimals: an exempt sale of 650040 Gs at 6500,40 is US$ 100.
     ''' </summary>
