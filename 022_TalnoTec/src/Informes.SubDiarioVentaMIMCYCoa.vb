@@ -360,14 +360,14 @@ Partial Public Class Informes
               "BASEIMPONIBLE, " & _
               "isnull((select sum(round(cc.importebaseimpo* cc.cotizacion1,0)) " & _
               " from concompras cc " & _
-              "where cc.codproveedor = max(p.codproveedor) and cc.accion = 2 and cc.FECCOMPROBANTE BETWEEN CAST(@desde AS DATETIME) AND CAST(@hasta AS DATETIME) group by cc.codproveedor),0) " & _
+              "where cc.codproveedor = max(p.codproveedor) and cc.codempresa = @codempresa and cc.accion = 2 and cc.FECCOMPROBANTE BETWEEN CAST(@desde AS DATETIME) AND CAST(@hasta AS DATETIME) group by cc.codproveedor),0) " & _
               "as importacion, isnull((select sum(round(cc.importebaseimpo* cc.cotizacion1,0)) " & _
               " from concompras cc " & _
-              "where cc.codproveedor = max(p.codproveedor) and cc.accion = 0 and cc.FECCOMPROBANTE BETWEEN CAST(@desde AS DATETIME) AND CAST(@hasta AS DATETIME) group by cc.codproveedor),0) " & _
+              "where cc.codproveedor = max(p.codproveedor) and cc.codempresa = @codempresa and cc.accion = 0 and cc.FECCOMPROBANTE BETWEEN CAST(@desde AS DATETIME) AND CAST(@hasta AS DATETIME) group by cc.codproveedor),0) " & _
               "as NACIONALES,  " & _
               "  isnull((select sum(round(i.impuesto* cc.cotizacion1,0)) " & _
               " from concompras cc, magiciva i " & _
-              "where cc.codconcompra= i.codconcompra and cc.codproveedor = max(p.codproveedor) and cc.accion <> 1 and cc.feccomprobante BETWEEN CAST(@desde AS DATETIME) AND CAST(@hasta AS DATETIME) group by cc.codproveedor),0) as iva, MAX(C.COTIZACION1) AS COTIZACION1, MAX(C.COTIZACION2) AS COTIZACION2, MAX(C.CODMONEDA) AS CODMONEDA, MAX(C.ACCION) AS ACCION " & _
+              "where cc.codconcompra= i.codconcompra and cc.codproveedor = max(p.codproveedor) and cc.codempresa = @codempresa and cc.accion <> 1 and cc.feccomprobante BETWEEN CAST(@desde AS DATETIME) AND CAST(@hasta AS DATETIME) group by cc.codproveedor),0) as iva, MAX(C.COTIZACION1) AS COTIZACION1, MAX(C.COTIZACION2) AS COTIZACION2, MAX(C.CODMONEDA) AS CODMONEDA, MAX(C.ACCION) AS ACCION " & _
               " FROM CONCOMPRAS C, PROVEEDOR P, Empresa E WHERE P.CODPROVEEDOR " & _
               "= C.CODPROVEEDOR AND C.CODEMPRESA = E.CODEMPRESA  AND FECCOMPROBANTE BETWEEN CAST(@desde AS DATETIME) AND CAST(@hasta AS DATETIME) AND C.CODEMPRESA = " & codigo_de_busqueda & "  AND C.ACCION <> 1 " & _
               " GROUP BY C.CODPROVEEDOR " & _
@@ -381,6 +381,7 @@ Partial Public Class Informes
                 cmd = New SqlCommand(sql, _connection)
                 cmd.Parameters.AddWithValue("@desde", If(desde, ""))
                 cmd.Parameters.AddWithValue("@hasta", If(hasta, ""))
+                cmd.Parameters.AddWithValue("@codempresa", codigo_de_busqueda)
                 _reader = cmd.ExecuteReader()
                 Try
                     m = 0
