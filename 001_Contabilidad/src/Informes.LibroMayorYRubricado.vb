@@ -623,7 +623,7 @@ Partial Public Class Informes
     ''' <summary>
     ''' Builds the header from the company's parameters and one detail row per page, numbered from
     ''' NumeroInicio. Example: NumeroInicio 101 and Paginas 3 give 101, 102 and 103. Paginas of 0 or
-    ''' less gives no pages. Any error is swallowed, and whatever was filled is returned.
+    ''' less gives no pages. Any error is passed on to the caller after the connection is closed.
     ''' </summary>
     Function InfLibroRubricado(ByVal Direccion As String, ByVal EmpCodigo As Int64, ByVal EmpDescripcion As String, ByVal SucCodigo As Int64, ByVal SucDescripcion As String, ByVal NumeroInicio As Int64, ByVal Paginas As Int64, ByVal Titulo_de_Informe As String, ByVal Tamano_Titulo As String) As DataSet
 
@@ -677,19 +677,19 @@ Partial Public Class Informes
                     dar.Close()
 
                 Catch ex As Exception
-
+                    Throw
                 End Try
 
 
             Catch ex As Exception
-
+                cnn.Close()
+                oABD.Cerrar(cnn)
+                Throw
             End Try
 
             cnn.Close()
             oABD.Cerrar(cnn)
 
-            ' The page rows are built even when the header query failed, since those errors are
-            ' swallowed above.
             Dim i As Int64
             i = 1
             While i <= Paginas
@@ -703,6 +703,7 @@ Partial Public Class Informes
             End While
 
         Catch
+            Throw
         End Try
 
         Return (ds)
