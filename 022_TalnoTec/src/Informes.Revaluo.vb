@@ -135,15 +135,14 @@ Partial Public Class Informes
                                         ' acquisition month count. For month 4 this is 210,000 × 8
                                         ' / 12 = 140,000.
                                         cuotadepre = (cuotadepre * (12 - vidaactiva)) / 12
-                                        ' Division binds before the addition, so only the
-                                        ' accumulated amount is divided by the life. The result is
-                                        ' rounded to whole units.
-                                        depreacu = Math.Round(DEPRECIAACUMULADA / _reader!CANTIDADANHO + cuotadepre, 0)
+                                        ' The accumulated amount plus this year's quota. The
+                                        ' result is rounded to whole units.
+                                        depreacu = Math.Round(DEPRECIAACUMULADA + cuotadepre, 0)
                                     Else
                                         cuotadepre = 0
                                     End If
                                 Else
-                                    depreacu = Math.Round(DEPRECIAACUMULADA / _reader!CANTIDADANHO + cuotadepre, 0)
+                                    depreacu = Math.Round(DEPRECIAACUMULADA + cuotadepre, 0)
                                 End If
                                 neto = ralu8 - depreacu
                                 ' Net value exactly zero marks the asset as fully depreciated.
@@ -163,7 +162,7 @@ Partial Public Class Informes
                                     cuotadepre = ralu8 / _reader!CANTIDADANHO  'ralu8 es el valor revaluo  y se inicia co este valor para el revaluo actual
                                     vidaactiva = _reader!MES
                                     cuotadepre = (cuotadepre * vidaactiva) / 12
-                                    depreacu = Math.Round(DEPRECIAACUMULADA / _reader!CANTIDADANHO + cuotadepre, 0)
+                                    depreacu = Math.Round(DEPRECIAACUMULADA + cuotadepre, 0)
                                     neto = ralu8 - depreacu
                                     Dr!Campo3 = "BIEN DEPRECIADO"
                                     RAVALUO15 = 0
