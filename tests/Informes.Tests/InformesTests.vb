@@ -319,10 +319,10 @@ Public Class LibroInventarioYRevaluoTests
         Dim fila As DataRow = Mostrado()(1).Rows.Cast(Of DataRow).Single()
         frm.Close()
 
-        ' Revalued 1050000 (+50000), depreciation 210000 a year, accumulated 210000 / 5 + 210000, net 1050000 - 252000.
+        ' Revalued 1050000 (+50000), depreciation 210000 a year, accumulated 210000 + 210000, net 1050000 - 420000.
         Assert.Equal("CAMIONETA RODADOS", CStr(fila("Campo1")) & " " & CStr(fila("Campo2")))
-        Assert.Equal({1050000D, 50000D, 210000D, 252000D, 798000D}, {Dec(fila("Numero9")), Dec(fila("Numero10")), Dec(fila("Numero13")), Dec(fila("Numero14")), Dec(fila("Numero16"))})
-        Assert.Equal(798000D, CDec(Valor("SELECT NETO FROM REVALUO WHERE CODACTIVO = @p0", activo)))
+        Assert.Equal({1050000D, 50000D, 210000D, 420000D, 630000D}, {Dec(fila("Numero9")), Dec(fila("Numero10")), Dec(fila("Numero13")), Dec(fila("Numero14")), Dec(fila("Numero16"))})
+        Assert.Equal(630000D, CDec(Valor("SELECT NETO FROM REVALUO WHERE CODACTIVO = @p0", activo)))
     End Sub
 
     <Fact>
