@@ -146,7 +146,7 @@ Partial Public Class Informes
                                 End If
 
                                 'Depreciación Acumulada al cierre del ejercicio
-                                depreacu = (depreacuanterior) / dar("CANTIDADANHO") + cuotadepre
+                                depreacu = depreacuanterior + cuotadepre
                                 'valor neto resultante
                                 neto = ravaluoanterior - cuotadepre
                                 ' Only an exact zero net value is labelled as fully depreciated.
@@ -169,7 +169,7 @@ Partial Public Class Informes
                                 ' month. Month 3 keeps 3/12.
                                 cuotadepre = cuotadepre * mes / 12
                                 'Depreciación Acumulada al cierre del ejercicio
-                                depreacu = (depreacuanterior) / dar("CANTIDADANHO") + cuotadepre
+                                depreacu = depreacuanterior + cuotadepre
                                 'valor neto resultante
                                 neto = ravaluoanterior - depreacu
 
