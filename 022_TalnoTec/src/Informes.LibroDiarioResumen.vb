@@ -151,7 +151,7 @@ Partial Public Class Informes
         Select Case Criterio
             Case 1
                 sqlNumero = sqlNumero & " AND ASIE.NUMASIENTO BETWEEN @Desde AND @Hasta "
-                Orden = Orden & "  ORDER BY MONTH(FECHAASIENTO), FECHAASIENTO, ORDEN, NUMPLANCUENTA "
+                Orden = Orden & "  ORDER BY MES, ORDEN, NUMPLANCUENTA "
             Case 2
                 Orden = Orden & "  ORDER BY MES, ORDEN, NUMPLANCUENTA "
             Case 3
@@ -321,6 +321,10 @@ Partial Public Class Informes
         Catch ex As Exception
 
             MsgBox(ex.ToString)
+            If _connection IsNot Nothing AndAlso _connection.State <> ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
 
         End Try
 
