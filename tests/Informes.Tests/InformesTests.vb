@@ -224,6 +224,30 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub LibroDiarioResumen_por_numero_lista_los_debitos_y_creditos_del_mes()
+        Dim frm As Contabilidad.RangoLibroDiario = Abrir(Of Contabilidad.RangoLibroDiario)()
+        Control(Of CheckedListBox)(frm, "CheckedListBox1").SelectedIndex = 0
+        Application.DoEvents()
+        Control(Of CheckBox)(frm, "CheckBox2").Checked = True
+        Control(Of TextBox)(frm, "TextBox1").Text = "1"
+        Control(Of TextBox)(frm, "TextBox2").Text = "3"
+        Control(Of TextBox)(frm, "TextBox3").Text = "01/01/2024"
+        Control(Of TextBox)(frm, "TextBox4").Text = "31/01/2024"
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim tablas As IList(Of DataTable) = Mostrado()
+        frm.Close()
+
+        ' January's entries 1 and 2: the two debits of cash, then the credits by account.
+        Dim detalle() As DataRow = tablas(1).Rows.Cast(Of DataRow).ToArray()
+        Assert.Equal({"1010101", "1010101", "2010101", "4010101"}, detalle.Select(Function(r) CStr(r("Codigo"))).ToArray())
+        Assert.Equal({1400D, 1400D}, {detalle.Sum(Function(r) Dec(r("Debito"))), detalle.Sum(Function(r) Dec(r("Haber")))})
+    End Sub
+
+    <Fact>
     Public Sub Cotizaciones_desde_una_moneda_lista_solo_las_monedas_desde_ella()
         Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA")
         Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 1, 0)", dolar, e.Codigo)
