@@ -468,6 +468,7 @@ Partial Public Class Informes
                                 Orden = Val(Campo_Cuenta.Substring(0, Len(Egresos)))
                                 If Orden = Val(Egresos) Then
                                     TotalTDin = TransporteSaldoDebe - TransporteSaldoHaber
+                                    TransporteSaldoDebe = TransporteSaldoDebe - TransporteSaldoHaber
                                     Acumulador1 = Acumulador1 + (Convert.ToDecimal(ImporteDebe) - Convert.ToDecimal(ImporteHaber))
                                     Fila("Numero11") = Acumulador1 - Acumulador2
                                     Exit Try
@@ -478,6 +479,7 @@ Partial Public Class Informes
                                 Orden = Val(Campo_Cuenta.Substring(0, 1))
                                 If Orden = 5 Then
                                     TotalTDin = TransporteSaldoDebe - TransporteSaldoHaber
+                                    TransporteSaldoDebe = TransporteSaldoDebe - TransporteSaldoHaber
                                     Acumulador1 = Acumulador1 + (Convert.ToDecimal(ImporteDebe) - Convert.ToDecimal(ImporteHaber))
                                     Fila("Numero11") = Acumulador1 - Acumulador2
                                     Exit Try
