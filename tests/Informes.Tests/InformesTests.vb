@@ -49,6 +49,26 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub LibroMayor_arrastra_el_saldo_neto_de_una_cuenta_de_gastos()
+        ' Expenses 5010101: 300 in January, 100 of it returned in January, 50 in February.
+        Dim gastos As Long = Cuenta("5010101", "GASTOS")
+        Asiento(4, #1/5/2024#, gastos, 300D, 0D, caja, 0D, 300D)
+        Asiento(5, #1/20/2024#, caja, 100D, 0D, gastos, 0D, 100D)
+        Asiento(6, #2/12/2024#, gastos, 50D, 0D, caja, 0D, 50D)
+        Dim frm As Contabilidad.RangoLibroMayor = Abrir(Of Contabilidad.RangoLibroMayor)()
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/02/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "29/02/2024"
+        Control(Of TextBox)(frm, "TextBox3").Text = "5"
+        Control(Of TextBox)(frm, "TextBox4").Text = "6"
+        Control(Of Button)(frm, "cmdMostrar").PerformClick()
+        Dim detalle As DataTable = Mostrado()(1)
+        frm.Close()
+
+        ' The 200 carried from January plus February's 50.
+        Assert.Equal({50D, 250D}, {Dec(Fila(detalle, "5010101")("Numero3")), Dec(Fila(detalle, "5010101")("Numero5"))})
+    End Sub
+
+    <Fact>
     Public Sub LibroMayor_rechaza_el_rango_de_fechas_invertido()
         Dim frm As Contabilidad.RangoLibroMayor = Abrir(Of Contabilidad.RangoLibroMayor)()
         Control(Of TextBox)(frm, "TextBox1").Text = "29/02/2024"
