@@ -134,6 +134,7 @@ Partial Public Class Informes
         Dim cta As String
         Dim numcta As String
         Dim descuenta As String
+        If FactorCambio = 0 Then FactorCambio = 1
 
         ' This uses the class-level ds. Disposing and recreating it drops the tables of any
         ' earlier report before the schema is loaded.
@@ -260,9 +261,8 @@ Partial Public Class Informes
                     aux.Text = 0
                     aux.Text = dar.Item("SumasDebe")
                     aux.TextoSQL(aux.Text)
-                    ' Every total is divided by FactorCambio, so callers must pass a non-zero
-                    ' value; the optional default of 0 cannot be used here. For example,
-                    ' 1,500,000 with a factor of 1000 gives 1500.
+                    ' Every total is divided by FactorCambio, whose default of 0 is taken as 1.
+                    ' For example, 1,500,000 with a factor of 1000 gives 1500.
                     Sumas_Debe = (aux.Text / FactorCambio)
                     aux.Text = 0
                     aux.Text = dar.Item("SumasHaber")
