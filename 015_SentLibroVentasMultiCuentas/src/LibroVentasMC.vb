@@ -250,7 +250,7 @@ Public Class LibroVentasMC
             End Try
 
         Finally
-
+            cnn.Close()
         End Try
 
     End Function ' Nuevo MC
@@ -1001,9 +1001,13 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
                     myTrans.Commit()
                 Else
                     myTrans.Rollback("LibroVentasInsertarMC")
+                    CodVentas = -1
+                    NumVentas = -1
                 End If
             Else
                 myTrans.Rollback("LibroVentasInsertarMC")
+                CodVentas = -1
+                NumVentas = -1
             End If
 
         Catch ex As Exception
@@ -1139,9 +1143,11 @@ NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "
                     myTrans.Commit()
                 Else
                     myTrans.Rollback("LibroVentasModificarMC")
+                    Return False
                 End If
             Else
                 myTrans.Rollback("LibroVentasModificarMC")
+                Return False
             End If
 
         Catch ex As Exception

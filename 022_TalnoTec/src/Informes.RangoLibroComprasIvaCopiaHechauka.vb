@@ -299,13 +299,13 @@ Partial Public Class Informes
                     rowD("Campo3") = _reader("FECCOMPROBANTE")
                     rowD("Campo4") = _reader("RUC")
                     rowD("Campo5") = _reader("PROVEEDOR")
-                    rowD("Campo6") = sentFuncion.textomes(CDate(_reader!FECCOMPROBANTE).Month) & "/" & CDate(_reader!FECCOMPROBANTE).Year
+                    rowD("Campo6") = sentFuncion.textomes(CDate(_reader!ORDENFECHA).Month) & "/" & CDate(_reader!ORDENFECHA).Year
                     rowD("Campo7") = _reader("NUMCOMPROBANTE")
-                    rowD("Numero5") = CDate(_reader!FECCOMPROBANTE).Month
+                    rowD("Numero5") = CDate(_reader!ORDENFECHA).Month
 
                     If codMoneda = _reader("CODMONEDA") Then
                         rowD("Numero1") = _reader("TOTAL")
-                        rowD("Numero2") = _reader("GRAVADA10INF")
+                        rowD("Numero2") = _reader("GRAVADA10")
                         rowD("Numero7") = _reader("IVA10")
                         rowD("Numero3") = _reader("GRAVADA5")
                         rowD("Numero4") = _reader("IVA5")
@@ -333,16 +333,19 @@ Partial Public Class Informes
                 End If
                 ds.Tables("Cabecera").Rows.Add(rowD)
             Catch ex As Exception
-                MsgBox(ex.ToString)
+                Throw
             Finally
                 _reader.Close()
                 _connection.Close()
                 _connectionManager.Cerrar(_connection)
             End Try
         Catch ex As Exception
-            MsgBox(ex.ToString)
+            Throw
         Finally
-
+            If _connection.State <> System.Data.ConnectionState.Closed Then
+                _connection.Close()
+                _connectionManager.Cerrar(_connection)
+            End If
         End Try
         Return ds
     End Function

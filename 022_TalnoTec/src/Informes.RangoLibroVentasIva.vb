@@ -79,7 +79,7 @@ Partial Public Class Informes
                 " ISNULL((SELECT SUM(M.IMPUESTO * CV.COTIZACION1) FROM MAGICIVA M, IVA I, CONVENTAS CV " & _
                 " WHERE CV.CODCONVENTAS = M.CODCONVENTAS AND M.CODIVA = I.CODIVA AND I.PORCENTAJEIVA = 10.00000 AND CV.CODCONVENTAS = V.CODCONVENTAS),0) " & _
                 " AS IVA10INF, " & _
-                " ISNULL((SELECT SUM(M.IMPORTE * CV.COTIZACION1 / I.COHEFICIENTE) FROM MAGICIVA M, IVA I,CONVENTAS CV " & _
+                " ISNULL((SELECT SUM(M.IMPORTE / I.COHEFICIENTE) FROM MAGICIVA M, IVA I,CONVENTAS CV " & _
                 " WHERE CV.CODCONVENTAS = M.CODCONVENTAS AND M.CODIVA = I.CODIVA AND I.PORCENTAJEIVA = 10.00000 " & _
                 " AND CV.CODCONVENTAS = V.CODCONVENTAS),0) " & _
                 " AS GRAVADA10, " & _
@@ -90,7 +90,7 @@ Partial Public Class Informes
                 " WHERE CV.CODCONVENTAS = M.CODCONVENTAS AND M.CODIVA = I.CODIVA AND I.PORCENTAJEIVA =  5.00000 AND CV.CODCONVENTAS = V.CODCONVENTAS),0) AS IVA5, " & _
                 " ISNULL((SELECT SUM(M.IMPUESTO * CV.COTIZACION1) FROM MAGICIVA M, IVA I, CONVENTAS CV " & _
                 " WHERE CV.CODCONVENTAS = M.CODCONVENTAS AND M.CODIVA = I.CODIVA AND I.PORCENTAJEIVA = 5.00000 AND CV.CODCONVENTAS = V.CODCONVENTAS),0) AS IVA5INF, " & _
-                " ISNULL((SELECT SUM(M.IMPORTE * CV.COTIZACION1 / I.COHEFICIENTE) FROM MAGICIVA M, IVA I,CONVENTAS CV " & _
+                " ISNULL((SELECT SUM(M.IMPORTE / I.COHEFICIENTE) FROM MAGICIVA M, IVA I,CONVENTAS CV " & _
                 " WHERE CV.CODCONVENTAS = M.CODCONVENTAS AND M.CODIVA = I.CODIVA AND I.PORCENTAJEIVA =  5.00000 " & _
                 " AND CV.CODCONVENTAS = V.CODCONVENTAS),0) AS GRAVADA5, " & _
                 " ISNULL((SELECT SUM((M.IMPORTE / I.COHEFICIENTE) * CV.COTIZACION1 ) FROM MAGICIVA M, IVA I,CONVENTAS CV " & _
@@ -115,7 +115,7 @@ Partial Public Class Informes
                 " CAST(V.FECCOMPROBANTE AS DATETIME) AS ORDENFECHA, " & _
                 " MONTH(V.FECCOMPROBANTE) AS MES, " & _
                 " RTRIM(RUC) AS RUC, " & _
-                " RTRIM(CL.APELLIDO) +  '' + RTRIM(CL.NOMBRE) AS CLIENTE, " & _
+                " RTRIM(CL.APELLIDO) + ' ' + RTRIM(CL.NOMBRE) AS CLIENTE, " & _
                 " V.CODMONEDA AS CODMONEDA, " & _
                 " V.COTIZACION1 AS COTIZACION1, V.COTIZACION2 AS COTIZACION2, " & _
                 " V.ANULADO AS ANULADO, " & _
@@ -271,6 +271,7 @@ Partial Public Class Informes
 
             Catch ex As Exception
                 MsgBox(ex.ToString)
+                ds.Tables("Detalle").Rows.Clear()
             Finally
                 _reader.Close()
                 _connection.Close()
@@ -278,6 +279,8 @@ Partial Public Class Informes
             End Try
         Catch ex As Exception
             MsgBox(ex.ToString)
+            _connection.Close()
+            _connectionManager.Cerrar(_connection)
         End Try
 
         Return ds

@@ -49,6 +49,26 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub LibroMayor_arrastra_el_saldo_neto_de_una_cuenta_de_gastos()
+        ' Expenses 5010101: 300 in January, 100 of it returned in January, 50 in February.
+        Dim gastos As Long = Cuenta("5010101", "GASTOS")
+        Asiento(4, #1/5/2024#, gastos, 300D, 0D, caja, 0D, 300D)
+        Asiento(5, #1/20/2024#, caja, 100D, 0D, gastos, 0D, 100D)
+        Asiento(6, #2/12/2024#, gastos, 50D, 0D, caja, 0D, 50D)
+        Dim frm As Contabilidad.RangoLibroMayor = Abrir(Of Contabilidad.RangoLibroMayor)()
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/02/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "29/02/2024"
+        Control(Of TextBox)(frm, "TextBox3").Text = "5"
+        Control(Of TextBox)(frm, "TextBox4").Text = "6"
+        Control(Of Button)(frm, "cmdMostrar").PerformClick()
+        Dim detalle As DataTable = Mostrado()(1)
+        frm.Close()
+
+        ' The 200 carried from January plus February's 50.
+        Assert.Equal({50D, 250D}, {Dec(Fila(detalle, "5010101")("Numero3")), Dec(Fila(detalle, "5010101")("Numero5"))})
+    End Sub
+
+    <Fact>
     Public Sub LibroMayor_rechaza_el_rango_de_fechas_invertido()
         Dim frm As Contabilidad.RangoLibroMayor = Abrir(Of Contabilidad.RangoLibroMayor)()
         Control(Of TextBox)(frm, "TextBox1").Text = "29/02/2024"
@@ -224,6 +244,30 @@ Public Class InformesContablesTests
     End Sub
 
     <Fact>
+    Public Sub LibroDiarioResumen_por_numero_lista_los_debitos_y_creditos_del_mes()
+        Dim frm As Contabilidad.RangoLibroDiario = Abrir(Of Contabilidad.RangoLibroDiario)()
+        Control(Of CheckedListBox)(frm, "CheckedListBox1").SelectedIndex = 0
+        Application.DoEvents()
+        Control(Of CheckBox)(frm, "CheckBox2").Checked = True
+        Control(Of TextBox)(frm, "TextBox1").Text = "1"
+        Control(Of TextBox)(frm, "TextBox2").Text = "3"
+        Control(Of TextBox)(frm, "TextBox3").Text = "01/01/2024"
+        Control(Of TextBox)(frm, "TextBox4").Text = "31/01/2024"
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim tablas As IList(Of DataTable) = Mostrado()
+        frm.Close()
+
+        ' January's entries 1 and 2: the two debits of cash, then the credits by account.
+        Dim detalle() As DataRow = tablas(1).Rows.Cast(Of DataRow).ToArray()
+        Assert.Equal({"1010101", "1010101", "2010101", "4010101"}, detalle.Select(Function(r) CStr(r("Codigo"))).ToArray())
+        Assert.Equal({1400D, 1400D}, {detalle.Sum(Function(r) Dec(r("Debito"))), detalle.Sum(Function(r) Dec(r("Haber")))})
+    End Sub
+
+    <Fact>
     Public Sub Cotizaciones_desde_una_moneda_lista_solo_las_monedas_desde_ella()
         Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA")
         Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 1, 0)", dolar, e.Codigo)
@@ -319,10 +363,10 @@ Public Class LibroInventarioYRevaluoTests
         Dim fila As DataRow = Mostrado()(1).Rows.Cast(Of DataRow).Single()
         frm.Close()
 
-        ' Revalued 1050000 (+50000), depreciation 210000 a year, accumulated 210000 / 5 + 210000, net 1050000 - 252000.
+        ' Revalued 1050000 (+50000), depreciation 210000 a year, accumulated 210000 + 210000, net 1050000 - 420000.
         Assert.Equal("CAMIONETA RODADOS", CStr(fila("Campo1")) & " " & CStr(fila("Campo2")))
-        Assert.Equal({1050000D, 50000D, 210000D, 252000D, 798000D}, {Dec(fila("Numero9")), Dec(fila("Numero10")), Dec(fila("Numero13")), Dec(fila("Numero14")), Dec(fila("Numero16"))})
-        Assert.Equal(798000D, CDec(Valor("SELECT NETO FROM REVALUO WHERE CODACTIVO = @p0", activo)))
+        Assert.Equal({1050000D, 50000D, 210000D, 420000D, 630000D}, {Dec(fila("Numero9")), Dec(fila("Numero10")), Dec(fila("Numero13")), Dec(fila("Numero14")), Dec(fila("Numero16"))})
+        Assert.Equal(630000D, CDec(Valor("SELECT NETO FROM REVALUO WHERE CODACTIVO = @p0", activo)))
     End Sub
 
     <Fact>

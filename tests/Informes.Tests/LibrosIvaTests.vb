@@ -127,6 +127,100 @@ Public Class LibrosIvaTests
     End Sub
 
     ''' <summary>
+    ''' The same sale of US$ with no VAT line of its own (its one rate in CODIVA) in the Libro de
+    ''' Ventas MIMC: its taxed 20000 is divided by its rate of 0,4 as its VAT and exempt are.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroVentasMultiIva_convierte_la_gravada_de_una_venta_sin_lineas_de_iva()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Poner("MONEDA2", "2")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 0.4, 0, 0, 5000, 21000, 1000, 20000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, iva5, #3/5/2024#)
+
+        Dim frm As Contabilidad.RangoLibroVentas = Abrir(Of Contabilidad.RangoLibroVentas)("Libro de Ventas MIMC")
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBox10").Tag = CInt(dolar)
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim r As DataRow = Mostrado()(1).Rows(0)
+        frm.Close()
+
+        ' Taxed, VAT, exempt.
+        Assert.Equal({50000D, 2500D, 12500D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero3"))})
+    End Sub
+
+    ''' <summary>
+    ''' The Control de Libro de Ventas Multi Cuentas of one branch lists that branch's sale, one
+    ''' row for each of its account lines.
+    ''' </summary>
+    <Fact>
+    Public Sub ControlLibroVentasMultiCuentas_lista_la_sucursal_elegida()
+        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, '001-001-0000001', @p7, 1, 1, 0, 0, 0, 33000, 3000, 30000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, #3/5/2024#)
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 1, @p1, 0, 33000, 0)", cv, Cuenta("1010101", "CLIENTES"))
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 2, @p1, 0, 30000, 1)", cv, Cuenta("4010101", "VENTAS"))
+
+        Dim frm As Contabilidad.RangoLibroVentas = Abrir(Of Contabilidad.RangoLibroVentas)("Control de Libro de Ventas Multi Cuentas")
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of ComboBox)(frm, "ComboDS").SelectedValue = e.Sucursal
+        Control(Of ComboBox)(frm, "ComboHS").SelectedValue = e.Sucursal
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim detalle As DataTable = Mostrado()(1)
+        frm.Close()
+
+        Assert.Equal({"001-001-0000001", "001-001-0000001"}, detalle.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1"))).ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' A sale of the stock system (CODVENTA) of US$ 131000 at 7300 in the Libro de Ventas in US$
+    ''' keeps its taxed amounts in US$: 100000 at 10% and 20000 at 5%.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroVentas_deja_la_gravada_de_una_venta_del_stock_en_su_moneda()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 0, 2)", dolar, e.Codigo)
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODVENTA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, @p0, '001-001-0000001', @p7, 7300, 7300, 0, 0, 0, 131000, 11000, 120000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, dolar, #3/5/2024#)
+        Impuestos("CODCONVENTAS", cv)
+
+        Dim frm As Contabilidad.RangoLibroVentasIva = Abrir(Of Contabilidad.RangoLibroVentasIva)()
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBoxMon").Tag = dolar
+        Control(Of TextBox)(frm, "TextBoxFactor").Text = "7300"
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim r As DataRow = Mostrado()(1).Rows.Cast(Of DataRow).Single()
+        frm.Close()
+
+        ' Taxed 10%, VAT 10%, taxed 5%, VAT 5%.
+        Assert.Equal({100000D, 10000D, 20000D, 1000D}, {Dec(r("Numero2")), Dec(r("Numero7")), Dec(r("Numero3")), Dec(r("Numero4"))})
+    End Sub
+
+    ''' <summary>
     ''' The Sub Diario de Ventas y Cobranzas credits the sales account with the taxed and
     ''' the exempt amount of a multi-account sale: 35000 debited, 30000 taxed + 2000 exempt + 3000 VAT.
     ''' </summary>
@@ -147,6 +241,63 @@ Public Class LibrosIvaTests
 
         ' Debit and credit of the sale.
         Assert.Equal({35000D, 35000D}, {filas.Sum(Function(r) Dec(r("Numero2"))), filas.Sum(Function(r) Dec(r("Numero3")))})
+    End Sub
+
+    ''' <summary>
+    ''' The Sub Diario de Ventas y Cobranzas by date lists a sale that credits three sales accounts:
+    ''' 33000 debited, 10000 + 11000 + 12000 exempt credited.
+    ''' </summary>
+    <Fact>
+    Public Sub SubDiarioVentasCobranzas_lista_una_venta_de_tres_cuentas()
+        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), venta As Long = Siguiente("CODVENTA", "VENTAS"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO VENTAS (CODVENTA, CODEMPRESA, CODCLIENTE, ESTADO) VALUES (@p0, @p1, @p2, 5)", venta, e.Codigo, cliente)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODVENTA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 1, 0, 0, 33000, 0, 0, 0)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, venta, #3/5/2024#)
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 1, @p1, 33000, 0, 0)", cv, Cuenta("1010101", "CLIENTES"))
+        For Each l In {New With {.Linea = 2, .Numero = "4010101", .Importe = 10000}, New With {.Linea = 3, .Numero = "4010102", .Importe = 11000},
+                       New With {.Linea = 4, .Numero = "4010103", .Importe = 12000}}
+            Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, @p1, @p2, @p3, 0, 1)",
+                     cv, l.Linea, Cuenta(l.Numero, "VENTAS " & l.Linea), l.Importe)
+        Next
+
+        Dim filas() As DataRow = Mostrar(Of Contabilidad.RangoSubDiarioVentasCobranzas)("01/03/2024", "31/03/2024")
+
+        Assert.Equal({33000D, 33000D}, {filas.Sum(Function(r) Dec(r("Numero2"))), filas.Sum(Function(r) Dec(r("Numero3")))})
+    End Sub
+
+    ''' <summary>
+    ''' The Sub Diario de Ventas y Cobranzas by date in the main currency, with factor 1, shows a
+    ''' sale of US$ 100 at 7000 as 700000 debited and credited.
+    ''' </summary>
+    <Fact>
+    Public Sub SubDiarioVentasCobranzas_muestra_una_venta_en_dolares_en_la_moneda_principal()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), venta As Long = Siguiente("CODVENTA", "VENTAS"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Ejecutar("INSERT INTO VENTAS (CODVENTA, CODEMPRESA, CODCLIENTE, ESTADO) VALUES (@p0, @p1, @p2, 5)", venta, e.Codigo, cliente)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODVENTA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 7000, 1, 0, 0, 100, 0, 0, 0)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, dolar, venta, #3/5/2024#)
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 1, @p1, 100, 0, 0)", cv, Cuenta("1010101", "CLIENTES"))
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) VALUES (@p0, 2, @p1, 100, 0, 1)", cv, Cuenta("4010101", "VENTAS"))
+
+        Dim frm As Contabilidad.RangoSubDiarioVentasCobranzas = Abrir(Of Contabilidad.RangoSubDiarioVentasCobranzas)()
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBoxFactor").Text = "1"
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim filas() As DataRow = Mostrado()(1).Rows.Cast(Of DataRow).ToArray()
+        frm.Close()
+
+        Assert.Equal({700000D, 700000D}, {filas.Sum(Function(r) Dec(r("Numero2"))), filas.Sum(Function(r) Dec(r("Numero3")))})
     End Sub
 
     ''' <summary>
@@ -195,6 +346,38 @@ Public Class LibrosIvaTests
         Assert.Equal({"002-001-0000010"}, filas.Select(Function(r) CStr(r("Campo7"))).ToArray())
         Assert.Equal({136000D, 100000D, 10000D, 20000D, 1000D, 5000D}, Columnas(filas(0)))
         Assert.Equal({"80099999-2", "DISTRIBUIDORA SA", "12/03/2024"}, {CStr(filas(0)("Campo4")).Trim, CStr(filas(0)("Campo5")), CStr(filas(0)("Campo3")).Trim})
+    End Sub
+
+    ''' <summary>
+    ''' The Libro de Compras of the Hechauka menu in the voucher's own currency (US$, bought at 7000)
+    ''' shows the voucher's amounts as entered: 100 taxed at 10% and 10 VAT, not the taxed base
+    ''' converted to guaranies.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroComprasHechauka_en_la_moneda_del_comprobante_no_convierte_la_gravada()
+        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, '002-001-0000010', @p7, 7000, 7000, 0, 0, 110, 10, 100)",
+                 cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, dolar, #3/12/2024#)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 110, 10)", Siguiente("CODMAGICIVA", "MAGICIVA"), cc, iva10)
+
+        Dim frm As Contabilidad.RangoLibroComprasIvaCOPIA = Abrir(Of Contabilidad.RangoLibroComprasIvaCOPIA)("Libro de Compras")
+        Control(Of TextBox)(frm, "TextBox1").Text = "01/03/2024"
+        Control(Of TextBox)(frm, "TextBox2").Text = "31/03/2024"
+        Control(Of TextBox)(frm, "TextBoxMon").Tag = dolar
+        Control(Of TextBox)(frm, "TextBoxFactor").Text = "7000"
+        Using m As New Mensajes
+            Control(Of Button)(frm, "cmdRango").PerformClick()
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim r As DataRow = Mostrado()(1).Rows.Cast(Of DataRow).Single()
+        frm.Close()
+
+        Assert.Equal({110D, 100D, 10D, 0D, 0D, 0D}, Columnas(r))
     End Sub
 
     ''' <summary>
