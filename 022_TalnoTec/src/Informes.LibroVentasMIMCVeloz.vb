@@ -381,37 +381,6 @@ Partial Public Class Informes
                             End If
 
                         End If
-
-                    Else
-
-                        '*Lleva la conversion usada por ventas de moneda   moneda = 1 *
-                        '*****************************************************************
-
-                        If FactorCambio > 0 Then
-                            If _reader("PORCENTAJEIVA") = 10 Then
-
-                                TGRAVADA10 = Math.Round(((((_reader("IMPORTEGRAVADA") * _reader("COTIZACION1")) / _reader("COEFICIENTEIVA")) * _reader("PORCENTAJEIVA")) / 100), candecimales)
-                                Monto = Math.Round(((_reader("IMPORTEGRAVADA") * _reader("COTIZACION1")) / _reader("COEFICIENTEIVA")), candecimales)
-
-                                TGRAVADA10 = Math.Round((TGRAVADA10 / FactorCambio), candecimales)
-                                Monto = Math.Round((Monto / FactorCambio), candecimales)
-
-
-                            End If
-
-                            If _reader("PORCENTAJEIVA") = 5 Then
-
-                                TGRAVADA5 = Math.Round(((((_reader("IMPORTEGRAVADA") * _reader("COTIZACION1")) / _reader("COEFICIENTEIVA")) * _reader("PORCENTAJEIVA")) / 100), candecimales)
-                                Monto = Math.Round(((_reader("IMPORTEGRAVADA") * _reader("COTIZACION1")) / _reader("COEFICIENTEIVA")), candecimales)
-
-                                TGRAVADA5 = Math.Round((TGRAVADA5 / FactorCambio), candecimales)
-                                Monto = Math.Round((Monto / FactorCambio), candecimales)
-                            End If
-
-                            Exenta = Exenta + Math.Round((Math.Round((_reader("IMPORTEEXENTA") * _reader("COTIZACION1")), candecimales) / FactorCambio), candecimales)
-
-                        End If
-
                     End If
 
                     '************************************************************************************************************************************************************************************************
