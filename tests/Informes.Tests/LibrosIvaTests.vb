@@ -30,6 +30,20 @@ Public Class LibrosIvaTests
         Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, " & columna & ", CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 21000, 1000)", Siguiente("CODMAGICIVA", "MAGICIVA"), codigo, iva5)
     End Sub
 
+    ''' <summary>The client PEREZ ANA of the company; returns its code.</summary>
+    Private Function CrearCliente() As Long
+        Dim c As Long = Siguiente("CODCLIENTE", "CLIENTES")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", c, e.Codigo)
+        Return c
+    End Function
+
+    ''' <summary>The company's US$, currency number 2, with the given decimals; returns its code.</summary>
+    Private Function CrearDolar(Optional ByVal decimales As Integer = 2) As Long
+        Dim d As Long = Siguiente("CODMONEDA", "MONEDA")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', @p2, 2)", d, e.Codigo, decimales)
+        Return d
+    End Function
+
     Private Function Mostrar(Of T As {Form, New})(ByVal desde As String, ByVal hasta As String, Optional ByVal titulo As String = Nothing) As DataRow()
         Dim frm As T = Abrir(Of T)(titulo)
         Control(Of TextBox)(frm, "TextBox1").Text = desde
@@ -51,8 +65,7 @@ Public Class LibrosIvaTests
 
     <Fact>
     Public Sub LibroVentas_separa_gravadas_e_impuestos_por_tasa()
-        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES")
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Dim cliente As Long = CrearCliente()
         For Each v In {New With {.Num = "001-001-0000001", .Fecha = #3/5/2024#, .Anulado = 0}, New With {.Num = "001-001-0000002", .Fecha = #3/6/2024#, .Anulado = 1},
                        New With {.Num = "001-001-0000003", .Fecha = #4/2/2024#, .Anulado = 0}}
             Dim cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
@@ -79,8 +92,7 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub LibroVentasMultiIva_lee_la_venta_de_una_tasa_por_su_linea_de_iva()
-        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Dim cliente As Long = CrearCliente(), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
         Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
                  "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 1, 0, 0, 5000, 21000, 1000, 20000)",
@@ -100,10 +112,8 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub LibroVentasMultiIva_convierte_con_una_cotizacion_menor_que_uno()
-        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Dim dolar As Long = CrearDolar(), cliente As Long = CrearCliente(), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
         Poner("MONEDA2", "2")
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
         Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
                  "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 0.4, 0, 0, 5000, 21000, 1000, 20000)",
@@ -132,10 +142,8 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub LibroVentasMultiIva_convierte_la_gravada_de_una_venta_sin_lineas_de_iva()
-        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Dim dolar As Long = CrearDolar(), cliente As Long = CrearCliente(), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
         Poner("MONEDA2", "2")
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
         Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
                  "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 0.4, 0, 0, 5000, 21000, 1000, 20000)",
@@ -163,8 +171,7 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub ControlLibroVentasMultiCuentas_lista_la_sucursal_elegida()
-        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Dim cliente As Long = CrearCliente(), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
         Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
                  "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, '001-001-0000001', @p7, 1, 1, 0, 0, 0, 33000, 3000, 30000)",
@@ -194,9 +201,7 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub LibroVentas_deja_la_gravada_de_una_venta_del_stock_en_su_moneda()
-        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 0, 2)", dolar, e.Codigo)
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Dim dolar As Long = CrearDolar(0), cliente As Long = CrearCliente(), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
         Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODVENTA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
                  "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, @p0, '001-001-0000001', @p7, 7300, 7300, 0, 0, 0, 131000, 11000, 120000)",
@@ -226,8 +231,7 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub SubDiarioVentasCobranzas_acredita_la_exenta()
-        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), venta As Long = Siguiente("CODVENTA", "VENTAS"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Dim cliente As Long = CrearCliente(), venta As Long = Siguiente("CODVENTA", "VENTAS"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
         Ejecutar("INSERT INTO VENTAS (CODVENTA, CODEMPRESA, CODCLIENTE, ESTADO) VALUES (@p0, @p1, @p2, 5)", venta, e.Codigo, cliente)
         Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODVENTA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
@@ -249,8 +253,7 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub SubDiarioVentasCobranzas_lista_una_venta_de_tres_cuentas()
-        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), venta As Long = Siguiente("CODVENTA", "VENTAS"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Dim cliente As Long = CrearCliente(), venta As Long = Siguiente("CODVENTA", "VENTAS"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
         Ejecutar("INSERT INTO VENTAS (CODVENTA, CODEMPRESA, CODCLIENTE, ESTADO) VALUES (@p0, @p1, @p2, 5)", venta, e.Codigo, cliente)
         Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODVENTA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
@@ -274,9 +277,7 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub SubDiarioVentasCobranzas_muestra_una_venta_en_dolares_en_la_moneda_principal()
-        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), venta As Long = Siguiente("CODVENTA", "VENTAS"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
+        Dim dolar As Long = CrearDolar(), cliente As Long = CrearCliente(), venta As Long = Siguiente("CODVENTA", "VENTAS"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
         Ejecutar("INSERT INTO VENTAS (CODVENTA, CODEMPRESA, CODCLIENTE, ESTADO) VALUES (@p0, @p1, @p2, 5)", venta, e.Codigo, cliente)
         Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODVENTA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
@@ -306,11 +307,9 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub SubDiarioVentas_convierte_con_la_cotizacion_de_la_venta()
-        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Dim dolar As Long = CrearDolar(), cliente As Long = CrearCliente(), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
         Ejecutar("UPDATE CONFIGURACION SET MONEDA2 = @p1 WHERE CODEMPRESA = @p0", e.Codigo, dolar)
         Sesion()
-        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'PEREZ', 'ANA', '80012345-1')", cliente, e.Codigo)
         Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
                  "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, 6500.4, 0, 0, 650040, 0, 0, 0)",
@@ -355,8 +354,7 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub LibroComprasHechauka_en_la_moneda_del_comprobante_no_convierte_la_gravada()
-        Dim dolar As Long = Siguiente("CODMONEDA", "MONEDA"), proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
-        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '2', 'DOLARES', 'US$', 2, 2)", dolar, e.Codigo)
+        Dim dolar As Long = CrearDolar(), proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
         Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
         Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
