@@ -16,7 +16,7 @@ Partial Class Cliente
     'Requerido por el Diseñador de Windows Forms
     Private components As System.ComponentModel.IContainer
 
-    ' Captions that Cliente.Designer.vb and Cliente.2.Designer.vb do not declare.
+    ' Captions that Cliente.Designer.vb and Cliente.ControlesFichas.Designer.vb do not declare.
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label23 As System.Windows.Forms.Label
     Friend WithEvents Label28 As System.Windows.Forms.Label
