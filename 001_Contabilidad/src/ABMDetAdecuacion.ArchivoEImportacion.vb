@@ -306,7 +306,7 @@ Partial Public Class ABMDetAdecuacion
     ''' Uppercases the first character and every character after a space, and lowercases the rest:
     ''' "CAJA Y BANCOS" becomes "Caja Y Bancos".
     ''' </summary>
-    Private Function Aaaa(ByVal temp As String) As String
+    Private Function MayusculaInicial(ByVal temp As String) As String
 
         Dim fila As Long
         Dim T, ptr As String
@@ -333,7 +333,7 @@ Partial Public Class ABMDetAdecuacion
             End If
         Next
 
-        Aaaa = ptr
+        MayusculaInicial = ptr
     End Function
 
     Private Sub ImportarFormatear()
@@ -389,7 +389,7 @@ Partial Public Class ABMDetAdecuacion
                     ' closing.
                     Case 4
                         jCta = jCta + 1
-                        nom = Aaaa(nom)
+                        nom = MayusculaInicial(nom)
                         Call Cabecera(jCta, nom, "F") 'flecha
                         Call Detalles(jCta, nro, 1, nom)
                         sumador = True 'imprimir sumas
