@@ -292,13 +292,13 @@ Public Class BuscarPresupuesto
     ''' callers must set it afterwards.
     ''' </summary>
     Sub Cargar_Datos(ByRef dr As SqlClient.SqlDataReader)
-        Dim socio As String
+        Dim anho As String
 
         Try
             items = 0
             Do While (dr.Read)
-                socio = (dr.Item("codanho"))
-                Me.lstDetalle1.Items.Add(socio.Trim)
+                anho = (dr.Item("codanho"))
+                Me.lstDetalle1.Items.Add(anho.Trim)
                 items = items + 1
             Loop
         Finally
