@@ -59,45 +59,45 @@ Partial Public Class Asientos
         carpeta = System.IO.Path.GetDirectoryName(xRuta)
 
         fiDatos = New System.IO.FileInfo(carpeta & "\" & "ElriVo.xml")
-        Dim nx As Xml.XmlNode
-        Dim xdp As New Xml.XmlDocument
+        Dim nodo As Xml.XmlNode
+        Dim documentoXml As New Xml.XmlDocument
         Dim Color As Color
 
-        xdp.Load(fiDatos.FullName)
+        documentoXml.Load(fiDatos.FullName)
 
-        For Each nx In xdp("configuration")("Usuario")
-            If nx.Name = "add" Then
+        For Each nodo In documentoXml("configuration")("Usuario")
+            If nodo.Name = "add" Then
                 ' Keys are the form's Name with an optional suffix, so several forms can share one
                 ' file.
-                If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
-                    If nx.Attributes.GetNamedItem("value").Value = "1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                    If nodo.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = FormWindowState.Maximized
                     Else
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nx.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
-                If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nx.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
 
-                If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Ultimo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Ultimo" Then
                     ' Val returns 0 for empty or non-numeric text, so only a non-zero number turns
                     ' the option on.
-                    CheckBox2.Checked = (Val(nx.Attributes.GetNamedItem("value").Value) <> 0)
+                    CheckBox2.Checked = (Val(nodo.Attributes.GetNamedItem("value").Value) <> 0)
                 End If
-                If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Nuevo" Then
-                    CheckBox1.Checked = (Val(nx.Attributes.GetNamedItem("value").Value) <> 0)
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Nuevo" Then
+                    CheckBox1.Checked = (Val(nodo.Attributes.GetNamedItem("value").Value) <> 0)
                 End If
                 ' This key has no form-name prefix. _Closing does not write it, so CheckBox3 is
                 ' only read from the file and never saved here.
-                If nx.Attributes.GetNamedItem("key").Value = "AsientosControlMes" Then
-                    CheckBox3.Checked = (Val(nx.Attributes.GetNamedItem("value").Value) <> 0)
+                If nodo.Attributes.GetNamedItem("key").Value = "AsientosControlMes" Then
+                    CheckBox3.Checked = (Val(nodo.Attributes.GetNamedItem("value").Value) <> 0)
                 End If
             End If
         Next
@@ -119,46 +119,46 @@ Partial Public Class Asientos
         carpeta = System.IO.Path.GetDirectoryName(xRuta)
 
         fiDatos = New System.IO.FileInfo(carpeta & "\" & "ElriVo.xml")
-        Dim nx As Xml.XmlNode
-        Dim xdp As New Xml.XmlDocument
+        Dim nodo As Xml.XmlNode
+        Dim documentoXml As New Xml.XmlDocument
 
 
-        xdp.Load(fiDatos.FullName)
+        documentoXml.Load(fiDatos.FullName)
 
-        For Each nx In xdp("configuration")("Usuario")
-            If nx.Name = "add" Then
-                If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+        For Each nodo In documentoXml("configuration")("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
                     If Me.WindowState = FormWindowState.Maximized Then
-                        nx.Attributes.GetNamedItem("value").Value = "1"
+                        nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
-                        nx.Attributes.GetNamedItem("value").Value = "0"
+                        nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    nx.Attributes.GetNamedItem("value").Value = Color1
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    nx.Attributes.GetNamedItem("value").Value = Color2
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
-                If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Ultimo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Ultimo" Then
                     If CheckBox2.Checked Then
-                        nx.Attributes.GetNamedItem("value").Value = "1"
+                        nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
-                        nx.Attributes.GetNamedItem("value").Value = "0"
+                        nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If nx.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Nuevo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Nuevo" Then
                     If CheckBox1.Checked Then
-                        nx.Attributes.GetNamedItem("value").Value = "1"
+                        nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
-                        nx.Attributes.GetNamedItem("value").Value = "0"
+                        nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
 
                 End If
             End If
         Next
         ' Saves over the whole file, including other forms' entries loaded above.
-        xdp.Save(fiDatos.FullName)
+        documentoXml.Save(fiDatos.FullName)
 
 
     End Sub
