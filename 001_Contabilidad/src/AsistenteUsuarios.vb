@@ -113,8 +113,8 @@ Public Class AsistenteUsuarios
                         Nivel = "Operador"
                 End Select
 
-                ListBox1.Items.Add(CStr(Usuario.Trim) + "        " + "#" + "******" + " " + "@" + CStr(Nivel.Trim))
-                PasswordsUsuarios.Add(CStr(Password.Trim))
+                ListBox1.Items.Add(Usuario.Trim + "        " + "#" + "******" + " " + "@" + Nivel.Trim)
+                PasswordsUsuarios.Add(Password.Trim)
                 cont += 1
             End While
         Finally
@@ -178,19 +178,19 @@ Public Class AsistenteUsuarios
                         Cuenta = CStr(ListBox1.SelectedItems(i))
                         Try
                             While j <= Len(Cuenta) - 1
-                                If CStr(Cuenta.Substring(j, 1)) = "#" Then
+                                If Cuenta.Substring(j, 1) = "#" Then
                                     k = j + 1
                                     While k <= Len(Cuenta) - 1
-                                        If CStr(Cuenta.Substring(k, 1)) = "@" Then
-                                            NivelW = CStr(Cuenta.Substring(k + 1, Len(Cuenta) - k - 1))
+                                        If Cuenta.Substring(k, 1) = "@" Then
+                                            NivelW = Cuenta.Substring(k + 1, Len(Cuenta) - k - 1)
                                             GoTo sale
                                         Else
-                                            Password = Password + CStr(Cuenta.Substring(k, 1))
+                                            Password = Password + Cuenta.Substring(k, 1)
                                         End If
                                         k += 1
                                     End While
                                 End If
-                                Usuario = Usuario + CStr(Cuenta.Substring(j, 1))
+                                Usuario = Usuario + Cuenta.Substring(j, 1)
                                 j += 1
                             End While
                         Catch ex As Exception
@@ -200,7 +200,7 @@ sale:
                         Cuenta = Usuario
                         If Cuenta <> "" And Password <> "" And NivelW <> "" Then
                             Password = PasswordsUsuarios(ListBox1.SelectedIndices(i))
-                            If UsuarioK.ExisteUsuario(CStr(Cuenta.Trim), CStr(Password.Trim), CLng(ListBox4.SelectedItem)) = False Then
+                            If UsuarioK.ExisteUsuario(Cuenta.Trim, Password.Trim, CLng(ListBox4.SelectedItem)) = False Then
                                 Select Case NivelW
                                     Case "Administrador"
                                         NivelW = CStr(1)
@@ -209,7 +209,7 @@ sale:
                                     Case "Operador"
                                         NivelW = CStr(3)
                                 End Select
-                                If UsuarioK.Insertar(CLng(ListBox4.SelectedItem), CStr(Cuenta.Trim), CStr(Password.Trim), _
+                                If UsuarioK.Insertar(CLng(ListBox4.SelectedItem), Cuenta.Trim, Password.Trim, _
                                                      CInt(NivelW), CStr(Contabilidad.Principal.UsuCodigo)) = 0 Then noAgrego = True
                             End If
                         End If
