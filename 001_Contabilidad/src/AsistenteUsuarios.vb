@@ -125,11 +125,11 @@ Public Class AsistenteUsuarios
 
 
     Sub CargarEmpresas()
-        Dim EmpresaK As New SentEmpresa.Empresa
+        Dim empresasent As New SentEmpresa.Empresa
         Dim Descripcion, EmpCodigo, Predeterminada As String
         Dim cont As Integer = 0
         Dim lector As SqlClient.SqlDataReader
-        lector = EmpresaK.TodosLasEmpresas()
+        lector = empresasent.TodosLasEmpresas()
         Try
             While lector.Read
                 Descripcion = CStr(lector.Item("Descripcion"))
@@ -163,7 +163,7 @@ Public Class AsistenteUsuarios
                 frmMensaje.ShowDialog()
                 If frmMensaje.DialogResult = Windows.Forms.DialogResult.Yes Then
 
-                    Dim UsuarioK As New sentUsuario.Usuario
+                    Dim usuariosent As New sentUsuario.Usuario
 
                     Dim i, j, k As Integer, noAgrego As Boolean = False
                     Dim Cuenta, Usuario, Password, NivelW As String
@@ -200,7 +200,7 @@ sale:
                         Cuenta = Usuario
                         If Cuenta <> "" And Password <> "" And NivelW <> "" Then
                             Password = PasswordsUsuarios(ListBox1.SelectedIndices(i))
-                            If UsuarioK.ExisteUsuario(Cuenta.Trim, Password.Trim, CLng(ListBox4.SelectedItem)) = False Then
+                            If usuariosent.ExisteUsuario(Cuenta.Trim, Password.Trim, CLng(ListBox4.SelectedItem)) = False Then
                                 Select Case NivelW
                                     Case "Administrador"
                                         NivelW = CStr(1)
@@ -209,7 +209,7 @@ sale:
                                     Case "Operador"
                                         NivelW = CStr(3)
                                 End Select
-                                If UsuarioK.Insertar(CLng(ListBox4.SelectedItem), Cuenta.Trim, Password.Trim, _
+                                If usuariosent.Insertar(CLng(ListBox4.SelectedItem), Cuenta.Trim, Password.Trim, _
                                                      CInt(NivelW), CStr(Contabilidad.Principal.UsuCodigo)) = 0 Then noAgrego = True
                             End If
                         End If
