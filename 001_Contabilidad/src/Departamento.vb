@@ -289,12 +289,10 @@ Partial Public Class Departamento
     ''' </summary>
     Sub descri_tabla()
         'sentencia que obtiene el codigo de la tabla
-        Dim DesProd As Long = sentFuncion.Validar_Tabla("CODPAIS", "PAIS", "NUMPAIS", TextBox2.Text, cod_Empresa)
-        codPais = DesProd
+        codPais = sentFuncion.Validar_Tabla("CODPAIS", "PAIS", "NUMPAIS", TextBox2.Text, cod_Empresa)
         'Sentencia que obtiene la descripcion de la tabla
 
-        Dim LaDesProd As String = sentFuncion.Descripcion_Tabla("DESPAIS", "PAIS", "NUMPAIS", TextBox2.Text, cod_Empresa)
-        Label4.Text = LaDesProd
+        Label4.Text = sentFuncion.Descripcion_Tabla("DESPAIS", "PAIS", "NUMPAIS", TextBox2.Text, cod_Empresa)
     End Sub
     'Sub para mover entre los registros de la base "Primero"
     Private Sub cmdPrimero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrimero.Click
