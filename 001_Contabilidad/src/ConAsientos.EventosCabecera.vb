@@ -90,14 +90,14 @@ Partial Public Class ConAsientos
     Private Sub cmdEliminar_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmdEliminar.KeyDown
         If e.Control = True Then
             ' Holds the Ctrl state until a KeyUp without Ctrl resets it.
-            Control = True
+            ctrlPresionado = True
             e.Handled = True
         End If
     End Sub
 
     Private Sub cmdEliminar_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmdEliminar.KeyUp
         If e.Control = False Then
-            Control = False
+            ctrlPresionado = False
             e.Handled = True
         End If
 

@@ -606,16 +606,16 @@ Partial Public Class ConAsientos
             Mensaje("El asiento se ya se ha cerrado, imposible eliminarlo")
             Exit Sub
         End If
-        ' Control lets one call delete a generated entry. It is reset once this check is passed,
+        ' ctrlPresionado lets one call delete a generated entry. It is reset once this check is passed,
         ' so the next deletion is checked again.
-        If cbGenerado.Checked = True And Control = False Then
+        If cbGenerado.Checked = True And ctrlPresionado = False Then
             Dim strMensaje As String = "El asiento ha sido generado, únicamente es posible eliminarlo desde el origen"
             strMensaje += sentFuncion.AsientoDeDonde(EmpCodigo, CLng(txtCodAsiento.Text))
             Mensaje(strMensaje)
             Exit Sub
         End If
 
-        Control = False
+        ctrlPresionado = False
         If cbHistorico.Checked = True Then
             Mensaje("El asiento pertenece a un histórico y no es posible su eliminación")
             Exit Sub

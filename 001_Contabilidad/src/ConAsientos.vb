@@ -102,7 +102,7 @@ Partial Public Class ConAsientos
     Friend WithEvents Linea5 As System.Windows.Forms.Label
     Friend WithEvents Linea6 As System.Windows.Forms.Label
     Dim FilaElegida As Integer
-    Dim Control As Boolean = False
+    Dim ctrlPresionado As Boolean = False
     Friend WithEvents lblDiferencia As System.Windows.Forms.Label
     Friend WithEvents cbHistorico As System.Windows.Forms.CheckBox
     Friend WithEvents txtMoneda As System.Windows.Forms.TextBox
