@@ -588,7 +588,7 @@ Public Class BuscarPresupuesto
                 ' those of the new one.
                 Call limpiar()
                 ' Years are listed for the account id and the current company.
-                dr = datosPresupuesto.BuscarPresupuesto(CLng(iddato.ToString), CStr(Principal.EmpCodigo))
+                dr = datosPresupuesto.BuscarPresupuesto(iddato, CStr(Principal.EmpCodigo))
                 Call Cargar_Datos(dr)
                 ' This must stay after Cargar_Datos, which always sets encontrado back to False on
                 ' its way out. Swapping the two lines would leave the dialog unable to return OK.

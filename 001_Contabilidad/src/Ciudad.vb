@@ -408,7 +408,7 @@ Public Class Ciudad
         Dim nro_codigo As String
         If cmdGrabar.Text = "&Grabar" Then
             nro_codigo = sentCiudad.Insertar(1, Principal.UsuCodigo, cod_Empresa, TextBox3.Text, TextBox4.Text, codDepartamento)
-            TextBox1.Text = CStr(nro_codigo)
+            TextBox1.Text = nro_codigo
 
             ' The returned code counts as saved when it converts to a number above zero.
             If TextBox1.Text > 0 Then
