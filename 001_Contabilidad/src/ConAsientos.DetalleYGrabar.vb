@@ -328,8 +328,7 @@ Partial Public Class ConAsientos
                 .Cargar_Datos(rs)
                 .ShowDialog()
                 If frmBuscar.DialogResult = Windows.Forms.DialogResult.OK Then
-                    Dim Setting As Parametros = .ResultadoBusqueda
-                    txtAsiento1.SetText(Setting.NumBuscarCuenta)
+                    txtAsiento1.SetText(.ResultadoBusqueda.NumBuscarCuenta)
                 End If
                 .Dispose()
             End With
