@@ -550,7 +550,7 @@ Partial Public Class ConProcesos
             frm.ShowDialog()
             If frm.DialogResult = Windows.Forms.DialogResult.OK Then
                 Dim datos As Parametros
-                Dim moneda As New SentModelo.Modelo
+                Dim modelo As New SentModelo.Modelo
                 Dim ds As New DataSet
                 datos = frm.ResultadoBusqueda
                 ' Adding a binding pushes the chosen row's DESMODELO into Text and CODMODELO into
@@ -558,7 +558,7 @@ Partial Public Class ConProcesos
                 ' tying it to the DataSet, which is disposed next. "Table" is the default name
                 ' ADO.NET gives the first filled table.
                 TextBox3.DataBindings.Clear()
-                ds = moneda.DsRecorrerDescripcion(datos.CodBuscar)
+                ds = modelo.DsRecorrerDescripcion(datos.CodBuscar)
                 TextBox3.DataBindings.Add(New Windows.Forms.Binding("Text", ds, "Table.DESMODELO"))
                 TextBox3.DataBindings.Add(New Windows.Forms.Binding("Tag", ds, "Table.CODMODELO"))
                 TextBox3.DataBindings.Clear()
