@@ -110,14 +110,14 @@ Partial Public Class ABMDetAdecuacion
                         Next
                         'cargar cabecera
 
-                        Dim jm As Integer = detAdecuacion.Rows.Count + 1
+                        Dim nLinea As Integer = detAdecuacion.Rows.Count + 1
                         Dim Rowx As DataRow = detAdecuacion.NewRow
-                        Rowx.Item("Lin") = jm
+                        Rowx.Item("Lin") = nLinea
                         detAdecuacion.Rows.Add(Rowx)
 
-                        detAdecuacion.Rows(jm - 1).Item("Codigo") = CodLinea
-                        detAdecuacion.Rows(jm - 1).Item("Descripcion") = Desc
-                        detAdecuacion.Rows(jm - 1).Item("Simbolo") = simbolo
+                        detAdecuacion.Rows(nLinea - 1).Item("Codigo") = CodLinea
+                        detAdecuacion.Rows(nLinea - 1).Item("Descripcion") = Desc
+                        detAdecuacion.Rows(nLinea - 1).Item("Simbolo") = simbolo
 
                     ElseIf lin <> "#@DETALLE#@" Then
                         If lin <> "" Then
@@ -541,20 +541,20 @@ Partial Public Class ABMDetAdecuacion
     End Sub
 
     ''' <summary>
-    ''' Lin is the 1-based position. The row is added first and then filled through index jm - 1,
+    ''' Lin is the 1-based position. The row is added first and then filled through index nLinea - 1,
     ''' which relies on rows only ever being appended.
     ''' </summary>
     Private Sub Cabecera(ByVal codigo As Long, ByVal descripcion As String, ByVal simbolo As String)
 
         'llenar el datagrid de cabecera
-        Dim jm As Long = detAdecuacion.Rows.Count + 1
+        Dim nLinea As Long = detAdecuacion.Rows.Count + 1
         Dim Rowx As DataRow = detAdecuacion.NewRow
-        Rowx.Item("Lin") = jm
+        Rowx.Item("Lin") = nLinea
         detAdecuacion.Rows.Add(Rowx)
 
-        detAdecuacion.Rows(jm - 1).Item("Codigo") = codigo
-        detAdecuacion.Rows(jm - 1).Item("Descripcion") = descripcion
-        detAdecuacion.Rows(jm - 1).Item("Simbolo") = simbolo
+        detAdecuacion.Rows(nLinea - 1).Item("Codigo") = codigo
+        detAdecuacion.Rows(nLinea - 1).Item("Descripcion") = descripcion
+        detAdecuacion.Rows(nLinea - 1).Item("Simbolo") = simbolo
 
     End Sub
 
