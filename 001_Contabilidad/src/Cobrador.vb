@@ -535,13 +535,11 @@ Public Class Cobrador
     ''' </summary>
     Public Sub buscar()
         'inicio de la busqueda
-        Dim nombre_tabla As String = "DESCOBRADOR"
-        Dim campo_para_busqueda As String = nombre_tabla
         Dim nueva_busqueda As New Buscar
         Dim fun As New Funcion.Funcion
         nueva_busqueda.Text = "Vendedor"
         With nueva_busqueda
-            .Cargar_Datos(fun.Buscar("CODCOBRADOR", "NUMCOBRADOR", campo_para_busqueda, "COBRADOR", EmpCodigo, 1, ""))
+            .Cargar_Datos(fun.Buscar("CODCOBRADOR", "NUMCOBRADOR", "DESCOBRADOR", "COBRADOR", EmpCodigo, 1, ""))
         End With
         nueva_busqueda.ShowDialog()
         If nueva_busqueda.DialogResult = Windows.Forms.DialogResult.OK Then
@@ -558,12 +556,11 @@ Public Class Cobrador
     ''' </summary>
     Public Sub buscar_tabla(ByVal nombre_tabla As String, ByVal campo_para_busqueda As String, ByVal nombre_campo_codigo As String, ByVal nombre_campo_numcodigo As String)
         'inicio de la busqueda
-        Dim campo_busqueda As String = campo_para_busqueda
         Dim nueva_busqueda As New Buscar
         Dim fun As New Funcion.Funcion
         nueva_busqueda.Text = nombre_tabla
         With nueva_busqueda
-            .Cargar_Datos(fun.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campo_busqueda, nombre_tabla, EmpCodigo, 1, ""))
+            .Cargar_Datos(fun.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campo_para_busqueda, nombre_tabla, EmpCodigo, 1, ""))
         End With
         nueva_busqueda.ShowDialog()
         If nueva_busqueda.DialogResult = Windows.Forms.DialogResult.OK Then
