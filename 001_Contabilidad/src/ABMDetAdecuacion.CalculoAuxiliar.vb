@@ -328,14 +328,12 @@ Partial Public Class ABMDetAdecuacion
 
     Public Sub buscar_tabla(ByVal nombre_tabla As String, ByVal campo_para_busqueda As String, ByVal nombre_campo_codigo As String, ByVal nombre_campo_numcodigo As String)
 
-        Dim campo As String = campo_para_busqueda
-
         Dim frmbuscarCombo As Buscar = New Buscar
         ' This local instance hides the form-level sentFuncion.
         Dim sentFuncion As Funcion.Funcion = New Funcion.Funcion
 
         frmbuscarCombo.Text = nombre_tabla
-        frmbuscarCombo.Cargar_Datos(sentFuncion.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campo, nombre_tabla, EmpCodigo, 1, ""))
+        frmbuscarCombo.Cargar_Datos(sentFuncion.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campo_para_busqueda, nombre_tabla, EmpCodigo, 1, ""))
 
         frmbuscarCombo.ShowDialog()
         If frmbuscarCombo.DialogResult = DialogResult.OK Then
