@@ -186,8 +186,7 @@ Public Class ConPlanDeCuentas
         TextBox5.DataBindings.Add(New Binding("Text", DsMover, "Table.SUBCUENTAMOD"))
 
         'Para que cargue en minuscula
-        Dim Linea As String = TxtConta1.Text
-        TxtConta1.SetText(Linea)
+        TxtConta1.SetText(TxtConta1.Text)
 
         ' From here TxtConta1 keeps the loaded number but no longer follows DsMover, so typing in
         ' it does not write back into DsMover.
@@ -248,8 +247,7 @@ Public Class ConPlanDeCuentas
         TextBox5.DataBindings.Add(New Binding("Text", DsMover, "Table.SUBCUENTAMOD"))
 
         'Para que cargue en minuscula
-        Dim Linea As String = TxtConta1.Text
-        TxtConta1.SetText(Linea)
+        TxtConta1.SetText(TxtConta1.Text)
 
         TxtConta1.DataBindings.Clear()
 
