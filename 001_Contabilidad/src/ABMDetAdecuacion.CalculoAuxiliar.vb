@@ -90,11 +90,11 @@ Partial Public Class ABMDetAdecuacion
     Private Sub txtdesde1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDesde1.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
 
-        Dim Vec As Object
+        Dim Permitidos As Object
         ' Only digits, "/", Backspace, Enter and "*" are accepted; any other key is zeroed and
         ' swallowed below.
-        Vec = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
-        If InStr(Vec, Chr(KeyAscii)) = 0 Then
+        Permitidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
+        If InStr(Permitidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             ' Enter moves through the fields in the order Desde1, Hasta1, Desde2, Hasta2, Desde3,
@@ -116,9 +116,9 @@ Partial Public Class ABMDetAdecuacion
     Private Sub txthasta1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtHasta1.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
 
-        Dim Vec As Object
-        Vec = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
-        If InStr(Vec, Chr(KeyAscii)) = 0 Then
+        Dim Permitidos As Object
+        Permitidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
+        If InStr(Permitidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then Me.TxtDesde2.Focus()
@@ -136,9 +136,9 @@ Partial Public Class ABMDetAdecuacion
     Private Sub TxtDesde2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDesde2.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
 
-        Dim Vec As Object
-        Vec = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
-        If InStr(Vec, Chr(KeyAscii)) = 0 Then
+        Dim Permitidos As Object
+        Permitidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
+        If InStr(Permitidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then Me.TxtHasta2.Focus()
@@ -157,9 +157,9 @@ Partial Public Class ABMDetAdecuacion
     Private Sub TxtHasta2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtHasta2.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
 
-        Dim Vec As Object
-        Vec = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
-        If InStr(Vec, Chr(KeyAscii)) = 0 Then
+        Dim Permitidos As Object
+        Permitidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
+        If InStr(Permitidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then Me.TxtDesde3.Focus()
@@ -178,9 +178,9 @@ Partial Public Class ABMDetAdecuacion
     Private Sub TxtDesde3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDesde3.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
 
-        Dim Vec As Object
-        Vec = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
-        If InStr(Vec, Chr(KeyAscii)) = 0 Then
+        Dim Permitidos As Object
+        Permitidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
+        If InStr(Permitidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then Me.TxtHasta3.Focus()
@@ -198,9 +198,9 @@ Partial Public Class ABMDetAdecuacion
     Private Sub Txthasta3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtHasta3.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
 
-        Dim Vec As Object
-        Vec = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
-        If InStr(Vec, Chr(KeyAscii)) = 0 Then
+        Dim Permitidos As Object
+        Permitidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Return) & "*"
+        If InStr(Permitidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then Me.txtDesde1.Focus()
@@ -347,10 +347,10 @@ Partial Public Class ABMDetAdecuacion
     Private Sub txtMone_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMone.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
 
-        Dim Vec As Object
+        Dim Permitidos As Object
         ' The punctuation list includes "*", so the search branch below can be reached.
-        Vec = ",.-;:_´ç¨Ç`+^*¡ºª!·$%&/()=?¿¡\|@#~€¬[]{}<>" & "abcdefghijklmnñopqrstuvwxyz" & "ABCDEFGHIJKLMNÑOPQRSTUVWXYZ" & "áéíóúÁÉÍÓÚ@0123456789" & Chr(Keys.Back) & Chr(Keys.Return) & " "
-        If InStr(Vec, Chr(KeyAscii)) = 0 Then
+        Permitidos = ",.-;:_´ç¨Ç`+^*¡ºª!·$%&/()=?¿¡\|@#~€¬[]{}<>" & "abcdefghijklmnñopqrstuvwxyz" & "ABCDEFGHIJKLMNÑOPQRSTUVWXYZ" & "áéíóúÁÉÍÓÚ@0123456789" & Chr(Keys.Back) & Chr(Keys.Return) & " "
+        If InStr(Permitidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             ' Enter moves to the exchange-rate field and selects its text so typing replaces it.
