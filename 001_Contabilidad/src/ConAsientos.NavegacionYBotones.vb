@@ -148,16 +148,16 @@ Partial Public Class ConAsientos
         Dim KeyAscii As Short = Asc(e.KeyChar)
         Dim frmBuscar As Buscar
         Dim lparam As Parametros
-        Dim BD As Funcion.Funcion
+        Dim fun As Funcion.Funcion
 
         ' The asterisk opens the lookup only while cmdGrabar is enabled; Handled keeps it out of
         ' the text either way.
         If KeyAscii = 42 Then
             If Me.cmdGrabar.Enabled = True Then
                 frmBuscar = New Buscar()
-                BD = New Funcion.Funcion()
+                fun = New Funcion.Funcion()
                 frmBuscar.Text = "Centro de Costo"
-                frmBuscar.Cargar_Datos(BD.Buscar("CODCENTRO", "NUMCENTRO", "DESCENTRO", "CENTROCOSTO", CStr(EmpCodigo), 0, ""))
+                frmBuscar.Cargar_Datos(fun.Buscar("CODCENTRO", "NUMCENTRO", "DESCENTRO", "CENTROCOSTO", CStr(EmpCodigo), 0, ""))
                 frmBuscar.ShowDialog()
                 If frmBuscar.DialogResult = Windows.Forms.DialogResult.OK Then
                     lparam = frmBuscar.ResultadoBusqueda
