@@ -392,10 +392,10 @@ Public Class ABMAdecuacion
             .Cargar_Datos(sentFuncion.Buscar("distinct(CodAdecuacion)", "distinct(CodAdecuacion)", "DesAdecuacion", "Adecuacion", EmpCodigo, 0, Sql))
             .ShowDialog()
             If .DialogResult = DialogResult.OK Then
-                Dim Buscar As Parametros
-                Buscar = .ResultadoBusqueda
-                TextBox1.Text = Buscar.CodBuscar
-                AsignarDataBindsBuscar(Buscar.CodBuscar)
+                Dim resultado As Parametros
+                resultado = .ResultadoBusqueda
+                TextBox1.Text = resultado.CodBuscar
+                AsignarDataBindsBuscar(resultado.CodBuscar)
             End If
             .Dispose()
         End With
