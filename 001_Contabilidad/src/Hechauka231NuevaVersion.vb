@@ -188,9 +188,9 @@ Public Class Hechauka231NuevaVersion
         ' name whatever the regional short date format is.
         Dim DiA As String = Now.ToString("dd")
         Dim MeS As String = Now.ToString("MM")
-        Dim ANogua As String = Now.ToString("yyyy")
+        Dim Anio As String = Now.ToString("yyyy")
         Dim Fecha As String
-        Fecha = ANogua & MeS
+        Fecha = Anio & MeS
         Return Fecha
     End Function
 
