@@ -207,7 +207,7 @@ Te:
                                         ' level 5. Levels outside 1 to 5 get no number, indented
                                         ' name or amount.
                                         Dim cta1 As String = "                                                                                                                                                                                                                                                               "
-                                        Dim My As Long = Len(Str(To_Rs))
+                                        Dim LongitudNumero As Long = Len(Str(To_Rs))
                                         Select Case Nivel
                                             Case 1
                                                 recibo.Item("Campo1") = NombreCta
