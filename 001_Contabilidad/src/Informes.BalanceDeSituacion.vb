@@ -158,7 +158,7 @@ Partial Public Class Informes
                                     NumCta = dar.Item("NUMPLANCUENTA")
                                     Orden = Val(NumCta.Substring(0, Len(Ingresos))) '"Ingresos"
                                     If Orden = Val(Ingresos) Then
-                                        To_Rs = CDec(SumHB) - CDec(SumDH) 'Haber menos debe
+                                        To_Rs = SumHB - SumDH 'Haber menos debe
                                         GoTo Te
                                     End If
 
@@ -169,21 +169,21 @@ Partial Public Class Informes
                                     If Pas = 0 Then
                                         Orden = Val(NumCta.Substring(0, Len(Activo))) '"Activo"
                                         If Orden = Val(Activo) Then
-                                            To_Rs = CDec(SumDH) - CDec(SumHB) 'Debe menos haber
+                                            To_Rs = SumDH - SumHB 'Debe menos haber
                                             GoTo Te
                                         End If
                                     End If
                                     If Pas = 2 Then
                                         Orden = Val(NumCta.Substring(0, Len(Patrimonio))) '"Patrimonio"
                                         If Orden = Val(Patrimonio) Then
-                                            To_Rs = CDec(SumHB) - CDec(SumDH) 'Haber menos debe
+                                            To_Rs = SumHB - SumDH 'Haber menos debe
                                             GoTo Te
                                         End If
                                     End If
                                     If Pas = 1 And Val(Patrimonio) <> Val(NumCta.Substring(0, Len(Patrimonio))) Then  '"Patrimonio"
                                         Orden = Val(NumCta.Substring(0, Len(Pasivo))) '"Pasivo"
                                         If Orden = Val(Pasivo) Then
-                                            To_Rs = CDec(SumHB) - CDec(SumDH) 'Haber menos debe
+                                            To_Rs = SumHB - SumDH 'Haber menos debe
                                             GoTo Te
                                         End If
                                     End If
