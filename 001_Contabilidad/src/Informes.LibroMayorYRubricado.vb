@@ -51,9 +51,9 @@ Partial Public Class Informes
         Dim Variacion_De_Pasivo As Decimal
         Dim Acumulado_De_Pasivo As Decimal
 
-        Dim Variacion_varia As Decimal
+        Dim Variacion_Debe As Decimal
 
-        Dim Variacion_varya As Decimal
+        Dim Variacion_Haber As Decimal
 
         Dim ImporteD, ImporteH As String
         Dim Moneda_Del_Encabezado As Decimal
@@ -251,14 +251,14 @@ Partial Public Class Informes
                             ImporteH = 0
                             Acumulado_De_Activo = 0
                             Acumulado_De_Pasivo = 0
-                            Variacion_varia = 0
-                            Variacion_varya = 0
+                            Variacion_Debe = 0
+                            Variacion_Haber = 0
 
                             ' The carried debit and credit totals seed the variation only for the
                             ' first entry. Both are reset to 0 after every entry, so later entries
                             ' of the same account carry no variation.
-                            Variacion_varia = dar("TransporteSumasDebe")
-                            Variacion_varya = dar("TransporteSumasHaber")
+                            Variacion_Debe = dar("TransporteSumasDebe")
+                            Variacion_Haber = dar("TransporteSumasHaber")
 
                             While dar2.Read
 
@@ -352,7 +352,7 @@ Partial Public Class Informes
                                     Orden = Val(Str_Orden.Substring(0, Len(Activo)))
                                     If Orden = Val(Activo) Then
                                         'Si es el activo
-                                        Variacion_De_Activo = Variacion_varia - Variacion_varya
+                                        Variacion_De_Activo = Variacion_Debe - Variacion_Haber
                                         ' Asset and expense accounts grow by debit minus credit.
                                         ' Example: a debit of 100 then a credit of 30 give 100,
                                         ' then 70.
@@ -364,7 +364,7 @@ Partial Public Class Informes
                                     Orden = Val(Str_Orden.Substring(0, Len(Pasivo)))
 
                                     If Orden = Val(Pasivo) Then
-                                        Variacion_De_Pasivo = Variacion_varya - Variacion_varia
+                                        Variacion_De_Pasivo = Variacion_Haber - Variacion_Debe
                                         ' Liability, equity, income and result accounts grow by
                                         ' credit minus debit. Within one account only one
                                         ' accumulator moves, so the other stays at 0.
@@ -376,7 +376,7 @@ Partial Public Class Informes
                                     Orden = Val(Str_Orden.Substring(0, Len(Patrimonio)))
 
                                     If Orden = Val(Patrimonio) Then
-                                        Variacion_De_Pasivo = Variacion_varya - Variacion_varia
+                                        Variacion_De_Pasivo = Variacion_Haber - Variacion_Debe
                                         Acumulado_De_Pasivo = Acumulado_De_Pasivo + (Convert.ToDecimal(ImporteH) - Convert.ToDecimal(ImporteD))
                                         drw2.Item("Numero12") = Acumulado_De_Pasivo - Acumulado_De_Activo
 
@@ -386,7 +386,7 @@ Partial Public Class Informes
 
                                     Orden = Val(Str_Orden.Substring(0, Len(Ingresos)))
                                     If Orden = Val(Ingresos) Then
-                                        Variacion_De_Pasivo = Variacion_varya - Variacion_varia
+                                        Variacion_De_Pasivo = Variacion_Haber - Variacion_Debe
                                         Acumulado_De_Pasivo = Acumulado_De_Pasivo + (Convert.ToDecimal(ImporteH) - Convert.ToDecimal(ImporteD))
                                         drw2.Item("Numero12") = Acumulado_De_Pasivo - Acumulado_De_Activo
 
@@ -395,7 +395,7 @@ Partial Public Class Informes
 
                                     Orden = Val(Str_Orden.Substring(0, Len(Egresos)))
                                     If Orden = Val(Egresos) Then
-                                        Variacion_De_Activo = Variacion_varia - Variacion_varya
+                                        Variacion_De_Activo = Variacion_Debe - Variacion_Haber
                                         Acumulado_De_Activo = Acumulado_De_Activo + (Convert.ToDecimal(ImporteD) - Convert.ToDecimal(ImporteH))
                                         drw2.Item("Numero11") = Acumulado_De_Activo - Acumulado_De_Pasivo
 
@@ -404,7 +404,7 @@ Partial Public Class Informes
 
                                     Orden = Val(Str_Orden.Substring(0, Len(Resultados)))
                                     If Orden = Val(Resultados) Then
-                                        Variacion_De_Pasivo = Variacion_varya - Variacion_varia
+                                        Variacion_De_Pasivo = Variacion_Haber - Variacion_Debe
                                         Acumulado_De_Pasivo = Acumulado_De_Pasivo + (Convert.ToDecimal(ImporteH) - Convert.ToDecimal(ImporteD))
                                         drw2.Item("Numero12") = Acumulado_De_Pasivo - Acumulado_De_Activo
                                         Exit Try
@@ -447,8 +447,8 @@ Partial Public Class Informes
 
                                 End If
 
-                                Variacion_varia = 0
-                                Variacion_varya = 0
+                                Variacion_Debe = 0
+                                Variacion_Haber = 0
                                 Variacion_De_Activo = 0
                                 Variacion_De_Pasivo = 0
                                 'Todo bien, guardo el detalle del dataset si es que hizo el cálculo
