@@ -51,7 +51,7 @@ Partial Public Class Informes
         Cnn2 = _abd.Abrir
 
         Dim VariacionPatrimonialNegativa As Decimal
-        Dim NelgativosAcumulados2 As Decimal
+        Dim NegativosAcumulados2 As Decimal
         Dim HAC As Decimal
         Dim Iddetallelibrocontable As Long
         Dim NivelActual As Integer
@@ -391,8 +391,8 @@ A:                              If Nivel <= HastaNivel Then
                                                 Objetivo.Item("Numero1") = VariacionPatrimonialNegativa
                                                 ' Keeps the first nonzero level-2 balance of the
                                                 ' pass. Level-5 rows later reuse it as Numero1.
-                                                If NelgativosAcumulados2 = 0 Then
-                                                    NelgativosAcumulados2 = VariacionPatrimonialNegativa
+                                                If NegativosAcumulados2 = 0 Then
+                                                    NegativosAcumulados2 = VariacionPatrimonialNegativa
                                                 End If
                                             Case 3
 
@@ -441,7 +441,7 @@ A:                              If Nivel <= HastaNivel Then
                                                 Objetivo.Item("Numero5") = VariacionPatrimonialNegativa
                                                 ' Level-5 rows repeat the first level-2 balance of
                                                 ' this pass in Numero1, not their own amount.
-                                                Objetivo.Item("Numero1") = NelgativosAcumulados2
+                                                Objetivo.Item("Numero1") = NegativosAcumulados2
 
                                         End Select
                                         'ASIGNACION DE LA DESCRIPCION DEL NIVEL EN EL IMPRESO
@@ -483,7 +483,7 @@ A:                              If Nivel <= HastaNivel Then
             End Try
             ' The level-2 carry value only applies within one pass: assets, liabilities and equity
             ' each start over.
-            NelgativosAcumulados2 = 0
+            NegativosAcumulados2 = 0
         Next I
 
         Finally
@@ -533,7 +533,7 @@ A:                              If Nivel <= HastaNivel Then
         Dim _Anterior As String
 
         Dim VariacionPatrimonialNegativa As Decimal
-        Dim NelgativosAcumulados2 As Decimal
+        Dim NegativosAcumulados2 As Decimal
         Dim HAC As Decimal
         Dim Iddetallelibrocontable As Long
         Dim NivelActual As Integer
@@ -803,8 +803,8 @@ A:                              If VariacionPatrimonialNegativa <> 0 Then
                                                 Objetivo.Item("Numero1") = VariacionPatrimonialNegativa
 
 
-                                                If NelgativosAcumulados2 = 0 Then
-                                                    NelgativosAcumulados2 = VariacionPatrimonialNegativa
+                                                If NegativosAcumulados2 = 0 Then
+                                                    NegativosAcumulados2 = VariacionPatrimonialNegativa
                                                 End If
 
                                             Case 3
@@ -834,7 +834,7 @@ A:                              If VariacionPatrimonialNegativa <> 0 Then
                                                 Objetivo.Item("Campo2") = dar.Item("NUMPLANCUENTA")
                                                 Objetivo.Item("Campo3") = Espacios
                                                 Objetivo.Item("Numero5") = VariacionPatrimonialNegativa
-                                                Objetivo.Item("Numero1") = NelgativosAcumulados2
+                                                Objetivo.Item("Numero1") = NegativosAcumulados2
 
 
                                         End Select
@@ -875,7 +875,7 @@ A:                              If VariacionPatrimonialNegativa <> 0 Then
             Finally
             End Try
             ' The level-2 carry value is cleared so expenses do not reuse the income figure.
-            NelgativosAcumulados2 = 0
+            NegativosAcumulados2 = 0
 
             M = M + 1
         Loop
