@@ -555,9 +555,9 @@ Partial Public Class Informes
         ' VB Mod keeps the sign of the dividend, so only positive balances with a fraction are
         ' lowered by 0.000001, and negative ones are left as they are.
         If SaldoEnTabla(1) Mod 1 > 0 Then
-            Dim [Decimal] As Double
-            [Decimal] = SaldoEnTabla(1)
-            SaldoEnTabla(1) = [Decimal] - 0.000001
+            Dim SaldoCuenta As Double
+            SaldoCuenta = SaldoEnTabla(1)
+            SaldoEnTabla(1) = SaldoCuenta - 0.000001
         End If
 
         Return (SaldoEnTabla)
