@@ -84,7 +84,7 @@ Public Class EliminarCierre
         ' The gradient depends on the client size, so a resize must repaint it.
         Me.Refresh()
     End Sub
-    Private Sub Anular_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' AsignarEventos must run before Texto, or the generic fonts it sets would override the
         ' bold fonts Texto applies.
         AsignarEventos(Me)
