@@ -258,7 +258,7 @@ Public Class Importador
             End If
         Next
     End Sub
-    Private Sub ImportarPlan_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Importador_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim fileXML As System.IO.FileInfo
         Dim xdoc As System.Xml.XmlDocument
         Dim xNode As System.Xml.XmlNode
@@ -592,7 +592,7 @@ Public Class Importador
             Me.Mensaje("Ha ocurrido un error al grabar las cuentas en su modelo")
         End If
     End Sub
-    Private Sub ImportarPlan_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Importador_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Refresh repaints the whole gradient so it stretches with the new size.
         Me.Refresh()
     End Sub
