@@ -365,16 +365,16 @@ Public Class Hechauka221
     End Sub
     Public Function FechaExportacion()
 
-        Dim ms As String
+        Dim dia As String
         ' Takes day, month and year with explicit format patterns and returns the year followed
         ' by the month (yyyyMM), whatever the regional date format is.
-        ms = Now.ToString("dd")
-        Dim ds As String
-        ds = Now.ToString("MM")
-        Dim aa As String
-        aa = Now.ToString("yyyy")
+        dia = Now.ToString("dd")
+        Dim mes As String
+        mes = Now.ToString("MM")
+        Dim anio As String
+        anio = Now.ToString("yyyy")
 
-        Return aa & ds
+        Return anio & mes
 
     End Function
 
