@@ -630,12 +630,10 @@ Public Class Hechauka221NuevaVersion
     ''' </summary>
     Public Function FechaExportacion()
         Dim Dia, Mes, Año As String
-        Dim Fechas As String
         Dia = Now.ToString("dd")
         Mes = Now.ToString("MM")
         Año = Now.ToString("yyyy")
-        Fechas = Año + Mes
-        Return Fechas
+        Return Año + Mes
     End Function
 
     Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -189,9 +189,7 @@ Public Class Hechauka231NuevaVersion
         Dim DiA As String = Now.ToString("dd")
         Dim MeS As String = Now.ToString("MM")
         Dim Anio As String = Now.ToString("yyyy")
-        Dim Fecha As String
-        Fecha = Anio & MeS
-        Return Fecha
+        Return Anio & MeS
     End Function
 
     Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
