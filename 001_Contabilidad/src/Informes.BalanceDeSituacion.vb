@@ -10,7 +10,7 @@ Partial Public Class Informes
                                ByVal Egresos As String, ByVal Resultados As String, ByVal Patrimonio As String, ByVal Futuro1 As String, ByVal Futuro2 As String, DesdeNivel As String, HastaNivel As String, _
                                ByVal Desde_Centro_De_Costos As Long, ByVal Hasta_Centro_De_Costos As Long, ByVal Desde_Sucursal As Long, ByVal Hasta_Sucursal As Long, ByVal Tamano_Titulo As String, Optional ByVal FactorCambio As Integer = 0, _
                                Optional ByVal MonInforme As Integer = 1, Optional ByVal MonPrincipal As Integer = 0, Optional ByVal MonSecundaria As Integer = 0, Optional ByVal Redondeo As Integer = 0) As DataSet
-        Dim fr As String, Iz As String, To_Rs As Decimal, ActivoM As String, PasivoPN As String, Consulta As String, recibo As DataRow, ConsultA2 As String, CodPlanCta As Long
+        Dim Desde_Cuenta As String, Hasta_Cuenta As String, To_Rs As Decimal, ActivoM As String, PasivoPN As String, Consulta As String, recibo As DataRow, ConsultA2 As String, CodPlanCta As Long
         Dim NombreCta As String, Detalle As String, Nivel As Integer, NumCta As String, NComp As String, Titulo As Integer, Fecha As String
         ds.Dispose()
         ds = New DataSet
@@ -50,25 +50,25 @@ Partial Public Class Informes
             Try
                 '1-Activo,2-Pasivo,3-Ingresos,4-Egresos,5-Resultados,6-Centralizacion y Futuro 1
                 Select Case Pas
-                    Case 0 : fr = Activo : Iz = Activo
+                    Case 0 : Desde_Cuenta = Activo : Hasta_Cuenta = Activo
                     ' Liabilities stop just below equity. For example, Pasivo "2" and Patrimonio
                     ' "3" give the range "2000000000000" to "2999999999999".
-                    Case 1 : fr = Pasivo : Iz = CStr(CDbl(Patrimonio) - 1)
-                    Case 2 : fr = Patrimonio : Iz = Patrimonio
+                    Case 1 : Desde_Cuenta = Pasivo : Hasta_Cuenta = CStr(CDbl(Patrimonio) - 1)
+                    Case 2 : Desde_Cuenta = Patrimonio : Hasta_Cuenta = Patrimonio
                     Case Else
                 End Select
 
-                If Len(fr) < 14 Then
-                    ' Pads to 13 characters. fr gets zeros and Iz gets nines, so the bounds take
+                If Len(Desde_Cuenta) < 14 Then
+                    ' Pads to 13 characters. Desde_Cuenta gets zeros and Hasta_Cuenta gets nines, so the bounds take
                     ' in every sub-account of the prefix, as in "1" becoming "1000000000000" and
                     ' "1999999999999".
-                    For i = Len(fr) To 12
-                        fr = fr & "0"
+                    For i = Len(Desde_Cuenta) To 12
+                        Desde_Cuenta = Desde_Cuenta & "0"
                     Next
                 End If
-                If Len(Iz) < 14 Then
-                    For i = Len(Iz) To 12
-                        Iz = Iz & "9"
+                If Len(Hasta_Cuenta) < 14 Then
+                    For i = Len(Hasta_Cuenta) To 12
+                        Hasta_Cuenta = Hasta_Cuenta & "9"
                     Next
                 End If
 
@@ -83,7 +83,7 @@ Partial Public Class Informes
                             "	     set @CuentaHasta	= @pCuentaHasta        "
 
                 ' Numbers of length 1, 3, 5, 7 and 10 are right-padded with zeros to 13 characters
-                ' so they compare as text against fr and Iz. Any other length yields NULL and the
+                ' so they compare as text against Desde_Cuenta and Hasta_Cuenta. Any other length yields NULL and the
                 ' account drops out of the range. Ordering by the padded number puts each parent
                 ' before its children, because "1000000000000" sorts before "1010000000000".
                 sql = ConsultA2 & " /*Todas las cuentas asentables de mi Plan de Cuentas*/ " & _
@@ -97,8 +97,8 @@ Partial Public Class Informes
                 cmd = New SqlClient.SqlCommand(sql, cnn)
                 cmd.Parameters.AddWithValue("@pDesde", If(Desde, ""))
                 cmd.Parameters.AddWithValue("@pHasta", If(Hasta, ""))
-                cmd.Parameters.AddWithValue("@pCuentaDesde", fr)
-                cmd.Parameters.AddWithValue("@pCuentaHasta", Iz)
+                cmd.Parameters.AddWithValue("@pCuentaDesde", Desde_Cuenta)
+                cmd.Parameters.AddWithValue("@pCuentaHasta", Hasta_Cuenta)
                 dar = cmd.ExecuteReader
                 Try
                     Do While dar.Read
@@ -131,8 +131,8 @@ Partial Public Class Informes
                         cmd2.Parameters.AddWithValue("@pHasta", If(Hasta, ""))
                         ' The batch in ConsultA2 assigns @pCuentaDesde and @pCuentaHasta, so they
                         ' must be supplied even though this query does not filter on them.
-                        cmd2.Parameters.AddWithValue("@pCuentaDesde", fr)
-                        cmd2.Parameters.AddWithValue("@pCuentaHasta", Iz)
+                        cmd2.Parameters.AddWithValue("@pCuentaDesde", Desde_Cuenta)
+                        cmd2.Parameters.AddWithValue("@pCuentaHasta", Hasta_Cuenta)
                         cmd2.Parameters.AddWithValue("@pNumCta", dar.Item("NumPlanCuenta").ToString)
                         dar2 = cmd2.ExecuteReader
 
