@@ -554,8 +554,8 @@ Public Class Importador
         Dim sql As String = ""
         Dim Funcion As New Funcion.Funcion
         Dim connectionUpd As New SqlConnection
-        Dim sca As BD.ABD = New BD.ABD
-        connectionUpd = sca.Abrir()
+        Dim objBD As BD.ABD = New BD.ABD
+        connectionUpd = objBD.Abrir()
         Dim maximo As Long
         maximo = Funcion.MaximoMas1("CODPLANCUENTAMOD", "PLANES", connectionUpd)
 
