@@ -657,14 +657,14 @@ Public Class EnlacePlanDeCuentas
     End Sub
     Public Sub Eliminar()
 
-        Dim ew As New frmMensaje
-        ew.lblMensaje.Text = "Desea eliminar la cuenta contable " & Me.TxtConta1.Text & "?"
-        ew.ShowDialog()
+        Dim objMensaje As New frmMensaje
+        objMensaje.lblMensaje.Text = "Desea eliminar la cuenta contable " & Me.TxtConta1.Text & "?"
+        objMensaje.ShowDialog()
         ' Only Yes deletes. The prompt shows the current account number, while the row removed is
         ' the link keyed by TextBox1.
-        If ew.DialogResult = Windows.Forms.DialogResult.Yes Then
+        If objMensaje.DialogResult = Windows.Forms.DialogResult.Yes Then
 
-            ew.Dispose()
+            objMensaje.Dispose()
             If Me.sentPlanes.Eliminar(Me.TextBox1.Text.Trim) Then
                 Me.CargarDatos = True
                 Me.Limpiar()
@@ -673,7 +673,7 @@ Public Class EnlacePlanDeCuentas
                 Me.Mensaje("El registro no se ha eliminado para proteger datos relacionados")
             End If
         Else
-            ew.Dispose()
+            objMensaje.Dispose()
         End If
 
     End Sub
