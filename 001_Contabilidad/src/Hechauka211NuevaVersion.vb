@@ -468,11 +468,11 @@ Public Class Hechauka211NuevaVersion
 
             ' Running totals are kept as strings and converted with CDec on each addition, so
             ' parsing depends on the current culture's decimal separator.
-            Dim ivadiez, echenta2, exentasg, iva10, ivacinco, contador2, montoTotal As String
-            ivadiez = "0"
+            Dim iva10, iva5, exentasg, compra10, compra5, contador2, montoTotal As String
             iva10 = "0"
-            echenta2 = "0"
-            ivacinco = "0"
+            compra10 = "0"
+            iva5 = "0"
+            compra5 = "0"
             exentasg = "0"
             DataGrid1.DataSource = Nothing
             dt.Rows.Clear()
@@ -498,22 +498,22 @@ Public Class Hechauka211NuevaVersion
                 ' 10 and 50.
                 If dtDatos.Rows(i)("ACCION") = 2 And dtDatos.Rows(i)("IMPORT") = 0 Then 'Si es mayor a una
                     Dim comp As String = dtDatos.Rows(i)("NUMCOMPRA")
-                    iva10 = CDec(iva10) + CDec(dtDatos.Rows(i)("TOTALCOMPRA10"))
-                    ivacinco = CDec(ivacinco) + CDec(dtDatos.Rows(i)("TOTALCOMPRA5"))
+                    compra10 = CDec(compra10) + CDec(dtDatos.Rows(i)("TOTALCOMPRA10"))
+                    compra5 = CDec(compra5) + CDec(dtDatos.Rows(i)("TOTALCOMPRA5"))
                     exentasg = CDec(exentasg) + CDec(dtDatos.Rows(i)("IMPORTEEXENTA"))
-                    ivadiez = CDec(ivadiez) + CDec(dtDatos.Rows(i)("TOTALIVA10"))
-                    echenta2 = CDec(echenta2) + CDec(dtDatos.Rows(i)("TOTALIVA5"))
+                    iva10 = CDec(iva10) + CDec(dtDatos.Rows(i)("TOTALIVA10"))
+                    iva5 = CDec(iva5) + CDec(dtDatos.Rows(i)("TOTALIVA5"))
 
                     For j As Integer = 0 To dtDatos.Rows.Count - 1
                         ' The match is on date alone, not on supplier. Rows already consumed are
                         ' skipped by the IMPORT = 0 test, including rows before i, so no row is
                         ' summed twice.
                         If dtDatos.Rows(j)("ACCION") = 2 And i <> j And dtDatos.Rows(j)("FECHACOMPRA") = dtDatos.Rows(i)("FECHACOMPRA") And dtDatos.Rows(j)("IMPORT") = 0 Then
-                            iva10 = CDec(iva10) + CDec(dtDatos.Rows(j)("TOTALCOMPRA10"))
-                            ivacinco = CDec(ivacinco) + CDec(dtDatos.Rows(j)("TOTALCOMPRA5"))
+                            compra10 = CDec(compra10) + CDec(dtDatos.Rows(j)("TOTALCOMPRA10"))
+                            compra5 = CDec(compra5) + CDec(dtDatos.Rows(j)("TOTALCOMPRA5"))
                             exentasg = CDec(exentasg) + CDec(dtDatos.Rows(j)("IMPORTEEXENTA"))
-                            ivadiez = CDec(ivadiez) + CDec(dtDatos.Rows(j)("TOTALIVA10"))
-                            echenta2 = CDec(echenta2) + CDec(dtDatos.Rows(j)("TOTALIVA5"))
+                            iva10 = CDec(iva10) + CDec(dtDatos.Rows(j)("TOTALIVA10"))
+                            iva5 = CDec(iva5) + CDec(dtDatos.Rows(j)("TOTALIVA5"))
 
                             ' NUMCOMPRA of the merged row becomes that of the last matched row
                             ' whose TOTALIVA10 is zero. If there is none, it stays row i's number.
@@ -551,10 +551,10 @@ Public Class Hechauka211NuevaVersion
                     dt.Rows(canti - 1)("TIPODOCUMENTO") = dtDatos.Rows(i)("TIPODOCUMENTO")
                     dt.Rows(canti - 1)("NUMCOMPRA") = comp
                     dt.Rows(canti - 1)("FECHACOMPRA") = dtDatos.Rows(i)("FECHACOMPRA")
-                    dt.Rows(canti - 1)("TOTALCOMPRA10") = iva10
-                    dt.Rows(canti - 1)("TOTALIVA10") = ivadiez
-                    dt.Rows(canti - 1)("TOTALCOMPRA5") = ivacinco
-                    dt.Rows(canti - 1)("TOTALIVA5") = echenta2
+                    dt.Rows(canti - 1)("TOTALCOMPRA10") = compra10
+                    dt.Rows(canti - 1)("TOTALIVA10") = iva10
+                    dt.Rows(canti - 1)("TOTALCOMPRA5") = compra5
+                    dt.Rows(canti - 1)("TOTALIVA5") = iva5
                     dt.Rows(canti - 1)("IMPORTEEXENTA") = exentasg
                     dt.Rows(canti - 1)("CONDICIONCOMPRA") = dtDatos.Rows(i)("CONDICIONCOMPRA")
                     dt.Rows(canti - 1)("ACCION") = dtDatos.Rows(i)("ACCION")
@@ -564,11 +564,11 @@ Public Class Hechauka211NuevaVersion
                     ' The accumulators are reset so the next date group starts from zero. Without
                     ' this, totals would carry into the next merged row.
                     dtDatos.Rows(i)("IMPORT") = 1
-                    iva10 = "0"
-                    ivacinco = "0"
+                    compra10 = "0"
+                    compra5 = "0"
                     exentasg = "0"
-                    ivadiez = "0"
-                    echenta2 = "0"
+                    iva10 = "0"
+                    iva5 = "0"
 
                 ElseIf dtDatos.Rows(i)("IMPORT") = 0 Then
                     Dim canti As Integer = dt.Rows.Count + 1
@@ -628,10 +628,10 @@ Public Class Hechauka211NuevaVersion
                 TextBox1.Focus()
                 Exit Sub
             End If
-            ivadiez = "0"
             iva10 = "0"
-            echenta2 = "0"
-            ivacinco = "0"
+            compra10 = "0"
+            iva5 = "0"
+            compra5 = "0"
             exentasg = "0"
             DataGrid1.DataSource = dt
 
@@ -642,26 +642,26 @@ Public Class Hechauka211NuevaVersion
                     contador2 = dt.Rows(i)("CANTIDADREGISTROS")
                     montoTotal = dt.Rows(i)("MONTOTOTAL")
                 Else
-                    iva10 = CDec(iva10) + CDec(dt.Rows(i)("TOTALCOMPRA10"))
-                    ivacinco = CDec(ivacinco) + CDec(dt.Rows(i)("TOTALCOMPRA5"))
+                    compra10 = CDec(compra10) + CDec(dt.Rows(i)("TOTALCOMPRA10"))
+                    compra5 = CDec(compra5) + CDec(dt.Rows(i)("TOTALCOMPRA5"))
                     exentasg = CDec(exentasg) + CDec(dt.Rows(i)("IMPORTEEXENTA"))
-                    ivadiez = CDec(ivadiez) + CDec(dt.Rows(i)("TOTALIVA10"))
-                    echenta2 = CDec(echenta2) + CDec(dt.Rows(i)("TOTALIVA5"))
+                    iva10 = CDec(iva10) + CDec(dt.Rows(i)("TOTALIVA10"))
+                    iva5 = CDec(iva5) + CDec(dt.Rows(i)("TOTALIVA5"))
                 End If
             Next
 
             TxtMoneda1.Text = contador2
             TxtMoneda2.Text = montoTotal
-            TxtMoneda3.Text = iva10
-            TxtMoneda4.Text = ivadiez
-            TxtMoneda5.Text = ivacinco
-            TxtMoneda6.Text = echenta2
+            TxtMoneda3.Text = compra10
+            TxtMoneda4.Text = iva10
+            TxtMoneda5.Text = compra5
+            TxtMoneda6.Text = iva5
             TxtMoneda7.Text = exentasg
             ' The rounding difference is the header total minus the detail sum. The header total
             ' is then reduced by it, so TxtMoneda2 always ends up equal to the detail sum. For
             ' example, header 1,000,005 against detail 1,000,000 gives a difference of 5 and a
             ' total of 1,000,000.
-            TxtMoneda8.Text = CDec(montoTotal) - (CDec(iva10) + CDec(ivacinco) + CDec(exentasg))
+            TxtMoneda8.Text = CDec(montoTotal) - (CDec(compra10) + CDec(compra5) + CDec(exentasg))
             TxtMoneda2.Text = CDec(TxtMoneda2.Text) - CDec(TxtMoneda8.Text)
             TxtMoneda8.Text = 0
             ' TxtMoneda9 carries the adjusted total into Exportar. The header line writes this
