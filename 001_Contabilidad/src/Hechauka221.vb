@@ -75,7 +75,7 @@ Public Class Hechauka221
         Dim MontoContable, MontoFacturado, TotalIva As Decimal
         Dim MontoContableT, MontoFacturadoT, TotalIvaT As Decimal
 
-        Dim IvaT, exc, iva5, exc5 As Decimal
+        Dim IvaT, exc, iva10, exc5 As Decimal
         Try
             ' OpenMode.Output creates or empties the file. A bad path fails here and lands in the
             ' outer Catch, which reports an invalid export directory.
@@ -271,11 +271,11 @@ Public Class Hechauka221
                 If pos1 = 1 Then
                     MontoContableT = acum6
                     acum9 = acum9 - acum6
-                    iva5 = Me.Funcion.Ajuste(acum4 * 10 / 100, 0)
-                    acum9 = acum9 + iva5
+                    iva10 = Me.Funcion.Ajuste(acum4 * 10 / 100, 0)
+                    acum9 = acum9 + iva10
                     ' The consolidated line always carries the literal RUC, verifier, name and
                     ' condition fields, and it is dated with the "to" date.
-                    PrintLine(1, "2" & vbTab & "44444401" & vbTab & "7" & vbTab & "Importes Consolidados" & vbTab & "0" & vbTab & "0" & vbTab & TextBox2.Text.Trim & vbTab & acum4 & vbTab & iva5 & vbTab & acum5 & vbTab & acum7 & vbTab & acum8 & vbTab & acum9 & vbTab & "1" & vbTab & "0" & vbTab & "0")
+                    PrintLine(1, "2" & vbTab & "44444401" & vbTab & "7" & vbTab & "Importes Consolidados" & vbTab & "0" & vbTab & "0" & vbTab & TextBox2.Text.Trim & vbTab & acum4 & vbTab & iva10 & vbTab & acum5 & vbTab & acum7 & vbTab & acum8 & vbTab & acum9 & vbTab & "1" & vbTab & "0" & vbTab & "0")
                 End If
                 ' The agents line uses the same IVA rule as the consolidated one. Its sale number
                 ' and stamp number come from the last agent row read.
@@ -715,12 +715,12 @@ Public Class Hechauka221
                 Dim MontoContableT, MontoFacturadoT, TotalIvaT As Decimal
 
                 MontoContableT = CDec(TotalCabeceraTotalIvaGrabada10)
-                Dim IvaT, exc, iva5, exc5 As Decimal
+                Dim IvaT, exc, iva10, exc5 As Decimal
                 ' The consolidated IVA 10% is rebuilt as 10% of its base before Funcion.Ajuste,
                 ' for example 10000 * 10 / 100 = 1000, and it replaces the summed IVA of those
                 ' rows.
-                iva5 = Me.Funcion.Ajuste(monto_ventas_grabada10 * 10 / 100, 0)
-                monto_iva10 = iva5
+                iva10 = Me.Funcion.Ajuste(monto_ventas_grabada10 * 10 / 100, 0)
+                monto_iva10 = iva10
 
                 'TxtMoneda1 ' Cantidad total
                 'TxtMoneda2 ' Monto Total
