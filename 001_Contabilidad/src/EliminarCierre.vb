@@ -192,7 +192,7 @@ Public Class EliminarCierre
         ' 27 is Escape.
         If tecla = 27 Then Close()
     End Sub
-    Private Sub btAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEliminar.Click
+    Private Sub cmdEliminar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEliminar.Click
         Call Eliminar()
     End Sub
     Private Sub Eliminar()
