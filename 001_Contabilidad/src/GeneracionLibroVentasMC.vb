@@ -196,7 +196,7 @@ Public Class GeneracionLibroVentasMC
     ''' default must come after the date, because MonedaPredeterminada loads quotes for the date in
     ''' TextBox4.
     ''' </summary>
-    Private Sub GeneracionLibroVentas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GeneracionLibroVentasMC_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         cmdDiario.Visible = False
 

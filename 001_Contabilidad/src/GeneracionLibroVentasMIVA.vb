@@ -106,7 +106,7 @@ Public Class GeneracionLibroVentasMIVA
     ''' MonedaPredeterminada loads the rates for that date, so it must come after TextBox4 is
     ''' filled.
     ''' </summary>
-    Private Sub GeneracionLibroVentas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GeneracionLibroVentasMIVA_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         cmdDiario.Visible = False
         Limpiar()
