@@ -55,7 +55,7 @@ Public Class DetalleTipoOperacion
         End Try
     End Sub
 
-    Private Sub BuscarCuenta_BackColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.BackColorChanged
+    Private Sub _BackColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.BackColorChanged
         ' The gradient is stretched over the whole client area, so size and colour changes need a
         ' full repaint.
         Me.Refresh()
