@@ -34,9 +34,7 @@ Public Class GeneracionReapertura
     ''' Always dd/MM/yyyy, whatever the culture. This matches the MaxLength of 10 on the date boxes.
     ''' </summary>
     Private Function funFecha() As String
-        Dim vresul As String
-        vresul = Format(Now, "dd") + "/" + Format(Now, "MM") + "/" + Format(Now, "yyyy")
-        funFecha = vresul
+        funFecha = Format(Now, "dd") + "/" + Format(Now, "MM") + "/" + Format(Now, "yyyy")
     End Function
     Private Sub Limpiar()
         TextBox1.Text = ""
