@@ -224,21 +224,21 @@ Public Class Importador
     Public Sub Configuraciones()
 
         Dim fileXML As System.IO.FileInfo
-        Dim xdoc As System.Xml.XmlDocument
+        Dim documentoXml As System.Xml.XmlDocument
         Dim xNode As System.Xml.XmlNode
-        Dim XRuta As String
-        Dim sURLAssembly As String
-        Dim aAsm As System.Reflection.Assembly
-        aAsm = System.Reflection.Assembly.GetExecutingAssembly
-        sURLAssembly = aAsm.Location
-        XRuta = sURLAssembly
-        XRuta = System.IO.Path.GetDirectoryName(sURLAssembly)
+        Dim carpeta As String
+        Dim Ruta As String
+        Dim ensamblado As System.Reflection.Assembly
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly
+        Ruta = ensamblado.Location
+        carpeta = Ruta
+        carpeta = System.IO.Path.GetDirectoryName(Ruta)
         ' Settings live in ElriVo.xml beside the executing assembly, under configuration/Usuario
         ' as add elements with key and value.
-        fileXML = New System.IO.FileInfo(XRuta & "\ElriVo.xml")
-        xdoc = New System.Xml.XmlDocument
-        xdoc.Load(fileXML.FullName)
-        For Each xNode In xdoc.Item("configuration").Item("Usuario")
+        fileXML = New System.IO.FileInfo(carpeta & "\ElriVo.xml")
+        documentoXml = New System.Xml.XmlDocument
+        documentoXml.Load(fileXML.FullName)
+        For Each xNode In documentoXml.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
                 If xNode.Attributes.GetNamedItem("key").Value = "ImportarPlan" Then
                     ' Only the value "1" maximizes the window. Any other value restores it to
@@ -260,21 +260,21 @@ Public Class Importador
     End Sub
     Private Sub Importador_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim fileXML As System.IO.FileInfo
-        Dim xdoc As System.Xml.XmlDocument
+        Dim documentoXml As System.Xml.XmlDocument
         Dim xNode As System.Xml.XmlNode
-        Dim XRuta As String
-        Dim sURLAssembly As String
-        Dim aAsm As System.Reflection.Assembly
-        aAsm = System.Reflection.Assembly.GetExecutingAssembly
-        sURLAssembly = aAsm.Location
-        XRuta = sURLAssembly
-        XRuta = System.IO.Path.GetDirectoryName(sURLAssembly)
-        fileXML = New System.IO.FileInfo(XRuta & "\ElriVo.xml")
-        xdoc = New System.Xml.XmlDocument
-        xdoc.Load(fileXML.FullName)
+        Dim carpeta As String
+        Dim Ruta As String
+        Dim ensamblado As System.Reflection.Assembly
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly
+        Ruta = ensamblado.Location
+        carpeta = Ruta
+        carpeta = System.IO.Path.GetDirectoryName(Ruta)
+        fileXML = New System.IO.FileInfo(carpeta & "\ElriVo.xml")
+        documentoXml = New System.Xml.XmlDocument
+        documentoXml.Load(fileXML.FullName)
         ' Only existing add entries are updated. A missing key is not created, so its setting is
         ' not saved.
-        For Each xNode In xdoc.Item("configuration").Item("Usuario")
+        For Each xNode In documentoXml.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
                 If xNode.Attributes.GetNamedItem("key").Value = "ImportarPlan" Then
                     If Me.WindowState = FormWindowState.Maximized Then
@@ -291,7 +291,7 @@ Public Class Importador
                 End If
             End If
         Next
-        xdoc.Save(fileXML.FullName)
+        documentoXml.Save(fileXML.FullName)
     End Sub
     Public Sub cargarModelo()
         comboModelo.DataSource = sentPlanes.ComBoBoxModelo().Tables("Table")
