@@ -153,7 +153,7 @@ Public Class EliminarCierre
                     TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre((xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
                 End If
                 If xmlNodo.Attributes.GetNamedItem("key").Value = "MadreColor2" Then
-                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(CStr(xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre((xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
                 End If
             End If
         Next
