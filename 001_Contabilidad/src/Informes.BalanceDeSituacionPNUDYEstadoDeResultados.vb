@@ -30,7 +30,7 @@ Partial Public Class Informes
         Dim Hasta_Cuenta As String
 
         Dim Cuenta As String
-        Dim Cursor As String
+        Dim NumCta As String
 
         Dim NuevaDescripcion As String
         Dim SubCuenta As Integer
@@ -293,20 +293,20 @@ Partial Public Class Informes
                                     ' Sign rules: income, checked first in every pass, is credit
                                     ' minus debit. Assets in pass 0 are debit minus credit. Equity
                                     ' in pass 2 and liabilities in pass 1 are credit minus debit.
-                                    Cursor = dar.Item("NUMPLANCUENTA")
+                                    NumCta = dar.Item("NUMPLANCUENTA")
                                     ' Substring throws when the account number is shorter than the
                                     ' prefix being compared. The empty Catch swallows that, and
                                     ' execution continues at A.
-                                    Orden = CLng(Val(Cursor.Substring(0, Len(Ingresos))))
+                                    Orden = CLng(Val(NumCta.Substring(0, Len(Ingresos))))
                                     If Orden = Val(Ingresos) Then
                                         'Caso de los Ingresos
                                         VariacionPatrimonialNegativa = SaldoHaber - SaldoDebe
                                         GoTo A
                                     End If
-                                    Cursor = dar.Item("NUMPLANCUENTA")
+                                    NumCta = dar.Item("NUMPLANCUENTA")
                                     If I = 0 Then
                                         'es con el Activo
-                                        Orden = CLng(Val(Cursor.Substring(0, Len(Activo))))
+                                        Orden = CLng(Val(NumCta.Substring(0, Len(Activo))))
                                         If Orden = Val(Activo) Then
                                             VariacionPatrimonialNegativa = SaldoDebe - SaldoHaber
                                             GoTo A
@@ -314,15 +314,15 @@ Partial Public Class Informes
                                     End If
                                     If I = 2 Then
                                         'es con cuatro
-                                        Orden = CLng(Val(Cursor.Substring(0, Len(Patrimonio))))
+                                        Orden = CLng(Val(NumCta.Substring(0, Len(Patrimonio))))
                                         If Orden = Val(Patrimonio) Then
                                             VariacionPatrimonialNegativa = SaldoHaber - SaldoDebe
                                             GoTo A
                                         End If
                                     End If
-                                    If I = 1 And Val(Cursor.Substring(0, Len(Patrimonio))) <> Val(Patrimonio) Then
+                                    If I = 1 And Val(NumCta.Substring(0, Len(Patrimonio))) <> Val(Patrimonio) Then
                                         'es con el dos
-                                        Orden = CLng(Val(Cursor.Substring(0, Len(Pasivo))))
+                                        Orden = CLng(Val(NumCta.Substring(0, Len(Pasivo))))
                                         If Orden = Val(Pasivo) Then
                                             VariacionPatrimonialNegativa = SaldoHaber - SaldoDebe
                                             GoTo A
@@ -521,7 +521,7 @@ A:                              If Nivel <= HastaNivel Then
         Dim Hasta_Cuenta As String
 
         Dim Cuenta As String
-        Dim Cursor As String
+        Dim NumCta As String
 
         Dim _RECIBE_INGRESOS_QUE_SON_NEGATIVOS As String
 
@@ -731,17 +731,17 @@ A:                              If Nivel <= HastaNivel Then
                                 SaldoHaber = dar2.Item("SumasHaber")
                                 Try
 
-                                    Cursor = dar.Item("NUMPLANCUENTA")
+                                    NumCta = dar.Item("NUMPLANCUENTA")
                                     ' The net balance is credit minus debit for income and debit
                                     ' minus credit for expenses.
-                                    Orden = CLng(Val(Cursor.Substring(0, Len(Ingresos))))
+                                    Orden = CLng(Val(NumCta.Substring(0, Len(Ingresos))))
                                     If Orden = Val(Ingresos) Then
                                         'Caso de los Ingresos
                                         VariacionPatrimonialNegativa = Convert.ToDecimal(SaldoHaber) - Convert.ToDecimal(SaldoDebe)
                                         GoTo A
                                     End If
                                     'EGRESOS
-                                    Orden = CLng(Val(Cursor.Substring(0, Len(Egresos))))
+                                    Orden = CLng(Val(NumCta.Substring(0, Len(Egresos))))
                                     If Orden = Val(Egresos) Then
                                         'Caso de los Egresos
                                         VariacionPatrimonialNegativa = Convert.ToDecimal(SaldoDebe) - Convert.ToDecimal(SaldoHaber)
