@@ -170,7 +170,7 @@ Partial Public Class Informes
                                        ByVal Activo As String, ByVal Pasivo As String, ByVal Patrimonio As String) As DataSet
 
         '>>>>>>>>>>>>>>>>>>>>>>>
-        Dim Pad As String
+        Dim ConsultaCuentas As String
         Dim TituloAdecuacion As String
         '>>>>>>>>>>>>>>>>>>>>>>>
 
@@ -215,18 +215,18 @@ Partial Public Class Informes
         cnn = ser.Abrir
         cnn2 = ser.Abrir
 
-        Dim Str As String = "SELECT * FROM DETADECUACION WHERE CODADECUACION = 1 ORDER BY LINEA"
+        Dim Consulta As String = "SELECT * FROM DETADECUACION WHERE CODADECUACION = 1 ORDER BY LINEA"
 
-        cmd = New SqlCommand(Str, cnn)
+        cmd = New SqlCommand(Consulta, cnn)
         dar = cmd.ExecuteReader
 
         Do While dar.Read
 
-            Pad = ""
+            ConsultaCuentas = ""
 
-            Pad = "SELECT rtrim(CUENTA) AS CUENTA, RTRIM(ACCION) AS ACCION FROM DET2ADECUACION WHERE LINEA = @Linea  AND CODADECUACION = @CodAdecuacion  AND COLADECUACION = @ColAdecuacion "
+            ConsultaCuentas = "SELECT rtrim(CUENTA) AS CUENTA, RTRIM(ACCION) AS ACCION FROM DET2ADECUACION WHERE LINEA = @Linea  AND CODADECUACION = @CodAdecuacion  AND COLADECUACION = @ColAdecuacion "
 
-            cmd2 = New SqlCommand(Pad, cnn2)
+            cmd2 = New SqlCommand(ConsultaCuentas, cnn2)
             cmd2.Parameters.AddWithValue("@Linea", dar("LINEA"))
             cmd2.Parameters.AddWithValue("@CodAdecuacion", dar("CODADECUACION"))
             cmd2.Parameters.AddWithValue("@ColAdecuacion", dar("COLADECUACION"))
