@@ -202,9 +202,9 @@ Partial Public Class LibroVentasMulticuentas
     ''' swallowed.
     ''' </summary>
     Private Sub TextBox2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox2.KeyPress
-        Dim parar As Short = Asc(e.KeyChar)
-        If parar = 13 Then TextBox3.Focus()
-        If parar = 42 Then
+        Dim tecla As Short = Asc(e.KeyChar)
+        If tecla = 13 Then TextBox3.Focus()
+        If tecla = 42 Then
             Dim ds As New DataSet
             Label18.DataBindings.Clear()
             Buscar_Tabla("TIPOCOMPROBANTE", "DESCOMPROBANTE", "CODCOMPROBANTE", "NUMTIPOCOMPRO", "", "", "", "", "", "", "", "", "", "", "", "", "")
@@ -223,22 +223,22 @@ Partial Public Class LibroVentasMulticuentas
             ' Marking '*' handled keeps it out of the box's text.
             e.Handled = True
         End If
-        If parar = 0 Then e.Handled = True
+        If tecla = 0 Then e.Handled = True
     End Sub
 
     Private Sub TextBox3_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox3.KeyPress
-        Dim parar As Short = Asc(e.KeyChar)
+        Dim tecla As Short = Asc(e.KeyChar)
         ' In a one-line nested If the Else belongs to the inner If. Enter goes to TextBox18 when
         ' it is enabled and to TextBox11 otherwise. Other keys do nothing here.
-        If parar = 13 Then If TextBox18.Enabled = True Then TextBox18.Focus() Else TextBox11.Focus()
-        If parar = 0 Then e.Handled = True
+        If tecla = 13 Then If TextBox18.Enabled = True Then TextBox18.Focus() Else TextBox11.Focus()
+        If tecla = 0 Then e.Handled = True
     End Sub
 
     Private Sub TextBox4_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox4.KeyPress
-        Dim parar As Short = Asc(e.KeyChar)
-        If parar = 13 Then TextBox5.Focus()
+        Dim tecla As Short = Asc(e.KeyChar)
+        If tecla = 13 Then TextBox5.Focus()
         'Buscar Codigo
-        If parar = 42 Then
+        If tecla = 42 Then
             Dim ventana As New BuscarCodigo
             Dim c_sentFuncion As New Funcion.Funcion
             ' These shared fields are assigned before ShowDialog, so the dialog finds them set
@@ -265,39 +265,39 @@ Partial Public Class LibroVentasMulticuentas
             ventana.Dispose()
             e.Handled = True
         End If
-        If parar = 0 Then e.Handled = True
+        If tecla = 0 Then e.Handled = True
     End Sub
 
     Private Sub TextBox5_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox5.KeyPress
-        Dim parar As Short = Asc(e.KeyChar)
-        If parar = 13 Then TextBox6.Focus()
-        If parar = 0 Then e.Handled = True
+        Dim tecla As Short = Asc(e.KeyChar)
+        If tecla = 13 Then TextBox6.Focus()
+        If tecla = 0 Then e.Handled = True
     End Sub
 
     Private Sub TextBox6_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox6.KeyPress
-        Dim parar As Short = Asc(e.KeyChar)
+        Dim tecla As Short = Asc(e.KeyChar)
         Dim AUX = "0123456789/" + Chr(8) + Chr(13) + "*"
         ' InStr returns 0 for a key outside AUX. That key is marked 0 and swallowed at the end, so
         ' only digits, '/', Backspace, Enter and '*' reach the box.
-        If InStr(AUX, Chr(parar)) = 0 Then parar = 0
+        If InStr(AUX, Chr(tecla)) = 0 Then tecla = 0
         ' KeyPress fires before the key is inserted. The slash is added first, so typing 1, 2, 3
         ' gives "12/3", and at length 5 the second slash comes before the next digit.
-        If parar <> 8 And parar <> 0 And parar <> 47 And parar <> 13 And parar <> 42 And (TextBox6.Text.Length = 2 Or TextBox6.Text.Length = 5) Then
+        If tecla <> 8 And tecla <> 0 And tecla <> 47 And tecla <> 13 And tecla <> 42 And (TextBox6.Text.Length = 2 Or TextBox6.Text.Length = 5) Then
             TextBox6.AppendText("/")
         End If
-        If parar = 13 Then TextBox7.Focus()
-        If parar = 42 Then
+        If tecla = 13 Then TextBox7.Focus()
+        If tecla = 42 Then
             TextBox6.Text = funFecha()
             Mensaje("Fecha de hoy cargada como fecha del comprobante")
             e.Handled = True
         End If
-        If parar = 0 Then e.Handled = True
+        If tecla = 0 Then e.Handled = True
     End Sub
 
     Private Sub TextBox7_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox7.KeyPress
-        Dim parar As Short = Asc(e.KeyChar)
-        If parar = 13 Then TxtMoneda1.Focus()
-        If parar = 42 Then
+        Dim tecla As Short = Asc(e.KeyChar)
+        If tecla = 13 Then TxtMoneda1.Focus()
+        If tecla = 42 Then
             Dim ds As New DataSet
             Buscar_Tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA", "", "", "", "", "", "", "", "", "", "", "", "", "")
             TextBox7.DataBindings.Clear()
@@ -308,23 +308,23 @@ Partial Public Class LibroVentasMulticuentas
             TextBox7.Text = TextBox7.Text.Trim
             e.Handled = True
         End If
-        If parar = 0 Then e.Handled = True
+        If tecla = 0 Then e.Handled = True
     End Sub
 
     Private Sub rbCotizacion2Venta_KeyPress(sender As Object, e As KeyPressEventArgs) Handles rbCotizacion2Venta.KeyPress
-        Dim parar As Short = Asc(e.KeyChar)
-        If parar = 13 Then
+        Dim tecla As Short = Asc(e.KeyChar)
+        If tecla = 13 Then
         End If
-        If parar = 0 Then e.Handled = True
+        If tecla = 0 Then e.Handled = True
     End Sub
 
     Private Sub TxtConta1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtConta1.KeyPress
         ' While cmdGrabar is disabled, no key is handled here and each key goes through as typed.
         If cmdGrabar.Enabled Then
-            Dim parar As Short = Asc(e.KeyChar)
-            If parar = 13 Then TextBox23.Focus()
+            Dim tecla As Short = Asc(e.KeyChar)
+            If tecla = 13 Then TextBox23.Focus()
 
-            If parar = 42 Then
+            If tecla = 42 Then
                 Dim ventana As New BuscarCuenta
                 Dim c_sentFuncion As New Funcion.Funcion
                 ventana.Text = "Buscar cuenta contable"
@@ -342,16 +342,16 @@ Partial Public Class LibroVentasMulticuentas
                 End If
                 ventana.Dispose()
             End If
-            If parar = 0 Then e.Handled = True
+            If tecla = 0 Then e.Handled = True
         End If
     End Sub
 
     Private Sub TxtConta2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtConta2.KeyPress
         If cmdGrabar.Enabled Then
-            Dim parar As Short = Asc(e.KeyChar)
-            If parar = 13 Then TextBox24.Focus()
+            Dim tecla As Short = Asc(e.KeyChar)
+            If tecla = 13 Then TextBox24.Focus()
 
-            If parar = 42 Then
+            If tecla = 42 Then
                 Dim ventana As New BuscarCuenta
                 Dim c_sentFuncion As New Funcion.Funcion
                 ventana.Text = "Buscar cuenta contable"
@@ -368,16 +368,16 @@ Partial Public Class LibroVentasMulticuentas
                 End If
                 ventana.Dispose()
             End If
-            If parar = 0 Then e.Handled = True
+            If tecla = 0 Then e.Handled = True
         End If
     End Sub
 
     Private Sub TextBox17_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox17.KeyPress
-        Dim parar As Short = Asc(e.KeyChar)
+        Dim tecla As Short = Asc(e.KeyChar)
         ' Same one-line nesting: Enter goes to cmdGrabar while it is enabled and to cmdNuevo
         ' otherwise.
-        If parar = 13 Then If cmdGrabar.Enabled = True Then cmdGrabar.Focus() Else cmdNuevo.Focus()
-        If parar = 42 Then
+        If tecla = 13 Then If cmdGrabar.Enabled = True Then cmdGrabar.Focus() Else cmdNuevo.Focus()
+        If tecla = 42 Then
             Dim ds As New DataSet
             Buscar_Tabla("CENTROCOSTO", "DESCENTRO", "CODCENTRO", "NUMCENTRO", "", "", "", "", "", "", "", "", "", "", "", "", "")
             TextBox17.DataBindings.Clear()
@@ -388,7 +388,7 @@ Partial Public Class LibroVentasMulticuentas
             TextBox17.Text = TextBox17.Text.Trim
             e.Handled = True
         End If
-        If parar = 0 Then e.Handled = True
+        If tecla = 0 Then e.Handled = True
     End Sub
 
     Private Sub MonedaPredeterminada()
