@@ -26,7 +26,7 @@ Module Principal
     ''' This is the separator that Format is expected to write for decimals, so the split below
     ''' assumes a culture whose decimal separator is a comma.
     ''' </summary>
-    Private Const DOT As String = ","
+    Private Const SEPARADOR_DECIMAL As String = ","
     Dim objConfiguracion As New SentConfiguracion.Configuracion
     Public CUEDIFCAMPAGO, NUMCUEDIFCAMPAGO, DESCUEDIFCAMPAGO As String
     Public CUEDIFCAMCOBRO, NUMCUEDIFCAMCOBRO, DESCUEDIFCAMCOBRO As String
@@ -279,7 +279,7 @@ Module Principal
         ' una variable
         PalabrasEnDecimal = Format(Val(Number), "0.00")
         ' Busca el separador decimal
-        BreakPoint = InStr(PalabrasEnDecimal, DOT)
+        BreakPoint = InStr(PalabrasEnDecimal, SEPARADOR_DECIMAL)
 
         If BreakPoint Then
             EnteroEnPalabras = Left(PalabrasEnDecimal, BreakPoint - 1) ' EnteroEnPalabras contiene la parte entera
