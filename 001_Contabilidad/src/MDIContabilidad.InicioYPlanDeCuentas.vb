@@ -214,28 +214,28 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub menuAsientos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuAsientos.Click
-        Dim Principal As New ConAsientos
+        Dim frm As New ConAsientos
         ' Setting this on every click is harmless, since the value is the same each time. It must
         ' be set before MdiParent is assigned.
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConAsientosEstado"
         ' The child form is built and parented before the check. On a 0 result it is disposed
         ' unshown, and the handler leaves before the permission step.
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         ' This runs on a window that is already shown and receives its navigation and edit
         ' buttons. Whatever it returns, the window stays open; False only adds a message.
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -243,22 +243,22 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub menuMoneda_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuMoneda.Click
-        Dim Principal As New Moneda
+        Dim frm As New Moneda
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "MonedaEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -266,22 +266,22 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub MenuEmpresa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEmpresa.Click
-        Dim Principal As New Empresa
+        Dim frm As New Empresa
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "Empresa"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -289,22 +289,22 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub MenuSucursal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSucursal.Click
-        Dim Principal As New Sucursal
+        Dim frm As New Sucursal
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "Sucursal"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdbuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdbuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -320,22 +320,22 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub MenuPlanCuentas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuPlanCuentas.Click
-        Dim Principal As New PlanCuentas
+        Dim frm As New PlanCuentas
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConPlan"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -343,22 +343,22 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub MenuModelos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuModelos.Click
-        Dim Principal As New ConModelo
+        Dim frm As New ConModelo
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConModeloEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -366,22 +366,22 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub MenuPlanes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuPlanes.Click
-        Dim Principal As New ConPlanDeCuentas
+        Dim frm As New ConPlanDeCuentas
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConPlanModelo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -389,45 +389,45 @@ Partial Public Class MDIContabilidad
     End Sub
 
     Private Sub MenuCopiarPlandeCuentas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuCopiarPlandeCuentas.Click
-        Dim Principal As New ConProcesos
+        Dim frm As New ConProcesos
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConProcesos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         ' Process windows use the report variant, which receives only cmdSiguiente and not the
         ' full button set.
         If sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdSiguiente, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdSiguiente, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
     End Sub
 
     Private Sub MenuEstablecerCuentas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEstablecerCuentas.Click
-        Dim Principal As New ConProcesos
+        Dim frm As New ConProcesos
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConProcesos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
             ' This selects the second tab before Show, so the window opens on it. Otherwise this
             ' item matches the copy item, with the same module code and checks.
-            Principal.TabControl1.SelectedIndex = 1
-            Principal.Show()
+            frm.TabControl1.SelectedIndex = 1
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdSiguiente, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdSiguiente, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If

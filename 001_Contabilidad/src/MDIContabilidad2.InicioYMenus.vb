@@ -117,22 +117,22 @@ Partial Public Class MDIContabilidad2
 
     ' ElriVo > Empresas > Empresa: as MenuEmpresa_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub EmpresaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EmpresaToolStripMenuItem.Click
-        Dim Principal As New Empresa
+        Dim frm As New Empresa
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "Empresa"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -163,22 +163,22 @@ Partial Public Class MDIContabilidad2
 
     ' ElriVo > Sucursal: as MenuSucursal_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub SucursalToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SucursalToolStripMenuItem1.Click
-        Dim Principal As New Sucursal
+        Dim frm As New Sucursal
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "Sucursal"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdbuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdbuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -481,22 +481,22 @@ Partial Public Class MDIContabilidad2
 
     ' Contabilidad > Asientos: as menuAsientos_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub AsientosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AsientosToolStripMenuItem.Click
-        Dim Principal As New ConAsientos
+        Dim frm As New ConAsientos
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConAsientosEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -917,22 +917,22 @@ Partial Public Class MDIContabilidad2
 
     ' Contabilidad > Plan de Cuentas > Plan de Cuentas: as MenuPlanCuentas_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub PlanDeCuentasToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlanDeCuentasToolStripMenuItem1.Click
-        Dim Principal As New PlanCuentas
+        Dim frm As New PlanCuentas
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConPlan"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -940,22 +940,22 @@ Partial Public Class MDIContabilidad2
 
     ' Contabilidad > Plan de Cuentas > Predefinidos > Modelos: as MenuModelos_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub ModelosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModelosToolStripMenuItem.Click
-        Dim Principal As New ConModelo
+        Dim frm As New ConModelo
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConModeloEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -963,22 +963,22 @@ Partial Public Class MDIContabilidad2
 
     ' Contabilidad > Plan de Cuentas > Predefinidos > Planes: as MenuPlanes_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub PlanesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlanesToolStripMenuItem.Click
-        Dim Principal As New ConPlanDeCuentas
+        Dim frm As New ConPlanDeCuentas
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConPlanModelo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -986,20 +986,20 @@ Partial Public Class MDIContabilidad2
 
     ' Contabilidad > Procesos > Copiar Plan de Cuentas: as MenuCopiarPlandeCuentas_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub CopiarPlanDeCuentasToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopiarPlanDeCuentasToolStripMenuItem.Click
-        Dim Principal As New ConProcesos
+        Dim frm As New ConProcesos
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConProcesos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdSiguiente, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdSiguiente, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -1007,21 +1007,21 @@ Partial Public Class MDIContabilidad2
 
     ' Contabilidad > Procesos > Establecer Cuentas de Orden: as MenuEstablecerCuentas_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub EstablecerCuentasDeOrdenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EstablecerCuentasDeOrdenToolStripMenuItem.Click
-        Dim Principal As New ConProcesos
+        Dim frm As New ConProcesos
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConProcesos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.TabControl1.SelectedIndex = 1
-            Principal.Show()
+            frm.TabControl1.SelectedIndex = 1
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdSiguiente, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdSiguiente, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
@@ -1311,22 +1311,22 @@ Partial Public Class MDIContabilidad2
 
     ' Contabilidad > Moneda: as menuMoneda_Click (MDIContabilidad.InicioYPlanDeCuentas.vb).
     Private Sub MonedaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MonedaToolStripMenuItem.Click
-        Dim Principal As New Moneda
+        Dim frm As New Moneda
         Me.IsMdiContainer = True
-        Principal.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "MonedaEstado"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-            Principal.Dispose()
+            frm.Dispose()
             Exit Sub
         Else
-            Principal.Show()
+            frm.Show()
         End If
 
         If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, _
-                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Principal.cmdAnterior, _
-                                                     Principal.cmdPrimero, Principal.cmdSiguiente, Principal.cmdUltimo, _
-                                                     Principal.cmdEliminar, Principal.cmdBuscar, Principal.cmdNuevo, Principal.cmdModificar, EmpCodigo) = False Then
+                                                     UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, _
+                                                     frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, _
+                                                     frm.cmdEliminar, frm.cmdBuscar, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             Exit Sub
         End If
