@@ -75,16 +75,16 @@ Partial Public Class LibroVentasMulticuentas
             TextBox4.Focus()
         End If
         If keyCode = 42 Then
-            Dim Dt As New DataSet
+            Dim dsSucursal As New DataSet
             Buscar_Tabla("SUCURSAL", "DESSUCURSAL", "CODSUCURSAL", "NUMSUCURSAL", "", "", "", "", "", "", "", "", "", "", "", "", "")
             ' A control accepts only one binding per property, so the old Text binding must go
             ' before the new one is added.
             TextBox11.DataBindings.Clear()
-            Dt.Clear()
+            dsSucursal.Clear()
             ' Val turns the returned key into a number before it goes back as text, so " 12abc"
             ' becomes "12" and a key with no leading digits becomes "0".
-            Dt = sentFuncion.DsRecorrerTabla("NUMSUCURSAL", "SUCURSAL", "CODSUCURSAL", CStr(Val(Campo_clave_tablas)), EmpCodigo)
-            TextBox11.DataBindings.Add(New Binding("Text", Dt, "Table.NUMCODIGO"))
+            dsSucursal = sentFuncion.DsRecorrerTabla("NUMSUCURSAL", "SUCURSAL", "CODSUCURSAL", CStr(Val(Campo_clave_tablas)), EmpCodigo)
+            TextBox11.DataBindings.Add(New Binding("Text", dsSucursal, "Table.NUMCODIGO"))
             ' Trimming runs after the binding has filled the text, so padded codes show without
             ' trailing spaces.
             TextBox11.Text = TextBox11.Text.Trim

@@ -548,11 +548,11 @@ Partial Public Class LibroVentasMulticuentas
     End Sub
     Public Sub BuscarXNumero()
         ' Inicializar el objeto del formulario de búsqueda
-        Dim TipoBusqueda As New Buscar
+        Dim formBuscar As New Buscar
         ' Inicializar el objeto donde está la funcioón de búsqueda
         Dim objetoBuscar As New Funcion.Funcion
         ' Cargar el nombre que se debe mostrar en la ventna 
-        TipoBusqueda.Text = "Libro de IVA Ventas"
+        formBuscar.Text = "Libro de IVA Ventas"
         Dim SqlWhere As String
         '  tomar los libros del periodo a mostrar en el buscador
         Dim desde As String = sentFuncion.Periodo_Fecha_Inicio(Contabilidad.Principal.EmpCodigo)
@@ -566,15 +566,15 @@ Partial Public Class LibroVentasMulticuentas
         ' listed.
         SqlWhere = SqlWhere & " AND CODIVA IS NULL AND CUENTAH IS NULL AND CUENTAD IS NULL AND FECCOMPROBANTE BETWEEN CAST(" & desde & " AS DATETIME) AND CAST(" & hasta & " AS DATETIME)"
         ' Cargar datos el devolver un conjunto de datos 
-        TipoBusqueda.Cargar_Datos(objetoBuscar.Buscar("CODCONVENTAS",
+        formBuscar.Cargar_Datos(objetoBuscar.Buscar("CODCONVENTAS",
                                                       "FECCOMPROBANTE", "NUMVENTA",
                                                        "CONVENTAS", SqlWhere, 1, ""))
         ' llamar a la ventana de búsqueda
-        TipoBusqueda.ShowDialog()
+        formBuscar.ShowDialog()
         ' si la ventan se cerró con el botón seleccionar
-        If TipoBusqueda.DialogResult = Windows.Forms.DialogResult.OK Then
+        If formBuscar.DialogResult = Windows.Forms.DialogResult.OK Then
             ' Llamar a la ventana de resultado quedevuelca lo seleccionado
-            Dim resultado As Parametros = TipoBusqueda.ResultadoBusqueda
+            Dim resultado As Parametros = formBuscar.ResultadoBusqueda
 
             ' A form shown with ShowDialog is not disposed when it closes, hence the explicit
             ' Dispose after this block.
@@ -583,7 +583,7 @@ Partial Public Class LibroVentasMulticuentas
             CargarDatos = True
         End If
         ' limpiar los recursos 
-        TipoBusqueda.Dispose()
+        formBuscar.Dispose()
     End Sub
 
 

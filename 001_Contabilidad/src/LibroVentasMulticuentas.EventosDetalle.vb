@@ -156,7 +156,7 @@ Partial Public Class LibroVentasMulticuentas
         Dim tipoAux As Byte
         Dim gravadaAux As Decimal
         Dim exentaAux As Decimal
-        Dim AuxAux As Decimal
+        Dim sumaDetalle As Decimal
         Dim TxtGravada As Decimal = CDec(CType(gravada, TextBox).Text)
         Dim TxtExenta As Decimal = CDec(CType(exenta, TextBox).Text)
         Dim IvaGravada As Decimal = CDec(CType(TxtMoneda3, TextBox).Text)
@@ -181,18 +181,18 @@ Partial Public Class LibroVentasMulticuentas
                 tipoAux = CByte(detCuenta.Rows(Linea - 1)("codTipo"))
             End If
             If Not TxtGravada = 0 Then
-                AuxAux = 0
+                sumaDetalle = 0
                 For AuxI = 0 To detCuenta.Rows.Count - 1
-                    If detCuenta.Rows(AuxI)("CodTipo") = 0 Then AuxAux += detCuenta.Rows(AuxI)("Gravada")
+                    If detCuenta.Rows(AuxI)("CodTipo") = 0 Then sumaDetalle += detCuenta.Rows(AuxI)("Gravada")
                 Next
-                ' An edited row is already in AuxAux, so its old value is replaced rather than
+                ' An edited row is already in sumaDetalle, so its old value is replaced rather than
                 ' added twice. Example: the tipo-0 Gravada sum is 300, including 100 from the
                 ' edited row, and 150 is entered, so 300 - 100 + 150 = 350 is compared with
                 ' TxtMoneda8.
                 If tipo = tipoAux Then
-                    total = AuxAux - exentaAux + TxtGravada
+                    total = sumaDetalle - exentaAux + TxtGravada
                 Else
-                    total = AuxAux + TxtGravada
+                    total = sumaDetalle + TxtGravada
                 End If
                 If total > IvaExenta Then
                     Return False
@@ -201,14 +201,14 @@ Partial Public Class LibroVentasMulticuentas
                 End If
             End If
             If Not TxtExenta = 0 Then
-                AuxAux = 0
+                sumaDetalle = 0
                 For AuxI = 0 To detCuenta.Rows.Count - 1
-                    If detCuenta.Rows(AuxI)("CodTipo") = 0 Then AuxAux += detCuenta.Rows(AuxI)("Exenta")
+                    If detCuenta.Rows(AuxI)("CodTipo") = 0 Then sumaDetalle += detCuenta.Rows(AuxI)("Exenta")
                 Next
                 If tipo = tipoAux Then
-                    total = AuxAux - gravadaAux + TxtExenta
+                    total = sumaDetalle - gravadaAux + TxtExenta
                 Else
-                    total = AuxAux + TxtExenta
+                    total = sumaDetalle + TxtExenta
                 End If
                 If total > IvaGravada Then
                     Return False
@@ -223,14 +223,14 @@ Partial Public Class LibroVentasMulticuentas
                 tipoAux = CByte(detCuenta.Rows(Linea - 1)("codTipo"))
             End If
             If Not TxtGravada = 0 Then
-                AuxAux = 0
+                sumaDetalle = 0
                 For AuxI = 0 To detCuenta.Rows.Count - 1
-                    If detCuenta.Rows(AuxI)("CodTipo") = 1 Then AuxAux += detCuenta.Rows(AuxI)("Gravada")
+                    If detCuenta.Rows(AuxI)("CodTipo") = 1 Then sumaDetalle += detCuenta.Rows(AuxI)("Gravada")
                 Next
                 If tipo = tipoAux Then
-                    total = AuxAux - exentaAux + TxtGravada
+                    total = sumaDetalle - exentaAux + TxtGravada
                 Else
-                    total = AuxAux + TxtGravada
+                    total = sumaDetalle + TxtGravada
                 End If
                 If total > IvaExenta Then
                     Return False
@@ -239,14 +239,14 @@ Partial Public Class LibroVentasMulticuentas
                 End If
             End If
             If Not TxtExenta = 0 Then
-                AuxAux = 0
+                sumaDetalle = 0
                 For AuxI = 0 To detCuenta.Rows.Count - 1
-                    If detCuenta.Rows(AuxI)("CodTipo") = 1 Then AuxAux += detCuenta.Rows(AuxI)("Exenta")
+                    If detCuenta.Rows(AuxI)("CodTipo") = 1 Then sumaDetalle += detCuenta.Rows(AuxI)("Exenta")
                 Next
                 If tipo = tipoAux Then
-                    total = AuxAux - gravadaAux + TxtExenta
+                    total = sumaDetalle - gravadaAux + TxtExenta
                 Else
-                    total = AuxAux + TxtExenta
+                    total = sumaDetalle + TxtExenta
                 End If
                 If total > IvaGravada Then
                     Return False
