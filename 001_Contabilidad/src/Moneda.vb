@@ -731,13 +731,13 @@ Public Class Moneda
 
     Private Sub DGStyle()
 
-        Dim bol As New DataGridTableStyle
+        Dim ts As New DataGridTableStyle
         Dim cs As DataGridTextBoxColumn
         ' A DataGrid applies a table style only when its MappingName matches the bound table's
         ' name, and a column style only when its MappingName matches a column. These names must
         ' match what CargarCotizacion returns.
-        bol.MappingName = "Table"
-        bol.AlternatingBackColor = Color.LightGray
+        ts.MappingName = "Table"
+        ts.AlternatingBackColor = Color.LightGray
 
         cs = New DataGridTextBoxColumn
         With cs
@@ -745,7 +745,7 @@ Public Class Moneda
             .HeaderText = "Fecha"
             .Width = 90
         End With
-        bol.GridColumnStyles.Add(cs)
+        ts.GridColumnStyles.Add(cs)
 
         cs = New DataGridTextBoxColumn
         With cs
@@ -753,7 +753,7 @@ Public Class Moneda
             .HeaderText = "Compra"
             .Width = 80
         End With
-        bol.GridColumnStyles.Add(cs)
+        ts.GridColumnStyles.Add(cs)
 
         cs = New DataGridTextBoxColumn
         With cs
@@ -762,11 +762,11 @@ Public Class Moneda
             .Width = 80
         End With
 
-        bol.GridColumnStyles.Add(cs)
+        ts.GridColumnStyles.Add(cs)
 
-        bol.SelectionBackColor = Color.PaleTurquoise
+        ts.SelectionBackColor = Color.PaleTurquoise
         Me.dGCotizacion.TableStyles.Clear()
-        Me.dGCotizacion.TableStyles.Add(bol)
+        Me.dGCotizacion.TableStyles.Add(ts)
         Me.dGCotizacion.ReadOnly = True
 
 
