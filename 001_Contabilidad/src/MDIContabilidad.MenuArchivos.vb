@@ -10,11 +10,11 @@ Partial Public Class MDIContabilidad
     Private Sub MenuParametros_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuParametros.Click
         ' A new form is created on every click, so repeated clicks open separate instances. It is
         ' built before the access check, even when access is then denied.
-        Dim Concon As New ConProcesos
+        Dim frm As New ConProcesos
         ' This must come before MdiParent is set, because Windows Forms rejects a parent form that
         ' is not an MDI container.
         Me.IsMdiContainer = True
-        Concon.MdiParent = Me
+        frm.MdiParent = Me
         ' ModuloCodigo is shared state, so it is set right before the two calls that read it as
         ' the module key.
         ModuloCodigo = "ConProcesos"
@@ -22,15 +22,15 @@ Partial Public Class MDIContabilidad
         ' open.
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
-            Concon.Dispose()
+            frm.Dispose()
         Else
             ' The index is zero-based, so this selects the third tab. The form needs at least
             ' three tabs or the assignment throws.
-            Concon.TabControl1.SelectedIndex = 2
-            Concon.Show()
+            frm.TabControl1.SelectedIndex = 2
+            frm.Show()
             ' This runs after Show, so the form's Load has already run when the button states are
             ' set. A False result only shows a notice and leaves the screen open.
-            If sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Concon.cmdSiguiente, EmpCodigo) = False Then
+            If sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdSiguiente, EmpCodigo) = False Then
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
             End If
         End If

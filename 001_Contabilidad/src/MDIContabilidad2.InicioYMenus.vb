@@ -1029,17 +1029,17 @@ Partial Public Class MDIContabilidad2
 
     ' Contabilidad > Procesos > Parametros de Contabilidad: as MenuParametros_Click (MDIContabilidad.MenuArchivos.vb).
     Private Sub ParametrosDeContabilidadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ParametrosDeContabilidadToolStripMenuItem.Click
-        Dim Concon As New ConProcesos
+        Dim frm As New ConProcesos
         Me.IsMdiContainer = True
-        Concon.MdiParent = Me
+        frm.MdiParent = Me
         ModuloCodigo = "ConProcesos"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
-            Concon.Dispose()
+            frm.Dispose()
         Else
-            Concon.TabControl1.SelectedIndex = 2
-            Concon.Show()
-            If sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", Concon.cmdSiguiente, EmpCodigo) = False Then
+            frm.TabControl1.SelectedIndex = 2
+            frm.Show()
+            If sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdSiguiente, EmpCodigo) = False Then
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
             End If
         End If
