@@ -64,12 +64,12 @@ Partial Public Class LibroCompra
         archSalida = IO.Path.GetDirectoryName(archSalida)
         Dim archC As FileInfo
         archC = New FileInfo(archSalida & "\ElriVo.xml")
-        Dim x As New XmlDocument
+        Dim documentoXml As New XmlDocument
         Dim nodo As XmlNode
-        x.Load(archC.FullName)
+        documentoXml.Load(archC.FullName)
         Dim Coloract2 As System.Drawing.Color
 
-        For Each nodo In x("configuration").Item("Usuario")
+        For Each nodo In documentoXml("configuration").Item("Usuario")
 
             If nodo.Name = "add" Then
                 ' The key equal to the bare form Name holds the window state: "1" means maximized
@@ -113,11 +113,11 @@ Partial Public Class LibroCompra
         archSalida = IO.Path.GetDirectoryName(archSalida)
         Dim archC As FileInfo
         archC = New FileInfo(archSalida & "\ElriVo.xml")
-        Dim x As New XmlDocument
+        Dim documentoXml As New XmlDocument
         Dim nodo As XmlNode
-        x.Load(archC.FullName)
+        documentoXml.Load(archC.FullName)
 
-        For Each nodo In x("configuration").Item("Usuario")
+        For Each nodo In documentoXml("configuration").Item("Usuario")
 
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = Name.ToString Then
@@ -157,7 +157,7 @@ Partial Public Class LibroCompra
             End If
         Next
         ' Save rewrites the whole file, including other forms' entries loaded above.
-        x.Save(archC.FullName)
+        documentoXml.Save(archC.FullName)
     End Sub
 
     ''' <summary>
