@@ -265,11 +265,11 @@ Public Class RES90Compras : Inherits System.Windows.Forms.Form
 
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim my_check As Object = "0123456789*/" & vbCr & " " & vbBack
+        Dim permitidos As Object = "0123456789*/" & vbCr & " " & vbBack
         Dim tabula As Object = ControlChars.Tab
         ' Any key not in the list is zeroed here and then discarded by the Handled check at the
         ' end.
-        If InStr(my_check, e.KeyChar) = 0 Then KeyAscii = 0
+        If InStr(permitidos, e.KeyChar) = 0 Then KeyAscii = 0
 
         If KeyAscii = 13 Then 'Enter
             TextBox2.Focus()
@@ -295,8 +295,8 @@ Public Class RES90Compras : Inherits System.Windows.Forms.Form
 
     Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim my_check As Object = "0123456789*/" & vbCr & " " & vbBack
-        If InStr(my_check, e.KeyChar) = 0 Then KeyAscii = 0
+        Dim permitidos As Object = "0123456789*/" & vbCr & " " & vbBack
+        If InStr(permitidos, e.KeyChar) = 0 Then KeyAscii = 0
 
         If KeyAscii = 13 Then 'Enter
             cmdCargar.Focus()
