@@ -150,17 +150,17 @@ Partial Public Class LibroVentasMulticuentas
     ''' </summary>
     Private Function validar(ByVal exenta As TxtMoneda.TxtMoneda, ByVal tipo As Byte, ByVal gravada As TxtMoneda.TxtMoneda) As Boolean
         ' CDec("") throws, so blank boxes are set to 0 before they are parsed.
-        If CType(exenta, TextBox).Text = "" Then CType(exenta, TextBox).Text = 0
-        If CType(gravada, TextBox).Text = "" Then CType(gravada, TextBox).Text = 0
-        If CType(TxtMoneda3, TextBox).Text = "" Then CType(TxtMoneda3, TextBox).Text = 0
+        If exenta.Text = "" Then exenta.Text = 0
+        If gravada.Text = "" Then gravada.Text = 0
+        If TxtMoneda3.Text = "" Then TxtMoneda3.Text = 0
         Dim tipoAux As Byte
         Dim gravadaAux As Decimal
         Dim exentaAux As Decimal
         Dim sumaDetalle As Decimal
-        Dim TxtGravada As Decimal = CDec(CType(gravada, TextBox).Text)
-        Dim TxtExenta As Decimal = CDec(CType(exenta, TextBox).Text)
-        Dim IvaGravada As Decimal = CDec(CType(TxtMoneda3, TextBox).Text)
-        Dim IvaExenta As Decimal = CDec(CType(If(tipo = 0, TxtMoneda4, TxtMoneda8), TextBox).Text) + CDec(CType(TxtMoneda9, TextBox).Text)
+        Dim TxtGravada As Decimal = CDec(gravada.Text)
+        Dim TxtExenta As Decimal = CDec(exenta.Text)
+        Dim IvaGravada As Decimal = CDec(TxtMoneda3.Text)
+        Dim IvaExenta As Decimal = CDec(If(tipo = 0, TxtMoneda4, TxtMoneda8).Text) + CDec(TxtMoneda9.Text)
         Dim total As Decimal = 0
         Dim AuxI As Integer
         ' modifica is cleared only when every check passes, because each failing check returns
@@ -196,7 +196,7 @@ Partial Public Class LibroVentasMulticuentas
                 End If
                 If total > IvaExenta Then
                     Return False
-                ElseIf TxtGravada + (CDec(CType(TxtMoneda15, TextBox).Text) - exentaAux) > IvaExenta Then
+                ElseIf TxtGravada + (CDec(TxtMoneda15.Text) - exentaAux) > IvaExenta Then
                     Return False
                 End If
             End If
@@ -212,7 +212,7 @@ Partial Public Class LibroVentasMulticuentas
                 End If
                 If total > IvaGravada Then
                     Return False
-                ElseIf TxtExenta + (CDec(CType(TxtMoneda11, TextBox).Text) - gravadaAux) > IvaGravada Then
+                ElseIf TxtExenta + (CDec(TxtMoneda11.Text) - gravadaAux) > IvaGravada Then
                     Return False
                 End If
             End If
@@ -234,7 +234,7 @@ Partial Public Class LibroVentasMulticuentas
                 End If
                 If total > IvaExenta Then
                     Return False
-                ElseIf TxtGravada + (CDec(CType(TxtMoneda16, TextBox).Text) - exentaAux) > IvaExenta Then
+                ElseIf TxtGravada + (CDec(TxtMoneda16.Text) - exentaAux) > IvaExenta Then
                     Return False
                 End If
             End If
@@ -250,7 +250,7 @@ Partial Public Class LibroVentasMulticuentas
                 End If
                 If total > IvaGravada Then
                     Return False
-                ElseIf TxtExenta + (CDec(CType(TxtMoneda12, TextBox).Text) - gravadaAux) > IvaGravada Then
+                ElseIf TxtExenta + (CDec(TxtMoneda12.Text) - gravadaAux) > IvaGravada Then
                     Return False
                 End If
             End If
@@ -264,41 +264,41 @@ Partial Public Class LibroVentasMulticuentas
     ''' 490 and TxtMoneda15 = 700.
     ''' </summary>
     Private Sub CalcularTotalaux()
-        Dim IvaGravada As Decimal = CDec(CType(TxtMoneda3, TextBox).Text)
-        Dim IvaExenta As Decimal = CDec(CType(TxtMoneda4, TextBox).Text)
+        Dim IvaGravada As Decimal = CDec(TxtMoneda3.Text)
+        Dim IvaExenta As Decimal = CDec(TxtMoneda4.Text)
         ' The sums are zeroed first because the loop only adds to them. Without this, each call
         ' would double-count.
-        CType(TxtMoneda11, TextBox).Text = 0
-        CType(TxtMoneda12, TextBox).Text = 0
-        CType(TxtMoneda15, TextBox).Text = 0
-        CType(TxtMoneda16, TextBox).Text = 0
-        Label22.Text = (CType(TxtMoneda3, TextBox).Text)
-        Label23.Text = (CType(TxtMoneda3, TextBox).Text)
-        Label29.Text = CDec(CType(TxtMoneda4, TextBox).Text) + CDec(CType(TxtMoneda9, TextBox).Text)
-        Label30.Text = CDec(CType(TxtMoneda8, TextBox).Text) + CDec(CType(TxtMoneda9, TextBox).Text)
+        TxtMoneda11.Text = 0
+        TxtMoneda12.Text = 0
+        TxtMoneda15.Text = 0
+        TxtMoneda16.Text = 0
+        Label22.Text = (TxtMoneda3.Text)
+        Label23.Text = (TxtMoneda3.Text)
+        Label29.Text = CDec(TxtMoneda4.Text) + CDec(TxtMoneda9.Text)
+        Label30.Text = CDec(TxtMoneda8.Text) + CDec(TxtMoneda9.Text)
         Dim I As Integer
         For I = 0 To detCuenta.Rows.Count - 1
             If detCuenta.Rows(I)("CodTipo") = 0 Then
                 If Not detCuenta.Rows(I)("Gravada") = 0 Then
-                    CType(TxtMoneda15, TextBox).Text = CDec(CType(TxtMoneda15, TextBox).Text) + detCuenta.Rows(I)("Gravada")
+                    TxtMoneda15.Text = CDec(TxtMoneda15.Text) + detCuenta.Rows(I)("Gravada")
                     Label29.Text = CDec(Label29.Text) - detCuenta.Rows(I)("Gravada")
-                    TxtMoneda15.TextoSQL(CType(TxtMoneda15, TextBox).Text)
+                    TxtMoneda15.TextoSQL(TxtMoneda15.Text)
                 End If
                 If Not detCuenta.Rows(I)("Exenta") = 0 Then
-                    CType(TxtMoneda11, TextBox).Text = CDec(CType(TxtMoneda11, TextBox).Text) + detCuenta.Rows(I)("Exenta")
+                    TxtMoneda11.Text = CDec(TxtMoneda11.Text) + detCuenta.Rows(I)("Exenta")
                     Label22.Text = CDec(Label22.Text) - detCuenta.Rows(I)("Exenta")
-                    TxtMoneda11.TextoSQL(CType(TxtMoneda11, TextBox).Text)
+                    TxtMoneda11.TextoSQL(TxtMoneda11.Text)
                 End If
             Else
                 If Not detCuenta.Rows(I)("Gravada") = 0 Then
-                    CType(TxtMoneda16, TextBox).Text = CDec(CType(TxtMoneda16, TextBox).Text) + detCuenta.Rows(I)("Gravada")
+                    TxtMoneda16.Text = CDec(TxtMoneda16.Text) + detCuenta.Rows(I)("Gravada")
                     Label30.Text = CDec(Label30.Text) - detCuenta.Rows(I)("Gravada")
-                    TxtMoneda16.TextoSQL(CType(TxtMoneda16, TextBox).Text)
+                    TxtMoneda16.TextoSQL(TxtMoneda16.Text)
                 End If
                 If Not detCuenta.Rows(I)("Exenta") = 0 Then
-                    CType(TxtMoneda12, TextBox).Text = CDec(CType(TxtMoneda12, TextBox).Text) + detCuenta.Rows(I)("Exenta")
+                    TxtMoneda12.Text = CDec(TxtMoneda12.Text) + detCuenta.Rows(I)("Exenta")
                     Label23.Text = CDec(Label23.Text) - detCuenta.Rows(I)("Exenta")
-                    TxtMoneda12.TextoSQL(CType(TxtMoneda12, TextBox).Text)
+                    TxtMoneda12.TextoSQL(TxtMoneda12.Text)
                 End If
 
             End If
@@ -308,13 +308,13 @@ Partial Public Class LibroVentasMulticuentas
 
     End Sub
     Private Sub TxtMoneda3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda3.Validated
-        If CType(TxtMoneda3, TextBox).Text.Trim = "" Then CType(TxtMoneda3, TextBox).Text = 0
+        If TxtMoneda3.Text.Trim = "" Then TxtMoneda3.Text = 0
         ' The check runs only in modify mode, recognised by the exact button caption including the
         ' & accelerator.
         If cmdGrabar.Text = "&Grabar Mod." Then
             ' TxtMoneda3 may not fall below the amount already distributed in TxtMoneda11 or
             ' TxtMoneda12. If it does, focus is sent back.
-            If (CDec(CType(TxtMoneda3, TextBox).Text) < CDec(CType(TxtMoneda11, TextBox).Text) Or CDec(CType(TxtMoneda3, TextBox).Text) < CDec(CType(TxtMoneda12, TextBox).Text)) Then
+            If (CDec(TxtMoneda3.Text) < CDec(TxtMoneda11.Text) Or CDec(TxtMoneda3.Text) < CDec(TxtMoneda12.Text)) Then
                 Mensaje("Valor incorrecto..verifique")
                 TxtMoneda3.Focus()
             End If
@@ -323,11 +323,11 @@ Partial Public Class LibroVentasMulticuentas
     End Sub
 
     Private Sub TxtMoneda8_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda8.Validated
-        If CType(TxtMoneda8, TextBox).Text.Trim = "" Then CType(TxtMoneda8, TextBox).Text = 0
+        If TxtMoneda8.Text.Trim = "" Then TxtMoneda8.Text = 0
     End Sub
 
     Private Sub TxtMoneda9_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda9.Validated
-        If CType(TxtMoneda9, TextBox).Text.Trim = "" Then CType(TxtMoneda9, TextBox).Text = 0
+        If TxtMoneda9.Text.Trim = "" Then TxtMoneda9.Text = 0
     End Sub
 
     Private Sub TxtMoneda13_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda13.KeyDown
@@ -380,9 +380,9 @@ Partial Public Class LibroVentasMulticuentas
         ' copied.
         If e.Control And e.KeyCode = Keys.D Then
             If ComboBox1.Tag = 0 Then
-                CType(TxtMoneda14, TextBox).Text = Label22.Text
+                TxtMoneda14.Text = Label22.Text
             Else
-                CType(TxtMoneda14, TextBox).Text = Label23.Text
+                TxtMoneda14.Text = Label23.Text
             End If
             e.Handled = True
         End If
