@@ -12,38 +12,38 @@ Partial Public Class Informes
     ''' Formats a numeric string with "." between thousands groups and "," before the decimals. A
     ''' "-" anywhere in the input puts "-" in front. Empty input returns Nothing.
     ''' </summary>
-    Public Function Texto(ByVal letter As String) As String
+    Public Function Texto(ByVal numero As String) As String
         Dim resultado, temp, aux, Negativo, PD, SimboloDecimal, SimboloMil As String
         Dim X, C, Cc As Integer
         Dim Seccion As String
         Dim cantidadDecimales As String : cantidadDecimales = 2
-        If letter = "" Then
+        If numero = "" Then
         Else
-            letter = NumerosCompletos(letter)
+            numero = NumerosCompletos(numero)
 
             ' After this "." is the only separator, so the integer part ends at the first one,
             ' whichever symbol the input used.
-            letter = Reemplazar(letter, ",", ".")
+            numero = Reemplazar(numero, ",", ".")
 
             'chequeo de negativo
             Negativo = ""
-            For X = 0 To Len(letter) - 1
-                If letter.Substring(X, 1) = "-" Then
+            For X = 0 To Len(numero) - 1
+                If numero.Substring(X, 1) = "-" Then
                     Negativo = "-"
                     Exit For
                 End If
             Next
             'chequeo de decimales
-            PD = Decimales(letter)
+            PD = Decimales(numero)
 
             If PD = "" Then
                 SimboloDecimal = ""
             Else
                 SimboloDecimal = ","
             End If
-            For X = 0 To Len(letter) - 1
-                If letter.Substring(X, 1) = "." Then Exit For
-                temp = temp & letter.Substring(X, 1)
+            For X = 0 To Len(numero) - 1
+                If numero.Substring(X, 1) = "." Then Exit For
+                temp = temp & numero.Substring(X, 1)
             Next
             C = 0
             aux = SoloNumeros(temp)
