@@ -5,7 +5,7 @@ Partial Public Class InformesAuxiliares
     ''' NumericUpDown2 the number of pages; ropVertical or ropHorizontal picks the layout. Wired to
     ''' cmdLibro in New.
     ''' </summary>
-    Private Sub cmdDiario_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdLibro_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim reporte As CrystalDecisions.CrystalReports.Engine.ReportDocument
         If ropHorizontal.Checked Then
             reporte = New Reportes.infLibroRubricadoH

@@ -18,7 +18,7 @@ Partial Public Class InformesAuxiliares
 
         ' Add any initialization after the InitializeComponent() call.
 
-        AddHandler cmdLibro.Click, AddressOf cmdDiario_Click
+        AddHandler cmdLibro.Click, AddressOf cmdLibro_Click
     End Sub
     ''' <summary>
     ''' AutoHide is set last because that is what shows the popup, so the title and message must
@@ -66,16 +66,16 @@ Partial Public Class InformesAuxiliares
         Me.Close()
     End Sub
 
-    Private Sub cmdDiario_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdLibro.MouseLeave
+    Private Sub cmdLibro_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdLibro.MouseLeave
         cmdLibro.ForeColor = Color.Black
     End Sub
 
-    Private Sub cmdDiario_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdLibro.MouseMove
+    Private Sub cmdLibro_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdLibro.MouseMove
         cmdLibro.ForeColor = Color.LightSeaGreen
     End Sub
     Private Sub AsignarEventos(ByVal elControl As Control)
 
-        Dim i As New Funcion.Funcion
+        Dim oFunc As New Funcion.Funcion
         ' Each configured size is raised by a quarter point, for example 8 becomes 8.25.
         Dim tamanoFuente1 As Single = Principal.TAMANO1 + 0.25
         Dim tamanoFuente2 As Single = Principal.TAMANO2 + 0.25
@@ -91,19 +91,19 @@ Partial Public Class InformesAuxiliares
             ' none of these branches.
             If oControl.GetType().Name = "TextBox" Or oControl.GetType().Name = "RadioButton" Or oControl.GetType().Name = "TxtConta" Or oControl.GetType().Name = "ComboBox" Or oControl.GetType().Name = "TxtMoneda" Then
                 oControl.Font = New System.Drawing.Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                oControl.ForeColor = Color.FromArgb(i.ColorRed(CONCOLOR1), i.ColorGreen(CONCOLOR1), i.ColorBlue(CONCOLOR1))
+                oControl.ForeColor = Color.FromArgb(oFunc.ColorRed(CONCOLOR1), oFunc.ColorGreen(CONCOLOR1), oFunc.ColorBlue(CONCOLOR1))
             End If
             If oControl.GetType().Name = "Label" Or oControl.GetType().Name = "GroupBox" Then
                 oControl.Font = New System.Drawing.Font("Microsoft Sans Serif", tamanoFuente2, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                oControl.ForeColor = Color.FromArgb(i.ColorRed(CONCOLOR2), i.ColorGreen(CONCOLOR2), i.ColorBlue(CONCOLOR2))
+                oControl.ForeColor = Color.FromArgb(oFunc.ColorRed(CONCOLOR2), oFunc.ColorGreen(CONCOLOR2), oFunc.ColorBlue(CONCOLOR2))
             End If
             If oControl.GetType().Name = "CheckBox" Then
                 oControl.Font = New System.Drawing.Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                oControl.ForeColor = Color.FromArgb(i.ColorRed(CONCOLOR4), i.ColorGreen(CONCOLOR4), i.ColorBlue(CONCOLOR4))
+                oControl.ForeColor = Color.FromArgb(oFunc.ColorRed(CONCOLOR4), oFunc.ColorGreen(CONCOLOR4), oFunc.ColorBlue(CONCOLOR4))
             End If
             If oControl.GetType().Name = "Button" Then
                 oControl.Font = New System.Drawing.Font("Microsoft Sans Serif", tamanoFuente3, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                oControl.ForeColor = Color.FromArgb(i.ColorRed(CONCOLOR3), i.ColorGreen(CONCOLOR3), i.ColorBlue(CONCOLOR3))
+                oControl.ForeColor = Color.FromArgb(oFunc.ColorRed(CONCOLOR3), oFunc.ColorGreen(CONCOLOR3), oFunc.ColorBlue(CONCOLOR3))
             End If
         Next
     End Sub
