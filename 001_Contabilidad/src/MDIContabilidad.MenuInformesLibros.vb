@@ -18,7 +18,7 @@ Partial Public Class MDIContabilidad
             ' Entrar_OpciondeMenu returning 0 means denied, and the handler exits before Show. Any
             ' other value lets the screen open. The 0 + 16 style is OK-only with the critical
             ' icon.
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -40,7 +40,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoLibroMayor"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -59,7 +59,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoLibroMayor"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -79,7 +79,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "LibroDiario"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -97,7 +97,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoControlDeAsientos"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -127,7 +127,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoLibroCompras"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -148,7 +148,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoLibroCompras"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -167,7 +167,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoLibroCompras"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -190,7 +190,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoLibroCompras"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -211,7 +211,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoSubDiarioCompra"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -230,7 +230,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoLibroCompras"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -249,7 +249,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoLibroCompras"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -270,7 +270,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoLibroVentas"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -289,7 +289,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoLibroVentas"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -308,7 +308,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoSubDiarioVenta"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -328,7 +328,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "ConInventario"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -346,7 +346,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "Balances"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -368,7 +368,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "RangoFlujo"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -387,7 +387,7 @@ Partial Public Class MDIContabilidad
         ModuloCodigo = "ABMDetAdecuacion"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If

@@ -1437,7 +1437,7 @@ Partial Public Class MDIContabilidad2
         vista.MdiParent = Me
         ModuloCodigo = "RangoFlujo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
@@ -1707,7 +1707,7 @@ Partial Public Class MDIContabilidad2
         vista.MdiParent = Me
         ModuloCodigo = "ABMDetAdecuacion"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 0 + 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             vista.Dispose()
             Exit Sub
         End If
