@@ -43,9 +43,9 @@ Partial Public Class MDIContabilidad
 
     Private Sub MenuUsuario_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuUsuario.Click
 
-        Dim cc As New Usuario ' Form1 para abrir
+        Dim frm As New Usuario ' Form1 para abrir
         Me.IsMdiContainer = True
-        cc.MdiParent = Me
+        frm.MdiParent = Me
         Dim i As Long
         ModuloCodigo = "Usuario"
         ' Users with level 1 skip both the access check and the permission call in this handler.
@@ -53,15 +53,15 @@ Partial Public Class MDIContabilidad
             i = Me.sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, CStr(NumSistemas))
             If i = 0 Then
                 MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
-                cc.Dispose()
+                frm.Dispose()
                 Exit Sub
             End If
-            cc.Show()
-            If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, CStr(NumSistemas), UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", cc.cmdAnterior, cc.cmdPrimero, cc.cmdSiguiente, cc.cmdUltimo, cc.cmdEliminar, cc.cmdBuscarCodigo, cc.cmdNuevo, cc.cmdModificar, EmpCodigo) = False Then
+            frm.Show()
+            If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, CStr(NumSistemas), UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdAnterior, frm.cmdPrimero, frm.cmdSiguiente, frm.cmdUltimo, frm.cmdEliminar, frm.cmdBuscarCodigo, frm.cmdNuevo, frm.cmdModificar, EmpCodigo) = False Then
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             End If
         Else
-            cc.Show()
+            frm.Show()
         End If
     End Sub
 
