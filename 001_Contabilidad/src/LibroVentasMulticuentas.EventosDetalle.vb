@@ -129,8 +129,8 @@ Partial Public Class LibroVentasMulticuentas
         Key = Asc(e.KeyChar)
         ' Chr(8) is Backspace and Chr(13) is Enter. Any other key outside this set is swallowed by
         ' setting Handled.
-        Dim OK As Object = "-.,0123456789" & Chr(8) & Chr(13)
-        If InStr(CObj(OK), Chr(Key)) = 0 Then
+        Dim permitidos As Object = "-.,0123456789" & Chr(8) & Chr(13)
+        If InStr(CObj(permitidos), Chr(Key)) = 0 Then
             Key = 0
         Else
             ' Enter moves focus to the next field instead of being typed.
