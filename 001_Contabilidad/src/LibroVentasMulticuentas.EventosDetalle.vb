@@ -130,7 +130,7 @@ Partial Public Class LibroVentasMulticuentas
         ' Chr(8) is Backspace and Chr(13) is Enter. Any other key outside this set is swallowed by
         ' setting Handled.
         Dim permitidos As Object = "-.,0123456789" & Chr(8) & Chr(13)
-        If InStr(CObj(permitidos), Chr(Key)) = 0 Then
+        If InStr(permitidos, Chr(Key)) = 0 Then
             Key = 0
         Else
             ' Enter moves focus to the next field instead of being typed.
