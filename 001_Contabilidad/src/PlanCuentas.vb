@@ -656,14 +656,14 @@ Public Class PlanCuentas
             Dim Key As Long
             Key = CShort(contrasen)
 
-            Dim Archivo As Long
+            Dim largo As Long
             Dim Temp As Char
             Dim i As Long
-            Archivo = RichTextBox1.Text.Length
+            largo = RichTextBox1.Text.Length
             FileOpen(1, Me.SaveFileDialog1.FileName, OpenMode.Output)
             ' Each character code is XORed with Key, and Print writes the result as a decimal
             ' number, not as a character. Reading the file back needs the same key.
-            For i = 0 To Archivo - 1
+            For i = 0 To largo - 1
                 Temp = RichTextBox1.Text.Substring(i, 1)
                 Print(1, Asc(Temp) Xor Key)
             Next
