@@ -101,8 +101,8 @@ Partial Public Class Prueba
         Try
             ' A path shorter than 3 characters makes Substring throw. The Catch ignores it, and
             ' Finally still appends the schema file name.
-            Dim Ruta As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If Ruta = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 ' Four characters are removed, the separator plus "bin". Example: "C:\App\bin"
                 ' becomes "C:\App".
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
