@@ -171,19 +171,19 @@ Partial Public Class MDIContabilidad
     Public Sub Configuraciones()
         Dim thisAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim fullName As String = thisAssembly.Location
-        Dim name As String = fullName
+        Dim carpeta As String = fullName
 
-        name = System.IO.Path.GetDirectoryName(fullName)
-        Dim fic As New System.IO.FileInfo(name & "\ElriVo.XML")
-        Dim x As New System.Xml.XmlDocument()
+        carpeta = System.IO.Path.GetDirectoryName(fullName)
+        Dim fic As New System.IO.FileInfo(carpeta & "\ElriVo.XML")
+        Dim documentoXml As New System.Xml.XmlDocument()
         Dim nodo As System.Xml.XmlNode
 
-        x.Load(fic.FullName) 'carga archivo a memoria 
+        documentoXml.Load(fic.FullName) 'carga archivo a memoria 
 
         ' Only "add" children of configuration/Usuario are read, so comments and other nodes are
         ' skipped. A missing file makes Load throw. A missing configuration or Usuario element
         ' makes the loop throw. An "add" without a key attribute also throws.
-        For Each nodo In x("configuration")("Usuario")
+        For Each nodo In documentoXml("configuration")("Usuario")
             If nodo.Name = "add" Then
                 ' The keys are compared with exact, case-sensitive text. If a key appears twice,
                 ' the later entry wins. An unknown key is ignored, and its global keeps its
