@@ -360,7 +360,7 @@ Public Class NombreContacto2
     ''' </summary>
     Private Sub AsignarEventos(ByVal elControl As Windows.Forms.Control)
 
-        Dim Fuente As New Funcion.Funcion
+        Dim oFunc As New Funcion.Funcion
         ' Each configured size is raised by a quarter point, e.g. 8 becomes 8.25.
         Dim tamanoFuente1 As Single = TAMANO1 + 0.25
         Dim tamanoFuente2 As Single = TAMANO2 + 0.25
@@ -373,22 +373,22 @@ Public Class NombreContacto2
 
             If c.GetType.Name = "TextBox" Or c.GetType.Name = "RadioButton" Or c.GetType.Name = "TxtConta" Or c.GetType.Name = "ComboBox" Or c.GetType.Name = "CheckedListBox" Then
                 c.Font = New Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, 0)
-                c.ForeColor = Color.FromArgb(CByte(Fuente.ColorRed(CONCOLOR1)), CByte(Fuente.ColorGreen(CONCOLOR1)), CByte(Fuente.ColorBlue(CONCOLOR1)))
+                c.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(CONCOLOR1)), CByte(oFunc.ColorGreen(CONCOLOR1)), CByte(oFunc.ColorBlue(CONCOLOR1)))
             End If
 
             If c.GetType.Name = "Label" Or c.GetType.Name = "GroupBox" Then
                 c.Font = New Font("Microsoft Sans Serif", tamanoFuente2, FontStyle.Regular, GraphicsUnit.Point, 0)
-                c.ForeColor = Color.FromArgb(CByte(Fuente.ColorRed(CONCOLOR2)), CByte(Fuente.ColorGreen(CONCOLOR2)), CByte(Fuente.ColorBlue(CONCOLOR2)))
+                c.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(CONCOLOR2)), CByte(oFunc.ColorGreen(CONCOLOR2)), CByte(oFunc.ColorBlue(CONCOLOR2)))
             End If
 
             If c.GetType.Name = "CheckBox" Then
                 c.Font = New Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, 0)
-                c.ForeColor = Color.FromArgb(CByte(Fuente.ColorRed(CONCOLOR4)), CByte(Fuente.ColorGreen(CONCOLOR4)), CByte(Fuente.ColorBlue(CONCOLOR4)))
+                c.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(CONCOLOR4)), CByte(oFunc.ColorGreen(CONCOLOR4)), CByte(oFunc.ColorBlue(CONCOLOR4)))
             End If
 
             If c.GetType.Name = "Button" Then
                 c.Font = New Font("Microsoft Sans Serif", tamanoFuente3, FontStyle.Regular, GraphicsUnit.Point, 0)
-                c.ForeColor = Color.FromArgb(CByte(Fuente.ColorRed(CONCOLOR3)), CByte(Fuente.ColorGreen(CONCOLOR3)), CByte(Fuente.ColorBlue(CONCOLOR3)))
+                c.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(CONCOLOR3)), CByte(oFunc.ColorGreen(CONCOLOR3)), CByte(oFunc.ColorBlue(CONCOLOR3)))
             End If
 
         Next
