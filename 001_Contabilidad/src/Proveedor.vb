@@ -515,18 +515,18 @@ Partial Public Class Proveedor
         frmBusCta.Dispose()
     End Sub
     Private Sub TxtConta1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtConta1.KeyPress
-        Dim letra As Short = Asc(e.KeyChar)
-        If letra = 13 Then
+        Dim tecla As Short = Asc(e.KeyChar)
+        If tecla = 13 Then
             TextBox14.Focus()
         End If
         ' Key 42 is '*', which opens the account lookup.
-        If letra = 42 Then
+        If tecla = 42 Then
             If Me.cmdGrabar.Enabled Then
                 Buscar_cuenta()
             End If
             e.Handled = True
         End If
-        If letra = 0 Then
+        If tecla = 0 Then
             e.Handled = True
         End If
     End Sub
