@@ -114,12 +114,12 @@ Public Class Moneda
     End Sub
 
     Private Sub Salir(ByVal sender As Object, ByVal e As KeyPressEventArgs)
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         ' The character code of Escape is 27, the same value as Keys.Escape, so the enum can be
         ' compared with the character code. The other handlers compare Keys.Enter (13) and
         ' Keys.None (0) the same way.
-        If CHR = System.Windows.Forms.Keys.Escape Then
+        If KeyAscii = System.Windows.Forms.Keys.Escape Then
             Me.Close()
         End If
     End Sub
@@ -513,53 +513,53 @@ Public Class Moneda
     End Sub
 
     Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             TextBox3.Focus()
         End If
 
         ' A character with code 0 is swallowed. Enter moves on through TextBox2, TextBox3, Si, No,
         ' CheckBox1 and TextBox5, then to Grabar or Nuevo.
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
 
     End Sub
 
     Private Sub TextBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             Si.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
 
     End Sub
 
     Private Sub TextBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox4.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             TextBox5.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             ' In browse mode Grabar is disabled, so Enter goes back to Nuevo instead.
             If cmdGrabar.Enabled Then
                 cmdGrabar.Focus()
@@ -568,7 +568,7 @@ Public Class Moneda
             End If
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
@@ -586,14 +586,14 @@ Public Class Moneda
     End Sub
 
     Private Sub CheckBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CheckBox1.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             TextBox5.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
@@ -793,14 +793,14 @@ Public Class Moneda
 #Region "TextBox de la grilla"
 
     Private Sub txtmoneda2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda2.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             Me.cmdGrabarCoti.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
 
@@ -926,34 +926,34 @@ Public Class Moneda
     End Sub
 
     Private Sub TextBox6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox6.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
         'ingresa la fecha del sistema
-        If CHR = 42 Then
+        If KeyAscii = 42 Then
             ' Handled keeps the key's own character out of the box once the date is written.
             Me.TextBox6.Text = funFecha()
             e.Handled = True
         End If
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             Me.TxtMoneda1.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub txtmoneda1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda1.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             Me.TxtMoneda2.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
@@ -1089,27 +1089,27 @@ Public Class Moneda
     End Sub
 
     Private Sub No_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles No.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             CheckBox1.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub Si_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Si.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             No.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
