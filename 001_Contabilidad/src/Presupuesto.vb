@@ -64,50 +64,50 @@ Public Class Presupuesto
         Dim Tam2 As Single = CType(TAMANO2, Double) + 0.25
         Dim Tam3 As Single = CType(TAMANO3, Double) + 0.25
         Dim Tam4 As Single = CType(TAMANO4, Double) + 0.25
-        Dim contador As Control
+        Dim oControl As Control
 
-        For Each contador In elControl.Controls
+        For Each oControl In elControl.Controls
             ' Every direct child closes the form on Escape, which also saves the window settings
             ' in Presupuesto_Closing.
-            AddHandler contador.KeyPress, AddressOf Salir
+            AddHandler oControl.KeyPress, AddressOf Salir
 
             ' Matching is by the short type name, so controls of any other class, subclasses
             ' included, are left unstyled.
-            If contador.GetType.Name = "TextBox" Or
-                contador.GetType.Name = "RadioButton" Or
-                contador.GetType.Name = "TxtConta" Or
-                contador.GetType.Name = "TxtMoneda" Or
-                contador.GetType.Name = "ComboBox" Then
+            If oControl.GetType.Name = "TextBox" Or
+                oControl.GetType.Name = "RadioButton" Or
+                oControl.GetType.Name = "TxtConta" Or
+                oControl.GetType.Name = "TxtMoneda" Or
+                oControl.GetType.Name = "ComboBox" Then
 
-                contador.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam1,
+                oControl.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam1,
                     System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                contador.ForeColor =
+                oControl.ForeColor =
                 Drawing.Color.FromArgb(mFuncion.ColorRed(CONCOLOR1), mFuncion.ColorGreen(CONCOLOR1),
                                        mFuncion.ColorBlue(CONCOLOR1))
             End If
-            If contador.GetType.Name = "Label" Or
-             contador.GetType.Name = "GroupBox" Then
+            If oControl.GetType.Name = "Label" Or
+             oControl.GetType.Name = "GroupBox" Then
 
-                contador.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam2,
+                oControl.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam2,
                    System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                contador.ForeColor =
+                oControl.ForeColor =
                 Drawing.Color.FromArgb(mFuncion.ColorRed(CONCOLOR2), mFuncion.ColorGreen(CONCOLOR2),
                                        mFuncion.ColorBlue(CONCOLOR2))
             End If
 
-            If contador.GetType.Name = "CheckBox" Then
-                contador.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam1,
+            If oControl.GetType.Name = "CheckBox" Then
+                oControl.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam1,
                     System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                contador.ForeColor =
+                oControl.ForeColor =
                 Drawing.Color.FromArgb(mFuncion.ColorRed(CONCOLOR4), mFuncion.ColorGreen(CONCOLOR4),
                                        mFuncion.ColorBlue(CONCOLOR4))
             End If
-            If contador.GetType.Name = "Button" Then
+            If oControl.GetType.Name = "Button" Then
 
 
-                contador.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam3,
+                oControl.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam3,
                     System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                contador.ForeColor =
+                oControl.ForeColor =
                 Drawing.Color.FromArgb(mFuncion.ColorRed(CONCOLOR3), mFuncion.ColorGreen(CONCOLOR3),
                                        mFuncion.ColorBlue(CONCOLOR3))
             End If
