@@ -161,11 +161,11 @@ Partial Public Class Iva
     Private Sub TextBox2_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         Dim ASCI As Short
         ASCI = Asc(e.KeyChar)
-        Dim stringCadena As Object
-        stringCadena = Principal.StringCadena
+        Dim permitidos As Object
+        permitidos = Principal.StringCadena
         ' Principal.StringCadena is the whitelist for code and description, and any other key is
         ' swallowed. Enter must be in it for the focus move to happen.
-        If InStr(stringCadena, Chr(ASCI)) = 0 Then
+        If InStr(permitidos, Chr(ASCI)) = 0 Then
             ASCI = 0
         Else
             If ASCI = 13 Then
@@ -177,9 +177,9 @@ Partial Public Class Iva
     Private Sub TextBox3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
         Dim ASCI As Short
         ASCI = Asc(e.KeyChar)
-        Dim stringCadena As Object
-        stringCadena = Principal.StringCadena
-        If InStr(stringCadena, Chr(ASCI)) = 0 Then
+        Dim permitidos As Object
+        permitidos = Principal.StringCadena
+        If InStr(permitidos, Chr(ASCI)) = 0 Then
             ASCI = 0
         Else
             If ASCI = 13 Then
@@ -191,10 +191,10 @@ Partial Public Class Iva
     Private Sub TxtMoneda1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda1.KeyPress
         Dim ASCI As Short
         ASCI = Asc(e.KeyChar)
-        Dim stringCadena As Object
+        Dim permitidos As Object
         ' Only digits, minus, both decimal separators, Backspace (8) and Enter (13) are accepted.
-        stringCadena = "-.,0123456789" + Chr(8) + Chr(13)
-        If InStr(stringCadena, Chr(ASCI)) = 0 Then
+        permitidos = "-.,0123456789" + Chr(8) + Chr(13)
+        If InStr(permitidos, Chr(ASCI)) = 0 Then
             ASCI = 0
         Else
             If ASCI = 13 Then
@@ -206,9 +206,9 @@ Partial Public Class Iva
     Private Sub TxtMoneda2_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda2.KeyPress
         Dim ASCI As Short
         ASCI = Asc(e.KeyChar)
-        Dim stringCadena As Object
-        stringCadena = "-.,0123456789" + Chr(8) + Chr(13)
-        If InStr(stringCadena, Chr(ASCI)) = 0 Then
+        Dim permitidos As Object
+        permitidos = "-.,0123456789" + Chr(8) + Chr(13)
+        If InStr(permitidos, Chr(ASCI)) = 0 Then
             ASCI = 0
         Else
             If ASCI = 13 Then
