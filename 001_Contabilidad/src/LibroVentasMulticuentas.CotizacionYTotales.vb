@@ -595,11 +595,11 @@ Partial Public Class LibroVentasMulticuentas
                 objMIVA.ShowDialog()
                 ' On any result other than OK, the amounts and the VAT table stay as they were.
                 If objMIVA.DialogResult = Windows.Forms.DialogResult.OK Then
-                    Dim temp As Parametros
-                    temp = objMIVA.ImporteTotal
-                    TxtMoneda5.TextoText(temp.TotalImpuesto)
-                    TxtMoneda4.TextoText(temp.TotalImporte)
-                    mIVA = temp.MagicIVATable
+                    Dim resultado As Parametros
+                    resultado = objMIVA.ImporteTotal
+                    TxtMoneda5.TextoText(resultado.TotalImpuesto)
+                    TxtMoneda4.TextoText(resultado.TotalImporte)
+                    mIVA = resultado.MagicIVATable
                 End If
                 objMIVA.Dispose()
             End If
@@ -631,11 +631,11 @@ Partial Public Class LibroVentasMulticuentas
                 objMIVA.mIva = mIVA
                 objMIVA.ShowDialog()
                 If objMIVA.DialogResult = Windows.Forms.DialogResult.OK Then
-                    Dim temp As Parametros
-                    temp = objMIVA.ImporteTotal
-                    TxtMoneda5.TextoText(temp.TotalImpuesto)
-                    TxtMoneda4.TextoText(temp.TotalImporte)
-                    mIVA = temp.MagicIVATable
+                    Dim resultado As Parametros
+                    resultado = objMIVA.ImporteTotal
+                    TxtMoneda5.TextoText(resultado.TotalImpuesto)
+                    TxtMoneda4.TextoText(resultado.TotalImporte)
+                    mIVA = resultado.MagicIVATable
                 End If
                 objMIVA.Dispose()
             End If

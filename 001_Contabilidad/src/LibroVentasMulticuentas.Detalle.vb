@@ -326,10 +326,10 @@ Partial Public Class LibroVentasMulticuentas
 
     Private Sub TextBox10_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox10.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim copia As Object
-        copia = StringCadena
+        Dim permitidos As Object
+        permitidos = StringCadena
 
-        If InStr(CStr(copia), Chr(KeyAscii)) = 0 Then
+        If InStr(CStr(permitidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
@@ -381,11 +381,11 @@ Partial Public Class LibroVentasMulticuentas
     Private Sub TxtMoneda14_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda14.KeyPress
 
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim copia As Object
+        Dim permitidos As Object
         ' The minus sign is allowed, so negative amounts can be typed.
-        copia = "-.,0123456789" & ControlChars.Back & ControlChars.Cr
+        permitidos = "-.,0123456789" & ControlChars.Back & ControlChars.Cr
 
-        If InStr(CStr(copia), Chr(KeyAscii)) = 0 Then
+        If InStr(CStr(permitidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then 'enter
