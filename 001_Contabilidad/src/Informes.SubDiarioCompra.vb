@@ -34,7 +34,7 @@ Partial Public Class Informes
                                            Optional ByVal MonSecundaria As Integer = 0, _
                                            Optional ByVal Redondeo As Integer = 0) As DataSet
 
-        Dim Configuración As SentLibroComprasMultiCuentas.LibroComprasMultiCuentas = New SentLibroComprasMultiCuentas.LibroComprasMultiCuentas
+        Dim LibCompras As SentLibroComprasMultiCuentas.LibroComprasMultiCuentas = New SentLibroComprasMultiCuentas.LibroComprasMultiCuentas
         Dim Func As New Funcion.Funcion
         Dim tempCotizacion2 As Decimal
 
@@ -318,7 +318,7 @@ Partial Public Class Informes
                     If IsDBNull(dar("CODIVA")) Then
 
 
-                        AIVA2 = Configuración.DsRecorrerDescripcionMIVA(dar("CODCONCOMPRA"), "")
+                        AIVA2 = LibCompras.DsRecorrerDescripcionMIVA(dar("CODCONCOMPRA"), "")
 
                         Dim cont2 As Decimal = 0
                         Dim cont3 As Decimal = 0
