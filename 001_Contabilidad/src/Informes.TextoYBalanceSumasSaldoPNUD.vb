@@ -13,7 +13,7 @@ Partial Public Class Informes
     ''' "-" anywhere in the input puts "-" in front. Empty input returns Nothing.
     ''' </summary>
     Public Function Texto(ByVal numero As String) As String
-        Dim resultado, temp, aux, Negativo, PD, SimboloDecimal, SimboloMil As String
+        Dim resultado, temp, aux, Negativo, PD, SimboloDecimal As String
         Dim X, C, Cc As Integer
         Dim Seccion As String
         Dim cantidadDecimales As String : cantidadDecimales = 2
@@ -60,8 +60,7 @@ Partial Public Class Informes
                 X = X - 1
                 C = C + 1
             Loop
-            SimboloMil = Seccion
-            resultado = Negativo & SimboloMil & SimboloDecimal & PD
+            resultado = Negativo & Seccion & SimboloDecimal & PD
             Texto = resultado
         End If
     End Function
