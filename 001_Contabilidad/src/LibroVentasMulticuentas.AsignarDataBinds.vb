@@ -325,20 +325,20 @@ Partial Public Class LibroVentasMulticuentas
     Public Sub Buscar()
         'Hacer que serealice cuando se oprime la tecla ENTER
 
-        Dim buscarCodigo As New BuscarCuenta
+        Dim ventana As New BuscarCuenta
         Dim conect As New Funcion.Funcion
-        buscarCodigo.Text = "Buscar cuenta contable"
-        buscarCodigo.Cargar_Datos(conect.BuscarCuenta(EmpCodigo, 1, "CODPLANCUENTA", "NUMPLANCUENTA", "DESPLANCUENTA", "SUBCUENTA", "PLANCUENTAS", "CODEMPRESA"))
-        buscarCodigo.ShowDialog()
-        If buscarCodigo.DialogResult = Windows.Forms.DialogResult.OK Then
-            Dim resul As Parametros = buscarCodigo.ResultadoBusqueda
+        ventana.Text = "Buscar cuenta contable"
+        ventana.Cargar_Datos(conect.BuscarCuenta(EmpCodigo, 1, "CODPLANCUENTA", "NUMPLANCUENTA", "DESPLANCUENTA", "SUBCUENTA", "PLANCUENTAS", "CODEMPRESA"))
+        ventana.ShowDialog()
+        If ventana.DialogResult = Windows.Forms.DialogResult.OK Then
+            Dim resul As Parametros = ventana.ResultadoBusqueda
             ' Val turns a non-numeric code into 0.
             temp_cuentaContable = Val(resul.CodBuscarCuenta)
             codigo_Contable = (resul.NumBuscarCuenta)
         End If
         ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here
         ' whatever the result.
-        buscarCodigo.Dispose()
+        ventana.Dispose()
 
     End Sub
 
