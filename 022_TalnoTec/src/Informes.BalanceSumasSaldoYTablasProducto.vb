@@ -89,9 +89,9 @@ Partial Public Class Informes
                 dr.Item("Campo2") = Desde
                 dr.Item("Campo3") = Hasta
                 _dataSet.Tables("Cabecera").Rows.Add(dr)
-                Dim bol As Boolean
+                Dim tieneImporte As Boolean
                 Do While _reader.Read
-                    bol = False
+                    tieneImporte = False
                     dr = _dataSet.Tables("Detalle").NewRow()
                     Cuenta = _reader.Item("codplancuenta")
                     NumPlanCuenta = _reader.Item("numplancuenta")
@@ -187,82 +187,82 @@ Partial Public Class Informes
                             sum = sum - sumCof
                             sumOtraMaDeb = (sum + sumSaldoDebe) - sumSaldoHaber
                             sumCof = 0
-                            GoTo Sigueeeeeeeeeee
+                            GoTo Sigue
                         End If
                         Orden = Val(OrdenCuenta.Substring(0, Len(Resultados)))
                         If Orden = Val(Resultados) Then
                             sumCof = sumCof - sum
                             sumOtraMaHab = (sumCof + sumSaldoHaber) - sumSaldoDebe
                             sum = 0
-                            GoTo Sigueeeeeeeeeee
+                            GoTo Sigue
                         End If
                         Orden = Val(OrdenCuenta.Substring(0, Len(Patrimonio)))
                         If Orden = Val(Patrimonio) Then
                             sumCof = sumCof - sum
                             sumOtraMaHab = (sumCof + sumSaldoHaber) - sumSaldoDebe
                             sum = 0
-                            GoTo Sigueeeeeeeeeee
+                            GoTo Sigue
                         End If
                         Orden = Val(OrdenCuenta.Substring(0, Len(Pasivo)))
                         If Orden = Val(Pasivo) Then
                             sumCof = sumCof - sum
                             sumOtraMaHab = (sumCof + sumSaldoHaber) - sumSaldoDebe
                             sum = 0
-                            GoTo Sigueeeeeeeeeee
+                            GoTo Sigue
                         End If
                         Orden = Val(OrdenCuenta.Substring(0, Len(Ingresos)))
                         If Orden = Val(Ingresos) Then
                             sumCof = sumCof - sum
                             sumOtraMaHab = (sumCof + sumSaldoHaber) - sumSaldoDebe
                             sum = 0
-                            GoTo Sigueeeeeeeeeee
+                            GoTo Sigue
                         End If
                         Orden = Val(OrdenCuenta.Substring(0, Len(Egresos)))
                         If Orden = Val(Egresos) Then
                             sum = sum - sumCof
                             sumOtraMaDeb = (sum + sumSaldoDebe) - sumSaldoHaber
                             sumCof = 0
-                            GoTo Sigueeeeeeeeeee
+                            GoTo Sigue
                         End If
                         Orden = Val(OrdenCuenta.Substring(0, 1))
                         If Orden = 5 Then
                             sum = sum - sumCof
                             sumOtraMaDeb = (sum + sumSaldoDebe) - sumSaldoHaber
                             sumCof = 0
-                            GoTo Sigueeeeeeeeeee
+                            GoTo Sigue
                         End If
                     Catch ex As Exception
                     End Try
-Sigueeeeeeeeeee:
+Sigue:
                     ' Zero figures are not written, so the report cell stays empty instead of
                     ' showing 0.
                     If sum <> 0 Then
                         dr.Item("Numero1") = sum
-                        bol = True
+                        tieneImporte = True
                     End If
                     If sumCof <> 0 Then
                         dr.Item("Numero2") = sumCof
-                        bol = True
+                        tieneImporte = True
                     End If
                     If sumSaldoDebe <> 0 Then
                         dr.Item("Numero3") = sumSaldoDebe
-                        bol = True
+                        tieneImporte = True
                     End If
                     If sumSaldoHaber <> 0 Then
                         dr.Item("Numero4") = sumSaldoHaber
-                        bol = True
+                        tieneImporte = True
                     End If
                     If sumOtraMaDeb <> 0 Then
                         dr.Item("Numero5") = sumOtraMaDeb
-                        bol = True
+                        tieneImporte = True
                     End If
                     If sumOtraMaHab <> 0 Then
                         dr.Item("Numero6") = sumOtraMaHab
-                        bol = True
+                        tieneImporte = True
                     End If
                     ' An account with no figure at all gets no detail row, so accounts without
                     ' movement in the range are not listed.
-                    If bol = True Then
+                    If tieneImporte = True Then
                         dr.Item("Campo1") = Desplancuenta
                         dr.Item("Campo2") = NumPlanCuenta
                         _dataSet.Tables("Detalle").Rows.Add(dr)
