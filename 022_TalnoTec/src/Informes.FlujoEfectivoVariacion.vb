@@ -67,7 +67,7 @@ Partial Public Class Informes
         Dim Hasta2_Original As String
         Dim Hasta3_Original As String
 
-        Dim LIU As Integer
+        Dim pasada As Integer
 
         Dim Total1 As Decimal
         Dim Total2 As Decimal
@@ -299,9 +299,9 @@ Partial Public Class Informes
 
         MakeTableAcumularColumna()
 
-        For LIU = 1 To Vuelta
+        For pasada = 1 To Vuelta
             '------------------------------------------------
-            If EsVariacion And LIU = 1 Then
+            If EsVariacion And pasada = 1 Then
 
                 'SE CREO PARA ALMACENAR LAS FECHAS LUEGO REACTUALIZAR LAS FECHAS
                 MakeTableAcumularColumnaTemp()
@@ -819,7 +819,7 @@ Partial Public Class Informes
                         For ContadorlineaCuenta = 0 To AcumularColumna.Rows.Count - 1
 
                             'GUARDAR HASTA EL ULTIMO CONTADOR
-                            If EsVariacion And LIU = 2 Then
+                            If EsVariacion And pasada = 2 Then
                                 AlmaColumna = "Numero" & Convert.ToString(x1 + 1)
                                 ' In the second variation pass, column x1+1 is refilled from the
                                 ' values saved during the first pass, because Detalle was cleared
@@ -836,7 +836,7 @@ Partial Public Class Informes
 
                             'INSERTAR EN LA COLUMNA VERTICAL
                             _dataSet.Tables("Detalle").Rows.Item(ContadorlineaCuenta).Item(descripcionColumnaDataSet) = AcumularColumna.Rows.Item(ContadorlineaCuenta).Item(1)
-                            If EsVariacion And LIU = 1 Then
+                            If EsVariacion And pasada = 1 Then
                                 MakeDsAcumularColumnaTemp()
                                 MakeDsAcumularColumnaTotalizarTemp(AcumularColumna.Rows.Item(ContadorlineaCuenta).Item(1), AcumularColumna.Rows.Item(ContadorlineaCuenta).Item(1), ContadorlineaCuenta)
                             End If
