@@ -379,8 +379,8 @@ Partial Public Class Informes
         Dim DesResultado As String = ""
         Dim RowAux As DataRow
         Dim total As Decimal
-        Dim totaly As Decimal
-        Dim totalz As Decimal
+        Dim totalEgresos As Decimal
+        Dim totalIngresos As Decimal
         Dim PosTotal As Long
 
         Dim cn As New BD.ABD
@@ -563,7 +563,7 @@ Partial Public Class Informes
 
 
                     ' Expense and result accounts also show debit minus credit in Numero3, as
-                    ' assets do, but only expense balances add to totaly.
+                    ' assets do, but only expense balances add to totalEgresos.
                     If PrimerDigito = Val(Egresos) Or PrimerDigito = Val(Resultados) Then
                         SaldoA = Val(ColumnA) - Val(ColumnB)
                     End If
@@ -588,7 +588,7 @@ Partial Public Class Informes
                         End If
 
                         RowAux.Item("Numero7") = Val(SaldoE)
-                        totaly = totaly + Val(SaldoE)
+                        totalEgresos = totalEgresos + Val(SaldoE)
                     End If
 
                     If Val(SaldoF) <> 0 Then
@@ -598,7 +598,7 @@ Partial Public Class Informes
 
 
                         RowAux.Item("Numero8") = Val(SaldoF)
-                        totalz = totalz + Val(SaldoF)
+                        totalIngresos = totalIngresos + Val(SaldoF)
                     End If
 
                     'nuevo
@@ -614,7 +614,7 @@ Partial Public Class Informes
                 ' Period result is income minus expenses. For example, income balances of 1000 and
                 ' expense balances of 750 give 250, which is written to Numero6 and Numero7 and
                 ' returned.
-                total = totalz - totaly
+                total = totalIngresos - totalEgresos
                 RowAux = dsTemp.Tables("Detalle").NewRow()
                 RowAux.Item("Campo1") = DesResultado
                 RowAux.Item("Numero6") = total
