@@ -59,7 +59,7 @@ Partial Public Class Informes
         Dim Nombre As String
 
         Dim TotalDestino As Decimal
-        Dim Between As String
+        Dim declaraciones As String
         Dim Desde_Numplancuenta As String
         Dim Hasta_Numplancuenta As String
 
@@ -158,7 +158,7 @@ Partial Public Class Informes
                 '--------------------------------------------------------------------------------------------------------------------------------
                 'Declaro en SQL las variables
                 '--------------------------------------------------------------------------------------------------------------------------------
-                Between = " DECLARE @TransporteDebe decimal(13,5), @TransporteHaber decimal(13,5),  " & _
+                declaraciones = " DECLARE @TransporteDebe decimal(13,5), @TransporteHaber decimal(13,5),  " & _
                 " @TransporteSaldoDebe decimal(13,5), @Desde datetime, @Hasta datetime, @TransporteSaldoHaber decimal(13,5), " & _
                 " @CuentaDesde varchar(25), @CuentaHasta varchar(25), @Empre  numeric(9) " & _
                 " set @Empre " & vbTab & vbTab & "= " & EmpCodigo & _
@@ -172,7 +172,7 @@ Partial Public Class Informes
                 '--------------------------------------------------------------------------------------------------------------------------------
                 'Busco todas las cuentas grupo y centralizadoras de mi plancuentas
                 '--------------------------------------------------------------------------------------------------------------------------------
-                Dim sql_num As String = Between & _
+                Dim sql_num As String = declaraciones & _
                  " /*Todas las cuentas asentables de mi Plan de Cuentas*/ " & vbCrLf & _
                  " select c.codplancuenta, c.numplancuenta, rtrim(c.desplancuenta) as Desplancuenta, c.NIVELCUENTA as Nivel, " & vbCrLf & _
                  " (select case len(ppp.numplancuenta) when 1 then cast(ppp.numplancuenta as varchar(18)) + '000000000000'" & _
@@ -216,7 +216,7 @@ Partial Public Class Informes
                         ' descendants. For example, "101" matches both "1010000000000" and
                         ' "1010203000000". Each amount is multiplied by its entry's cotizacion1
                         ' before summing.
-                        Numero_Cuenta = Between & "  select sum(d.ImporteD * a.cotizacion1) as SumasDebe, Sum(ImporteH * a.cotizacion1) as SumasHaber  " & vbCrLf & _
+                        Numero_Cuenta = declaraciones & "  select sum(d.ImporteD * a.cotizacion1) as SumasDebe, Sum(ImporteH * a.cotizacion1) as SumasHaber  " & vbCrLf & _
                         " from detasiento d, asientos a where a.codempresa = " & EmpCodigo & " and a.codasiento = d.codasiento AND  " & vbCrLf & _
                         " (select case len(ppp.numplancuenta) when 1 then cast(ppp.numplancuenta as varchar(18)) + '000000000000'" & _
                         " when 3 then cast(ppp.numplancuenta as varchar(18)) + '0000000000' when 5 then cast(ppp.numplancuenta as varchar(18)) + '00000000'" & _
@@ -245,7 +245,7 @@ Partial Public Class Informes
                         _detailCommand.Parameters.AddWithValue("@pDesde", If(Desde, String.Empty))
                         _detailCommand.Parameters.AddWithValue("@pHasta", If(Hasta, String.Empty))
                         ' @pCuentaDesde and @pCuentaHasta are not used by this query. They must
-                        ' still be supplied, because the SET statements in Between read them.
+                        ' still be supplied, because the SET statements in declaraciones read them.
                         _detailCommand.Parameters.AddWithValue("@pCuentaDesde", If(Desde_Numplancuenta, String.Empty))
                         _detailCommand.Parameters.AddWithValue("@pCuentaHasta", If(Hasta_Numplancuenta, String.Empty))
                         _detailCommand.Parameters.AddWithValue("@pCuenta", _reader("NumPlanCuenta").ToString())
