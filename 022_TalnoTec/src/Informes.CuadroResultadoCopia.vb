@@ -56,7 +56,7 @@ Partial Public Class Informes
         i = 0
         Dim Inicio, Fin As String
 
-        Dim d5, c As String
+        Dim declaraciones, c As String
 
         Dim MONTO As Decimal
         Dim MontoActivo, MontoPasivo, MontoIngresos, MontoEgresos, RESULTADO As Decimal
@@ -97,7 +97,7 @@ Partial Public Class Informes
                         Fin = Fin & "9"
                     Next
                 End If
-                d5 = " DECLARE @TransporteDebe decimal(13,5), @TransporteHaber decimal(13,5),  " & vbCrLf & _
+                declaraciones = " DECLARE @TransporteDebe decimal(13,5), @TransporteHaber decimal(13,5),  " & vbCrLf & _
                       " @TransporteSaldoDebe decimal(13,5), @Desde datetime, @Hasta datetime, @TransporteSaldoHaber decimal(13,5), " & vbCrLf & _
                       " @CuentaDesde varchar(25), @CuentaHasta varchar(25), @Empre  numeric(9) " & vbCrLf & _
                       " set @Empre " & vbTab & vbTab & "= " & EmpCodigo & vbTab & vbTab & vbCrLf & _
@@ -113,7 +113,7 @@ Partial Public Class Informes
                 ' pad to NULL and drop out. INGRESOS, EGRESOS, ACTIVO and PASIVO are period totals
                 ' over accounts starting with 3, 4, 1 and 2. Each is converted by COTIZACION1 and
                 ' signed to its normal balance.
-                sql = d5 & " /*Todas las cuentas asentables de mi Plan de Cuentas*/ " & vbCrLf & _
+                sql = declaraciones & " /*Todas las cuentas asentables de mi Plan de Cuentas*/ " & vbCrLf & _
                       " select c.codplancuenta, c.numplancuenta," & _
                       " rtrim(c.desplancuenta) as Desplancuenta, c.NIVELCUENTA as Nivel, " & vbCrLf & _
                       " (select case len(ppp.numplancuenta) when 1 then cast(ppp.numplancuenta as varchar(18)) + '000000000000' when 3 then cast(ppp.numplancuenta as varchar(18)) + '0000000000'" & _
@@ -175,7 +175,7 @@ Partial Public Class Informes
                 Try
                     While _reader.Read
 
-                        c = d5 & "  select sum(d.ImporteD * a.cotizacion1) as SumasDebe, Sum(ImporteH * a.cotizacion1) as SumasHaber " & vbCrLf & _
+                        c = declaraciones & "  select sum(d.ImporteD * a.cotizacion1) as SumasDebe, Sum(ImporteH * a.cotizacion1) as SumasHaber " & vbCrLf & _
                              "" & vbCrLf & _
                              " from detasiento d, asientos a where a.codempresa = " & EmpCodigo & " and a.codasiento = d.codasiento AND  " & vbCrLf & _
                              " (select case len(ppp.numplancuenta) when 1 then cast(ppp.numplancuenta as varchar(18)) + '000000000000' when 3 then cast(ppp.numplancuenta as varchar(18)) + '0000000000'" & _
@@ -200,7 +200,7 @@ Partial Public Class Informes
                         _detailCommand = New SqlClient.SqlCommand(c, _detailConnection)
                         _detailCommand.Parameters.AddWithValue("@ParamDesde", If(Desde, ""))
                         _detailCommand.Parameters.AddWithValue("@ParamHasta", If(Hasta, ""))
-                        ' d5 sets @CuentaDesde and @CuentaHasta from these two parameters, so the
+                        ' declaraciones sets @CuentaDesde and @CuentaHasta from these two parameters, so the
                         ' detail command needs them even though its own filter does not use them.
                         _detailCommand.Parameters.AddWithValue("@ParamCuentaDesde", Inicio)
                         _detailCommand.Parameters.AddWithValue("@ParamCuentaHasta", Fin)
