@@ -292,7 +292,7 @@ Partial Public Class Informes
                                         ' minus debit. For example, an asset with debit 1500 and
                                         ' credit 400 shows 1100. A liability with debit 200 and
                                         ' credit 900 shows 700.
-                                        TotalDestino = CType(HabCuenta, Decimal) - CType(DebCuenta, Decimal)
+                                        TotalDestino = HabCuenta - DebCuenta
                                         GoTo Bloque1
                                     End If
 
@@ -304,7 +304,7 @@ Partial Public Class Informes
                                     If Num_Temp = 0 Then
                                         Orden = Val(Numero_Cuenta.Substring(0, Len(Activo)))
                                         If Orden = Val(Activo) Then
-                                            TotalDestino = CType(DebCuenta, Decimal) - CType(HabCuenta, Decimal)
+                                            TotalDestino = DebCuenta - HabCuenta
                                             GoTo Bloque1
                                         End If
 
@@ -313,7 +313,7 @@ Partial Public Class Informes
                                     If Num_Temp = 2 Then
                                         Orden = Val(Numero_Cuenta.Substring(0, Len(Patrimonio)))
                                         If Orden = Val(Patrimonio) Then
-                                            TotalDestino = CType(HabCuenta, Decimal) - CType(DebCuenta, Decimal)
+                                            TotalDestino = HabCuenta - DebCuenta
                                             GoTo Bloque1
                                         End If
 
@@ -321,7 +321,7 @@ Partial Public Class Informes
                                     If Num_Temp = 1 Then
                                         Orden = Val(Numero_Cuenta.Substring(0, Len(Pasivo)))
                                         If Orden = Val(Pasivo) Then
-                                            TotalDestino = CType(HabCuenta, Decimal) - CType(DebCuenta, Decimal)
+                                            TotalDestino = HabCuenta - DebCuenta
                                             GoTo Bloque1
                                         End If
 
