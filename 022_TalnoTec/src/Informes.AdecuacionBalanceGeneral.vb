@@ -263,7 +263,7 @@ Partial Public Class Informes
                         ' Asset balances are debit minus credit. Liability and equity balances are
                         ' credit minus debit. For example, 1500 debit and 400 credit give 1100 for
                         ' an asset and -1100 for a liability.
-                        Importe3 = CDec(Monto2A) - CDec(Monto3A)
+                        Importe3 = Monto2A - Monto3A
                     End If
 
                     Orden = Val(OrdenCuenta.Substring(0, Len(Patrimonio)))
@@ -272,14 +272,14 @@ Partial Public Class Informes
                     AuxPasivo = False
                     If Orden = Val(Patrimonio) Then
                         AuxPasivo = True
-                        Importe3 = CDec(Monto3A) - CDec(Monto2A)
+                        Importe3 = Monto3A - Monto2A
                     End If
 
                     Orden = Val(OrdenCuenta.Substring(0, Len(Pasivo)))
 
                     ' If no group matches, Importe3 keeps the previous line's amount.
                     If Orden = Val(Pasivo) And Not AuxPasivo Then
-                        Importe3 = CDec(Monto3A) - CDec(Monto2A)
+                        Importe3 = Monto3A - Monto2A
                     End If
 
 
