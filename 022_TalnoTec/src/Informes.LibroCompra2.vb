@@ -180,8 +180,8 @@ Partial Public Class Informes
                         row("Campo2") = _accountReader("NUMCOMPROBANTE")
                         row("Campo3") = _accountReader("PROVEEDOR")
                         row("Campo4") = _accountReader("RUC")
-                        row("Campo6") = Format(CDate(FechaFactura), "MMMM")
-                        row("Campo7") = Format(CDate(FechaFactura), "yyyy")
+                        row("Campo6") = Format(FechaFactura, "MMMM")
+                        row("Campo7") = Format(FechaFactura, "yyyy")
                         AccFecha = Val(_accountReader("ACCION"))
                         ' ACCION 2 moves the taxed base from Numero1 into Numero6 and leaves it
                         ' out of Numero4, which then holds taxes plus exempt only; every other
@@ -245,7 +245,7 @@ Partial Public Class Informes
                         row("Numero10") = _accountReader("CODTIPOGASTODET")
                         row("Numero11") = _accountReader("CODTIPOGASTO")
                         ' Holds the month as two-digit text, for example "03" for March.
-                        row("Numero12") = Format(CDate(FechaFactura), "MM")
+                        row("Numero12") = Format(FechaFactura, "MM")
                         _dataSet.Tables("Detalle").Rows.Add(row)
                     End While
                     _accountReader.Close()
@@ -339,7 +339,7 @@ Partial Public Class Informes
                             ' The banner's month and year come from FechaFactura, which holds the
                             ' date of the last voucher read in the detail loop, not a value from
                             ' this summary query.
-                            row("Campo10") = "*** RESUMEN MES DE " & Format(CDate(FechaFactura), "MMMM").ToUpper & " " & Format(CDate(FechaFactura), "yyyy") & "***"
+                            row("Campo10") = "*** RESUMEN MES DE " & Format(FechaFactura, "MMMM").ToUpper & " " & Format(FechaFactura, "yyyy") & "***"
                             row("Numero10") = NumGrupoTipoGasto
                             _dataSet.Tables("Detalle").Rows.Add(row)
                         End If
