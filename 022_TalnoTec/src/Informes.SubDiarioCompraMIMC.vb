@@ -336,8 +336,7 @@ Partial Public Class Informes
 
                     _dataSet.Tables("Detalle").Rows.Add(FilaD)
 
-                    ' The cast requires TxtMoneda to be a TextBox.
-                    CType(_exemptAmountBox, System.Windows.Forms.TextBox).Text = 0
+                    _exemptAmountBox.Text = 0
 
                 End While
 
