@@ -247,7 +247,7 @@ Partial Public Class Informes
                                     If Fila = 0 Then
                                         Orden = Val(NumPlanCuenta.Substring(0, Len(Ingresos)))
                                         If Orden = Val(Ingresos) Then
-                                            sldo2 = Convert.ToDecimal(SumasHaber) - Convert.ToDecimal(SumasDebe)
+                                            sldo2 = SumasHaber - SumasDebe
                                             Exit Try
                                         End If
                                     End If
@@ -255,7 +255,7 @@ Partial Public Class Informes
                                     If Fila = 2 Then ' Inicio del pasivo y patrimonio neto
                                         Orden = Val(NumPlanCuenta.Substring(0, Len(Patrimonio)))
                                         If Orden = Val(Patrimonio) Then
-                                            sldo2 = Convert.ToDecimal(SumasHaber) - Convert.ToDecimal(SumasDebe)
+                                            sldo2 = SumasHaber - SumasDebe
                                             Exit Try
                                         End If
                                     End If
@@ -265,7 +265,7 @@ Partial Public Class Informes
                                     If Fila = 1 Then
                                         Orden = Val(NumPlanCuenta.Substring(0, Len(Egresos)))
                                         If Orden = Val(Egresos) Then
-                                            sldo2 = Convert.ToDecimal(SumasDebe) - Convert.ToDecimal(SumasHaber)
+                                            sldo2 = SumasDebe - SumasHaber
                                             Exit Try
                                         End If
                                     End If
