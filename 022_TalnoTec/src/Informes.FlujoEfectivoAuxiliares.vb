@@ -296,11 +296,9 @@ Partial Public Class Informes
     Private Function MakeDsTotal() As Decimal
 
         Try
-            Dim varD As Decimal
 
             ' Returns 0 when detalle is empty or the last row's cell is still DBNull.
-            varD = detalle.Rows(detalle.Rows.Count - 1).Item("Total")
-            Return varD
+            Return detalle.Rows(detalle.Rows.Count - 1).Item("Total")
         Catch ex As Exception
             Return 0
         End Try
@@ -310,9 +308,7 @@ Partial Public Class Informes
     Private Function MakeDsTotal2() As Decimal
         Try
 
-            Dim varD As Decimal
-            varD = detalle.Rows(detalle.Rows.Count - 1).Item("Total2")
-            Return varD
+            Return detalle.Rows(detalle.Rows.Count - 1).Item("Total2")
         Catch ex As Exception
             Return 0
         End Try
@@ -321,9 +317,7 @@ Partial Public Class Informes
     Private Function MakeDsTotalBalance() As Decimal
         Try
 
-            Dim varD As Decimal
-            varD = detalle.Rows(detalle.Rows.Count - 1).Item("TotalBalance")
-            Return varD
+            Return detalle.Rows(detalle.Rows.Count - 1).Item("TotalBalance")
         Catch ex As Exception
             Return 0
         End Try
@@ -332,9 +326,7 @@ Partial Public Class Informes
     Private Function MakeDsTotal2Balance() As Decimal
         Try
 
-            Dim varD As Decimal
-            varD = detalle.Rows(detalle.Rows.Count - 1).Item("Total2Balance")
-            Return varD
+            Return detalle.Rows(detalle.Rows.Count - 1).Item("Total2Balance")
         Catch ex As Exception
             Return 0
         End Try
@@ -347,9 +339,7 @@ Partial Public Class Informes
     Private Function MakeDsTotalAcumular() As Decimal
         Try
 
-            Dim varD As Decimal
-            varD = Acumular.Rows(Acumular.Rows.Count - 1).Item("TotalAcumular")
-            Return varD
+            Return Acumular.Rows(Acumular.Rows.Count - 1).Item("TotalAcumular")
         Catch ex As Exception
             Return 0
         End Try
@@ -358,9 +348,7 @@ Partial Public Class Informes
     Private Function MakeDsTotal2Acumular() As Decimal
         Try
 
-            Dim varD As Decimal
-            varD = Acumular.Rows(Acumular.Rows.Count - 1).Item("Total2Acumular")
-            Return varD
+            Return Acumular.Rows(Acumular.Rows.Count - 1).Item("Total2Acumular")
         Catch ex As Exception
             Return 0
         End Try
