@@ -196,7 +196,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     ' Reset per sale before summing the lines, since these totals
                                     ' are declared outside the row loop and would otherwise start
@@ -222,9 +222,9 @@ Partial Public Class Informes
                                             pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -238,7 +238,7 @@ Partial Public Class Informes
                                                 End If
                                             End If
                                             If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -299,7 +299,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -313,9 +313,9 @@ Partial Public Class Informes
                                             pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero2") = Math.Round(grav10, candecimales)
                                                 If IsDBNull(dr("Numero7")) Then
@@ -326,7 +326,7 @@ Partial Public Class Informes
 
 
                                             If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero7") = Math.Round(grav05, candecimales)
                                                 If IsDBNull(dr("Numero2")) Then
@@ -371,7 +371,7 @@ Partial Public Class Informes
                                 dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                 Dim i_grav As Decimal = 0
                                 Dim Impuesto As Decimal = 0
-                                Dim monto_iva As Decimal = 0
+                                Dim porcentaje_iva As Decimal = 0
                                 Dim imp_ing_grav As Decimal = 0
                                 TotalGravadas = 0
                                 TotalInsertado = 0
@@ -384,9 +384,9 @@ Partial Public Class Informes
                                         pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                        monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         If CDbl(pror) = 10 Then
-                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -396,7 +396,7 @@ Partial Public Class Informes
                                             End If
                                         End If
                                         If CDbl(pror) = 5 Then
-                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav05, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -459,7 +459,7 @@ Partial Public Class Informes
                                 dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                 Dim i_grav As Decimal = 0
                                 Dim Impuesto As Decimal = 0
-                                Dim monto_iva As Decimal = 0
+                                Dim porcentaje_iva As Decimal = 0
                                 Dim imp_ing_grav As Decimal = 0
                                 TotalGravadas = 0
                                 TotalInsertado = 0
@@ -472,9 +472,9 @@ Partial Public Class Informes
                                         pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                        monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         If CDbl(pror) = 10 Then
-                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
 
                                             dr("Numero2") = Math.Round(grav10, candecimales)
@@ -486,7 +486,7 @@ Partial Public Class Informes
 
 
                                         If CDbl(pror) = 5 Then
-                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             dr("Numero7") = Math.Round(grav05, candecimales)
                                             If IsDBNull(dr("Numero2")) Then
@@ -530,7 +530,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -543,9 +543,9 @@ Partial Public Class Informes
                                             pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -555,7 +555,7 @@ Partial Public Class Informes
                                                 End If
                                             End If
                                             If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -607,7 +607,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -619,9 +619,9 @@ Partial Public Class Informes
                                             pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -633,7 +633,7 @@ Partial Public Class Informes
                                             End If
 
                                             If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -697,7 +697,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -710,9 +710,9 @@ Partial Public Class Informes
                                             pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -724,7 +724,7 @@ Partial Public Class Informes
                                             End If
 
                                             If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -775,7 +775,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -788,9 +788,9 @@ Partial Public Class Informes
                                             pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero2") = Math.Round(grav10, candecimales)
                                                 If IsDBNull(dr("Numero7")) Then
@@ -800,7 +800,7 @@ Partial Public Class Informes
                                             End If
 
                                             If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero7") = Math.Round(grav05, candecimales)
                                                 If IsDBNull(dr("Numero2")) Then
@@ -843,7 +843,7 @@ Partial Public Class Informes
                                 dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                 Dim i_grav As Decimal = 0
                                 Dim Impuesto As Decimal = 0
-                                Dim monto_iva As Decimal = 0
+                                Dim porcentaje_iva As Decimal = 0
                                 Dim imp_ing_grav As Decimal = 0
                                 TotalGravadas = 0
                                 TotalInsertado = 0
@@ -855,9 +855,9 @@ Partial Public Class Informes
                                         pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                        monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         If CDbl(pror) = 10 Then
-                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -869,7 +869,7 @@ Partial Public Class Informes
                                         End If
 
                                         If CDbl(pror) = 5 Then
-                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav05, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -934,7 +934,7 @@ Partial Public Class Informes
                                 dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                 Dim i_grav As Decimal = 0
                                 Dim Impuesto As Decimal = 0
-                                Dim monto_iva As Decimal = 0
+                                Dim porcentaje_iva As Decimal = 0
                                 Dim imp_ing_grav As Decimal = 0
                                 TotalGravadas = 0
                                 TotalInsertado = 0
@@ -947,13 +947,13 @@ Partial Public Class Informes
                                         pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                        monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         If CDbl(pror) = 10 Then
                                             ' These lines are not multiplied by COTIZACION1, so
                                             ' they stay in the sale's currency like the header
                                             ' amounts in the Else. Example: IMPORTE 1100 and
                                             ' COHEFICIENTE 1.1 give base 1000 and 100 at 10%.
-                                            grav10 = Math.Round((imp_ing_grav / Impuesto) * monto_iva / 100, candecimales)
+                                            grav10 = Math.Round((imp_ing_grav / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round(imp_ing_grav / Impuesto, candecimales)
 
                                             dr("Numero2") = Math.Round(grav10, candecimales)
@@ -965,7 +965,7 @@ Partial Public Class Informes
 
 
                                         If CDbl(pror) = 5 Then
-                                            grav05 = Math.Round((imp_ing_grav / Impuesto) * monto_iva / 100, candecimales)
+                                            grav05 = Math.Round((imp_ing_grav / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round(imp_ing_grav / Impuesto, candecimales)
                                             dr("Numero7") = Math.Round(grav05, candecimales)
                                             If IsDBNull(dr("Numero2")) Then
@@ -1004,7 +1004,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -1017,9 +1017,9 @@ Partial Public Class Informes
                                             pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1029,7 +1029,7 @@ Partial Public Class Informes
                                                 End If
                                             End If
                                             If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1078,7 +1078,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -1090,14 +1090,14 @@ Partial Public Class Informes
                                             pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             If CDbl(pror) = 10 Then
                                                 ' Here each line is divided by the sale's rate
                                                 ' rather than multiplied by COTIZACION1. Example
                                                 ' with 2 decimals: IMPORTE 7000000, tempCotizacion2
                                                 ' 7000, COHEFICIENTE 1.1 and rate 10 give base
                                                 ' 909.09 and 90.91 at 10%.
-                                                grav10 = Math.Round((imp_ing_grav / tempCotizacion2 / Impuesto) * monto_iva / 100, candecimales)
+                                                grav10 = Math.Round((imp_ing_grav / tempCotizacion2 / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav / tempCotizacion2) / Impuesto, candecimales)
                                                 _currencyBox.Text = grav10
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1107,7 +1107,7 @@ Partial Public Class Informes
                                                 End If
                                             End If
                                             If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round((imp_ing_grav / tempCotizacion2 / Impuesto) * monto_iva / 100, candecimales)
+                                                grav05 = Math.Round((imp_ing_grav / tempCotizacion2 / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav / tempCotizacion2) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
