@@ -238,16 +238,16 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    ' numIva10 is the last row index, so the loop runs Rows.Count
+                                    ' ultimaFila is the last row index, so the loop runs Rows.Count
                                     ' times and not at all on an empty table. Only rates 10 and 5
                                     ' are taken and other rates are ignored. If two rows carry the
                                     ' same rate, the later one overwrites the earlier instead of
                                     ' adding to it.
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
+                                    While I <= ultimaFila
                                         Dim Ca As String
                                         ' Ca is a String compared with a number. Under Option
                                         ' Strict Off, "10" and "10.00" both match 10, and a
@@ -328,11 +328,11 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
+                                    While I <= ultimaFila
                                         Dim Ca As String
                                         Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Ca = 10 Then
@@ -381,11 +381,11 @@ Partial Public Class Informes
                                 Dim U As Decimal
                                 Dim ty As Decimal
                                 Dim II As Boolean
-                                Dim numIva10 As Decimal
+                                Dim ultimaFila As Decimal
                                 II = False
-                                numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
-                                While I <= numIva10
+                                While I <= ultimaFila
                                     Dim Ca As String
                                     Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Ca = 10 Then
@@ -464,11 +464,11 @@ Partial Public Class Informes
                                 Dim U As Decimal
                                 Dim ty As Decimal
                                 Dim II As Boolean
-                                Dim numIva10 As Decimal
+                                Dim ultimaFila As Decimal
                                 II = False
-                                numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
-                                While I <= numIva10
+                                While I <= ultimaFila
                                     Dim Ca As String
                                     Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Ca = 10 Then
@@ -518,11 +518,11 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
+                                    While I <= ultimaFila
                                         Dim Ca As String
                                         Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Ca = 10 Then
@@ -596,11 +596,11 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
+                                    While I <= ultimaFila
                                         Dim Ca As String
                                         Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Ca = 10 Then
@@ -684,11 +684,11 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
+                                    While I <= ultimaFila
                                         Dim Ca As String
                                         Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Ca = 10 Then
@@ -756,11 +756,11 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
+                                    While I <= ultimaFila
                                         Dim Ca As String
                                         Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Ca = 10 Then
@@ -808,11 +808,11 @@ Partial Public Class Informes
                                 Dim U As Decimal
                                 Dim ty As Decimal
                                 Dim II As Boolean
-                                Dim numIva10 As Decimal
+                                Dim ultimaFila As Decimal
                                 II = False
-                                numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
-                                While I <= numIva10
+                                While I <= ultimaFila
                                     Dim Ca As String
                                     Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Ca = 10 Then
@@ -888,11 +888,11 @@ Partial Public Class Informes
                                 Dim U As Decimal
                                 Dim ty As Decimal
                                 Dim II As Boolean
-                                Dim numIva10 As Decimal
+                                Dim ultimaFila As Decimal
                                 II = False
-                                numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
-                                While I <= numIva10
+                                While I <= ultimaFila
                                     Dim Ca As String
                                     Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                     If Ca = 10 Then
@@ -944,11 +944,11 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
+                                    While I <= ultimaFila
                                         Dim Ca As String
                                         Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Ca = 10 Then
@@ -1022,11 +1022,11 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
+                                    While I <= ultimaFila
                                         Dim Ca As String
                                         Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
                                         If Ca = 10 Then
