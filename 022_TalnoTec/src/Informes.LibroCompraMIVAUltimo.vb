@@ -248,12 +248,12 @@ Partial Public Class Informes
                                     ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
                                     While I <= ultimaFila
-                                        Dim Ca As String
-                                        ' Ca is a String compared with a number. Under Option
+                                        Dim porcentajeIva As String
+                                        ' porcentajeIva is a String compared with a number. Under Option
                                         ' Strict Off, "10" and "10.00" both match 10, and a
                                         ' non-numeric rate text throws.
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
 
                                             ' Each rate's tax is converted by the voucher rate
                                             ' first and then divided by FactorCambio. Example:
@@ -270,7 +270,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
 
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
@@ -333,16 +333,16 @@ Partial Public Class Informes
                                     ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
                                     While I <= ultimaFila
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                             row.Item("Numero2") = skIva10
                                             If IsDBNull(row.Item("Numero7")) Then
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                             row.Item("Numero7") = skIva5
                                             If IsDBNull(row.Item("Numero2")) Then
@@ -386,9 +386,9 @@ Partial Public Class Informes
                                 ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
                                 While I <= ultimaFila
-                                    Dim Ca As String
-                                    Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                    If Ca = 10 Then
+                                    Dim porcentajeIva As String
+                                    porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                    If porcentajeIva = 10 Then
 
                                         skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
                                         _currencyBox.Text = skIva10
@@ -400,7 +400,7 @@ Partial Public Class Informes
                                             row.Item("Numero7") = 0
                                         End If
                                     End If
-                                    If Ca = 5 Then
+                                    If porcentajeIva = 5 Then
 
                                         skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
@@ -469,9 +469,9 @@ Partial Public Class Informes
                                 ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
                                 While I <= ultimaFila
-                                    Dim Ca As String
-                                    Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                    If Ca = 10 Then
+                                    Dim porcentajeIva As String
+                                    porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                    If porcentajeIva = 10 Then
                                         skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
 
                                         row.Item("Numero2") = skIva10
@@ -479,7 +479,7 @@ Partial Public Class Informes
                                             row.Item("Numero7") = 0
                                         End If
                                     End If
-                                    If Ca = 5 Then
+                                    If porcentajeIva = 5 Then
                                         skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                         row.Item("Numero7") = skIva5
                                         If IsDBNull(row.Item("Numero2")) Then
@@ -523,9 +523,9 @@ Partial Public Class Informes
                                     ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
                                     While I <= ultimaFila
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
                                             _currencyBox.Text = skIva10
@@ -536,7 +536,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
 
@@ -601,9 +601,9 @@ Partial Public Class Informes
                                     ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
                                     While I <= ultimaFila
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
 
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
                                             _currencyBox.Text = skIva10
@@ -615,7 +615,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
 
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
@@ -689,9 +689,9 @@ Partial Public Class Informes
                                     ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
                                     While I <= ultimaFila
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
 
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
                                             _currencyBox.Text = skIva10
@@ -703,7 +703,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
 
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
@@ -761,16 +761,16 @@ Partial Public Class Informes
                                     ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
                                     While I <= ultimaFila
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                             row.Item("Numero2") = skIva10
                                             If IsDBNull(row.Item("Numero7")) Then
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                             row.Item("Numero7") = skIva5
                                             If IsDBNull(row.Item("Numero2")) Then
@@ -813,9 +813,9 @@ Partial Public Class Informes
                                 ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
                                 While I <= ultimaFila
-                                    Dim Ca As String
-                                    Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                    If Ca = 10 Then
+                                    Dim porcentajeIva As String
+                                    porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                    If porcentajeIva = 10 Then
 
                                         skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
                                         _currencyBox.Text = skIva10
@@ -827,7 +827,7 @@ Partial Public Class Informes
                                             row.Item("Numero7") = 0
                                         End If
                                     End If
-                                    If Ca = 5 Then
+                                    If porcentajeIva = 5 Then
 
                                         skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
@@ -893,9 +893,9 @@ Partial Public Class Informes
                                 ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
                                 While I <= ultimaFila
-                                    Dim Ca As String
-                                    Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                    If Ca = 10 Then
+                                    Dim porcentajeIva As String
+                                    porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                    If porcentajeIva = 10 Then
 
                                         skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
 
@@ -904,7 +904,7 @@ Partial Public Class Informes
                                             row.Item("Numero7") = 0
                                         End If
                                     End If
-                                    If Ca = 5 Then
+                                    If porcentajeIva = 5 Then
                                         skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                         row.Item("Numero7") = skIva5
                                         If IsDBNull(row.Item("Numero2")) Then
@@ -949,9 +949,9 @@ Partial Public Class Informes
                                     ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
                                     While I <= ultimaFila
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
                                             _currencyBox.Text = skIva10
@@ -962,7 +962,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
 
@@ -1027,9 +1027,9 @@ Partial Public Class Informes
                                     ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
                                     While I <= ultimaFila
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
 
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
                                             _currencyBox.Text = skIva10
@@ -1041,7 +1041,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
 
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
