@@ -218,12 +218,12 @@ Partial Public Class Informes
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
                                             imp_ing_grav = 0
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                             porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
+                                            If CDbl(porcentaje_texto) = 10 Then
                                                 grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
@@ -237,7 +237,7 @@ Partial Public Class Informes
                                                     dr("Numero7") = 0
                                                 End If
                                             End If
-                                            If CDbl(pror) = 5 Then
+                                            If CDbl(porcentaje_texto) = 5 Then
                                                 grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
@@ -309,12 +309,12 @@ Partial Public Class Informes
 
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                             porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
+                                            If CDbl(porcentaje_texto) = 10 Then
                                                 grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero2") = Math.Round(grav10, candecimales)
@@ -325,7 +325,7 @@ Partial Public Class Informes
                                             End If
 
 
-                                            If CDbl(pror) = 5 Then
+                                            If CDbl(porcentaje_texto) = 5 Then
                                                 grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero7") = Math.Round(grav05, candecimales)
@@ -380,12 +380,12 @@ Partial Public Class Informes
 
                                 If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                     For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                        Dim pror As String
-                                        pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        Dim porcentaje_texto As String
+                                        porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                         porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                        If CDbl(pror) = 10 Then
+                                        If CDbl(porcentaje_texto) = 10 Then
                                             grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav10, candecimales)
@@ -395,7 +395,7 @@ Partial Public Class Informes
                                                 dr("Numero7") = 0
                                             End If
                                         End If
-                                        If CDbl(pror) = 5 Then
+                                        If CDbl(porcentaje_texto) = 5 Then
                                             grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav05, candecimales)
@@ -468,12 +468,12 @@ Partial Public Class Informes
 
                                 If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                     For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                        Dim pror As String
-                                        pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        Dim porcentaje_texto As String
+                                        porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                         porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                        If CDbl(pror) = 10 Then
+                                        If CDbl(porcentaje_texto) = 10 Then
                                             grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
 
@@ -485,7 +485,7 @@ Partial Public Class Informes
                                         End If
 
 
-                                        If CDbl(pror) = 5 Then
+                                        If CDbl(porcentaje_texto) = 5 Then
                                             grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             dr("Numero7") = Math.Round(grav05, candecimales)
@@ -539,12 +539,12 @@ Partial Public Class Informes
 
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                             porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
+                                            If CDbl(porcentaje_texto) = 10 Then
                                                 grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
@@ -554,7 +554,7 @@ Partial Public Class Informes
                                                     dr("Numero7") = 0
                                                 End If
                                             End If
-                                            If CDbl(pror) = 5 Then
+                                            If CDbl(porcentaje_texto) = 5 Then
                                                 grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
@@ -615,12 +615,12 @@ Partial Public Class Informes
                                     Dim Desglose As Boolean = False
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                             porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
+                                            If CDbl(porcentaje_texto) = 10 Then
                                                 grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
@@ -632,7 +632,7 @@ Partial Public Class Informes
 
                                             End If
 
-                                            If CDbl(pror) = 5 Then
+                                            If CDbl(porcentaje_texto) = 5 Then
                                                 grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
@@ -706,12 +706,12 @@ Partial Public Class Informes
 
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                             porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
+                                            If CDbl(porcentaje_texto) = 10 Then
                                                 grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
@@ -723,7 +723,7 @@ Partial Public Class Informes
 
                                             End If
 
-                                            If CDbl(pror) = 5 Then
+                                            If CDbl(porcentaje_texto) = 5 Then
                                                 grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
@@ -784,12 +784,12 @@ Partial Public Class Informes
 
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                             porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
+                                            If CDbl(porcentaje_texto) = 10 Then
                                                 grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero2") = Math.Round(grav10, candecimales)
@@ -799,7 +799,7 @@ Partial Public Class Informes
 
                                             End If
 
-                                            If CDbl(pror) = 5 Then
+                                            If CDbl(porcentaje_texto) = 5 Then
                                                 grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero7") = Math.Round(grav05, candecimales)
@@ -851,12 +851,12 @@ Partial Public Class Informes
                                 Dim Desglose As Boolean = False
                                 If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                     For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                        Dim pror As String
-                                        pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        Dim porcentaje_texto As String
+                                        porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                         porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                        If CDbl(pror) = 10 Then
+                                        If CDbl(porcentaje_texto) = 10 Then
                                             grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav10, candecimales)
@@ -868,7 +868,7 @@ Partial Public Class Informes
 
                                         End If
 
-                                        If CDbl(pror) = 5 Then
+                                        If CDbl(porcentaje_texto) = 5 Then
                                             grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav05, candecimales)
@@ -943,12 +943,12 @@ Partial Public Class Informes
 
                                 If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                     For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                        Dim pror As String
-                                        pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        Dim porcentaje_texto As String
+                                        porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                         porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                        If CDbl(pror) = 10 Then
+                                        If CDbl(porcentaje_texto) = 10 Then
                                             ' These lines are not multiplied by COTIZACION1, so
                                             ' they stay in the sale's currency like the header
                                             ' amounts in the Else. Example: IMPORTE 1100 and
@@ -964,7 +964,7 @@ Partial Public Class Informes
                                         End If
 
 
-                                        If CDbl(pror) = 5 Then
+                                        If CDbl(porcentaje_texto) = 5 Then
                                             grav05 = Math.Round((imp_ing_grav / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round(imp_ing_grav / Impuesto, candecimales)
                                             dr("Numero7") = Math.Round(grav05, candecimales)
@@ -1013,12 +1013,12 @@ Partial Public Class Informes
 
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                             porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
+                                            If CDbl(porcentaje_texto) = 10 Then
                                                 grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
@@ -1028,7 +1028,7 @@ Partial Public Class Informes
                                                     dr("Numero7") = 0
                                                 End If
                                             End If
-                                            If CDbl(pror) = 5 Then
+                                            If CDbl(porcentaje_texto) = 5 Then
                                                 grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
@@ -1086,12 +1086,12 @@ Partial Public Class Informes
                                     Dim Desglose As Boolean = False
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
                                             porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
+                                            If CDbl(porcentaje_texto) = 10 Then
                                                 ' Here each line is divided by the sale's rate
                                                 ' rather than multiplied by COTIZACION1. Example
                                                 ' with 2 decimals: IMPORTE 7000000, tempCotizacion2
@@ -1106,7 +1106,7 @@ Partial Public Class Informes
                                                     dr("Numero7") = 0
                                                 End If
                                             End If
-                                            If CDbl(pror) = 5 Then
+                                            If CDbl(porcentaje_texto) = 5 Then
                                                 grav05 = Math.Round((imp_ing_grav / tempCotizacion2 / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav / tempCotizacion2) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
