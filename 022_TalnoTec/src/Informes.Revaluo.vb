@@ -13,7 +13,7 @@ Partial Public Class Informes
         Dim Ds As New DataSet
         Dim vacio As String
         vacio = " "
-        Dim ravaluo, DEPRECIAACUMULADA, RAVALUO10, cuotadepre, depreacu, neto, RAVALUO15, ralu8 As Decimal
+        Dim ravaluo, DEPRECIAACUMULADA, RAVALUO10, cuotadepre, depreacu, neto, RAVALUO15, valorRevaluo As Decimal
         Dim codactivo, codrevaluo As Long
         Dim coeficiente2 As Decimal
         Dim dar2 As SqlClient.SqlDataReader
@@ -91,13 +91,13 @@ Partial Public Class Informes
                         ' The revalued value is the previous value times the coefficient, and
                         ' ravaluo is the increase. For example, 1,000,000 × 1.05 gives 1,050,000,
                         ' so ravaluo is 50,000.
-                        ralu8 = _reader!RAVALUOANTERIOR * coeficiente2 'Valor Revaluo
-                        ravaluo = ralu8 - _reader!RAVALUOANTERIOR 'Monto Ejercicio
+                        valorRevaluo = _reader!RAVALUOANTERIOR * coeficiente2 'Valor Revaluo
+                        ravaluo = valorRevaluo - _reader!RAVALUOANTERIOR 'Monto Ejercicio
                         ' An asset bought in the start year is not revalued when this period is
                         ' not depreciated. It keeps its previous value and gets a zero revaluation
                         ' amount.
                         If Deprecia_Este_Periodo = False And _reader!ANHO = CDate(fecini).Year Then
-                            ralu8 = _reader!RAVALUOANTERIOR
+                            valorRevaluo = _reader!RAVALUOANTERIOR
                             ravaluo = 0
                         End If
                         DEPRECIAACUMULADA = 0
@@ -127,7 +127,7 @@ Partial Public Class Informes
                             If RAVALUO15 > 0 Then
                                 ' Yearly quota, such as 1,050,000 / 5 = 210,000. CANTIDADANHO > 0
                                 ' is already checked above, so this never divides by zero.
-                                cuotadepre = ralu8 / _reader!CANTIDADANHO  'ralu8 es el valor revaluo  y se inicia co este valor para el revaluo actual
+                                cuotadepre = valorRevaluo / _reader!CANTIDADANHO  'valorRevaluo es el valor revaluo  y se inicia co este valor para el revaluo actual
                                 vidaactiva = _reader!MES
                                 If Year(CDate(fecfin)) = _reader!ANHO Then
                                     If Deprecia_Este_Periodo = True Then
@@ -144,7 +144,7 @@ Partial Public Class Informes
                                 Else
                                     depreacu = Math.Round(DEPRECIAACUMULADA + cuotadepre, 0)
                                 End If
-                                neto = ralu8 - depreacu
+                                neto = valorRevaluo - depreacu
                                 ' Net value exactly zero marks the asset as fully depreciated.
                                 If neto = 0 Then
                                     Dr!Campo3 = "BIEN DEPRECIADO"
@@ -159,11 +159,11 @@ Partial Public Class Informes
                                 ' itself, the label is always set, and net value is forced to
                                 ' zero.
                                 If DEPRECIAACUMULADA >= 0 Then
-                                    cuotadepre = ralu8 / _reader!CANTIDADANHO  'ralu8 es el valor revaluo  y se inicia co este valor para el revaluo actual
+                                    cuotadepre = valorRevaluo / _reader!CANTIDADANHO  'valorRevaluo es el valor revaluo  y se inicia co este valor para el revaluo actual
                                     vidaactiva = _reader!MES
                                     cuotadepre = (cuotadepre * vidaactiva) / 12
                                     depreacu = Math.Round(DEPRECIAACUMULADA + cuotadepre, 0)
-                                    neto = ralu8 - depreacu
+                                    neto = valorRevaluo - depreacu
                                     Dr!Campo3 = "BIEN DEPRECIADO"
                                     RAVALUO15 = 0
                                     neto = 0
@@ -180,7 +180,7 @@ Partial Public Class Informes
                             RAVALUO10 = 0
                             RAVALUO15 = 0
                             cuotadepre = 0
-                            neto = ralu8
+                            neto = valorRevaluo
                             Dr!Campo3 = ""
                         End If
                         Dr!Campo1 = _reader!DESACTIVO
@@ -211,7 +211,7 @@ Partial Public Class Informes
                             Dr!Numero6 = _reader!RAVALUOANTERIOR
                             Dr!Numero7 = _reader!depreciaacumulada
                             Dr!Numero8 = coeficiente2  'coeficiente
-                            Dr!Numero9 = ralu8
+                            Dr!Numero9 = valorRevaluo
                             Dr!Numero10 = ravaluo
                             Dr!Numero11 = DEPRECIAACUMULADA
                             Dr!Numero12 = RAVALUO10
@@ -226,12 +226,12 @@ Partial Public Class Informes
                         Ds.Tables("Detalle").Rows.Add(Dr)
                         ' The report row is already filled with the unrounded values. Only the
                         ' values written to REVALUO are rounded to candecimales.
-                        ralu8 = Math.Round(ralu8, candecimales)
+                        valorRevaluo = Math.Round(valorRevaluo, candecimales)
                         depreacu = Math.Round(depreacu, candecimales)
                         ' One UPDATE per asset is appended, separated by line breaks, and all of
                         ' them run later as a single batch. The "," to "." arguments make the
                         ' decimal literals use a dot in SQL.
-                        update2 = update2 & INSERT2 & " valorrevaluo = " & Global.Funcion.Cadenas.Reemplazar(ralu8, ",", ".") & ", montoejercicio =  " & Global.Funcion.Cadenas.Reemplazar(ravaluo, ",", ".") & ", depreacuanterior =  " & Global.Funcion.Cadenas.Reemplazar(DEPRECIAACUMULADA, ",", ".") & ", diferencia =  " & Global.Funcion.Cadenas.Reemplazar(RAVALUO10, ",", ".") & ", cuotadepre =  " & Global.Funcion.Cadenas.Reemplazar(cuotadepre, ",", ".") & ", depreacu =  " & Global.Funcion.Cadenas.Reemplazar(depreacu, ",", ".") & ", neto =  " & Global.Funcion.Cadenas.Reemplazar(neto, ",", ".") & " FROM REVALUO R WHERE  R.INICIO = @fecini AND R.FIN = @fecfin AND R.CODACTIVO = " & codactivo & " AND R.CODREVALUO = " & codrevaluo & " AND R.CODEMPRESA = " & EmpCodigo & "  " & vbCrLf
+                        update2 = update2 & INSERT2 & " valorrevaluo = " & Global.Funcion.Cadenas.Reemplazar(valorRevaluo, ",", ".") & ", montoejercicio =  " & Global.Funcion.Cadenas.Reemplazar(ravaluo, ",", ".") & ", depreacuanterior =  " & Global.Funcion.Cadenas.Reemplazar(DEPRECIAACUMULADA, ",", ".") & ", diferencia =  " & Global.Funcion.Cadenas.Reemplazar(RAVALUO10, ",", ".") & ", cuotadepre =  " & Global.Funcion.Cadenas.Reemplazar(cuotadepre, ",", ".") & ", depreacu =  " & Global.Funcion.Cadenas.Reemplazar(depreacu, ",", ".") & ", neto =  " & Global.Funcion.Cadenas.Reemplazar(neto, ",", ".") & " FROM REVALUO R WHERE  R.INICIO = @fecini AND R.FIN = @fecfin AND R.CODACTIVO = " & codactivo & " AND R.CODREVALUO = " & codrevaluo & " AND R.CODEMPRESA = " & EmpCodigo & "  " & vbCrLf
                     End If
                 End While
                 Dr = Ds.Tables("Cabecera").NewRow
