@@ -16,8 +16,8 @@ Partial Public Class Informes
                                       ByVal codMoneda As Long, _
                                       ByVal cotizacionMonedaInf As Decimal, _
                                       ByVal mostrarcabecera As Boolean) As DataSet
-        Dim dt As New DataSet
-        dt.ReadXml(Direccion)
+        Dim ds As New DataSet
+        ds.ReadXml(Direccion)
         _connection = _connectionManager.Abrir
         sql = ""
 
@@ -169,7 +169,7 @@ Partial Public Class Informes
 
             Try
                 While _reader.Read()
-                    drrow = dt.Tables("Detalle").NewRow
+                    drrow = ds.Tables("Detalle").NewRow
                     drrow("Campo2") = _reader("NUMCOMPRA")
                     drrow("Campo3") = _reader("FECCOMPROBANTE")
                     drrow("Campo4") = _reader("RUC")
@@ -195,12 +195,12 @@ Partial Public Class Informes
                         drrow("Numero6") = Round(_reader("EXENTASINF") / cotizacionMonedaInf, candecimales)
                     End If
 
-                    dt.Tables("Detalle").Rows.Add(drrow)
+                    ds.Tables("Detalle").Rows.Add(drrow)
 
                 End While
 
 
-                drrow = dt.Tables("Cabecera").NewRow
+                drrow = ds.Tables("Cabecera").NewRow
                 drrow("Campo1") = EmpDescripcion
                 drrow("Campo2") = rucEmpresa
 
@@ -210,7 +210,7 @@ Partial Public Class Informes
                     drrow("Numero1") = 1
                 End If
 
-                dt.Tables("Cabecera").Rows.Add(drrow)
+                ds.Tables("Cabecera").Rows.Add(drrow)
 
             Catch ex As Exception
                 Throw
@@ -227,7 +227,7 @@ Partial Public Class Informes
 
         End Try
 
-        Return dt
+        Return ds
 
     End Function
 
