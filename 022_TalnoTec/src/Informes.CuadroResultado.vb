@@ -54,10 +54,10 @@ Partial Public Class Informes
         _detailConnection = ABD_conexion.Abrir
         Try
 
-        Dim Fila As Integer
+        Dim pasada As Integer
 
         Dim dr As DataRow
-        Fila = 0
+        pasada = 0
 
         _dataSet.Tables("Detalle").Clear()
         _dataSet.Tables("Cabecera").Clear()
@@ -78,15 +78,15 @@ Partial Public Class Informes
 
         _dataSet.Tables("Cabecera").Rows.Add(dr)
 
-        ' The loop runs twice. Fila 0 covers the income accounts and Fila 1 the expense accounts,
+        ' The loop runs twice. pasada 0 covers the income accounts and pasada 1 the expense accounts,
         ' each with its own bounds and section label.
-        Fila = 0        '    |__________________  Esto es un Switch
-        While Fila <= 1 '    |
+        pasada = 0        '    |__________________  Esto es un Switch
+        While pasada <= 1 '    |
 
             '    |
 
             Try
-                Select Case Fila
+                Select Case pasada
                     Case 0
                         Cuenta_Desde = Ingresos
                         Cuenta_Hasta = Ingresos
@@ -244,7 +244,7 @@ Partial Public Class Informes
                                     NumPlanCuenta = _reader("NUMPLANCUENTA")
                                     ' Income balance is credit minus debit. It is only set when
                                     ' the account number begins with the Ingresos root code.
-                                    If Fila = 0 Then
+                                    If pasada = 0 Then
                                         Orden = Val(NumPlanCuenta.Substring(0, Len(Ingresos)))
                                         If Orden = Val(Ingresos) Then
                                             sldo2 = SumasHaber - SumasDebe
@@ -252,7 +252,7 @@ Partial Public Class Informes
                                         End If
                                     End If
 
-                                    If Fila = 2 Then ' Inicio del pasivo y patrimonio neto
+                                    If pasada = 2 Then ' Inicio del pasivo y patrimonio neto
                                         Orden = Val(NumPlanCuenta.Substring(0, Len(Patrimonio)))
                                         If Orden = Val(Patrimonio) Then
                                             sldo2 = SumasHaber - SumasDebe
@@ -262,7 +262,7 @@ Partial Public Class Informes
 
                                     ' Expense balance is debit minus credit, with the same
                                     ' root-prefix check against Egresos.
-                                    If Fila = 1 Then
+                                    If pasada = 1 Then
                                         Orden = Val(NumPlanCuenta.Substring(0, Len(Egresos)))
                                         If Orden = Val(Egresos) Then
                                             sldo2 = SumasDebe - SumasHaber
@@ -374,7 +374,7 @@ Partial Public Class Informes
             ' The per-section first level 2 balance is cleared so expenses do not reuse the income
             ' value.
             sldo3 = Nothing
-            Fila = Fila + 1
+            pasada = pasada + 1
         End While
         '    |
         '    |__________________  Se Cierra el Switch
