@@ -64,7 +64,7 @@ Partial Public Class Informes
         Dim Hasta_Numplancuenta As String
 
         '--------------------------------------------------------------------------------------------------------------------------------
-        Dim Num_Temp As Integer
+        Dim pasada As Integer
         Dim Muestra As Integer
         Dim TotalGeneral As Decimal
 
@@ -110,7 +110,7 @@ Partial Public Class Informes
         _dataSet.Tables("Cabecera").Rows.Add(irow2)
 
         '--------------------------------------------------------------------------------------------------------------------------------
-        Num_Temp = 0
+        pasada = 0
 
         '--------------------------------------------------------------------------------------------------------------------------------
         'Ciclo Activo , Pasivo y Patrimonio                
@@ -119,7 +119,7 @@ Partial Public Class Informes
         Do
             Try
                 '--------------------------------------------------------------------------------------------------------------------------------
-                Select Case Num_Temp
+                Select Case pasada
                     ' There are three passes. Pass 0 covers assets, pass 1 covers liabilities up
                     ' to just below the equity prefix, and pass 2 covers equity.
                     Case 0
@@ -298,10 +298,10 @@ Partial Public Class Informes
 
                                     Numero_Cuenta = _reader("NUMPLANCUENTA")
 
-                                    ' Checking Num_Temp makes each pass test only its own
+                                    ' Checking pasada makes each pass test only its own
                                     ' section's prefix. An account that matches none of them
                                     ' leaves TotalDestino unchanged.
-                                    If Num_Temp = 0 Then
+                                    If pasada = 0 Then
                                         Orden = Val(Numero_Cuenta.Substring(0, Len(Activo)))
                                         If Orden = Val(Activo) Then
                                             TotalDestino = DebCuenta - HabCuenta
@@ -310,7 +310,7 @@ Partial Public Class Informes
 
                                     End If
 
-                                    If Num_Temp = 2 Then
+                                    If pasada = 2 Then
                                         Orden = Val(Numero_Cuenta.Substring(0, Len(Patrimonio)))
                                         If Orden = Val(Patrimonio) Then
                                             TotalDestino = HabCuenta - DebCuenta
@@ -318,7 +318,7 @@ Partial Public Class Informes
                                         End If
 
                                     End If
-                                    If Num_Temp = 1 Then
+                                    If pasada = 1 Then
                                         Orden = Val(Numero_Cuenta.Substring(0, Len(Pasivo)))
                                         If Orden = Val(Pasivo) Then
                                             TotalDestino = HabCuenta - DebCuenta
@@ -437,8 +437,8 @@ Bloque1:
             End Try
             ' Resetting here makes each section start its own level-2 total.
             TotalGeneral = 0
-            Num_Temp += 1
-        Loop Until Num_Temp = 3
+            pasada += 1
+        Loop Until pasada = 3
         '--------------------------------------------------------------------------------------------------------------------------------
         'Fin Ciclo Activo ,Pasivo y Patrimonio
         '--------------------------------------------------------------------------------------------------------------------------------
