@@ -218,7 +218,7 @@ Partial Public Class Informes
         Dim numvendedor As String
         Dim ruc As String
         Dim precioventabruto As Decimal
-        Dim PU As Decimal
+        Dim importeLinea As Decimal
         Dim decimales As Integer
         Dim candecimales As Integer
         Dim numcliente As String
@@ -310,10 +310,10 @@ Partial Public Class Informes
                     desproducto = _reader.Item("desproducto")
                     cantidad = _reader.Item("cantidadventa")
                     precioventabruto = _reader.Item("precioventabruto")
-                    PU = _reader.Item("precioventabruto") * _reader.Item("cantidadventa")
+                    importeLinea = _reader.Item("precioventabruto") * _reader.Item("cantidadventa")
 
                     sumcantidad = sumcantidad + _reader.Item("cantidadventa")
-                    sumprecioventabruto = sumprecioventabruto + PU
+                    sumprecioventabruto = sumprecioventabruto + importeLinea
                     totalexenta = _reader.Item("totalexenta")
                     totalgravada = _reader.Item("totalgravada")
                     imptotal = _reader.Item("totalexenta") + _reader.Item("totalgravada") + _reader.Item("totaliva")
