@@ -36,9 +36,9 @@ Partial Public Class Informes
                 i = 0
                 If _reader.HasRows Then
                     While _reader.Read
-                        Dim DescripcionCEO As String
+                        Dim DescripcionAdecuacion As String
                         Dim CodAdecuacion, ColAdecuacion As Long
-                        DescripcionCEO = _reader("Descripcion")
+                        DescripcionAdecuacion = _reader("Descripcion")
                         CodAdecuacion = _reader("codadecuacion")
                         ColAdecuacion = _reader("Columnas")
                         sql2 = ""
@@ -75,7 +75,7 @@ Partial Public Class Informes
                                         SimboloDetalle2 = _accountReader("Simbolo")
 
                                         dr = ds.Tables("Detalle").NewRow
-                                        dr("Campo1") = DescripcionCEO
+                                        dr("Campo1") = DescripcionAdecuacion
                                         dr("Numero1") = ColAdecuacion
                                         dr("Campo3") = DesCeldaAdecuacion
                                         dr("Campo4") = SimboloDetalle
@@ -97,7 +97,7 @@ Partial Public Class Informes
                                 ' det2adecuacion has nothing for it.
                                 If encontrodato = False Then
                                     dr = ds.Tables("Detalle").NewRow
-                                    dr("Campo1") = DescripcionCEO
+                                    dr("Campo1") = DescripcionAdecuacion
                                     dr("Numero1") = ColAdecuacion
                                     dr("Campo3") = DesCeldaAdecuacion
                                     dr("Campo4") = SimboloDetalle
