@@ -44,10 +44,10 @@ Partial Public Class Informes
         ' This connection carries the voucher reader through the whole loop and is closed only
         ' after the header query.
         _connection = _connectionManager.Abrir
-        ' Recorre accumulates a voucher's taxed base and is reset inside each branch before use.
-        ' CoheficienteAuxiliar holds the base of the latest 5% or 10% detail line.
-        Dim Recorre As Decimal = 0
-        Dim CoheficienteAuxiliar As Decimal = 0
+        ' BaseGravada accumulates a voucher's taxed base and is reset inside each branch before use.
+        ' BaseLinea holds the base of the latest 5% or 10% detail line.
+        Dim BaseGravada As Decimal = 0
+        Dim BaseLinea As Decimal = 0
         Dim Importeneto As Decimal = 0
         Dim tempCotizacion2 As Decimal
         ' The decimals are set on all three formatter controls before any value is assigned to
@@ -115,7 +115,7 @@ Partial Public Class Informes
             _reader = cmd.ExecuteReader
             Dim vIva10 As Decimal = 0
             Dim vIva5 As Decimal = 0
-            Dim vCondicion As Decimal
+            Dim vCoeficiente As Decimal
             Dim vPorcentaje As Decimal
             Dim vIvaOrigen As Decimal = 0
 
@@ -164,25 +164,25 @@ Partial Public Class Informes
                                     Dim cont As Decimal
                                     Dim vTipoIVA As String
                                     Importeneto = 0
-                                    Recorre = 0
-                                    CoheficienteAuxiliar = 0
+                                    BaseGravada = 0
+                                    BaseLinea = 0
 
                                     Dim vTotalRegistros As Decimal
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                     ' When the detail lookup returns no rows, the loop body never
-                                    ' runs. Recorre and both tax variables stay 0, and Numero2 and
+                                    ' runs. BaseGravada and both tax variables stay 0, and Numero2 and
                                     ' Numero7 keep the new row's initial values.
                                     For cont = 0 To vTotalRegistros
                                         Importeneto = 0
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                        vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                        vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         ' vTipoIVA is a String, so this comparison converts it to
                                         ' a number. A detail row whose percentage is neither 10
                                         ' nor 5 sets neither tax variable nor
-                                        ' CoheficienteAuxiliar.
+                                        ' BaseLinea.
                                         If vTipoIVA = 10 Then
                                             ' Splits a gross detail amount into base and tax. With
                                             ' IMPORTE 110,000, COTIZACION1 1 and COHEFICIENTE 1.1,
@@ -191,8 +191,8 @@ Partial Public Class Informes
                                             ' 100,000 and 5,000. Base and tax are rounded
                                             ' separately, so their sum can differ from IMPORTE in
                                             ' the last digit.
-                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
@@ -202,16 +202,16 @@ Partial Public Class Informes
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             dr("Numero7") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                             If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
                                         End If
-                                        ' Recorre adds CoheficienteAuxiliar once per detail line
+                                        ' BaseGravada adds BaseLinea once per detail line
                                         ' and later becomes the voucher's taxed base.
-                                        Recorre = Recorre + CoheficienteAuxiliar
+                                        BaseGravada = BaseGravada + BaseLinea
                                     Next
 
                                 Else
@@ -221,14 +221,14 @@ Partial Public Class Informes
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                     ' Without a detail breakdown, the taxed base is GRAVADASINF,
                                     ' which SQL has already multiplied by COTIZACION1.
-                                    Recorre = Val(_reader("GRAVADASINF"))
+                                    BaseGravada = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 _currencyBox.Text = _reader("EXENTASINF")
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                 _currencyBox.Text = vIva5 + vIva10
-                                _taxedAmountBox.Text = Recorre
+                                _taxedAmountBox.Text = BaseGravada
                                 _exemptAmountBox.Text = _reader("EXENTASINF")
                                 ' Val reads only up to the first character that is not part of a
                                 ' number and accepts only '.' as the decimal point. This sum
@@ -249,8 +249,8 @@ Partial Public Class Informes
                                     Dim cont As Decimal
                                     Dim vTipoIVA As String
                                     Importeneto = 0
-                                    Recorre = 0
-                                    CoheficienteAuxiliar = 0
+                                    BaseGravada = 0
+                                    BaseLinea = 0
 
                                     Dim vTotalRegistros As Decimal
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
@@ -258,34 +258,34 @@ Partial Public Class Informes
                                     For cont = 0 To vTotalRegistros
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                        vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                        vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                             dr("Numero2") = Math.Round(vIva10, candecimales)
 
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                             dr("Numero7") = Math.Round(vIva5, candecimales)
 
                                             If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
 
                                         End If
-                                        Recorre = Recorre + CoheficienteAuxiliar
+                                        BaseGravada = BaseGravada + BaseLinea
                                     Next
                                 Else
                                     dr("Numero2") = _reader("IMPUESTOS")
                                     vIva10 = _reader("IMPUESTOS")
-                                    Recorre = CDec(_reader("GRAVADAS"))
+                                    BaseGravada = CDec(_reader("GRAVADAS"))
                                     dr("Numero7") = 0
                                 End If
                                 dr("Numero3") = _reader("EXENTAS")
-                                dr("Numero4") = vIva5 + vIva10 + _reader("EXENTAS") + Recorre
+                                dr("Numero4") = vIva5 + vIva10 + _reader("EXENTAS") + BaseGravada
                             End If
                         Else
                             _currencyBox.Text = 0
@@ -301,8 +301,8 @@ Partial Public Class Informes
                                 Dim cont As Decimal
                                 Dim vTipoIVA As String
                                 Importeneto = 0
-                                Recorre = 0
-                                CoheficienteAuxiliar = 0
+                                BaseGravada = 0
+                                BaseLinea = 0
 
                                 Dim vTotalRegistros As Decimal
                                 vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
@@ -310,25 +310,25 @@ Partial Public Class Informes
                                 For cont = 0 To vTotalRegistros
                                     vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                     Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                    vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                    vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                     vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                     If vTipoIVA = 10 Then
-                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                        CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                        BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                         _currencyBox.Text = Math.Round(vIva10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                         If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                        CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                        BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                         _currencyBox.Text = Math.Round(vIva5, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         dr("Numero7") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                         If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
                                     End If
-                                    Recorre = Recorre + CoheficienteAuxiliar
+                                    BaseGravada = BaseGravada + BaseLinea
                                 Next
 
                             Else
@@ -336,14 +336,14 @@ Partial Public Class Informes
                                 vIva10 = Val(_reader("IMPUESTOSINF"))
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
-                                Recorre = Val(_reader("GRAVADASINF"))
+                                BaseGravada = Val(_reader("GRAVADASINF"))
                                 dr("Numero7") = 0
                             End If
                             _currencyBox.Text = _reader("EXENTASINF")
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                             _currencyBox.Text = vIva5 + vIva10
-                            _taxedAmountBox.Text = Recorre
+                            _taxedAmountBox.Text = BaseGravada
                             _exemptAmountBox.Text = _reader("EXENTASINF")
                             _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                             dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
@@ -367,8 +367,8 @@ Partial Public Class Informes
                                 dtsAuxiliar = libro.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                 Dim cont As Decimal
                                 Dim vTipoIVA As String
-                                CoheficienteAuxiliar = 0
-                                Recorre = 0
+                                BaseLinea = 0
+                                BaseGravada = 0
                                 Importeneto = 0
 
                                 Dim vTotalRegistros As Decimal
@@ -377,32 +377,32 @@ Partial Public Class Informes
                                 For cont = 0 To vTotalRegistros
                                     vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                     Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                    vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                    vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                     vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                     If vTipoIVA = 10 Then
-                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                        CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                        BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                         dr("Numero2") = Math.Round(vIva10, candecimales)
                                         If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
 
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                        CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                        BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                         dr("Numero7") = Math.Round(vIva5, candecimales)
                                         If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
 
                                     End If
-                                    Recorre = Recorre + CoheficienteAuxiliar
+                                    BaseGravada = BaseGravada + BaseLinea
                                 Next
                             Else
                                 dr("Numero2") = _reader("IMPUESTOS")
                                 vIva10 = _reader("IMPUESTOS")
-                                Recorre = CDec(_reader("GRAVADAS"))
+                                BaseGravada = CDec(_reader("GRAVADAS"))
                                 dr("Numero7") = 0
                             End If
                             dr("Numero3") = _reader("EXENTAS")
-                            dr("Numero4") = vIva5 + vIva10 + _reader("EXENTAS") + Recorre
+                            dr("Numero4") = vIva5 + vIva10 + _reader("EXENTAS") + BaseGravada
                         Else
                             ' With no fixed factor, vouchers in the secondary currency keep the
                             ' COTIZACION1-converted amounts undivided. Other foreign vouchers, in
@@ -421,8 +421,8 @@ Partial Public Class Informes
                                     Dim cont As Decimal
                                     Dim vTipoIVA As String
                                     Importeneto = 0
-                                    CoheficienteAuxiliar = 0
-                                    Recorre = 0
+                                    BaseLinea = 0
+                                    BaseGravada = 0
 
                                     Dim vTotalRegistros As Decimal
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
@@ -430,11 +430,11 @@ Partial Public Class Informes
                                     For cont = 0 To vTotalRegistros
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                        vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                        vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             dr("Numero2") = _currencyBox.Text
@@ -442,22 +442,22 @@ Partial Public Class Informes
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             dr("Numero7") = _currencyBox.Text
                                             If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
 
                                         End If
-                                        Recorre = Recorre + CoheficienteAuxiliar
+                                        BaseGravada = BaseGravada + BaseLinea
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = _currencyBox.Text
-                                    Recorre = Val(_reader("GRAVADASINF"))
+                                    BaseGravada = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
 
@@ -465,7 +465,7 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = _currencyBox.Text
                                 _currencyBox.Text = vIva5 + vIva10
-                                _taxedAmountBox.Text = Recorre
+                                _taxedAmountBox.Text = BaseGravada
                                 _exemptAmountBox.Text = _reader("EXENTASINF")
                                 _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 dr("Numero4") = _currencyBox.Text
@@ -485,8 +485,8 @@ Partial Public Class Informes
                                     Dim cont As Decimal
                                     Dim vTipoIVA As String
                                     Importeneto = 0
-                                    Recorre = 0
-                                    CoheficienteAuxiliar = 0
+                                    BaseGravada = 0
+                                    BaseLinea = 0
 
                                     Dim vTotalRegistros As Decimal
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
@@ -494,11 +494,11 @@ Partial Public Class Informes
                                     For cont = 0 To vTotalRegistros
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                        vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                        vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
 
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -506,22 +506,22 @@ Partial Public Class Informes
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             dr("Numero7") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
                                             If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
 
                                         End If
-                                        Recorre = Recorre + CoheficienteAuxiliar
+                                        BaseGravada = BaseGravada + BaseLinea
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
-                                    Recorre = Val(_reader("GRAVADASINF"))
+                                    BaseGravada = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 _currencyBox.Text = _reader("EXENTASINF")
@@ -529,7 +529,7 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
                                 _currencyBox.Text = vIva5 + vIva10
-                                _taxedAmountBox.Text = Recorre
+                                _taxedAmountBox.Text = BaseGravada
                                 _exemptAmountBox.Text = _reader("EXENTASINF")
                                 _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
@@ -555,8 +555,8 @@ Partial Public Class Informes
                                     Dim cont As Decimal
                                     Dim vTipoIVA As String
                                     Importeneto = 0
-                                    Recorre = 0
-                                    CoheficienteAuxiliar = 0
+                                    BaseGravada = 0
+                                    BaseLinea = 0
 
                                     Dim vTotalRegistros As Decimal
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
@@ -564,11 +564,11 @@ Partial Public Class Informes
                                     For cont = 0 To vTotalRegistros
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                        vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                        vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                             _currencyBox.Text = Math.Round(vIva10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
@@ -576,15 +576,15 @@ Partial Public Class Informes
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             dr("Numero7") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                             If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
 
                                         End If
-                                        Recorre = Recorre + CoheficienteAuxiliar
+                                        BaseGravada = BaseGravada + BaseLinea
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
@@ -592,13 +592,13 @@ Partial Public Class Informes
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                     dr("Numero7") = 0
-                                    Recorre = Val(_reader("GRAVADASINF"))
+                                    BaseGravada = Val(_reader("GRAVADASINF"))
                                 End If
                                 ' The taxed base goes through the same control round trip and
                                 ' FactorCambio division as the tax and exempt amounts, so Numero1
                                 ' to Numero4 share one divisor.
                                 _currencyBox.Text = 0
-                                _currencyBox.Text = Recorre
+                                _currencyBox.Text = BaseGravada
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero1") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                 dr("Numero6") = 0
@@ -606,7 +606,7 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                 _currencyBox.Text = vIva5 + vIva10
-                                _taxedAmountBox.Text = Recorre
+                                _taxedAmountBox.Text = BaseGravada
                                 _exemptAmountBox.Text = _reader("EXENTASINF")
                                 _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
@@ -618,8 +618,8 @@ Partial Public Class Informes
                                     Dim cont As Decimal
                                     Dim vTipoIVA As String
                                     Importeneto = 0
-                                    Recorre = 0
-                                    CoheficienteAuxiliar = 0
+                                    BaseGravada = 0
+                                    BaseLinea = 0
 
                                     Dim vTotalRegistros As Decimal
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
@@ -627,38 +627,38 @@ Partial Public Class Informes
                                     For cont = 0 To vTotalRegistros
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                        vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                        vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
-                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                             dr("Numero2") = Math.Round(vIva10, candecimales)
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
 
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                             dr("Numero7") = Math.Round(vIva5, candecimales)
                                             If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
 
                                         End If
-                                        Recorre = Recorre + CoheficienteAuxiliar
+                                        BaseGravada = BaseGravada + BaseLinea
                                     Next
                                 Else
                                     dr("Numero2") = _reader("IMPUESTOS")
-                                    Recorre = CDec(_reader("GRAVADAS"))
+                                    BaseGravada = CDec(_reader("GRAVADAS"))
                                     dr("Numero7") = 0
                                 End If
                                 ' Amounts stay in the voucher currency here and are stored without
                                 ' conversion.
-                                dr("Numero1") = Recorre
+                                dr("Numero1") = BaseGravada
                                 dr("Numero6") = 0
                                 dr("Numero3") = _reader("EXENTAS")
                                 ' This total adds the header IMPUESTOS instead of the computed
                                 ' vIva5 + vIva10 used in the other branches, and it rounds to
                                 ' candecimales.
-                                dr("Numero4") = Math.Round(_reader("IMPUESTOS") + _reader("EXENTAS") + Recorre, candecimales)
+                                dr("Numero4") = Math.Round(_reader("IMPUESTOS") + _reader("EXENTAS") + BaseGravada, candecimales)
                             End If
                         Else
                             vIva5 = 0
@@ -668,8 +668,8 @@ Partial Public Class Informes
                                 Dim cont As Decimal
                                 Dim vTipoIVA As String
                                 Importeneto = 0
-                                Recorre = 0
-                                CoheficienteAuxiliar = 0
+                                BaseGravada = 0
+                                BaseLinea = 0
 
                                 Dim vTotalRegistros As Decimal
                                 vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
@@ -677,11 +677,11 @@ Partial Public Class Informes
                                 For cont = 0 To vTotalRegistros
                                     vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                     Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                    vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                    vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                     vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                     If vTipoIVA = 10 Then
-                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                        CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                        vIva10 = vIva10 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                        BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                         _currencyBox.Text = Math.Round(vIva10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
@@ -689,26 +689,26 @@ Partial Public Class Informes
 
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                        CoheficienteAuxiliar = Math.Round((Importeneto * _reader("COTIZACION1")) / vCondicion, candecimales)
+                                        vIva5 = vIva5 + Math.Round(((((Importeneto * _reader("COTIZACION1")) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                        BaseLinea = Math.Round((Importeneto * _reader("COTIZACION1")) / vCoeficiente, candecimales)
                                         _currencyBox.Text = Math.Round(vIva5, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         dr("Numero7") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                                         If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
 
                                     End If
-                                    Recorre = Recorre + CoheficienteAuxiliar
+                                    BaseGravada = BaseGravada + BaseLinea
                                 Next
                             Else
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
                                 vIva10 = Val(_reader("IMPUESTOSINF"))
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
-                                Recorre = Val(_reader("GRAVADASINF"))
+                                BaseGravada = Val(_reader("GRAVADASINF"))
                                 dr("Numero7") = 0
                             End If
                             _currencyBox.Text = 0
-                            _currencyBox.Text = Recorre
+                            _currencyBox.Text = BaseGravada
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             dr("Numero1") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                             dr("Numero6") = 0
@@ -716,7 +716,7 @@ Partial Public Class Informes
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             dr("Numero3") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
                             _currencyBox.Text = vIva5 + vIva10
-                            _taxedAmountBox.Text = Recorre
+                            _taxedAmountBox.Text = BaseGravada
                             _exemptAmountBox.Text = _reader("EXENTASINF")
                             _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                             dr("Numero4") = Math.Round(CDbl(_currencyBox.Text) / FactorCambio, candecimales)
@@ -736,8 +736,8 @@ Partial Public Class Informes
                                 Dim cont As Decimal
                                 Dim vTipoIVA As String
                                 Importeneto = 0
-                                Recorre = 0
-                                CoheficienteAuxiliar = 0
+                                BaseGravada = 0
+                                BaseLinea = 0
 
                                 Dim vTotalRegistros As Decimal
                                 vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
@@ -745,38 +745,38 @@ Partial Public Class Informes
                                 For cont = 0 To vTotalRegistros
                                     vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                     Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                    vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                    vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                     vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                     If vTipoIVA = 10 Then
                                         ' In the report's own currency no exchange rate is applied
                                         ' here. The ACCION 2 path for the same case still
                                         ' multiplies by COTIZACION1.
-                                        vIva10 = vIva10 + Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), candecimales)
-                                        CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, candecimales)
+                                        vIva10 = vIva10 + Math.Round((((Importeneto / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                        BaseLinea = Math.Round(Importeneto / vCoeficiente, candecimales)
                                         dr("Numero2") = Math.Round(vIva10, candecimales)
                                         If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
 
                                     End If
                                     If vTipoIVA = 5 Then
-                                        vIva5 = vIva5 + Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), candecimales)
-                                        CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, candecimales)
+                                        vIva5 = vIva5 + Math.Round((((Importeneto / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                        BaseLinea = Math.Round(Importeneto / vCoeficiente, candecimales)
                                         dr("Numero7") = Math.Round(vIva5, candecimales)
                                         If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
 
                                     End If
-                                    Recorre = Recorre + CoheficienteAuxiliar
+                                    BaseGravada = BaseGravada + BaseLinea
                                 Next
 
                             Else
                                 dr("Numero2") = _reader("IMPUESTOS")
                                 vIva10 = _reader("IMPUESTOS")
-                                Recorre = CDec(_reader("GRAVADAS"))
+                                BaseGravada = CDec(_reader("GRAVADAS"))
                                 dr("Numero7") = 0
                             End If
-                            dr("Numero1") = Recorre
+                            dr("Numero1") = BaseGravada
                             dr("Numero6") = 0
                             dr("Numero3") = _reader("EXENTAS")
-                            dr("Numero4") = vIva5 + vIva10 + _reader("EXENTAS") + Recorre
+                            dr("Numero4") = vIva5 + vIva10 + _reader("EXENTAS") + BaseGravada
                         Else
                             If MonSecundaria = _reader("CODMONEDA") Then
                                 vIva5 = 0
@@ -786,8 +786,8 @@ Partial Public Class Informes
                                     Dim cont As Decimal
                                     Dim vTipoIVA As String
                                     Importeneto = 0
-                                    Recorre = 0
-                                    CoheficienteAuxiliar = 0
+                                    BaseGravada = 0
+                                    BaseLinea = 0
 
                                     Dim vTotalRegistros As Decimal
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
@@ -795,7 +795,7 @@ Partial Public Class Informes
                                     For cont = 0 To vTotalRegistros
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                        vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                        vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
                                             ' Here base and tax are worked out in the voucher's
@@ -804,40 +804,40 @@ Partial Public Class Informes
                                             ' Example: IMPORTE 110, COHEFICIENTE 1.1 and
                                             ' COTIZACION1 7300 give a tax of 10.00 × 7300 = 73,000
                                             ' and a base of 100.00 × 7300 = 730,000.
-                                            vIvaOrigen = Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), 2)
-                                            CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, 2)
+                                            vIvaOrigen = Math.Round((((Importeneto / vCoeficiente) * vPorcentaje) / 100), 2)
+                                            BaseLinea = Math.Round(Importeneto / vCoeficiente, 2)
                                             vIva10 = vIva10 + vIvaOrigen * _reader("COTIZACION1")
                                             ' The rounded base is scaled by COTIZACION1 before it
-                                            ' is added into Recorre, so Recorre ends up in the
+                                            ' is added into BaseGravada, so BaseGravada ends up in the
                                             ' converted currency.
-                                            CoheficienteAuxiliar = CoheficienteAuxiliar * _reader("COTIZACION1")
+                                            BaseLinea = BaseLinea * _reader("COTIZACION1")
                                             _currencyBox.Text = vIva10
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             dr("Numero2") = _currencyBox.Text
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIvaOrigen = Math.Round((((Importeneto / vCondicion) * vPorcentaje) / 100), 2)
-                                            CoheficienteAuxiliar = Math.Round(Importeneto / vCondicion, 2)
+                                            vIvaOrigen = Math.Round((((Importeneto / vCoeficiente) * vPorcentaje) / 100), 2)
+                                            BaseLinea = Math.Round(Importeneto / vCoeficiente, 2)
                                             vIva5 = vIva5 + vIvaOrigen * _reader("COTIZACION1")
-                                            CoheficienteAuxiliar = CoheficienteAuxiliar * _reader("COTIZACION1")
+                                            BaseLinea = BaseLinea * _reader("COTIZACION1")
                                             _currencyBox.Text = vIva5
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             dr("Numero7") = _currencyBox.Text
                                             If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
                                         End If
-                                        Recorre = Recorre + CoheficienteAuxiliar
+                                        BaseGravada = BaseGravada + BaseLinea
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     vIva10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = _currencyBox.Text
-                                    Recorre = Val(_reader("GRAVADASINF"))
+                                    BaseGravada = Val(_reader("GRAVADASINF"))
                                     dr("Numero7") = 0
                                 End If
                                 _currencyBox.Text = 0
-                                _currencyBox.Text = Recorre
+                                _currencyBox.Text = BaseGravada
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero1") = _currencyBox.Text
                                 dr("Numero6") = 0
@@ -845,7 +845,7 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 dr("Numero3") = _currencyBox.Text
                                 _currencyBox.Text = vIva5 + vIva10
-                                _taxedAmountBox.Text = Recorre
+                                _taxedAmountBox.Text = BaseGravada
                                 _exemptAmountBox.Text = _reader("EXENTASINF")
                                 _currencyBox.Text = Val(_currencyBox.Text) + Val(_exemptAmountBox.Text) + Val(_taxedAmountBox.Text)
                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -858,8 +858,8 @@ Partial Public Class Informes
                                     Dim cont As Decimal
                                     Dim vTipoIVA As String
                                     Importeneto = 0
-                                    Recorre = 0
-                                    CoheficienteAuxiliar = 0
+                                    BaseGravada = 0
+                                    BaseLinea = 0
 
                                     Dim vTotalRegistros As Decimal
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
@@ -867,7 +867,7 @@ Partial Public Class Informes
                                     For cont = 0 To vTotalRegistros
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
-                                        vCondicion = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
+                                        vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         If vTipoIVA = 10 Then
                                             ' This branch divides the gross amount by the voucher
@@ -875,35 +875,35 @@ Partial Public Class Informes
                                             ' Example: IMPORTE 7,700,000, tempCotizacion2 7000 and
                                             ' COHEFICIENTE 1.1 give a base of 1000 and a 10% tax
                                             ' of 100.
-                                            vIva10 = vIva10 + Math.Round(((((Importeneto / tempCotizacion2) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto / tempCotizacion2) / vCondicion, candecimales)
+                                            vIva10 = vIva10 + Math.Round(((((Importeneto / tempCotizacion2) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto / tempCotizacion2) / vCoeficiente, candecimales)
                                             _currencyBox.Text = vIva10
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             dr("Numero2") = _currencyBox.Text
                                             If IsDBNull(dr("Numero7")) Then dr("Numero7") = 0
                                         End If
                                         If vTipoIVA = 5 Then
-                                            vIva5 = vIva5 + Math.Round(((((Importeneto / tempCotizacion2) / vCondicion) * vPorcentaje) / 100), candecimales)
-                                            CoheficienteAuxiliar = Math.Round((Importeneto / tempCotizacion2) / vCondicion, candecimales)
+                                            vIva5 = vIva5 + Math.Round(((((Importeneto / tempCotizacion2) / vCoeficiente) * vPorcentaje) / 100), candecimales)
+                                            BaseLinea = Math.Round((Importeneto / tempCotizacion2) / vCoeficiente, candecimales)
                                             _currencyBox.Text = Math.Round(vIva5, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             dr("Numero7") = _currencyBox.Text
                                             If IsDBNull(dr("Numero2")) Then dr("Numero2") = 0
 
                                         End If
-                                        Recorre = Recorre + CoheficienteAuxiliar
+                                        BaseGravada = BaseGravada + BaseLinea
                                     Next
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
                                     vIva10 = Math.Round(Val(_reader("IMPUESTOSINF")) / tempCotizacion2, candecimales)
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     dr("Numero2") = Math.Round(CDbl(_currencyBox.Text) / tempCotizacion2, candecimales)
-                                    Recorre = Math.Round(Val(_reader("GRAVADASINF")) / tempCotizacion2, candecimales)
+                                    BaseGravada = Math.Round(Val(_reader("GRAVADASINF")) / tempCotizacion2, candecimales)
                                     dr("Numero7") = 0
                                 End If
                                 _taxedAmountBox.Text = 0
-                                _taxedAmountBox.Text = Recorre
-                                Dim vGravadasTotal As Decimal = Recorre
+                                _taxedAmountBox.Text = BaseGravada
+                                Dim vGravadasTotal As Decimal = BaseGravada
                                 dr("Numero1") = _taxedAmountBox.Text
                                 dr("Numero6") = 0
                                 Dim vExentas As Decimal = _reader("EXENTASINF")
