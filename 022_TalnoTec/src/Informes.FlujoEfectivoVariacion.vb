@@ -476,8 +476,7 @@ Partial Public Class Informes
                                     Next
 
                                     Try
-                                        Dim hasta As Integer = indice
-                                        For i = hasta To Descripcion.Length - 1
+                                        For i = indice To Descripcion.Length - 1
                                             If Descripcion.Substring(i, 6) = "#LINEA" Then
 
                                                 'numero de la cadena
