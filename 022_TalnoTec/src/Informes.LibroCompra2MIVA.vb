@@ -213,8 +213,8 @@ Partial Public Class Informes
                             _currencyBox.Text = _accountReader.Item("GRAVADASINF")
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             FilaD.Item("Numero6") = _currencyBox.Text / FactorCambio
-                            Dim factor1 As Decimal = 0
-                            Dim factor2 As Decimal = 0
+                            Dim impuesto5 As Decimal = 0
+                            Dim impuesto10 As Decimal = 0
                             Dim iva10 As Decimal = 0
                             ' A null CODIVA marks a voucher whose VAT is split over several rates.
                             ' Its lines are read from DsRecorrerDescripcionMIVA and sorted into
@@ -246,8 +246,8 @@ Partial Public Class Informes
                                     ' poriva1 is a string, so this comparison is numeric after
                                     ' conversion; a value of "10.00000" also matches.
                                     If poriva1 = 10 Then
-                                        factor2 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
-                                        _currencyBox.Text = Math.Round(factor2, candecimales)
+                                        impuesto10 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
+                                        _currencyBox.Text = Math.Round(impuesto10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         FilaD.Item("Numero2") = _currencyBox.Text / FactorCambio
                                         ' The other rate's column is set to 0 only if still empty,
@@ -258,8 +258,8 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If poriva1 = 5 Then
-                                        factor1 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
-                                        _currencyBox.Text = factor1
+                                        impuesto5 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
+                                        _currencyBox.Text = impuesto5
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         FilaD.Item("Numero7") = _currencyBox.Text / FactorCambio
                                         If IsDBNull(FilaD.Item("Numero2")) Then
@@ -293,8 +293,8 @@ Partial Public Class Informes
                             FilaD.Item("Numero4") = _accountReader.Item("TOTALINF") / FactorCambio
                         Else
                             '... CUANDO GENERA, SE DETALLA EL IVA10 EN LAS COLUMNAS CORRESPONDIENTES
-                            Dim factor1 As Decimal = 0
-                            Dim factor2 As Decimal = 0
+                            Dim impuesto5 As Decimal = 0
+                            Dim impuesto10 As Decimal = 0
                             Dim iva10 As Decimal = 0
                             ' Same per-line split as the ACCION 2 branch, here with both rates
                             ' rounded to candecimales before display.
@@ -312,8 +312,8 @@ Partial Public Class Informes
                                     cohe = dsiva.Tables("Table").Rows(CInt(x)).Item("COHEFICIENTE")
                                     poriva = dsiva.Tables("Table").Rows(CInt(x)).Item("PORCENTAJEIVA")
                                     If poriva1 = 10 Then
-                                        factor2 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
-                                        _currencyBox.Text = Math.Round(factor2, candecimales)
+                                        impuesto10 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
+                                        _currencyBox.Text = Math.Round(impuesto10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         FilaD.Item("Numero2") = _currencyBox.Text / FactorCambio
                                         If IsDBNull(FilaD.Item("Numero7")) Then
@@ -321,8 +321,8 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If poriva1 = 5 Then
-                                        factor1 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
-                                        _currencyBox.Text = Math.Round(factor1, candecimales)
+                                        impuesto5 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
+                                        _currencyBox.Text = Math.Round(impuesto5, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         FilaD.Item("Numero7") = _currencyBox.Text / FactorCambio
                                         If IsDBNull(FilaD.Item("Numero2")) Then
