@@ -147,8 +147,8 @@ Partial Public Class Informes
 
 #Region "MIVA"
 
-            Dim coheficiente5 As Decimal
-            Dim coeficiente10 As Decimal
+            Dim coeficiente As Decimal
+            Dim porcentaje As Decimal
 
 #End Region
 
@@ -239,11 +239,11 @@ Partial Public Class Informes
                                         Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                         lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                        coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                        ' coeficiente10 is loaded from PORCENTAJEIVA, not from a
+                                        coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                        ' porcentaje is loaded from PORCENTAJEIVA, not from a
                                         ' fixed 10. The same formula therefore multiplies by 10 on
                                         ' 10% rows and by 5 on 5% rows.
-                                        coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                        porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                         If gporcen = 10 Then
 
@@ -254,8 +254,8 @@ Partial Public Class Informes
                                             ' results are rounded separately to candecimales, so
                                             ' their sum can differ from IMPORTE by the rounding
                                             ' step.
-                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -265,8 +265,8 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -346,20 +346,20 @@ Partial Public Class Informes
                                         Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                         lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                        coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                        coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                        coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                        porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
+                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
                                             fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
+                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
 
                                             fr.Item("Numero7") = Round(lgimponible5, candecimales)
                                             If IsDBNull(fr.Item("Numero2")) Then fr.Item("Numero2") = 0
@@ -416,13 +416,13 @@ Partial Public Class Informes
                                     Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                     lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                    coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                    coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                    coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                    porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                        Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                        lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                        Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                         _currencyBox.Text = Round(lgimponible10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -431,8 +431,8 @@ Partial Public Class Informes
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                        Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                        lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                        Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                         _currencyBox.Text = Round(lgimponible5, candecimales)
 
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -510,13 +510,13 @@ Partial Public Class Informes
                                     Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                     lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                    coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                    coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                    coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                    porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
-                                        Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
+                                        lgimponible10 = lgimponible10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                        Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
                                         fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                         If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
 
@@ -526,8 +526,8 @@ Partial Public Class Informes
                                         ' Worked numbers: with IMPORTE 105, COHEFICIENTE 1.05 and
                                         ' PORCENTAJEIVA 5, Detalle_Iva is 100 and lgimponible5 is
                                         ' 5.
-                                        lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
-                                        Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
+                                        lgimponible5 = lgimponible5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                        Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
 
                                         fr.Item("Numero7") = Round(lgimponible5, candecimales)
                                         If IsDBNull(fr.Item("Numero2")) Then fr.Item("Numero2") = 0
@@ -589,13 +589,13 @@ Partial Public Class Informes
                                         Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                         lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                        coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                        coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                        coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                        porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
+                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = _currencyBox.Text
@@ -604,8 +604,8 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
+                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -679,13 +679,13 @@ Partial Public Class Informes
                                         Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                         lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                        coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                        coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                        coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                        porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
@@ -694,8 +694,8 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -771,13 +771,13 @@ Partial Public Class Informes
                                         Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                         lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                        coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                        coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                        coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                        porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -786,8 +786,8 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
 
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
@@ -868,21 +868,21 @@ Partial Public Class Informes
                                         Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                         lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                        coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                        coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                        coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                        porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
+                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
                                             fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
 
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
+                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
 
                                             fr.Item("Numero7") = Round(lgimponible5, candecimales)
                                             If IsDBNull(fr.Item("Numero2")) Then fr.Item("Numero2") = 0
@@ -937,13 +937,13 @@ Partial Public Class Informes
                                     Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                     lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                    coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                    coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                    coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                    porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                        Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                        lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                        Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                         _currencyBox.Text = Round(lgimponible10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -952,8 +952,8 @@ Partial Public Class Informes
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                        Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                        lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                        Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                         _currencyBox.Text = Round(lgimponible5, candecimales)
 
                                         _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1038,21 +1038,21 @@ Partial Public Class Informes
                                     Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                     lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                    coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                    coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                    coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                    porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = lgimponible10 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
-                                        Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
+                                        lgimponible10 = lgimponible10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                        Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
                                         fr.Item("Numero2") = Round(lgimponible10, candecimales)
                                         If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
 
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = lgimponible5 + Round(((lgimp_iva / coheficiente5 * coeficiente10) / 100), candecimales)
-                                        Detalle_Iva = Round((lgimp_iva / coheficiente5), candecimales)
+                                        lgimponible5 = lgimponible5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                        Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
 
                                         fr.Item("Numero7") = Round(lgimponible5, candecimales)
                                         If IsDBNull(fr.Item("Numero2")) Then fr.Item("Numero2") = 0
@@ -1110,13 +1110,13 @@ Partial Public Class Informes
                                         Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                         lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                        coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                        coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                        coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                        porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = _currencyBox.Text
@@ -1125,8 +1125,8 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1201,13 +1201,13 @@ Partial Public Class Informes
                                         Dim gporcen As String = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
                                         lgimp_iva = ds2.Tables("Table").Rows(cont).Item("IMPORTE")
 
-                                        coheficiente5 = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
-                                        coeficiente10 = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
+                                        coeficiente = ds2.Tables("Table").Rows(cont).Item("COHEFICIENTE")
+                                        porcentaje = ds2.Tables("Table").Rows(cont).Item("PORCENTAJEIVA")
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                             _currencyBox.Text = Round(lgimponible10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
@@ -1216,8 +1216,8 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5 * coeficiente10) / 100), candecimales)
-                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coheficiente5)), candecimales)
+                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
                                             _currencyBox.Text = Round(lgimponible5, candecimales)
 
                                             _currencyBox.TextoSQL(_currencyBox.Text)
