@@ -140,8 +140,8 @@ Partial Public Class Informes
 
             Dim fr As DataRow
 
-            Dim lgimponible10 As Decimal = 0
-            Dim lgimponible5 As Decimal = 0
+            Dim lgimpuesto10 As Decimal = 0
+            Dim lgimpuesto5 As Decimal = 0
             Dim Fecha As Date
             Dim lgaccion As Integer
 
@@ -205,8 +205,8 @@ Partial Public Class Informes
                                 fr.Item("Numero6") = _currencyBox.Text / FactorCambio
                                 fr.Item("Numero1") = 0
 
-                                lgimponible10 = 0
-                                lgimponible5 = 0
+                                lgimpuesto10 = 0
+                                lgimpuesto5 = 0
 
                                 'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
                                 'de iva de cada comprobante. Tambien es el que invoca al DsRecorreDescripcion()  
@@ -249,14 +249,14 @@ Partial Public Class Informes
 
                                             ' Worked numbers: with IMPORTE 110000, COTIZACION1 1,
                                             ' COHEFICIENTE 1.1 and PORCENTAJEIVA 10, Detalle_Iva
-                                            ' is 100000 and lgimponible10 is 10000. The division
+                                            ' is 100000 and lgimpuesto10 is 10000. The division
                                             ' by COHEFICIENTE comes before the percentage. Both
                                             ' results are rounded separately to candecimales, so
                                             ' their sum can differ from IMPORTE by the rounding
                                             ' step.
-                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto10 = lgimpuesto10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                            _currencyBox.Text = Round(lgimponible10, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -265,9 +265,9 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto5 = lgimpuesto5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                            _currencyBox.Text = Round(lgimponible5, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto5, candecimales)
 
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero7") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -284,7 +284,7 @@ Partial Public Class Informes
                                 Else
 
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
-                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
+                                    lgimpuesto10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
                                     ' Without a breakdown, the whole converted tax goes into the
@@ -300,7 +300,7 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero3") = Round(_currencyBox.Text / FactorCambio, candecimales)
 
-                                _currencyBox.Text = lgimponible5 + lgimponible10
+                                _currencyBox.Text = lgimpuesto5 + lgimpuesto10
                                 _taxedAmountBox.Text = gimporte1
                                 _exemptAmountBox.Text = _reader("EXENTASINF")
 
@@ -323,8 +323,8 @@ Partial Public Class Informes
                                 fr.Item("Numero6") = _reader("GRAVADAS")
                                 fr.Item("Numero1") = 0
 
-                                lgimponible10 = 0
-                                lgimponible5 = 0
+                                lgimpuesto10 = 0
+                                lgimpuesto5 = 0
 
                                 'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
                                 'de iva de cada comprobante. Tambien es el que invoca al DsRecorreDescripcion()
@@ -351,17 +351,17 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto10 = lgimpuesto10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
-                                            fr.Item("Numero2") = Round(lgimponible10, candecimales)
+                                            fr.Item("Numero2") = Round(lgimpuesto10, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto5 = lgimpuesto5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
 
-                                            fr.Item("Numero7") = Round(lgimponible5, candecimales)
+                                            fr.Item("Numero7") = Round(lgimpuesto5, candecimales)
                                             If IsDBNull(fr.Item("Numero2")) Then fr.Item("Numero2") = 0
 
                                         End If
@@ -373,7 +373,7 @@ Partial Public Class Informes
 
                                 Else
                                     fr.Item("Numero2") = _reader("IMPUESTOS")
-                                    lgimponible10 = _reader("IMPUESTOS")
+                                    lgimpuesto10 = _reader("IMPUESTOS")
 
                                     gimporte1 = _reader("GRAVADAS")
                                     fr.Item("Numero7") = 0
@@ -381,7 +381,7 @@ Partial Public Class Informes
                                 End If
 
                                 fr.Item("Numero3") = _reader("EXENTAS")
-                                fr.Item("Numero4") = lgimponible5 + lgimponible10 + _reader("EXENTAS") + gimporte1
+                                fr.Item("Numero4") = lgimpuesto5 + lgimpuesto10 + _reader("EXENTAS") + gimporte1
                             End If
                         Else
                             ' The voucher's currency differs from MonInforme. The converted INF
@@ -392,8 +392,8 @@ Partial Public Class Informes
                             fr.Item("Numero6") = Round(_currencyBox.Text / FactorCambio, candecimales)
                             fr.Item("Numero1") = 0
 
-                            lgimponible10 = 0
-                            lgimponible5 = 0
+                            lgimpuesto10 = 0
+                            lgimpuesto5 = 0
 
 
                             'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
@@ -421,9 +421,9 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                        lgimpuesto10 = lgimpuesto10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                        _currencyBox.Text = Round(lgimponible10, candecimales)
+                                        _currencyBox.Text = Round(lgimpuesto10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
                                         If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -431,9 +431,9 @@ Partial Public Class Informes
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                        lgimpuesto5 = lgimpuesto5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                        _currencyBox.Text = Round(lgimponible5, candecimales)
+                                        _currencyBox.Text = Round(lgimpuesto5, candecimales)
 
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         fr.Item("Numero7") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -447,7 +447,7 @@ Partial Public Class Informes
 
                             Else
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
-                                lgimponible10 = Val(_reader("IMPUESTOSINF"))
+                                lgimpuesto10 = Val(_reader("IMPUESTOSINF"))
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
                                 _currencyBox.Text = _reader("GRAVADASINF")
@@ -460,7 +460,7 @@ Partial Public Class Informes
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             fr.Item("Numero3") = Round(_currencyBox.Text / FactorCambio, candecimales)
 
-                            _currencyBox.Text = lgimponible5 + lgimponible10
+                            _currencyBox.Text = lgimpuesto5 + lgimpuesto10
                             _taxedAmountBox.Text = gimporte1
                             _exemptAmountBox.Text = _reader("EXENTASINF")
 
@@ -486,8 +486,8 @@ Partial Public Class Informes
                             fr.Item("Numero6") = _reader("GRAVADAS")
                             fr.Item("Numero1") = 0
 
-                            lgimponible10 = 0
-                            lgimponible5 = 0
+                            lgimpuesto10 = 0
+                            lgimpuesto5 = 0
 
                             'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
                             'de iva de cada comprobante. Tambien es el que invoca al DsRecorreDescripcion()
@@ -515,21 +515,21 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = lgimponible10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                        lgimpuesto10 = lgimpuesto10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
-                                        fr.Item("Numero2") = Round(lgimponible10, candecimales)
+                                        fr.Item("Numero2") = Round(lgimpuesto10, candecimales)
                                         If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
 
                                     End If
                                     If gporcen = 5 Then
 
                                         ' Worked numbers: with IMPORTE 105, COHEFICIENTE 1.05 and
-                                        ' PORCENTAJEIVA 5, Detalle_Iva is 100 and lgimponible5 is
+                                        ' PORCENTAJEIVA 5, Detalle_Iva is 100 and lgimpuesto5 is
                                         ' 5.
-                                        lgimponible5 = lgimponible5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                        lgimpuesto5 = lgimpuesto5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
 
-                                        fr.Item("Numero7") = Round(lgimponible5, candecimales)
+                                        fr.Item("Numero7") = Round(lgimpuesto5, candecimales)
                                         If IsDBNull(fr.Item("Numero2")) Then fr.Item("Numero2") = 0
 
                                     End If
@@ -543,14 +543,14 @@ Partial Public Class Informes
 
                             Else
                                 fr.Item("Numero2") = _reader("IMPUESTOS")
-                                lgimponible10 = _reader("IMPUESTOS")
+                                lgimpuesto10 = _reader("IMPUESTOS")
 
                                 gimporte1 = _reader("GRAVADAS")
                                 fr.Item("Numero7") = 0
                             End If
 
                             fr.Item("Numero3") = _reader("EXENTAS")
-                            fr.Item("Numero4") = lgimponible5 + lgimponible10 + _reader("EXENTAS") + gimporte1
+                            fr.Item("Numero4") = lgimpuesto5 + lgimpuesto10 + _reader("EXENTAS") + gimporte1
 
                         Else
 
@@ -564,8 +564,8 @@ Partial Public Class Informes
                                 fr.Item("Numero6") = _currencyBox.Text
                                 fr.Item("Numero1") = 0
 
-                                lgimponible10 = 0
-                                lgimponible5 = 0
+                                lgimpuesto10 = 0
+                                lgimpuesto5 = 0
 
 
                                 'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
@@ -594,9 +594,9 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto10 = lgimpuesto10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
-                                            _currencyBox.Text = Round(lgimponible10, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = _currencyBox.Text
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -604,9 +604,9 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto5 = lgimpuesto5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
-                                            _currencyBox.Text = Round(lgimponible5, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto5, candecimales)
 
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero7") = _currencyBox.Text
@@ -621,7 +621,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
-                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
+                                    lgimpuesto10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = _currencyBox.Text
                                     _currencyBox.Text = _reader("GRAVADASINF")
@@ -634,7 +634,7 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero3") = _currencyBox.Text
 
-                                _currencyBox.Text = lgimponible5 + lgimponible10
+                                _currencyBox.Text = lgimpuesto5 + lgimpuesto10
                                 _taxedAmountBox.Text = gimporte1
                                 _exemptAmountBox.Text = _reader("EXENTASINF")
 
@@ -653,8 +653,8 @@ Partial Public Class Informes
                                 fr.Item("Numero6") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
                                 fr.Item("Numero1") = 0
 
-                                lgimponible10 = 0
-                                lgimponible5 = 0
+                                lgimpuesto10 = 0
+                                lgimpuesto5 = 0
 
 
                                 'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
@@ -684,9 +684,9 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto10 = lgimpuesto10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                            _currencyBox.Text = Round(lgimponible10, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -694,9 +694,9 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto5 = lgimpuesto5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                            _currencyBox.Text = Round(lgimponible5, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto5, candecimales)
 
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero7") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
@@ -709,7 +709,7 @@ Partial Public Class Informes
                                     End While
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
-                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
+                                    lgimpuesto10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
                                     _currencyBox.Text = _reader("GRAVADASINF")
@@ -722,7 +722,7 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero3") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
 
-                                _currencyBox.Text = lgimponible5 + lgimponible10
+                                _currencyBox.Text = lgimpuesto5 + lgimpuesto10
                                 _taxedAmountBox.Text = gimporte1
                                 _exemptAmountBox.Text = _reader("EXENTASINF")
 
@@ -746,8 +746,8 @@ Partial Public Class Informes
                             ' makes on CODMONEDA.
                             If MonSecundaria = MonInforme Then
 
-                                lgimponible10 = 0
-                                lgimponible5 = 0
+                                lgimpuesto10 = 0
+                                lgimpuesto5 = 0
 
 
                                 'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
@@ -776,9 +776,9 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto10 = lgimpuesto10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                            _currencyBox.Text = Round(lgimponible10, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -786,10 +786,10 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto5 = lgimpuesto5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
 
-                                            _currencyBox.Text = Round(lgimponible5, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto5, candecimales)
 
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero7") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -804,7 +804,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
-                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
+                                    lgimpuesto10 = Val(_reader("IMPUESTOSINF"))
 
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -834,7 +834,7 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero3") = Round(_currencyBox.Text / FactorCambio, candecimales)
 
-                                _currencyBox.Text = lgimponible5 + lgimponible10
+                                _currencyBox.Text = lgimpuesto5 + lgimpuesto10
                                 _taxedAmountBox.Text = gimporte1
                                 _exemptAmountBox.Text = _reader("EXENTASINF")
 
@@ -844,8 +844,8 @@ Partial Public Class Informes
                                 fr.Item("Numero4") = Round(_currencyBox.Text / FactorCambio, candecimales)
                             Else
 
-                                lgimponible10 = 0
-                                lgimponible5 = 0
+                                lgimpuesto10 = 0
+                                lgimpuesto5 = 0
 
                                 'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
                                 'de iva de cada comprobante. Tambien es el que invoca al DsRecorreDescripcion()
@@ -873,18 +873,18 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto10 = lgimpuesto10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
-                                            fr.Item("Numero2") = Round(lgimponible10, candecimales)
+                                            fr.Item("Numero2") = Round(lgimpuesto10, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
 
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto5 = lgimpuesto5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
 
-                                            fr.Item("Numero7") = Round(lgimponible5, candecimales)
+                                            fr.Item("Numero7") = Round(lgimpuesto5, candecimales)
                                             If IsDBNull(fr.Item("Numero2")) Then fr.Item("Numero2") = 0
 
                                         End If
@@ -912,8 +912,8 @@ Partial Public Class Informes
 
                         Else
 
-                            lgimponible10 = 0
-                            lgimponible5 = 0
+                            lgimpuesto10 = 0
+                            lgimpuesto5 = 0
 
 
                             'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
@@ -942,9 +942,9 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                        lgimpuesto10 = lgimpuesto10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                        _currencyBox.Text = Round(lgimponible10, candecimales)
+                                        _currencyBox.Text = Round(lgimpuesto10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
                                         If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -952,9 +952,9 @@ Partial Public Class Informes
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                        lgimpuesto5 = lgimpuesto5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                         Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                        _currencyBox.Text = Round(lgimponible5, candecimales)
+                                        _currencyBox.Text = Round(lgimpuesto5, candecimales)
 
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         fr.Item("Numero7") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -969,7 +969,7 @@ Partial Public Class Informes
 
                             Else
                                 _currencyBox.Text = _reader("IMPUESTOSINF")
-                                lgimponible10 = Val(_reader("IMPUESTOSINF"))
+                                lgimpuesto10 = Val(_reader("IMPUESTOSINF"))
 
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero2") = Round(_currencyBox.Text / FactorCambio, candecimales)
@@ -993,7 +993,7 @@ Partial Public Class Informes
                             _currencyBox.TextoSQL(_currencyBox.Text)
                             fr.Item("Numero3") = Round(_currencyBox.Text / FactorCambio, candecimales)
 
-                            _currencyBox.Text = lgimponible5 + lgimponible10
+                            _currencyBox.Text = lgimpuesto5 + lgimpuesto10
                             _taxedAmountBox.Text = gimporte1
                             _exemptAmountBox.Text = _reader("EXENTASINF")
 
@@ -1014,8 +1014,8 @@ Partial Public Class Informes
 
                         If MonInforme = _reader("CODMONEDA") Then
 
-                            lgimponible10 = 0
-                            lgimponible5 = 0
+                            lgimpuesto10 = 0
+                            lgimpuesto5 = 0
 
                             'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
                             'de iva de cada comprobante. Tambien es el que invoca al DsRecorreDescripcion()
@@ -1043,18 +1043,18 @@ Partial Public Class Informes
 
                                     If gporcen = 10 Then
 
-                                        lgimponible10 = lgimponible10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                        lgimpuesto10 = lgimpuesto10 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
-                                        fr.Item("Numero2") = Round(lgimponible10, candecimales)
+                                        fr.Item("Numero2") = Round(lgimpuesto10, candecimales)
                                         If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
 
                                     End If
                                     If gporcen = 5 Then
 
-                                        lgimponible5 = lgimponible5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
+                                        lgimpuesto5 = lgimpuesto5 + Round(((lgimp_iva / coeficiente * porcentaje) / 100), candecimales)
                                         Detalle_Iva = Round((lgimp_iva / coeficiente), candecimales)
 
-                                        fr.Item("Numero7") = Round(lgimponible5, candecimales)
+                                        fr.Item("Numero7") = Round(lgimpuesto5, candecimales)
                                         If IsDBNull(fr.Item("Numero2")) Then fr.Item("Numero2") = 0
 
                                     End If
@@ -1067,7 +1067,7 @@ Partial Public Class Informes
 
                             Else
                                 fr.Item("Numero2") = _reader("IMPUESTOS")
-                                lgimponible10 = _reader("IMPUESTOS")
+                                lgimpuesto10 = _reader("IMPUESTOS")
 
                                 gimporte1 = _reader("GRAVADAS")
                                 fr.Item("Numero7") = 0
@@ -1079,14 +1079,14 @@ Partial Public Class Informes
                             fr.Item("Numero1") = gimporte1
                             fr.Item("Numero6") = 0
                             fr.Item("Numero3") = _reader("EXENTAS")
-                            fr.Item("Numero4") = lgimponible5 + lgimponible10 + _reader("EXENTAS") + gimporte1
+                            fr.Item("Numero4") = lgimpuesto5 + lgimpuesto10 + _reader("EXENTAS") + gimporte1
 
                         Else
                             If MonSecundaria = _reader("CODMONEDA") Then
 
 
-                                lgimponible10 = 0
-                                lgimponible5 = 0
+                                lgimpuesto10 = 0
+                                lgimpuesto5 = 0
 
                                 'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
                                 'de iva de cada comprobante. Tambien es el que invoca al DsRecorreDescripcion()
@@ -1115,9 +1115,9 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto10 = lgimpuesto10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                            _currencyBox.Text = Round(lgimponible10, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = _currencyBox.Text
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -1125,9 +1125,9 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto5 = lgimpuesto5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                            _currencyBox.Text = Round(lgimponible5, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto5, candecimales)
 
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero7") = _currencyBox.Text
@@ -1142,7 +1142,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
-                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
+                                    lgimpuesto10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = _currencyBox.Text
 
@@ -1165,7 +1165,7 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero3") = _currencyBox.Text
 
-                                _currencyBox.Text = lgimponible5 + lgimponible10
+                                _currencyBox.Text = lgimpuesto5 + lgimpuesto10
                                 _taxedAmountBox.Text = gimporte1
                                 _exemptAmountBox.Text = _reader("EXENTASINF")
 
@@ -1177,8 +1177,8 @@ Partial Public Class Informes
 
                             Else
 
-                                lgimponible10 = 0
-                                lgimponible5 = 0
+                                lgimpuesto10 = 0
+                                lgimpuesto5 = 0
 
                                 'Este se usa para recorrer el detalle de conceptos de iva y sacar los importes de los conceptos
                                 'de iva de cada comprobante. Tambien es el que invoca al DsRecorreDescripcion()
@@ -1206,9 +1206,9 @@ Partial Public Class Informes
 
                                         If gporcen = 10 Then
 
-                                            lgimponible10 = lgimponible10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto10 = lgimpuesto10 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                            _currencyBox.Text = Round(lgimponible10, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
                                             If IsDBNull(fr.Item("Numero7")) Then fr.Item("Numero7") = 0
@@ -1216,9 +1216,9 @@ Partial Public Class Informes
                                         End If
                                         If gporcen = 5 Then
 
-                                            lgimponible5 = lgimponible5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
+                                            lgimpuesto5 = lgimpuesto5 + Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente * porcentaje) / 100), candecimales)
                                             Detalle_Iva = Round((((lgimp_iva * _reader("COTIZACION1")) / coeficiente)), candecimales)
-                                            _currencyBox.Text = Round(lgimponible5, candecimales)
+                                            _currencyBox.Text = Round(lgimpuesto5, candecimales)
 
                                             _currencyBox.TextoSQL(_currencyBox.Text)
                                             fr.Item("Numero7") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
@@ -1233,7 +1233,7 @@ Partial Public Class Informes
 
                                 Else
                                     _currencyBox.Text = _reader("IMPUESTOSINF")
-                                    lgimponible10 = Val(_reader("IMPUESTOSINF"))
+                                    lgimpuesto10 = Val(_reader("IMPUESTOSINF"))
                                     _currencyBox.TextoSQL(_currencyBox.Text)
                                     fr.Item("Numero2") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
                                     _currencyBox.Text = _reader("GRAVADASINF")
@@ -1254,7 +1254,7 @@ Partial Public Class Informes
                                 _currencyBox.TextoSQL(_currencyBox.Text)
                                 fr.Item("Numero3") = Round(_currencyBox.Text / tempCotizacion2, candecimales)
 
-                                _currencyBox.Text = lgimponible5 + lgimponible10
+                                _currencyBox.Text = lgimpuesto5 + lgimpuesto10
                                 _taxedAmountBox.Text = gimporte1
                                 _exemptAmountBox.Text = _reader("EXENTASINF")
 
