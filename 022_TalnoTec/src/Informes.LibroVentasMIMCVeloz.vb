@@ -119,7 +119,7 @@ Partial Public Class Informes
             Dim contador As Long
             Dim CodVenta, Anula As Long
             Dim Exenta, totalI, TIVA10, TIVA5, totalE, TGRAVADA10, Monto, TGRAVADA5 As Decimal
-            Dim nro_comprobante, comprobante As String
+            Dim nro_comprobante, fecha_comprobante As String
             '////////////////////////////////////////////////////////////////////////////////
             'Comando para recorrer el objeto Recordset
             '////////////////////////////////////////////////////////////////////////////////
@@ -146,7 +146,7 @@ Partial Public Class Informes
                     If i = 0 Then
 
                         nro_comprobante = _reader("NUMCOMPROBANTE")
-                        comprobante = _reader("FECCOMPROBANTE")
+                        fecha_comprobante = _reader("FECCOMPROBANTE")
                         razon = _reader("NOMBRE")
                         CodVenta = _reader("CODCONVENTAS")
                         Anula = _reader("ANULADO")
@@ -164,10 +164,10 @@ Partial Public Class Informes
                         If Anula = 0 Then
                             dr = _dataSet.Tables("Detalle").NewRow
                             dr("Campo2") = nro_comprobante
-                            dr("Campo3") = comprobante
+                            dr("Campo3") = fecha_comprobante
                             ' FECCOMPROBANTE is text in dd/mm/yyyy form (CONVERT style 103), and
                             ' CDate reads it using the current culture.
-                            fecha = CDate(comprobante)
+                            fecha = CDate(fecha_comprobante)
                             dr("Campo4") = razon
                             dr("Campo5") = ruc
                             ' Campo6 gets the month name, Campo7 the year, and Numero5 the
@@ -185,8 +185,8 @@ Partial Public Class Informes
                         Else
                             dr = _dataSet.Tables("Detalle").NewRow
                             dr("Campo2") = nro_comprobante
-                            dr("Campo3") = comprobante
-                            fecha = CDate(comprobante)
+                            dr("Campo3") = fecha_comprobante
+                            fecha = CDate(fecha_comprobante)
                             dr("Campo4") = razon & " (ANULADO)"
                             dr("Campo5") = ruc
                             dr("Campo6") = Format(fecha, "MMMM")
@@ -205,7 +205,7 @@ Partial Public Class Informes
                         ' row's amounts are added below, so this row counts toward the new
                         ' voucher.
                         nro_comprobante = _reader("NUMCOMPROBANTE")
-                        comprobante = _reader("FECCOMPROBANTE")
+                        fecha_comprobante = _reader("FECCOMPROBANTE")
                         razon = _reader("NOMBRE")
                         CodVenta = _reader("CODCONVENTAS")
                         Anula = _reader("ANULADO")
@@ -397,8 +397,8 @@ Partial Public Class Informes
                     If Anula = 0 Then
                         dr = _dataSet.Tables("Detalle").NewRow
                         dr("Campo2") = nro_comprobante
-                        dr("Campo3") = comprobante
-                        fecha = CDate(comprobante)
+                        dr("Campo3") = fecha_comprobante
+                        fecha = CDate(fecha_comprobante)
                         dr("Campo4") = razon
                         dr("Campo5") = ruc
                         dr("Campo6") = Format(fecha, "MMMM")
@@ -414,8 +414,8 @@ Partial Public Class Informes
                     Else
                         dr = _dataSet.Tables("Detalle").NewRow
                         dr("Campo2") = nro_comprobante
-                        dr("Campo3") = comprobante
-                        fecha = CDate(comprobante)
+                        dr("Campo3") = fecha_comprobante
+                        fecha = CDate(fecha_comprobante)
                         dr("Campo4") = razon & " (ANULADO)"
                         dr("Campo5") = ruc
                         dr("Campo6") = Format(fecha, "MMMM")
