@@ -116,7 +116,7 @@ Partial Public Class Informes
                 _detailReader = _detailCommand.ExecuteReader
 
                 While _detailReader.Read
-                    Dim Compras As Integer = _detailReader.Item("codtipogastodet")
+                    Dim TipoGastoDet As Integer = _detailReader.Item("codtipogastodet")
 
                     sql = ""
 
@@ -140,7 +140,7 @@ Partial Public Class Informes
                           "  (cast(@FechaHasta AS DATETIME)) AND  " &
                           " (month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Meses & " AND  " &
                           " (year(CONVERT(datetime, FECCOMPROBANTE, 103))) = @Anio AND  " &
-                          " COM.CODTIPOGASTODET = " & Compras & " " &
+                          " COM.CODTIPOGASTODET = " & TipoGastoDet & " " &
                           " ),0) AS COTIZACION3 , " &
                           " ISNULL(COM.CODTIPOGASTODET, 0) AS CODTIPOGASTODET, " &
                           " ISNULL((SELECT RTRIM(TIG.NUMTIPOGASTODET) AS NUMTIPOGASTODET FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET), '') AS NUMTIPOGASTODET,  " &
@@ -153,7 +153,7 @@ Partial Public Class Informes
                           " (cast(@FechaHasta AS DATETIME)) AND   " &
                           "(month(CONVERT(datetime, FECCOMPROBANTE, 103))) = " & Meses & " AND   " &
                           "(year(CONVERT(datetime, COM.FECCOMPROBANTE, 103))) = @Anio AND   " &
-                          "COM.CODTIPOGASTODET = " & Compras & " "
+                          "COM.CODTIPOGASTODET = " & TipoGastoDet & " "
 
                     Select Case Nulo
                         Case 1 : sql = sql & " AND COM.CODASIENTO IS NOT NULL "
