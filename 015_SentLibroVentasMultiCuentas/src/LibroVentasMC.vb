@@ -681,7 +681,7 @@ Public Class LibroVentasMC
         Dim Codigo_MC As Long
         Dim FECGRA As Date
         Dim Importe_ As String
-        Dim CodTipMov_ As String
+        Dim Gravada_ As String
         Dim Comentario_ As String
         Dim Cuenta_ As String
         Dim Tipo_ As String
@@ -695,22 +695,22 @@ Public Class LibroVentasMC
             For index As Integer = 0 To detalleMC.Rows.Count - 1
                 Codigo_Conlinea = Codigo_Conlinea + 1
                 Importe_ = 0
-                CodTipMov_ = 0
+                Gravada_ = 0
                 Tipo_ = ""
                 Comentario_ = ""
                 Cuenta_ = ""
 
                 Cuenta_ = detalleMC.Rows(index).Item("Codigo")
                 Importe_ = detalleMC.Rows(index).Item("Exenta")
-                CodTipMov_ = detalleMC.Rows(index).Item("Gravada")
+                Gravada_ = detalleMC.Rows(index).Item("Gravada")
                 Tipo_ = detalleMC.Rows(index).Item("CodTipo")
                 Comentario_ = detalleMC.Rows(index).Item("Comentario")
 
                 Importe_ = Importe_.Replace(",", ".")
-                CodTipMov_ = CodTipMov_.Replace(",", ".")
+                Gravada_ = Gravada_.Replace(",", ".")
                 sql = ""
                 sql = "INSERT INTO CONVENTASDETALLE  ( codconventas, conlinea, codplancuenta,importeexento,importenetogravado, tipomovimiento, comentario) " & _
-                              " VALUES ( " & Codigo_ConVentas & ", " & Codigo_Conlinea & ", " & Cuenta_ & ", " & Importe_ & " , " & CodTipMov_ & " , " & Tipo_ & " , @Comentario )"
+                              " VALUES ( " & Codigo_ConVentas & ", " & Codigo_Conlinea & ", " & Cuenta_ & ", " & Importe_ & " , " & Gravada_ & " , " & Tipo_ & " , @Comentario )"
 
                 cmd.CommandText = sql
                 cmd.Parameters.Clear()
@@ -731,7 +731,7 @@ Public Class LibroVentasMC
         Dim Codigo_MC As Long
         Dim FECGRA As Date
         Dim Importe_ As String
-        Dim CodTipMov_ As String
+        Dim Gravada_ As String
         Dim Comentario_ As String
         Dim Cuenta_ As String
         Dim Tipo_ As String
@@ -748,22 +748,22 @@ Public Class LibroVentasMC
             For index As Integer = 0 To detalleMC.Rows.Count - 1
                 Codigo_Conlinea = Codigo_Conlinea + 1
                 Importe_ = 0
-                CodTipMov_ = 0
+                Gravada_ = 0
                 Tipo_ = ""
                 Comentario_ = ""
                 Cuenta_ = ""
 
                 Cuenta_ = detalleMC.Rows(index).Item("Codigo")
                 Importe_ = detalleMC.Rows(index).Item("Exenta")
-                CodTipMov_ = detalleMC.Rows(index).Item("Gravada")
+                Gravada_ = detalleMC.Rows(index).Item("Gravada")
                 Tipo_ = detalleMC.Rows(index).Item("CodTipo")
                 Comentario_ = detalleMC.Rows(index).Item("Comentario")
 
                 Importe_ = Importe_.Replace(",", ".")
-                CodTipMov_ = CodTipMov_.Replace(",", ".")
+                Gravada_ = Gravada_.Replace(",", ".")
                 sql = ""
                 sql = "INSERT INTO CONVENTASDETALLE  ( codconventas, conlinea, codplancuenta,importeexento,importenetogravado, tipomovimiento, comentario) " & _
-                              " VALUES ( " & Codigo_Ventas & ", " & Codigo_Conlinea & ", " & Cuenta_ & ", " & Importe_ & " , " & CodTipMov_ & " , " & Tipo_ & " , @Comentario )"
+                              " VALUES ( " & Codigo_Ventas & ", " & Codigo_Conlinea & ", " & Cuenta_ & ", " & Importe_ & " , " & Gravada_ & " , " & Tipo_ & " , @Comentario )"
 
                 cmd.CommandText = sql
                 cmd.Parameters.Clear()
