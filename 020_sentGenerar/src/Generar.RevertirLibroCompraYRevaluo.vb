@@ -208,7 +208,7 @@ Partial Public Class Generar
         Dim debe, TotalEje, haber As Decimal
         Dim Cadena_de_Compras, suma As String
         Dim cuenta, actividad As String
-        Dim elloDB, elloAC, ccActual As String
+        Dim cuentaActivo, elloAC, ccActual As String
         Dim CodAsientoGenerado As Long
         Dim CodAsiento As Long
         ' The credit side of every revaluation entry goes to this company-level account from
@@ -297,12 +297,12 @@ Partial Public Class Generar
                     End If
 
                     ' marcamos REVALUO de ese activo
-                    elloDB = fila.Item("CUENTAACTIVO")
+                    cuentaActivo = fila.Item("CUENTAACTIVO")
                     ' This uses the same period and company filters as LeerRevaluoDebe, plus the
                     ' asset account and, when grouping, the cost center. The REVALUO rows found
                     ' are then the ones summed into the current line.
                     sql = "SELECT R.CODREVALUO from REVALUO R, ACTIVOFIJO A " &
-                    "WHERE A.CUENTAACTIVO = " & elloDB & " " &
+                    "WHERE A.CUENTAACTIVO = " & cuentaActivo & " " &
                     "AND R.CODASIENTO IS NULL "
                     If agruparCC = True Then
                         ccActual = dr.Item("CODCENTRO")
