@@ -11,7 +11,7 @@ Partial Public Class Generar
     Public Function GenerarAsientosLibroCompras(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal SucCodigo As Long, ByVal Fecha_Comprobante_Desde As String, ByVal Fecha_Comprobante_Hasta As String, ByVal Numero_Comprobante_Desde As Long, ByVal Numero_Comprobante_Hasta As Long, ByVal Codigo_Proveedor As Long, ByVal Fecha_Asiento As String, ByVal Comentario_Asiento As String, ByVal Codigo_Centro_De_Costos As Long, ByVal Codigo_De_Moneda As Long, ByVal Cotizacion1 As Decimal, ByVal Cotizacion2 As Decimal, ByVal Todos As Boolean, ByVal agruparCC As Boolean, ByVal agruparTC As Boolean, ByVal agruparM As Boolean, ByVal agruparFC As Boolean, ByVal generarUNO As Boolean, ByVal Codigo_De_Comprobante As Long) As String()
         ' Account used for every VAT debit line, taken from the company's CONPARAMETRO row.
         Dim Cuenta_IVA_DEBE As Long = sentFuncion.Descripcion_Tabla("CUENTAIVADEBE", "CONPARAMETRO", "CODEMPRESA", EmpCodigo, EmpCodigo)
-        Dim Codigo_Cuenta As String = sentFuncion.Descripcion_Tabla("DESPLANCUENTA", "PLANCUENTAS", "CODPLANCUENTA", Cuenta_IVA_DEBE, EmpCodigo)
+        Dim Descripcion_Cuenta_IVA As String = sentFuncion.Descripcion_Tabla("DESPLANCUENTA", "PLANCUENTAS", "CODPLANCUENTA", Cuenta_IVA_DEBE, EmpCodigo)
         Dim ArregloRetorno(999999) As String
         cnn = New SqlConnection
         Dim CodigoAsiento As Long
