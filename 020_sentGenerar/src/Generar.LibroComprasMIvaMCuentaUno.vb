@@ -8,7 +8,7 @@ Partial Public Class Generar
 
     Function GenerarAsientosLibroComprasMIvaMCuentaUno(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal SucCodigo As Long, ByVal Codigo_Centro_De_Costos As Long, ByVal candecimal As Integer, ByVal condiciones As String) As String()
         Dim sql2 As String
-        Dim CodAsiento, CodTotalDetAsientos, CoddetAsientos As Long
+        Dim CodAsiento, CodTotalDetAsientos, codcomprobanteDet As Long
         Dim numfila As Integer
         Dim ImporteD, ImporteH As String
         Dim cnn2, cnn3 As SqlClient.SqlConnection
@@ -101,7 +101,7 @@ Partial Public Class Generar
 
 
                         If numcomdet.Trim <> CStr(.Item("NUMCOMPRA")).Trim _
-                        Or CoddetAsientos <> .Item("CODCOMPROBANTE") _
+                        Or codcomprobanteDet <> .Item("CODCOMPROBANTE") _
                         Or codconcompraDet <> .Item("CODCONCOMPRA") _
                         Then
 
@@ -110,7 +110,7 @@ Partial Public Class Generar
 
                             codconcompraDet = .Item("CODCONCOMPRA")
 
-                            CoddetAsientos = .Item("CODCOMPROBANTE")
+                            codcomprobanteDet = .Item("CODCOMPROBANTE")
 
                             Cotizacion1 = .Item("COTIZACION1")
                             Cotizacion2 = .Item("COTIZACION2")
