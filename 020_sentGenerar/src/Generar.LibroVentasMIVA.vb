@@ -35,7 +35,7 @@ Partial Public Class Generar
         Dim dr2 As SqlDataReader
 
         Dim dr2ImporteDebe As Decimal = 0
-        Dim ImporteEx As Decimal
+        Dim TotalIVA As Decimal
         Dim codcentro2 As String
         Dim codcomprobante2 As String
         Dim codmoneda2 As String
@@ -94,14 +94,14 @@ Partial Public Class Generar
 
                         ' Writes one credit tax line for each IVA code collected in Libros. Libros
                         ' is then rebuilt empty so the next entry starts its own totals.
-                        If ImporteEx <> 0 Then
+                        If TotalIVA <> 0 Then
                             Dim x As Decimal
                             x = Nothing
                             Dim Limite As Decimal = (Libros.Rows.Count - 1)
                             For x = 0 To Limite Step 1
                                 MakeDataSet(CanAsientos, "1010101001", "Pedro Gomez", "0", CStr(Libros.Rows(x)("Impuesto")), Comentario_Asiento, (Libros.Rows(x)("CuentaHaber")), 1)
                             Next
-                            ImporteEx = 0
+                            TotalIVA = 0
 
                             Libros = New DataTable
                             Libros = sentFuncion.MakeTableMIVA(Libros)
@@ -237,7 +237,7 @@ Partial Public Class Generar
 
                     ' For example, exempt 100, base 1000 and IVA 210 add 1310 to the debit total
                     ' and 210 to the tax total.
-                    ImporteEx = ImporteEx + dr2("IMPORTEIVA")
+                    TotalIVA = TotalIVA + dr2("IMPORTEIVA")
                     dr2ImporteDebe = dr2ImporteDebe + dr2("IMPORTEEXENTA") + dr2("IMPORTEBASEIMPO") + dr2("IMPORTEIVA")
 
                 End While
@@ -246,7 +246,7 @@ Partial Public Class Generar
                 ' written here.
                 MakeDataSet(CanAsientos, "1010101001", "Pedro Gomez", CStr(dr2ImporteDebe), "0", Comentario_Asiento, Cuentad, 1)
 
-                If ImporteEx <> 0 Then
+                If TotalIVA <> 0 Then
 
                     Dim y As Decimal
                     y = Nothing
