@@ -422,9 +422,9 @@ Partial Public Class Generar
                 Cotizacion1 = Cadenas.Reemplazar(Cotizacion1, ".", ",")
                 Cotizacion2 = Cadenas.Reemplazar(Cotizacion2, ".", ",")
                 CrearDataTable(cont)
-                Dim CuentaAsiento As Long
-                CuentaAsiento = sentAsientos.NuevoAsiento(EmpCodigo)
-                CodigoAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, Codigo_Centro_De_Costos, SucCodigo, CuentaAsiento, EmpCodigo, Fecha_Asiento, Cotizacion1, Cotizacion2, 2, 1, 0, detAsiento2)(0)
+                Dim NumeroAsiento As Long
+                NumeroAsiento = sentAsientos.NuevoAsiento(EmpCodigo)
+                CodigoAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, Codigo_Centro_De_Costos, SucCodigo, NumeroAsiento, EmpCodigo, Fecha_Asiento, Cotizacion1, Cotizacion2, 2, 1, 0, detAsiento2)(0)
                 If CodigoAsiento = 0 Then
                     tran.Rollback("GenerarAsientoCierre")
                     Return asientos
