@@ -886,16 +886,16 @@ Partial Public Class GenerarMC
 
                 Dim numNuevoAsiento As Long = sentAsientos.NuevoAsiento(EmpCodigo)
 
-                ' ImporteDebe and ImporteHaber hold the entry's two rates; CDec parses them below
+                ' These hold the entry's two rates; CDec parses them below
                 ' with the current culture.
-                Dim ImporteDebe As String = ArrayCotizacion1(c1)
-                Dim ImporteHaber As String = ArrayCotizacion2(c1)
+                Dim CotizacionAsiento1 As String = ArrayCotizacion1(c1)
+                Dim CotizacionAsiento2 As String = ArrayCotizacion2(c1)
 
-                ImporteDebe.Replace(".", "")
-                ImporteDebe.Replace(",", ".")
+                CotizacionAsiento1.Replace(".", "")
+                CotizacionAsiento1.Replace(",", ".")
 
-                ImporteHaber.Replace(".", "")
-                ImporteHaber.Replace(",", ".")
+                CotizacionAsiento2.Replace(".", "")
+                CotizacionAsiento2.Replace(",", ".")
 
                 'Funcion Para Generar Asientos
                 Resultado = sentAsientos.GrabarAsiento(ArrayCodMoneda(c1),
@@ -905,8 +905,8 @@ Partial Public Class GenerarMC
                                              numNuevoAsiento,
                                              EmpCodigo,
                                              CDate(detAsiento3.Rows(c1 - 1).Item("Fecha")),
-                                             CDec(ImporteDebe),
-                                             CDec(ImporteHaber),
+                                             CDec(CotizacionAsiento1),
+                                             CDec(CotizacionAsiento2),
                                              0,
                                              1,
                                              0,
