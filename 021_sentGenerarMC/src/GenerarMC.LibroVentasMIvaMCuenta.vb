@@ -683,8 +683,8 @@ Partial Public Class GenerarMC
             End If
             While Contador <= CanAsientos
                 Dim CodigoDeAsiento As Long
-                Dim monto As String
-                Dim monto2 As String
+                Dim CotizacionAsiento1 As String
+                Dim CotizacionAsiento2 As String
 
                 Try
                     detAsiento2.Dispose()
@@ -699,18 +699,18 @@ Partial Public Class GenerarMC
 
                 CodigoDeAsiento = sentAsientos.NuevoAsiento(EmpCodigo)
 
-                monto = arCotizacion1(Contador)
-                monto2 = arCotizacion2(Contador)
+                CotizacionAsiento1 = arCotizacion1(Contador)
+                CotizacionAsiento2 = arCotizacion2(Contador)
 
-                monto.Replace(".", "")
-                monto.Replace(",", ".")
+                CotizacionAsiento1.Replace(".", "")
+                CotizacionAsiento1.Replace(",", ".")
 
-                monto2.Replace(".", "")
-                monto2.Replace(",", ".")
+                CotizacionAsiento2.Replace(".", "")
+                CotizacionAsiento2.Replace(",", ".")
 
                 ' detAsiento3 rows start at index 0 while entry numbers start at 1, hence
                 ' Contador - 1.
-                CodAsiento = sentAsientos.GrabarAsiento(mon_codigo(Contador), UsuCodigo, detAsiento3.Rows(Contador - 1)("Centro"), SucCodigo, CodigoDeAsiento, EmpCodigo, Fecha_Asiento, monto, monto2, 0, 1, 0, detAsiento2)(0)
+                CodAsiento = sentAsientos.GrabarAsiento(mon_codigo(Contador), UsuCodigo, detAsiento3.Rows(Contador - 1)("Centro"), SucCodigo, CodigoDeAsiento, EmpCodigo, Fecha_Asiento, CotizacionAsiento1, CotizacionAsiento2, 0, 1, 0, detAsiento2)(0)
                 '---------------------------------------------------
                 If CodAsiento = 0 Then 'si no se genero el registro OC
                     trans.Rollback("GenerarAsientosLibroVentas")
