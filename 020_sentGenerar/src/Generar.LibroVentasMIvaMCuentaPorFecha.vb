@@ -46,8 +46,8 @@ Partial Public Class Generar
                & " SET @CODUSUARIO = " & CStr(UsuCodigo) & " " & vbCrLf _
                & " SET @CODCENTRO = " & CStr(Codigo_Centro_De_Costos) & " " & vbCrLf _
                & " SET @CODMONEDAP =  " & CStr(codMonedaPrincipal) & " " & vbCrLf _
-               & " SET @COTIZACION1P = " & CStr(cotizacion1) & " " & vbCrLf _
-               & " SET @COTIZACION2P = " & CStr(cotizacion2) & " " & vbCrLf _
+               & " SET @COTIZACION1P = " & cotizacion1 & " " & vbCrLf _
+               & " SET @COTIZACION2P = " & cotizacion2 & " " & vbCrLf _
                & " DECLARE CURSORASIENTOS CURSOR STATIC FOR " & vbCrLf _
                & " SELECT MAX(V.CODSUCURSAL) AS CODSUCURSAL, " & vbCrLf _
                & " MAX(S.NUMSUCURSAL) AS NUMSUCURSAL, " & vbCrLf _
