@@ -381,7 +381,6 @@ Partial Public Class GenerarMC
     ''' </summary>
     Public Function CrearDataTable(ByVal Actual As Long, Optional ByVal generarUno As Boolean = False, Optional ByVal Codigo_De_Moneda As Long = 0, _
                                    Optional ByVal Cotizacion1 As Decimal = 0, Optional ByVal Cotizacion2 As Decimal = 0, Optional ByVal MonP As Long = 0, Optional ByVal MonS As Long = 0) As DataTable
-        Dim Dtt As DataTable
         Dim vlImporte As Decimal, VlImporteME As Decimal
         Dim i As Integer
 
@@ -398,8 +397,7 @@ Partial Public Class GenerarMC
             End If
         Next i
 
-        Dtt = detAsiento2
-        Return Dtt
+        Return detAsiento2
 
     End Function
     ''' <summary>
