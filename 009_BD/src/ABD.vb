@@ -12,8 +12,7 @@ Public Class ABD
         ' An open connection is returned as is, because ConnectionString can only be assigned
         ' while closed. Leer still rereads the file on every call.
         If cnn.State = ConnectionState.Closed Then
-            Dim daux As String = Conect
-            cnn.ConnectionString = daux
+            cnn.ConnectionString = Conect
             cnn.Open()
         End If
         Return cnn
