@@ -13,7 +13,7 @@ Partial Public Class Generar
         Dim Nuevo As Long
         Dim Movimientos As Integer
         Dim Debe, Haber As String
-        Dim Direccion As String = ""
+        Dim NumVentaAnterior As String = ""
         Dim Cotizacion1, Cotizacion2 As String
         Dim Reader As SqlDataReader
         Dim Obligatorio As Boolean = True
@@ -62,9 +62,9 @@ Partial Public Class Generar
 
                 While Reader.Read
 
-                    If Direccion.Trim <> CStr(Reader.Item("NUMVENTA")).Trim Or ComprobanteAnterior <> Reader.Item("CODCOMPROBANTE") Then
+                    If NumVentaAnterior.Trim <> CStr(Reader.Item("NUMVENTA")).Trim Or ComprobanteAnterior <> Reader.Item("CODCOMPROBANTE") Then
 
-                        Direccion = CStr(Reader.Item("NUMVENTA")).Trim
+                        NumVentaAnterior = CStr(Reader.Item("NUMVENTA")).Trim
                         ComprobanteAnterior = Reader.Item("CODCOMPROBANTE")
 
                         ' Extrae las cotizacones, y lo pasa a formato con punto(.) puesto que en 
