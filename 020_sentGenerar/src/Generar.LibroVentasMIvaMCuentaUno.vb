@@ -16,7 +16,7 @@ Partial Public Class Generar
         Dim NumVentaAnterior As String = ""
         Dim Cotizacion1, Cotizacion2 As String
         Dim Reader As SqlDataReader
-        Dim Obligatorio As Boolean = True
+        Dim Primera As Boolean = True
         Dim cantidad As String
         Dim ComprobanteAnterior As Long
         'Ini
@@ -76,7 +76,7 @@ Partial Public Class Generar
                         Cotizacion2 = Cotizacion2.Replace(".", "")
                         Cotizacion2 = Cotizacion2.Replace(",", ".")
 
-                        If Not Obligatorio Then
+                        If Not Primera Then
                             If Not Actualizar(sql) Then
                                 Respuesta(1) = -1
                                 Respuesta(2) = -1
@@ -86,9 +86,9 @@ Partial Public Class Generar
 
                         Codasiento = sentFuncion.Maximo("CODASIENTO", "ASIENTOS") + 1
 
-                        If Obligatorio = True Then
+                        If Primera = True Then
                             Nuevo = Codasiento
-                            Obligatorio = False
+                            Primera = False
                         End If
 
                         sql = ""
