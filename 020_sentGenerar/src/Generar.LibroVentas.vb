@@ -36,13 +36,13 @@ Partial Public Class Generar
         ' Entry numbers are stored from index 1 up to CanAsientos; index 0 is never written.
         Dim asientos(999999) As String
         cnn = New SqlConnection
-        Dim cod As New BD.ABD
-        cnn = cod.Abrir()
+        Dim AccesoBD As New BD.ABD
+        cnn = AccesoBD.Abrir()
         Dim cnnAsiento As SqlConnection = cnn
         cnn2 = New SqlConnection
-        cod = New BD.ABD
+        AccesoBD = New BD.ABD
         ' The voucher query at 133 runs on cnn2, so it sits outside the transaction opened on cnn.
-        cnn2 = cod.Abrir()
+        cnn2 = AccesoBD.Abrir()
         Dim cmd As SqlCommand = cnn.CreateCommand
         Dim sqlT As SqlTransaction
         ' The same transaction name is passed to Rollback further down.
@@ -261,8 +261,8 @@ Partial Public Class Generar
             '*************************************************************************************************************************************
             ' SE FIJA QUE LAS CUENTAS DE IVA EN LA TABLA IVA ESTEN CORRECTAMENTE SELECCIONADAS
             '*************************************************************************************************************************************
-            Dim cod As New BD.ABD
-            cnn = cod.Abrir()
+            Dim AccesoBD As New BD.ABD
+            cnn = AccesoBD.Abrir()
             conexionAbierta = cnn
             sql = ""
             sql = "SELECT CODIVA, NUMIVA, DESIVA, ISNULL(CUENTADEBE, 0) AS CUENTADEBE, ISNULL(CUENTAHABER, 0) AS CUENTAHABER FROM IVA WHERE CODEMPRESA = " & Codigo_De_Empresa & ""
