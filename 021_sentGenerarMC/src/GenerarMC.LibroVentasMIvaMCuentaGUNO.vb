@@ -65,7 +65,7 @@ Partial Public Class GenerarMC
             select_str = select_str & ", COTIZACION1, COTIZACION2 "
         End If
 
-        Dim cant_agrup As Long
+        Dim num_venta As Long
         Dim problema_detectado As Boolean = True
         Dim resultado(2) As String
         Dim ret As Long = 0
@@ -82,11 +82,11 @@ Partial Public Class GenerarMC
             Try
                 While drData.Read
                     Dim GenerarMCObj As New GenerarMC
-                    cant_agrup = drData("NUMVENTA")
+                    num_venta = drData("NUMVENTA")
                     ' Narrowing both range ends to this voucher number makes each call create one
                     ' entry for that voucher alone.
-                    Numero_Comprobante_Desde = cant_agrup
-                    Numero_Comprobante_Hasta = cant_agrup
+                    Numero_Comprobante_Desde = num_venta
+                    Numero_Comprobante_Hasta = num_venta
                     If problema_detectado Then
                         ret = GenerarMCObj.GenerarAsientosLibroVentasMIvaMCuenta(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Proveedor, Fecha_Asiento, Comentario_Asiento, Codigo_Centro_De_Costos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante, candecimal)(1)
                         ' Each call overwrites this element, so it keeps the last voucher's
