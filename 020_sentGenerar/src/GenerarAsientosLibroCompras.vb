@@ -132,11 +132,11 @@ Partial Public Class Generar
                         If vT <> 0 Then
                             Dim M As Decimal
                             M = dt.Rows.Count - 1
-                            Dim Codigo As Decimal
-                            Codigo = 0
-                            While Codigo <= M
-                                MakeDataSet(CanAsientos, "1010101001", "EMPRESA MODELO", dt.Rows(CInt(Codigo))("Impuesto"), "0", Comentario_Asiento, dt.Rows(CInt(Codigo))("CuentaDebe"), 1)
-                                Codigo = Codigo + 1
+                            Dim Fila As Decimal
+                            Fila = 0
+                            While Fila <= M
+                                MakeDataSet(CanAsientos, "1010101001", "EMPRESA MODELO", dt.Rows(CInt(Fila))("Impuesto"), "0", Comentario_Asiento, dt.Rows(CInt(Fila))("CuentaDebe"), 1)
+                                Fila = Fila + 1
                             End While
                             vT = 0
                             dt = New DataTable
