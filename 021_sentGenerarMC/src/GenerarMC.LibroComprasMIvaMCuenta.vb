@@ -80,7 +80,7 @@ Partial Public Class GenerarMC
         Dim ImporteEx, ImporteGr, ImporteIva2, ImporteIva3 As Decimal
         Dim drDescripcion As SqlDataReader
         Dim CodCentro, CodTComprobante, CodMoneda, Cotizacion1Desc, Cotizacion2Desc, COTI1, COTI2 As String
-        Dim ImporteProductoTotal, ImporteAIva, ImporteIvaTotal As Decimal
+        Dim ImporteProductoTotal, filaNueva, ImporteIvaTotal As Decimal
         Dim ComentarioAux As String
         Dim CodCuenta_Aux As String
         Dim CodCompra As String
@@ -336,7 +336,7 @@ Partial Public Class GenerarMC
 
                                 If Encontrado = False Then
                                     ' Index of the row appended next, taken before Add.
-                                    ImporteAIva = dtDescripcion.Rows.Count
+                                    filaNueva = dtDescripcion.Rows.Count
 
                                     Dim fila As DataRow
                                     fila = dtDescripcion.NewRow
@@ -364,13 +364,13 @@ Partial Public Class GenerarMC
                                     End If
                                     ' Only Impuesto is accumulated and posted; Importe keeps the
                                     ' value of the voucher that first brought the code.
-                                    dtDescripcion.Rows(ImporteAIva).Item("Importe") = dsDescripcion.Tables("Table").Rows(c).Item("Importe")
-                                    dtDescripcion.Rows(ImporteAIva).Item("Impuesto") = Imporetrenglon
-                                    dtDescripcion.Rows(ImporteAIva).Item("Codigo") = dsDescripcion.Tables("Table").Rows(c).Item("codiva")
-                                    dtDescripcion.Rows(ImporteAIva).Item("NumIVA") = dsDescripcion.Tables("Table").Rows(c).Item("NumIVA")
-                                    dtDescripcion.Rows(ImporteAIva).Item("Descripcion") = dsDescripcion.Tables("Table").Rows(c).Item("DesIVA")
-                                    dtDescripcion.Rows(ImporteAIva).Item("CuentaDebe") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
-                                    dtDescripcion.Rows(ImporteAIva).Item("CuentaHaber") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
+                                    dtDescripcion.Rows(filaNueva).Item("Importe") = dsDescripcion.Tables("Table").Rows(c).Item("Importe")
+                                    dtDescripcion.Rows(filaNueva).Item("Impuesto") = Imporetrenglon
+                                    dtDescripcion.Rows(filaNueva).Item("Codigo") = dsDescripcion.Tables("Table").Rows(c).Item("codiva")
+                                    dtDescripcion.Rows(filaNueva).Item("NumIVA") = dsDescripcion.Tables("Table").Rows(c).Item("NumIVA")
+                                    dtDescripcion.Rows(filaNueva).Item("Descripcion") = dsDescripcion.Tables("Table").Rows(c).Item("DesIVA")
+                                    dtDescripcion.Rows(filaNueva).Item("CuentaDebe") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
+                                    dtDescripcion.Rows(filaNueva).Item("CuentaHaber") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
                                 End If
                             Next
 
@@ -516,7 +516,7 @@ Partial Public Class GenerarMC
                                     Next
 
                                     If Encontrado = False Then
-                                        ImporteAIva = dtDescripcion.Rows.Count
+                                        filaNueva = dtDescripcion.Rows.Count
 
                                         Dim fila As DataRow
                                         fila = dtDescripcion.NewRow
@@ -542,13 +542,13 @@ Partial Public Class GenerarMC
                                         Else
                                             Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                         End If
-                                        dtDescripcion.Rows(ImporteAIva).Item("Importe") = dsDescripcion.Tables("Table").Rows(c).Item("Importe")
-                                        dtDescripcion.Rows(ImporteAIva).Item("Impuesto") = Imporetrenglon
-                                        dtDescripcion.Rows(ImporteAIva).Item("Codigo") = dsDescripcion.Tables("Table").Rows(c).Item("codiva")
-                                        dtDescripcion.Rows(ImporteAIva).Item("NumIVA") = dsDescripcion.Tables("Table").Rows(c).Item("NumIVA")
-                                        dtDescripcion.Rows(ImporteAIva).Item("Descripcion") = dsDescripcion.Tables("Table").Rows(c).Item("DesIVA")
-                                        dtDescripcion.Rows(ImporteAIva).Item("CuentaDebe") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
-                                        dtDescripcion.Rows(ImporteAIva).Item("CuentaHaber") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
+                                        dtDescripcion.Rows(filaNueva).Item("Importe") = dsDescripcion.Tables("Table").Rows(c).Item("Importe")
+                                        dtDescripcion.Rows(filaNueva).Item("Impuesto") = Imporetrenglon
+                                        dtDescripcion.Rows(filaNueva).Item("Codigo") = dsDescripcion.Tables("Table").Rows(c).Item("codiva")
+                                        dtDescripcion.Rows(filaNueva).Item("NumIVA") = dsDescripcion.Tables("Table").Rows(c).Item("NumIVA")
+                                        dtDescripcion.Rows(filaNueva).Item("Descripcion") = dsDescripcion.Tables("Table").Rows(c).Item("DesIVA")
+                                        dtDescripcion.Rows(filaNueva).Item("CuentaDebe") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
+                                        dtDescripcion.Rows(filaNueva).Item("CuentaHaber") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
                                     End If
                                 Next
 
