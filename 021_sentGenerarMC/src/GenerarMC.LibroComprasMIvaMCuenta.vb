@@ -302,7 +302,7 @@ Partial Public Class GenerarMC
                             Dim c As Decimal = 0
                             Dim l As Decimal = 0
                             Dim cont As Decimal = 0
-                            Dim Imporetrenglon As Decimal = 0
+                            Dim ImporteRenglon As Decimal = 0
                             Dim Encontrado As Boolean = False
                             ' Merges the voucher's rates into dtDescripcion, which keeps one row
                             ' per VAT code for the current group: a known code adds to Impuesto,
@@ -319,15 +319,15 @@ Partial Public Class GenerarMC
                                                 ' with Cotizacion1 1000 and CanDecimal 2 gives
                                                 ' 105.00. Rounding is per voucher and per rate, so a
                                                 ' group's total can differ from converting its sum.
-                                                Imporetrenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
+                                                ImporteRenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
                                             Else
-                                                Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                                ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                             End If
 
                                         Else
-                                            Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                            ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                         End If
-                                        dtDescripcion.Rows(l).Item("Impuesto") += Imporetrenglon
+                                        dtDescripcion.Rows(l).Item("Impuesto") += ImporteRenglon
                                         Exit For
                                     Else
                                         Encontrado = False
@@ -350,22 +350,22 @@ Partial Public Class GenerarMC
                                     Dim CuentaDebeAux As String = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
                                     Dim CuentaHaberAux As String = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
 
-                                    Imporetrenglon = Nothing
+                                    ImporteRenglon = Nothing
 
                                     If generarUNO = False And agruparM = False And agruparFC = False Then
                                         If dr2.Item("CODMONEDA") <> Codigo_De_Moneda Then
-                                            Imporetrenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
+                                            ImporteRenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
                                         Else
-                                            Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                            ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                         End If
 
                                     Else
-                                        Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                        ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                     End If
                                     ' Only Impuesto is accumulated and posted; Importe keeps the
                                     ' value of the voucher that first brought the code.
                                     dtDescripcion.Rows(filaNueva).Item("Importe") = dsDescripcion.Tables("Table").Rows(c).Item("Importe")
-                                    dtDescripcion.Rows(filaNueva).Item("Impuesto") = Imporetrenglon
+                                    dtDescripcion.Rows(filaNueva).Item("Impuesto") = ImporteRenglon
                                     dtDescripcion.Rows(filaNueva).Item("Codigo") = dsDescripcion.Tables("Table").Rows(c).Item("codiva")
                                     dtDescripcion.Rows(filaNueva).Item("NumIVA") = dsDescripcion.Tables("Table").Rows(c).Item("NumIVA")
                                     dtDescripcion.Rows(filaNueva).Item("Descripcion") = dsDescripcion.Tables("Table").Rows(c).Item("DesIVA")
@@ -492,7 +492,7 @@ Partial Public Class GenerarMC
                                 Dim c As Decimal = 0
                                 Dim l As Decimal = 0
                                 Dim cont As Decimal = 0
-                                Dim Imporetrenglon As Decimal = 0
+                                Dim ImporteRenglon As Decimal = 0
                                 Dim Encontrado As Boolean = False
                                 For c = 0 To dsDescripcion.Tables("Table").Rows.Count - 1
                                     For l = 0 To dtDescripcion.Rows.Count - 1
@@ -500,15 +500,15 @@ Partial Public Class GenerarMC
                                             Encontrado = True
                                             If generarUNO = False And agruparM = False And agruparFC = False Then
                                                 If dr2.Item("CODMONEDA") <> Codigo_De_Moneda Then
-                                                    Imporetrenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
+                                                    ImporteRenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
                                                 Else
-                                                    Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                                    ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                                 End If
 
                                             Else
-                                                Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                                ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                             End If
-                                            dtDescripcion.Rows(l).Item("Impuesto") += Imporetrenglon
+                                            dtDescripcion.Rows(l).Item("Impuesto") += ImporteRenglon
                                             Exit For
                                         Else
                                             Encontrado = False
@@ -530,20 +530,20 @@ Partial Public Class GenerarMC
                                         Dim CuentaDebeAux As String = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
                                         Dim CuentaHaberAux As String = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
 
-                                        Imporetrenglon = Nothing
+                                        ImporteRenglon = Nothing
 
                                         If generarUNO = False And agruparM = False And agruparFC = False Then
                                             If dr2.Item("CODMONEDA") <> Codigo_De_Moneda Then
-                                                Imporetrenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
+                                                ImporteRenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
                                             Else
-                                                Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                                ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                             End If
 
                                         Else
-                                            Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                            ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                         End If
                                         dtDescripcion.Rows(filaNueva).Item("Importe") = dsDescripcion.Tables("Table").Rows(c).Item("Importe")
-                                        dtDescripcion.Rows(filaNueva).Item("Impuesto") = Imporetrenglon
+                                        dtDescripcion.Rows(filaNueva).Item("Impuesto") = ImporteRenglon
                                         dtDescripcion.Rows(filaNueva).Item("Codigo") = dsDescripcion.Tables("Table").Rows(c).Item("codiva")
                                         dtDescripcion.Rows(filaNueva).Item("NumIVA") = dsDescripcion.Tables("Table").Rows(c).Item("NumIVA")
                                         dtDescripcion.Rows(filaNueva).Item("Descripcion") = dsDescripcion.Tables("Table").Rows(c).Item("DesIVA")
