@@ -352,8 +352,7 @@ Partial Public Class Generar
         Dim ABD As New BD.ABD
         Dim cnn As New SqlConnection
         cnn = ABD.Abrir
-        Dim cont = detAsiento3.Rows.Count
-        For i = 1 To cont
+        For i = 1 To detAsiento3.Rows.Count
             ' Only the rows linked to this entry number are updated.
             If detAsiento3.Rows(i - 1)("Actual") = actual Then
                 If Quien = 0 Then sql = "UPDATE CONCOMPRAS SET CODASIENTO = " & asiento & " WHERE CODCONCOMPRA = " & detAsiento3.Rows(i - 1)("Boletas") & ""

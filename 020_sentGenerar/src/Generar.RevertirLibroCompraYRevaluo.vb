@@ -454,8 +454,7 @@ Partial Public Class Generar
         Dim abd = New BD.ABD
         cnn2 = abd.Abrir()
 
-        Dim c = detAsiento3.Rows.Count
-        For i = 1 To c
+        For i = 1 To detAsiento3.Rows.Count
             If detAsiento3.Rows(i - 1).Item("Actual") = actual Then
                 sql = "UPDATE REVALUO SET CODASIENTO = " & asiento & " WHERE CODREVALUO = " & detAsiento3.Rows(i - 1).Item("Boletas") & ""
                 cmd = New SqlCommand(sql, cnn2)

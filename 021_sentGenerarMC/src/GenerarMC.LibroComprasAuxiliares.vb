@@ -388,9 +388,7 @@ Partial Public Class GenerarMC
         vlImporte = 0 : VlImporteME = 0
 
         Dim concotizacion2 As Integer = Convert.ToInt32(Cotizacion2)
-        Dim contComp As Integer
-        contComp = detAsiento.Rows.Count
-        For i = 1 To contComp
+        For i = 1 To detAsiento.Rows.Count
             If detAsiento.Rows(i - 1)("Asientos") = Actual Then
                 MakeDataSet2(Actual, detAsiento.Rows(i - 1)("Cuenta"), detAsiento.Rows(i - 1)("Descripcion"), detAsiento.Rows(i - 1)("Debe"), detAsiento.Rows(i - 1)("Haber"), detAsiento.Rows(i - 1)("Comentario"), detAsiento.Rows(i - 1)("CodCuenta"), detAsiento.Rows(i - 1)("CodCentro"))
 

@@ -217,12 +217,11 @@ Partial Public Class GenerarMC
     ''' "Actual" holds the index and "Boletas" the CODREVALUO. It uses its own connection.
     ''' </summary>
     Sub UpdateRevaluo(ByVal actual As Long, ByVal asiento As String)
-        Dim i, cant As Integer
+        Dim i As Integer
         Dim cnn As New SqlConnection
         Dim ABD As New BD.ABD
         cnn = ABD.Abrir
-        cant = detAsiento3.Rows.Count
-        For i = 1 To cant
+        For i = 1 To detAsiento3.Rows.Count
             If detAsiento3.Rows(i - 1).Item("Actual") = actual Then
                 sql = "UPDATE REVALUO SET CODASIENTO = @asiento WHERE CODREVALUO = @codrevaluo"
                 cmd = New SqlCommand(sql, cnn)
@@ -482,12 +481,11 @@ Partial Public Class GenerarMC
     ''' Same as UpdateRevaluo, but writes the depreciation link CODASIDEP.
     ''' </summary>
     Sub UpdateDepreciacion(ByVal actual As Long, ByVal asiento As String)
-        Dim i, cant As Integer
+        Dim i As Integer
         Dim cnn As New SqlConnection
         Dim ABD As New BD.ABD
         cnn = ABD.Abrir
-        cant = detAsiento3.Rows.Count
-        For i = 1 To cant
+        For i = 1 To detAsiento3.Rows.Count
             If detAsiento3.Rows(i - 1).Item("Actual") = actual Then
                 sql = "UPDATE REVALUO SET CODASIDEP = @asiento WHERE CODREVALUO = @codrevaluo"
                 cmd = New SqlCommand(sql, cnn)
