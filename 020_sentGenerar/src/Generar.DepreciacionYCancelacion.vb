@@ -28,7 +28,7 @@ Partial Public Class Generar
         ' Indices 0..999999, so at most 999999 entries fit, numbered from 1.
         Dim asientos(999999) As String
         Dim CentroDeCostos As String
-        Dim CodAsiento As Long
+        Dim NumeroAsiento As Long
         Dim CodigoAsiento As Long
         Dim CuentaDeprecia As String
         Dim TotalDebe As Decimal
@@ -208,10 +208,10 @@ Partial Public Class Generar
                 ' The entry header takes its cost center from the first line. Rows(0) throws when
                 ' entry cont has no lines, and the outer Catch then rolls back.
                 Codigo_Centro_De_Costos = detAsiento2.Rows(0).Item("CodCentro")
-                CodAsiento = sentAsientos.NuevoAsiento(EmpCodigo)
+                NumeroAsiento = sentAsientos.NuevoAsiento(EmpCodigo)
                 ' GrabarAsiento returns an array whose first element is the new entry code. A code
                 ' of 0 means the save failed.
-                CodigoAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, Codigo_Centro_De_Costos, SucCodigo, CodAsiento, EmpCodigo, Fecha_Asiento, Cotizacion1, Cotizacion2, 0, 1, 0, detAsiento2)(0)
+                CodigoAsiento = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, Codigo_Centro_De_Costos, SucCodigo, NumeroAsiento, EmpCodigo, Fecha_Asiento, Cotizacion1, Cotizacion2, 0, 1, 0, detAsiento2)(0)
                 If CodigoAsiento = 0 Then
                     tran.Rollback("GenerarAsientoDepreciacion")
                     Return asientos
