@@ -34,7 +34,7 @@ Partial Public Class Generar
         Dim CotizacionUSMatriz(999) As String
         Dim CotizacionRSMatriz(999) As String
 
-        Dim sAccion As String = ""
+        Dim sFechaComprobante As String = ""
 
         cnn = New SqlConnection
         Dim clsD As New BD.ABD
@@ -233,7 +233,7 @@ Partial Public Class Generar
                             ' This keeps the date of the last voucher read. In
                             ' one-entry-per-voucher mode, it later becomes the date of every
                             ' entry.
-                            sAccion = dr2("FECCOMPROBANTE")
+                            sFechaComprobante = dr2("FECCOMPROBANTE")
                             'paso a generar el detalle del asiento
                             'config mm
                             If generarUNO = False And agruparM = False And agruparFC = False Then
@@ -420,7 +420,7 @@ Partial Public Class Generar
 
                             Do While dr2.Read
 
-                                sAccion = dr2("FECCOMPROBANTE")
+                                sFechaComprobante = dr2("FECCOMPROBANTE")
                                 'paso a generar el detalle del asiento
                                 'config mm
                                 If generarUNO = False And agruparM = False And agruparFC = False Then
@@ -720,7 +720,7 @@ Partial Public Class Generar
             ' In one-entry-per-voucher mode, every entry is dated with the last voucher date read,
             ' and Fecha_Asiento is ignored.
             If generarUNO = True Then
-                Fecha_Asiento = sAccion
+                Fecha_Asiento = sFechaComprobante
             End If
 
             Do Until AsientoUno > CanAsientos
