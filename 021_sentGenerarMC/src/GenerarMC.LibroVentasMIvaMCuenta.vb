@@ -21,7 +21,7 @@ Partial Public Class GenerarMC
         ' Entry numbers go in from slot 1, matching Contador below.
         Dim arAsientos(999999) As String
         Dim CodAsiento As Long
-        Dim fecha_actual As String
+        Dim fecha_comprobante As String
         'Variables Para La Generacion 
         Dim mon_codigo(999) As String
         Dim arCotizacion1(999) As String
@@ -222,7 +222,7 @@ Partial Public Class GenerarMC
 
                         While DR2.Read()
                             'GUARDO LA FECHA PARA LUEGO ASIGNARSELO AL ASIENTO 
-                            fecha_actual = DR2("FECCOMPROBANTE")
+                            fecha_comprobante = DR2("FECCOMPROBANTE")
                             'GRABO EL MOVIMIENTO
                             'Funcion Generica que actualiza la tabla de Saldos y Muestra las Cotizaciones del Asiento con la Moneda del Cliente
                             If generarUNO = False And agruparM = False And agruparFC = False Then
@@ -401,7 +401,7 @@ Partial Public Class GenerarMC
 
                             While DR2.Read()
                                 'GUARDO LA FECHA PARA LUEGO ASIGNARSELO AL ASIENTO 
-                                fecha_actual = DR2("FECCOMPROBANTE")
+                                fecha_comprobante = DR2("FECCOMPROBANTE")
                                 'GRABO EL MOVIMIENTO
                                 'Funcion Generica que actualiza la tabla de Saldos y Muestra las Cotizaciones del Asiento con la Moneda del Cliente
                                 If generarUNO = False And agruparM = False And agruparFC = False Then
@@ -679,7 +679,7 @@ Partial Public Class GenerarMC
             ' With generarUNO, every entry takes the date of the last voucher read. If no
             ' voucher was read, this is Nothing.
             If generarUNO = True Then
-                Fecha_Asiento = fecha_actual
+                Fecha_Asiento = fecha_comprobante
             End If
             While Contador <= CanAsientos
                 Dim CodigoDeAsiento As Long
