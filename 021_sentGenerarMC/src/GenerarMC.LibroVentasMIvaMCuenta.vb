@@ -71,8 +71,8 @@ Partial Public Class GenerarMC
                 Dim Cotizacion4 As String
 
                 'VARIABLES PARA LA GENERACION 
-                Dim Moneda3 As String
-                Dim Moneda4 As String
+                Dim COTI1 As String
+                Dim COTI2 As String
 
                 'Detalle Final
                 Dim PlanCuenta As String
@@ -136,8 +136,8 @@ Partial Public Class GenerarMC
                         'TOMO  EL PRIMER DETALLE 'Cuenta de Cliente'
                         PlanCuenta = DR("CODPLANCUENTA")
                         'ALMACENO LAS COTIZACIONES Y LAS MONEDAS
-                        Moneda3 = DR("COTI1")
-                        Moneda4 = DR("COTI2")
+                        COTI1 = DR("COTI1")
+                        COTI2 = DR("COTI2")
 
                         CanAsientos = CanAsientos + 1
                         ' Currency and rates recorded per entry, in three modes. With no
@@ -151,8 +151,8 @@ Partial Public Class GenerarMC
                             arCotizacion2(CanAsientos) = Cotizacion2
                         ElseIf generarUNO = False And agruparM = True And agruparFC = False Then
                             mon_codigo(CanAsientos) = Moneda2
-                            arCotizacion1(CanAsientos) = Moneda3
-                            arCotizacion2(CanAsientos) = Moneda4
+                            arCotizacion1(CanAsientos) = COTI1
+                            arCotizacion2(CanAsientos) = COTI2
                         Else
                             mon_codigo(CanAsientos) = Moneda2
                             arCotizacion1(CanAsientos) = Cotizacion3
@@ -330,8 +330,8 @@ Partial Public Class GenerarMC
                             PlanCuenta = DR("CODPLANCUENTA")
 
                             'ALMACENO LAS COTIZACIONES Y LAS MONEDAS
-                            Moneda3 = DR("COTI1")
-                            Moneda4 = DR("COTI2")
+                            COTI1 = DR("COTI1")
+                            COTI2 = DR("COTI2")
 
                             CanAsientos = CanAsientos + 1
                             If generarUNO = False And agruparM = False And agruparFC = False Then
@@ -340,8 +340,8 @@ Partial Public Class GenerarMC
                                 arCotizacion2(CanAsientos) = Cotizacion2
                             ElseIf generarUNO = False And agruparM = True And agruparFC = False Then
                                 mon_codigo(CanAsientos) = Moneda2
-                                arCotizacion1(CanAsientos) = Moneda3
-                                arCotizacion2(CanAsientos) = Moneda4
+                                arCotizacion1(CanAsientos) = COTI1
+                                arCotizacion2(CanAsientos) = COTI2
                             Else
                                 mon_codigo(CanAsientos) = Moneda2
                                 arCotizacion1(CanAsientos) = Cotizacion3
@@ -524,8 +524,8 @@ Partial Public Class GenerarMC
                         arCotizacion2(CanAsientos) = Cotizacion2
                     ElseIf generarUNO = False And agruparM = True And agruparFC = False Then
                         mon_codigo(CanAsientos) = Moneda2
-                        arCotizacion1(CanAsientos) = Moneda3
-                        arCotizacion2(CanAsientos) = Moneda4
+                        arCotizacion1(CanAsientos) = COTI1
+                        arCotizacion2(CanAsientos) = COTI2
                     Else
                         Dim Moneda5 As String = DR("CODMONEDA")
                         Dim Cotizacion5 As String = DR("COTIZACION1")
