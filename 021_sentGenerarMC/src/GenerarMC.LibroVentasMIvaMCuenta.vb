@@ -76,7 +76,7 @@ Partial Public Class GenerarMC
 
                 'Detalle Final
                 Dim PlanCuenta As String
-                Dim TipoDeComprobante As String
+                Dim CodigoDeVenta As String
 
                 ' Any error here, for example when there is no previous table to dispose, is
                 ' ignored. A new detAsiento3 is created just after.
@@ -567,7 +567,7 @@ Partial Public Class GenerarMC
                 Cotizacion3 = 0
                 Cotizacion4 = 0
                 PlanCuenta = 0
-                TipoDeComprobante = 0
+                CodigoDeVenta = 0
                 IMPORTEEXENTA = 0
                 IMPORTEGRABADA = 0
                 CanAsientos = 0
@@ -586,7 +586,7 @@ Partial Public Class GenerarMC
 
                             'TOMO  EL PRIMER DETALLE 'Cuenta de Cliente'
                             PlanCuenta = DR("CODPLANCUENTA")
-                            TipoDeComprobante = DR("CODCONVENTAS")
+                            CodigoDeVenta = DR("CODCONVENTAS")
                             ImporteIVA = 0
                         End If
                         CentroCosto = DR("CODCENTRO")
@@ -597,7 +597,7 @@ Partial Public Class GenerarMC
 
                         'TOMO  EL PRIMER DETALLE 'Cuenta de Cliente'
                         PlanCuenta = DR("CODPLANCUENTA")
-                        TipoDeComprobante = DR("CODCONVENTAS")
+                        CodigoDeVenta = DR("CODCONVENTAS")
                         CanAsientos = CanAsientos + 1
                     Else
                         contadorCC = contadorCC + 1
@@ -612,7 +612,7 @@ Partial Public Class GenerarMC
 
                             'TOMO  EL PRIMER DETALLE 'Cuenta de Cliente'
                             PlanCuenta = DR("CODPLANCUENTA")
-                            TipoDeComprobante = DR("CODCONVENTAS")
+                            CodigoDeVenta = DR("CODCONVENTAS")
 
                             ImporteIVA = DR("IMPORTEIVA")
                             CanAsientos = CanAsientos + 1
@@ -630,8 +630,8 @@ Partial Public Class GenerarMC
                             ImporteIVA = 0
                         End If
 
-                        If TipoDeComprobante <> DR("CODCONVENTAS") And ImporteTotalDebe <> 0 Then
-                            TipoDeComprobante = DR("CODCONVENTAS")
+                        If CodigoDeVenta <> DR("CODCONVENTAS") And ImporteTotalDebe <> 0 Then
+                            CodigoDeVenta = DR("CODCONVENTAS")
                             ImporteIVA = DR("IMPORTEIVA")
                         End If
                     End If
