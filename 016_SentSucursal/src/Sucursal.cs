@@ -86,7 +86,6 @@ namespace SentSucursal
             myTrans = sqlc.BeginTransaction(IsolationLevel.ReadCommitted, "ModificarSucursal");
             cmd.Connection = sqlc;
             cmd.Transaction = myTrans;
-            string err;
             try
             {
                 sql = "";
@@ -107,7 +106,6 @@ namespace SentSucursal
             }
             catch (Exception ex)
             {
-                Exception xerr = ex;
                 try
                 {
                     myTrans.Rollback("ModificarSucursal");
@@ -119,10 +117,9 @@ namespace SentSucursal
                         return false;
                     }
                 }
-                err = xerr.ToString();
                 // Unlike Insertar and Eliminar, a failed modification shows the full exception
                 // text in a message box before returning false.
-                Interaction.MsgBox(err, MsgBoxStyle.OkOnly);
+                Interaction.MsgBox(ex.ToString(), MsgBoxStyle.OkOnly);
                 return false;
             }
             finally
@@ -216,8 +213,7 @@ namespace SentSucursal
             }
             catch (Exception ex)
             {
-                Exception xerr = ex;
-                Interaction.MsgBox(xerr.ToString(), MsgBoxStyle.OkOnly);
+                Interaction.MsgBox(ex.ToString(), MsgBoxStyle.OkOnly);
             }
             finally
             {
