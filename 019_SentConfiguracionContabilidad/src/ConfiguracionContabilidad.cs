@@ -69,16 +69,14 @@ namespace SentConfiguracionContabilidad
 			}
 			catch (Exception ex)
 			{
-				System.Exception e = ex;
 				try
 				{
 					// The savepoint name must match the name given to BeginTransaction.
 					myTrans.Rollback("InsertarConfigConta");
-					Microsoft.VisualBasic.Interaction.MsgBox(e, Microsoft.VisualBasic.MsgBoxStyle.OkOnly, null);
+					Microsoft.VisualBasic.Interaction.MsgBox(ex, Microsoft.VisualBasic.MsgBoxStyle.OkOnly, null);
 				}
 				catch (Exception ex2)
 				{
-					System.Exception e2 = ex2;
 					if (myTrans.Connection != null)
 					{
 						return false;
@@ -122,14 +120,12 @@ namespace SentConfiguracionContabilidad
 			}
 			catch (Exception ex)
 			{
-				System.Exception e = ex;
 				try
 				{
 					myTrans.Rollback("ModificarConfigConta");
 				}
 				catch (Exception ex2)
 				{
-					System.Exception e2 = ex2;
 					if (myTrans.Connection != null)
 					{
 						return false;
@@ -137,7 +133,7 @@ namespace SentConfiguracionContabilidad
 				}
 				// The error is shown only after the rollback attempt. If the rollback throws while
 				// the transaction still has a connection, the method returns without showing it.
-				Microsoft.VisualBasic.Interaction.MsgBox(e.ToString(), Microsoft.VisualBasic.MsgBoxStyle.OkOnly, null);
+				Microsoft.VisualBasic.Interaction.MsgBox(ex.ToString(), Microsoft.VisualBasic.MsgBoxStyle.OkOnly, null);
 				return false;
 			}
 			finally
@@ -166,14 +162,12 @@ namespace SentConfiguracionContabilidad
 			}
 			catch (Exception ex)
 			{
-				System.Exception e = ex;
 				try
 				{
 					myTrans.Rollback("EliminarConfigConta");
 				}
 				catch (Exception ex2)
 				{
-					System.Exception e2 = ex2;
 					if (myTrans.Connection != null)
 					{
 						return false;
@@ -206,7 +200,6 @@ namespace SentConfiguracionContabilidad
 			}
 			catch (Exception ex)
 			{
-				System.Exception e = ex;
 			}
 			finally
 			{
@@ -233,8 +226,7 @@ namespace SentConfiguracionContabilidad
 			}
 			catch (Exception ex)
 			{
-				System.Exception e = ex;
-				Microsoft.VisualBasic.Interaction.MsgBox(e.ToString(), Microsoft.VisualBasic.MsgBoxStyle.OkOnly, null);
+				Microsoft.VisualBasic.Interaction.MsgBox(ex.ToString(), Microsoft.VisualBasic.MsgBoxStyle.OkOnly, null);
 			}
 			finally
 			{
@@ -260,7 +252,6 @@ namespace SentConfiguracionContabilidad
 			}
 			catch (Exception ex)
 			{
-				System.Exception e = ex;
 			}
 			finally
 			{
