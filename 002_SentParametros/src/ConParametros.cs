@@ -120,7 +120,6 @@ namespace SentParametros
             // The current time is inlined as a quoted literal in the form yyyyMMdd HH:mm:ss,
             // which SQL Server reads the same way whatever its date settings.
             string strFecha = DateAndTime.Now.ToString("yyyyMMdd HH:mm:ss", CultureInfo.InvariantCulture);
-            string a = strFecha;
             try
             {
 
@@ -165,7 +164,7 @@ namespace SentParametros
                 ", IRE_VENTAS             = @IRE_VENTAS              " +
                 ", IRP_RSP_VENTAS         = @IRP_RSP_VENTAS          " +
                 ", NOIMPUTA_VENTAS        = @NOIMPUTA_VENTAS         " +
-                ", FECGRA                 = '" + a + "'                 " +
+                ", FECGRA                 = '" + strFecha + "'                 " +
                 "WHERE CODEMPRESA  = '" + empresa + "'";
 
                 SqlCommand cmd = new SqlCommand(sql, cnn);
@@ -232,7 +231,6 @@ namespace SentParametros
             cnn = ser.Abrir();
             string sql;
             string strFecha = DateAndTime.Now.ToString("yyyyMMdd HH:mm:ss", CultureInfo.InvariantCulture);
-            string a = strFecha;
             try
             {
 
@@ -524,10 +522,8 @@ namespace SentParametros
             cnn = new SqlConnection();
             cnn = ser.Abrir();
             da = new SqlDataAdapter();
-            string str1 = "SELECT * FROM CONPARAMETRO WHERE CODEMPRESA = " + Conversions.ToString(codigo_de_empresa);
-            var str2 = str1 ?? "";
-            var str3 = str2;
-            da = new SqlDataAdapter(str3, cnn);
+            string sql = "SELECT * FROM CONPARAMETRO WHERE CODEMPRESA = " + Conversions.ToString(codigo_de_empresa);
+            da = new SqlDataAdapter(sql, cnn);
             ds = new DataSet();
             da.Fill(ds);
             cnn.Close();
