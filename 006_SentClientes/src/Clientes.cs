@@ -68,7 +68,6 @@ namespace SentClientes
             // Each call opens its own connection through ABD, and the finally block closes it.
             cnn = new SqlConnection();
             cnn = ser.Abrir();
-            int codigo;
             long cod;
             SqlCommand comando = cnn.CreateCommand();
             // The next code is read on the open connection before BeginTransaction, so that read
@@ -144,8 +143,7 @@ namespace SentClientes
                 myTrans.Commit();
                 // The cast is checked, so a code above int.MaxValue throws an OverflowException
                 // instead of wrapping to a negative number.
-                codigo = checked((int)cod);
-                return codigo;
+                return checked((int)cod);
             }
             catch (Exception ex)
             {
@@ -164,12 +162,10 @@ namespace SentClientes
                     // whether or not the rollback worked.
                     if (myTrans.Connection != null)
                     {
-                        codigo = 0;
-                        return codigo;
+                        return 0;
                     }
                 }
-                codigo = 0;
-                return codigo;
+                return 0;
             }
             finally
             {
@@ -185,7 +181,6 @@ namespace SentClientes
         {
             cnn = new SqlConnection();
             cnn = ser.Abrir();
-            bool estado;
             SqlCommand comando = cnn.CreateCommand();
 
             b = System.DateTime.Now;
@@ -205,8 +200,7 @@ namespace SentClientes
                 comando.Parameters.AddWithValue("@codcliente", valor_de_la_clave_primaria.Trim());
                 comando.ExecuteNonQuery();
                 myTrans.Commit();
-                estado = true;
-                return estado;
+                return true;
             }
             catch (Exception ex)
             {
@@ -218,12 +212,10 @@ namespace SentClientes
                 {
                     if (myTrans.Connection != null)
                     {
-                        estado = false;
-                        return estado;
+                        return false;
                     }
                 }
-                estado = false;
-                return estado;
+                return false;
             }
             finally
             {
@@ -241,7 +233,6 @@ namespace SentClientes
         {
             cnn = new SqlConnection();
             cnn = ser.Abrir();
-            bool estado;
             SqlCommand comando = cnn.CreateCommand();
 
             b = System.DateTime.Now;
@@ -303,8 +294,7 @@ namespace SentClientes
                 comando.Parameters.AddWithValue("@codcliente", codcliente);
                 comando.ExecuteNonQuery();
                 myTrans.Commit();
-                estado = true;
-                return estado;
+                return true;
             }
             catch (Exception ex)
             {
@@ -316,12 +306,10 @@ namespace SentClientes
                 {
                     if (myTrans.Connection != null)
                     {
-                        estado = false;
-                        return estado;
+                        return false;
                     }
                 }
-                estado = false;
-                return estado;
+                return false;
             }
             finally
             {
