@@ -323,7 +323,7 @@ Public Class Funcion
 
     Private Shared Function Permisos(ByVal codModulo As String, ByVal numSistemas As String, ByVal codUsuario As Long, ByVal codEmpresa As Long, ByVal tablaModulos As String, ByVal tablaUsuario As String, ByVal tablaSistemas As String, ByVal tablaModuloUsuario As String) As DataRow
         Dim ds As DataSet = Tabla(PermisosSql(tablaModulos, tablaUsuario, tablaSistemas, tablaModuloUsuario),
-                                  "@modulo", codModulo, "@sistema", CStr(numSistemas).Trim, "@usuario", codUsuario, "@empresa", codEmpresa)
+                                  "@modulo", codModulo, "@sistema", numSistemas.Trim, "@usuario", codUsuario, "@empresa", codEmpresa)
         If ds.Tables(0).Rows.Count = 0 Then Return Nothing
         Return ds.Tables(0).Rows(0)
     End Function
