@@ -87,8 +87,8 @@ namespace SentParametros
             string cuenta_temporal2,
             string cuenta_temporal3,
             string cuenta_temporal4,
-            string cuenta_temporal5,
-            string cuenta_temporal6,
+            string cuenta_ventagravada,
+            string cuenta_ventaexenta,
             long usuario,
             long empresa,
             long sucursal,
@@ -182,10 +182,10 @@ namespace SentParametros
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL2", cuenta_temporal2);
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL3", cuenta_temporal3);
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL4", cuenta_temporal4);
-                // cuenta_temporal5 and cuenta_temporal6 are stored as CUENTAVENTAGRAVADA and
-                // CUENTAVENTAEXENTA. Callers must keep that positional meaning.
-                cmd.Parameters.AddWithValue("@CUENTAVENTAGRAVADA", cuenta_temporal5);
-                cmd.Parameters.AddWithValue("@CUENTAVENTAEXENTA", cuenta_temporal6);
+                // The thirteenth and fourteenth accounts are the taxed and exempt sales accounts
+                // (CUENTAVENTAGRAVADA and CUENTAVENTAEXENTA), which callers pass in those places.
+                cmd.Parameters.AddWithValue("@CUENTAVENTAGRAVADA", cuenta_ventagravada);
+                cmd.Parameters.AddWithValue("@CUENTAVENTAEXENTA", cuenta_ventaexenta);
                 cmd.Parameters.AddWithValue("@NOMEMPRESA", nombre_empresa ?? "");
                 cmd.Parameters.AddWithValue("@NOMCONTADOR", nombre_contador ?? "");
                 cmd.Parameters.AddWithValue("@RUCREPRESENTANTE", ruc_representante ?? "");
@@ -276,8 +276,8 @@ namespace SentParametros
             string cuenta_temporal2,
             string cuenta_temporal3,
             string cuenta_temporal4,
-            string cuenta_temporal5,
-            string cuenta_temporal6,
+            string cuenta_ventagravada,
+            string cuenta_ventaexenta,
             int usuario,
             int empresa,
             int sucursal,
@@ -429,8 +429,8 @@ namespace SentParametros
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL2", cuenta_temporal2);
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL3", cuenta_temporal3);
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL4", cuenta_temporal4);
-                cmd.Parameters.AddWithValue("@CUENTAVENTAGRAVADA", cuenta_temporal5);
-                cmd.Parameters.AddWithValue("@CUENTAVENTAEXENTA", cuenta_temporal6);
+                cmd.Parameters.AddWithValue("@CUENTAVENTAGRAVADA", cuenta_ventagravada);
+                cmd.Parameters.AddWithValue("@CUENTAVENTAEXENTA", cuenta_ventaexenta);
                 cmd.Parameters.AddWithValue("@CODMODELO", modelo);
                 cmd.Parameters.AddWithValue("@NOMEMPRESA", nombre_empresa ?? "");
                 cmd.Parameters.AddWithValue("@NOMCONTADOR", nombre_contador ?? "");
