@@ -198,14 +198,14 @@ Public Class ConPlanDeCuentas
         txtSiNo.Text = txtSiNo.Text.Trim
         TextBox4.Text = TextBox4.Text.Trim
         TextBox5.Text = TextBox5.Text.Trim
-        GuardarUnRatito()
+        GuardarUltimoComentario()
     End Sub
 
     ''' <summary>
     ''' Must run after the bindings have filled txtSiNo, because its TextChanged handler sets the Si
     ''' and No radios read here.
     ''' </summary>
-    Private Sub GuardarUnRatito()
+    Private Sub GuardarUltimoComentario()
         Try
             UltimoComentario(1) = TxtConta1.Cuenta
             UltimoComentario(2) = TextBox3.Text
@@ -263,7 +263,7 @@ Public Class ConPlanDeCuentas
                 Exit For
             End If
         Next
-        GuardarUnRatito()
+        GuardarUltimoComentario()
     End Sub
 
 #End Region

@@ -249,7 +249,7 @@ Public Class EnlacePlanDeCuentas
         Me.TextBox5.Text = Me.TextBox5.Text.Trim
 
         ' Keeps a copy of the current account for copiarComentario.
-        Me.GuardarUnRatito()
+        Me.GuardarUltimoComentario()
 
     End Sub
     Private Sub AsignarDataBindsPlanes(ByVal ds2 As DataSet)
@@ -292,7 +292,7 @@ Public Class EnlacePlanDeCuentas
     ''' Six slots, 0 to 5. Only 1 to 5 are used.
     ''' </summary>
     Dim UltimoComentario() As String = New String(5) {}
-    Private Sub GuardarUnRatito()
+    Private Sub GuardarUltimoComentario()
         Try
 
             Me.UltimoComentario(1) = Me.TxtConta1.Cuenta
@@ -398,7 +398,7 @@ Public Class EnlacePlanDeCuentas
         Me.CargarDatos = True
 
 
-        Me.GuardarUnRatito()
+        Me.GuardarUltimoComentario()
 
 
     End Sub
