@@ -12,11 +12,11 @@ Partial Public Class ConPlanDeCuentas
         rutaEXE = rutaEXE + "\DsInfPlanDeCuentas.xsd"
         Dim ds As New Informes
         Dim frm As New VerInformes
-        Dim iii As New InfPlanDeCuentas
+        Dim reporte As New InfPlanDeCuentas
         Dim resultado As String = Me.comboModelo.Text
-        Dim tamanorma As String = "Modelo = " + resultado.Substring(0, 1).ToUpper + resultado.Substring(1).ToLower
-        iii.SetDataSource(ds.InfPlanDeCuentasModelo(rutaEXE, Principal.EmpCodigo, Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, Me.comboModelo.SelectedValue, tamanorma, Principal.TAMANO4))
-        frm.CrystalReportViewer1.ReportSource = iii
+        Dim tituloModelo As String = "Modelo = " + resultado.Substring(0, 1).ToUpper + resultado.Substring(1).ToLower
+        reporte.SetDataSource(ds.InfPlanDeCuentasModelo(rutaEXE, Principal.EmpCodigo, Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, Me.comboModelo.SelectedValue, tituloModelo, Principal.TAMANO4))
+        frm.CrystalReportViewer1.ReportSource = reporte
         frm.WindowState = FormWindowState.Maximized
         frm.Show()
     End Sub

@@ -1235,7 +1235,7 @@ Public Class EnlacePlanDeCuentas
         End Try
         rutaEXE = rutaEXE + "\DsInfPlanDeCuentas.xsd"
         Dim frm As New VerInformes
-        Dim iii As New InfPlanDeCuentas
+        Dim reporte As New InfPlanDeCuentas
         frm.CrystalReportViewer1.DisplayGroupTree = frm.CrystalReportViewer1.DisplayGroupTree
         Dim resultado As String = Me.comboModelo.Text
         ' Capitalises the model name: "GENERAL" becomes "General".
@@ -1245,10 +1245,10 @@ Public Class EnlacePlanDeCuentas
             resto += resultado.Substring(i, 1)
         Next
         Dim resultadonorma As String = resultado2.ToUpper + resto.ToLower
-        Dim tamanorma As String = "Modelo = " + resultadonorma
+        Dim tituloModelo As String = "Modelo = " + resultadonorma
 
-        iii.SetDataSource(ds.InfPlanDeCuentasModelo(rutaEXE, Principal.EmpCodigo, Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, Me.comboModelo.SelectedValue, tamanorma, Principal.TAMANO4))
-        frm.CrystalReportViewer1.ReportSource = iii
+        reporte.SetDataSource(ds.InfPlanDeCuentasModelo(rutaEXE, Principal.EmpCodigo, Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, Me.comboModelo.SelectedValue, tituloModelo, Principal.TAMANO4))
+        frm.CrystalReportViewer1.ReportSource = reporte
         frm.WindowState = FormWindowState.Maximized
         frm.Show()
 
