@@ -681,7 +681,7 @@ Public Class EnlacePlanDeCuentas
     ''' Only existing "add" entries under configuration/Usuario whose key matches are updated;
     ''' missing keys are not created. Color1 and Color2 are assigned only in ColorChanged.
     ''' </summary>
-    Private Sub ConPlanModelo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub EnlacePlanDeCuentas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'CARGA CONFIG
 
 
@@ -788,7 +788,7 @@ Public Class EnlacePlanDeCuentas
 
 #Region "EVENTOS"
 
-    Private Sub ConModelo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EnlacePlanDeCuentas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Principal.AsignarEventos(Me)
 
@@ -1022,7 +1022,7 @@ Public Class EnlacePlanDeCuentas
 
     End Sub
 
-    Private Sub ConPlanDeCuentas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub EnlacePlanDeCuentas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient is sized to ClientRectangle, so the whole window is repainted on resize.
         Me.Refresh()
     End Sub

@@ -535,7 +535,7 @@ Public Class GeneracionCierre
         TxtMoneda2.TextoSQL(TxtMoneda2.Text)
     End Sub
 
-    Private Sub cmdCancelar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
+    Private Sub cmdSalir_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
         Me.Close()
     End Sub
 
@@ -579,7 +579,7 @@ Public Class GeneracionCierre
         cmdGenerar.ForeColor = Color.Black
     End Sub
 
-    Private Sub cmdCancelar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
+    Private Sub cmdGenerar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
         cmdGenerar.ForeColor = Color.LightSeaGreen
     End Sub
 

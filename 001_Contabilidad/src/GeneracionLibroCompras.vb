@@ -322,7 +322,7 @@ Public Class GeneracionLibroCompras
 
     End Sub
 
-    Private Sub CheckBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles todos.KeyPress
+    Private Sub todos_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles todos.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
 
 
@@ -517,7 +517,7 @@ Public Class GeneracionLibroCompras
             NumericUpDown2.Focus()
         End If
     End Sub
-    Private Sub CheckBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles todos.KeyDown
+    Private Sub todos_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles todos.KeyDown
         If e.KeyCode = Keys.Down Then
             TextBox4.Focus()
         End If
@@ -742,7 +742,7 @@ Public Class GeneracionLibroCompras
         TxtMoneda2.TextoSQL(Me.TxtMoneda2.Text)
     End Sub
 
-    Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
+    Private Sub cmdSalir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
         Me.Close()
     End Sub
 
@@ -803,7 +803,7 @@ Public Class GeneracionLibroCompras
     ''' including the date and fiscal period check on TextBox4. This runs on every mouse move over
     ''' the button.
     ''' </summary>
-    Private Sub cmdCancelar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
+    Private Sub cmdGenerar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
         Me.TextBox4.Focus()
         Me.TextBox5.Focus()
         Me.cmdGenerar.ForeColor = Color.LightSeaGreen
@@ -931,7 +931,7 @@ Public Class GeneracionLibroCompras
 
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles todos.CheckedChanged
+    Private Sub todos_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles todos.CheckedChanged
 
         If todos.Checked Then
             TextBox3.Enabled = False

@@ -133,7 +133,7 @@ Public Class GeneracionLibroComprasMIVA
       End If
    End Sub
 
-   Private Sub GeneracionLibroCompras_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+   Private Sub GeneracionLibroComprasMIVA_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
       AsignarEventos(Me)
 
       cmdDiario.Visible = False
@@ -260,7 +260,7 @@ Public Class GeneracionLibroComprasMIVA
       End If
    End Sub
 
-   Private Sub CheckBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles todos.KeyPress
+   Private Sub todos_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles todos.KeyPress
       Dim tecla As Short = Asc(e.KeyChar)
       Dim cadena As Object
       cadena = ",.-;:_´ç¨Ç`+^*¡ºª!·$%&/()=?¿¡\|@#~€¬[]{}<>abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ@0123456789" + Chr(8) + Chr(13) + Chr(32) + Chr(42)
@@ -428,7 +428,7 @@ Public Class GeneracionLibroComprasMIVA
          NumericUpDown2.Focus()
       End If
    End Sub
-   Private Sub CheckBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles todos.KeyDown
+   Private Sub todos_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles todos.KeyDown
       If e.KeyCode = Keys.Down Then
          TextBox4.Focus()
       End If
@@ -629,7 +629,7 @@ Public Class GeneracionLibroComprasMIVA
       TxtMoneda2.TextoSQL(TxtMoneda2.Text)
    End Sub
 
-   Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
+   Private Sub cmdSalir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
       Close()
    End Sub
 
@@ -683,7 +683,7 @@ Public Class GeneracionLibroComprasMIVA
    ''' takes no focus on click, so without this the field being edited would never raise Validated
    ''' before generation. Leaving TextBox4 also reruns its date and fiscal period check.
    ''' </summary>
-   Private Sub cmdCancelar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
+   Private Sub cmdGenerar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
       TextBox4.Focus()
       TextBox5.Focus()
       cmdGenerar.ForeColor = Color.LightSeaGreen
@@ -795,7 +795,7 @@ Public Class GeneracionLibroComprasMIVA
       End If
    End Sub
 
-   Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles todos.CheckedChanged
+   Private Sub todos_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles todos.CheckedChanged
       If todos.Checked Then
          TextBox3.Enabled = False
       Else

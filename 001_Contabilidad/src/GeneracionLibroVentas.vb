@@ -268,7 +268,7 @@ Public Class GeneracionLibroVentas
         End If
     End Sub
 
-    Private Sub CheckBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles todos.KeyPress
+    Private Sub todos_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles todos.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         Dim Car = ",.-;:_´ç¨Ç`+^*¡ºª!·$%&/()=?¿¡\|@#~€¬[]{}<>abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ@0123456789" & Chr(8) & Chr(13) & " *"
         If InStr(Car, Chr(KeyAscii)) = 0 Then
@@ -461,7 +461,7 @@ Public Class GeneracionLibroVentas
         End If
     End Sub
 
-    Private Sub CheckBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles todos.KeyDown
+    Private Sub todos_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles todos.KeyDown
         If e.KeyCode = Keys.Down Then
             TextBox4.Focus()
         End If
@@ -667,7 +667,7 @@ Public Class GeneracionLibroVentas
     End Sub
 
 
-    Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
+    Private Sub cmdSalir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
         Me.Close()
     End Sub
 
@@ -723,7 +723,7 @@ Public Class GeneracionLibroVentas
     ''' edited. Moving focus through TextBox4 and then TextBox5 on hover makes the pending Validated
     ''' handlers run before the click, including the entry date and fiscal period check on TextBox4.
     ''' </summary>
-    Private Sub cmdCancelar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
+    Private Sub cmdGenerar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
         Me.TextBox4.Focus()
         Me.TextBox5.Focus()
         Me.cmdGenerar.ForeColor = Color.LightSeaGreen
@@ -840,7 +840,7 @@ Public Class GeneracionLibroVentas
 
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles todos.CheckedChanged
+    Private Sub todos_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles todos.CheckedChanged
         If todos.Checked = True Then
             TextBox3.Enabled = False
         Else

@@ -228,7 +228,7 @@ Public Class GeneracionLibroVentasMIVA
         End If
     End Sub
 
-    Private Sub CheckBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles todos.KeyPress
+    Private Sub todos_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles todos.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
         Dim cadena As Object
         cadena = ",.-;:_´ç¨Ç`+^*¡ºª!·$%&/()=?¿¡\|@#~€¬[]{}<>abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ@0123456789" & Chr(Keys.Back) & Chr(Keys.Enter) & " *"
@@ -387,7 +387,7 @@ Public Class GeneracionLibroVentasMIVA
         If e.KeyCode = Keys.Up Then NumericUpDown2.Focus()
     End Sub
 
-    Private Sub CheckBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles todos.KeyDown
+    Private Sub todos_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles todos.KeyDown
         If e.KeyCode = Keys.Down Then TextBox4.Focus()
         If e.KeyCode = Keys.Up Then TextBox3.Focus()
     End Sub
@@ -561,7 +561,7 @@ Public Class GeneracionLibroVentasMIVA
         TxtMoneda2.TextoSQL(TxtMoneda2.Text)
     End Sub
 
-    Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
+    Private Sub cmdSalir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
         Me.Close()
     End Sub
 
@@ -625,7 +625,7 @@ Public Class GeneracionLibroVentasMIVA
     ''' TextBox4. Moving focus through TextBox4 to TextBox5 on hover runs TextBox4's Validated
     ''' first. That reformats the entry date and checks the fiscal period before Generar uses it.
     ''' </summary>
-    Private Sub cmdCancelar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
+    Private Sub cmdGenerar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
         TextBox4.Focus()
         TextBox5.Focus()
         cmdGenerar.ForeColor = Color.LightSeaGreen
@@ -711,7 +711,7 @@ Public Class GeneracionLibroVentasMIVA
         End If
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles todos.CheckedChanged
+    Private Sub todos_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles todos.CheckedChanged
         If todos.Checked Then
             TextBox3.Enabled = False
         Else

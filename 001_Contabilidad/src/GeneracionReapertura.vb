@@ -465,7 +465,7 @@ Public Class GeneracionReapertura
         TxtMoneda2.Text = CStr(rbCotizacion2Venta.Tag)
         TxtMoneda2.TextoSQL(TxtMoneda2.Text)
     End Sub
-    Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
+    Private Sub cmdSalir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
         Me.Close()
     End Sub
 
@@ -521,7 +521,7 @@ Public Class GeneracionReapertura
         cmdGenerar.ForeColor = System.Drawing.Color.Black
     End Sub
 
-    Private Sub cmdCancelar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
+    Private Sub cmdGenerar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
         cmdGenerar.ForeColor = System.Drawing.Color.LightSeaGreen
     End Sub
 

@@ -618,7 +618,7 @@ Public Class GeneracionRevaluo
   ''' <summary>
   ''' This handler is wired to cmdSalir.
   ''' </summary>
-  Private Sub cmdCancelar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
+  Private Sub cmdSalir_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
     Me.Close()
   End Sub
 
@@ -662,7 +662,7 @@ Public Class GeneracionRevaluo
   ''' <summary>
   ''' This handler is wired to cmdGenerar, not to a cancel button.
   ''' </summary>
-  Private Sub cmdCancelar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
+  Private Sub cmdGenerar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
     cmdGenerar.ForeColor = Color.LightSeaGreen
   End Sub
 

@@ -32,7 +32,7 @@ Public Class Importador
         WinPopup1.WinPopupGosth = True
     End Sub
 
-    Private Sub CmdAbrir3_Click(sender As Object, e As System.EventArgs) Handles CmdAbrir1.Click
+    Private Sub CmdAbrir1_Click(sender As Object, e As System.EventArgs) Handles CmdAbrir1.Click
         Leer()
     End Sub
     Public Sub Leer()
