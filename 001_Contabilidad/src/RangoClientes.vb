@@ -64,9 +64,9 @@ Public Class RangoClientes
         Dim path As String
         Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         path = ensamblado.Location
-        Dim my As String = path
-        my = System.IO.Path.GetDirectoryName(path)
-        Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
+        Dim carpeta As String = path
+        carpeta = System.IO.Path.GetDirectoryName(path)
+        Dim fileXML As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim xmlDocument As New System.Xml.XmlDocument
         xmlDocument.Load(fileXML.FullName)
         For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
@@ -85,9 +85,9 @@ Public Class RangoClientes
         Dim path As String
         Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         path = ensamblado.Location
-        Dim my As String = path
-        my = System.IO.Path.GetDirectoryName(path)
-        Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
+        Dim carpeta As String = path
+        carpeta = System.IO.Path.GetDirectoryName(path)
+        Dim fileXML As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim xmlDocument As New System.Xml.XmlDocument
         xmlDocument.Load(fileXML.FullName)
         For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")

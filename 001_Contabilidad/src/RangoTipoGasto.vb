@@ -84,10 +84,10 @@ Public Class RangoTipoGasto
         Dim path As String
         Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         path = ensamblado.Location
-        Dim my As String = path
-        my = System.IO.Path.GetDirectoryName(path)
+        Dim carpeta As String = path
+        carpeta = System.IO.Path.GetDirectoryName(path)
         ' The settings file must sit beside the executing assembly. Load throws if it is missing.
-        Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
+        Dim fileXML As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim xmlDocument As New System.Xml.XmlDocument
         xmlDocument.Load(fileXML.FullName)
         For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
@@ -116,9 +116,9 @@ Public Class RangoTipoGasto
         Dim path As String
         Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         path = ensamblado.Location
-        Dim my As String = path
-        my = System.IO.Path.GetDirectoryName(path)
-        Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
+        Dim carpeta As String = path
+        carpeta = System.IO.Path.GetDirectoryName(path)
+        Dim fileXML As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim xmlDocument As New System.Xml.XmlDocument
         xmlDocument.Load(fileXML.FullName)
         ' Only existing "add" nodes are updated. A key that is absent from the file is never
