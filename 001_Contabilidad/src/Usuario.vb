@@ -77,13 +77,13 @@ Public Class Usuario
     End Sub
 
     Public Sub Configuraciones()
-        Dim rootFolder As String
+        Dim rutaEnsamblado As String
         Dim oneBelowRoot As String
         Dim path As String
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        rootFolder = assem.Location
-        oneBelowRoot = rootFolder
-        path = IO.Path.GetDirectoryName(rootFolder)
+        rutaEnsamblado = assem.Location
+        oneBelowRoot = rutaEnsamblado
+        path = IO.Path.GetDirectoryName(rutaEnsamblado)
         Dim file As New FileInfo(path + "\ElriVo.xml")
         Dim xmlDoc As New System.Xml.XmlDocument
         Dim node As Xml.XmlNode
@@ -100,13 +100,13 @@ Public Class Usuario
     End Sub
 
     Private Sub Usuario_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim rootFolder As String
+        Dim rutaEnsamblado As String
         Dim oneBelowRoot As String
         Dim path As String
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        rootFolder = assem.Location
-        oneBelowRoot = rootFolder
-        path = IO.Path.GetDirectoryName(rootFolder)
+        rutaEnsamblado = assem.Location
+        oneBelowRoot = rutaEnsamblado
+        path = IO.Path.GetDirectoryName(rutaEnsamblado)
         Dim file As New FileInfo(path + "\ElriVo.xml")
         Dim xmlDoc As New System.Xml.XmlDocument
         Dim node As Xml.XmlNode
@@ -294,13 +294,13 @@ Public Class Usuario
     End Sub
 
     Public Sub cargarSistemas()
-        Dim rootFolder As String
+        Dim rutaEnsamblado As String
         Dim oneBelowRoot As String
         Dim path As String
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        rootFolder = assem.Location
-        oneBelowRoot = rootFolder
-        path = IO.Path.GetDirectoryName(rootFolder)
+        rutaEnsamblado = assem.Location
+        oneBelowRoot = rutaEnsamblado
+        path = IO.Path.GetDirectoryName(rutaEnsamblado)
         Dim file As New FileInfo(path + "\ElriVo.xml")
         Dim xmlDoc As New System.Xml.XmlDocument
         Dim node As Xml.XmlNode
@@ -392,13 +392,13 @@ Public Class Usuario
     End Sub
 
     Public Sub cargarModulos()
-        Dim rootFolder As String
+        Dim rutaEnsamblado As String
         Dim oneBelowRoot As String
         Dim path As String
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        rootFolder = assem.Location
-        oneBelowRoot = rootFolder
-        path = IO.Path.GetDirectoryName(rootFolder)
+        rutaEnsamblado = assem.Location
+        oneBelowRoot = rutaEnsamblado
+        path = IO.Path.GetDirectoryName(rutaEnsamblado)
         Dim file As New FileInfo(path + "\ElriVo.xml")
         Dim xmlDoc As New System.Xml.XmlDocument
         Dim node As Xml.XmlNode
@@ -1121,13 +1121,13 @@ Public Class Usuario
     End Sub
 
     Public Sub cargarModulosUsuarios()
-        Dim rootFolder As String
+        Dim rutaEnsamblado As String
         Dim oneBelowRoot As String
         Dim path As String
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        rootFolder = assem.Location
-        oneBelowRoot = rootFolder
-        path = IO.Path.GetDirectoryName(rootFolder)
+        rutaEnsamblado = assem.Location
+        oneBelowRoot = rutaEnsamblado
+        path = IO.Path.GetDirectoryName(rutaEnsamblado)
         Dim file As New FileInfo(path + "\ElriVo.xml")
         Dim xmlDoc As New System.Xml.XmlDocument
         Dim node As Xml.XmlNode
