@@ -247,7 +247,7 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
     End Sub
 
     Private Sub AsignarEventos(ByVal elControl As System.Windows.Forms.Control)
-        Dim Encriptar As New Funcion.Funcion
+        Dim oFunc As New Funcion.Funcion
         ' Sizes are the shared Principal values plus a quarter point. For example, 8 becomes 8.25.
         Dim TamanoFuente1 As Single = Principal.TAMANO1 + 0.25
         Dim TamanoFuente2 As Single = Principal.TAMANO2 + 0.25
@@ -269,21 +269,21 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
                 unControl.GetType.Name = "CheckedListBox" _
             Then
                 unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", TamanoFuente1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                unControl.ForeColor = Color.FromArgb(CType(Encriptar.ColorRed(Principal.CONCOLOR1), Byte), CType(Encriptar.ColorGreen(Principal.CONCOLOR1), Byte), CType(Encriptar.ColorBlue(Principal.CONCOLOR1), Byte))
+                unControl.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(Principal.CONCOLOR1), Byte), CType(oFunc.ColorGreen(Principal.CONCOLOR1), Byte), CType(oFunc.ColorBlue(Principal.CONCOLOR1), Byte))
             End If
             If unControl.GetType.Name = "Label" Or _
                 unControl.GetType.Name = "GroupBox" _
             Then
                 unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", TamanoFuente2, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                unControl.ForeColor = Color.FromArgb(CType(Encriptar.ColorRed(Principal.CONCOLOR2), Byte), CType(Encriptar.ColorGreen(Principal.CONCOLOR2), Byte), CType(Encriptar.ColorBlue(Principal.CONCOLOR2), Byte))
+                unControl.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(Principal.CONCOLOR2), Byte), CType(oFunc.ColorGreen(Principal.CONCOLOR2), Byte), CType(oFunc.ColorBlue(Principal.CONCOLOR2), Byte))
             End If
             If unControl.GetType.Name = "CheckBox" Then
                 unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", TamanoFuente1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                unControl.ForeColor = Color.FromArgb(CType(Encriptar.ColorRed(Principal.CONCOLOR4), Byte), CType(Encriptar.ColorGreen(Principal.CONCOLOR4), Byte), CType(Encriptar.ColorBlue(Principal.CONCOLOR4), Byte))
+                unControl.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(Principal.CONCOLOR4), Byte), CType(oFunc.ColorGreen(Principal.CONCOLOR4), Byte), CType(oFunc.ColorBlue(Principal.CONCOLOR4), Byte))
             End If
             If unControl.GetType.Name = "Button" Then
                 unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", TamanoFuente3, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                unControl.ForeColor = Color.FromArgb(CType(Encriptar.ColorRed(Principal.CONCOLOR3), Byte), CType(Encriptar.ColorGreen(Principal.CONCOLOR3), Byte), CType(Encriptar.ColorBlue(Principal.CONCOLOR3), Byte))
+                unControl.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(Principal.CONCOLOR3), Byte), CType(oFunc.ColorGreen(Principal.CONCOLOR3), Byte), CType(oFunc.ColorBlue(Principal.CONCOLOR3), Byte))
             End If
         Next
     End Sub

@@ -245,7 +245,7 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub AsignarEventos(ByVal elControl As Control)
 
-        Dim sentSistema As New Funcion.Funcion
+        Dim oFunc As New Funcion.Funcion
         Dim c As Control
         ' Each size setting gets a quarter point added, so a TAMANO1 of 8 yields 8.25 points.
         Dim Tam1 As Single = CSng(CDbl(TAMANO1) + 0.25)
@@ -256,19 +256,19 @@ Public Class RangoLibroVentas
             AddHandler c.KeyPress, AddressOf Salir
             If c.GetType.Name = "TextBox" Or c.GetType.Name = "RadioButton" Or c.GetType.Name = "TxtConta" Or c.GetType.Name = "ComboBox" Or c.GetType.Name = "CheckedListBox" Then
                 c.Font = New Font("Microsoft Sans Serif", Tam1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                c.ForeColor = Color.FromArgb(CType(sentSistema.ColorRed(CONCOLOR1), Byte), CType(sentSistema.ColorGreen(CONCOLOR1), Byte), CType(sentSistema.ColorBlue(CONCOLOR1), Byte))
+                c.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(CONCOLOR1), Byte), CType(oFunc.ColorGreen(CONCOLOR1), Byte), CType(oFunc.ColorBlue(CONCOLOR1), Byte))
             End If
             If c.GetType.Name = "Label" Or c.GetType.Name = "GroupBox" Then
                 c.Font = New Font("Microsoft Sans Serif", Tam2, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                c.ForeColor = Color.FromArgb(CType(sentSistema.ColorRed(CONCOLOR2), Byte), CType(sentSistema.ColorGreen(CONCOLOR2), Byte), CType(sentSistema.ColorBlue(CONCOLOR2), Byte))
+                c.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(CONCOLOR2), Byte), CType(oFunc.ColorGreen(CONCOLOR2), Byte), CType(oFunc.ColorBlue(CONCOLOR2), Byte))
             End If
             If c.GetType.Name = "CheckBox" Then
                 c.Font = New Font("Microsoft Sans Serif", Tam1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                c.ForeColor = Color.FromArgb(CType(sentSistema.ColorRed(CONCOLOR4), Byte), CType(sentSistema.ColorGreen(CONCOLOR4), Byte), CType(sentSistema.ColorBlue(CONCOLOR4), Byte))
+                c.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(CONCOLOR4), Byte), CType(oFunc.ColorGreen(CONCOLOR4), Byte), CType(oFunc.ColorBlue(CONCOLOR4), Byte))
             End If
             If c.GetType.Name = "Button" Then
                 c.Font = New Font("Microsoft Sans Serif", Tam3, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                c.ForeColor = Color.FromArgb(CType(sentSistema.ColorRed(CONCOLOR3), Byte), CType(sentSistema.ColorGreen(CONCOLOR3), Byte), CType(sentSistema.ColorBlue(CONCOLOR3), Byte))
+                c.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(CONCOLOR3), Byte), CType(oFunc.ColorGreen(CONCOLOR3), Byte), CType(oFunc.ColorBlue(CONCOLOR3), Byte))
             End If
         Next
     End Sub

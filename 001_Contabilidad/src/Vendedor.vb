@@ -163,7 +163,7 @@ Public Class Vendedor
     ''' handler.
     ''' </summary>
     Private Sub AsignarEventos(ByVal elControl As System.Windows.Forms.Control)
-        Dim CNumeros As New Funcion.Funcion
+        Dim oFunc As New Funcion.Funcion
         Dim TAMANO1 As Single
         Dim TAMANO2 As Single
         Dim TAMANO3 As Single
@@ -178,19 +178,19 @@ Public Class Vendedor
             AddHandler ctrl.KeyPress, AddressOf Salir
             If ctrl.GetType.Name = "TextBox" Or ctrl.GetType.Name = "RadioButton" Or ctrl.GetType.Name = "TxtConta" Or ctrl.GetType.Name = "ComboBox" Or ctrl.GetType.Name = "CheckedListBox" Then
                 ctrl.Font = New Font("Microsoft Sans Serif", TAMANO1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                ctrl.ForeColor = Color.FromArgb(CByte(CNumeros.ColorRed(Principal.CONCOLOR1)), CByte(CNumeros.ColorGreen(Principal.CONCOLOR1)), CByte(CNumeros.ColorBlue(Principal.CONCOLOR1)))
+                ctrl.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(Principal.CONCOLOR1)), CByte(oFunc.ColorGreen(Principal.CONCOLOR1)), CByte(oFunc.ColorBlue(Principal.CONCOLOR1)))
             End If
             If ctrl.GetType.Name = "Label" Or ctrl.GetType.Name = "GroupBox" Then
                 ctrl.Font = New Font("Microsoft Sans Serif", TAMANO2, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                ctrl.ForeColor = Color.FromArgb(CByte(CNumeros.ColorRed(Principal.CONCOLOR2)), CByte(CNumeros.ColorGreen(Principal.CONCOLOR2)), CByte(CNumeros.ColorBlue(Principal.CONCOLOR2)))
+                ctrl.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(Principal.CONCOLOR2)), CByte(oFunc.ColorGreen(Principal.CONCOLOR2)), CByte(oFunc.ColorBlue(Principal.CONCOLOR2)))
             End If
             If ctrl.GetType.Name = "CheckBox" Then
                 ctrl.Font = New Font("Microsoft Sans Serif", TAMANO1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                ctrl.ForeColor = Color.FromArgb(CByte(CNumeros.ColorRed(Principal.CONCOLOR4)), CByte(CNumeros.ColorGreen(Principal.CONCOLOR4)), CByte(CNumeros.ColorBlue(Principal.CONCOLOR4)))
+                ctrl.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(Principal.CONCOLOR4)), CByte(oFunc.ColorGreen(Principal.CONCOLOR4)), CByte(oFunc.ColorBlue(Principal.CONCOLOR4)))
             End If
             If ctrl.GetType.Name = "Button" Then
                 ctrl.Font = New Font("Microsoft Sans Serif", TAMANO3, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                ctrl.ForeColor = Color.FromArgb(CByte(CNumeros.ColorRed(Principal.CONCOLOR3)), CByte(CNumeros.ColorGreen(Principal.CONCOLOR3)), CByte(CNumeros.ColorBlue(Principal.CONCOLOR3)))
+                ctrl.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(Principal.CONCOLOR3)), CByte(oFunc.ColorGreen(Principal.CONCOLOR3)), CByte(oFunc.ColorBlue(Principal.CONCOLOR3)))
             End If
         Next
     End Sub
