@@ -269,15 +269,15 @@ Public Class ReversionLibroVentaMIVA
             Exit Sub
         End If
 
-        Dim Calculado As New frmMensaje
-        Calculado.lblMensaje.Text = "Desea Revertir los Asientos?"
-        Calculado.ShowDialog()
+        Dim DlgMensaje As New frmMensaje
+        DlgMensaje.lblMensaje.Text = "Desea Revertir los Asientos?"
+        DlgMensaje.ShowDialog()
         ' The dialog is disposed on both branches, after Revertir has finished.
-        If Calculado.DialogResult = DialogResult.Yes Then
+        If DlgMensaje.DialogResult = DialogResult.Yes Then
             Call Revertir()
-            Calculado.Dispose()
+            DlgMensaje.Dispose()
         Else
-            Calculado.Dispose()
+            DlgMensaje.Dispose()
         End If
 
     End Sub

@@ -310,10 +310,10 @@ Public Class VidaUtil
 
     Public Sub Eliminar()
         If Val(TextBox1.Text) = 0 Then Exit Sub
-        Dim bus As New frmMensaje
-        bus.lblMensaje.Text = "Desea eliminar el periodo de vida util " & TextBox2.Text & "?"
-        bus.ShowDialog()
-        If bus.DialogResult = Windows.Forms.DialogResult.Yes Then
+        Dim frmM As New frmMensaje
+        frmM.lblMensaje.Text = "Desea eliminar el periodo de vida util " & TextBox2.Text & "?"
+        frmM.ShowDialog()
+        If frmM.DialogResult = Windows.Forms.DialogResult.Yes Then
             If sentVidaUtil.Eliminar(TextBox1.Text) Then
                 LimpiarDataBinds()
                 Limpiar()

@@ -570,10 +570,10 @@ Public Class Zona
     ''' </summary>
     Public Sub Eliminar()
 
-        Dim bus As New frmMensaje
-        bus.lblMensaje.Text = "Desea eliminar la zona  " & TextBox4.Text & "?" & """"
-        bus.ShowDialog()
-        If bus.DialogResult = Windows.Forms.DialogResult.Yes Then
+        Dim frmM As New frmMensaje
+        frmM.lblMensaje.Text = "Desea eliminar la zona  " & TextBox4.Text & "?" & """"
+        frmM.ShowDialog()
+        If frmM.DialogResult = Windows.Forms.DialogResult.Yes Then
             If sentZona.Eliminar(TextBox1.Text) Then
                 Limpiar()
                 CargarDatos = True
@@ -585,7 +585,7 @@ Public Class Zona
                 Mensaje("Registro no fue Eliminado")
             End If
         End If
-        bus.Dispose()
+        frmM.Dispose()
         Me.cmdNuevo.Focus()
     End Sub
 
