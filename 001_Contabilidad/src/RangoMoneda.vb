@@ -292,9 +292,9 @@ Public Class RangoMoneda
 
 #Region "Salir con la tecla Esc"
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim SalirAp As Short = Asc(e.KeyChar)
+        Dim KeyAscii As Short = Asc(e.KeyChar)
         ' 27 is Esc. This handler is attached to every direct child control by AsignarEventos.
-        If SalirAp = 27 Then
+        If KeyAscii = 27 Then
             Me.Close()
         End If
     End Sub
