@@ -304,7 +304,7 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
 #End Region
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoConInventario_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' When the application path ends in "bin", the last four characters ("\bin") are removed.
         ' For example, C:\App\bin becomes C:\App. A path shorter than three characters makes
         ' Substring throw, which is swallowed, and Finally still appends the file name.
@@ -366,7 +366,7 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
     ''' Rewrites the same file that Configuraciones read. Only keys already present are updated and
     ''' none are added. The whole document is saved even if neither key matched.
     ''' </summary>
-    Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoConInventario_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim assem As Assembly = Assembly.GetExecutingAssembly()
         Dim assemblyDirectory As String = assem.Location
         Dim carpeta As String = assemblyDirectory
@@ -395,7 +395,7 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Close()
     End Sub
 
-    Private Sub RangoLibroDiario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoConInventario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient depends on ClientRectangle, so a resize must repaint the whole background.
         Me.Refresh()
         ' A maximised window is put straight back to Normal, keeping the fixed 424x200 layout that

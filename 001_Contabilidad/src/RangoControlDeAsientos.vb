@@ -399,7 +399,7 @@ Public Class RangoControlDeAsientos
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
 
     End Sub
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoControlDeAsientos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Direccion = sentSistema.AppPath(False)
         Try
             ' A path ending in "bin" loses four characters, the "\bin", so the schema is looked

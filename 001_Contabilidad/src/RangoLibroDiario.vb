@@ -484,7 +484,7 @@ Public Class RangoLibroDiario
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoLibroDiario_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The second date range stays hidden until entry-number mode is chosen.
         TextBox3.Visible = False
@@ -584,7 +584,7 @@ Public Class RangoLibroDiario
     ''' LibroDiarioColor1 and LibroDiarioColor2 entries are updated, and none are created. The
     ''' values come from Color1 and Color2, which Configuraciones and ColorChanged assign.
     ''' </summary>
-    Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoLibroDiario_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         'Variables color ventanas
         Dim executingAssembly As Reflection.Assembly
@@ -1324,7 +1324,7 @@ Public Class RangoLibroDiario
         reporte = sentFuncion.AppPath(False)
         Try
             Dim str1 As String
-            ' The same "\bin" trim as in Form1_Load, applied to the application path for this run.
+            ' The same "\bin" trim as in RangoLibroDiario_Load, applied to the application path for this run.
             str1 = reporte.Substring(reporte.Length - 3, 3)
             If str1 = "bin" Then
                 reporte = reporte.Substring(0, reporte.Length - 4)

@@ -230,7 +230,7 @@ Public Class RangoLibroVentas
     ''' The form never stays maximized. Refresh repaints the gradient, since it is drawn across the
     ''' whole ClientRectangle.
     ''' </summary>
-    Private Sub RangoLibroMayor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoLibroVentas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
         If WindowState = FormWindowState.Maximized Then
             WindowState = FormWindowState.Normal
@@ -448,7 +448,7 @@ Public Class RangoLibroVentas
     ''' the designer title nor the one Skin assigns matches any branch below, so every row stays
     ''' visible unless a known title was set.
     ''' </summary>
-    Private Sub RangoLibroMayor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoLibroVentas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Direccion = sentSistema.AppPath(False)
         Try
             ' Strips a trailing "bin" folder plus its separator, so "...\App\bin" becomes

@@ -314,7 +314,7 @@ Partial Public Class RangoLibroVentasNotaCredito
     ''' The gradient depends on ClientRectangle, so every resize forces a repaint. A maximized state
     ''' is switched back to Normal, so the form never stays maximized.
     ''' </summary>
-    Private Sub RangoLibroMayor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoLibroVentasNotaCredito_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
 
         If Me.WindowState = FormWindowState.Maximized Then Me.WindowState = FormWindowState.Normal
@@ -483,7 +483,7 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     End Sub
 
-    Private Sub RangoLibroMayor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoLibroVentasNotaCredito_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Turns the application path into the path of DsBalance.xsd, which is passed to every
         ' report query.
         Direccion = sentSistema.AppPath(False)
@@ -606,7 +606,7 @@ Partial Public Class RangoLibroVentasNotaCredito
     ''' Writes the current colour names back into ElriVo.xml. Only keys already in the file are
     ''' updated; no new entries are added. The whole file is saved again on every close.
     ''' </summary>
-    Private Sub RangoLibroVentas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoLibroVentasNotaCredito_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim aensamblado As System.Reflection.Assembly
         aensamblado = System.Reflection.Assembly.GetExecutingAssembly
         Dim rutaAcceso As String

@@ -412,7 +412,7 @@ Public Class RangoMoneda
     ''' key is not created. The whole file is loaded and saved again. Load throws if ElriVo.xml is
     ''' not next to the executing assembly.
     ''' </summary>
-    Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoMoneda_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim _Assembly As System.Reflection.Assembly
         _Assembly = System.Reflection.Assembly.GetExecutingAssembly()
@@ -533,7 +533,7 @@ Public Class RangoMoneda
 
 #Region "Resize"
 
-    Private Sub RangoLibroDiario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoMoneda_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient is stretched over the whole ClientRectangle, so it has to be repainted in
         ' full after a size change. Otherwise only newly exposed areas would be redrawn.
         Me.Refresh()

@@ -79,7 +79,7 @@ Public Class RangoResumenIVAVenta
     ''' A full Refresh is needed because the gradient spans the whole client size. Repainting only
     ''' the newly exposed strip would leave the old gradient.
     ''' </summary>
-    Private Sub RangoDocIngresadosProv_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoResumenIVAVenta_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -123,7 +123,7 @@ Public Class RangoResumenIVAVenta
     ''' Updates only add nodes that already exist; missing keys are not created. A minimised form is
     ''' saved as "0", and Save rewrites the whole file.
     ''' </summary>
-    Private Sub RangoDocIngresadosProv_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoResumenIVAVenta_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim asm As Assembly = Assembly.GetExecutingAssembly()
         Dim path As String = asm.Location
         Dim dir As String = path
@@ -298,7 +298,7 @@ Public Class RangoResumenIVAVenta
     ''' Styles are applied first, then captions, then limpiar sets the defaults and loads the
     ''' default currency. Direccion ends up as the DsBalance.xsd path beside the application folder.
     ''' </summary>
-    Private Sub RangoDocIngresadosProv_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoResumenIVAVenta_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         TextBox2.Focus()
         AsignarEventos(Me)

@@ -408,7 +408,7 @@ Public Class RangoSubDiarioCompra
         ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
     End Sub
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoSubDiarioCompra_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Direccion = sentSistema.AppPath(False)
         Try
             ' When the application path ends in "bin", the last four characters are removed, so
@@ -493,7 +493,7 @@ Public Class RangoSubDiarioCompra
     ''' Writes the colour names back only into keys that already exist; missing keys are not added.
     ''' The whole file is saved each time the form closes.
     ''' </summary>
-    Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoSubDiarioCompra_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
 
         Dim ensamblado As System.Reflection.Assembly
@@ -851,7 +851,7 @@ Public Class RangoSubDiarioCompra
     ''' Refresh repaints the gradient at the new size. Maximizing is always undone, so the window
     ''' stays at its normal size.
     ''' </summary>
-    Private Sub RangoLibroDiario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoSubDiarioCompra_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
         If Me.WindowState = FormWindowState.Maximized Then
             Me.WindowState = FormWindowState.Normal

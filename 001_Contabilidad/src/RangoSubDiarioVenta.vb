@@ -476,7 +476,7 @@ Partial Public Class RangoSubDiarioVenta
     ''' "...\App\bin" becomes "...\App". If Substring throws on a short path, the Finally still
     ''' appends the file name.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoSubDiarioVenta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Direccion = sentSistema.AppPath(False)
 
         Try
@@ -546,7 +546,7 @@ Partial Public Class RangoSubDiarioVenta
     ''' Only existing keys are overwritten; keys absent from the file are not added. Save rewrites
     ''' the whole file.
     ''' </summary>
-    Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoSubDiarioVenta_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblado As Reflection.Assembly
         Dim rutaEnsamblado As String
         Dim carpeta As String
@@ -999,7 +999,7 @@ Partial Public Class RangoSubDiarioVenta
     ''' <summary>
     ''' Maximising is undone at once. Refresh redraws the gradient for the new size.
     ''' </summary>
-    Private Sub RangoLibroDiario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub RangoSubDiarioVenta_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Refresh()
         If Me.WindowState = FormWindowState.Maximized Then
             WindowState = FormWindowState.Normal

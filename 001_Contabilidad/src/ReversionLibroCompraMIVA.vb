@@ -233,7 +233,7 @@ Public Class ReversionLibroCompraMIVA
         If Keyascii = 27 Then Me.Close()
     End Sub
 
-    Private Sub ReversionLibroCompra_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ReversionLibroCompraMIVA_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' AsignarEventos runs before Limpiar, and Limpiar then clears the designer placeholder
         ' texts and the initial value of 1.
         AsignarEventos(Me)

@@ -250,7 +250,7 @@ Public Class ReversionLibroVentaMIVA
     ''' Limpiar must run after load to clear the designer placeholder texts and reset both counters
     ''' from 1 to 0. A value of 0 is what means "not set" to cmdRevertir_Click and Revertir.
     ''' </summary>
-    Private Sub ReversionLibroVenta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ReversionLibroVentaMIVA_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Texto()
         Limpiar()

@@ -225,7 +225,7 @@ Public Class ReversionLibroVentasMC
         End If
     End Sub
 
-    Private Sub ReversionLibroVenta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ReversionLibroVentasMC_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Texto()
         Limpiar()

@@ -81,7 +81,7 @@ Boton:
     End Sub
 
 
-    Private Sub GeneracionLibroCompras_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmBackup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         chComprimir.Checked = True
         chEliminar.Checked = True

@@ -127,7 +127,7 @@ Partial Public Class frmSaldoActivo
 
     End Sub
 
-    Private Sub ConCentroCostos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmSaldoActivo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         'Guardar el Estado del Formulario en XML
         Dim CurrentAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
