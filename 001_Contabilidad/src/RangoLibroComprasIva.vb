@@ -42,19 +42,19 @@ Public Class RangoLibroComprasIva
         fuente3 = CDbl(TAMANO3) + 0.25
         For Each Control As Control In elControl.Controls
             If Control.GetType.Name = "TextBox" Or Control.GetType.Name = "RadioButton" Or Control.GetType.Name = "ComboBox" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente1, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR1), oFunc.ColorGreen(CONCOLOR1), oFunc.ColorBlue(CONCOLOR1))
             End If
             If Control.GetType.Name = "Label" Or Control.GetType.Name = "GroupBox" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente2, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente2, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR2), oFunc.ColorGreen(CONCOLOR2), oFunc.ColorBlue(CONCOLOR2))
             End If
             If Control.GetType.Name = "CheckBox" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente1, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR4), oFunc.ColorGreen(CONCOLOR4), oFunc.ColorBlue(CONCOLOR4))
             End If
             If Control.GetType.Name = "Button" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente3, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente3, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR3), oFunc.ColorGreen(CONCOLOR3), oFunc.ColorBlue(CONCOLOR3))
             End If
             AddHandler Control.KeyPress, AddressOf Salir

@@ -283,22 +283,22 @@ Public Class RangoSubDiarioCompra
             AddHandler ctl.KeyPress, AddressOf Me.Salir
             If ctl.GetType().Name = "TextBox" Or ctl.GetType().Name = "RadioButton" _
                Or ctl.GetType().Name = "TxtConta" Or ctl.GetType().Name = "ComboBox" Or ctl.GetType().Name = "CheckedListBox" Then
-                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(mTamaño1, Single), _
+                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", mTamaño1, _
                                 System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 ctl.ForeColor = System.Drawing.Color.FromArgb(CType(Fun.ColorRed(Principal.CONCOLOR1), Byte), CType(Fun.ColorGreen(Principal.CONCOLOR1), Byte), CType(Fun.ColorBlue(Principal.CONCOLOR1), Byte))
             End If
             If ctl.GetType().Name = "Label" Or ctl.GetType().Name = "GroupBox" Then
-                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(mTamaño2, Single), _
+                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", mTamaño2, _
                                System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 ctl.ForeColor = System.Drawing.Color.FromArgb(CType(Fun.ColorRed(Principal.CONCOLOR2), Byte), CType(Fun.ColorGreen(Principal.CONCOLOR2), Byte), CType(Fun.ColorBlue(Principal.CONCOLOR2), Byte))
             End If
             If ctl.GetType().Name = "CheckBox" Then
-                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(mTamaño1, Single), _
+                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", mTamaño1, _
                               System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 ctl.ForeColor = System.Drawing.Color.FromArgb(CType(Fun.ColorRed(Principal.CONCOLOR4), Byte), CType(Fun.ColorGreen(Principal.CONCOLOR4), Byte), CType(Fun.ColorBlue(Principal.CONCOLOR4), Byte))
             End If
             If ctl.GetType().Name = "Button" Then
-                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(mTamaño3, Single), _
+                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", mTamaño3, _
                                System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 ctl.ForeColor = System.Drawing.Color.FromArgb(CType(Fun.ColorRed(Principal.CONCOLOR3), Byte), CType(Fun.ColorGreen(Principal.CONCOLOR3), Byte), CType(Fun.ColorBlue(Principal.CONCOLOR3), Byte))
             End If
