@@ -779,9 +779,9 @@ Partial Public Class RangoLibroVentasNotaCredito
     ''' </summary>
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox8.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.Fecha2.Focus()
         End Select
 
@@ -789,9 +789,9 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TextBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.Fecha1.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 If Me.Text = "Libro de Ventas" Then
                     Me.TextBox10.Focus()
                 Else
@@ -802,9 +802,9 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TextBox3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox3.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.Fecha2.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox4.Focus()
         End Select
 
@@ -812,18 +812,18 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TextBox4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox3.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox5.Focus()
         End Select
     End Sub
 
     Private Sub TextBox5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox5.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox4.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox6.Focus()
         End Select
     End Sub
@@ -831,27 +831,27 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TextBox6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox6.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox5.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox7.Focus()
         End Select
     End Sub
 
     Private Sub TextBox7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox6.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox8.Focus()
         End Select
     End Sub
 
     Private Sub TextBox8_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox8.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox7.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.Fecha1.Focus()
         End Select
     End Sub
@@ -989,11 +989,11 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TextBox10_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox10.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.Fecha2.Focus()
                 Me.SeleccionaTexto(Me.Fecha2)
 
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TxtMoneda1.Focus()
                 Me.SeleccionaTexto(Me.TxtMoneda1)
         End Select
@@ -1117,10 +1117,10 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TxtMoneda1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda1.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox10.Focus()
                 Me.SeleccionaTexto(Me.TextBox10)
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.ComboBox1.Focus()
         End Select
 
@@ -1161,9 +1161,9 @@ Partial Public Class RangoLibroVentasNotaCredito
     ''' </summary>
     Private Sub Fecha1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.Fecha1.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.Fecha2.Focus()
         End Select
 
@@ -1171,9 +1171,9 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub Fecha2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha2.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.Fecha1.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox10.Focus()
         End Select
     End Sub
