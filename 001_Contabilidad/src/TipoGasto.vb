@@ -874,8 +874,7 @@ Public Class TipoGasto
             TextBox5.Text = DataGrid1.Item(hti.Row, 0)
             TextBox6.Text = DataGrid1.Item(hti.Row, 1)
             TxtConta1.Text = DataGrid1.Item(hti.Row, 2)
-            Dim h As String = TxtConta1.Text
-            TxtConta1.SetText(h)
+            TxtConta1.SetText(TxtConta1.Text)
 
             DataGrid1.Select(hti.Row)
             TextBox6.Focus()
@@ -1253,8 +1252,7 @@ Public Class TipoGasto
                     Mensaje("La cuenta no es imputable, ingrese otra")
                     sender.focus()
                 Else
-                    Dim h As String = sentFuncion.Descripcion_Tabla("DESPLANCUENTA", "PLANCUENTAS", "CODPLANCUENTA", sender.tag, Principal.EmpCodigo)
-                    DesPlanCuentas = h
+                    DesPlanCuentas = sentFuncion.Descripcion_Tabla("DESPLANCUENTA", "PLANCUENTAS", "CODPLANCUENTA", sender.tag, Principal.EmpCodigo)
 
                 End If
             End If
