@@ -723,8 +723,8 @@ Public Class RangoControlDeAsientos
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         ' Only digits, '/', Backspace, Enter and '*' pass. Any other key gets KeyAscii 0 and is
         ' marked handled at the end.
-        Const Permitidoss As String = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
-        If InStr(Permitidoss, Chr(KeyAscii)) = 0 Then
+        Const Permitidos As String = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
+        If InStr(Permitidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
