@@ -310,8 +310,8 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Substring throw, which is swallowed, and Finally still appends the file name.
         Direccion = sentSistema.AppPath(False)
         Try
-            Dim Ruta As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If Ruta = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If
         Catch ex As Exception

@@ -490,8 +490,8 @@ Partial Public Class RangoLibroVentasNotaCredito
         Try
             ' A path ending in "bin" loses its last 4 characters, the backslash included;
             ' "C:\App\bin" becomes "C:\App".
-            Dim Pos As String = Me.Direccion.Substring(Me.Direccion.Length - 3, 3)
-            If Pos = "bin" Then
+            Dim carpetaFinal As String = Me.Direccion.Substring(Me.Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 Me.Direccion = Me.Direccion.Substring(0, Me.Direccion.Length - 4)
             End If
         Catch ex As Exception
