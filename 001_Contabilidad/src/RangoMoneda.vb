@@ -259,10 +259,10 @@ Public Class RangoMoneda
 #Region "Asignar Eventos"
     Private Sub AsignarEventos(ByVal elControl As Control)
         Dim sentFuncion As New Funcion.Funcion
-        Dim intTman1 As Single = CDbl(TAMANO1) + 0.25 '8.25
-        Dim intTman2 As Single = CDbl(TAMANO2) + 0.25 '9.5
-        Dim intTman3 As Single = CDbl(TAMANO3) + 0.25 '8.25
-        Dim intTman4 As Single = CDbl(TAMANO4) + 0.25 '8.25
+        Dim tamanoFuente1 As Single = CDbl(TAMANO1) + 0.25 '8.25
+        Dim tamanoFuente2 As Single = CDbl(TAMANO2) + 0.25 '9.5
+        Dim tamanoFuente3 As Single = CDbl(TAMANO3) + 0.25 '8.25
+        Dim tamanoFuente4 As Single = CDbl(TAMANO4) + 0.25 '8.25
         ' Only direct children of elControl are visited. Controls inside a panel or group box get
         ' neither the Esc handler nor the styling.
         For Each ctrlFormulario As Control In elControl.Controls
@@ -271,19 +271,19 @@ Public Class RangoMoneda
             ' Matching is on the exact runtime type name, so FlatComboBox and ColorPicker controls
             ' are left unstyled even if they derive from one of these types.
             If ctrlFormulario.GetType.Name = "TextBox" Or ctrlFormulario.GetType.Name = "RadioButton" Or ctrlFormulario.GetType.Name = "TxtConta" Or ctrlFormulario.GetType.Name = "ComboBox" Or ctrlFormulario.GetType.Name = "CheckedListBox" Then
-                ctrlFormulario.Font = New Font("Microsoft Sans Serif", intTman1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                ctrlFormulario.Font = New Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 ctrlFormulario.ForeColor = System.Drawing.Color.FromArgb(sentFuncion.ColorRed(CONCOLOR1), sentFuncion.ColorGreen(CONCOLOR1), sentFuncion.ColorBlue(CONCOLOR1))
             End If
             If ctrlFormulario.GetType.Name = "Label" Or ctrlFormulario.GetType.Name = "GroupBox" Then
-                ctrlFormulario.Font = New Font("Microsoft Sans Serif", intTman2, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                ctrlFormulario.Font = New Font("Microsoft Sans Serif", tamanoFuente2, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 ctrlFormulario.ForeColor = System.Drawing.Color.FromArgb(sentFuncion.ColorRed(CONCOLOR2), sentFuncion.ColorGreen(CONCOLOR2), sentFuncion.ColorBlue(CONCOLOR2))
             End If
             If ctrlFormulario.GetType.Name = "CheckBox" Then
-                ctrlFormulario.Font = New Font("Microsoft Sans Serif", intTman1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                ctrlFormulario.Font = New Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 ctrlFormulario.ForeColor = System.Drawing.Color.FromArgb(sentFuncion.ColorRed(CONCOLOR4), sentFuncion.ColorGreen(CONCOLOR4), sentFuncion.ColorBlue(CONCOLOR4))
             End If
             If ctrlFormulario.GetType.Name = "Button" Then
-                ctrlFormulario.Font = New Font("Microsoft Sans Serif", intTman3, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                ctrlFormulario.Font = New Font("Microsoft Sans Serif", tamanoFuente3, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 ctrlFormulario.ForeColor = System.Drawing.Color.FromArgb(sentFuncion.ColorRed(CONCOLOR3), sentFuncion.ColorGreen(CONCOLOR3), sentFuncion.ColorBlue(CONCOLOR3))
             End If
         Next
