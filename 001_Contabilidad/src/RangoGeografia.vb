@@ -341,10 +341,10 @@ Public Class RangoGeografia
         Next
     End Sub
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim sender1 As Short
-        sender1 = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        Select Case sender1
+        Select Case KeyAscii
             ' 27 is Escape. Because every child gets this handler, Esc closes the form from any of
             ' them.
             Case 27
