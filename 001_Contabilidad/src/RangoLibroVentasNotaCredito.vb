@@ -1014,14 +1014,14 @@ Partial Public Class RangoLibroVentasNotaCredito
             ' "*" opens the currency search and binds the box to NUMCODIGO of the chosen code. An
             ' empty key gives Val 0. The Tag is updated later by Validated, not here.
             If KeyAscii = 42 Then
-                Dim dsentarticulo As New System.Data.DataSet
+                Dim dsMoneda As New System.Data.DataSet
                 Me.buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
                 Me.TextBox10.DataBindings.Clear()
-                dsentarticulo.Dispose()
-                dsentarticulo.Clear()
+                dsMoneda.Dispose()
+                dsMoneda.Clear()
 
-                dsentarticulo = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Val(Me.campo_clave_tablas)), Principal.EmpCodigo)
-                Me.TextBox10.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsentarticulo, "Table.NUMCODIGO"))
+                dsMoneda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Val(Me.campo_clave_tablas)), Principal.EmpCodigo)
+                Me.TextBox10.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsMoneda, "Table.NUMCODIGO"))
                 Me.TextBox10.Text = Me.TextBox10.Text.Trim()
                 e.Handled = True
             End If
@@ -1036,14 +1036,14 @@ Partial Public Class RangoLibroVentasNotaCredito
     ''' description, and the factor starts at 0.
     ''' </summary>
     Private Sub cargamoneda()
-        Dim dsentarticulo As New System.Data.DataSet
-        dsentarticulo.Dispose()
-        dsentarticulo.Clear()
+        Dim dsMoneda As New System.Data.DataSet
+        dsMoneda.Dispose()
+        dsMoneda.Clear()
         Me.TextBox5.DataBindings.Clear()
 
-        dsentarticulo = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Mon1, Principal.EmpCodigo)
+        dsMoneda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Mon1, Principal.EmpCodigo)
         Me.TextBox10.Tag = Mon1
-        Me.TextBox10.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsentarticulo, "Table.NUMCODIGO"))
+        Me.TextBox10.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsMoneda, "Table.NUMCODIGO"))
         Me.TextBox10.Text = Me.TextBox10.Text.Trim()
         Me.TextBox10.Text = Me.TextBox10.Text.ToUpper()
         Me.Label14.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", Mon1, Principal.EmpCodigo)
