@@ -218,7 +218,7 @@ Public Class ReversionLibroCompra
     ''' font sizes are the Principal values plus 0.25.
     ''' </summary>
     Private Sub AsignarEventos(ByVal elControl As Control)
-        Dim Fuente As New Funcion.Funcion()
+        Dim oFunc As New Funcion.Funcion()
         Dim Tam1 As Single = Principal.TAMANO1 + 0.25
         Dim Tam2 As Single = Principal.TAMANO2 + 0.25
         Dim Tam3 As Single = Principal.TAMANO3 + 0.25
@@ -228,21 +228,21 @@ Public Class ReversionLibroCompra
             AddHandler ctl.KeyPress, AddressOf Salir
             If ctl.GetType().Name = "TextBox" Or ctl.GetType().Name = "RadioButton" Or ctl.GetType().Name = "TxtConta" Or ctl.GetType().Name = "ComboBox" Or ctl.GetType().Name = "TxtMoneda" Then
                 ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                ctl.ForeColor = System.Drawing.Color.FromArgb(Fuente.ColorRed(CONCOLOR1), Fuente.ColorGreen(CONCOLOR1), Fuente.ColorBlue(CONCOLOR1))
+                ctl.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR1), oFunc.ColorGreen(CONCOLOR1), oFunc.ColorBlue(CONCOLOR1))
             End If
             ' cmdRevertir and cmdSalir are Labels, so they get this style as well. Their hover
             ' handlers then set black and LightSeaGreen over it.
             If ctl.GetType().Name = "Label" Or ctl.GetType().Name = "GroupBox" Then
                 ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam2, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                ctl.ForeColor = System.Drawing.Color.FromArgb(Fuente.ColorRed(CONCOLOR2), Fuente.ColorGreen(CONCOLOR2), Fuente.ColorBlue(CONCOLOR2))
+                ctl.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR2), oFunc.ColorGreen(CONCOLOR2), oFunc.ColorBlue(CONCOLOR2))
             End If
             If ctl.GetType().Name = "CheckBox" Then
                 ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                ctl.ForeColor = System.Drawing.Color.FromArgb(Fuente.ColorRed(CONCOLOR4), Fuente.ColorGreen(CONCOLOR4), Fuente.ColorBlue(CONCOLOR4))
+                ctl.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR4), oFunc.ColorGreen(CONCOLOR4), oFunc.ColorBlue(CONCOLOR4))
             End If
             If ctl.GetType().Name = "Button" Then
                 ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", Tam3, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                ctl.ForeColor = System.Drawing.Color.FromArgb(Fuente.ColorRed(CONCOLOR3), Fuente.ColorGreen(CONCOLOR3), Fuente.ColorBlue(CONCOLOR3))
+                ctl.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR3), oFunc.ColorGreen(CONCOLOR3), oFunc.ColorBlue(CONCOLOR3))
             End If
         Next
     End Sub
