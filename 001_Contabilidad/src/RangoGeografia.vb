@@ -517,14 +517,14 @@ Public Class RangoGeografia
 
         ' This requires configuration/Usuario to exist. Every add element in it must carry both
         ' key and value attributes, or GetNamedItem returns Nothing and the read fails.
-        For Each linkNode As XmlNode In documentoXml("configuration")("Usuario")
-            If linkNode.Name = "add" Then
-                If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
-                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(linkNode.Attributes.GetNamedItem("value").Value.ToString)
+        For Each nodo As XmlNode In documentoXml("configuration")("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
-                If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor2" Then
-                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(linkNode.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor2" Then
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -549,16 +549,16 @@ Public Class RangoGeografia
         'setea la ruta del archivo xml
         documentoXml.Load(fileXML.FullName)
 
-        For Each linkNode As XmlNode In documentoXml("configuration")("Usuario")
-            If linkNode.Name = "add" Then
+        For Each nodo As XmlNode In documentoXml("configuration")("Usuario")
+            If nodo.Name = "add" Then
 
-                If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
                     ' If no colour changed while the form was open, Color1 and Color2 still hold
                     ' whatever they had before.
-                    linkNode.Attributes.GetNamedItem("value").Value = Color1
+                    nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor2" Then
-                    linkNode.Attributes.GetNamedItem("value").Value = Color2
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor2" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
 
 

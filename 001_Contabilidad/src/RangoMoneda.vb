@@ -393,13 +393,13 @@ Public Class RangoMoneda
         Dim documentoXml As New Xml.XmlDocument
         documentoXml.Load(finfo.FullName)
         ' Nodes other than "add" under Usuario are skipped.
-        For Each FSet As Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
-            If FSet.Name = "add" Then
-                If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor1" Then
-                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(FSet.Attributes.GetNamedItem("value").Value.ToString)
+        For Each nodo As Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoMonedaColor1" Then
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
-                If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor2" Then
-                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(FSet.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoMonedaColor2" Then
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -425,13 +425,13 @@ Public Class RangoMoneda
 
         Dim documentoXml As New Xml.XmlDocument
         documentoXml.Load(finfo.FullName)
-        For Each FSet As Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
-            If FSet.Name = "add" Then
-                If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor1" Then
-                    FSet.Attributes.GetNamedItem("value").Value = Color1
+        For Each nodo As Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoMonedaColor1" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor2" Then
-                    FSet.Attributes.GetNamedItem("value").Value = Color2
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoMonedaColor2" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If
         Next
