@@ -443,27 +443,27 @@ Partial Public Class RangoSubDiarioVenta
     End Sub
     Public Sub SubCargarSucursal()
         Dim objsucursal As New SentSucursal.Sucursal
-        Dim dscentro As DataSet
-        dscentro = objsucursal.ComBoSucursal(Principal.EmpCodigo)
+        Dim dssucursal As DataSet
+        dssucursal = objsucursal.ComBoSucursal(Principal.EmpCodigo)
 
         Dim i As Integer
         Dim registro As DataRow
-        i = dscentro.Tables("Table").Rows.Count + 1
-        registro = dscentro.Tables("Table").NewRow()
-        dscentro.Tables("Table").Rows.Add(registro)
-        dscentro.Tables("Table").Rows(i - 1)("DESSUCURSAL") = "-- TODOS --"
-        dscentro.Tables("Table").Rows(i - 1)("CODSUCURSAL") = "0"
+        i = dssucursal.Tables("Table").Rows.Count + 1
+        registro = dssucursal.Tables("Table").NewRow()
+        dssucursal.Tables("Table").Rows.Add(registro)
+        dssucursal.Tables("Table").Rows(i - 1)("DESSUCURSAL") = "-- TODOS --"
+        dssucursal.Tables("Table").Rows(i - 1)("CODSUCURSAL") = "0"
 
-        ComboDS.DataSource = dscentro.Tables("Table")
+        ComboDS.DataSource = dssucursal.Tables("Table")
         ComboDS.DisplayMember = "DESSUCURSAL"
         ComboDS.ValueMember = "CODSUCURSAL"
         ComboDS.SelectedIndex = ComboDS.Items.Count - 1
 
         ' Same reason as in SubCargarCentroDeCostos: the copy keeps the Desde and Hasta branch
         ' combos from sharing a CurrencyManager and moving together.
-        Dim dscentro2 As DataSet = dscentro.Copy
+        Dim dssucursal2 As DataSet = dssucursal.Copy
 
-        ComboHS.DataSource = dscentro2.Tables("Table")
+        ComboHS.DataSource = dssucursal2.Tables("Table")
         ComboHS.DisplayMember = "DESSUCURSAL"
         ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
