@@ -612,7 +612,7 @@ Partial Public Class frmSaldoActivo
     End Sub
 
     Public Sub Buscar()
-        Dim buscarCosto As New BuscarCodigo
+        Dim buscarActivo As New BuscarCodigo
         Dim con As New Funcion.Funcion
         CodigoBus = "CODACTIVO"
         DescripcionBus = "DESACTIVO"
@@ -621,19 +621,19 @@ Partial Public Class frmSaldoActivo
 
         ' Offers assets whose revaluo row has accion = 1, or that have no revaluo row yet. The
         ' clause ends at "CODEMPRESA = ", so the company value has to be appended after it.
-        buscarCosto.sentencia_where = " (codactivo in (select r.codactivo from revaluo r where r.accion = 1 and r.codactivo = codactivo) or  codactivo not in (select r.codactivo from revaluo r)) AND CODEMPRESA = "
-        buscarCosto.Text = "Activo Fijo"
-        buscarCosto.ShowDialog()
-        If buscarCosto.DialogResult = Windows.Forms.DialogResult.OK Then
+        buscarActivo.sentencia_where = " (codactivo in (select r.codactivo from revaluo r where r.accion = 1 and r.codactivo = codactivo) or  codactivo not in (select r.codactivo from revaluo r)) AND CODEMPRESA = "
+        buscarActivo.Text = "Activo Fijo"
+        buscarActivo.ShowDialog()
+        If buscarActivo.DialogResult = Windows.Forms.DialogResult.OK Then
             Dim Busca As Parametros
-            Busca = buscarCosto.ResultadoBusqueda
+            Busca = buscarActivo.ResultadoBusqueda
             TextBox1.Text = Busca.CodBuscar
             AsignarDataBindsBuscar(Busca.CodBuscar)
             ' AsignarDataBindsBuscar rebinds TextBox1 to the list dataset, which puts the current
             ' list row's code back in the box. This second assignment restores the chosen code.
             TextBox1.Text = Busca.CodBuscar
         End If
-        buscarCosto.Dispose()
+        buscarActivo.Dispose()
     End Sub
 
     Public Sub PonerFecha()
