@@ -143,7 +143,7 @@ Public Class frmCOA
         Catch ex As Exception
             FileClose(archivo)
             Me.Cursor = Cursors.Default
-            MsgBox("Error.." & Chr(13) & "Ha ocurrido un error durante la exportación...", 16, "Exportar")
+            MsgBox("Error.." & Chr(13) & "Ha ocurrido un error durante la exportación...", MsgBoxStyle.Critical, "Exportar")
         End Try
     End Sub
 
