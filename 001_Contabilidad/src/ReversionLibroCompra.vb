@@ -177,37 +177,37 @@ Public Class ReversionLibroCompra
     ''' forward.
     ''' </summary>
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
-        If e.KeyCode = 40 Then
+        If e.KeyCode = Keys.Down Then
             TextBox2.Focus()
         End If
-        If e.KeyCode = 38 Then
+        If e.KeyCode = Keys.Up Then
             TextBox4.Focus()
         End If
     End Sub
 
     Private Sub TextBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox2.KeyDown
-        If e.KeyCode = 40 Then
+        If e.KeyCode = Keys.Down Then
             NumericUpDown1.Focus()
         End If
-        If e.KeyCode = 38 Then
+        If e.KeyCode = Keys.Up Then
             TextBox1.Focus()
         End If
     End Sub
 
     Private Sub TextBox3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox3.KeyDown
-        If e.KeyCode = 40 Then
+        If e.KeyCode = Keys.Down Then
             TextBox4.Focus()
         End If
-        If e.KeyCode = 38 Then
+        If e.KeyCode = Keys.Up Then
             NumericUpDown2.Focus()
         End If
     End Sub
 
     Private Sub TextBox4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
-        If e.KeyCode = 40 Then
+        If e.KeyCode = Keys.Down Then
             TextBox1.Focus()
         End If
-        If e.KeyCode = 38 Then
+        If e.KeyCode = Keys.Up Then
             TextBox3.Focus()
         End If
     End Sub
@@ -403,10 +403,10 @@ Public Class ReversionLibroCompra
     End Sub
 
     Private Sub TextBox5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        If e.KeyCode = 40 Then
+        If e.KeyCode = Keys.Down Then
             TextBox1.Focus()
         End If
-        If e.KeyCode = 38 Then
+        If e.KeyCode = Keys.Up Then
             TextBox4.Focus()
         End If
     End Sub
