@@ -334,9 +334,9 @@ Public Class Usuario
 
     Public Sub SiguienteSistemas()
         If Not TextBox1.Text = "" Then
-            Dim controlar_error_sistema As Boolean = CargarDatosSistemas
+            Dim listaRecargada As Boolean = CargarDatosSistemas
             VerificarDatosSistemas()
-            If controlar_error_sistema = True Then
+            If listaRecargada = True Then
                 Me.BindingContext(dsSistemas, "Table").Position = 0
             Else
                 Me.BindingContext(dsSistemas, "Table").Position += 1
@@ -443,14 +443,14 @@ Public Class Usuario
     End Sub
 
     Public Sub SiguienteModulosUsuarios()
-        Dim controlar_error_modulos As Boolean = CargarDatosModulosUsuarios
+        Dim listaRecargada As Boolean = CargarDatosModulosUsuarios
         VerificarDatosModulosUsuarios()
 
         If Not Ubicacion = 0 Then
             Me.BindingContext(dsModulosUsuarios, "Table").Position = Ubicacion + 1
             Ubicacion = 0
         Else
-            If controlar_error_modulos = True Then
+            If listaRecargada = True Then
                 Me.BindingContext(dsModulosUsuarios, "Table").Position = 0
             Else
                 Me.BindingContext(dsModulosUsuarios, "Table").Position += 1
@@ -461,14 +461,14 @@ Public Class Usuario
     End Sub
 
     Public Sub SiguienteModulos()
-        Dim controlar_error_modulos As Boolean = CargarDatosModulos
+        Dim listaRecargada As Boolean = CargarDatosModulos
         VerificarDatosModulos()
 
         If Not Ubicacion = 0 Then
             Me.BindingContext(dsModulos, "Table").Position = Ubicacion + 1
             Ubicacion = 0
         Else
-            If controlar_error_modulos = True Then
+            If listaRecargada = True Then
                 Me.BindingContext(dsModulos, "Table").Position = 0
             Else
                 Me.BindingContext(dsModulos, "Table").Position += 1
