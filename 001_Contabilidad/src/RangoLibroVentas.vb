@@ -621,9 +621,9 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If Not KeyAscii = 8 And Not KeyAscii = 47 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) Then
@@ -649,9 +649,9 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If Not KeyAscii = 8 And Not KeyAscii = 47 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) Then
@@ -696,9 +696,9 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789" & Chr(Keys.Back) & Chr(Keys.Enter)
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789" & Chr(Keys.Back) & Chr(Keys.Enter)
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
@@ -711,9 +711,9 @@ Public Class RangoLibroVentas
     End Sub
     Private Sub TextBox6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox6.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789" & Chr(Keys.Back) & Chr(Keys.Enter)
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789" & Chr(Keys.Back) & Chr(Keys.Enter)
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
@@ -730,9 +730,9 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub TextBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox7.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
@@ -750,9 +750,9 @@ Public Class RangoLibroVentas
     End Sub
     Private Sub TextBox8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox8.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
@@ -941,9 +941,9 @@ Public Class RangoLibroVentas
     End Sub
     Private Sub TextBox10_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox10.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = ",.-;:_´ç¨Ç`+^*¡ºª!·$%&/()=?¿¡\|@#~€¬[]{}<>abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ@0123456789" & Chr(Keys.Back) & Chr(Keys.Enter) & " "
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = ",.-;:_´ç¨Ç`+^*¡ºª!·$%&/()=?¿¡\|@#~€¬[]{}<>abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ@0123456789" & Chr(Keys.Back) & Chr(Keys.Enter) & " "
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
@@ -1009,9 +1009,9 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub TxtMoneda1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda1.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = ".,0123456789" & Chr(Keys.Back) & Chr(Keys.Enter) & " " & Chr(Keys.Back)
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = ".,0123456789" & Chr(Keys.Back) & Chr(Keys.Enter) & " " & Chr(Keys.Back)
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
