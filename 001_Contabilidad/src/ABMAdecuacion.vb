@@ -16,7 +16,7 @@ Public Class ABMAdecuacion
     Private myDataSet = New DataSet("myDataSet")
     Dim Linea As Decimal = -1
     Dim cnn As New SqlClient.SqlConnection
-    Dim ann As New Funcion.Sistema()
+    Dim sentSistema As New Funcion.Sistema()
     Dim CargarDatos As Boolean = True
     Dim ds As New DataSet, DsMover As New DataSet
     Dim Color1, Color2 As String

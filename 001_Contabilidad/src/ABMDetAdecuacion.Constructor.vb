@@ -13,7 +13,7 @@ Partial Public Class ABMDetAdecuacion
         ' This connection has no connection string yet, so one must be assigned before it is
         ' opened.
         cnn = New SqlConnection()
-        ann = New Funcion.Sistema()
+        sentSistema = New Funcion.Sistema()
         CargarDatos = True
         ds = New DataSet()
         DsMover = New DataSet()

@@ -5,7 +5,7 @@ Partial Public Class ABMDetAdecuacion
     ''' Rango* forms.
     ''' </summary>
     Private Function DireccionInformes() As String
-        Dim Direccion As String = ann.AppPath(False)
+        Dim Direccion As String = sentSistema.AppPath(False)
         If Direccion.Length >= 3 AndAlso Direccion.Substring(Direccion.Length - 3, 3) = "bin" Then
             Direccion = Direccion.Substring(0, Direccion.Length - 4)
         End If

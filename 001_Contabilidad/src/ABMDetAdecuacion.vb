@@ -21,7 +21,7 @@ Partial Public Class ABMDetAdecuacion
     ''' Visual Basic names are case-insensitive, so funcion.Sistema is the same type as the imported
     ''' Funcion.Sistema.
     ''' </summary>
-    Dim ann As funcion.Sistema
+    Dim sentSistema As funcion.Sistema
     ''' <summary>
     ''' A Boolean field starts as False until it is assigned.
     ''' </summary>

@@ -6,7 +6,7 @@ Public Class CargoContacto
     Private sentCargo As New SentCargoContacto.CargoContacto
     Private estado As Integer = 0
     Private sentFuncion As New Funcion.Funcion
-    Private ann As New Funcion.Sistema
+    Private sentSistema As New Funcion.Sistema
     Private CargarDatos As Boolean = True
     Private ds As New DataSet
     Private DsMover As New DataSet

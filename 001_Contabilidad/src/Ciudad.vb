@@ -19,7 +19,7 @@ Public Class Ciudad
     Dim estado As Integer = 0
     Dim cod_Empresa As Long = Principal.EmpCodigo
     Dim campo_clave_tablas As String
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     ''' <summary>
     ''' When True, the next VerificarDatos reloads the record list. Saving, deleting and cancelling
     ''' set it so that the next navigation sees the changes.

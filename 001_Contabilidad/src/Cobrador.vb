@@ -18,7 +18,7 @@ Public Class Cobrador
     Dim estado As Integer = 0
     Dim conectar As New Funcion.Funcion
     Dim cnn As New SqlClient.SqlConnection
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
 
     ''' <summary>
     ''' Starts True so the first VerificarDatos loads ds. It is set back to True after save, cancel

@@ -11,7 +11,7 @@ Public Class Comprobante
     Dim campo_clave_tablas As String
     Private conectar As New Funcion.Funcion
     Private cnn As New SqlClient.SqlConnection
-    Private ann As New Funcion.Sistema
+    Private sentSistema As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     Dim ds As New DataSet
     Dim DsMover As New DataSet

@@ -10,7 +10,7 @@ Public Class ConPlanDeCuentas
     Dim sentPlanes As New sentPlanes.Planes
     Dim conectar As New Funcion.Funcion
     Dim cnn As New SqlConnection
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     ''' <summary>
     ''' True means ds must be refetched before the next move. Save, delete, cancel, search and a
     ''' template change set it.

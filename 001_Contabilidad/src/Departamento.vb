@@ -19,7 +19,7 @@ Partial Public Class Departamento
     ''' </summary>
     Dim cod_Empresa As Long = EmpCodigo
     Dim campo_clave_tablas As String
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     ''' <summary>
     ''' VerificarDatos reloads only while this is True. Saving, deleting and cancelling set it back
     ''' to True.

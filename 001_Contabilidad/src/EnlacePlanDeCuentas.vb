@@ -8,7 +8,7 @@ Public Class EnlacePlanDeCuentas
 
     Dim conectar As New Funcion.Funcion
     Dim cnn As New SqlClient.SqlConnection
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     Dim ds As New DataSet
     Dim ds2 As New DataSet

@@ -9,7 +9,7 @@ Partial Public Class Iva
     ''' </summary>
     Private estado As Integer = 0
     Private conectar As New Funcion.Funcion
-    Private ann As New Funcion.Sistema
+    Private sentSistema As New Funcion.Sistema
     ''' <summary>
     ''' When True, the next VerificarDatos re-queries ds. Save, delete and cancel set it, so the
     ''' list refreshes on the next navigation rather than at once.

@@ -13,7 +13,7 @@ Partial Public Class LibroVentasMulticuentas
     Dim estado As Integer = 0
     Dim conectar As New Funcion.Funcion   'Para abrir y cerrar conexion
     Dim cnn As New SqlClient.SqlConnection ' Nos trae la conexión establecida
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     Dim ds As New DataSet
     Dim DsMover As New DataSet

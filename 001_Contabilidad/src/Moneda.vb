@@ -19,7 +19,7 @@ Public Class Moneda
     Private estado As Integer = 0
     Private decimales As Integer = 1
     Private canDecimales As Integer
-    Private ann As New Funcion.Sistema
+    Private sentSistema As New Funcion.Sistema
     Private CargarDatos As Boolean = True
     Private ds As New DataSet
     Private ds2 As New DataSet

@@ -3,7 +3,7 @@ Public Class NombreContacto2
     Dim sentFuncion As New Funcion.Funcion
     Dim estado As Integer = 0
     Dim campo_clave_tablas As Long
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim retentor As Integer
     Private sentContacto As New SentContactoC.ContactoC
     Private CargarDatos As Boolean = True

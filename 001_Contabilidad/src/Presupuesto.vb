@@ -10,7 +10,7 @@ Public Class Presupuesto
     Private campo_clave_tablas As Long
     Private sentFuncion As New Funcion.Funcion
     Private sentFuncion2 As New Funcion.Cadenas
-    Private ann As New Funcion.Sistema
+    Private sentSistema As New Funcion.Sistema
     ''' <summary>
     ''' True means ds must be reloaded before the next navigation.
     ''' </summary>

@@ -19,7 +19,7 @@ Public Class RangoTipoComprobante
     Dim TalnoTec As New TalnoTec.Informes
     Dim sentFuncion As New Funcion.Funcion
 
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
 
     Dim ds, DsMover As New DataSet
     Dim Color1, Color2 As String

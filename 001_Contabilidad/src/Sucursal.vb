@@ -3,7 +3,7 @@ Public Class Sucursal
     Dim codZona As String
     Dim sentSucursal As New SentSucursal.Sucursal
     Dim cnn As New SqlClient.SqlConnection
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     Dim ds, DsMover As New DataSet
     Dim color1 As String

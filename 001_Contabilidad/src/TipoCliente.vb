@@ -10,7 +10,7 @@ Public Class TipoCliente
     ''' 0 while entering a new record, 1 after clearing, 2 while modifying.
     ''' </summary>
     Dim estado As Integer = 0
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     ''' <summary>
     ''' ds holds the list of codes used for navigation. DsMover holds the number and description for

@@ -2,7 +2,7 @@ Public Class TipoGasto
     Dim sentFuncion As New Funcion.Funcion
     Dim sentTipoGasto As New sentTipoGasto.TipoGasto
     Dim estado As Integer = 0
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     Dim ds As New DataSet
     Dim DsMover As New DataSet

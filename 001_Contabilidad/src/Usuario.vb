@@ -12,7 +12,7 @@ Public Class Usuario
     Private sentUsuario As New sentUsuario.Usuario
     Private sentModulo As New SentModulos.Modulos
     Private estado As Integer = 0
-    Private ann As New Funcion.Sistema
+    Private sentSistema As New Funcion.Sistema
 
     Private CargarDatos As Boolean = True
     Private CargarDatosSistemas As Boolean = True

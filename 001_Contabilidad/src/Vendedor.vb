@@ -20,7 +20,7 @@ Public Class Vendedor
     Dim estado As Integer = 0
     Dim conectar As New Funcion.Funcion
     Dim cnn As New SqlConnection
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     ''' <summary>
     ''' When True, the next VerificarDatos reloads the seller list. Save, cancel and delete set it
     ''' so the list reflects the database again.

@@ -29,7 +29,7 @@ Public Class Zona
     ''' previous value in place.
     ''' </summary>
     Dim campo_clave_tablas As String
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     ''' <summary>
     ''' When True, the next VerificarDatos call reloads the zone list. Grabar, Cancelar and Eliminar
     ''' set it so the list picks up their changes.

@@ -3,7 +3,7 @@ Partial Public Class frmSaldoActivo
     Dim sentAFijo As New SentActivoFijo.ActivoFijo
     Dim sentRevaluo As New SentRevaluo.Revaluo
     Dim SentCoeficiente As New SentCoeficiente.Coeficiente
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     Dim ds As New DataSet
     Dim DsMover As New DataSet
