@@ -171,7 +171,7 @@ Public Class Hechauka211NuevaVersion
                 cmdLimpiar.Enabled = True
 
             Catch ex As Exception
-                MsgBox("Error.." & Chr(13) & "Ha ocurrido un error durante la exportación...", 16, "Exportar")
+                MsgBox("Error.." & Chr(13) & "Ha ocurrido un error durante la exportación...", MsgBoxStyle.Critical, "Exportar")
                 MsgBox(ex.ToString & " " & Cont.ToString)
                 FileClose(1)
                 TextBox3.Focus()
@@ -183,7 +183,7 @@ Public Class Hechauka211NuevaVersion
 
         Catch ex As Exception
 
-            MsgBox("Error.." & Chr(13) & "Dirección de exportación no válida...", 16, "Exportar")
+            MsgBox("Error.." & Chr(13) & "Dirección de exportación no válida...", MsgBoxStyle.Critical, "Exportar")
             FileClose(1)
             TextBox3.Focus()
             Me.Cursor = Cursors.Default
