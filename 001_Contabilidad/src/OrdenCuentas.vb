@@ -117,7 +117,7 @@ Public Class OrdenCuentas
     ''' Texto hides the summary boxes before they are filled, and Configuraciones then applies the
     ''' stored window state and colours.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub OrdenCuentas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Texto()
         Configuraciones()
