@@ -328,10 +328,10 @@ Public Class Coeficiente
 
     Public Sub Eliminar()
         If Val(TextBox1.Text) = 0 Then Exit Sub
-        Dim bus As New frmMensaje
-        bus.lblMensaje.Text = "Desea eliminar el coeficiente de " & ComboBox1.Text & " de " & TextBox2.Text & "?"
-        bus.ShowDialog()
-        If bus.DialogResult = Windows.Forms.DialogResult.Yes Then
+        Dim frmM As New frmMensaje
+        frmM.lblMensaje.Text = "Desea eliminar el coeficiente de " & ComboBox1.Text & " de " & TextBox2.Text & "?"
+        frmM.ShowDialog()
+        If frmM.DialogResult = Windows.Forms.DialogResult.Yes Then
             If sentCoeficiente.Eliminar(Val(TextBox1.Text), Val(TextBox4.Text), EmpCodigo) Then
                 LimpiarDataBinds()
                 Limpiar()

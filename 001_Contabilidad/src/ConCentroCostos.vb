@@ -387,10 +387,10 @@ Public Class ConCentroCostos
 
     Public Sub Eliminar()
         If Val(TextBox1.Text) = 0 Then Exit Sub
-        Dim bus As New frmMensaje
-        bus.lblMensaje.Text = "Desea eliminar el centro de costos " & TextBox3.Text & "?"
-        bus.ShowDialog()
-        If bus.DialogResult = Windows.Forms.DialogResult.Yes Then
+        Dim frmM As New frmMensaje
+        frmM.lblMensaje.Text = "Desea eliminar el centro de costos " & TextBox3.Text & "?"
+        frmM.ShowDialog()
+        If frmM.DialogResult = Windows.Forms.DialogResult.Yes Then
             If sentCentroCostos.Eliminar(TextBox1.Text) Then
                 LimpiarDataBinds()
                 Limpiar()

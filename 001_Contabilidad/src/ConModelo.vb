@@ -275,10 +275,10 @@ Public Class ConModelo
 
     Public Sub Eliminar()
         If Val(TextBox1.Text) = 0 Then Exit Sub
-        Dim bus As New frmMensaje
-        bus.lblMensaje.Text = "Desea eliminar el modelo " & TextBox2.Text & "?"
-        bus.ShowDialog()
-        If bus.DialogResult = Windows.Forms.DialogResult.Yes Then
+        Dim frmM As New frmMensaje
+        frmM.lblMensaje.Text = "Desea eliminar el modelo " & TextBox2.Text & "?"
+        frmM.ShowDialog()
+        If frmM.DialogResult = Windows.Forms.DialogResult.Yes Then
             If sentModelo.Eliminar(TextBox1.Text) Then
                 LimpiarDataBinds()
                 Limpiar()
