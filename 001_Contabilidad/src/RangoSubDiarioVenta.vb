@@ -1121,13 +1121,12 @@ Partial Public Class RangoSubDiarioVenta
     ''' </summary>
     Sub buscar_tabla(ByVal nombre_tabla As String, ByVal campo_para_busqueda As String, ByVal nombre_campo_codigo As String, ByVal nombre_campo_numcodigo As String)
 
-        Dim campo As String = campo_para_busqueda
         Dim resultadobuscar As Parametros
         Dim objbuscar As New Buscar
         Dim objfuncion As New Funcion.Funcion
         objbuscar.Text = nombre_tabla
         With objbuscar
-            .Cargar_Datos(objfuncion.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campo, nombre_tabla, Principal.EmpCodigo, 1, ""))
+            .Cargar_Datos(objfuncion.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campo_para_busqueda, nombre_tabla, Principal.EmpCodigo, 1, ""))
 
         End With
         objbuscar.ShowDialog()
