@@ -32,8 +32,8 @@ Public Class ABMAdecuacion
         Me.Refresh()
         ' Colour names, not ARGB values, are kept; Configuraciones turns them back into colours
         ' with ColorDesdeNombre.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>

@@ -22,8 +22,8 @@ Partial Public Class ABMDetAdecuacion
 
         ' Color.Name is what the Closing handler writes to ElriVo.xml, and Configuraciones turns
         ' it back into a colour with ColorDesdeNombre.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
 
     End Sub
 

@@ -8,8 +8,8 @@ Partial Public Class Asientos
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
          Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
 
@@ -69,29 +69,29 @@ Partial Public Class Asientos
             If nodo.Name = "add" Then
                 ' Keys are the form's Name with an optional suffix, so several forms can share one
                 ' file.
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name Then
                     If nodo.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = FormWindowState.Maximized
                     Else
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name + "Color1" Then
                     TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name + "Color2" Then
                     BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
 
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Ultimo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name + "Ultimo" Then
                     ' Val returns 0 for empty or non-numeric text, so only a non-zero number turns
                     ' the option on.
                     CheckBox2.Checked = (Val(nodo.Attributes.GetNamedItem("value").Value) <> 0)
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Nuevo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name + "Nuevo" Then
                     CheckBox1.Checked = (Val(nodo.Attributes.GetNamedItem("value").Value) <> 0)
                 End If
                 ' This key has no form-name prefix. _Closing does not write it, so CheckBox3 is
@@ -127,27 +127,27 @@ Partial Public Class Asientos
 
         For Each nodo In documentoXml("configuration")("Usuario")
             If nodo.Name = "add" Then
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name Then
                     If Me.WindowState = FormWindowState.Maximized Then
                         nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
                         nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name + "Color1" Then
                     nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name + "Color2" Then
                     nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Ultimo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name + "Ultimo" Then
                     If CheckBox2.Checked Then
                         nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
                         nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Nuevo" Then
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name + "Nuevo" Then
                     If CheckBox1.Checked Then
                         nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else

@@ -220,8 +220,8 @@ Partial Public Class AsistenteEmpresas
         Me.Refresh()
         ' Name is the text form that Configuraciones later passes to ColorDesdeNombre. Painting
         ' reads the pickers directly, not these strings.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
 
     End Sub
 

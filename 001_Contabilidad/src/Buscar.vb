@@ -253,8 +253,8 @@ Friend Class Buscar
         ' Repaints with the new gradient and keeps the color names for the save on close.
         Me.Refresh()
 
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
 
     End Sub
 

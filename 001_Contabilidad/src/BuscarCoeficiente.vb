@@ -234,8 +234,8 @@ Public Class BuscarCoeficiente
         ' Colours are stored by name and read back with ColorDesdeNombre. A known colour such as
         ' "SteelBlue" comes back the same. A custom colour's Name is its hexadecimal ARGB text,
         ' which ColorDesdeNombre reads back as that hexadecimal value.
-        Color1 = TopLeftColor.Color.Name.ToString()
-        Color2 = BottomRightColor.Color.Name.ToString()
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
 

@@ -244,8 +244,8 @@ Public Class BuscarLibroMCuenta
     Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
 
         Me.Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>

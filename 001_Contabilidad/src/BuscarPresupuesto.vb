@@ -248,8 +248,8 @@ Public Class BuscarPresupuesto
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>

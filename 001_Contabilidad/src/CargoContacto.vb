@@ -24,8 +24,8 @@ Public Class CargoContacto
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _
 BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Refresh() ' Gradient Color Changed
-        Me.Color1 = TopLeftColor.Color.Name.ToString
-        Me.Color2 = BottomRightColor.Color.Name.ToString
+        Me.Color1 = TopLeftColor.Color.Name
+        Me.Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>

@@ -100,8 +100,8 @@ Public Class Ciudad
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Repaints the gradient now. The colour names are kept for saving on close.
         Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>

@@ -95,8 +95,8 @@ Public Class Cliente
     End Sub
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
         For Each pagina As TabPage In TabControl1.TabPages
             pagina.BackColor = BottomRightColor.Color
         Next

@@ -48,8 +48,8 @@ Public Class Cobrador
     Private Sub ColorChanged(ByVal sender As System.Object, _
            ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Refresh()
-        color1 = TopLeftColor.Color.Name.ToString()
-        color2 = BottomRightColor.Color.Name.ToString()
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
 
     End Sub
     ''' <summary>

@@ -26,8 +26,8 @@ Partial Public Class ConProcesos
         ' Color2. Color.Name gives a known name such as "SteelBlue" or, for a custom colour, hex
         ' ARGB such as "ff4682b4".
         Me.Refresh()
-        Color1 = Me.TopLeftColor.Color.Name.ToString
-        Color2 = Me.BottomRightColor.Color.Name.ToString
+        Color1 = Me.TopLeftColor.Color.Name
+        Color2 = Me.BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>

@@ -65,8 +65,8 @@ Public Class DetalleTipoOperacion
     End Sub
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        color1 = Me.TopLeftColor.Color.Name.ToString
-        color2 = Me.BottomRightColor.Color.Name.ToString
+        color1 = Me.TopLeftColor.Color.Name
+        color2 = Me.BottomRightColor.Color.Name
 
     End Sub
 

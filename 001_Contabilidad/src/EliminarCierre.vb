@@ -26,8 +26,8 @@ Public Class EliminarCierre
         Me.Refresh()
         ' The colour names kept here are what _Closing writes back and Configuraciones reads with
         ' ColorDesdeNombre, by name, or as hex ARGB when the name is not a known colour.
-        color1 = TopLeftColor.Color.Name.ToString()
-        color2 = BottomRightColor.Color.Name.ToString()
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     'This paints the background of the current form

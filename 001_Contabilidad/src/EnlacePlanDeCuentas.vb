@@ -26,8 +26,8 @@ Public Class EnlacePlanDeCuentas
         ' Color.Name is stored for the config file. A named colour round-trips (SteelBlue gives
         ' "SteelBlue"). A custom colour's Name is its ARGB hex text, which ColorDesdeNombre maps
         ' back.
-        Me.Color1 = TopLeftColor.Color.Name.ToString
-        Me.Color2 = BottomRightColor.Color.Name.ToString
+        Me.Color1 = TopLeftColor.Color.Name
+        Me.Color2 = BottomRightColor.Color.Name
 
 
     End Sub

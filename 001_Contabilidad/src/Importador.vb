@@ -182,8 +182,8 @@ Public Class Importador
         Me.Refresh()
         ' Color names are kept so that the Closing handler can write them to ElriVo.xml.
         ' Configuraciones restores them with ColorDesdeNombre.
-        Color1 = TopLeftColor.Color.Name.ToString()
-        Color2 = BottomRightColor.Color.Name.ToString()
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
 
     End Sub
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)

@@ -92,8 +92,8 @@ Partial Public Class Iva
         ' Repaints so the gradient uses the new colours at once. The names captured here are what
         ' Iva_Closing writes to the settings file.
         Me.Refresh()
-        color1 = TopLeftColor.Color.Name.ToString()
-        color2 = BottomRightColor.Color.Name.ToString()
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)

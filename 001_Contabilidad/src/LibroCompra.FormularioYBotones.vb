@@ -17,8 +17,8 @@ Partial Public Class LibroCompra
         ' Refresh repaints the background gradient with the newly picked colours.
         Refresh()
 
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
 
     End Sub
     ''' <summary>

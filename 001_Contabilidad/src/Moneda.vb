@@ -604,8 +604,8 @@ Public Class Moneda
         Me.Refresh()
         ' Keep the names rather than the Color values, because Configuraciones reads them back
         ' through ColorDesdeNombre.
-        color1 = Me.TopLeftColor.Color.Name.ToString
-        color2 = Me.BottomRightColor.Color.Name.ToString
+        color1 = Me.TopLeftColor.Color.Name
+        color2 = Me.BottomRightColor.Color.Name
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)

@@ -34,8 +34,8 @@ Public Class PlanCuentas
 		Me.Refresh()
         ' Names are stored because ColorDesdeNombre reads them back in Configuraciones. A system
         ' colour keeps its name, e.g. "Control".
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
 	End Sub
 
 	Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -84,17 +84,17 @@ Public Class PlanCuentas
         ' ''Recorremos la lista de etiquetas que cuelgan directamente de configuration
         For Each objNode In xmlDoc("configuration")("Usuario")
             If objNode.Name = "add" Then
-                If objNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                If objNode.Attributes.GetNamedItem("key").Value = Me.Name Then
                     If objNode.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = FormWindowState.Maximized
                     Else
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If objNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If objNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(objNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
-                If objNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If objNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(objNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
@@ -124,7 +124,7 @@ Public Class PlanCuentas
         For Each objNode In xmlDoc("configuration")("Usuario")
             If objNode.Name = "add" Then
                 'Validamos el tipo de nodo que queremos editar
-                If objNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                If objNode.Attributes.GetNamedItem("key").Value = Me.Name Then
                     'Actualizamos el valor que guarda
                     If WindowState = FormWindowState.Maximized Then
                         objNode.Attributes.GetNamedItem("value").Value = "1"
@@ -133,11 +133,11 @@ Public Class PlanCuentas
                     End If
                 End If
                 'Validamos el tipo de nodo que queremos editar
-                If objNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If objNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     'Actualizamos el valor que guarda
                     objNode.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If objNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If objNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     'Actualizamos el valor que guarda
                     objNode.Attributes.GetNamedItem("value").Value = Color2
                 End If

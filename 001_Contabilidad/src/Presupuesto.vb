@@ -931,8 +931,8 @@ Public Class Presupuesto
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged, MyBase.Resize
         Me.Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>

@@ -95,8 +95,8 @@ Partial Public Class Proveedor
     End Sub
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
     'Sub que implementa el WinPopup
     Sub Mensaje(ByVal mensaje_desplegar As String)

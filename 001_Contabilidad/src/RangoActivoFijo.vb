@@ -8,8 +8,8 @@ Public Class RangoActivoFijo
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
@@ -70,10 +70,10 @@ Public Class RangoActivoFijo
         xmlDocument.Load(fileXML.FullName)
         For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
@@ -91,10 +91,10 @@ Public Class RangoActivoFijo
         xmlDocument.Load(fileXML.FullName)
         For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     xNode.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     xNode.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If

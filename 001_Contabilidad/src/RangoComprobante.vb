@@ -12,8 +12,8 @@ Public Class RangoComprobante
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, _
        BottomRightColor.ColorChanged
         Me.Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -59,24 +59,24 @@ Public Class RangoComprobante
         doc.Load(fileXML.FullName)
         For Each Nodo In doc.Item("configuration").Item("Usuario")
             If Nodo.Name = "add" Then
-                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name Then
                     If Nodo.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = FormWindowState.Maximized
                     Else
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
-                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -95,18 +95,18 @@ Public Class RangoComprobante
         doc.Load(fileXML.FullName)
         For Each Nodo In doc.Item("configuration").Item("Usuario")
             If Nodo.Name = "add" Then
-                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name Then
                     If Me.WindowState = FormWindowState.Maximized Then
                         Nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
                         Nodo.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     Nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
 
-                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If Nodo.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     Nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
 

@@ -220,8 +220,8 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Color1 and Color2 are assigned here and in Configuraciones. The Closing handler writes
         ' exactly these two strings back to ElriVo.xml. Configuraciones rebuilds them with
         ' ColorDesdeNombre.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
 
     End Sub
 
@@ -356,8 +356,8 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
                 End If
             End If
         Next nodo
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
 #End Region

@@ -250,8 +250,8 @@ Public Class RangoControlDeAsientos
         Me.Refresh()
         ' The names are kept so the Closing handler can store them in ElriVo.xml. Refresh
         ' repaints the gradient at once.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Paints the whole client area with a diagonal gradient from TopLeftColor to BottomRightColor.
@@ -462,8 +462,8 @@ Public Class RangoControlDeAsientos
                 End If
             End If
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Writes Color1 and Color2 into the existing keys and saves the file. Keys missing from the

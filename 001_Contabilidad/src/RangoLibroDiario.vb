@@ -280,8 +280,8 @@ Public Class RangoLibroDiario
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        Color1 = Me.TopLeftColor.Color.Name.ToString
-        Color2 = Me.BottomRightColor.Color.Name.ToString
+        Color1 = Me.TopLeftColor.Color.Name
+        Color2 = Me.BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -574,8 +574,8 @@ Public Class RangoLibroDiario
 
         Next
 
-        Color1 = Me.TopLeftColor.Color.Name.ToString
-        Color2 = Me.BottomRightColor.Color.Name.ToString
+        Color1 = Me.TopLeftColor.Color.Name
+        Color2 = Me.BottomRightColor.Color.Name
     End Sub
 
 

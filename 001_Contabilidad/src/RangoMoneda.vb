@@ -233,8 +233,8 @@ Public Class RangoMoneda
         Me.Refresh()
         ' Color.Name is the form that Configuraciones later hands to ColorDesdeNombre. Color1 and
         ' Color2 are set here and in Configuraciones.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
@@ -403,8 +403,8 @@ Public Class RangoMoneda
                 End If
             End If
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>

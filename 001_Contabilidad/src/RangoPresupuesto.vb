@@ -262,8 +262,8 @@ Public Class RangoPresupuesto
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -527,8 +527,8 @@ Public Class RangoPresupuesto
                 End If
             End If
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     Private Sub RangoPresupuesto_Closing(sender As Object, e As ComponentModel.CancelEventArgs) Handles Me.Closing

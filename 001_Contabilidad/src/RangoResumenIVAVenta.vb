@@ -54,8 +54,8 @@ Public Class RangoResumenIVAVenta
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        Color1 = Me.TopLeftColor.Color.Name.ToString
-        Color2 = Me.BottomRightColor.Color.Name.ToString
+        Color1 = Me.TopLeftColor.Color.Name
+        Color2 = Me.BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Paints a diagonal gradient from TopLeftColor to BottomRightColor over the client area
@@ -116,8 +116,8 @@ Public Class RangoResumenIVAVenta
                 End If
             End If
         Next
-        Color1 = Me.TopLeftColor.Color.Name.ToString
-        Color2 = Me.BottomRightColor.Color.Name.ToString
+        Color1 = Me.TopLeftColor.Color.Name
+        Color2 = Me.BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Updates only add nodes that already exist; missing keys are not created. A minimised form is

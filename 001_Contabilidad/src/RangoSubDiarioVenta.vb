@@ -283,9 +283,9 @@ Partial Public Class RangoSubDiarioVenta
         'set the invalidate flag, so the panel will be redrawn
         Refresh()
 
-        Color1 = TopLeftColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
 
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -538,8 +538,8 @@ Partial Public Class RangoSubDiarioVenta
 
             End If
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>

@@ -239,8 +239,8 @@ Public Class RangoTipoComprobante
         Me.Refresh()
         ' Colours are kept by name so they can be written to the settings file and later restored
         ' with ColorDesdeNombre. For example, SteelBlue is stored as "SteelBlue".
-        Color1 = Me.TopLeftColor.Color.Name.ToString
-        Color2 = Me.BottomRightColor.Color.Name.ToString
+        Color1 = Me.TopLeftColor.Color.Name
+        Color2 = Me.BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -312,8 +312,8 @@ Public Class RangoTipoComprobante
             End If
 
         Next
-        Color1 = Me.TopLeftColor.Color.Name.ToString
-        Color2 = Me.BottomRightColor.Color.Name.ToString
+        Color1 = Me.TopLeftColor.Color.Name
+        Color2 = Me.BottomRightColor.Color.Name
     End Sub
 
 

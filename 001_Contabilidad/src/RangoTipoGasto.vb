@@ -11,8 +11,8 @@ Public Class RangoTipoGasto
 
         ' Stored as colour names so _Closing can write them and Configuraciones can read them back
         ' with ColorDesdeNombre.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' The background is a diagonal gradient from TopLeftColor to BottomRightColor.
@@ -94,23 +94,23 @@ Public Class RangoTipoGasto
             If xNode.Name = "add" Then
                 ' Each "add" key is matched against the form Name: the bare name holds the
                 ' maximized flag, and Name & "Color1"/"Color2" hold the gradient colours by name.
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name Then
                     If xNode.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
                     Else
                         Me.WindowState = System.Windows.Forms.FormWindowState.Normal
                     End If
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim path As String
@@ -125,17 +125,17 @@ Public Class RangoTipoGasto
         ' created, so that setting is not saved.
         For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name Then
                     If Me.WindowState = System.Windows.Forms.FormWindowState.Maximized Then
                         xNode.Attributes.GetNamedItem("value").Value = "1"
                     Else
                         xNode.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     xNode.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     xNode.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If

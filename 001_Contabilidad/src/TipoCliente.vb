@@ -92,8 +92,8 @@ Public Class TipoCliente
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
         ' Stored as colour names so that Configuraciones can restore them with ColorDesdeNombre.
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Paints a diagonal gradient from the top-left picker colour to the bottom-right one. A

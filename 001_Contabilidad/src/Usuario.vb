@@ -57,8 +57,8 @@ Public Class Usuario
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim br As Brush

@@ -39,8 +39,8 @@ Public Class Vendedor
         'El color de ambos controles a cambiado asi que forzamos a la forma a redibujarse
         Refresh()
         'Asignamos los colore RGB
-        color1 = TopLeftColor.Color.Name.ToString()
-        color2 = BottomRightColor.Color.Name.ToString()
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' The whole background is a diagonal gradient from the top-left picker colour to the

@@ -20,8 +20,8 @@ Partial Public Class VentasContabilidad
         Me.Refresh()
         ' Color1 and Color2 are set only here, so Closing saves whatever this handler last
         ' recorded.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     ' Repaint the background on demand, overriding OnPaintBackground in
     ' the base class (the parent Form).

@@ -25,8 +25,8 @@ Partial Public Class frmSaldoActivo
 
         Me.Refresh()
         ' Kept by name so the Closing handler can write them to the XML file.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
 
     End Sub
 
