@@ -60,7 +60,7 @@ Public Class DetalleTipoOperacion
         ' full repaint.
         Me.Refresh()
     End Sub
-    Private Sub DetalleTipoOperacion_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -160,7 +160,7 @@ Public Class DetalleTipoOperacion
         Next
     End Sub
 
-    Private Sub DetalleTipoOperacion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim thisAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim ruta As String = thisAssembly.Location()
         ruta = System.IO.Path.GetDirectoryName(ruta)
