@@ -133,7 +133,7 @@ Public Class ABMAdecuacion
     ''' Stores the window state ("1" maximized, "0" otherwise) and both colours in ElriVo.xml next
     ''' to the executable. Existing add entries are only updated, never created.
     ''' </summary>
-    Private Sub Adecuacion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ABMAdecuacion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim exe As Assembly
         exe = Assembly.GetExecutingAssembly
         Dim ruta As String

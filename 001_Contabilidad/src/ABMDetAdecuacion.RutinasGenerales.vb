@@ -63,7 +63,7 @@ Partial Public Class ABMDetAdecuacion
     ''' Going through TextBox2 makes TextBox1_GotFocus run, which redraws the highlight lines for
     ''' the new layout.
     ''' </summary>
-    Private Sub ABMAdecuacion_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub ABMDetAdecuacion_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
         TextBox1.Focus()
 

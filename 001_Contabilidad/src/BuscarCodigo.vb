@@ -251,7 +251,7 @@ Public Class BuscarCodigo
     End Sub
 #End Region
 
-	Private Sub BuscarCuenta_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+	Private Sub BuscarCodigo_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
 		' The gradient is stretched over the whole client area, so a resize must repaint
 		' everything, not just the newly exposed strip.

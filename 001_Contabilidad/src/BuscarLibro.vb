@@ -214,7 +214,7 @@ Public Class BuscarLibro
         Me.Refresh()
     End Sub
 
-    Private Sub BuscarLibroCompra_BackColorChanged( _
+    Private Sub BuscarLibro_BackColorChanged( _
             ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.BackColorChanged
 
         Me.Refresh()
@@ -685,7 +685,7 @@ LstDetalle1.Click, LstDetalle2.Click, LstDetalle3.Click
         xml.Save(file.FullName)
     End Sub
 
-    Private Sub BuscarLibroCompra_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub BuscarLibro_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Me.txtBuscar.Text = ""
         Me.txtResultado.Text = ""

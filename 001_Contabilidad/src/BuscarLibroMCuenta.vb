@@ -216,7 +216,7 @@ Public Class BuscarLibroMCuenta
     Private Sub BottomRightColor_ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged
         Refresh()
     End Sub
-    Private Sub BuscarLibroCompra_BackColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.BackColorChanged
+    Private Sub BuscarLibroMCuenta_BackColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.BackColorChanged
         Refresh()
     End Sub
     Private Sub BuscarLibroCompra_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize

@@ -476,7 +476,7 @@ Public Class ConPlanDeCuentas
     ''' under configuration/Usuario are updated, and missing keys are never created. The window flag
     ''' is stored as "1" for maximized and "0" otherwise.
     ''' </summary>
-    Private Sub ConPlanModelo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ConPlanDeCuentas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim aExe As System.Reflection.Assembly
         aExe = Reflection.Assembly.GetExecutingAssembly
         Dim sAux As String = aExe.Location
@@ -574,7 +574,7 @@ Public Class ConPlanDeCuentas
         Next
     End Sub
     ''' <summary>
-    ''' Key 27 is Escape. Closing the form also runs ConPlanModelo_Closing, which saves the
+    ''' Key 27 is Escape. Closing the form also runs ConPlanDeCuentas_Closing, which saves the
     ''' settings.
     ''' </summary>
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
@@ -592,7 +592,7 @@ Public Class ConPlanDeCuentas
     ''' fills comboModelo before VerificarDatos reads its SelectedValue. With no templates every
     ''' button ends disabled, including Grabar and Cancelar.
     ''' </summary>
-    Private Sub ConModelo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ConPlanDeCuentas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Label1.Visible = False
         TextBox1.Visible = False

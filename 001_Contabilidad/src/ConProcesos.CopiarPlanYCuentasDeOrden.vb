@@ -300,7 +300,7 @@ Partial Public Class ConProcesos
         Configuraciones()
 
     End Sub
-    Private Sub Grabar_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MyBase.Closing
+    Private Sub ConProcesos_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MyBase.Closing
         'almaceno la posición y tamaño de la ventana
         Dim ensamblado As Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim ruta As String = ensamblado.Location

@@ -341,7 +341,7 @@ Partial Public Class LibroVentasMulticuentas
     End Sub
 
   
-    Private Sub LibroVenta_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub LibroVentasMulticuentas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim assem As Assembly = Assembly.GetExecutingAssembly()
         Dim ls_ruta = assem.Location
         Dim Ruta As String = ls_ruta
@@ -397,7 +397,7 @@ Partial Public Class LibroVentasMulticuentas
 
     End Sub
 
-    Private Sub LibroVenta_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub LibroVentasMulticuentas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
         Me.Refresh()
     End Sub

@@ -403,7 +403,7 @@ Public Class NombreContacto2
             Me.Close()
         End If
     End Sub
-    Private Sub NombrContacto2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub NombreContacto2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Texto()
         Limpiar()
