@@ -82,7 +82,7 @@ Partial Public Class ABMDetAdecuacion
         Zoom2.Visible = True
     End Sub
 
-    Private Sub Zoom1_MouseLeave(ByVal sender As Object, ByVal e As        System.EventArgs) Handles Zoom2.MouseLeave
+    Private Sub Zoom2_MouseLeave(ByVal sender As Object, ByVal e As        System.EventArgs) Handles Zoom2.MouseLeave
         Zoom1.Visible = True
         Zoom2.Visible = False
     End Sub

@@ -526,7 +526,7 @@ Partial Public Class ABMDetAdecuacion
 
     End Sub
 
-    Private Sub dgAsiento_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgAdecuacion.KeyDown
+    Private Sub dgAdecuacion_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgAdecuacion.KeyDown
 
         If e.KeyCode = Keys.Delete Then
             Dim resp As Integer

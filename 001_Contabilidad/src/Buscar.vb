@@ -281,7 +281,7 @@ Friend Class Buscar
             End If
         End If
     End Sub
-    Private Sub TextBox1_TextChanged(ByVal sender As Object, _
+    Private Sub txtBuscar_TextChanged(ByVal sender As Object, _
     ByVal e As System.EventArgs) Handles txtBuscar.TextChanged
 
         ' Put code that looks for text in the ListBox here.
@@ -292,7 +292,7 @@ Friend Class Buscar
     ''' Up and Down move the list selection while focus stays in the search box. With nothing
     ''' selected, Down selects the first row and Up does nothing.
     ''' </summary>
-    Private Sub TextBox1_KeyUp(ByVal sender As Object, _
+    Private Sub txtBuscar_KeyUp(ByVal sender As Object, _
     ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtBuscar.KeyUp
 
         If e.KeyCode = Keys.Up Then
@@ -331,7 +331,7 @@ Friend Class Buscar
 
     End Sub
 
-    Private Sub List2_KeyUp(ByVal sender As Object, _
+    Private Sub lstDetalle1_KeyUp(ByVal sender As Object, _
     ByVal e As System.Windows.Forms.KeyEventArgs) Handles lstDetalle1.KeyUp
 
         If e.KeyCode = Keys.Enter Then

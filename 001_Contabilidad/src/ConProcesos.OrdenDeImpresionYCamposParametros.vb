@@ -710,7 +710,7 @@ Partial Public Class ConProcesos
     ''' An enabled cmdAplicar is taken to mean there are changes not yet applied, so the prompt
     ''' appears only then. The form closes in every case, whatever the answer.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAceptar.Click
+    Private Sub cmdAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAceptar.Click
 
         If cmdAplicar.Enabled = True Then
             Dim frm As New frmMensaje

@@ -210,7 +210,7 @@ Partial Public Class MDIContabilidad
     ''' <summary>
     ''' Repaints the main window on every tick of Refresh1.
     ''' </summary>
-    Private Sub Refres_Tick(sender As Object, e As EventArgs) Handles Refresh1.Tick
+    Private Sub Refresh1_Tick(sender As Object, e As EventArgs) Handles Refresh1.Tick
         Me.Refresh()
     End Sub
     Private Sub MenuUsuario2_Click(sender As Object, e As EventArgs) Handles MenuUsuario2.Click

@@ -17,7 +17,7 @@ Public Class Reapertura
 	''' <summary>
 	''' The Handles clause, not the method name, ties this to cmdGenerar.
 	''' </summary>
-	Private Sub cmdRevertir_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
+	Private Sub cmdGenerar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
         cmdGenerar.ForeColor = Color.LightSeaGreen
 	End Sub
 	

@@ -1188,7 +1188,7 @@ Public Class Usuario
     End Sub
 
     'Habilitar
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdHabilitar.Click
+    Private Sub cmdHabilitar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdHabilitar.Click
         Call Ver_Check2()
 
         CargarDatosModulos = True
@@ -1222,7 +1222,7 @@ Public Class Usuario
     End Sub
 
     'deshabilitar
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeshabilitar.Click
+    Private Sub cmdDeshabilitar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeshabilitar.Click
         Call Ver_Check3()
 
         CargarDatosModulos = True

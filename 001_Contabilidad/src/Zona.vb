@@ -468,7 +468,7 @@ Public Class Zona
         Cancelar()
     End Sub
 
-    Private Sub cmdBuscarCodigo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuscar.Click
+    Private Sub cmdBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuscar.Click
 
         Buscar()
     End Sub
