@@ -16,7 +16,7 @@ Public Class ABMAdecuacion
     Private myDataSet = New DataSet("myDataSet")
     Dim Linea As Decimal = -1
     Dim cnn As New SqlClient.SqlConnection
-    Dim ann As New Funcion.Sistema()
+    Dim sentSistema As New Funcion.Sistema()
     Dim CargarDatos As Boolean = True
     Dim ds As New DataSet, DsMover As New DataSet
     Dim Color1, Color2 As String
@@ -32,8 +32,8 @@ Public Class ABMAdecuacion
         Me.Refresh()
         ' Colour names, not ARGB values, are kept; Configuraciones turns them back into colours
         ' with ColorDesdeNombre.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -133,7 +133,7 @@ Public Class ABMAdecuacion
     ''' Stores the window state ("1" maximized, "0" otherwise) and both colours in ElriVo.xml next
     ''' to the executable. Existing add entries are only updated, never created.
     ''' </summary>
-    Private Sub Adecuacion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ABMAdecuacion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim exe As Assembly
         exe = Assembly.GetExecutingAssembly
         Dim ruta As String
@@ -392,10 +392,10 @@ Public Class ABMAdecuacion
             .Cargar_Datos(sentFuncion.Buscar("distinct(CodAdecuacion)", "distinct(CodAdecuacion)", "DesAdecuacion", "Adecuacion", EmpCodigo, 0, Sql))
             .ShowDialog()
             If .DialogResult = DialogResult.OK Then
-                Dim Buscar As Parametros
-                Buscar = .ResultadoBusqueda
-                TextBox1.Text = Buscar.CodBuscar
-                AsignarDataBindsBuscar(Buscar.CodBuscar)
+                Dim resultado As Parametros
+                resultado = .ResultadoBusqueda
+                TextBox1.Text = resultado.CodBuscar
+                AsignarDataBindsBuscar(resultado.CodBuscar)
             End If
             .Dispose()
         End With

@@ -22,8 +22,8 @@ Partial Public Class ABMDetAdecuacion
 
         ' Color.Name is what the Closing handler writes to ElriVo.xml, and Configuraciones turns
         ' it back into a colour with ColorDesdeNombre.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
 
     End Sub
 
@@ -63,7 +63,7 @@ Partial Public Class ABMDetAdecuacion
     ''' Going through TextBox2 makes TextBox1_GotFocus run, which redraws the highlight lines for
     ''' the new layout.
     ''' </summary>
-    Private Sub ABMAdecuacion_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub ABMDetAdecuacion_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
         TextBox1.Focus()
 

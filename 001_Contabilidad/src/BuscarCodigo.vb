@@ -226,8 +226,8 @@ Public Class BuscarCodigo
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Paints a diagonal gradient between the two picker colours over the whole client area.
@@ -251,7 +251,7 @@ Public Class BuscarCodigo
     End Sub
 #End Region
 
-	Private Sub BuscarCuenta_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+	Private Sub BuscarCodigo_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
 		' The gradient is stretched over the whole client area, so a resize must repaint
 		' everything, not just the newly exposed strip.

@@ -214,7 +214,7 @@ Public Class BuscarLibro
         Me.Refresh()
     End Sub
 
-    Private Sub BuscarLibroCompra_BackColorChanged( _
+    Private Sub BuscarLibro_BackColorChanged( _
             ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.BackColorChanged
 
         Me.Refresh()
@@ -227,8 +227,8 @@ Public Class BuscarLibro
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
         ' Color1 and Color2 are written to the settings file on close. They only change here.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     Protected Overrides Sub OnPaintBackground( _
@@ -685,7 +685,7 @@ LstDetalle1.Click, LstDetalle2.Click, LstDetalle3.Click
         xml.Save(file.FullName)
     End Sub
 
-    Private Sub BuscarLibroCompra_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub BuscarLibro_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Me.txtBuscar.Text = ""
         Me.txtResultado.Text = ""

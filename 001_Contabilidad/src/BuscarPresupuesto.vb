@@ -248,8 +248,8 @@ Public Class BuscarPresupuesto
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -292,13 +292,13 @@ Public Class BuscarPresupuesto
     ''' callers must set it afterwards.
     ''' </summary>
     Sub Cargar_Datos(ByRef dr As SqlClient.SqlDataReader)
-        Dim socio As String
+        Dim anho As String
 
         Try
             items = 0
             Do While (dr.Read)
-                socio = (dr.Item("codanho"))
-                Me.lstDetalle1.Items.Add(socio.Trim)
+                anho = (dr.Item("codanho"))
+                Me.lstDetalle1.Items.Add(anho.Trim)
                 items = items + 1
             Loop
         Finally
@@ -588,7 +588,7 @@ Public Class BuscarPresupuesto
                 ' those of the new one.
                 Call limpiar()
                 ' Years are listed for the account id and the current company.
-                dr = datosPresupuesto.BuscarPresupuesto(CLng(iddato.ToString), CStr(Principal.EmpCodigo))
+                dr = datosPresupuesto.BuscarPresupuesto(iddato, CStr(Principal.EmpCodigo))
                 Call Cargar_Datos(dr)
                 ' This must stay after Cargar_Datos, which always sets encontrado back to False on
                 ' its way out. Swapping the two lines would leave the dialog unable to return OK.

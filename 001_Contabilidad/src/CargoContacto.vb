@@ -6,7 +6,7 @@ Public Class CargoContacto
     Private sentCargo As New SentCargoContacto.CargoContacto
     Private estado As Integer = 0
     Private sentFuncion As New Funcion.Funcion
-    Private ann As New Funcion.Sistema
+    Private sentSistema As New Funcion.Sistema
     Private CargarDatos As Boolean = True
     Private ds As New DataSet
     Private DsMover As New DataSet
@@ -24,8 +24,8 @@ Public Class CargoContacto
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _
 BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Refresh() ' Gradient Color Changed
-        Me.Color1 = TopLeftColor.Color.Name.ToString
-        Me.Color2 = BottomRightColor.Color.Name.ToString
+        Me.Color1 = TopLeftColor.Color.Name
+        Me.Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>

@@ -19,7 +19,7 @@ Public Class Ciudad
     Dim estado As Integer = 0
     Dim cod_Empresa As Long = Principal.EmpCodigo
     Dim campo_clave_tablas As String
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     ''' <summary>
     ''' When True, the next VerificarDatos reloads the record list. Saving, deleting and cancelling
     ''' set it so that the next navigation sees the changes.
@@ -100,8 +100,8 @@ Public Class Ciudad
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Repaints the gradient now. The colour names are kept for saving on close.
         Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -408,7 +408,7 @@ Public Class Ciudad
         Dim nro_codigo As String
         If cmdGrabar.Text = "&Grabar" Then
             nro_codigo = sentCiudad.Insertar(1, Principal.UsuCodigo, cod_Empresa, TextBox3.Text, TextBox4.Text, codDepartamento)
-            TextBox1.Text = CStr(nro_codigo)
+            TextBox1.Text = nro_codigo
 
             ' The returned code counts as saved when it converts to a number above zero.
             If TextBox1.Text > 0 Then

@@ -148,16 +148,16 @@ Partial Public Class ConAsientos
         Dim KeyAscii As Short = Asc(e.KeyChar)
         Dim frmBuscar As Buscar
         Dim lparam As Parametros
-        Dim BD As Funcion.Funcion
+        Dim fun As Funcion.Funcion
 
         ' The asterisk opens the lookup only while cmdGrabar is enabled; Handled keeps it out of
         ' the text either way.
         If KeyAscii = 42 Then
             If Me.cmdGrabar.Enabled = True Then
                 frmBuscar = New Buscar()
-                BD = New Funcion.Funcion()
+                fun = New Funcion.Funcion()
                 frmBuscar.Text = "Centro de Costo"
-                frmBuscar.Cargar_Datos(BD.Buscar("CODCENTRO", "NUMCENTRO", "DESCENTRO", "CENTROCOSTO", CStr(EmpCodigo), 0, ""))
+                frmBuscar.Cargar_Datos(fun.Buscar("CODCENTRO", "NUMCENTRO", "DESCENTRO", "CENTROCOSTO", CStr(EmpCodigo), 0, ""))
                 frmBuscar.ShowDialog()
                 If frmBuscar.DialogResult = Windows.Forms.DialogResult.OK Then
                     lparam = frmBuscar.ResultadoBusqueda
@@ -606,16 +606,16 @@ Partial Public Class ConAsientos
             Mensaje("El asiento se ya se ha cerrado, imposible eliminarlo")
             Exit Sub
         End If
-        ' Control lets one call delete a generated entry. It is reset once this check is passed,
+        ' ctrlPresionado lets one call delete a generated entry. It is reset once this check is passed,
         ' so the next deletion is checked again.
-        If cbGenerado.Checked = True And Control = False Then
+        If cbGenerado.Checked = True And ctrlPresionado = False Then
             Dim strMensaje As String = "El asiento ha sido generado, únicamente es posible eliminarlo desde el origen"
             strMensaje += sentFuncion.AsientoDeDonde(EmpCodigo, CLng(txtCodAsiento.Text))
             Mensaje(strMensaje)
             Exit Sub
         End If
 
-        Control = False
+        ctrlPresionado = False
         If cbHistorico.Checked = True Then
             Mensaje("El asiento pertenece a un histórico y no es posible su eliminación")
             Exit Sub

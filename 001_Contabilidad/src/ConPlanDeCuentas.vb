@@ -10,7 +10,7 @@ Public Class ConPlanDeCuentas
     Dim sentPlanes As New sentPlanes.Planes
     Dim conectar As New Funcion.Funcion
     Dim cnn As New SqlConnection
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     ''' <summary>
     ''' True means ds must be refetched before the next move. Save, delete, cancel, search and a
     ''' template change set it.
@@ -33,8 +33,8 @@ Public Class ConPlanDeCuentas
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     
     ''' <summary>
@@ -186,8 +186,7 @@ Public Class ConPlanDeCuentas
         TextBox5.DataBindings.Add(New Binding("Text", DsMover, "Table.SUBCUENTAMOD"))
 
         'Para que cargue en minuscula
-        Dim Linea As String = TxtConta1.Text
-        TxtConta1.SetText(Linea)
+        TxtConta1.SetText(TxtConta1.Text)
 
         ' From here TxtConta1 keeps the loaded number but no longer follows DsMover, so typing in
         ' it does not write back into DsMover.
@@ -199,14 +198,14 @@ Public Class ConPlanDeCuentas
         txtSiNo.Text = txtSiNo.Text.Trim
         TextBox4.Text = TextBox4.Text.Trim
         TextBox5.Text = TextBox5.Text.Trim
-        GuardarUnRatito()
+        GuardarUltimoComentario()
     End Sub
 
     ''' <summary>
     ''' Must run after the bindings have filled txtSiNo, because its TextChanged handler sets the Si
     ''' and No radios read here.
     ''' </summary>
-    Private Sub GuardarUnRatito()
+    Private Sub GuardarUltimoComentario()
         Try
             UltimoComentario(1) = TxtConta1.Cuenta
             UltimoComentario(2) = TextBox3.Text
@@ -248,8 +247,7 @@ Public Class ConPlanDeCuentas
         TextBox5.DataBindings.Add(New Binding("Text", DsMover, "Table.SUBCUENTAMOD"))
 
         'Para que cargue en minuscula
-        Dim Linea As String = TxtConta1.Text
-        TxtConta1.SetText(Linea)
+        TxtConta1.SetText(TxtConta1.Text)
 
         TxtConta1.DataBindings.Clear()
 
@@ -265,7 +263,7 @@ Public Class ConPlanDeCuentas
                 Exit For
             End If
         Next
-        GuardarUnRatito()
+        GuardarUltimoComentario()
     End Sub
 
 #End Region
@@ -478,7 +476,7 @@ Public Class ConPlanDeCuentas
     ''' under configuration/Usuario are updated, and missing keys are never created. The window flag
     ''' is stored as "1" for maximized and "0" otherwise.
     ''' </summary>
-    Private Sub ConPlanModelo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ConPlanDeCuentas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim aExe As System.Reflection.Assembly
         aExe = Reflection.Assembly.GetExecutingAssembly
         Dim sAux As String = aExe.Location
@@ -576,7 +574,7 @@ Public Class ConPlanDeCuentas
         Next
     End Sub
     ''' <summary>
-    ''' Key 27 is Escape. Closing the form also runs ConPlanModelo_Closing, which saves the
+    ''' Key 27 is Escape. Closing the form also runs ConPlanDeCuentas_Closing, which saves the
     ''' settings.
     ''' </summary>
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
@@ -594,7 +592,7 @@ Public Class ConPlanDeCuentas
     ''' fills comboModelo before VerificarDatos reads its SelectedValue. With no templates every
     ''' button ends disabled, including Grabar and Cancelar.
     ''' </summary>
-    Private Sub ConModelo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ConPlanDeCuentas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Label1.Visible = False
         TextBox1.Visible = False

@@ -550,7 +550,7 @@ Partial Public Class ConProcesos
             frm.ShowDialog()
             If frm.DialogResult = Windows.Forms.DialogResult.OK Then
                 Dim datos As Parametros
-                Dim moneda As New SentModelo.Modelo
+                Dim modelo As New SentModelo.Modelo
                 Dim ds As New DataSet
                 datos = frm.ResultadoBusqueda
                 ' Adding a binding pushes the chosen row's DESMODELO into Text and CODMODELO into
@@ -558,7 +558,7 @@ Partial Public Class ConProcesos
                 ' tying it to the DataSet, which is disposed next. "Table" is the default name
                 ' ADO.NET gives the first filled table.
                 TextBox3.DataBindings.Clear()
-                ds = moneda.DsRecorrerDescripcion(datos.CodBuscar)
+                ds = modelo.DsRecorrerDescripcion(datos.CodBuscar)
                 TextBox3.DataBindings.Add(New Windows.Forms.Binding("Text", ds, "Table.DESMODELO"))
                 TextBox3.DataBindings.Add(New Windows.Forms.Binding("Tag", ds, "Table.CODMODELO"))
                 TextBox3.DataBindings.Clear()
@@ -710,7 +710,7 @@ Partial Public Class ConProcesos
     ''' An enabled cmdAplicar is taken to mean there are changes not yet applied, so the prompt
     ''' appears only then. The form closes in every case, whatever the answer.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAceptar.Click
+    Private Sub cmdAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAceptar.Click
 
         If cmdAplicar.Enabled = True Then
             Dim frm As New frmMensaje

@@ -19,7 +19,7 @@ Partial Public Class Departamento
     ''' </summary>
     Dim cod_Empresa As Long = EmpCodigo
     Dim campo_clave_tablas As String
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     ''' <summary>
     ''' VerificarDatos reloads only while this is True. Saving, deleting and cancelling set it back
     ''' to True.
@@ -121,8 +121,8 @@ Partial Public Class Departamento
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
     'Sub que implementa el WinPopup
     Sub Mensaje(ByVal mensaje_desplegar As String)
@@ -289,12 +289,10 @@ Partial Public Class Departamento
     ''' </summary>
     Sub descri_tabla()
         'sentencia que obtiene el codigo de la tabla
-        Dim DesProd As Long = sentFuncion.Validar_Tabla("CODPAIS", "PAIS", "NUMPAIS", TextBox2.Text, cod_Empresa)
-        codPais = DesProd
+        codPais = sentFuncion.Validar_Tabla("CODPAIS", "PAIS", "NUMPAIS", TextBox2.Text, cod_Empresa)
         'Sentencia que obtiene la descripcion de la tabla
 
-        Dim LaDesProd As String = sentFuncion.Descripcion_Tabla("DESPAIS", "PAIS", "NUMPAIS", TextBox2.Text, cod_Empresa)
-        Label4.Text = LaDesProd
+        Label4.Text = sentFuncion.Descripcion_Tabla("DESPAIS", "PAIS", "NUMPAIS", TextBox2.Text, cod_Empresa)
     End Sub
     'Sub para mover entre los registros de la base "Primero"
     Private Sub cmdPrimero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrimero.Click

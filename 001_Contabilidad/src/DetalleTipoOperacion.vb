@@ -55,18 +55,18 @@ Public Class DetalleTipoOperacion
         End Try
     End Sub
 
-    Private Sub BuscarCuenta_BackColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.BackColorChanged
+    Private Sub _BackColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.BackColorChanged
         ' The gradient is stretched over the whole client area, so size and colour changes need a
         ' full repaint.
         Me.Refresh()
     End Sub
-    Private Sub BuscarCuenta_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        color1 = Me.TopLeftColor.Color.Name.ToString
-        color2 = Me.BottomRightColor.Color.Name.ToString
+        color1 = Me.TopLeftColor.Color.Name
+        color2 = Me.BottomRightColor.Color.Name
 
     End Sub
 
@@ -160,7 +160,7 @@ Public Class DetalleTipoOperacion
         Next
     End Sub
 
-    Private Sub frmMensaje_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim thisAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim ruta As String = thisAssembly.Location()
         ruta = System.IO.Path.GetDirectoryName(ruta)

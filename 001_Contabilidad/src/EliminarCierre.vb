@@ -26,8 +26,8 @@ Public Class EliminarCierre
         Me.Refresh()
         ' The colour names kept here are what _Closing writes back and Configuraciones reads with
         ' ColorDesdeNombre, by name, or as hex ARGB when the name is not a known colour.
-        color1 = TopLeftColor.Color.Name.ToString()
-        color2 = BottomRightColor.Color.Name.ToString()
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     'This paints the background of the current form
@@ -84,7 +84,7 @@ Public Class EliminarCierre
         ' The gradient depends on the client size, so a resize must repaint it.
         Me.Refresh()
     End Sub
-    Private Sub Anular_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' AsignarEventos must run before Texto, or the generic fonts it sets would override the
         ' bold fonts Texto applies.
         AsignarEventos(Me)
@@ -153,7 +153,7 @@ Public Class EliminarCierre
                     TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre((xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
                 End If
                 If xmlNodo.Attributes.GetNamedItem("key").Value = "MadreColor2" Then
-                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(CStr(xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre((xmlNodo.Attributes.GetNamedItem("value").Value).ToString)
                 End If
             End If
         Next
@@ -192,7 +192,7 @@ Public Class EliminarCierre
         ' 27 is Escape.
         If tecla = 27 Then Close()
     End Sub
-    Private Sub btAceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEliminar.Click
+    Private Sub cmdEliminar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEliminar.Click
         Call Eliminar()
     End Sub
     Private Sub Eliminar()

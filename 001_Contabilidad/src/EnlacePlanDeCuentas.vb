@@ -8,7 +8,7 @@ Public Class EnlacePlanDeCuentas
 
     Dim conectar As New Funcion.Funcion
     Dim cnn As New SqlClient.SqlConnection
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     Dim ds As New DataSet
     Dim ds2 As New DataSet
@@ -26,8 +26,8 @@ Public Class EnlacePlanDeCuentas
         ' Color.Name is stored for the config file. A named colour round-trips (SteelBlue gives
         ' "SteelBlue"). A custom colour's Name is its ARGB hex text, which ColorDesdeNombre maps
         ' back.
-        Me.Color1 = TopLeftColor.Color.Name.ToString
-        Me.Color2 = BottomRightColor.Color.Name.ToString
+        Me.Color1 = TopLeftColor.Color.Name
+        Me.Color2 = BottomRightColor.Color.Name
 
 
     End Sub
@@ -249,7 +249,7 @@ Public Class EnlacePlanDeCuentas
         Me.TextBox5.Text = Me.TextBox5.Text.Trim
 
         ' Keeps a copy of the current account for copiarComentario.
-        Me.GuardarUnRatito()
+        Me.GuardarUltimoComentario()
 
     End Sub
     Private Sub AsignarDataBindsPlanes(ByVal ds2 As DataSet)
@@ -292,7 +292,7 @@ Public Class EnlacePlanDeCuentas
     ''' Six slots, 0 to 5. Only 1 to 5 are used.
     ''' </summary>
     Dim UltimoComentario() As String = New String(5) {}
-    Private Sub GuardarUnRatito()
+    Private Sub GuardarUltimoComentario()
         Try
 
             Me.UltimoComentario(1) = Me.TxtConta1.Cuenta
@@ -398,7 +398,7 @@ Public Class EnlacePlanDeCuentas
         Me.CargarDatos = True
 
 
-        Me.GuardarUnRatito()
+        Me.GuardarUltimoComentario()
 
 
     End Sub
@@ -657,14 +657,14 @@ Public Class EnlacePlanDeCuentas
     End Sub
     Public Sub Eliminar()
 
-        Dim ew As New frmMensaje
-        ew.lblMensaje.Text = "Desea eliminar la cuenta contable " & Me.TxtConta1.Text & "?"
-        ew.ShowDialog()
+        Dim objMensaje As New frmMensaje
+        objMensaje.lblMensaje.Text = "Desea eliminar la cuenta contable " & Me.TxtConta1.Text & "?"
+        objMensaje.ShowDialog()
         ' Only Yes deletes. The prompt shows the current account number, while the row removed is
         ' the link keyed by TextBox1.
-        If ew.DialogResult = Windows.Forms.DialogResult.Yes Then
+        If objMensaje.DialogResult = Windows.Forms.DialogResult.Yes Then
 
-            ew.Dispose()
+            objMensaje.Dispose()
             If Me.sentPlanes.Eliminar(Me.TextBox1.Text.Trim) Then
                 Me.CargarDatos = True
                 Me.Limpiar()
@@ -673,7 +673,7 @@ Public Class EnlacePlanDeCuentas
                 Me.Mensaje("El registro no se ha eliminado para proteger datos relacionados")
             End If
         Else
-            ew.Dispose()
+            objMensaje.Dispose()
         End If
 
     End Sub
@@ -681,7 +681,7 @@ Public Class EnlacePlanDeCuentas
     ''' Only existing "add" entries under configuration/Usuario whose key matches are updated;
     ''' missing keys are not created. Color1 and Color2 are assigned only in ColorChanged.
     ''' </summary>
-    Private Sub ConPlanModelo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub EnlacePlanDeCuentas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'CARGA CONFIG
 
 
@@ -788,7 +788,7 @@ Public Class EnlacePlanDeCuentas
 
 #Region "EVENTOS"
 
-    Private Sub ConModelo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EnlacePlanDeCuentas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Principal.AsignarEventos(Me)
 
@@ -1022,7 +1022,7 @@ Public Class EnlacePlanDeCuentas
 
     End Sub
 
-    Private Sub ConPlanDeCuentas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub EnlacePlanDeCuentas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient is sized to ClientRectangle, so the whole window is repainted on resize.
         Me.Refresh()
     End Sub
@@ -1235,7 +1235,7 @@ Public Class EnlacePlanDeCuentas
         End Try
         rutaEXE = rutaEXE + "\DsInfPlanDeCuentas.xsd"
         Dim frm As New VerInformes
-        Dim iii As New InfPlanDeCuentas
+        Dim reporte As New InfPlanDeCuentas
         frm.CrystalReportViewer1.DisplayGroupTree = frm.CrystalReportViewer1.DisplayGroupTree
         Dim resultado As String = Me.comboModelo.Text
         ' Capitalises the model name: "GENERAL" becomes "General".
@@ -1245,10 +1245,10 @@ Public Class EnlacePlanDeCuentas
             resto += resultado.Substring(i, 1)
         Next
         Dim resultadonorma As String = resultado2.ToUpper + resto.ToLower
-        Dim tamanorma As String = "Modelo = " + resultadonorma
+        Dim tituloModelo As String = "Modelo = " + resultadonorma
 
-        iii.SetDataSource(ds.InfPlanDeCuentasModelo(rutaEXE, Principal.EmpCodigo, Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, Me.comboModelo.SelectedValue, tamanorma, Principal.TAMANO4))
-        frm.CrystalReportViewer1.ReportSource = iii
+        reporte.SetDataSource(ds.InfPlanDeCuentasModelo(rutaEXE, Principal.EmpCodigo, Principal.EmpDescripcion, Principal.SucCodigo, Principal.SucDescripcion, Me.comboModelo.SelectedValue, tituloModelo, Principal.TAMANO4))
+        frm.CrystalReportViewer1.ReportSource = reporte
         frm.WindowState = FormWindowState.Maximized
         frm.Show()
 

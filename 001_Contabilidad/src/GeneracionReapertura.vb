@@ -34,9 +34,7 @@ Public Class GeneracionReapertura
     ''' Always dd/MM/yyyy, whatever the culture. This matches the MaxLength of 10 on the date boxes.
     ''' </summary>
     Private Function funFecha() As String
-        Dim vresul As String
-        vresul = Format(Now, "dd") + "/" + Format(Now, "MM") + "/" + Format(Now, "yyyy")
-        funFecha = vresul
+        funFecha = Format(Now, "dd") + "/" + Format(Now, "MM") + "/" + Format(Now, "yyyy")
     End Function
     Private Sub Limpiar()
         TextBox1.Text = ""
@@ -467,7 +465,7 @@ Public Class GeneracionReapertura
         TxtMoneda2.Text = CStr(rbCotizacion2Venta.Tag)
         TxtMoneda2.TextoSQL(TxtMoneda2.Text)
     End Sub
-    Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
+    Private Sub cmdSalir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSalir.Click
         Me.Close()
     End Sub
 
@@ -523,7 +521,7 @@ Public Class GeneracionReapertura
         cmdGenerar.ForeColor = System.Drawing.Color.Black
     End Sub
 
-    Private Sub cmdCancelar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
+    Private Sub cmdGenerar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdGenerar.MouseMove
         cmdGenerar.ForeColor = System.Drawing.Color.LightSeaGreen
     End Sub
 

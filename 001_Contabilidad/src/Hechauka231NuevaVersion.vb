@@ -188,10 +188,8 @@ Public Class Hechauka231NuevaVersion
         ' name whatever the regional short date format is.
         Dim DiA As String = Now.ToString("dd")
         Dim MeS As String = Now.ToString("MM")
-        Dim ANogua As String = Now.ToString("yyyy")
-        Dim Fecha As String
-        Fecha = ANogua & MeS
-        Return Fecha
+        Dim Anio As String = Now.ToString("yyyy")
+        Return Anio & MeS
     End Function
 
     Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

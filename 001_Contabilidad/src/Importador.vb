@@ -32,7 +32,7 @@ Public Class Importador
         WinPopup1.WinPopupGosth = True
     End Sub
 
-    Private Sub CmdAbrir3_Click(sender As Object, e As System.EventArgs) Handles CmdAbrir1.Click
+    Private Sub CmdAbrir1_Click(sender As Object, e As System.EventArgs) Handles CmdAbrir1.Click
         Leer()
     End Sub
     Public Sub Leer()
@@ -182,8 +182,8 @@ Public Class Importador
         Me.Refresh()
         ' Color names are kept so that the Closing handler can write them to ElriVo.xml.
         ' Configuraciones restores them with ColorDesdeNombre.
-        Color1 = TopLeftColor.Color.Name.ToString()
-        Color2 = BottomRightColor.Color.Name.ToString()
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
 
     End Sub
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -224,21 +224,21 @@ Public Class Importador
     Public Sub Configuraciones()
 
         Dim fileXML As System.IO.FileInfo
-        Dim xdoc As System.Xml.XmlDocument
+        Dim documentoXml As System.Xml.XmlDocument
         Dim xNode As System.Xml.XmlNode
-        Dim XRuta As String
-        Dim sURLAssembly As String
-        Dim aAsm As System.Reflection.Assembly
-        aAsm = System.Reflection.Assembly.GetExecutingAssembly
-        sURLAssembly = aAsm.Location
-        XRuta = sURLAssembly
-        XRuta = System.IO.Path.GetDirectoryName(sURLAssembly)
+        Dim carpeta As String
+        Dim Ruta As String
+        Dim ensamblado As System.Reflection.Assembly
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly
+        Ruta = ensamblado.Location
+        carpeta = Ruta
+        carpeta = System.IO.Path.GetDirectoryName(Ruta)
         ' Settings live in ElriVo.xml beside the executing assembly, under configuration/Usuario
         ' as add elements with key and value.
-        fileXML = New System.IO.FileInfo(XRuta & "\ElriVo.xml")
-        xdoc = New System.Xml.XmlDocument
-        xdoc.Load(fileXML.FullName)
-        For Each xNode In xdoc.Item("configuration").Item("Usuario")
+        fileXML = New System.IO.FileInfo(carpeta & "\ElriVo.xml")
+        documentoXml = New System.Xml.XmlDocument
+        documentoXml.Load(fileXML.FullName)
+        For Each xNode In documentoXml.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
                 If xNode.Attributes.GetNamedItem("key").Value = "ImportarPlan" Then
                     ' Only the value "1" maximizes the window. Any other value restores it to
@@ -258,23 +258,23 @@ Public Class Importador
             End If
         Next
     End Sub
-    Private Sub ImportarPlan_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Importador_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim fileXML As System.IO.FileInfo
-        Dim xdoc As System.Xml.XmlDocument
+        Dim documentoXml As System.Xml.XmlDocument
         Dim xNode As System.Xml.XmlNode
-        Dim XRuta As String
-        Dim sURLAssembly As String
-        Dim aAsm As System.Reflection.Assembly
-        aAsm = System.Reflection.Assembly.GetExecutingAssembly
-        sURLAssembly = aAsm.Location
-        XRuta = sURLAssembly
-        XRuta = System.IO.Path.GetDirectoryName(sURLAssembly)
-        fileXML = New System.IO.FileInfo(XRuta & "\ElriVo.xml")
-        xdoc = New System.Xml.XmlDocument
-        xdoc.Load(fileXML.FullName)
+        Dim carpeta As String
+        Dim Ruta As String
+        Dim ensamblado As System.Reflection.Assembly
+        ensamblado = System.Reflection.Assembly.GetExecutingAssembly
+        Ruta = ensamblado.Location
+        carpeta = Ruta
+        carpeta = System.IO.Path.GetDirectoryName(Ruta)
+        fileXML = New System.IO.FileInfo(carpeta & "\ElriVo.xml")
+        documentoXml = New System.Xml.XmlDocument
+        documentoXml.Load(fileXML.FullName)
         ' Only existing add entries are updated. A missing key is not created, so its setting is
         ' not saved.
-        For Each xNode In xdoc.Item("configuration").Item("Usuario")
+        For Each xNode In documentoXml.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
                 If xNode.Attributes.GetNamedItem("key").Value = "ImportarPlan" Then
                     If Me.WindowState = FormWindowState.Maximized Then
@@ -291,7 +291,7 @@ Public Class Importador
                 End If
             End If
         Next
-        xdoc.Save(fileXML.FullName)
+        documentoXml.Save(fileXML.FullName)
     End Sub
     Public Sub cargarModelo()
         comboModelo.DataSource = sentPlanes.ComBoBoxModelo().Tables("Table")
@@ -554,8 +554,8 @@ Public Class Importador
         Dim sql As String = ""
         Dim Funcion As New Funcion.Funcion
         Dim connectionUpd As New SqlConnection
-        Dim sca As BD.ABD = New BD.ABD
-        connectionUpd = sca.Abrir()
+        Dim objBD As BD.ABD = New BD.ABD
+        connectionUpd = objBD.Abrir()
         Dim maximo As Long
         maximo = Funcion.MaximoMas1("CODPLANCUENTAMOD", "PLANES", connectionUpd)
 
@@ -592,7 +592,7 @@ Public Class Importador
             Me.Mensaje("Ha ocurrido un error al grabar las cuentas en su modelo")
         End If
     End Sub
-    Private Sub ImportarPlan_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Importador_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Refresh repaints the whole gradient so it stretches with the new size.
         Me.Refresh()
     End Sub

@@ -30,7 +30,7 @@ Partial Public Class Informes
         Dim Hasta_Cuenta As String
 
         Dim Cuenta As String
-        Dim Cursor As String
+        Dim NumCta As String
 
         Dim NuevaDescripcion As String
         Dim SubCuenta As Integer
@@ -51,7 +51,7 @@ Partial Public Class Informes
         Cnn2 = _abd.Abrir
 
         Dim VariacionPatrimonialNegativa As Decimal
-        Dim NelgativosAcumulados2 As Decimal
+        Dim NegativosAcumulados2 As Decimal
         Dim HAC As Decimal
         Dim Iddetallelibrocontable As Long
         Dim NivelActual As Integer
@@ -293,20 +293,20 @@ Partial Public Class Informes
                                     ' Sign rules: income, checked first in every pass, is credit
                                     ' minus debit. Assets in pass 0 are debit minus credit. Equity
                                     ' in pass 2 and liabilities in pass 1 are credit minus debit.
-                                    Cursor = dar.Item("NUMPLANCUENTA")
+                                    NumCta = dar.Item("NUMPLANCUENTA")
                                     ' Substring throws when the account number is shorter than the
                                     ' prefix being compared. The empty Catch swallows that, and
                                     ' execution continues at A.
-                                    Orden = CLng(Val(Cursor.Substring(0, Len(Ingresos))))
+                                    Orden = CLng(Val(NumCta.Substring(0, Len(Ingresos))))
                                     If Orden = Val(Ingresos) Then
                                         'Caso de los Ingresos
                                         VariacionPatrimonialNegativa = SaldoHaber - SaldoDebe
                                         GoTo A
                                     End If
-                                    Cursor = dar.Item("NUMPLANCUENTA")
+                                    NumCta = dar.Item("NUMPLANCUENTA")
                                     If I = 0 Then
                                         'es con el Activo
-                                        Orden = CLng(Val(Cursor.Substring(0, Len(Activo))))
+                                        Orden = CLng(Val(NumCta.Substring(0, Len(Activo))))
                                         If Orden = Val(Activo) Then
                                             VariacionPatrimonialNegativa = SaldoDebe - SaldoHaber
                                             GoTo A
@@ -314,15 +314,15 @@ Partial Public Class Informes
                                     End If
                                     If I = 2 Then
                                         'es con cuatro
-                                        Orden = CLng(Val(Cursor.Substring(0, Len(Patrimonio))))
+                                        Orden = CLng(Val(NumCta.Substring(0, Len(Patrimonio))))
                                         If Orden = Val(Patrimonio) Then
                                             VariacionPatrimonialNegativa = SaldoHaber - SaldoDebe
                                             GoTo A
                                         End If
                                     End If
-                                    If I = 1 And Val(Cursor.Substring(0, Len(Patrimonio))) <> Val(Patrimonio) Then
+                                    If I = 1 And Val(NumCta.Substring(0, Len(Patrimonio))) <> Val(Patrimonio) Then
                                         'es con el dos
-                                        Orden = CLng(Val(Cursor.Substring(0, Len(Pasivo))))
+                                        Orden = CLng(Val(NumCta.Substring(0, Len(Pasivo))))
                                         If Orden = Val(Pasivo) Then
                                             VariacionPatrimonialNegativa = SaldoHaber - SaldoDebe
                                             GoTo A
@@ -391,8 +391,8 @@ A:                              If Nivel <= HastaNivel Then
                                                 Objetivo.Item("Numero1") = VariacionPatrimonialNegativa
                                                 ' Keeps the first nonzero level-2 balance of the
                                                 ' pass. Level-5 rows later reuse it as Numero1.
-                                                If NelgativosAcumulados2 = 0 Then
-                                                    NelgativosAcumulados2 = VariacionPatrimonialNegativa
+                                                If NegativosAcumulados2 = 0 Then
+                                                    NegativosAcumulados2 = VariacionPatrimonialNegativa
                                                 End If
                                             Case 3
 
@@ -441,7 +441,7 @@ A:                              If Nivel <= HastaNivel Then
                                                 Objetivo.Item("Numero5") = VariacionPatrimonialNegativa
                                                 ' Level-5 rows repeat the first level-2 balance of
                                                 ' this pass in Numero1, not their own amount.
-                                                Objetivo.Item("Numero1") = NelgativosAcumulados2
+                                                Objetivo.Item("Numero1") = NegativosAcumulados2
 
                                         End Select
                                         'ASIGNACION DE LA DESCRIPCION DEL NIVEL EN EL IMPRESO
@@ -483,7 +483,7 @@ A:                              If Nivel <= HastaNivel Then
             End Try
             ' The level-2 carry value only applies within one pass: assets, liabilities and equity
             ' each start over.
-            NelgativosAcumulados2 = 0
+            NegativosAcumulados2 = 0
         Next I
 
         Finally
@@ -521,7 +521,7 @@ A:                              If Nivel <= HastaNivel Then
         Dim Hasta_Cuenta As String
 
         Dim Cuenta As String
-        Dim Cursor As String
+        Dim NumCta As String
 
         Dim _RECIBE_INGRESOS_QUE_SON_NEGATIVOS As String
 
@@ -533,7 +533,7 @@ A:                              If Nivel <= HastaNivel Then
         Dim _Anterior As String
 
         Dim VariacionPatrimonialNegativa As Decimal
-        Dim NelgativosAcumulados2 As Decimal
+        Dim NegativosAcumulados2 As Decimal
         Dim HAC As Decimal
         Dim Iddetallelibrocontable As Long
         Dim NivelActual As Integer
@@ -731,17 +731,17 @@ A:                              If Nivel <= HastaNivel Then
                                 SaldoHaber = dar2.Item("SumasHaber")
                                 Try
 
-                                    Cursor = dar.Item("NUMPLANCUENTA")
+                                    NumCta = dar.Item("NUMPLANCUENTA")
                                     ' The net balance is credit minus debit for income and debit
                                     ' minus credit for expenses.
-                                    Orden = CLng(Val(Cursor.Substring(0, Len(Ingresos))))
+                                    Orden = CLng(Val(NumCta.Substring(0, Len(Ingresos))))
                                     If Orden = Val(Ingresos) Then
                                         'Caso de los Ingresos
                                         VariacionPatrimonialNegativa = Convert.ToDecimal(SaldoHaber) - Convert.ToDecimal(SaldoDebe)
                                         GoTo A
                                     End If
                                     'EGRESOS
-                                    Orden = CLng(Val(Cursor.Substring(0, Len(Egresos))))
+                                    Orden = CLng(Val(NumCta.Substring(0, Len(Egresos))))
                                     If Orden = Val(Egresos) Then
                                         'Caso de los Egresos
                                         VariacionPatrimonialNegativa = Convert.ToDecimal(SaldoDebe) - Convert.ToDecimal(SaldoHaber)
@@ -803,8 +803,8 @@ A:                              If VariacionPatrimonialNegativa <> 0 Then
                                                 Objetivo.Item("Numero1") = VariacionPatrimonialNegativa
 
 
-                                                If NelgativosAcumulados2 = 0 Then
-                                                    NelgativosAcumulados2 = VariacionPatrimonialNegativa
+                                                If NegativosAcumulados2 = 0 Then
+                                                    NegativosAcumulados2 = VariacionPatrimonialNegativa
                                                 End If
 
                                             Case 3
@@ -834,7 +834,7 @@ A:                              If VariacionPatrimonialNegativa <> 0 Then
                                                 Objetivo.Item("Campo2") = dar.Item("NUMPLANCUENTA")
                                                 Objetivo.Item("Campo3") = Espacios
                                                 Objetivo.Item("Numero5") = VariacionPatrimonialNegativa
-                                                Objetivo.Item("Numero1") = NelgativosAcumulados2
+                                                Objetivo.Item("Numero1") = NegativosAcumulados2
 
 
                                         End Select
@@ -875,7 +875,7 @@ A:                              If VariacionPatrimonialNegativa <> 0 Then
             Finally
             End Try
             ' The level-2 carry value is cleared so expenses do not reuse the income figure.
-            NelgativosAcumulados2 = 0
+            NegativosAcumulados2 = 0
 
             M = M + 1
         Loop

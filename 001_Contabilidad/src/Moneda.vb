@@ -19,7 +19,7 @@ Public Class Moneda
     Private estado As Integer = 0
     Private decimales As Integer = 1
     Private canDecimales As Integer
-    Private ann As New Funcion.Sistema
+    Private sentSistema As New Funcion.Sistema
     Private CargarDatos As Boolean = True
     Private ds As New DataSet
     Private ds2 As New DataSet
@@ -114,12 +114,12 @@ Public Class Moneda
     End Sub
 
     Private Sub Salir(ByVal sender As Object, ByVal e As KeyPressEventArgs)
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
         ' The character code of Escape is 27, the same value as Keys.Escape, so the enum can be
         ' compared with the character code. The other handlers compare Keys.Enter (13) and
         ' Keys.None (0) the same way.
-        If CHR = System.Windows.Forms.Keys.Escape Then
+        If KeyAscii = System.Windows.Forms.Keys.Escape Then
             Me.Close()
         End If
     End Sub
@@ -272,7 +272,7 @@ Public Class Moneda
         Cancelar()
     End Sub
 
-    Private Sub cmdBuscarCodigo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuscar.Click
+    Private Sub cmdBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuscar.Click
         Buscar()
     End Sub
 
@@ -513,53 +513,53 @@ Public Class Moneda
     End Sub
 
     Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             TextBox3.Focus()
         End If
 
         ' A character with code 0 is swallowed. Enter moves on through TextBox2, TextBox3, Si, No,
         ' CheckBox1 and TextBox5, then to Grabar or Nuevo.
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
 
     End Sub
 
     Private Sub TextBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             Si.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
 
     End Sub
 
     Private Sub TextBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox4.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             TextBox5.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             ' In browse mode Grabar is disabled, so Enter goes back to Nuevo instead.
             If cmdGrabar.Enabled Then
                 cmdGrabar.Focus()
@@ -568,7 +568,7 @@ Public Class Moneda
             End If
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
@@ -586,14 +586,14 @@ Public Class Moneda
     End Sub
 
     Private Sub CheckBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CheckBox1.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             TextBox5.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
@@ -604,8 +604,8 @@ Public Class Moneda
         Me.Refresh()
         ' Keep the names rather than the Color values, because Configuraciones reads them back
         ' through ColorDesdeNombre.
-        color1 = Me.TopLeftColor.Color.Name.ToString
-        color2 = Me.BottomRightColor.Color.Name.ToString
+        color1 = Me.TopLeftColor.Color.Name
+        color2 = Me.BottomRightColor.Color.Name
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
@@ -731,13 +731,13 @@ Public Class Moneda
 
     Private Sub DGStyle()
 
-        Dim bol As New DataGridTableStyle
+        Dim ts As New DataGridTableStyle
         Dim cs As DataGridTextBoxColumn
         ' A DataGrid applies a table style only when its MappingName matches the bound table's
         ' name, and a column style only when its MappingName matches a column. These names must
         ' match what CargarCotizacion returns.
-        bol.MappingName = "Table"
-        bol.AlternatingBackColor = Color.LightGray
+        ts.MappingName = "Table"
+        ts.AlternatingBackColor = Color.LightGray
 
         cs = New DataGridTextBoxColumn
         With cs
@@ -745,7 +745,7 @@ Public Class Moneda
             .HeaderText = "Fecha"
             .Width = 90
         End With
-        bol.GridColumnStyles.Add(cs)
+        ts.GridColumnStyles.Add(cs)
 
         cs = New DataGridTextBoxColumn
         With cs
@@ -753,7 +753,7 @@ Public Class Moneda
             .HeaderText = "Compra"
             .Width = 80
         End With
-        bol.GridColumnStyles.Add(cs)
+        ts.GridColumnStyles.Add(cs)
 
         cs = New DataGridTextBoxColumn
         With cs
@@ -762,11 +762,11 @@ Public Class Moneda
             .Width = 80
         End With
 
-        bol.GridColumnStyles.Add(cs)
+        ts.GridColumnStyles.Add(cs)
 
-        bol.SelectionBackColor = Color.PaleTurquoise
+        ts.SelectionBackColor = Color.PaleTurquoise
         Me.dGCotizacion.TableStyles.Clear()
-        Me.dGCotizacion.TableStyles.Add(bol)
+        Me.dGCotizacion.TableStyles.Add(ts)
         Me.dGCotizacion.ReadOnly = True
 
 
@@ -793,14 +793,14 @@ Public Class Moneda
 #Region "TextBox de la grilla"
 
     Private Sub txtmoneda2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda2.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             Me.cmdGrabarCoti.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
 
@@ -926,34 +926,34 @@ Public Class Moneda
     End Sub
 
     Private Sub TextBox6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox6.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
         'ingresa la fecha del sistema
-        If CHR = 42 Then
+        If KeyAscii = 42 Then
             ' Handled keeps the key's own character out of the box once the date is written.
             Me.TextBox6.Text = funFecha()
             e.Handled = True
         End If
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             Me.TxtMoneda1.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub txtmoneda1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda1.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             Me.TxtMoneda2.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
@@ -1089,27 +1089,27 @@ Public Class Moneda
     End Sub
 
     Private Sub No_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles No.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             CheckBox1.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub Si_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Si.KeyPress
-        Dim CHR As Short
-        CHR = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        If CHR = System.Windows.Forms.Keys.Enter Then
+        If KeyAscii = System.Windows.Forms.Keys.Enter Then
             No.Focus()
         End If
 
-        If CHR = System.Windows.Forms.Keys.None Then
+        If KeyAscii = System.Windows.Forms.Keys.None Then
             e.Handled = True
         End If
     End Sub

@@ -3,7 +3,7 @@ Public Class NombreContacto2
     Dim sentFuncion As New Funcion.Funcion
     Dim estado As Integer = 0
     Dim campo_clave_tablas As Long
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim retentor As Integer
     Private sentContacto As New SentContactoC.ContactoC
     Private CargarDatos As Boolean = True
@@ -21,8 +21,8 @@ Public Class NombreContacto2
         ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         Me.Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Paints the whole client area with a diagonal gradient from TopLeftColor to BottomRightColor
@@ -360,7 +360,7 @@ Public Class NombreContacto2
     ''' </summary>
     Private Sub AsignarEventos(ByVal elControl As Windows.Forms.Control)
 
-        Dim Fuente As New Funcion.Funcion
+        Dim oFunc As New Funcion.Funcion
         ' Each configured size is raised by a quarter point, e.g. 8 becomes 8.25.
         Dim tamanoFuente1 As Single = TAMANO1 + 0.25
         Dim tamanoFuente2 As Single = TAMANO2 + 0.25
@@ -373,22 +373,22 @@ Public Class NombreContacto2
 
             If c.GetType.Name = "TextBox" Or c.GetType.Name = "RadioButton" Or c.GetType.Name = "TxtConta" Or c.GetType.Name = "ComboBox" Or c.GetType.Name = "CheckedListBox" Then
                 c.Font = New Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, 0)
-                c.ForeColor = Color.FromArgb(CByte(Fuente.ColorRed(CONCOLOR1)), CByte(Fuente.ColorGreen(CONCOLOR1)), CByte(Fuente.ColorBlue(CONCOLOR1)))
+                c.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(CONCOLOR1)), CByte(oFunc.ColorGreen(CONCOLOR1)), CByte(oFunc.ColorBlue(CONCOLOR1)))
             End If
 
             If c.GetType.Name = "Label" Or c.GetType.Name = "GroupBox" Then
                 c.Font = New Font("Microsoft Sans Serif", tamanoFuente2, FontStyle.Regular, GraphicsUnit.Point, 0)
-                c.ForeColor = Color.FromArgb(CByte(Fuente.ColorRed(CONCOLOR2)), CByte(Fuente.ColorGreen(CONCOLOR2)), CByte(Fuente.ColorBlue(CONCOLOR2)))
+                c.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(CONCOLOR2)), CByte(oFunc.ColorGreen(CONCOLOR2)), CByte(oFunc.ColorBlue(CONCOLOR2)))
             End If
 
             If c.GetType.Name = "CheckBox" Then
                 c.Font = New Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, 0)
-                c.ForeColor = Color.FromArgb(CByte(Fuente.ColorRed(CONCOLOR4)), CByte(Fuente.ColorGreen(CONCOLOR4)), CByte(Fuente.ColorBlue(CONCOLOR4)))
+                c.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(CONCOLOR4)), CByte(oFunc.ColorGreen(CONCOLOR4)), CByte(oFunc.ColorBlue(CONCOLOR4)))
             End If
 
             If c.GetType.Name = "Button" Then
                 c.Font = New Font("Microsoft Sans Serif", tamanoFuente3, FontStyle.Regular, GraphicsUnit.Point, 0)
-                c.ForeColor = Color.FromArgb(CByte(Fuente.ColorRed(CONCOLOR3)), CByte(Fuente.ColorGreen(CONCOLOR3)), CByte(Fuente.ColorBlue(CONCOLOR3)))
+                c.ForeColor = Color.FromArgb(CByte(oFunc.ColorRed(CONCOLOR3)), CByte(oFunc.ColorGreen(CONCOLOR3)), CByte(oFunc.ColorBlue(CONCOLOR3)))
             End If
 
         Next
@@ -403,7 +403,7 @@ Public Class NombreContacto2
             Me.Close()
         End If
     End Sub
-    Private Sub NombrContacto2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub NombreContacto2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Texto()
         Limpiar()

@@ -220,8 +220,8 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Color1 and Color2 are assigned here and in Configuraciones. The Closing handler writes
         ' exactly these two strings back to ElriVo.xml. Configuraciones rebuilds them with
         ' ColorDesdeNombre.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
 
     End Sub
 
@@ -247,7 +247,7 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
     End Sub
 
     Private Sub AsignarEventos(ByVal elControl As System.Windows.Forms.Control)
-        Dim Encriptar As New Funcion.Funcion
+        Dim oFunc As New Funcion.Funcion
         ' Sizes are the shared Principal values plus a quarter point. For example, 8 becomes 8.25.
         Dim TamanoFuente1 As Single = Principal.TAMANO1 + 0.25
         Dim TamanoFuente2 As Single = Principal.TAMANO2 + 0.25
@@ -269,21 +269,21 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
                 unControl.GetType.Name = "CheckedListBox" _
             Then
                 unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", TamanoFuente1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                unControl.ForeColor = Color.FromArgb(CType(Encriptar.ColorRed(Principal.CONCOLOR1), Byte), CType(Encriptar.ColorGreen(Principal.CONCOLOR1), Byte), CType(Encriptar.ColorBlue(Principal.CONCOLOR1), Byte))
+                unControl.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(Principal.CONCOLOR1), Byte), CType(oFunc.ColorGreen(Principal.CONCOLOR1), Byte), CType(oFunc.ColorBlue(Principal.CONCOLOR1), Byte))
             End If
             If unControl.GetType.Name = "Label" Or _
                 unControl.GetType.Name = "GroupBox" _
             Then
                 unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", TamanoFuente2, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                unControl.ForeColor = Color.FromArgb(CType(Encriptar.ColorRed(Principal.CONCOLOR2), Byte), CType(Encriptar.ColorGreen(Principal.CONCOLOR2), Byte), CType(Encriptar.ColorBlue(Principal.CONCOLOR2), Byte))
+                unControl.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(Principal.CONCOLOR2), Byte), CType(oFunc.ColorGreen(Principal.CONCOLOR2), Byte), CType(oFunc.ColorBlue(Principal.CONCOLOR2), Byte))
             End If
             If unControl.GetType.Name = "CheckBox" Then
                 unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", TamanoFuente1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                unControl.ForeColor = Color.FromArgb(CType(Encriptar.ColorRed(Principal.CONCOLOR4), Byte), CType(Encriptar.ColorGreen(Principal.CONCOLOR4), Byte), CType(Encriptar.ColorBlue(Principal.CONCOLOR4), Byte))
+                unControl.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(Principal.CONCOLOR4), Byte), CType(oFunc.ColorGreen(Principal.CONCOLOR4), Byte), CType(oFunc.ColorBlue(Principal.CONCOLOR4), Byte))
             End If
             If unControl.GetType.Name = "Button" Then
                 unControl.Font = New System.Drawing.Font("Microsoft Sans Serif", TamanoFuente3, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-                unControl.ForeColor = Color.FromArgb(CType(Encriptar.ColorRed(Principal.CONCOLOR3), Byte), CType(Encriptar.ColorGreen(Principal.CONCOLOR3), Byte), CType(Encriptar.ColorBlue(Principal.CONCOLOR3), Byte))
+                unControl.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(Principal.CONCOLOR3), Byte), CType(oFunc.ColorGreen(Principal.CONCOLOR3), Byte), CType(oFunc.ColorBlue(Principal.CONCOLOR3), Byte))
             End If
         Next
     End Sub
@@ -304,14 +304,14 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
 #End Region
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoConInventario_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' When the application path ends in "bin", the last four characters ("\bin") are removed.
         ' For example, C:\App\bin becomes C:\App. A path shorter than three characters makes
         ' Substring throw, which is swallowed, and Finally still appends the file name.
         Direccion = sentSistema.AppPath(False)
         Try
-            Dim Ruta As String = Direccion.Substring(Direccion.Length - 3, 3)
-            If Ruta = "bin" Then
+            Dim carpetaFinal As String = Direccion.Substring(Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 Direccion = Direccion.Substring(0, Direccion.Length - 4)
             End If
         Catch ex As Exception
@@ -356,8 +356,8 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
                 End If
             End If
         Next nodo
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
 #End Region
@@ -366,7 +366,7 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
     ''' Rewrites the same file that Configuraciones read. Only keys already present are updated and
     ''' none are added. The whole document is saved even if neither key matched.
     ''' </summary>
-    Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoConInventario_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim assem As Assembly = Assembly.GetExecutingAssembly()
         Dim assemblyDirectory As String = assem.Location
         Dim carpeta As String = assemblyDirectory
@@ -395,7 +395,7 @@ Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Close()
     End Sub
 
-    Private Sub RangoLibroDiario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoConInventario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient depends on ClientRectangle, so a resize must repaint the whole background.
         Me.Refresh()
         ' A maximised window is put straight back to Normal, keeping the fixed 424x200 layout that

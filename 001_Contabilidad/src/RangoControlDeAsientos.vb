@@ -250,8 +250,8 @@ Public Class RangoControlDeAsientos
         Me.Refresh()
         ' The names are kept so the Closing handler can store them in ElriVo.xml. Refresh
         ' repaints the gradient at once.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Paints the whole client area with a diagonal gradient from TopLeftColor to BottomRightColor.
@@ -399,7 +399,7 @@ Public Class RangoControlDeAsientos
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
 
     End Sub
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoControlDeAsientos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Direccion = sentSistema.AppPath(False)
         Try
             ' A path ending in "bin" loses four characters, the "\bin", so the schema is looked
@@ -462,8 +462,8 @@ Public Class RangoControlDeAsientos
                 End If
             End If
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Writes Color1 and Color2 into the existing keys and saves the file. Keys missing from the
@@ -723,8 +723,8 @@ Public Class RangoControlDeAsientos
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         ' Only digits, '/', Backspace, Enter and '*' pass. Any other key gets KeyAscii 0 and is
         ' marked handled at the end.
-        Const Permitidoss As String = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
-        If InStr(Permitidoss, Chr(KeyAscii)) = 0 Then
+        Const Permitidos As String = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
+        If InStr(Permitidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then

@@ -280,8 +280,8 @@ Public Class RangoGeografia
         ' Refresh repaints the gradient with the new colour. The name stored here is what
         ' Configuraciones later passes to ColorDesdeNombre.
         Me.Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -341,10 +341,10 @@ Public Class RangoGeografia
         Next
     End Sub
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim sender1 As Short
-        sender1 = Asc(e.KeyChar)
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
 
-        Select Case sender1
+        Select Case KeyAscii
             ' 27 is Escape. Because every child gets this handler, Esc closes the form from any of
             ' them.
             Case 27
@@ -517,20 +517,20 @@ Public Class RangoGeografia
 
         ' This requires configuration/Usuario to exist. Every add element in it must carry both
         ' key and value attributes, or GetNamedItem returns Nothing and the read fails.
-        For Each linkNode As XmlNode In documentoXml("configuration")("Usuario")
-            If linkNode.Name = "add" Then
-                If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
-                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(linkNode.Attributes.GetNamedItem("value").Value.ToString)
+        For Each nodo As XmlNode In documentoXml("configuration")("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
-                If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor2" Then
-                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(linkNode.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor2" Then
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -549,16 +549,16 @@ Public Class RangoGeografia
         'setea la ruta del archivo xml
         documentoXml.Load(fileXML.FullName)
 
-        For Each linkNode As XmlNode In documentoXml("configuration")("Usuario")
-            If linkNode.Name = "add" Then
+        For Each nodo As XmlNode In documentoXml("configuration")("Usuario")
+            If nodo.Name = "add" Then
 
-                If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor1" Then
                     ' If no colour changed while the form was open, Color1 and Color2 still hold
                     ' whatever they had before.
-                    linkNode.Attributes.GetNamedItem("value").Value = Color1
+                    nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If linkNode.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor2" Then
-                    linkNode.Attributes.GetNamedItem("value").Value = Color2
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoGeografiaColor2" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
 
 

@@ -10,8 +10,8 @@ Public Class RangoLibroComprasIva
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
@@ -42,19 +42,19 @@ Public Class RangoLibroComprasIva
         fuente3 = CDbl(TAMANO3) + 0.25
         For Each Control As Control In elControl.Controls
             If Control.GetType.Name = "TextBox" Or Control.GetType.Name = "RadioButton" Or Control.GetType.Name = "ComboBox" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente1, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR1), oFunc.ColorGreen(CONCOLOR1), oFunc.ColorBlue(CONCOLOR1))
             End If
             If Control.GetType.Name = "Label" Or Control.GetType.Name = "GroupBox" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente2, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente2, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR2), oFunc.ColorGreen(CONCOLOR2), oFunc.ColorBlue(CONCOLOR2))
             End If
             If Control.GetType.Name = "CheckBox" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente1, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR4), oFunc.ColorGreen(CONCOLOR4), oFunc.ColorBlue(CONCOLOR4))
             End If
             If Control.GetType.Name = "Button" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente3, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente3, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR3), oFunc.ColorGreen(CONCOLOR3), oFunc.ColorBlue(CONCOLOR3))
             End If
             AddHandler Control.KeyPress, AddressOf Salir
@@ -65,17 +65,17 @@ Public Class RangoLibroComprasIva
         Dim path As String
         Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         path = ensamblado.Location
-        Dim my As String = path
-        my = System.IO.Path.GetDirectoryName(path)
-        Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
+        Dim carpeta As String = path
+        carpeta = System.IO.Path.GetDirectoryName(path)
+        Dim fileXML As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim xmlDocument As New System.Xml.XmlDocument
         xmlDocument.Load(fileXML.FullName)
         For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
@@ -86,17 +86,17 @@ Public Class RangoLibroComprasIva
         Dim path As String
         Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         path = ensamblado.Location
-        Dim my As String = path
-        my = System.IO.Path.GetDirectoryName(path)
-        Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
+        Dim carpeta As String = path
+        carpeta = System.IO.Path.GetDirectoryName(path)
+        Dim fileXML As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim xmlDocument As New System.Xml.XmlDocument
         xmlDocument.Load(fileXML.FullName)
         For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     xNode.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     xNode.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If

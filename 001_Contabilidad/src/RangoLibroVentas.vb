@@ -230,7 +230,7 @@ Public Class RangoLibroVentas
     ''' The form never stays maximized. Refresh repaints the gradient, since it is drawn across the
     ''' whole ClientRectangle.
     ''' </summary>
-    Private Sub RangoLibroMayor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoLibroVentas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
         If WindowState = FormWindowState.Maximized Then
             WindowState = FormWindowState.Normal
@@ -245,7 +245,7 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub AsignarEventos(ByVal elControl As Control)
 
-        Dim sentSistema As New Funcion.Funcion
+        Dim oFunc As New Funcion.Funcion
         Dim c As Control
         ' Each size setting gets a quarter point added, so a TAMANO1 of 8 yields 8.25 points.
         Dim Tam1 As Single = CSng(CDbl(TAMANO1) + 0.25)
@@ -256,19 +256,19 @@ Public Class RangoLibroVentas
             AddHandler c.KeyPress, AddressOf Salir
             If c.GetType.Name = "TextBox" Or c.GetType.Name = "RadioButton" Or c.GetType.Name = "TxtConta" Or c.GetType.Name = "ComboBox" Or c.GetType.Name = "CheckedListBox" Then
                 c.Font = New Font("Microsoft Sans Serif", Tam1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                c.ForeColor = Color.FromArgb(CType(sentSistema.ColorRed(CONCOLOR1), Byte), CType(sentSistema.ColorGreen(CONCOLOR1), Byte), CType(sentSistema.ColorBlue(CONCOLOR1), Byte))
+                c.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(CONCOLOR1), Byte), CType(oFunc.ColorGreen(CONCOLOR1), Byte), CType(oFunc.ColorBlue(CONCOLOR1), Byte))
             End If
             If c.GetType.Name = "Label" Or c.GetType.Name = "GroupBox" Then
                 c.Font = New Font("Microsoft Sans Serif", Tam2, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                c.ForeColor = Color.FromArgb(CType(sentSistema.ColorRed(CONCOLOR2), Byte), CType(sentSistema.ColorGreen(CONCOLOR2), Byte), CType(sentSistema.ColorBlue(CONCOLOR2), Byte))
+                c.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(CONCOLOR2), Byte), CType(oFunc.ColorGreen(CONCOLOR2), Byte), CType(oFunc.ColorBlue(CONCOLOR2), Byte))
             End If
             If c.GetType.Name = "CheckBox" Then
                 c.Font = New Font("Microsoft Sans Serif", Tam1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                c.ForeColor = Color.FromArgb(CType(sentSistema.ColorRed(CONCOLOR4), Byte), CType(sentSistema.ColorGreen(CONCOLOR4), Byte), CType(sentSistema.ColorBlue(CONCOLOR4), Byte))
+                c.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(CONCOLOR4), Byte), CType(oFunc.ColorGreen(CONCOLOR4), Byte), CType(oFunc.ColorBlue(CONCOLOR4), Byte))
             End If
             If c.GetType.Name = "Button" Then
                 c.Font = New Font("Microsoft Sans Serif", Tam3, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-                c.ForeColor = Color.FromArgb(CType(sentSistema.ColorRed(CONCOLOR3), Byte), CType(sentSistema.ColorGreen(CONCOLOR3), Byte), CType(sentSistema.ColorBlue(CONCOLOR3), Byte))
+                c.ForeColor = Color.FromArgb(CType(oFunc.ColorRed(CONCOLOR3), Byte), CType(oFunc.ColorGreen(CONCOLOR3), Byte), CType(oFunc.ColorBlue(CONCOLOR3), Byte))
             End If
         Next
     End Sub
@@ -339,8 +339,8 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -448,7 +448,7 @@ Public Class RangoLibroVentas
     ''' the designer title nor the one Skin assigns matches any branch below, so every row stays
     ''' visible unless a known title was set.
     ''' </summary>
-    Private Sub RangoLibroMayor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoLibroVentas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Direccion = sentSistema.AppPath(False)
         Try
             ' Strips a trailing "bin" folder plus its separator, so "...\App\bin" becomes
@@ -570,8 +570,8 @@ Public Class RangoLibroVentas
                 End If
             End If
         Next
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -621,9 +621,9 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If Not KeyAscii = 8 And Not KeyAscii = 47 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) Then
@@ -649,9 +649,9 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If Not KeyAscii = 8 And Not KeyAscii = 47 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) Then
@@ -696,9 +696,9 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789" & Chr(Keys.Back) & Chr(Keys.Enter)
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789" & Chr(Keys.Back) & Chr(Keys.Enter)
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
@@ -711,9 +711,9 @@ Public Class RangoLibroVentas
     End Sub
     Private Sub TextBox6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox6.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789" & Chr(Keys.Back) & Chr(Keys.Enter)
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789" & Chr(Keys.Back) & Chr(Keys.Enter)
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
@@ -730,9 +730,9 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub TextBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox7.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
@@ -750,9 +750,9 @@ Public Class RangoLibroVentas
     End Sub
     Private Sub TextBox8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox8.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = "0123456789/" & Chr(Keys.Back) & Chr(Keys.Enter) & "*"
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
@@ -941,9 +941,9 @@ Public Class RangoLibroVentas
     End Sub
     Private Sub TextBox10_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox10.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = ",.-;:_´ç¨Ç`+^*¡ºª!·$%&/()=?¿¡\|@#~€¬[]{}<>abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ@0123456789" & Chr(Keys.Back) & Chr(Keys.Enter) & " "
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = ",.-;:_´ç¨Ç`+^*¡ºª!·$%&/()=?¿¡\|@#~€¬[]{}<>abcdefghijklmnñopqrstuvwxyzABCDEFGHIJKLMNÑOPQRSTUVWXYZáéíóúÁÉÍÓÚ@0123456789" & Chr(Keys.Back) & Chr(Keys.Enter) & " "
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
@@ -1009,9 +1009,9 @@ Public Class RangoLibroVentas
     ''' </summary>
     Private Sub TxtMoneda1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda1.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim nPos As Object
-        nPos = ".,0123456789" & Chr(Keys.Back) & Chr(Keys.Enter) & " " & Chr(Keys.Back)
-        If InStr(CStr(nPos), Chr(KeyAscii)) = 0 Then
+        Dim strValidos As Object
+        strValidos = ".,0123456789" & Chr(Keys.Back) & Chr(Keys.Enter) & " " & Chr(Keys.Back)
+        If InStr(CStr(strValidos), Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then

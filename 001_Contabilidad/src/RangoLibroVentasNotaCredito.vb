@@ -306,15 +306,15 @@ Partial Public Class RangoLibroVentasNotaCredito
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
     ''' The gradient depends on ClientRectangle, so every resize forces a repaint. A maximized state
     ''' is switched back to Normal, so the form never stays maximized.
     ''' </summary>
-    Private Sub RangoLibroMayor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoLibroVentasNotaCredito_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
 
         If Me.WindowState = FormWindowState.Maximized Then Me.WindowState = FormWindowState.Normal
@@ -483,15 +483,15 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     End Sub
 
-    Private Sub RangoLibroMayor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoLibroVentasNotaCredito_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Turns the application path into the path of DsBalance.xsd, which is passed to every
         ' report query.
         Direccion = sentSistema.AppPath(False)
         Try
             ' A path ending in "bin" loses its last 4 characters, the backslash included;
             ' "C:\App\bin" becomes "C:\App".
-            Dim Pos As String = Me.Direccion.Substring(Me.Direccion.Length - 3, 3)
-            If Pos = "bin" Then
+            Dim carpetaFinal As String = Me.Direccion.Substring(Me.Direccion.Length - 3, 3)
+            If carpetaFinal = "bin" Then
                 Me.Direccion = Me.Direccion.Substring(0, Me.Direccion.Length - 4)
             End If
         Catch ex As Exception
@@ -598,15 +598,15 @@ Partial Public Class RangoLibroVentasNotaCredito
 
             End If
         Next
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
     ''' Writes the current colour names back into ElriVo.xml. Only keys already in the file are
     ''' updated; no new entries are added. The whole file is saved again on every close.
     ''' </summary>
-    Private Sub RangoLibroVentas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoLibroVentasNotaCredito_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim aensamblado As System.Reflection.Assembly
         aensamblado = System.Reflection.Assembly.GetExecutingAssembly
         Dim rutaAcceso As String
@@ -779,9 +779,9 @@ Partial Public Class RangoLibroVentasNotaCredito
     ''' </summary>
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox8.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.Fecha2.Focus()
         End Select
 
@@ -789,9 +789,9 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TextBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.Fecha1.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 If Me.Text = "Libro de Ventas" Then
                     Me.TextBox10.Focus()
                 Else
@@ -802,9 +802,9 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TextBox3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox3.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.Fecha2.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox4.Focus()
         End Select
 
@@ -812,18 +812,18 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TextBox4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox3.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox5.Focus()
         End Select
     End Sub
 
     Private Sub TextBox5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox5.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox4.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox6.Focus()
         End Select
     End Sub
@@ -831,27 +831,27 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TextBox6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox6.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox5.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox7.Focus()
         End Select
     End Sub
 
     Private Sub TextBox7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox6.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox8.Focus()
         End Select
     End Sub
 
     Private Sub TextBox8_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox8.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox7.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.Fecha1.Focus()
         End Select
     End Sub
@@ -989,11 +989,11 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TextBox10_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox10.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.Fecha2.Focus()
                 Me.SeleccionaTexto(Me.Fecha2)
 
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TxtMoneda1.Focus()
                 Me.SeleccionaTexto(Me.TxtMoneda1)
         End Select
@@ -1014,14 +1014,14 @@ Partial Public Class RangoLibroVentasNotaCredito
             ' "*" opens the currency search and binds the box to NUMCODIGO of the chosen code. An
             ' empty key gives Val 0. The Tag is updated later by Validated, not here.
             If KeyAscii = 42 Then
-                Dim dsentarticulo As New System.Data.DataSet
+                Dim dsMoneda As New System.Data.DataSet
                 Me.buscar_tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA")
                 Me.TextBox10.DataBindings.Clear()
-                dsentarticulo.Dispose()
-                dsentarticulo.Clear()
+                dsMoneda.Dispose()
+                dsMoneda.Clear()
 
-                dsentarticulo = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Val(Me.campo_clave_tablas)), Principal.EmpCodigo)
-                Me.TextBox10.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsentarticulo, "Table.NUMCODIGO"))
+                dsMoneda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", CStr(Val(Me.campo_clave_tablas)), Principal.EmpCodigo)
+                Me.TextBox10.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsMoneda, "Table.NUMCODIGO"))
                 Me.TextBox10.Text = Me.TextBox10.Text.Trim()
                 e.Handled = True
             End If
@@ -1036,14 +1036,14 @@ Partial Public Class RangoLibroVentasNotaCredito
     ''' description, and the factor starts at 0.
     ''' </summary>
     Private Sub cargamoneda()
-        Dim dsentarticulo As New System.Data.DataSet
-        dsentarticulo.Dispose()
-        dsentarticulo.Clear()
+        Dim dsMoneda As New System.Data.DataSet
+        dsMoneda.Dispose()
+        dsMoneda.Clear()
         Me.TextBox5.DataBindings.Clear()
 
-        dsentarticulo = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Mon1, Principal.EmpCodigo)
+        dsMoneda = sentFuncion.DsRecorrerTabla("NUMMONEDA", "MONEDA", "CODMONEDA", Mon1, Principal.EmpCodigo)
         Me.TextBox10.Tag = Mon1
-        Me.TextBox10.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsentarticulo, "Table.NUMCODIGO"))
+        Me.TextBox10.DataBindings.Add(New System.Windows.Forms.Binding("Text", dsMoneda, "Table.NUMCODIGO"))
         Me.TextBox10.Text = Me.TextBox10.Text.Trim()
         Me.TextBox10.Text = Me.TextBox10.Text.ToUpper()
         Me.Label14.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "CODMONEDA", Mon1, Principal.EmpCodigo)
@@ -1117,10 +1117,10 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub TxtMoneda1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda1.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.TextBox10.Focus()
                 Me.SeleccionaTexto(Me.TextBox10)
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.ComboBox1.Focus()
         End Select
 
@@ -1161,9 +1161,9 @@ Partial Public Class RangoLibroVentasNotaCredito
     ''' </summary>
     Private Sub Fecha1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.Fecha1.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.Fecha2.Focus()
         End Select
 
@@ -1171,9 +1171,9 @@ Partial Public Class RangoLibroVentasNotaCredito
 
     Private Sub Fecha2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha2.KeyDown
         Select Case e.KeyCode
-            Case CType(Keys.Up, Keys)
+            Case Keys.Up
                 Me.Fecha1.Focus()
-            Case CType(Keys.Down, Keys)
+            Case Keys.Down
                 Me.TextBox10.Focus()
         End Select
     End Sub

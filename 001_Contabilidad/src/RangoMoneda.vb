@@ -233,8 +233,8 @@ Public Class RangoMoneda
         Me.Refresh()
         ' Color.Name is the form that Configuraciones later hands to ColorDesdeNombre. Color1 and
         ' Color2 are set here and in Configuraciones.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
@@ -259,10 +259,10 @@ Public Class RangoMoneda
 #Region "Asignar Eventos"
     Private Sub AsignarEventos(ByVal elControl As Control)
         Dim sentFuncion As New Funcion.Funcion
-        Dim intTman1 As Single = CDbl(TAMANO1) + 0.25 '8.25
-        Dim intTman2 As Single = CDbl(TAMANO2) + 0.25 '9.5
-        Dim intTman3 As Single = CDbl(TAMANO3) + 0.25 '8.25
-        Dim intTman4 As Single = CDbl(TAMANO4) + 0.25 '8.25
+        Dim tamanoFuente1 As Single = CDbl(TAMANO1) + 0.25 '8.25
+        Dim tamanoFuente2 As Single = CDbl(TAMANO2) + 0.25 '9.5
+        Dim tamanoFuente3 As Single = CDbl(TAMANO3) + 0.25 '8.25
+        Dim tamanoFuente4 As Single = CDbl(TAMANO4) + 0.25 '8.25
         ' Only direct children of elControl are visited. Controls inside a panel or group box get
         ' neither the Esc handler nor the styling.
         For Each ctrlFormulario As Control In elControl.Controls
@@ -271,19 +271,19 @@ Public Class RangoMoneda
             ' Matching is on the exact runtime type name, so FlatComboBox and ColorPicker controls
             ' are left unstyled even if they derive from one of these types.
             If ctrlFormulario.GetType.Name = "TextBox" Or ctrlFormulario.GetType.Name = "RadioButton" Or ctrlFormulario.GetType.Name = "TxtConta" Or ctrlFormulario.GetType.Name = "ComboBox" Or ctrlFormulario.GetType.Name = "CheckedListBox" Then
-                ctrlFormulario.Font = New Font("Microsoft Sans Serif", intTman1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                ctrlFormulario.Font = New Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 ctrlFormulario.ForeColor = System.Drawing.Color.FromArgb(sentFuncion.ColorRed(CONCOLOR1), sentFuncion.ColorGreen(CONCOLOR1), sentFuncion.ColorBlue(CONCOLOR1))
             End If
             If ctrlFormulario.GetType.Name = "Label" Or ctrlFormulario.GetType.Name = "GroupBox" Then
-                ctrlFormulario.Font = New Font("Microsoft Sans Serif", intTman2, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                ctrlFormulario.Font = New Font("Microsoft Sans Serif", tamanoFuente2, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 ctrlFormulario.ForeColor = System.Drawing.Color.FromArgb(sentFuncion.ColorRed(CONCOLOR2), sentFuncion.ColorGreen(CONCOLOR2), sentFuncion.ColorBlue(CONCOLOR2))
             End If
             If ctrlFormulario.GetType.Name = "CheckBox" Then
-                ctrlFormulario.Font = New Font("Microsoft Sans Serif", intTman1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                ctrlFormulario.Font = New Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 ctrlFormulario.ForeColor = System.Drawing.Color.FromArgb(sentFuncion.ColorRed(CONCOLOR4), sentFuncion.ColorGreen(CONCOLOR4), sentFuncion.ColorBlue(CONCOLOR4))
             End If
             If ctrlFormulario.GetType.Name = "Button" Then
-                ctrlFormulario.Font = New Font("Microsoft Sans Serif", intTman3, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                ctrlFormulario.Font = New Font("Microsoft Sans Serif", tamanoFuente3, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 ctrlFormulario.ForeColor = System.Drawing.Color.FromArgb(sentFuncion.ColorRed(CONCOLOR3), sentFuncion.ColorGreen(CONCOLOR3), sentFuncion.ColorBlue(CONCOLOR3))
             End If
         Next
@@ -292,9 +292,9 @@ Public Class RangoMoneda
 
 #Region "Salir con la tecla Esc"
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim SalirAp As Short = Asc(e.KeyChar)
+        Dim KeyAscii As Short = Asc(e.KeyChar)
         ' 27 is Esc. This handler is attached to every direct child control by AsignarEventos.
-        If SalirAp = 27 Then
+        If KeyAscii = 27 Then
             Me.Close()
         End If
     End Sub
@@ -393,18 +393,18 @@ Public Class RangoMoneda
         Dim documentoXml As New Xml.XmlDocument
         documentoXml.Load(finfo.FullName)
         ' Nodes other than "add" under Usuario are skipped.
-        For Each FSet As Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
-            If FSet.Name = "add" Then
-                If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor1" Then
-                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(FSet.Attributes.GetNamedItem("value").Value.ToString)
+        For Each nodo As Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoMonedaColor1" Then
+                    TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
-                If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor2" Then
-                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(FSet.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoMonedaColor2" Then
+                    BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -412,7 +412,7 @@ Public Class RangoMoneda
     ''' key is not created. The whole file is loaded and saved again. Load throws if ElriVo.xml is
     ''' not next to the executing assembly.
     ''' </summary>
-    Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoMoneda_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim _Assembly As System.Reflection.Assembly
         _Assembly = System.Reflection.Assembly.GetExecutingAssembly()
@@ -425,13 +425,13 @@ Public Class RangoMoneda
 
         Dim documentoXml As New Xml.XmlDocument
         documentoXml.Load(finfo.FullName)
-        For Each FSet As Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
-            If FSet.Name = "add" Then
-                If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor1" Then
-                    FSet.Attributes.GetNamedItem("value").Value = Color1
+        For Each nodo As Xml.XmlNode In documentoXml.Item("configuration").Item("Usuario")
+            If nodo.Name = "add" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoMonedaColor1" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If FSet.Attributes.GetNamedItem("key").Value = "RangoMonedaColor2" Then
-                    FSet.Attributes.GetNamedItem("value").Value = Color2
+                If nodo.Attributes.GetNamedItem("key").Value = "RangoMonedaColor2" Then
+                    nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If
         Next
@@ -533,7 +533,7 @@ Public Class RangoMoneda
 
 #Region "Resize"
 
-    Private Sub RangoLibroDiario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoMoneda_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient is stretched over the whole ClientRectangle, so it has to be repainted in
         ' full after a size change. Otherwise only newly exposed areas would be redrawn.
         Me.Refresh()

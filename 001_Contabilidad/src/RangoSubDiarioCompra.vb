@@ -246,8 +246,8 @@ Public Class RangoSubDiarioCompra
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Paints a diagonal gradient from TopLeftColor to BottomRightColor over the whole client area.
@@ -283,22 +283,22 @@ Public Class RangoSubDiarioCompra
             AddHandler ctl.KeyPress, AddressOf Me.Salir
             If ctl.GetType().Name = "TextBox" Or ctl.GetType().Name = "RadioButton" _
                Or ctl.GetType().Name = "TxtConta" Or ctl.GetType().Name = "ComboBox" Or ctl.GetType().Name = "CheckedListBox" Then
-                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(mTamaño1, Single), _
+                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", mTamaño1, _
                                 System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 ctl.ForeColor = System.Drawing.Color.FromArgb(CType(Fun.ColorRed(Principal.CONCOLOR1), Byte), CType(Fun.ColorGreen(Principal.CONCOLOR1), Byte), CType(Fun.ColorBlue(Principal.CONCOLOR1), Byte))
             End If
             If ctl.GetType().Name = "Label" Or ctl.GetType().Name = "GroupBox" Then
-                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(mTamaño2, Single), _
+                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", mTamaño2, _
                                System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 ctl.ForeColor = System.Drawing.Color.FromArgb(CType(Fun.ColorRed(Principal.CONCOLOR2), Byte), CType(Fun.ColorGreen(Principal.CONCOLOR2), Byte), CType(Fun.ColorBlue(Principal.CONCOLOR2), Byte))
             End If
             If ctl.GetType().Name = "CheckBox" Then
-                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(mTamaño1, Single), _
+                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", mTamaño1, _
                               System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 ctl.ForeColor = System.Drawing.Color.FromArgb(CType(Fun.ColorRed(Principal.CONCOLOR4), Byte), CType(Fun.ColorGreen(Principal.CONCOLOR4), Byte), CType(Fun.ColorBlue(Principal.CONCOLOR4), Byte))
             End If
             If ctl.GetType().Name = "Button" Then
-                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(mTamaño3, Single), _
+                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", mTamaño3, _
                                System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 ctl.ForeColor = System.Drawing.Color.FromArgb(CType(Fun.ColorRed(Principal.CONCOLOR3), Byte), CType(Fun.ColorGreen(Principal.CONCOLOR3), Byte), CType(Fun.ColorBlue(Principal.CONCOLOR3), Byte))
             End If
@@ -408,7 +408,7 @@ Public Class RangoSubDiarioCompra
         ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
     End Sub
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoSubDiarioCompra_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Direccion = sentSistema.AppPath(False)
         Try
             ' When the application path ends in "bin", the last four characters are removed, so
@@ -486,14 +486,14 @@ Public Class RangoSubDiarioCompra
             End If
 
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Writes the colour names back only into keys that already exist; missing keys are not added.
     ''' The whole file is saved each time the form closes.
     ''' </summary>
-    Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoSubDiarioCompra_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
 
         Dim ensamblado As System.Reflection.Assembly
@@ -851,7 +851,7 @@ Public Class RangoSubDiarioCompra
     ''' Refresh repaints the gradient at the new size. Maximizing is always undone, so the window
     ''' stays at its normal size.
     ''' </summary>
-    Private Sub RangoLibroDiario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoSubDiarioCompra_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
         If Me.WindowState = FormWindowState.Maximized Then
             Me.WindowState = FormWindowState.Normal

@@ -283,9 +283,9 @@ Partial Public Class RangoSubDiarioVenta
         'set the invalidate flag, so the panel will be redrawn
         Refresh()
 
-        Color1 = TopLeftColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
 
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -443,27 +443,27 @@ Partial Public Class RangoSubDiarioVenta
     End Sub
     Public Sub SubCargarSucursal()
         Dim objsucursal As New SentSucursal.Sucursal
-        Dim dscentro As DataSet
-        dscentro = objsucursal.ComBoSucursal(Principal.EmpCodigo)
+        Dim dssucursal As DataSet
+        dssucursal = objsucursal.ComBoSucursal(Principal.EmpCodigo)
 
         Dim i As Integer
         Dim registro As DataRow
-        i = dscentro.Tables("Table").Rows.Count + 1
-        registro = dscentro.Tables("Table").NewRow()
-        dscentro.Tables("Table").Rows.Add(registro)
-        dscentro.Tables("Table").Rows(i - 1)("DESSUCURSAL") = "-- TODOS --"
-        dscentro.Tables("Table").Rows(i - 1)("CODSUCURSAL") = "0"
+        i = dssucursal.Tables("Table").Rows.Count + 1
+        registro = dssucursal.Tables("Table").NewRow()
+        dssucursal.Tables("Table").Rows.Add(registro)
+        dssucursal.Tables("Table").Rows(i - 1)("DESSUCURSAL") = "-- TODOS --"
+        dssucursal.Tables("Table").Rows(i - 1)("CODSUCURSAL") = "0"
 
-        ComboDS.DataSource = dscentro.Tables("Table")
+        ComboDS.DataSource = dssucursal.Tables("Table")
         ComboDS.DisplayMember = "DESSUCURSAL"
         ComboDS.ValueMember = "CODSUCURSAL"
         ComboDS.SelectedIndex = ComboDS.Items.Count - 1
 
         ' Same reason as in SubCargarCentroDeCostos: the copy keeps the Desde and Hasta branch
         ' combos from sharing a CurrencyManager and moving together.
-        Dim dscentro2 As DataSet = dscentro.Copy
+        Dim dssucursal2 As DataSet = dssucursal.Copy
 
-        ComboHS.DataSource = dscentro2.Tables("Table")
+        ComboHS.DataSource = dssucursal2.Tables("Table")
         ComboHS.DisplayMember = "DESSUCURSAL"
         ComboHS.ValueMember = "CODSUCURSAL"
         ComboHS.SelectedIndex = ComboHS.Items.Count - 1
@@ -476,7 +476,7 @@ Partial Public Class RangoSubDiarioVenta
     ''' "...\App\bin" becomes "...\App". If Substring throws on a short path, the Finally still
     ''' appends the file name.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoSubDiarioVenta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Direccion = sentSistema.AppPath(False)
 
         Try
@@ -538,15 +538,15 @@ Partial Public Class RangoSubDiarioVenta
 
             End If
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
     ''' Only existing keys are overwritten; keys absent from the file are not added. Save rewrites
     ''' the whole file.
     ''' </summary>
-    Private Sub RangoControlDeAsientos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoSubDiarioVenta_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblado As Reflection.Assembly
         Dim rutaEnsamblado As String
         Dim carpeta As String
@@ -999,7 +999,7 @@ Partial Public Class RangoSubDiarioVenta
     ''' <summary>
     ''' Maximising is undone at once. Refresh redraws the gradient for the new size.
     ''' </summary>
-    Private Sub RangoLibroDiario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub RangoSubDiarioVenta_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Refresh()
         If Me.WindowState = FormWindowState.Maximized Then
             WindowState = FormWindowState.Normal
@@ -1121,13 +1121,12 @@ Partial Public Class RangoSubDiarioVenta
     ''' </summary>
     Sub buscar_tabla(ByVal nombre_tabla As String, ByVal campo_para_busqueda As String, ByVal nombre_campo_codigo As String, ByVal nombre_campo_numcodigo As String)
 
-        Dim campo As String = campo_para_busqueda
         Dim resultadobuscar As Parametros
         Dim objbuscar As New Buscar
         Dim objfuncion As New Funcion.Funcion
         objbuscar.Text = nombre_tabla
         With objbuscar
-            .Cargar_Datos(objfuncion.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campo, nombre_tabla, Principal.EmpCodigo, 1, ""))
+            .Cargar_Datos(objfuncion.Buscar(nombre_campo_codigo, nombre_campo_numcodigo, campo_para_busqueda, nombre_tabla, Principal.EmpCodigo, 1, ""))
 
         End With
         objbuscar.ShowDialog()

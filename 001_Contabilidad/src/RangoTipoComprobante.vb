@@ -19,7 +19,7 @@ Public Class RangoTipoComprobante
     Dim TalnoTec As New TalnoTec.Informes
     Dim sentFuncion As New Funcion.Funcion
 
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
 
     Dim ds, DsMover As New DataSet
     Dim Color1, Color2 As String
@@ -239,8 +239,8 @@ Public Class RangoTipoComprobante
         Me.Refresh()
         ' Colours are kept by name so they can be written to the settings file and later restored
         ' with ColorDesdeNombre. For example, SteelBlue is stored as "SteelBlue".
-        Color1 = Me.TopLeftColor.Color.Name.ToString
-        Color2 = Me.BottomRightColor.Color.Name.ToString
+        Color1 = Me.TopLeftColor.Color.Name
+        Color2 = Me.BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>
@@ -312,8 +312,8 @@ Public Class RangoTipoComprobante
             End If
 
         Next
-        Color1 = Me.TopLeftColor.Color.Name.ToString
-        Color2 = Me.BottomRightColor.Color.Name.ToString
+        Color1 = Me.TopLeftColor.Color.Name
+        Color2 = Me.BottomRightColor.Color.Name
     End Sub
 
 

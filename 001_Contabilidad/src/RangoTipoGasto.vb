@@ -11,8 +11,8 @@ Public Class RangoTipoGasto
 
         ' Stored as colour names so _Closing can write them and Configuraciones can read them back
         ' with ColorDesdeNombre.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' The background is a diagonal gradient from TopLeftColor to BottomRightColor.
@@ -60,19 +60,19 @@ Public Class RangoTipoGasto
             ' Matching uses the exact runtime type name, so other subclasses are skipped. Only
             ' direct children of elControl are styled.
             If Control.GetType.Name = "TextBox" Or Control.GetType.Name = "RadioButton" Or Control.GetType.Name = "TxtConta" Or Control.GetType.Name = "ComboBox" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente1, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR1), oFunc.ColorGreen(CONCOLOR1), oFunc.ColorBlue(CONCOLOR1))
             End If
             If Control.GetType.Name = "Label" Or Control.GetType.Name = "GroupBox" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente2, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente2, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR2), oFunc.ColorGreen(CONCOLOR2), oFunc.ColorBlue(CONCOLOR2))
             End If
             If Control.GetType.Name = "CheckBox" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente1, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente1, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR4), oFunc.ColorGreen(CONCOLOR4), oFunc.ColorBlue(CONCOLOR4))
             End If
             If Control.GetType.Name = "Button" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", CType(fuente3, Single), System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", fuente3, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(oFunc.ColorRed(CONCOLOR3), oFunc.ColorGreen(CONCOLOR3), oFunc.ColorBlue(CONCOLOR3))
             End If
             ' KeyPreview is on, and Texto also hooks Salir on the form, so Escape closes the
@@ -84,58 +84,58 @@ Public Class RangoTipoGasto
         Dim path As String
         Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         path = ensamblado.Location
-        Dim my As String = path
-        my = System.IO.Path.GetDirectoryName(path)
+        Dim carpeta As String = path
+        carpeta = System.IO.Path.GetDirectoryName(path)
         ' The settings file must sit beside the executing assembly. Load throws if it is missing.
-        Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
+        Dim fileXML As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim xmlDocument As New System.Xml.XmlDocument
         xmlDocument.Load(fileXML.FullName)
         For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
                 ' Each "add" key is matched against the form Name: the bare name holds the
                 ' maximized flag, and Name & "Color1"/"Color2" hold the gradient colours by name.
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name Then
                     If xNode.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
                     Else
                         Me.WindowState = System.Windows.Forms.FormWindowState.Normal
                     End If
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     Me.TopLeftColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     Me.BottomRightColor.Color = Global.Funcion.Funcion.ColorDesdeNombre(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
     End Sub
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim path As String
         Dim ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         path = ensamblado.Location
-        Dim my As String = path
-        my = System.IO.Path.GetDirectoryName(path)
-        Dim fileXML As New System.IO.FileInfo(my + "\ElriVo.xml")
+        Dim carpeta As String = path
+        carpeta = System.IO.Path.GetDirectoryName(path)
+        Dim fileXML As New System.IO.FileInfo(carpeta + "\ElriVo.xml")
         Dim xmlDocument As New System.Xml.XmlDocument
         xmlDocument.Load(fileXML.FullName)
         ' Only existing "add" nodes are updated. A key that is absent from the file is never
         ' created, so that setting is not saved.
         For Each xNode As System.Xml.XmlNode In xmlDocument.Item("configuration").Item("Usuario")
             If xNode.Name = "add" Then
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name Then
                     If Me.WindowState = System.Windows.Forms.FormWindowState.Maximized Then
                         xNode.Attributes.GetNamedItem("value").Value = "1"
                     Else
                         xNode.Attributes.GetNamedItem("value").Value = "0"
                     End If
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color1" Then
                     xNode.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name & "Color2" Then
                     xNode.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If

@@ -250,7 +250,7 @@ Public Class ReversionLibroVentaMIVA
     ''' Limpiar must run after load to clear the designer placeholder texts and reset both counters
     ''' from 1 to 0. A value of 0 is what means "not set" to cmdRevertir_Click and Revertir.
     ''' </summary>
-    Private Sub ReversionLibroVenta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ReversionLibroVentaMIVA_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Texto()
         Limpiar()
@@ -269,15 +269,15 @@ Public Class ReversionLibroVentaMIVA
             Exit Sub
         End If
 
-        Dim Calculado As New frmMensaje
-        Calculado.lblMensaje.Text = "Desea Revertir los Asientos?"
-        Calculado.ShowDialog()
+        Dim DlgMensaje As New frmMensaje
+        DlgMensaje.lblMensaje.Text = "Desea Revertir los Asientos?"
+        DlgMensaje.ShowDialog()
         ' The dialog is disposed on both branches, after Revertir has finished.
-        If Calculado.DialogResult = DialogResult.Yes Then
+        If DlgMensaje.DialogResult = DialogResult.Yes Then
             Call Revertir()
-            Calculado.Dispose()
+            DlgMensaje.Dispose()
         Else
-            Calculado.Dispose()
+            DlgMensaje.Dispose()
         End If
 
     End Sub

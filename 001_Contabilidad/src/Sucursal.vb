@@ -3,7 +3,7 @@ Public Class Sucursal
     Dim codZona As String
     Dim sentSucursal As New SentSucursal.Sucursal
     Dim cnn As New SqlClient.SqlConnection
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     Dim ds, DsMover As New DataSet
     Dim color1 As String
@@ -15,8 +15,8 @@ Public Class Sucursal
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
     ''' <summary>
     ''' Paints a diagonal gradient from the top-left picker colour to the bottom-right one over the

@@ -2,7 +2,7 @@ Public Class TipoGasto
     Dim sentFuncion As New Funcion.Funcion
     Dim sentTipoGasto As New sentTipoGasto.TipoGasto
     Dim estado As Integer = 0
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     Dim ds As New DataSet
     Dim DsMover As New DataSet
@@ -26,8 +26,8 @@ Public Class TipoGasto
 
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -874,8 +874,7 @@ Public Class TipoGasto
             TextBox5.Text = DataGrid1.Item(hti.Row, 0)
             TextBox6.Text = DataGrid1.Item(hti.Row, 1)
             TxtConta1.Text = DataGrid1.Item(hti.Row, 2)
-            Dim h As String = TxtConta1.Text
-            TxtConta1.SetText(h)
+            TxtConta1.SetText(TxtConta1.Text)
 
             DataGrid1.Select(hti.Row)
             TextBox6.Focus()
@@ -1253,8 +1252,7 @@ Public Class TipoGasto
                     Mensaje("La cuenta no es imputable, ingrese otra")
                     sender.focus()
                 Else
-                    Dim h As String = sentFuncion.Descripcion_Tabla("DESPLANCUENTA", "PLANCUENTAS", "CODPLANCUENTA", sender.tag, Principal.EmpCodigo)
-                    DesPlanCuentas = h
+                    DesPlanCuentas = sentFuncion.Descripcion_Tabla("DESPLANCUENTA", "PLANCUENTAS", "CODPLANCUENTA", sender.tag, Principal.EmpCodigo)
 
                 End If
             End If

@@ -12,7 +12,7 @@ Public Class Usuario
     Private sentUsuario As New sentUsuario.Usuario
     Private sentModulo As New SentModulos.Modulos
     Private estado As Integer = 0
-    Private ann As New Funcion.Sistema
+    Private sentSistema As New Funcion.Sistema
 
     Private CargarDatos As Boolean = True
     Private CargarDatosSistemas As Boolean = True
@@ -57,8 +57,8 @@ Public Class Usuario
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim br As Brush
@@ -77,13 +77,13 @@ Public Class Usuario
     End Sub
 
     Public Sub Configuraciones()
-        Dim rootFolder As String
+        Dim rutaEnsamblado As String
         Dim oneBelowRoot As String
         Dim path As String
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        rootFolder = assem.Location
-        oneBelowRoot = rootFolder
-        path = IO.Path.GetDirectoryName(rootFolder)
+        rutaEnsamblado = assem.Location
+        oneBelowRoot = rutaEnsamblado
+        path = IO.Path.GetDirectoryName(rutaEnsamblado)
         Dim file As New FileInfo(path + "\ElriVo.xml")
         Dim xmlDoc As New System.Xml.XmlDocument
         Dim node As Xml.XmlNode
@@ -100,13 +100,13 @@ Public Class Usuario
     End Sub
 
     Private Sub Usuario_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim rootFolder As String
+        Dim rutaEnsamblado As String
         Dim oneBelowRoot As String
         Dim path As String
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        rootFolder = assem.Location
-        oneBelowRoot = rootFolder
-        path = IO.Path.GetDirectoryName(rootFolder)
+        rutaEnsamblado = assem.Location
+        oneBelowRoot = rutaEnsamblado
+        path = IO.Path.GetDirectoryName(rutaEnsamblado)
         Dim file As New FileInfo(path + "\ElriVo.xml")
         Dim xmlDoc As New System.Xml.XmlDocument
         Dim node As Xml.XmlNode
@@ -294,13 +294,13 @@ Public Class Usuario
     End Sub
 
     Public Sub cargarSistemas()
-        Dim rootFolder As String
+        Dim rutaEnsamblado As String
         Dim oneBelowRoot As String
         Dim path As String
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        rootFolder = assem.Location
-        oneBelowRoot = rootFolder
-        path = IO.Path.GetDirectoryName(rootFolder)
+        rutaEnsamblado = assem.Location
+        oneBelowRoot = rutaEnsamblado
+        path = IO.Path.GetDirectoryName(rutaEnsamblado)
         Dim file As New FileInfo(path + "\ElriVo.xml")
         Dim xmlDoc As New System.Xml.XmlDocument
         Dim node As Xml.XmlNode
@@ -334,9 +334,9 @@ Public Class Usuario
 
     Public Sub SiguienteSistemas()
         If Not TextBox1.Text = "" Then
-            Dim controlar_error_sistema As Boolean = CargarDatosSistemas
+            Dim listaRecargada As Boolean = CargarDatosSistemas
             VerificarDatosSistemas()
-            If controlar_error_sistema = True Then
+            If listaRecargada = True Then
                 Me.BindingContext(dsSistemas, "Table").Position = 0
             Else
                 Me.BindingContext(dsSistemas, "Table").Position += 1
@@ -392,13 +392,13 @@ Public Class Usuario
     End Sub
 
     Public Sub cargarModulos()
-        Dim rootFolder As String
+        Dim rutaEnsamblado As String
         Dim oneBelowRoot As String
         Dim path As String
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        rootFolder = assem.Location
-        oneBelowRoot = rootFolder
-        path = IO.Path.GetDirectoryName(rootFolder)
+        rutaEnsamblado = assem.Location
+        oneBelowRoot = rutaEnsamblado
+        path = IO.Path.GetDirectoryName(rutaEnsamblado)
         Dim file As New FileInfo(path + "\ElriVo.xml")
         Dim xmlDoc As New System.Xml.XmlDocument
         Dim node As Xml.XmlNode
@@ -443,14 +443,14 @@ Public Class Usuario
     End Sub
 
     Public Sub SiguienteModulosUsuarios()
-        Dim controlar_error_modulos As Boolean = CargarDatosModulosUsuarios
+        Dim listaRecargada As Boolean = CargarDatosModulosUsuarios
         VerificarDatosModulosUsuarios()
 
         If Not Ubicacion = 0 Then
             Me.BindingContext(dsModulosUsuarios, "Table").Position = Ubicacion + 1
             Ubicacion = 0
         Else
-            If controlar_error_modulos = True Then
+            If listaRecargada = True Then
                 Me.BindingContext(dsModulosUsuarios, "Table").Position = 0
             Else
                 Me.BindingContext(dsModulosUsuarios, "Table").Position += 1
@@ -461,14 +461,14 @@ Public Class Usuario
     End Sub
 
     Public Sub SiguienteModulos()
-        Dim controlar_error_modulos As Boolean = CargarDatosModulos
+        Dim listaRecargada As Boolean = CargarDatosModulos
         VerificarDatosModulos()
 
         If Not Ubicacion = 0 Then
             Me.BindingContext(dsModulos, "Table").Position = Ubicacion + 1
             Ubicacion = 0
         Else
-            If controlar_error_modulos = True Then
+            If listaRecargada = True Then
                 Me.BindingContext(dsModulos, "Table").Position = 0
             Else
                 Me.BindingContext(dsModulos, "Table").Position += 1
@@ -1121,13 +1121,13 @@ Public Class Usuario
     End Sub
 
     Public Sub cargarModulosUsuarios()
-        Dim rootFolder As String
+        Dim rutaEnsamblado As String
         Dim oneBelowRoot As String
         Dim path As String
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        rootFolder = assem.Location
-        oneBelowRoot = rootFolder
-        path = IO.Path.GetDirectoryName(rootFolder)
+        rutaEnsamblado = assem.Location
+        oneBelowRoot = rutaEnsamblado
+        path = IO.Path.GetDirectoryName(rutaEnsamblado)
         Dim file As New FileInfo(path + "\ElriVo.xml")
         Dim xmlDoc As New System.Xml.XmlDocument
         Dim node As Xml.XmlNode
@@ -1188,7 +1188,7 @@ Public Class Usuario
     End Sub
 
     'Habilitar
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdHabilitar.Click
+    Private Sub cmdHabilitar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdHabilitar.Click
         Call Ver_Check2()
 
         CargarDatosModulos = True
@@ -1222,7 +1222,7 @@ Public Class Usuario
     End Sub
 
     'deshabilitar
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeshabilitar.Click
+    Private Sub cmdDeshabilitar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeshabilitar.Click
         Call Ver_Check3()
 
         CargarDatosModulos = True

@@ -29,7 +29,7 @@ Public Class Zona
     ''' previous value in place.
     ''' </summary>
     Dim campo_clave_tablas As String
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     ''' <summary>
     ''' When True, the next VerificarDatos call reloads the zone list. Grabar, Cancelar and Eliminar
     ''' set it so the list picks up their changes.
@@ -468,7 +468,7 @@ Public Class Zona
         Cancelar()
     End Sub
 
-    Private Sub cmdBuscarCodigo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuscar.Click
+    Private Sub cmdBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuscar.Click
 
         Buscar()
     End Sub
@@ -570,10 +570,10 @@ Public Class Zona
     ''' </summary>
     Public Sub Eliminar()
 
-        Dim bus As New frmMensaje
-        bus.lblMensaje.Text = "Desea eliminar la zona  " & TextBox4.Text & "?" & """"
-        bus.ShowDialog()
-        If bus.DialogResult = Windows.Forms.DialogResult.Yes Then
+        Dim frmM As New frmMensaje
+        frmM.lblMensaje.Text = "Desea eliminar la zona  " & TextBox4.Text & "?" & """"
+        frmM.ShowDialog()
+        If frmM.DialogResult = Windows.Forms.DialogResult.Yes Then
             If sentZona.Eliminar(TextBox1.Text) Then
                 Limpiar()
                 CargarDatos = True
@@ -585,7 +585,7 @@ Public Class Zona
                 Mensaje("Registro no fue Eliminado")
             End If
         End If
-        bus.Dispose()
+        frmM.Dispose()
         Me.cmdNuevo.Focus()
     End Sub
 
@@ -627,8 +627,8 @@ Public Class Zona
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         Me.Refresh()
-        color1 = TopLeftColor.Color.Name.ToString
-        color2 = BottomRightColor.Color.Name.ToString
+        color1 = TopLeftColor.Color.Name
+        color2 = BottomRightColor.Color.Name
     End Sub
 
     ''' <summary>

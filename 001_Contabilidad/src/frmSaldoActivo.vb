@@ -3,7 +3,7 @@ Partial Public Class frmSaldoActivo
     Dim sentAFijo As New SentActivoFijo.ActivoFijo
     Dim sentRevaluo As New SentRevaluo.Revaluo
     Dim SentCoeficiente As New SentCoeficiente.Coeficiente
-    Dim ann As New Funcion.Sistema
+    Dim sentSistema As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     Dim ds As New DataSet
     Dim DsMover As New DataSet
@@ -25,8 +25,8 @@ Partial Public Class frmSaldoActivo
 
         Me.Refresh()
         ' Kept by name so the Closing handler can write them to the XML file.
-        Color1 = TopLeftColor.Color.Name.ToString
-        Color2 = BottomRightColor.Color.Name.ToString
+        Color1 = TopLeftColor.Color.Name
+        Color2 = BottomRightColor.Color.Name
 
     End Sub
 
@@ -127,7 +127,7 @@ Partial Public Class frmSaldoActivo
 
     End Sub
 
-    Private Sub ConCentroCostos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmSaldoActivo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         'Guardar el Estado del Formulario en XML
         Dim CurrentAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
@@ -612,7 +612,7 @@ Partial Public Class frmSaldoActivo
     End Sub
 
     Public Sub Buscar()
-        Dim buscarCosto As New BuscarCodigo
+        Dim buscarActivo As New BuscarCodigo
         Dim con As New Funcion.Funcion
         CodigoBus = "CODACTIVO"
         DescripcionBus = "DESACTIVO"
@@ -621,19 +621,19 @@ Partial Public Class frmSaldoActivo
 
         ' Offers assets whose revaluo row has accion = 1, or that have no revaluo row yet. The
         ' clause ends at "CODEMPRESA = ", so the company value has to be appended after it.
-        buscarCosto.sentencia_where = " (codactivo in (select r.codactivo from revaluo r where r.accion = 1 and r.codactivo = codactivo) or  codactivo not in (select r.codactivo from revaluo r)) AND CODEMPRESA = "
-        buscarCosto.Text = "Activo Fijo"
-        buscarCosto.ShowDialog()
-        If buscarCosto.DialogResult = Windows.Forms.DialogResult.OK Then
+        buscarActivo.sentencia_where = " (codactivo in (select r.codactivo from revaluo r where r.accion = 1 and r.codactivo = codactivo) or  codactivo not in (select r.codactivo from revaluo r)) AND CODEMPRESA = "
+        buscarActivo.Text = "Activo Fijo"
+        buscarActivo.ShowDialog()
+        If buscarActivo.DialogResult = Windows.Forms.DialogResult.OK Then
             Dim Busca As Parametros
-            Busca = buscarCosto.ResultadoBusqueda
+            Busca = buscarActivo.ResultadoBusqueda
             TextBox1.Text = Busca.CodBuscar
             AsignarDataBindsBuscar(Busca.CodBuscar)
             ' AsignarDataBindsBuscar rebinds TextBox1 to the list dataset, which puts the current
             ' list row's code back in the box. This second assignment restores the chosen code.
             TextBox1.Text = Busca.CodBuscar
         End If
-        buscarCosto.Dispose()
+        buscarActivo.Dispose()
     End Sub
 
     Public Sub PonerFecha()

@@ -87,8 +87,8 @@ namespace SentParametros
             string cuenta_temporal2,
             string cuenta_temporal3,
             string cuenta_temporal4,
-            string cuenta_temporal5,
-            string cuenta_temporal6,
+            string cuenta_ventagravada,
+            string cuenta_ventaexenta,
             long usuario,
             long empresa,
             long sucursal,
@@ -120,7 +120,6 @@ namespace SentParametros
             // The current time is inlined as a quoted literal in the form yyyyMMdd HH:mm:ss,
             // which SQL Server reads the same way whatever its date settings.
             string strFecha = DateAndTime.Now.ToString("yyyyMMdd HH:mm:ss", CultureInfo.InvariantCulture);
-            string a = strFecha;
             try
             {
 
@@ -165,7 +164,7 @@ namespace SentParametros
                 ", IRE_VENTAS             = @IRE_VENTAS              " +
                 ", IRP_RSP_VENTAS         = @IRP_RSP_VENTAS          " +
                 ", NOIMPUTA_VENTAS        = @NOIMPUTA_VENTAS         " +
-                ", FECGRA                 = '" + a + "'                 " +
+                ", FECGRA                 = '" + strFecha + "'                 " +
                 "WHERE CODEMPRESA  = '" + empresa + "'";
 
                 SqlCommand cmd = new SqlCommand(sql, cnn);
@@ -183,10 +182,10 @@ namespace SentParametros
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL2", cuenta_temporal2);
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL3", cuenta_temporal3);
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL4", cuenta_temporal4);
-                // cuenta_temporal5 and cuenta_temporal6 are stored as CUENTAVENTAGRAVADA and
-                // CUENTAVENTAEXENTA. Callers must keep that positional meaning.
-                cmd.Parameters.AddWithValue("@CUENTAVENTAGRAVADA", cuenta_temporal5);
-                cmd.Parameters.AddWithValue("@CUENTAVENTAEXENTA", cuenta_temporal6);
+                // The thirteenth and fourteenth accounts are the taxed and exempt sales accounts
+                // (CUENTAVENTAGRAVADA and CUENTAVENTAEXENTA), which callers pass in those places.
+                cmd.Parameters.AddWithValue("@CUENTAVENTAGRAVADA", cuenta_ventagravada);
+                cmd.Parameters.AddWithValue("@CUENTAVENTAEXENTA", cuenta_ventaexenta);
                 cmd.Parameters.AddWithValue("@NOMEMPRESA", nombre_empresa ?? "");
                 cmd.Parameters.AddWithValue("@NOMCONTADOR", nombre_contador ?? "");
                 cmd.Parameters.AddWithValue("@RUCREPRESENTANTE", ruc_representante ?? "");
@@ -232,7 +231,6 @@ namespace SentParametros
             cnn = ser.Abrir();
             string sql;
             string strFecha = DateAndTime.Now.ToString("yyyyMMdd HH:mm:ss", CultureInfo.InvariantCulture);
-            string a = strFecha;
             try
             {
 
@@ -278,8 +276,8 @@ namespace SentParametros
             string cuenta_temporal2,
             string cuenta_temporal3,
             string cuenta_temporal4,
-            string cuenta_temporal5,
-            string cuenta_temporal6,
+            string cuenta_ventagravada,
+            string cuenta_ventaexenta,
             int usuario,
             int empresa,
             int sucursal,
@@ -431,8 +429,8 @@ namespace SentParametros
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL2", cuenta_temporal2);
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL3", cuenta_temporal3);
                 cmd.Parameters.AddWithValue("@CUENTATEMPORAL4", cuenta_temporal4);
-                cmd.Parameters.AddWithValue("@CUENTAVENTAGRAVADA", cuenta_temporal5);
-                cmd.Parameters.AddWithValue("@CUENTAVENTAEXENTA", cuenta_temporal6);
+                cmd.Parameters.AddWithValue("@CUENTAVENTAGRAVADA", cuenta_ventagravada);
+                cmd.Parameters.AddWithValue("@CUENTAVENTAEXENTA", cuenta_ventaexenta);
                 cmd.Parameters.AddWithValue("@CODMODELO", modelo);
                 cmd.Parameters.AddWithValue("@NOMEMPRESA", nombre_empresa ?? "");
                 cmd.Parameters.AddWithValue("@NOMCONTADOR", nombre_contador ?? "");
@@ -524,10 +522,8 @@ namespace SentParametros
             cnn = new SqlConnection();
             cnn = ser.Abrir();
             da = new SqlDataAdapter();
-            string str1 = "SELECT * FROM CONPARAMETRO WHERE CODEMPRESA = " + Conversions.ToString(codigo_de_empresa);
-            var str2 = str1 ?? "";
-            var str3 = str2;
-            da = new SqlDataAdapter(str3, cnn);
+            string sql = "SELECT * FROM CONPARAMETRO WHERE CODEMPRESA = " + Conversions.ToString(codigo_de_empresa);
+            da = new SqlDataAdapter(sql, cnn);
             ds = new DataSet();
             da.Fill(ds);
             cnn.Close();

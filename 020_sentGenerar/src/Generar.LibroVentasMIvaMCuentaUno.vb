@@ -13,10 +13,10 @@ Partial Public Class Generar
         Dim Nuevo As Long
         Dim Movimientos As Integer
         Dim Debe, Haber As String
-        Dim Direccion As String = ""
+        Dim NumVentaAnterior As String = ""
         Dim Cotizacion1, Cotizacion2 As String
         Dim Reader As SqlDataReader
-        Dim Obligatorio As Boolean = True
+        Dim Primera As Boolean = True
         Dim cantidad As String
         Dim ComprobanteAnterior As Long
         'Ini
@@ -62,9 +62,9 @@ Partial Public Class Generar
 
                 While Reader.Read
 
-                    If Direccion.Trim <> CStr(Reader.Item("NUMVENTA")).Trim Or ComprobanteAnterior <> Reader.Item("CODCOMPROBANTE") Then
+                    If NumVentaAnterior.Trim <> CStr(Reader.Item("NUMVENTA")).Trim Or ComprobanteAnterior <> Reader.Item("CODCOMPROBANTE") Then
 
-                        Direccion = CStr(Reader.Item("NUMVENTA")).Trim
+                        NumVentaAnterior = CStr(Reader.Item("NUMVENTA")).Trim
                         ComprobanteAnterior = Reader.Item("CODCOMPROBANTE")
 
                         ' Extrae las cotizacones, y lo pasa a formato con punto(.) puesto que en 
@@ -76,7 +76,7 @@ Partial Public Class Generar
                         Cotizacion2 = Cotizacion2.Replace(".", "")
                         Cotizacion2 = Cotizacion2.Replace(",", ".")
 
-                        If Not Obligatorio Then
+                        If Not Primera Then
                             If Not Actualizar(sql) Then
                                 Respuesta(1) = -1
                                 Respuesta(2) = -1
@@ -86,9 +86,9 @@ Partial Public Class Generar
 
                         Codasiento = sentFuncion.Maximo("CODASIENTO", "ASIENTOS") + 1
 
-                        If Obligatorio = True Then
+                        If Primera = True Then
                             Nuevo = Codasiento
-                            Obligatorio = False
+                            Primera = False
                         End If
 
                         sql = ""

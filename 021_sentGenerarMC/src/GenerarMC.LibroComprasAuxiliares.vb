@@ -381,7 +381,6 @@ Partial Public Class GenerarMC
     ''' </summary>
     Public Function CrearDataTable(ByVal Actual As Long, Optional ByVal generarUno As Boolean = False, Optional ByVal Codigo_De_Moneda As Long = 0, _
                                    Optional ByVal Cotizacion1 As Decimal = 0, Optional ByVal Cotizacion2 As Decimal = 0, Optional ByVal MonP As Long = 0, Optional ByVal MonS As Long = 0) As DataTable
-        Dim Dtt As DataTable
         Dim vlImporte As Decimal, VlImporteME As Decimal
         Dim i As Integer
 
@@ -389,17 +388,14 @@ Partial Public Class GenerarMC
         vlImporte = 0 : VlImporteME = 0
 
         Dim concotizacion2 As Integer = Convert.ToInt32(Cotizacion2)
-        Dim contComp As Integer
-        contComp = detAsiento.Rows.Count
-        For i = 1 To contComp
+        For i = 1 To detAsiento.Rows.Count
             If detAsiento.Rows(i - 1)("Asientos") = Actual Then
                 MakeDataSet2(Actual, detAsiento.Rows(i - 1)("Cuenta"), detAsiento.Rows(i - 1)("Descripcion"), detAsiento.Rows(i - 1)("Debe"), detAsiento.Rows(i - 1)("Haber"), detAsiento.Rows(i - 1)("Comentario"), detAsiento.Rows(i - 1)("CodCuenta"), detAsiento.Rows(i - 1)("CodCentro"))
 
             End If
         Next i
 
-        Dtt = detAsiento2
-        Return Dtt
+        Return detAsiento2
 
     End Function
     ''' <summary>

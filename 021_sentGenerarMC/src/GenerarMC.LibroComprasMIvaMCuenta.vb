@@ -80,7 +80,7 @@ Partial Public Class GenerarMC
         Dim ImporteEx, ImporteGr, ImporteIva2, ImporteIva3 As Decimal
         Dim drDescripcion As SqlDataReader
         Dim CodCentro, CodTComprobante, CodMoneda, Cotizacion1Desc, Cotizacion2Desc, COTI1, COTI2 As String
-        Dim ImporteProductoTotal, ImporteAIva, ImporteIvaTotal As Decimal
+        Dim ImporteProductoTotal, filaNueva, ImporteIvaTotal As Decimal
         Dim ComentarioAux As String
         Dim CodCuenta_Aux As String
         Dim CodCompra As String
@@ -302,7 +302,7 @@ Partial Public Class GenerarMC
                             Dim c As Decimal = 0
                             Dim l As Decimal = 0
                             Dim cont As Decimal = 0
-                            Dim Imporetrenglon As Decimal = 0
+                            Dim ImporteRenglon As Decimal = 0
                             Dim Encontrado As Boolean = False
                             ' Merges the voucher's rates into dtDescripcion, which keeps one row
                             ' per VAT code for the current group: a known code adds to Impuesto,
@@ -319,15 +319,15 @@ Partial Public Class GenerarMC
                                                 ' with Cotizacion1 1000 and CanDecimal 2 gives
                                                 ' 105.00. Rounding is per voucher and per rate, so a
                                                 ' group's total can differ from converting its sum.
-                                                Imporetrenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
+                                                ImporteRenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
                                             Else
-                                                Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                                ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                             End If
 
                                         Else
-                                            Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                            ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                         End If
-                                        dtDescripcion.Rows(l).Item("Impuesto") += Imporetrenglon
+                                        dtDescripcion.Rows(l).Item("Impuesto") += ImporteRenglon
                                         Exit For
                                     Else
                                         Encontrado = False
@@ -336,7 +336,7 @@ Partial Public Class GenerarMC
 
                                 If Encontrado = False Then
                                     ' Index of the row appended next, taken before Add.
-                                    ImporteAIva = dtDescripcion.Rows.Count
+                                    filaNueva = dtDescripcion.Rows.Count
 
                                     Dim fila As DataRow
                                     fila = dtDescripcion.NewRow
@@ -350,27 +350,27 @@ Partial Public Class GenerarMC
                                     Dim CuentaDebeAux As String = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
                                     Dim CuentaHaberAux As String = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
 
-                                    Imporetrenglon = Nothing
+                                    ImporteRenglon = Nothing
 
                                     If generarUNO = False And agruparM = False And agruparFC = False Then
                                         If dr2.Item("CODMONEDA") <> Codigo_De_Moneda Then
-                                            Imporetrenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
+                                            ImporteRenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
                                         Else
-                                            Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                            ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                         End If
 
                                     Else
-                                        Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                        ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                     End If
                                     ' Only Impuesto is accumulated and posted; Importe keeps the
                                     ' value of the voucher that first brought the code.
-                                    dtDescripcion.Rows(ImporteAIva).Item("Importe") = dsDescripcion.Tables("Table").Rows(c).Item("Importe")
-                                    dtDescripcion.Rows(ImporteAIva).Item("Impuesto") = Imporetrenglon
-                                    dtDescripcion.Rows(ImporteAIva).Item("Codigo") = dsDescripcion.Tables("Table").Rows(c).Item("codiva")
-                                    dtDescripcion.Rows(ImporteAIva).Item("NumIVA") = dsDescripcion.Tables("Table").Rows(c).Item("NumIVA")
-                                    dtDescripcion.Rows(ImporteAIva).Item("Descripcion") = dsDescripcion.Tables("Table").Rows(c).Item("DesIVA")
-                                    dtDescripcion.Rows(ImporteAIva).Item("CuentaDebe") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
-                                    dtDescripcion.Rows(ImporteAIva).Item("CuentaHaber") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
+                                    dtDescripcion.Rows(filaNueva).Item("Importe") = dsDescripcion.Tables("Table").Rows(c).Item("Importe")
+                                    dtDescripcion.Rows(filaNueva).Item("Impuesto") = ImporteRenglon
+                                    dtDescripcion.Rows(filaNueva).Item("Codigo") = dsDescripcion.Tables("Table").Rows(c).Item("codiva")
+                                    dtDescripcion.Rows(filaNueva).Item("NumIVA") = dsDescripcion.Tables("Table").Rows(c).Item("NumIVA")
+                                    dtDescripcion.Rows(filaNueva).Item("Descripcion") = dsDescripcion.Tables("Table").Rows(c).Item("DesIVA")
+                                    dtDescripcion.Rows(filaNueva).Item("CuentaDebe") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
+                                    dtDescripcion.Rows(filaNueva).Item("CuentaHaber") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
                                 End If
                             Next
 
@@ -492,7 +492,7 @@ Partial Public Class GenerarMC
                                 Dim c As Decimal = 0
                                 Dim l As Decimal = 0
                                 Dim cont As Decimal = 0
-                                Dim Imporetrenglon As Decimal = 0
+                                Dim ImporteRenglon As Decimal = 0
                                 Dim Encontrado As Boolean = False
                                 For c = 0 To dsDescripcion.Tables("Table").Rows.Count - 1
                                     For l = 0 To dtDescripcion.Rows.Count - 1
@@ -500,15 +500,15 @@ Partial Public Class GenerarMC
                                             Encontrado = True
                                             If generarUNO = False And agruparM = False And agruparFC = False Then
                                                 If dr2.Item("CODMONEDA") <> Codigo_De_Moneda Then
-                                                    Imporetrenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
+                                                    ImporteRenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
                                                 Else
-                                                    Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                                    ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                                 End If
 
                                             Else
-                                                Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                                ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                             End If
-                                            dtDescripcion.Rows(l).Item("Impuesto") += Imporetrenglon
+                                            dtDescripcion.Rows(l).Item("Impuesto") += ImporteRenglon
                                             Exit For
                                         Else
                                             Encontrado = False
@@ -516,7 +516,7 @@ Partial Public Class GenerarMC
                                     Next
 
                                     If Encontrado = False Then
-                                        ImporteAIva = dtDescripcion.Rows.Count
+                                        filaNueva = dtDescripcion.Rows.Count
 
                                         Dim fila As DataRow
                                         fila = dtDescripcion.NewRow
@@ -530,25 +530,25 @@ Partial Public Class GenerarMC
                                         Dim CuentaDebeAux As String = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
                                         Dim CuentaHaberAux As String = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
 
-                                        Imporetrenglon = Nothing
+                                        ImporteRenglon = Nothing
 
                                         If generarUNO = False And agruparM = False And agruparFC = False Then
                                             If dr2.Item("CODMONEDA") <> Codigo_De_Moneda Then
-                                                Imporetrenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
+                                                ImporteRenglon = Math.Round(dsDescripcion.Tables("Table").Rows(c).Item("Impuesto") * dr2.Item("COTIZACION1") / Cotizacion1, CanDecimal)
                                             Else
-                                                Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                                ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                             End If
 
                                         Else
-                                            Imporetrenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
+                                            ImporteRenglon = dsDescripcion.Tables("Table").Rows(c).Item("Impuesto")
                                         End If
-                                        dtDescripcion.Rows(ImporteAIva).Item("Importe") = dsDescripcion.Tables("Table").Rows(c).Item("Importe")
-                                        dtDescripcion.Rows(ImporteAIva).Item("Impuesto") = Imporetrenglon
-                                        dtDescripcion.Rows(ImporteAIva).Item("Codigo") = dsDescripcion.Tables("Table").Rows(c).Item("codiva")
-                                        dtDescripcion.Rows(ImporteAIva).Item("NumIVA") = dsDescripcion.Tables("Table").Rows(c).Item("NumIVA")
-                                        dtDescripcion.Rows(ImporteAIva).Item("Descripcion") = dsDescripcion.Tables("Table").Rows(c).Item("DesIVA")
-                                        dtDescripcion.Rows(ImporteAIva).Item("CuentaDebe") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
-                                        dtDescripcion.Rows(ImporteAIva).Item("CuentaHaber") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
+                                        dtDescripcion.Rows(filaNueva).Item("Importe") = dsDescripcion.Tables("Table").Rows(c).Item("Importe")
+                                        dtDescripcion.Rows(filaNueva).Item("Impuesto") = ImporteRenglon
+                                        dtDescripcion.Rows(filaNueva).Item("Codigo") = dsDescripcion.Tables("Table").Rows(c).Item("codiva")
+                                        dtDescripcion.Rows(filaNueva).Item("NumIVA") = dsDescripcion.Tables("Table").Rows(c).Item("NumIVA")
+                                        dtDescripcion.Rows(filaNueva).Item("Descripcion") = dsDescripcion.Tables("Table").Rows(c).Item("DesIVA")
+                                        dtDescripcion.Rows(filaNueva).Item("CuentaDebe") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaDebe")
+                                        dtDescripcion.Rows(filaNueva).Item("CuentaHaber") = dsDescripcion.Tables("Table").Rows(c).Item("CuentaHaber")
                                     End If
                                 Next
 
@@ -886,16 +886,16 @@ Partial Public Class GenerarMC
 
                 Dim numNuevoAsiento As Long = sentAsientos.NuevoAsiento(EmpCodigo)
 
-                ' ImporteDebe and ImporteHaber hold the entry's two rates; CDec parses them below
+                ' These hold the entry's two rates; CDec parses them below
                 ' with the current culture.
-                Dim ImporteDebe As String = ArrayCotizacion1(c1)
-                Dim ImporteHaber As String = ArrayCotizacion2(c1)
+                Dim CotizacionAsiento1 As String = ArrayCotizacion1(c1)
+                Dim CotizacionAsiento2 As String = ArrayCotizacion2(c1)
 
-                ImporteDebe.Replace(".", "")
-                ImporteDebe.Replace(",", ".")
+                CotizacionAsiento1.Replace(".", "")
+                CotizacionAsiento1.Replace(",", ".")
 
-                ImporteHaber.Replace(".", "")
-                ImporteHaber.Replace(",", ".")
+                CotizacionAsiento2.Replace(".", "")
+                CotizacionAsiento2.Replace(",", ".")
 
                 'Funcion Para Generar Asientos
                 Resultado = sentAsientos.GrabarAsiento(ArrayCodMoneda(c1),
@@ -905,8 +905,8 @@ Partial Public Class GenerarMC
                                              numNuevoAsiento,
                                              EmpCodigo,
                                              CDate(detAsiento3.Rows(c1 - 1).Item("Fecha")),
-                                             CDec(ImporteDebe),
-                                             CDec(ImporteHaber),
+                                             CDec(CotizacionAsiento1),
+                                             CDec(CotizacionAsiento2),
                                              0,
                                              1,
                                              0,

@@ -21,7 +21,7 @@ Partial Public Class GenerarMC
         ' Entry numbers go in from slot 1, matching Contador below.
         Dim arAsientos(999999) As String
         Dim CodAsiento As Long
-        Dim fecha_actual As String
+        Dim fecha_comprobante As String
         'Variables Para La Generacion 
         Dim mon_codigo(999) As String
         Dim arCotizacion1(999) As String
@@ -71,12 +71,12 @@ Partial Public Class GenerarMC
                 Dim Cotizacion4 As String
 
                 'VARIABLES PARA LA GENERACION 
-                Dim Moneda3 As String
-                Dim Moneda4 As String
+                Dim COTI1 As String
+                Dim COTI2 As String
 
                 'Detalle Final
                 Dim PlanCuenta As String
-                Dim TipoDeComprobante As String
+                Dim CodigoDeVenta As String
 
                 ' Any error here, for example when there is no previous table to dispose, is
                 ' ignored. A new detAsiento3 is created just after.
@@ -136,8 +136,8 @@ Partial Public Class GenerarMC
                         'TOMO  EL PRIMER DETALLE 'Cuenta de Cliente'
                         PlanCuenta = DR("CODPLANCUENTA")
                         'ALMACENO LAS COTIZACIONES Y LAS MONEDAS
-                        Moneda3 = DR("COTI1")
-                        Moneda4 = DR("COTI2")
+                        COTI1 = DR("COTI1")
+                        COTI2 = DR("COTI2")
 
                         CanAsientos = CanAsientos + 1
                         ' Currency and rates recorded per entry, in three modes. With no
@@ -151,8 +151,8 @@ Partial Public Class GenerarMC
                             arCotizacion2(CanAsientos) = Cotizacion2
                         ElseIf generarUNO = False And agruparM = True And agruparFC = False Then
                             mon_codigo(CanAsientos) = Moneda2
-                            arCotizacion1(CanAsientos) = Moneda3
-                            arCotizacion2(CanAsientos) = Moneda4
+                            arCotizacion1(CanAsientos) = COTI1
+                            arCotizacion2(CanAsientos) = COTI2
                         Else
                             mon_codigo(CanAsientos) = Moneda2
                             arCotizacion1(CanAsientos) = Cotizacion3
@@ -222,7 +222,7 @@ Partial Public Class GenerarMC
 
                         While DR2.Read()
                             'GUARDO LA FECHA PARA LUEGO ASIGNARSELO AL ASIENTO 
-                            fecha_actual = DR2("FECCOMPROBANTE")
+                            fecha_comprobante = DR2("FECCOMPROBANTE")
                             'GRABO EL MOVIMIENTO
                             'Funcion Generica que actualiza la tabla de Saldos y Muestra las Cotizaciones del Asiento con la Moneda del Cliente
                             If generarUNO = False And agruparM = False And agruparFC = False Then
@@ -330,8 +330,8 @@ Partial Public Class GenerarMC
                             PlanCuenta = DR("CODPLANCUENTA")
 
                             'ALMACENO LAS COTIZACIONES Y LAS MONEDAS
-                            Moneda3 = DR("COTI1")
-                            Moneda4 = DR("COTI2")
+                            COTI1 = DR("COTI1")
+                            COTI2 = DR("COTI2")
 
                             CanAsientos = CanAsientos + 1
                             If generarUNO = False And agruparM = False And agruparFC = False Then
@@ -340,8 +340,8 @@ Partial Public Class GenerarMC
                                 arCotizacion2(CanAsientos) = Cotizacion2
                             ElseIf generarUNO = False And agruparM = True And agruparFC = False Then
                                 mon_codigo(CanAsientos) = Moneda2
-                                arCotizacion1(CanAsientos) = Moneda3
-                                arCotizacion2(CanAsientos) = Moneda4
+                                arCotizacion1(CanAsientos) = COTI1
+                                arCotizacion2(CanAsientos) = COTI2
                             Else
                                 mon_codigo(CanAsientos) = Moneda2
                                 arCotizacion1(CanAsientos) = Cotizacion3
@@ -401,7 +401,7 @@ Partial Public Class GenerarMC
 
                             While DR2.Read()
                                 'GUARDO LA FECHA PARA LUEGO ASIGNARSELO AL ASIENTO 
-                                fecha_actual = DR2("FECCOMPROBANTE")
+                                fecha_comprobante = DR2("FECCOMPROBANTE")
                                 'GRABO EL MOVIMIENTO
                                 'Funcion Generica que actualiza la tabla de Saldos y Muestra las Cotizaciones del Asiento con la Moneda del Cliente
                                 If generarUNO = False And agruparM = False And agruparFC = False Then
@@ -524,8 +524,8 @@ Partial Public Class GenerarMC
                         arCotizacion2(CanAsientos) = Cotizacion2
                     ElseIf generarUNO = False And agruparM = True And agruparFC = False Then
                         mon_codigo(CanAsientos) = Moneda2
-                        arCotizacion1(CanAsientos) = Moneda3
-                        arCotizacion2(CanAsientos) = Moneda4
+                        arCotizacion1(CanAsientos) = COTI1
+                        arCotizacion2(CanAsientos) = COTI2
                     Else
                         Dim Moneda5 As String = DR("CODMONEDA")
                         Dim Cotizacion5 As String = DR("COTIZACION1")
@@ -567,7 +567,7 @@ Partial Public Class GenerarMC
                 Cotizacion3 = 0
                 Cotizacion4 = 0
                 PlanCuenta = 0
-                TipoDeComprobante = 0
+                CodigoDeVenta = 0
                 IMPORTEEXENTA = 0
                 IMPORTEGRABADA = 0
                 CanAsientos = 0
@@ -586,7 +586,7 @@ Partial Public Class GenerarMC
 
                             'TOMO  EL PRIMER DETALLE 'Cuenta de Cliente'
                             PlanCuenta = DR("CODPLANCUENTA")
-                            TipoDeComprobante = DR("CODCONVENTAS")
+                            CodigoDeVenta = DR("CODCONVENTAS")
                             ImporteIVA = 0
                         End If
                         CentroCosto = DR("CODCENTRO")
@@ -597,7 +597,7 @@ Partial Public Class GenerarMC
 
                         'TOMO  EL PRIMER DETALLE 'Cuenta de Cliente'
                         PlanCuenta = DR("CODPLANCUENTA")
-                        TipoDeComprobante = DR("CODCONVENTAS")
+                        CodigoDeVenta = DR("CODCONVENTAS")
                         CanAsientos = CanAsientos + 1
                     Else
                         contadorCC = contadorCC + 1
@@ -612,7 +612,7 @@ Partial Public Class GenerarMC
 
                             'TOMO  EL PRIMER DETALLE 'Cuenta de Cliente'
                             PlanCuenta = DR("CODPLANCUENTA")
-                            TipoDeComprobante = DR("CODCONVENTAS")
+                            CodigoDeVenta = DR("CODCONVENTAS")
 
                             ImporteIVA = DR("IMPORTEIVA")
                             CanAsientos = CanAsientos + 1
@@ -630,8 +630,8 @@ Partial Public Class GenerarMC
                             ImporteIVA = 0
                         End If
 
-                        If TipoDeComprobante <> DR("CODCONVENTAS") And ImporteTotalDebe <> 0 Then
-                            TipoDeComprobante = DR("CODCONVENTAS")
+                        If CodigoDeVenta <> DR("CODCONVENTAS") And ImporteTotalDebe <> 0 Then
+                            CodigoDeVenta = DR("CODCONVENTAS")
                             ImporteIVA = DR("IMPORTEIVA")
                         End If
                     End If
@@ -679,12 +679,12 @@ Partial Public Class GenerarMC
             ' With generarUNO, every entry takes the date of the last voucher read. If no
             ' voucher was read, this is Nothing.
             If generarUNO = True Then
-                Fecha_Asiento = fecha_actual
+                Fecha_Asiento = fecha_comprobante
             End If
             While Contador <= CanAsientos
                 Dim CodigoDeAsiento As Long
-                Dim monto As String
-                Dim monto2 As String
+                Dim CotizacionAsiento1 As String
+                Dim CotizacionAsiento2 As String
 
                 Try
                     detAsiento2.Dispose()
@@ -699,18 +699,18 @@ Partial Public Class GenerarMC
 
                 CodigoDeAsiento = sentAsientos.NuevoAsiento(EmpCodigo)
 
-                monto = arCotizacion1(Contador)
-                monto2 = arCotizacion2(Contador)
+                CotizacionAsiento1 = arCotizacion1(Contador)
+                CotizacionAsiento2 = arCotizacion2(Contador)
 
-                monto.Replace(".", "")
-                monto.Replace(",", ".")
+                CotizacionAsiento1.Replace(".", "")
+                CotizacionAsiento1.Replace(",", ".")
 
-                monto2.Replace(".", "")
-                monto2.Replace(",", ".")
+                CotizacionAsiento2.Replace(".", "")
+                CotizacionAsiento2.Replace(",", ".")
 
                 ' detAsiento3 rows start at index 0 while entry numbers start at 1, hence
                 ' Contador - 1.
-                CodAsiento = sentAsientos.GrabarAsiento(mon_codigo(Contador), UsuCodigo, detAsiento3.Rows(Contador - 1)("Centro"), SucCodigo, CodigoDeAsiento, EmpCodigo, Fecha_Asiento, monto, monto2, 0, 1, 0, detAsiento2)(0)
+                CodAsiento = sentAsientos.GrabarAsiento(mon_codigo(Contador), UsuCodigo, detAsiento3.Rows(Contador - 1)("Centro"), SucCodigo, CodigoDeAsiento, EmpCodigo, Fecha_Asiento, CotizacionAsiento1, CotizacionAsiento2, 0, 1, 0, detAsiento2)(0)
                 '---------------------------------------------------
                 If CodAsiento = 0 Then 'si no se genero el registro OC
                     trans.Rollback("GenerarAsientosLibroVentas")

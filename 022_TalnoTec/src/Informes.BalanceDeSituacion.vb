@@ -59,12 +59,12 @@ Partial Public Class Informes
         Dim Nombre As String
 
         Dim TotalDestino As Decimal
-        Dim Between As String
+        Dim declaraciones As String
         Dim Desde_Numplancuenta As String
         Dim Hasta_Numplancuenta As String
 
         '--------------------------------------------------------------------------------------------------------------------------------
-        Dim Num_Temp As Integer
+        Dim pasada As Integer
         Dim Muestra As Integer
         Dim TotalGeneral As Decimal
 
@@ -110,7 +110,7 @@ Partial Public Class Informes
         _dataSet.Tables("Cabecera").Rows.Add(irow2)
 
         '--------------------------------------------------------------------------------------------------------------------------------
-        Num_Temp = 0
+        pasada = 0
 
         '--------------------------------------------------------------------------------------------------------------------------------
         'Ciclo Activo , Pasivo y Patrimonio                
@@ -119,7 +119,7 @@ Partial Public Class Informes
         Do
             Try
                 '--------------------------------------------------------------------------------------------------------------------------------
-                Select Case Num_Temp
+                Select Case pasada
                     ' There are three passes. Pass 0 covers assets, pass 1 covers liabilities up
                     ' to just below the equity prefix, and pass 2 covers equity.
                     Case 0
@@ -158,7 +158,7 @@ Partial Public Class Informes
                 '--------------------------------------------------------------------------------------------------------------------------------
                 'Declaro en SQL las variables
                 '--------------------------------------------------------------------------------------------------------------------------------
-                Between = " DECLARE @TransporteDebe decimal(13,5), @TransporteHaber decimal(13,5),  " & _
+                declaraciones = " DECLARE @TransporteDebe decimal(13,5), @TransporteHaber decimal(13,5),  " & _
                 " @TransporteSaldoDebe decimal(13,5), @Desde datetime, @Hasta datetime, @TransporteSaldoHaber decimal(13,5), " & _
                 " @CuentaDesde varchar(25), @CuentaHasta varchar(25), @Empre  numeric(9) " & _
                 " set @Empre " & vbTab & vbTab & "= " & EmpCodigo & _
@@ -172,7 +172,7 @@ Partial Public Class Informes
                 '--------------------------------------------------------------------------------------------------------------------------------
                 'Busco todas las cuentas grupo y centralizadoras de mi plancuentas
                 '--------------------------------------------------------------------------------------------------------------------------------
-                Dim sql_num As String = Between & _
+                Dim sql_num As String = declaraciones & _
                  " /*Todas las cuentas asentables de mi Plan de Cuentas*/ " & vbCrLf & _
                  " select c.codplancuenta, c.numplancuenta, rtrim(c.desplancuenta) as Desplancuenta, c.NIVELCUENTA as Nivel, " & vbCrLf & _
                  " (select case len(ppp.numplancuenta) when 1 then cast(ppp.numplancuenta as varchar(18)) + '000000000000'" & _
@@ -216,7 +216,7 @@ Partial Public Class Informes
                         ' descendants. For example, "101" matches both "1010000000000" and
                         ' "1010203000000". Each amount is multiplied by its entry's cotizacion1
                         ' before summing.
-                        Numero_Cuenta = Between & "  select sum(d.ImporteD * a.cotizacion1) as SumasDebe, Sum(ImporteH * a.cotizacion1) as SumasHaber  " & vbCrLf & _
+                        Numero_Cuenta = declaraciones & "  select sum(d.ImporteD * a.cotizacion1) as SumasDebe, Sum(ImporteH * a.cotizacion1) as SumasHaber  " & vbCrLf & _
                         " from detasiento d, asientos a where a.codempresa = " & EmpCodigo & " and a.codasiento = d.codasiento AND  " & vbCrLf & _
                         " (select case len(ppp.numplancuenta) when 1 then cast(ppp.numplancuenta as varchar(18)) + '000000000000'" & _
                         " when 3 then cast(ppp.numplancuenta as varchar(18)) + '0000000000' when 5 then cast(ppp.numplancuenta as varchar(18)) + '00000000'" & _
@@ -245,7 +245,7 @@ Partial Public Class Informes
                         _detailCommand.Parameters.AddWithValue("@pDesde", If(Desde, String.Empty))
                         _detailCommand.Parameters.AddWithValue("@pHasta", If(Hasta, String.Empty))
                         ' @pCuentaDesde and @pCuentaHasta are not used by this query. They must
-                        ' still be supplied, because the SET statements in Between read them.
+                        ' still be supplied, because the SET statements in declaraciones read them.
                         _detailCommand.Parameters.AddWithValue("@pCuentaDesde", If(Desde_Numplancuenta, String.Empty))
                         _detailCommand.Parameters.AddWithValue("@pCuentaHasta", If(Hasta_Numplancuenta, String.Empty))
                         _detailCommand.Parameters.AddWithValue("@pCuenta", _reader("NumPlanCuenta").ToString())
@@ -292,36 +292,36 @@ Partial Public Class Informes
                                         ' minus debit. For example, an asset with debit 1500 and
                                         ' credit 400 shows 1100. A liability with debit 200 and
                                         ' credit 900 shows 700.
-                                        TotalDestino = CType(HabCuenta, Decimal) - CType(DebCuenta, Decimal)
+                                        TotalDestino = HabCuenta - DebCuenta
                                         GoTo Bloque1
                                     End If
 
                                     Numero_Cuenta = _reader("NUMPLANCUENTA")
 
-                                    ' Checking Num_Temp makes each pass test only its own
+                                    ' Checking pasada makes each pass test only its own
                                     ' section's prefix. An account that matches none of them
                                     ' leaves TotalDestino unchanged.
-                                    If Num_Temp = 0 Then
+                                    If pasada = 0 Then
                                         Orden = Val(Numero_Cuenta.Substring(0, Len(Activo)))
                                         If Orden = Val(Activo) Then
-                                            TotalDestino = CType(DebCuenta, Decimal) - CType(HabCuenta, Decimal)
+                                            TotalDestino = DebCuenta - HabCuenta
                                             GoTo Bloque1
                                         End If
 
                                     End If
 
-                                    If Num_Temp = 2 Then
+                                    If pasada = 2 Then
                                         Orden = Val(Numero_Cuenta.Substring(0, Len(Patrimonio)))
                                         If Orden = Val(Patrimonio) Then
-                                            TotalDestino = CType(HabCuenta, Decimal) - CType(DebCuenta, Decimal)
+                                            TotalDestino = HabCuenta - DebCuenta
                                             GoTo Bloque1
                                         End If
 
                                     End If
-                                    If Num_Temp = 1 Then
+                                    If pasada = 1 Then
                                         Orden = Val(Numero_Cuenta.Substring(0, Len(Pasivo)))
                                         If Orden = Val(Pasivo) Then
-                                            TotalDestino = CType(HabCuenta, Decimal) - CType(DebCuenta, Decimal)
+                                            TotalDestino = HabCuenta - DebCuenta
                                             GoTo Bloque1
                                         End If
 
@@ -437,8 +437,8 @@ Bloque1:
             End Try
             ' Resetting here makes each section start its own level-2 total.
             TotalGeneral = 0
-            Num_Temp += 1
-        Loop Until Num_Temp = 3
+            pasada += 1
+        Loop Until pasada = 3
         '--------------------------------------------------------------------------------------------------------------------------------
         'Fin Ciclo Activo ,Pasivo y Patrimonio
         '--------------------------------------------------------------------------------------------------------------------------------

@@ -296,11 +296,9 @@ Partial Public Class Informes
     Private Function MakeDsTotal() As Decimal
 
         Try
-            Dim varD As Decimal
 
             ' Returns 0 when detalle is empty or the last row's cell is still DBNull.
-            varD = detalle.Rows(detalle.Rows.Count - 1).Item("Total")
-            Return varD
+            Return detalle.Rows(detalle.Rows.Count - 1).Item("Total")
         Catch ex As Exception
             Return 0
         End Try
@@ -310,9 +308,7 @@ Partial Public Class Informes
     Private Function MakeDsTotal2() As Decimal
         Try
 
-            Dim varD As Decimal
-            varD = detalle.Rows(detalle.Rows.Count - 1).Item("Total2")
-            Return varD
+            Return detalle.Rows(detalle.Rows.Count - 1).Item("Total2")
         Catch ex As Exception
             Return 0
         End Try
@@ -321,9 +317,7 @@ Partial Public Class Informes
     Private Function MakeDsTotalBalance() As Decimal
         Try
 
-            Dim varD As Decimal
-            varD = detalle.Rows(detalle.Rows.Count - 1).Item("TotalBalance")
-            Return varD
+            Return detalle.Rows(detalle.Rows.Count - 1).Item("TotalBalance")
         Catch ex As Exception
             Return 0
         End Try
@@ -332,9 +326,7 @@ Partial Public Class Informes
     Private Function MakeDsTotal2Balance() As Decimal
         Try
 
-            Dim varD As Decimal
-            varD = detalle.Rows(detalle.Rows.Count - 1).Item("Total2Balance")
-            Return varD
+            Return detalle.Rows(detalle.Rows.Count - 1).Item("Total2Balance")
         Catch ex As Exception
             Return 0
         End Try
@@ -347,9 +339,7 @@ Partial Public Class Informes
     Private Function MakeDsTotalAcumular() As Decimal
         Try
 
-            Dim varD As Decimal
-            varD = Acumular.Rows(Acumular.Rows.Count - 1).Item("TotalAcumular")
-            Return varD
+            Return Acumular.Rows(Acumular.Rows.Count - 1).Item("TotalAcumular")
         Catch ex As Exception
             Return 0
         End Try
@@ -358,9 +348,7 @@ Partial Public Class Informes
     Private Function MakeDsTotal2Acumular() As Decimal
         Try
 
-            Dim varD As Decimal
-            varD = Acumular.Rows(Acumular.Rows.Count - 1).Item("Total2Acumular")
-            Return varD
+            Return Acumular.Rows(Acumular.Rows.Count - 1).Item("Total2Acumular")
         Catch ex As Exception
             Return 0
         End Try
@@ -379,8 +367,8 @@ Partial Public Class Informes
         Dim DesResultado As String = ""
         Dim RowAux As DataRow
         Dim total As Decimal
-        Dim totaly As Decimal
-        Dim totalz As Decimal
+        Dim totalEgresos As Decimal
+        Dim totalIngresos As Decimal
         Dim PosTotal As Long
 
         Dim cn As New BD.ABD
@@ -563,7 +551,7 @@ Partial Public Class Informes
 
 
                     ' Expense and result accounts also show debit minus credit in Numero3, as
-                    ' assets do, but only expense balances add to totaly.
+                    ' assets do, but only expense balances add to totalEgresos.
                     If PrimerDigito = Val(Egresos) Or PrimerDigito = Val(Resultados) Then
                         SaldoA = Val(ColumnA) - Val(ColumnB)
                     End If
@@ -588,7 +576,7 @@ Partial Public Class Informes
                         End If
 
                         RowAux.Item("Numero7") = Val(SaldoE)
-                        totaly = totaly + Val(SaldoE)
+                        totalEgresos = totalEgresos + Val(SaldoE)
                     End If
 
                     If Val(SaldoF) <> 0 Then
@@ -598,7 +586,7 @@ Partial Public Class Informes
 
 
                         RowAux.Item("Numero8") = Val(SaldoF)
-                        totalz = totalz + Val(SaldoF)
+                        totalIngresos = totalIngresos + Val(SaldoF)
                     End If
 
                     'nuevo
@@ -614,7 +602,7 @@ Partial Public Class Informes
                 ' Period result is income minus expenses. For example, income balances of 1000 and
                 ' expense balances of 750 give 250, which is written to Numero6 and Numero7 and
                 ' returned.
-                total = totalz - totaly
+                total = totalIngresos - totalEgresos
                 RowAux = dsTemp.Tables("Detalle").NewRow()
                 RowAux.Item("Campo1") = DesResultado
                 RowAux.Item("Numero6") = total

@@ -238,22 +238,22 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    ' numIva10 is the last row index, so the loop runs Rows.Count
+                                    ' ultimaFila is the last row index, so the loop runs Rows.Count
                                     ' times and not at all on an empty table. Only rates 10 and 5
                                     ' are taken and other rates are ignored. If two rows carry the
                                     ' same rate, the later one overwrites the earlier instead of
                                     ' adding to it.
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
-                                        Dim Ca As String
-                                        ' Ca is a String compared with a number. Under Option
+                                    While I <= ultimaFila
+                                        Dim porcentajeIva As String
+                                        ' porcentajeIva is a String compared with a number. Under Option
                                         ' Strict Off, "10" and "10.00" both match 10, and a
                                         ' non-numeric rate text throws.
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
 
                                             ' Each rate's tax is converted by the voucher rate
                                             ' first and then divided by FactorCambio. Example:
@@ -270,7 +270,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
 
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
@@ -328,21 +328,21 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                    While I <= ultimaFila
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                             row.Item("Numero2") = skIva10
                                             If IsDBNull(row.Item("Numero7")) Then
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                             row.Item("Numero7") = skIva5
                                             If IsDBNull(row.Item("Numero2")) Then
@@ -381,14 +381,14 @@ Partial Public Class Informes
                                 Dim U As Decimal
                                 Dim ty As Decimal
                                 Dim II As Boolean
-                                Dim numIva10 As Decimal
+                                Dim ultimaFila As Decimal
                                 II = False
-                                numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
-                                While I <= numIva10
-                                    Dim Ca As String
-                                    Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                    If Ca = 10 Then
+                                While I <= ultimaFila
+                                    Dim porcentajeIva As String
+                                    porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                    If porcentajeIva = 10 Then
 
                                         skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
                                         _currencyBox.Text = skIva10
@@ -400,7 +400,7 @@ Partial Public Class Informes
                                             row.Item("Numero7") = 0
                                         End If
                                     End If
-                                    If Ca = 5 Then
+                                    If porcentajeIva = 5 Then
 
                                         skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
@@ -464,14 +464,14 @@ Partial Public Class Informes
                                 Dim U As Decimal
                                 Dim ty As Decimal
                                 Dim II As Boolean
-                                Dim numIva10 As Decimal
+                                Dim ultimaFila As Decimal
                                 II = False
-                                numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
-                                While I <= numIva10
-                                    Dim Ca As String
-                                    Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                    If Ca = 10 Then
+                                While I <= ultimaFila
+                                    Dim porcentajeIva As String
+                                    porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                    If porcentajeIva = 10 Then
                                         skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
 
                                         row.Item("Numero2") = skIva10
@@ -479,7 +479,7 @@ Partial Public Class Informes
                                             row.Item("Numero7") = 0
                                         End If
                                     End If
-                                    If Ca = 5 Then
+                                    If porcentajeIva = 5 Then
                                         skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                         row.Item("Numero7") = skIva5
                                         If IsDBNull(row.Item("Numero2")) Then
@@ -518,14 +518,14 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                    While I <= ultimaFila
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
                                             _currencyBox.Text = skIva10
@@ -536,7 +536,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
 
@@ -596,14 +596,14 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                    While I <= ultimaFila
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
 
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
                                             _currencyBox.Text = skIva10
@@ -615,7 +615,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
 
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
@@ -684,14 +684,14 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                    While I <= ultimaFila
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
 
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
                                             _currencyBox.Text = skIva10
@@ -703,7 +703,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
 
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
@@ -756,21 +756,21 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                    While I <= ultimaFila
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                             row.Item("Numero2") = skIva10
                                             If IsDBNull(row.Item("Numero7")) Then
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                             row.Item("Numero7") = skIva5
                                             If IsDBNull(row.Item("Numero2")) Then
@@ -808,14 +808,14 @@ Partial Public Class Informes
                                 Dim U As Decimal
                                 Dim ty As Decimal
                                 Dim II As Boolean
-                                Dim numIva10 As Decimal
+                                Dim ultimaFila As Decimal
                                 II = False
-                                numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
-                                While I <= numIva10
-                                    Dim Ca As String
-                                    Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                    If Ca = 10 Then
+                                While I <= ultimaFila
+                                    Dim porcentajeIva As String
+                                    porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                    If porcentajeIva = 10 Then
 
                                         skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
                                         _currencyBox.Text = skIva10
@@ -827,7 +827,7 @@ Partial Public Class Informes
                                             row.Item("Numero7") = 0
                                         End If
                                     End If
-                                    If Ca = 5 Then
+                                    If porcentajeIva = 5 Then
 
                                         skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
@@ -888,14 +888,14 @@ Partial Public Class Informes
                                 Dim U As Decimal
                                 Dim ty As Decimal
                                 Dim II As Boolean
-                                Dim numIva10 As Decimal
+                                Dim ultimaFila As Decimal
                                 II = False
-                                numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                 I = 0
-                                While I <= numIva10
-                                    Dim Ca As String
-                                    Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                    If Ca = 10 Then
+                                While I <= ultimaFila
+                                    Dim porcentajeIva As String
+                                    porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                    If porcentajeIva = 10 Then
 
                                         skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
 
@@ -904,7 +904,7 @@ Partial Public Class Informes
                                             row.Item("Numero7") = 0
                                         End If
                                     End If
-                                    If Ca = 5 Then
+                                    If porcentajeIva = 5 Then
                                         skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto")
                                         row.Item("Numero7") = skIva5
                                         If IsDBNull(row.Item("Numero2")) Then
@@ -944,14 +944,14 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                    While I <= ultimaFila
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
                                             _currencyBox.Text = skIva10
@@ -962,7 +962,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 
 
@@ -1022,14 +1022,14 @@ Partial Public Class Informes
                                     Dim U As Decimal
                                     Dim ty As Decimal
                                     Dim II As Boolean
-                                    Dim numIva10 As Decimal
+                                    Dim ultimaFila As Decimal
                                     II = False
-                                    numIva10 = ivaDataSet.Tables("Table").Rows.Count - 1
+                                    ultimaFila = ivaDataSet.Tables("Table").Rows.Count - 1
                                     I = 0
-                                    While I <= numIva10
-                                        Dim Ca As String
-                                        Ca = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
-                                        If Ca = 10 Then
+                                    While I <= ultimaFila
+                                        Dim porcentajeIva As String
+                                        porcentajeIva = ivaDataSet.Tables("Table").Rows(I).Item("PORCENTAJEIVA")
+                                        If porcentajeIva = 10 Then
 
                                             skIva10 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
                                             _currencyBox.Text = skIva10
@@ -1041,7 +1041,7 @@ Partial Public Class Informes
                                                 row.Item("Numero7") = 0
                                             End If
                                         End If
-                                        If Ca = 5 Then
+                                        If porcentajeIva = 5 Then
 
                                             skIva5 = ivaDataSet.Tables("Table").Rows(I).Item("Impuesto") * _reader.Item("COTIZACION1")
 

@@ -196,7 +196,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     ' Reset per sale before summing the lines, since these totals
                                     ' are declared outside the row loop and would otherwise start
@@ -218,13 +218,13 @@ Partial Public Class Informes
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
                                             imp_ing_grav = 0
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            If CDbl(porcentaje_texto) = 10 Then
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -237,8 +237,8 @@ Partial Public Class Informes
                                                     dr("Numero7") = 0
                                                 End If
                                             End If
-                                            If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            If CDbl(porcentaje_texto) = 5 Then
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -299,7 +299,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -309,13 +309,13 @@ Partial Public Class Informes
 
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            If CDbl(porcentaje_texto) = 10 Then
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero2") = Math.Round(grav10, candecimales)
                                                 If IsDBNull(dr("Numero7")) Then
@@ -325,8 +325,8 @@ Partial Public Class Informes
                                             End If
 
 
-                                            If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            If CDbl(porcentaje_texto) = 5 Then
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero7") = Math.Round(grav05, candecimales)
                                                 If IsDBNull(dr("Numero2")) Then
@@ -371,7 +371,7 @@ Partial Public Class Informes
                                 dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                 Dim i_grav As Decimal = 0
                                 Dim Impuesto As Decimal = 0
-                                Dim monto_iva As Decimal = 0
+                                Dim porcentaje_iva As Decimal = 0
                                 Dim imp_ing_grav As Decimal = 0
                                 TotalGravadas = 0
                                 TotalInsertado = 0
@@ -380,13 +380,13 @@ Partial Public Class Informes
 
                                 If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                     For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                        Dim pror As String
-                                        pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        Dim porcentaje_texto As String
+                                        porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                        monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                        If CDbl(pror) = 10 Then
-                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                        porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        If CDbl(porcentaje_texto) = 10 Then
+                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -395,8 +395,8 @@ Partial Public Class Informes
                                                 dr("Numero7") = 0
                                             End If
                                         End If
-                                        If CDbl(pror) = 5 Then
-                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                        If CDbl(porcentaje_texto) = 5 Then
+                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav05, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -459,7 +459,7 @@ Partial Public Class Informes
                                 dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                 Dim i_grav As Decimal = 0
                                 Dim Impuesto As Decimal = 0
-                                Dim monto_iva As Decimal = 0
+                                Dim porcentaje_iva As Decimal = 0
                                 Dim imp_ing_grav As Decimal = 0
                                 TotalGravadas = 0
                                 TotalInsertado = 0
@@ -468,13 +468,13 @@ Partial Public Class Informes
 
                                 If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                     For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                        Dim pror As String
-                                        pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        Dim porcentaje_texto As String
+                                        porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                        monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                        If CDbl(pror) = 10 Then
-                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                        porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        If CDbl(porcentaje_texto) = 10 Then
+                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
 
                                             dr("Numero2") = Math.Round(grav10, candecimales)
@@ -485,8 +485,8 @@ Partial Public Class Informes
                                         End If
 
 
-                                        If CDbl(pror) = 5 Then
-                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                        If CDbl(porcentaje_texto) = 5 Then
+                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             dr("Numero7") = Math.Round(grav05, candecimales)
                                             If IsDBNull(dr("Numero2")) Then
@@ -530,7 +530,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -539,13 +539,13 @@ Partial Public Class Informes
 
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            If CDbl(porcentaje_texto) = 10 Then
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -554,8 +554,8 @@ Partial Public Class Informes
                                                     dr("Numero7") = 0
                                                 End If
                                             End If
-                                            If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            If CDbl(porcentaje_texto) = 5 Then
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -607,7 +607,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -615,13 +615,13 @@ Partial Public Class Informes
                                     Dim Desglose As Boolean = False
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            If CDbl(porcentaje_texto) = 10 Then
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -632,8 +632,8 @@ Partial Public Class Informes
 
                                             End If
 
-                                            If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            If CDbl(porcentaje_texto) = 5 Then
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -697,7 +697,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -706,13 +706,13 @@ Partial Public Class Informes
 
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            If CDbl(porcentaje_texto) = 10 Then
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -723,8 +723,8 @@ Partial Public Class Informes
 
                                             End If
 
-                                            If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            If CDbl(porcentaje_texto) = 5 Then
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -775,7 +775,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -784,13 +784,13 @@ Partial Public Class Informes
 
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            If CDbl(porcentaje_texto) = 10 Then
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero2") = Math.Round(grav10, candecimales)
                                                 If IsDBNull(dr("Numero7")) Then
@@ -799,8 +799,8 @@ Partial Public Class Informes
 
                                             End If
 
-                                            If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            If CDbl(porcentaje_texto) = 5 Then
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 dr("Numero7") = Math.Round(grav05, candecimales)
                                                 If IsDBNull(dr("Numero2")) Then
@@ -843,7 +843,7 @@ Partial Public Class Informes
                                 dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                 Dim i_grav As Decimal = 0
                                 Dim Impuesto As Decimal = 0
-                                Dim monto_iva As Decimal = 0
+                                Dim porcentaje_iva As Decimal = 0
                                 Dim imp_ing_grav As Decimal = 0
                                 TotalGravadas = 0
                                 TotalInsertado = 0
@@ -851,13 +851,13 @@ Partial Public Class Informes
                                 Dim Desglose As Boolean = False
                                 If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                     For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                        Dim pror As String
-                                        pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        Dim porcentaje_texto As String
+                                        porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                        monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                        If CDbl(pror) = 10 Then
-                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                        porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        If CDbl(porcentaje_texto) = 10 Then
+                                            grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav10, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -868,8 +868,8 @@ Partial Public Class Informes
 
                                         End If
 
-                                        If CDbl(pror) = 5 Then
-                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                        If CDbl(porcentaje_texto) = 5 Then
+                                            grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                             _currencyBox.Text = Math.Round(grav05, candecimales)
                                             _currencyBox.TextoSQL(_currencyBox.Text)
@@ -934,7 +934,7 @@ Partial Public Class Informes
                                 dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                 Dim i_grav As Decimal = 0
                                 Dim Impuesto As Decimal = 0
-                                Dim monto_iva As Decimal = 0
+                                Dim porcentaje_iva As Decimal = 0
                                 Dim imp_ing_grav As Decimal = 0
                                 TotalGravadas = 0
                                 TotalInsertado = 0
@@ -943,17 +943,17 @@ Partial Public Class Informes
 
                                 If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                     For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                        Dim pror As String
-                                        pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        Dim porcentaje_texto As String
+                                        porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                         imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                         Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                        monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                        If CDbl(pror) = 10 Then
+                                        porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                        If CDbl(porcentaje_texto) = 10 Then
                                             ' These lines are not multiplied by COTIZACION1, so
                                             ' they stay in the sale's currency like the header
                                             ' amounts in the Else. Example: IMPORTE 1100 and
                                             ' COHEFICIENTE 1.1 give base 1000 and 100 at 10%.
-                                            grav10 = Math.Round((imp_ing_grav / Impuesto) * monto_iva / 100, candecimales)
+                                            grav10 = Math.Round((imp_ing_grav / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round(imp_ing_grav / Impuesto, candecimales)
 
                                             dr("Numero2") = Math.Round(grav10, candecimales)
@@ -964,8 +964,8 @@ Partial Public Class Informes
                                         End If
 
 
-                                        If CDbl(pror) = 5 Then
-                                            grav05 = Math.Round((imp_ing_grav / Impuesto) * monto_iva / 100, candecimales)
+                                        If CDbl(porcentaje_texto) = 5 Then
+                                            grav05 = Math.Round((imp_ing_grav / Impuesto) * porcentaje_iva / 100, candecimales)
                                             TotalInsertadoImpuesto = Math.Round(imp_ing_grav / Impuesto, candecimales)
                                             dr("Numero7") = Math.Round(grav05, candecimales)
                                             If IsDBNull(dr("Numero2")) Then
@@ -1004,7 +1004,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -1013,13 +1013,13 @@ Partial Public Class Informes
 
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
-                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            If CDbl(porcentaje_texto) = 10 Then
+                                                grav10 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav10, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1028,8 +1028,8 @@ Partial Public Class Informes
                                                     dr("Numero7") = 0
                                                 End If
                                             End If
-                                            If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * monto_iva / 100, candecimales)
+                                            If CDbl(porcentaje_texto) = 5 Then
+                                                grav05 = Math.Round(((imp_ing_grav * _reader("COTIZACION1")) / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav * _reader("COTIZACION1")) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1078,7 +1078,7 @@ Partial Public Class Informes
                                     dsRecorrerImpuesto = Libro_Venta.DsRecorrerDescripcionMIVAMC("", _reader("CODCONVENTAS"))
                                     Dim i_grav As Decimal = 0
                                     Dim Impuesto As Decimal = 0
-                                    Dim monto_iva As Decimal = 0
+                                    Dim porcentaje_iva As Decimal = 0
                                     Dim imp_ing_grav As Decimal = 0
                                     TotalGravadas = 0
                                     TotalInsertado = 0
@@ -1086,18 +1086,18 @@ Partial Public Class Informes
                                     Dim Desglose As Boolean = False
                                     If dsRecorrerImpuesto.Tables("Table").Rows.Count > 0 Then
                                         For k As Decimal = 0 To dsRecorrerImpuesto.Tables("Table").Rows.Count - 1
-                                            Dim pror As String
-                                            pror = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            Dim porcentaje_texto As String
+                                            porcentaje_texto = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
                                             imp_ing_grav = dsRecorrerImpuesto.Tables("Table").Rows(k)("IMPORTE")
                                             Impuesto = dsRecorrerImpuesto.Tables("Table").Rows(k)("COHEFICIENTE")
-                                            monto_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
-                                            If CDbl(pror) = 10 Then
+                                            porcentaje_iva = dsRecorrerImpuesto.Tables("Table").Rows(k)("PORCENTAJEIVA")
+                                            If CDbl(porcentaje_texto) = 10 Then
                                                 ' Here each line is divided by the sale's rate
                                                 ' rather than multiplied by COTIZACION1. Example
                                                 ' with 2 decimals: IMPORTE 7000000, tempCotizacion2
                                                 ' 7000, COHEFICIENTE 1.1 and rate 10 give base
                                                 ' 909.09 and 90.91 at 10%.
-                                                grav10 = Math.Round((imp_ing_grav / tempCotizacion2 / Impuesto) * monto_iva / 100, candecimales)
+                                                grav10 = Math.Round((imp_ing_grav / tempCotizacion2 / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav / tempCotizacion2) / Impuesto, candecimales)
                                                 _currencyBox.Text = grav10
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
@@ -1106,8 +1106,8 @@ Partial Public Class Informes
                                                     dr("Numero7") = 0
                                                 End If
                                             End If
-                                            If CDbl(pror) = 5 Then
-                                                grav05 = Math.Round((imp_ing_grav / tempCotizacion2 / Impuesto) * monto_iva / 100, candecimales)
+                                            If CDbl(porcentaje_texto) = 5 Then
+                                                grav05 = Math.Round((imp_ing_grav / tempCotizacion2 / Impuesto) * porcentaje_iva / 100, candecimales)
                                                 TotalInsertadoImpuesto = Math.Round((imp_ing_grav / tempCotizacion2) / Impuesto, candecimales)
                                                 _currencyBox.Text = Math.Round(grav05, candecimales)
                                                 _currencyBox.TextoSQL(_currencyBox.Text)
