@@ -705,9 +705,9 @@ Public Class ConPlanDeCuentas
     ''' </summary>
     Private Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        Dim Pasar As Object
-        Pasar = "0123456789" & Chr(8) & Chr(13)
-        If InStr(Pasar, Chr(KeyAscii)) = 0 Then
+        Dim Permitidos As Object
+        Permitidos = "0123456789" & Chr(8) & Chr(13)
+        If InStr(Permitidos, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
