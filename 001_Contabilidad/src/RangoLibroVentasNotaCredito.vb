@@ -426,28 +426,28 @@ Partial Public Class RangoLibroVentasNotaCredito
     End Sub
     Public Sub SubCargarCentroDeCostos()
         Dim sentCentroCostos As New SentCentroCostos.CentroCostos
-        Dim dataDescent, dataHsent As System.Data.DataSet
+        Dim dataDsent, dataHsent As System.Data.DataSet
         Dim Ultimo As Integer
         Dim newRow As System.Data.DataRow
 
-        dataDescent = sentCentroCostos.ComBoCentroDeCostos(Principal.EmpCodigo)
+        dataDsent = sentCentroCostos.ComBoCentroDeCostos(Principal.EmpCodigo)
         ' The new row goes at the old row count; with 3 centres Ultimo is 4 and the row is at
         ' index 3.
-        Ultimo = dataDescent.Tables("Table").Rows.Count + 1
+        Ultimo = dataDsent.Tables("Table").Rows.Count + 1
 
-        newRow = dataDescent.Tables("Table").NewRow()
+        newRow = dataDsent.Tables("Table").NewRow()
 
-        dataDescent.Tables("Table").Rows.Add(newRow)
-        dataDescent.Tables("Table").Rows(Ultimo - 1)("DESCENTRO") = "-- TODOS --"
-        dataDescent.Tables("Table").Rows(Ultimo - 1)("CODCENTRO") = "0"
+        dataDsent.Tables("Table").Rows.Add(newRow)
+        dataDsent.Tables("Table").Rows(Ultimo - 1)("DESCENTRO") = "-- TODOS --"
+        dataDsent.Tables("Table").Rows(Ultimo - 1)("CODCENTRO") = "0"
 
-        Me.ComboDCC.DataSource = dataDescent.Tables("Table")
+        Me.ComboDCC.DataSource = dataDsent.Tables("Table")
         Me.ComboDCC.DisplayMember = "DESCENTRO"
         Me.ComboDCC.ValueMember = "CODCENTRO"
         Me.ComboDCC.SelectedIndex = Me.ComboDCC.Items.Count - 1
         ' The "to" combo gets its own copy. Two combos bound to the same DataSet share one
         ' position in the form's BindingContext and would always show the same selection.
-        dataHsent = dataDescent.Copy
+        dataHsent = dataDsent.Copy
 
         Me.ComboHCC.DataSource = dataHsent.Tables("Table")
         Me.ComboHCC.DisplayMember = "DESCENTRO"
