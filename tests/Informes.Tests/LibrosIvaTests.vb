@@ -327,6 +327,29 @@ Public Class LibrosIvaTests
         Assert.Equal(100D, Math.Round(Dec(detalle.Rows(0)("Debito")), 2))
     End Sub
 
+    ''' <summary>
+    ''' The Sub Diario de Ventas of one Informes run by recording date and then by sale date: the
+    ''' sale with no rate of its own takes the average rate of March's sales, (0 + 5000) / 2 = 2500,
+    ''' not one filtered by the first run's recording dates too.
+    ''' </summary>
+    <Fact>
+    Public Sub SubDiarioVentas_repetido_promedia_la_cotizacion_solo_en_las_fechas_nuevas()
+        Dim cliente As Long = CrearCliente()
+        For Each v In {New With {.Cotizacion = 0D, .Exenta = 500000D}, New With {.Cotizacion = 5000D, .Exenta = 2000000D}}
+            Dim cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+            Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, CODIVA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                     "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                     "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '001-001-0000001', @p8, 1, @p9, 0, 0, @p10, 0, 0, 0)",
+                     cv, e.Codigo, e.Sucursal, e.Centro, cliente, comprobante, e.Moneda, iva10, #3/5/2024#, v.Cotizacion, v.Exenta)
+        Next
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsInfLibroDiario.xsd")
+        Dim inf As New Contabilidad.Informes
+        inf.InfSubDiarioVenta(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", 3, 0, 0, "01/03/2024", "31/03/2024", "", "", 0, 0, 1, 0, 0, 0, 0, "14", 0, CInt(e.Moneda) + 1)
+        Dim ds As DataSet = inf.InfSubDiarioVenta(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", 2, 0, 0, "", "", "01/03/2024", "31/03/2024", 0, 0, 1, 0, 0, 0, 0, "14", 0, CInt(e.Moneda) + 1)
+
+        Assert.Equal({200D, 400D}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Where(Function(r) Dec(r("Debito")) <> 0).Select(Function(r) Math.Round(Dec(r("Debito")), 2)).ToArray())
+    End Sub
+
     <Fact>
     Public Sub LibroCompras_separa_gravadas_e_impuestos_por_tasa()
         Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
@@ -345,6 +368,29 @@ Public Class LibrosIvaTests
         Assert.Equal({"002-001-0000010"}, filas.Select(Function(r) CStr(r("Campo7"))).ToArray())
         Assert.Equal({136000D, 100000D, 10000D, 20000D, 1000D, 5000D}, Columnas(filas(0)))
         Assert.Equal({"80099999-2", "DISTRIBUIDORA SA", "12/03/2024"}, {CStr(filas(0)("Campo4")).Trim, CStr(filas(0)("Campo5")), CStr(filas(0)("Campo3")).Trim})
+    End Sub
+
+    ''' <summary>
+    ''' The purchase control report of one Informes run for March and then with no dates lists
+    ''' both vouchers: March's dates don't stay in the filter.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroComprasControl_repetido_sin_fechas_lista_todo()
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        For Each c In {New With {.Num = "002-001-0000010", .Fecha = #3/12/2024#}, New With {.Num = "002-001-0000011", .Fecha = #4/1/2024#}}
+            Dim cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+            Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                     "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                     "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, @p7, @p8, 1, 1, 0, 5000, 0, 0, 0)",
+                     cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, c.Num, c.Fecha)
+        Next
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
+        Dim inf As New Contabilidad.Informes
+        inf.InfLibroCompraControl(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, 0, 0, 0, "", "", 0, True, 1, False, 0, 0, 0, 0, "14", 1, CInt(e.Moneda))
+        Dim ds As DataSet = inf.InfLibroCompraControl(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "", "", 0, 0, 0, 0, "", "", 0, True, 1, False, 0, 0, 0, 0, "14", 1, CInt(e.Moneda))
+
+        Assert.Equal({"002-001-0000010", "002-001-0000011"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1")).Trim).ToArray())
     End Sub
 
     ''' <summary>
