@@ -317,6 +317,47 @@ Public Class InformesContablesTests
         Assert.Equal({"ACTIVO", "No"}, {CStr(detalle.Rows(0)("DesCuenta")), CStr(detalle.Rows(0)("Imputable")).Trim})
         Assert.Equal({"CAJA", "Sí"}, {CStr(detalle.Rows(1)("DesCuenta")).Trim, CStr(detalle.Rows(1)("Imputable")).Trim})
     End Sub
+
+    Private Shared ReadOnly Esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(InformesContablesTests).Assembly.Location), "DsBalance.xsd")
+
+    ''' <summary>
+    ''' The Libro Mayor of Informes in another currency: entry 3 has no rate of its own and takes the
+    ''' average rate of the company's entries in its main currency, (3 + 3 + 0) / 3 = 2.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroMayor_sin_cotizacion_del_asiento_usa_el_promedio_de_la_moneda_principal()
+        Ejecutar("UPDATE ASIENTOS SET COTIZACION2 = CASE WHEN NUMASIENTO = 3 THEN 0 ELSE 3 END WHERE CODEMPRESA = @p0", e.Codigo)
+        Dim ds As DataSet = New Contabilidad.Informes().InfLibroMayor(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/02/2024", "29/02/2024",
+                 "1", "2", "4", "5", "6", "3", "", "", "1", "2", "01/01/2024", "31/12/2024", 0, 0, 0, 0, "14", FactorCambio:=0, MonInforme:=CInt(e.Moneda) + 1, MonPrincipal:=CInt(e.Moneda))
+
+        ' Cash's credit of 250 in entry 3, at 2.
+        Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).Single(Function(f) CStr(f("Campo1")) = "1010101" AndAlso CStr(f("Campo4")) = "ASIENTO 3")
+        Assert.Equal(125D, Dec(r("Numero4")))
+    End Sub
+
+    ''' <summary>The Balance General of Informes with no factor given shows the balances as they are.</summary>
+    <Fact>
+    Public Sub BalanceGeneral_sin_factor_muestra_los_saldos()
+        Dim ds As DataSet = New Contabilidad.Informes().InfBalandeDeSituacion(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024",
+                 "1", "2", "4", "5", "6", "3", "", "", "1", "5", 0, 0, 0, 0, "14")
+
+        Assert.Equal({"1010101 1400", "2010101 400"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' The PNUD balance classes a result account by the whole result group code (61), though the
+    ''' expense code (5) is shorter: its credit of 700 is the exercise's result.
+    ''' </summary>
+    <Fact>
+    Public Sub BalancePNUD_clasifica_el_resultado_por_su_codigo_de_grupo()
+        Dim resultado As Long = Cuenta("6101001", "RESULTADO")
+        Asiento(4, #1/20/2024#, caja, 700D, 0D, resultado, 0D, 700D)
+        Dim ds As DataSet = New Contabilidad.Informes().InfBalanceSumasSaldoPNUD(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024",
+                 "1", "2", "4", "5", "61", "3", 0, 0, 0, 0, "14", CInt(e.Moneda), CInt(e.Moneda))
+
+        Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).Single(Function(f) CStr(f("Campo2")) = "6101001")
+        Assert.Equal(700D, Dec(r("Numero6")))
+    End Sub
 End Class
 
 ''' <summary>
