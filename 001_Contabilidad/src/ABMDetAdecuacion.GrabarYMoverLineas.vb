@@ -187,12 +187,17 @@ Partial Public Class ABMDetAdecuacion
 
     Private Sub CmdAbrir2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdAbrir2.Click
         ' State 3 is the insert-before mode. Cancelling it removes the pending line from both the
-        ' view and detalle before the normal handling below.
-        If EstadoDetalle = 3 Then
+        ' view and detalle before the normal handling below; the pending line sits at detalle
+        ' index LineaDet2 - 1, the line it was inserted before one row below it.
+        If EstadoDetalle2 = 3 Then
             detAdecuacion2.Rows.RemoveAt(LineaCod2)
-            detalle.Rows.RemoveAt(LineaDet2)
-            MakeDataStyle2()
-            dgAdecuacion2.DataSource = myDataSet.tables("detAdecuacion2")
+            detalle.Rows.RemoveAt(LineaDet2 - 1)
+            'Reordeno
+            For i As Integer = 0 To detalle.Rows.Count - 1
+                detalle.Rows(i)("Lin") = i + 1
+            Next
+            EstadoDetalle2 = 0
+            CargarDetalle2()
             Call Mensaje("Insertar cancelado")
         End If
         Call InsertarDetalleAsiento2()

@@ -328,6 +328,32 @@ Public Class SistemaTests
         Assert.Empty(Lista("SELECT LINEA FROM DETADECUACION WHERE CODADECUACION = @p0 UNION ALL SELECT LINEA FROM DET2ADECUACION WHERE CODADECUACION = @p0", codigo))
     End Sub
 
+    ''' <summary>
+    ''' An account inserted before another and the insert button pressed again: the pending line
+    ''' goes, the question comes again (answered Sí) and the new line takes the account typed.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaCuentaInsertadaDosVecesAntesDeOtraQuedaUnaVezYLasDemasSeConservan()
+        Dim caja As Long = NuevaCuenta(E, "CAJA"), banco As Long = NuevaCuenta(E, "BANCO"), valores As Long = NuevaCuenta(E, "VALORES")
+        Dim codigo As Long = Siguiente("CODADECUACION", "ADECUACION")
+        Ejecutar("INSERT INTO ADECUACION (CODADECUACION, COLADECUACION, CODEMPRESA, CODUSUARIO, DESADECUACION) VALUES (@p0, 1, @p1, @p2, 'BALANCE')", codigo, E.Codigo, E.Usuario)
+        Ejecutar("INSERT INTO DETADECUACION (CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) VALUES (@p0, 1, 1, 'ACTIVO', '+')", codigo)
+        Ejecutar("INSERT INTO DET2ADECUACION (CODADECUACION, SUBLINEA, LINEA, COLADECUACION, CUENTA, DESCRIPCION, ACCION, SIMBOLO) VALUES (@p0, 1, 1, 1, @p1, 'CAJA', 'Actual', '+'), (@p0, 2, 1, 1, @p2, 'BANCO', 'Actual', '+')", codigo, caja, banco)
+        Dim f As Form = Modelo(Nothing)
+        Fila(f, "dgAdecuacion", 0)
+        Fila(f, "dgAdecuacion2", 0)
+        Clic(f, "CmdAbrir2")
+        Clic(f, "CmdAbrir2")
+        Assert.Equal({"|", caja & "|CAJA", banco & "|BANCO"}, Grilla(f, "dgAdecuacion2", "Cuenta", "Descripcion"))
+        C(f, "TxtConta1").SetText(CStr(valores))
+        Escribir(f, "TxtConta1", C(f, "TxtConta1").Text)
+        C(f, "TextBox4").Text = "+"
+        C(f, "txtFocus2").Text = "linea"
+        Enfocar(f, "txtFocus2")
+        Clic(f, "CmdGrabar1")
+        Assert.Equal({"1|" & valores & "|VALORES", "2|" & caja & "|CAJA", "3|" & banco & "|BANCO"}, Lista("SELECT SUBLINEA, CUENTA, DESCRIPCION FROM DET2ADECUACION WHERE CODADECUACION = @p0 ORDER BY SUBLINEA", codigo))
+    End Sub
+
     ''' <summary>Closes the model form and opens it again, on the company's only model with its saved lines.</summary>
     Private Function Modelo(ByVal f As Form) As Form
         If f IsNot Nothing Then f.Close()
