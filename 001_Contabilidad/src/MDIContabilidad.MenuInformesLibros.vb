@@ -35,9 +35,9 @@ Partial Public Class MDIContabilidad
         Dim vista As New Importador
         Me.IsMdiContainer = True
         vista.MdiParent = Me
-        ' The import screen is checked under the "RangoLibroMayor" module code. Its access and
-        ' button permissions follow the general ledger module, not a code of its own.
-        ModuloCodigo = "RangoLibroMayor"
+        ' The import screen is checked under the "ConPlanModelo" module code, the model charts'
+        ' module, whose accounts (PLANES) it fills.
+        ModuloCodigo = "ConPlanModelo"
         'Funcion de ingreso de modulo
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")

@@ -67,9 +67,8 @@ Partial Public Class MDIContabilidad2
         Dim sentImportador As New Importador
         IsMdiContainer = True
         sentImportador.MdiParent = Me
-        ' Access is checked under the general ledger's module code. Rights granted for
-        ' "RangoLibroMayor" therefore also open the importer.
-        ModuloCodigo = "RangoLibroMayor"
+        ' Access is checked under the module of the model charts (PLANES), which the importer fills.
+        ModuloCodigo = "ConPlanModelo"
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = False Then
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             sentImportador.Dispose()

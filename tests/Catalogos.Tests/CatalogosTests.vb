@@ -166,7 +166,7 @@ Public Class CatalogosTests
         Dim texto As String = "PLAN DE PRUEBA" & vbCrLf & "#@PLANDECUENTAS#@" & vbCrLf & "1@k@ACTIVO@k@1@k@0@k@1@k@" & vbCrLf & "101@k@CAJA@k@1@k@1@k@2@k@" & vbCrLf
         Dim archivo As String = Path.Combine(Path.GetTempPath(), "plan" & modelo & ".gr")
         File.WriteAllText(archivo, String.Join(",", texto.Select(Function(c) (AscW(c) Xor 93).ToString())))
-        Dim f = Abrir(Of Importador)("ImportarPlanComoModeloToolStripMenuItem", "RangoLibroMayor")
+        Dim f = Abrir(Of Importador)("ImportarPlanComoModeloToolStripMenuItem", "ConPlanModelo")
         Dim dialogo As FileDialog = CType(C(f, "OpenFileDialog1"), FileDialog)
         Dim reloj As New Timer With {.Interval = 200}
         AddHandler reloj.Tick, Sub()
@@ -186,6 +186,15 @@ Public Class CatalogosTests
         Assert.Equal("Se ha importado correctamente el Plan de Cuentas", Aviso(f))
         Assert.Equal({"1 ACTIVO 1 0 1", "101 CAJA 1 1 2"}, Filas("SELECT NUMPLANCUENTAMOD, RTRIM(DESPLANCUENTAMOD), TIPOCUENTAMOD, ASENTABLEMOD, NIVELCUENTAMOD FROM PLANES WHERE CODMODELO = @p0 ORDER BY NUMPLANCUENTAMOD", modelo).
                      Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v)))))
+    End Sub
+
+    <Fact>
+    Public Sub ElLibroMayorNoAbreElImportadorDePlanes()
+        Dim mayor = Abrir(Of RangoLibroMayor)("LibroMayorToolStripMenuItem", "RangoLibroMayor")
+        CType(C(mayor.MdiParent, "ImportarPlanComoModeloToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        Application.DoEvents()
+        Assert.Contains("Acceso Denegado", Avisos)
+        Assert.Empty(mayor.MdiParent.MdiChildren.OfType(Of Importador))
     End Sub
 
     <Fact>
