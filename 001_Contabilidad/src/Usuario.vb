@@ -862,7 +862,7 @@ Public Class Usuario
                 End If
             End If
             If cmdGrabar.Text = "&Grabar Mod." Or cmdGrabar.Text = "&Grabar Mod.." Then
-                If sentUsuario.Modificar(TextBox1.Text.Trim, EmpCodigo, TextBox2.Text.Trim, TextBox3.Text, comboNivel.SelectedIndex + 1, UsuCodigo) = True Then
+                If sentUsuario.Modificar(TextBox1.Text.Trim, EmpCodigo, TextBox2.Text.Trim, If(EstadoModificacion, TextBox3.Text, TextBox7.Text), comboNivel.SelectedIndex + 1, UsuCodigo) = True Then
                     Mensaje("Registro Modificado")
                 Else
                     Mensaje("El registro no se ha modificado")

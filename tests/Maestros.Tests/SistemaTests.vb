@@ -216,6 +216,23 @@ Public Class SistemaTests
     End Sub
 
     <Fact>
+    Public Sub ElUsuarioModificadoSinTocarLaContrasenaLaConserva()
+        Dim f = Abrir(Of Contabilidad.Usuario)("UsuarioToolStripMenuItem1", "Usuario")
+        Clic(f, "cmdNuevo")
+        C(f, "TextBox2").Text = "ANA"
+        C(f, "TextBox3").Text = "clave"
+        Escribir(f, "TextBox4", "clave")
+        C(f, "comboNivel").SelectedIndex = 1
+        Clic(f, "cmdGrabar")
+        Dim codigo As Long = CLng(Texto(f, "TextBox1"))
+        Clic(f, "cmdModificar")
+        C(f, "TextBox2").Text = "ANA PEREZ"
+        Clic(f, "cmdGrabar")
+        Assert.Equal("Registro Modificado", Aviso(f))
+        Assert.Equal({"ANA PEREZ|clave|2"}, Lista("SELECT DESUSUARIO, PASSUSUARIO, NIVELCUENTA FROM USUARIO WHERE CODUSUARIO = @p0", codigo))
+    End Sub
+
+    <Fact>
     Public Sub ElAsistenteDeEmpresasCreaLaEmpresaConSuSucursalMonedasYTablas()
         ' The session's user logs in first: the wizard copies that user, with the password typed.
         Dim acceso As New Contabilidad.Acceso
