@@ -117,7 +117,7 @@ Public Class Importador
                         linea = LineInput(2)
                         p = 3
                         sTemp = 0
-                        For h = 0 To Len(linea) - 1
+                        For h = 0 To Len(linea) - 3
                             ' Each "@k@" closes one field. p - 3 is where the current field starts
                             ' and sTemp is its length. For "A@k@BC@k@" this yields "A" and then
                             ' "BC". Any text after the last "@k@" on a line is not stored.

@@ -163,7 +163,30 @@ Public Class CatalogosTests
     Public Sub PlanImportadoComoModelo()
         Dim modelo As Long = Siguiente("CODMODELO", "MODELO")
         Ejecutar("INSERT INTO MODELO (CODMODELO, CODEMPRESA, CODUSUARIO, DESMODELO) VALUES (@p0, @p1, @p2, @p3)", modelo, E.Codigo, E.Usuario, "IMPORTADO " & modelo)
-        Dim texto As String = "PLAN DE PRUEBA" & vbCrLf & "#@PLANDECUENTAS#@" & vbCrLf & "1@k@ACTIVO@k@1@k@0@k@1@k@" & vbCrLf & "101@k@CAJA@k@1@k@1@k@2@k@" & vbCrLf
+        Dim f = LeerPlan("PLAN DE PRUEBA" & vbCrLf & "#@PLANDECUENTAS#@" & vbCrLf & "1@k@ACTIVO@k@1@k@0@k@1@k@" & vbCrLf & "101@k@CAJA@k@1@k@1@k@2@k@" & vbCrLf, modelo)
+        Assert.Equal("Se procesaron 3 Lineas", Aviso(f))
+
+        C(f, "comboModelo").SelectedValue = CDec(modelo)
+        Clic(f, "cmdImportar")
+        Assert.Equal("Se ha importado correctamente el Plan de Cuentas", Aviso(f))
+        Assert.Equal({"1 ACTIVO 1 0 1", "101 CAJA 1 1 2"}, Filas("SELECT NUMPLANCUENTAMOD, RTRIM(DESPLANCUENTAMOD), TIPOCUENTAMOD, ASENTABLEMOD, NIVELCUENTAMOD FROM PLANES WHERE CODMODELO = @p0 ORDER BY NUMPLANCUENTAMOD", modelo).
+                     Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v)))))
+    End Sub
+
+    ''' <summary>
+    ''' Text after a line's last "@k@" (here two blanks) is not stored, and the line is read.
+    ''' </summary>
+    <Fact>
+    Public Sub PlanConTextoTrasElUltimoCampo()
+        Dim f = LeerPlan("#@PLANDECUENTAS#@" & vbCrLf & "1@k@ACTIVO@k@1@k@0@k@1@k@  " & vbCrLf, 0)
+        Assert.Equal("Se procesaron 2 Lineas", Aviso(f))
+    End Sub
+
+    ''' <summary>
+    ''' Writes the text as a .gr file, opens the form from its menu entry and reads the file
+    ''' through its open dialog.
+    ''' </summary>
+    Private Function LeerPlan(ByVal texto As String, ByVal modelo As Long) As Importador
         Dim archivo As String = Path.Combine(Path.GetTempPath(), "plan" & modelo & ".gr")
         File.WriteAllText(archivo, String.Join(",", texto.Select(Function(c) (AscW(c) Xor 93).ToString())))
         Dim f = Abrir(Of Importador)("ImportarPlanComoModeloToolStripMenuItem", "ConPlanModelo")
@@ -179,14 +202,8 @@ Public Class CatalogosTests
         Clic(f, "CmdAbrir1")
         reloj.Dispose()
         File.Delete(archivo)
-        Assert.Equal("Se procesaron 3 Lineas", Aviso(f))
-
-        C(f, "comboModelo").SelectedValue = CDec(modelo)
-        Clic(f, "cmdImportar")
-        Assert.Equal("Se ha importado correctamente el Plan de Cuentas", Aviso(f))
-        Assert.Equal({"1 ACTIVO 1 0 1", "101 CAJA 1 1 2"}, Filas("SELECT NUMPLANCUENTAMOD, RTRIM(DESPLANCUENTAMOD), TIPOCUENTAMOD, ASENTABLEMOD, NIVELCUENTAMOD FROM PLANES WHERE CODMODELO = @p0 ORDER BY NUMPLANCUENTAMOD", modelo).
-                     Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v)))))
-    End Sub
+        Return f
+    End Function
 
     <Fact>
     Public Sub ElLibroMayorNoAbreElImportadorDePlanes()
