@@ -567,7 +567,7 @@ Public Class Importador
         ' strTemp is read in groups of five: code, number, description, asentable and level. A
         ' group whose first entry is Nothing or "" is skipped, because VB compares a Nothing
         ' string as "".
-        For i As Long = 0 To strTempId Step 5
+        For i As Long = 0 To strTempId - 1 Step 5
             Dim CodigoCuentaMod As String = strTemp(i)
             Dim Numplancuentamod As String = strTemp(i + 1)
             Dim DesplancuentaMod As String = strTemp(i + 2)

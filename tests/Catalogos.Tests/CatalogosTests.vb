@@ -183,13 +183,28 @@ Public Class CatalogosTests
     End Sub
 
     ''' <summary>
-    ''' Writes the text as a .gr file, opens the form from its menu entry and reads the file
-    ''' through its open dialog.
+    ''' A second file read in the same window is imported alone, without the records of the first.
     ''' </summary>
-    Private Function LeerPlan(ByVal texto As String, ByVal modelo As Long) As Importador
+    <Fact>
+    Public Sub PlanLeidoDosVecesImportaElSegundo()
+        Dim modelo As Long = Siguiente("CODMODELO", "MODELO")
+        Ejecutar("INSERT INTO MODELO (CODMODELO, CODEMPRESA, CODUSUARIO, DESMODELO) VALUES (@p0, @p1, @p2, @p3)", modelo, E.Codigo, E.Usuario, "IMPORTADO " & modelo)
+        Dim f = LeerPlan("#@PLANDECUENTAS#@" & vbCrLf & "1@k@ACTIVO@k@1@k@0@k@1@k@" & vbCrLf & "101@k@CAJA@k@1@k@1@k@2@k@" & vbCrLf, modelo)
+        LeerPlan("#@PLANDECUENTAS#@" & vbCrLf & "2@k@PASIVO@k@2@k@0@k@1@k@" & vbCrLf, modelo, f)
+        C(f, "comboModelo").SelectedValue = CDec(modelo)
+        Clic(f, "cmdImportar")
+        Assert.Equal({"2 PASIVO"}, Filas("SELECT NUMPLANCUENTAMOD, RTRIM(DESPLANCUENTAMOD) FROM PLANES WHERE CODMODELO = @p0 ORDER BY NUMPLANCUENTAMOD", modelo).
+                     Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v)))))
+    End Sub
+
+    ''' <summary>
+    ''' Writes the text as a .gr file, opens the form from its menu entry (unless one is given) and
+    ''' reads the file through its open dialog.
+    ''' </summary>
+    Private Function LeerPlan(ByVal texto As String, ByVal modelo As Long, Optional ByVal f As Importador = Nothing) As Importador
         Dim archivo As String = Path.Combine(Path.GetTempPath(), "plan" & modelo & ".gr")
         File.WriteAllText(archivo, String.Join(",", texto.Select(Function(c) (AscW(c) Xor 93).ToString())))
-        Dim f = Abrir(Of Importador)("ImportarPlanComoModeloToolStripMenuItem", "ConPlanModelo")
+        If f Is Nothing Then f = Abrir(Of Importador)("ImportarPlanComoModeloToolStripMenuItem", "ConPlanModelo")
         Dim dialogo As FileDialog = CType(C(f, "OpenFileDialog1"), FileDialog)
         Dim reloj As New Timer With {.Interval = 200}
         AddHandler reloj.Tick, Sub()
