@@ -105,6 +105,16 @@ Public Class AsientosTests
         Assert.Equal({"3", caja & " 300 0", ventas & " 0 300"}, {C(f, "txtNumAsiento").Text}.Concat(Vista(f)))
     End Sub
 
+    ''' <summary>A line refused with a message stays in the line editors, to be corrected.</summary>
+    <Fact>
+    Public Sub LineaRechazadaQuedaEnLosEditores()
+        Dim caja As Long = NuevaCuenta(E, "CAJA")
+        Dim f = Asentar("15/03/2024")
+        Linea(f, caja, "100", "50")
+        Assert.Equal("No puede cargar valores en la columna Deudora y la Acreedora al mismo tiempo", Aviso(f))
+        Assert.Equal({"100", "50"}, Textos(f, "txtAsiento3", "txtAsiento4"))
+    End Sub
+
     <Fact>
     Public Sub AsientoDescuadradoOFueraDelPeriodoRechazado()
         Dim caja As Long = NuevaCuenta(E, "CAJA"), ventas As Long = NuevaCuenta(E, "VENTAS")
