@@ -130,6 +130,23 @@ Public Class ConProcesosTests
         Assert.Equal({"1 0", "5 0", "6 0", "501 0", "601 0"}, Marcas(planes, m))
     End Sub
 
+    ''' <summary>
+    ''' A window made wider in the middle of the order accounts' wizard keeps its step: the grid of
+    ''' level-1 accounts and the chosen options stay.
+    ''' </summary>
+    <Fact>
+    Public Sub CuentasDeOrdenSiguenTrasAgrandarLaVentana()
+        Ejecutar("INSERT INTO PLANCUENTAS (CODPLANCUENTA, CODEMPRESA, NUMPLANCUENTA, DESPLANCUENTA, TIPOCUENTA) VALUES (@p0, @p1, 6, 'ORDEN', 0)", Siguiente("CODPLANCUENTA", "PLANCUENTAS"), E.Codigo)
+        Dim f = Abrir(Of ConProcesos)("EstablecerCuentasDeOrdenToolStripMenuItem", "ConProcesos")
+        Clic(f, "RadioOption3")
+        Clic(f, "cmdSiguiente2")
+        Clic(f, "RadioOption6")
+        Clic(f, "cmdSiguiente2")
+        f.Width += 40
+        Application.DoEvents()
+        Assert.Equal({True, True, True, True}, {C(f, "RadioOption3").Checked, C(f, "RadioOption6").Checked, C(f, "RadioOption7").Checked, C(f, "dgOrden").Visible})
+    End Sub
+
     <Fact>
     Public Sub ParametrosMostradosAplicadosYMostradosDeNuevo()
         Dim codigo As New Dictionary(Of String, Long)
