@@ -115,6 +115,23 @@ Public Class AsientosTests
         Assert.Equal({"100", "50"}, Textos(f, "txtAsiento3", "txtAsiento4"))
     End Sub
 
+    ''' <summary>
+    ''' The Asientos window (which no menu entry opens) with no quotation for its date: an account
+    ''' left after typing shows no balances instead of dividing by the quotation 0.
+    ''' </summary>
+    <Fact>
+    Public Sub CuentaSinCotizacionNoMuestraSaldos()
+        Dim caja As Long = NuevaCuenta(E, "CAJA")
+        Dim f As New Contabilidad.Asientos
+        f.Show()
+        CType(C(f, "cmdGrabar"), Control).Enabled = True
+        C(f, "TxtMoneda1").Text = "0"
+        C(f, "TxtConta1").SetText(CStr(caja))
+        Escribir(f, "TxtConta1", C(f, "TxtConta1").Text)
+        Assert.Equal({"CAJA", ""}, Textos(f, "Label9", "TxtMoneda5"))
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub AsientoDescuadradoOFueraDelPeriodoRechazado()
         Dim caja As Long = NuevaCuenta(E, "CAJA"), ventas As Long = NuevaCuenta(E, "VENTAS")
