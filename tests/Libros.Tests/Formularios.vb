@@ -75,8 +75,8 @@ Public MustInherit Class PruebaFormulario
         Return tipo.GetMethod(metodo, Todo).Invoke(obj, args)
     End Function
 
-    ''' <summary>Runs accion while a timer answers the modal dialogs it opens.</summary>
-    Protected Sub ConDialogos(ByVal accion As Action)
+    ''' <summary>Runs accion while a timer answers the modal dialogs it opens (frmMensaje with respuesta).</summary>
+    Protected Sub ConDialogos(ByVal accion As Action, Optional ByVal respuesta As DialogResult = DialogResult.Yes)
         Dim reloj As New Timer With {.Interval = 200}
         AddHandler reloj.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -85,7 +85,7 @@ Public MustInherit Class PruebaFormulario
                                            f.Close()
                                        ElseIf TypeOf f Is Contabilidad.frmMensaje AndAlso f.Modal Then
                                            Dialogos.Add(f.Controls(0).Text)
-                                           f.DialogResult = DialogResult.Yes
+                                           f.DialogResult = respuesta
                                        End If
                                    Next
                                End Sub

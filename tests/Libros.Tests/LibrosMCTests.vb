@@ -195,6 +195,21 @@ Public Class VentasMCTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
+    ''' <summary>A sale marked void with no amounts, whose void the user then declines, is not saved unvoided without its amounts.</summary>
+    <Fact>
+    Public Sub UnaAnulacionRechazadaSinImportesNoSeGraba()
+        Dim f As Form = AbrirVentas()
+        Ctl(Of Button)(f, "cmdNuevo").PerformClick()
+        Escribir(f, "TextBox2", "1")
+        Ctl(Of TextBox)(f, "TextBox3").Text = "001-001-0000001"
+        Escribir(f, "TextBox4", "C1")
+        Escribir(f, "TextBox6", "15/03/2024")
+        Ctl(Of CheckBox)(f, "CheckBox1").Checked = True
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick(), DialogResult.No)
+        Assert.Equal("Ingrese Moneda, Centro de costo e Importes para Grabar", Aviso(f))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
     ''' <summary>Fills the generation form for March and clicks Generar (answering Yes); returns its notice.</summary>
     Private Function Generar() As String
         Dim f As Form = Abrir(Of Contabilidad.GeneracionLibroVentasMC)()
