@@ -64,7 +64,7 @@ Public Class LibroVentasMC
             Else
 
                 sql = ""
-                sql = "INSERT INTO CONVENTAS(CODCONVENTAS, NUMVENTA, CODUSUARIO, CODEMPRESA, CODCOMPROBANTE, CODSUCURSAL, CODMONEDA, CODCLIENTE, CUENTAH, CUENTAD, CUENTAI, NUMCOMPROBANTE, FECCOMPROBANTE, TIPOIVA, IMPORTEEXENTA, IMPORTERETENCION, IMPORTEGRABADA, IMPORTEIVA, COTIZACION1, COTIZACION2, FECGRA, IMPORTEBASEIMPO, CODCENTRO, DESDETICKET, HASTATICKET, CODIVA, PORCENTAJEIVA, COHEFICIENTE, ANULADO, ACCION) VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codEmpresa & "', @CodComprobante, @CodSucursal, " & codMoneda & ", " & codCliente & ", NULL, NULL, NULL, @NumComprobante, @FecComprobante, " & tipoIva & ", @ImporteExenta, @ImporteRetencion, @ImporteGrabada, @ImporteIva,@Cotizacion1, @Cotizacion2, '" & strFecha & "', @ImporteBaseImpo, '" & codCentro & "', @DesdeTicket, @HastaTicket, '" & codIva & "', @PorcentajeIva, @Coheficiente, '" & Anulado & "',  " & Generar & ")"
+                sql = "INSERT INTO CONVENTAS(CODCONVENTAS, NUMVENTA, CODUSUARIO, CODEMPRESA, CODCOMPROBANTE, CODSUCURSAL, CODMONEDA, CODCLIENTE, CUENTAH, CUENTAD, CUENTAI, NUMCOMPROBANTE, FECCOMPROBANTE, TIPOIVA, IMPORTEEXENTA, IMPORTERETENCION, IMPORTEGRABADA, IMPORTEIVA, COTIZACION1, COTIZACION2, FECGRA, IMPORTEBASEIMPO, CODCENTRO, DESDETICKET, HASTATICKET, CODIVA, PORCENTAJEIVA, COHEFICIENTE, ANULADO, ACCION) VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codEmpresa & "', @CodComprobante, @CodSucursal, @CodMoneda, @CodCliente, NULL, NULL, NULL, @NumComprobante, @FecComprobante, @TipoIva, @ImporteExenta, @ImporteRetencion, @ImporteGrabada, @ImporteIva,@Cotizacion1, @Cotizacion2, '" & strFecha & "', @ImporteBaseImpo, '" & codCentro & "', @DesdeTicket, @HastaTicket, '" & codIva & "', @PorcentajeIva, @Coheficiente, '" & Anulado & "',  " & Generar & ")"
             End If
 
 
@@ -965,8 +965,8 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
  CUENTAH, CUENTAD, NUMCOMPROBANTE, FECCOMPROBANTE, TIPOIVA, IMPORTEEXENTA, IMPORTERETENCION, IMPORTEGRABADA, 
  IMPORTEIVA, COTIZACION1, COTIZACION2, FECGRA, IMPORTEBASEIMPO, CODCENTRO, DESDETICKET, HASTATICKET, ANULADO, ACCION, EXPORTACION, TIPODOCUMENTO, MODALIDADPAGO,TIPOTRANSACCION,LOCALES,NROTIMBRADO,CANTCUOTAS, NUMCOMPROBANTEASOC, NROTIMBRADOASOC, IMPUTAIVA, IMPUTAIRE, IMPUTAIRP_RSP, NOIMPUTA) 
  VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codEmpresa & "', @CodComprobante, @CodSucursal, 
- " & codMoneda & ", " & codCliente & ", NULL, NULL, @NumComprobante, 
- @FecComprobante, " & tipoIva & ", @ImporteExenta, @ImporteRetencion, @ImporteGrabada, 
+ @CodMoneda, @CodCliente, NULL, NULL, @NumComprobante, 
+ @FecComprobante, @TipoIva, @ImporteExenta, @ImporteRetencion, @ImporteGrabada, 
  @ImporteIva,@Cotizacion1, @Cotizacion2, GETDATE(), @ImporteBaseImpo, '" & codCentro & "', @DesdeTicket, @HastaTicket, 
  '" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & " ," & LOCAL & ", " & NROTIMBRADO & " , " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc," & imputaiva & "," & imputaire & "," & imputairp_rsp & "," & noimputa & " )" & vbCrLf
             End If
