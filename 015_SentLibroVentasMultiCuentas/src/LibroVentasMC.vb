@@ -276,21 +276,21 @@ Public Class LibroVentasMC
 
                 sql = ""
                 sql = "UPDATE CONVENTAS SET " & _
-                      "CODMONEDA = " & codMoneda & ", " & _
-                      "CODSUCURSAL = " & codSucursal & ",  " & _
+                      "CODMONEDA = @CodMoneda, " & _
+                      "CODSUCURSAL = @CodSucursal,  " & _
                       "CODIVA = " & codIva & ", " & _
                       "CODUSUARIO = " & codUsuario & ", " & _
-                      "CODCLIENTE = " & codCliente & ",  " & _
-                      "CODCOMPROBANTE = " & codComprobante & ", " & _
+                      "CODCLIENTE = @CodCliente,  " & _
+                      "CODCOMPROBANTE = @CodComprobante, " & _
                       "CODCENTRO = " & codCentro & ", " & _
-                      "CUENTAH = " & cuentaH & ", " & _
-                      "CUENTAD = " & cuentaD & ", " & _
-                      "CUENTAI = " & cuentaI & ", " & _
+                      "CUENTAH = @CuentaH, " & _
+                      "CUENTAD = @CuentaD, " & _
+                      "CUENTAI = @CuentaI, " & _
                       "NUMCOMPROBANTE = @NumComprobante, " & _
                       "DESDETICKET = @DesdeTicket, " & _
                       "HASTATICKET = @HastaTicket, " & _
                       "FECCOMPROBANTE = @FecComprobante, " & _
-                      "TIPOIVA = " & tipoIva & ", " & _
+                      "TIPOIVA = @TipoIva, " & _
                       "IMPORTEEXENTA = @ImporteExenta, " & _
                       "IMPORTERETENCION = @ImporteRetencion, " & _
                       "IMPORTEGRABADA = @ImporteGrabada, " & _
@@ -311,12 +311,12 @@ Public Class LibroVentasMC
 
                 sql = ""
                 sql = "UPDATE CONVENTAS SET " & _
-                     "CODMONEDA = " & codMoneda & ", " & _
-                     "CODSUCURSAL = " & codSucursal & ",  " & _
+                     "CODMONEDA = @CodMoneda, " & _
+                     "CODSUCURSAL = @CodSucursal,  " & _
                      "CODIVA = " & codIva & ", " & _
                      "CODUSUARIO = " & codUsuario & ", " & _
-                     "CODCLIENTE = " & codCliente & ",  " & _
-                     "CODCOMPROBANTE = " & codComprobante & ", " & _
+                     "CODCLIENTE = @CodCliente,  " & _
+                     "CODCOMPROBANTE = @CodComprobante, " & _
                      "CODCENTRO = " & codCentro & ", " & _
                      "CUENTAH = NULL, " & _
                      "CUENTAD = NULL, " & _
@@ -325,7 +325,7 @@ Public Class LibroVentasMC
                      "DESDETICKET = @DesdeTicket, " & _
                      "HASTATICKET = @HastaTicket, " & _
                      "FECCOMPROBANTE = @FecComprobante, " & _
-                     "TIPOIVA = " & tipoIva & ", " & _
+                     "TIPOIVA = @TipoIva, " & _
                      "IMPORTEEXENTA = @ImporteExenta, " & _
                      "IMPORTERETENCION = @ImporteRetencion, " & _
                      "IMPORTEGRABADA = @ImporteGrabada, " & _
@@ -346,6 +346,14 @@ Public Class LibroVentasMC
 
 
             cmd = New SqlClient.SqlCommand(sql, cnn)
+            AgregarTexto(cmd, "@CodComprobante", codComprobante)
+            AgregarTexto(cmd, "@CodSucursal", codSucursal)
+            AgregarTexto(cmd, "@CodMoneda", codMoneda)
+            AgregarTexto(cmd, "@CodCliente", codCliente)
+            AgregarTexto(cmd, "@CuentaH", cuentaH)
+            AgregarTexto(cmd, "@CuentaD", cuentaD)
+            AgregarTexto(cmd, "@CuentaI", cuentaI)
+            AgregarTexto(cmd, "@TipoIva", tipoIva)
             AgregarTexto(cmd, "@NumComprobante", numComprobante)
             AgregarTexto(cmd, "@DesdeTicket", DesdeTicket)
             AgregarTexto(cmd, "@HastaTicket", HastaTicket)
