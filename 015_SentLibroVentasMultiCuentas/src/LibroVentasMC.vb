@@ -1064,18 +1064,18 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
 
                 sql = ""
                 sql = "UPDATE CONVENTAS SET 
-CODMONEDA = " & codMoneda & ", 
-CODSUCURSAL = " & codSucursal & ", 
+CODMONEDA = @CodMoneda, 
+CODSUCURSAL = @CodSucursal, 
 CODUSUARIO = " & codUsuario & ", 
-CODCLIENTE = " & codCliente & ",  
+CODCLIENTE = @CodCliente,  
 CUENTAH = @CuentaH, CUENTAD = @CuentaD, 
-CODCOMPROBANTE = " & codComprobante & ", 
+CODCOMPROBANTE = @CodComprobante, 
 CODCENTRO = " & codCentro & ", 
 NUMCOMPROBANTE = @NumComprobante, 
 DESDETICKET = @DesdeTicket, 
 HASTATICKET = @HastaTicket, 
 FECCOMPROBANTE = @FecComprobante, 
-TIPOIVA = " & tipoIva & ", 
+TIPOIVA = @TipoIva, 
 IMPORTEEXENTA = @ImporteExenta, 
 IMPORTERETENCION = @ImporteRetencion, 
 IMPORTEGRABADA = @ImporteGrabada, 
@@ -1091,23 +1091,23 @@ TIPODOCUMENTO = " & tipoDocumento & ",
 MODALIDADPAGO = " & modalidadPago & ", 
 TIPOTRANSACCION = " & tipoTransaccion & " ,
 LOCALES = " & LOCAL & ", 
- IMPUTAIVA = " & imputaiva & ",  IMPUTAIRE = " & imputaire & ",  IMPUTAIRP_RSP = " & imputairp_rsp & ",  NOIMPUTA = " & noimputa & ",  NUMCOMPROBANTEASOC  = @NumComprobanteAsoc,  NROTIMBRADOASOC   = @NroTimbradoAsoc,  NROTIMBRADO = " & NROTIMBRADO & "  ,CANTCUOTAS=  " & CANTIDADCUOTA & "
+ IMPUTAIVA = @ImputaIva,  IMPUTAIRE = @ImputaIre,  IMPUTAIRP_RSP = @ImputaIrpRsp,  NOIMPUTA = @NoImputa,  NUMCOMPROBANTEASOC  = @NumComprobanteAsoc,  NROTIMBRADOASOC   = @NroTimbradoAsoc,  NROTIMBRADO = @NroTimbrado  ,CANTCUOTAS=  " & CANTIDADCUOTA & "
  WHERE CODCONVENTAS = " & Codigo_de_Ventas & ""
 
             Else
                 sql = ""
                 sql = "UPDATE CONVENTAS SET 
-CODMONEDA = " & codMoneda & ", 
-CODSUCURSAL = " & codSucursal & ", 
+CODMONEDA = @CodMoneda, 
+CODSUCURSAL = @CodSucursal, 
 CODUSUARIO = " & codUsuario & ", 
-CODCLIENTE = " & codCliente & ",  
-CODCOMPROBANTE = " & codComprobante & ", 
+CODCLIENTE = @CodCliente,  
+CODCOMPROBANTE = @CodComprobante, 
 CODCENTRO = " & codCentro & ", 
 NUMCOMPROBANTE = @NumComprobante, 
 DESDETICKET = @DesdeTicket, 
 HASTATICKET = @HastaTicket, 
 FECCOMPROBANTE = @FecComprobante, 
-TIPOIVA = " & tipoIva & ", 
+TIPOIVA = @TipoIva, 
 IMPORTEEXENTA = @ImporteExenta, 
 IMPORTERETENCION = @ImporteRetencion, 
 IMPORTEGRABADA = @ImporteGrabada, 
@@ -1122,13 +1122,18 @@ EXPORTACION = " & exportacion & ",
 TIPODOCUMENTO = " & tipoDocumento & ", 
 MODALIDADPAGO = " & modalidadPago & ", 
 TIPOTRANSACCION = " & tipoTransaccion & " , 
- IMPUTAIVA = " & imputaiva & ",  IMPUTAIRE = " & imputaire & ",  IMPUTAIRP_RSP = " & imputairp_rsp & ",  NOIMPUTA = " & noimputa & ",  NUMCOMPROBANTEASOC  = @NumComprobanteAsoc,  NROTIMBRADOASOC   = @NroTimbradoAsoc, LOCALES = " & LOCAL & ", 
-NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "  
+ IMPUTAIVA = @ImputaIva,  IMPUTAIRE = @ImputaIre,  IMPUTAIRP_RSP = @ImputaIrpRsp,  NOIMPUTA = @NoImputa,  NUMCOMPROBANTEASOC  = @NumComprobanteAsoc,  NROTIMBRADOASOC   = @NroTimbradoAsoc, LOCALES = " & LOCAL & ", 
+NROTIMBRADO = @NroTimbrado ,CANTCUOTAS=  " & CANTIDADCUOTA & "  
  WHERE CODCONVENTAS = " & Codigo_de_Ventas & ""
 
             End If
 
             cmd.CommandText = sql
+            AgregarTexto(cmd, "@CodComprobante", codComprobante)
+            AgregarTexto(cmd, "@CodSucursal", codSucursal)
+            AgregarTexto(cmd, "@CodMoneda", codMoneda)
+            AgregarTexto(cmd, "@CodCliente", codCliente)
+            AgregarTexto(cmd, "@TipoIva", tipoIva)
             AgregarCuenta(cmd, "@CuentaH", cuentaH)
             AgregarCuenta(cmd, "@CuentaD", cuentaD)
             AgregarTexto(cmd, "@NumComprobante", numComprobante)
@@ -1144,6 +1149,11 @@ NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "
             AgregarTexto(cmd, "@ImporteBaseImpo", Reemplazar(importeBaseImpo, ",", "."))
             AgregarTexto(cmd, "@NumComprobanteAsoc", NUMCOMPROBANTEASOC)
             AgregarTexto(cmd, "@NroTimbradoAsoc", NROTIMBRADOASOC)
+            AgregarNulo(cmd, "@NroTimbrado", NROTIMBRADO)
+            AgregarNulo(cmd, "@ImputaIva", imputaiva)
+            AgregarNulo(cmd, "@ImputaIre", imputaire)
+            AgregarNulo(cmd, "@ImputaIrpRsp", imputairp_rsp)
+            AgregarNulo(cmd, "@NoImputa", noimputa)
             cmd.ExecuteNonQuery()
 
             If ModificarDetalleMC(detalle_Multicuenta, Codigo_de_Ventas, myTrans, cnn, cmd) = True Then
@@ -1239,6 +1249,13 @@ NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "
     ''' </summary>
     Private Shared Sub AgregarCuenta(ByVal comando As SqlClient.SqlCommand, ByVal nombre As String, ByVal valor As String)
         comando.Parameters.AddWithValue(nombre, If(Val(valor) = 0, DBNull.Value, CObj(valor)))
+    End Sub
+    ''' <summary>
+    ''' A value that the callers give as the word NULL when there is none (the stamp number, the
+    ''' tax imputation flags): a NULL then, else the text.
+    ''' </summary>
+    Private Shared Sub AgregarNulo(ByVal comando As SqlClient.SqlCommand, ByVal nombre As String, ByVal valor As String)
+        comando.Parameters.AddWithValue(nombre, If(valor = "NULL", DBNull.Value, CObj(valor)))
     End Sub
     ''' <summary>
     ''' The VAT lines (MagicIVA) of one sale of the company, with their rate, coefficient and

@@ -253,6 +253,16 @@ Public Class VentasMCTests
         Assert.Empty(Dialogos)
     End Sub
 
+    ''' <summary>The full ModificarMC keeps the stamp number (timbrado) as the text given, its leading zero too.</summary>
+    <Fact>
+    Public Sub ModificarMCGuardaElTimbradoComoSeEscribe()
+        Dim cod As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA) VALUES (@p0, @p1)", cod, e.Codigo)
+        Assert.True(New SentLibroVentasMultiCuentas.LibroVentasMC().ModificarMC(cod, e.Usuario, e.Codigo, "1", CStr(e.Sucursal), CStr(e.Moneda), "1", "0", "0", "001-001-0000001", "15/03/2024", "0", "0", "0", "0", "0", "1", "1", "0", 1, "", "", 0, "", "", 0,
+                    New DataTable, New DataTable, 0, 1, 1, 1, 0, "01234567", 0, "NULL", "NULL", "NULL", "NULL", "", ""))
+        Assert.Equal("01234567", CStr(Valor("SELECT NROTIMBRADO FROM CONVENTAS WHERE CODCONVENTAS = @p0", cod)))
+    End Sub
+
     ''' <summary>
     ''' Enters a sale in the Multi IVA book as its menu entry opens it: the voucher of Cabecera with
     ''' customers as its debit account and sales A as its credit account.
