@@ -954,7 +954,7 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
 @CodMoneda, @CodCliente, @CuentaH, @CuentaD,   @NumComprobante, 
 @FecComprobante, @TipoIva, @ImporteExenta, @ImporteRetencion, @ImporteGrabada, 
 @ImporteIva, @Cotizacion1, @Cotizacion2, GETDATE(), @ImporteBaseImpo, '" & codCentro & "', 
-@DesdeTicket, @HastaTicket, '" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & "," & LOCAL & ", " & NROTIMBRADO & ", " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc," & imputaiva & "," & imputaire & "," & imputairp_rsp & "," & noimputa & " )" & vbCrLf
+@DesdeTicket, @HastaTicket, '" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & "," & LOCAL & ", @NroTimbrado, " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc,@ImputaIva,@ImputaIre,@ImputaIrpRsp,@NoImputa )" & vbCrLf
                 Else
 
                     sql = ""
@@ -965,7 +965,7 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
 @CodMoneda, @CodCliente , @CuentaH, @CuentaD, null, 
 @FecComprobante, @TipoIva, @ImporteExenta, @ImporteRetencion, @ImporteGrabada, 
 @ImporteIva, @Cotizacion1, @Cotizacion2, GETDATE(), @ImporteBaseImpo, '" & codCentro & "', @DesdeTicket, @HastaTicket, 
-'" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & " ," & LOCAL & ", " & NROTIMBRADO & ", " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc," & imputaiva & "," & imputaire & "," & imputairp_rsp & "," & noimputa & " )" & vbCrLf
+'" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & " ," & LOCAL & ", @NroTimbrado, " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc,@ImputaIva,@ImputaIre,@ImputaIrpRsp,@NoImputa )" & vbCrLf
                 End If
             Else
                 sql = ""
@@ -976,7 +976,7 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
  @CodMoneda, @CodCliente, NULL, NULL, @NumComprobante, 
  @FecComprobante, @TipoIva, @ImporteExenta, @ImporteRetencion, @ImporteGrabada, 
  @ImporteIva,@Cotizacion1, @Cotizacion2, GETDATE(), @ImporteBaseImpo, '" & codCentro & "', @DesdeTicket, @HastaTicket, 
- '" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & " ," & LOCAL & ", " & NROTIMBRADO & " , " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc," & imputaiva & "," & imputaire & "," & imputairp_rsp & "," & noimputa & " )" & vbCrLf
+ '" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & " ," & LOCAL & ", @NroTimbrado , " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc,@ImputaIva,@ImputaIre,@ImputaIrpRsp,@NoImputa )" & vbCrLf
             End If
 
             cmd.CommandText = sql
@@ -1001,6 +1001,11 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
             AgregarTexto(cmd, "@HastaTicket", HastaTicket)
             AgregarTexto(cmd, "@NumComprobanteAsoc", NUMCOMPROBANTEASOC)
             AgregarTexto(cmd, "@NroTimbradoAsoc", NROTIMBRADOASOC)
+            AgregarNulo(cmd, "@NroTimbrado", NROTIMBRADO)
+            AgregarNulo(cmd, "@ImputaIva", imputaiva)
+            AgregarNulo(cmd, "@ImputaIre", imputaire)
+            AgregarNulo(cmd, "@ImputaIrpRsp", imputairp_rsp)
+            AgregarNulo(cmd, "@NoImputa", noimputa)
             cmd.ExecuteNonQuery()
 
 

@@ -253,12 +253,14 @@ Public Class VentasMCTests
         Assert.Empty(Dialogos)
     End Sub
 
-    ''' <summary>The full ModificarMC keeps the stamp number (timbrado) as the text given, its leading zero too.</summary>
+    ''' <summary>The full InsertarMIVA and ModificarMC keep the stamp number (timbrado) as the text given, its leading zero too.</summary>
     <Fact>
-    Public Sub ModificarMCGuardaElTimbradoComoSeEscribe()
-        Dim cod As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA) VALUES (@p0, @p1)", cod, e.Codigo)
-        Assert.True(New SentLibroVentasMultiCuentas.LibroVentasMC().ModificarMC(cod, e.Usuario, e.Codigo, "1", CStr(e.Sucursal), CStr(e.Moneda), "1", "0", "0", "001-001-0000001", "15/03/2024", "0", "0", "0", "0", "0", "1", "1", "0", 1, "", "", 0, "", "", 0,
+    Public Sub InsertarMIVAYModificarMCGuardanElTimbradoComoSeEscribe()
+        Dim cod As String = Nothing
+        ConDialogos(Sub() cod = New SentLibroVentasMultiCuentas.LibroVentasMC().InsertarMIVA(0, e.Usuario, e.Codigo, "1", CStr(e.Sucursal), CStr(e.Moneda), "1", "0", "0", "001-001-0000001", "15/03/2024", "0", "0", "0", "0", "0", "1", "1", "0", 1, "", "", 0, "", "", 0,
+                    New DataTable, New DataTable, 0, 1, 1, 1, 0, "07654321", 0, "NULL", "NULL", "NULL", "NULL", "", "")(0))
+        Assert.Equal("07654321", CStr(Valor("SELECT NROTIMBRADO FROM CONVENTAS WHERE CODCONVENTAS = @p0", cod)))
+        Assert.True(New SentLibroVentasMultiCuentas.LibroVentasMC().ModificarMC(CLng(cod), e.Usuario, e.Codigo, "1", CStr(e.Sucursal), CStr(e.Moneda), "1", "0", "0", "001-001-0000001", "15/03/2024", "0", "0", "0", "0", "0", "1", "1", "0", 1, "", "", 0, "", "", 0,
                     New DataTable, New DataTable, 0, 1, 1, 1, 0, "01234567", 0, "NULL", "NULL", "NULL", "NULL", "", ""))
         Assert.Equal("01234567", CStr(Valor("SELECT NROTIMBRADO FROM CONVENTAS WHERE CODCONVENTAS = @p0", cod)))
     End Sub
