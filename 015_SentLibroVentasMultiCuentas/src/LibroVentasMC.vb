@@ -137,10 +137,11 @@ Public Class LibroVentasMC
                 " MagicIVA.importe,  " +
                 " MagicIVA.codconcompra, MagicIVA.codconventas, MagicIVA.IMPUESTO " +
                 " FROM MagicIVA, IVA " +
-                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONCOMPRA = " & Codigo_ConCompras & " "
+                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONCOMPRA = @CodConCompras "
 
         Try
             da = New SqlClient.SqlDataAdapter(sql, cnn)
+            da.SelectCommand.Parameters.AddWithValue("@CodConCompras", If(String.IsNullOrEmpty(Codigo_ConCompras), DBNull.Value, CObj(Codigo_ConCompras)))
             ds = New DataSet
             da.Fill(ds)
         Catch Ex As Exception
@@ -174,10 +175,11 @@ Public Class LibroVentasMC
                 " MagicIVA.importe,  " +
                 " MagicIVA.codconcompra, MagicIVA.codconventas, MagicIVA.IMPUESTO " +
                 " FROM MagicIVA, IVA " +
-                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONVENTAS = " & Codigo_ConVentas & " "
+                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONVENTAS = @CodConVentas "
 
         Try
             da = New SqlClient.SqlDataAdapter(sql, cnn)
+            da.SelectCommand.Parameters.AddWithValue("@CodConVentas", If(String.IsNullOrEmpty(Codigo_ConVentas), DBNull.Value, CObj(Codigo_ConVentas)))
             ds = New DataSet
             da.Fill(ds)
         Catch Ex As Exception
@@ -904,10 +906,11 @@ Public Class LibroVentasMC
                 " MagicIVA.importe,  " +
                 " MagicIVA.codconcompra, MagicIVA.codconventas, MagicIVA.IMPUESTO " +
                 " FROM MagicIVA, IVA " +
-                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONVENTAS = " & Codigo_ConVentas & " "
+                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONVENTAS = @CodConVentas "
 
 
         da = New SqlClient.SqlDataAdapter(sql, cnn)
+        da.SelectCommand.Parameters.AddWithValue("@CodConVentas", If(String.IsNullOrEmpty(Codigo_ConVentas), DBNull.Value, CObj(Codigo_ConVentas)))
         ds = New DataSet
         da.Fill(ds)
 

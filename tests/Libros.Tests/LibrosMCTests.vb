@@ -265,6 +265,15 @@ Public Class VentasMCTests
         Assert.Equal("01234567", CStr(Valor("SELECT NROTIMBRADO FROM CONVENTAS WHERE CODCONVENTAS = @p0", cod)))
     End Sub
 
+    ''' <summary>DsRecorrerDescripcionMIVAMC with no sale given returns no VAT lines and shows no error.</summary>
+    <Fact>
+    Public Sub LasLineasDeIvaSinVentaNoDanError()
+        Dim ds As DataSet = Nothing
+        ConDialogos(Sub() ds = New SentLibroVentasMultiCuentas.LibroVentasMC().DsRecorrerDescripcionMIVAMC())
+        Assert.Empty(Dialogos)
+        Assert.Equal(0, ds.Tables(0).Rows.Count)
+    End Sub
+
     ''' <summary>
     ''' Enters a sale in the Multi IVA book as its menu entry opens it: the voucher of Cabecera with
     ''' customers as its debit account and sales A as its credit account.
