@@ -117,7 +117,7 @@ Public Class Importador
                         linea = LineInput(2)
                         p = 3
                         sTemp = 0
-                        For h = 0 To Len(linea) - 1
+                        For h = 0 To Len(linea) - 3
                             ' Each "@k@" closes one field. p - 3 is where the current field starts
                             ' and sTemp is its length. For "A@k@BC@k@" this yields "A" and then
                             ' "BC". Any text after the last "@k@" on a line is not stored.
@@ -567,7 +567,7 @@ Public Class Importador
         ' strTemp is read in groups of five: code, number, description, asentable and level. A
         ' group whose first entry is Nothing or "" is skipped, because VB compares a Nothing
         ' string as "".
-        For i As Long = 0 To strTempId Step 5
+        For i As Long = 0 To strTempId - 1 Step 5
             Dim CodigoCuentaMod As String = strTemp(i)
             Dim Numplancuentamod As String = strTemp(i + 1)
             Dim DesplancuentaMod As String = strTemp(i + 2)

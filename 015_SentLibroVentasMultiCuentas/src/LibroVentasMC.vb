@@ -64,7 +64,7 @@ Public Class LibroVentasMC
             Else
 
                 sql = ""
-                sql = "INSERT INTO CONVENTAS(CODCONVENTAS, NUMVENTA, CODUSUARIO, CODEMPRESA, CODCOMPROBANTE, CODSUCURSAL, CODMONEDA, CODCLIENTE, CUENTAH, CUENTAD, CUENTAI, NUMCOMPROBANTE, FECCOMPROBANTE, TIPOIVA, IMPORTEEXENTA, IMPORTERETENCION, IMPORTEGRABADA, IMPORTEIVA, COTIZACION1, COTIZACION2, FECGRA, IMPORTEBASEIMPO, CODCENTRO, DESDETICKET, HASTATICKET, CODIVA, PORCENTAJEIVA, COHEFICIENTE, ANULADO, ACCION) VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codEmpresa & "', @CodComprobante, @CodSucursal, " & codMoneda & ", " & codCliente & ", NULL, NULL, NULL, @NumComprobante, @FecComprobante, " & tipoIva & ", @ImporteExenta, @ImporteRetencion, @ImporteGrabada, @ImporteIva,@Cotizacion1, @Cotizacion2, '" & strFecha & "', @ImporteBaseImpo, '" & codCentro & "', @DesdeTicket, @HastaTicket, '" & codIva & "', @PorcentajeIva, @Coheficiente, '" & Anulado & "',  " & Generar & ")"
+                sql = "INSERT INTO CONVENTAS(CODCONVENTAS, NUMVENTA, CODUSUARIO, CODEMPRESA, CODCOMPROBANTE, CODSUCURSAL, CODMONEDA, CODCLIENTE, CUENTAH, CUENTAD, CUENTAI, NUMCOMPROBANTE, FECCOMPROBANTE, TIPOIVA, IMPORTEEXENTA, IMPORTERETENCION, IMPORTEGRABADA, IMPORTEIVA, COTIZACION1, COTIZACION2, FECGRA, IMPORTEBASEIMPO, CODCENTRO, DESDETICKET, HASTATICKET, CODIVA, PORCENTAJEIVA, COHEFICIENTE, ANULADO, ACCION) VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codEmpresa & "', @CodComprobante, @CodSucursal, @CodMoneda, @CodCliente, NULL, NULL, NULL, @NumComprobante, @FecComprobante, @TipoIva, @ImporteExenta, @ImporteRetencion, @ImporteGrabada, @ImporteIva,@Cotizacion1, @Cotizacion2, '" & strFecha & "', @ImporteBaseImpo, '" & codCentro & "', @DesdeTicket, @HastaTicket, '" & codIva & "', @PorcentajeIva, @Coheficiente, '" & Anulado & "',  " & Generar & ")"
             End If
 
 
@@ -137,10 +137,11 @@ Public Class LibroVentasMC
                 " MagicIVA.importe,  " +
                 " MagicIVA.codconcompra, MagicIVA.codconventas, MagicIVA.IMPUESTO " +
                 " FROM MagicIVA, IVA " +
-                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONCOMPRA = " & Codigo_ConCompras & " "
+                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONCOMPRA = @CodConCompras "
 
         Try
             da = New SqlClient.SqlDataAdapter(sql, cnn)
+            da.SelectCommand.Parameters.AddWithValue("@CodConCompras", If(String.IsNullOrEmpty(Codigo_ConCompras), DBNull.Value, CObj(Codigo_ConCompras)))
             ds = New DataSet
             da.Fill(ds)
         Catch Ex As Exception
@@ -174,10 +175,11 @@ Public Class LibroVentasMC
                 " MagicIVA.importe,  " +
                 " MagicIVA.codconcompra, MagicIVA.codconventas, MagicIVA.IMPUESTO " +
                 " FROM MagicIVA, IVA " +
-                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONVENTAS = " & Codigo_ConVentas & " "
+                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONVENTAS = @CodConVentas "
 
         Try
             da = New SqlClient.SqlDataAdapter(sql, cnn)
+            da.SelectCommand.Parameters.AddWithValue("@CodConVentas", If(String.IsNullOrEmpty(Codigo_ConVentas), DBNull.Value, CObj(Codigo_ConVentas)))
             ds = New DataSet
             da.Fill(ds)
         Catch Ex As Exception
@@ -276,21 +278,21 @@ Public Class LibroVentasMC
 
                 sql = ""
                 sql = "UPDATE CONVENTAS SET " & _
-                      "CODMONEDA = " & codMoneda & ", " & _
-                      "CODSUCURSAL = " & codSucursal & ",  " & _
+                      "CODMONEDA = @CodMoneda, " & _
+                      "CODSUCURSAL = @CodSucursal,  " & _
                       "CODIVA = " & codIva & ", " & _
                       "CODUSUARIO = " & codUsuario & ", " & _
-                      "CODCLIENTE = " & codCliente & ",  " & _
-                      "CODCOMPROBANTE = " & codComprobante & ", " & _
+                      "CODCLIENTE = @CodCliente,  " & _
+                      "CODCOMPROBANTE = @CodComprobante, " & _
                       "CODCENTRO = " & codCentro & ", " & _
-                      "CUENTAH = " & cuentaH & ", " & _
-                      "CUENTAD = " & cuentaD & ", " & _
-                      "CUENTAI = " & cuentaI & ", " & _
+                      "CUENTAH = @CuentaH, " & _
+                      "CUENTAD = @CuentaD, " & _
+                      "CUENTAI = @CuentaI, " & _
                       "NUMCOMPROBANTE = @NumComprobante, " & _
                       "DESDETICKET = @DesdeTicket, " & _
                       "HASTATICKET = @HastaTicket, " & _
                       "FECCOMPROBANTE = @FecComprobante, " & _
-                      "TIPOIVA = " & tipoIva & ", " & _
+                      "TIPOIVA = @TipoIva, " & _
                       "IMPORTEEXENTA = @ImporteExenta, " & _
                       "IMPORTERETENCION = @ImporteRetencion, " & _
                       "IMPORTEGRABADA = @ImporteGrabada, " & _
@@ -311,12 +313,12 @@ Public Class LibroVentasMC
 
                 sql = ""
                 sql = "UPDATE CONVENTAS SET " & _
-                     "CODMONEDA = " & codMoneda & ", " & _
-                     "CODSUCURSAL = " & codSucursal & ",  " & _
+                     "CODMONEDA = @CodMoneda, " & _
+                     "CODSUCURSAL = @CodSucursal,  " & _
                      "CODIVA = " & codIva & ", " & _
                      "CODUSUARIO = " & codUsuario & ", " & _
-                     "CODCLIENTE = " & codCliente & ",  " & _
-                     "CODCOMPROBANTE = " & codComprobante & ", " & _
+                     "CODCLIENTE = @CodCliente,  " & _
+                     "CODCOMPROBANTE = @CodComprobante, " & _
                      "CODCENTRO = " & codCentro & ", " & _
                      "CUENTAH = NULL, " & _
                      "CUENTAD = NULL, " & _
@@ -325,7 +327,7 @@ Public Class LibroVentasMC
                      "DESDETICKET = @DesdeTicket, " & _
                      "HASTATICKET = @HastaTicket, " & _
                      "FECCOMPROBANTE = @FecComprobante, " & _
-                     "TIPOIVA = " & tipoIva & ", " & _
+                     "TIPOIVA = @TipoIva, " & _
                      "IMPORTEEXENTA = @ImporteExenta, " & _
                      "IMPORTERETENCION = @ImporteRetencion, " & _
                      "IMPORTEGRABADA = @ImporteGrabada, " & _
@@ -346,6 +348,14 @@ Public Class LibroVentasMC
 
 
             cmd = New SqlClient.SqlCommand(sql, cnn)
+            AgregarTexto(cmd, "@CodComprobante", codComprobante)
+            AgregarTexto(cmd, "@CodSucursal", codSucursal)
+            AgregarTexto(cmd, "@CodMoneda", codMoneda)
+            AgregarTexto(cmd, "@CodCliente", codCliente)
+            AgregarTexto(cmd, "@CuentaH", cuentaH)
+            AgregarTexto(cmd, "@CuentaD", cuentaD)
+            AgregarTexto(cmd, "@CuentaI", cuentaI)
+            AgregarTexto(cmd, "@TipoIva", tipoIva)
             AgregarTexto(cmd, "@NumComprobante", numComprobante)
             AgregarTexto(cmd, "@DesdeTicket", DesdeTicket)
             AgregarTexto(cmd, "@HastaTicket", HastaTicket)
@@ -896,10 +906,11 @@ Public Class LibroVentasMC
                 " MagicIVA.importe,  " +
                 " MagicIVA.codconcompra, MagicIVA.codconventas, MagicIVA.IMPUESTO " +
                 " FROM MagicIVA, IVA " +
-                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONVENTAS = " & Codigo_ConVentas & " "
+                " WHERE MagicIVA.codiva = IVA.CODIVA AND  MagicIVA.CODCONVENTAS = @CodConVentas "
 
 
         da = New SqlClient.SqlDataAdapter(sql, cnn)
+        da.SelectCommand.Parameters.AddWithValue("@CodConVentas", If(String.IsNullOrEmpty(Codigo_ConVentas), DBNull.Value, CObj(Codigo_ConVentas)))
         ds = New DataSet
         da.Fill(ds)
 
@@ -946,7 +957,7 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
 @CodMoneda, @CodCliente, @CuentaH, @CuentaD,   @NumComprobante, 
 @FecComprobante, @TipoIva, @ImporteExenta, @ImporteRetencion, @ImporteGrabada, 
 @ImporteIva, @Cotizacion1, @Cotizacion2, GETDATE(), @ImporteBaseImpo, '" & codCentro & "', 
-@DesdeTicket, @HastaTicket, '" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & "," & LOCAL & ", " & NROTIMBRADO & ", " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc," & imputaiva & "," & imputaire & "," & imputairp_rsp & "," & noimputa & " )" & vbCrLf
+@DesdeTicket, @HastaTicket, '" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & "," & LOCAL & ", @NroTimbrado, " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc,@ImputaIva,@ImputaIre,@ImputaIrpRsp,@NoImputa )" & vbCrLf
                 Else
 
                     sql = ""
@@ -957,7 +968,7 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
 @CodMoneda, @CodCliente , @CuentaH, @CuentaD, null, 
 @FecComprobante, @TipoIva, @ImporteExenta, @ImporteRetencion, @ImporteGrabada, 
 @ImporteIva, @Cotizacion1, @Cotizacion2, GETDATE(), @ImporteBaseImpo, '" & codCentro & "', @DesdeTicket, @HastaTicket, 
-'" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & " ," & LOCAL & ", " & NROTIMBRADO & ", " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc," & imputaiva & "," & imputaire & "," & imputairp_rsp & "," & noimputa & " )" & vbCrLf
+'" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & " ," & LOCAL & ", @NroTimbrado, " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc,@ImputaIva,@ImputaIre,@ImputaIrpRsp,@NoImputa )" & vbCrLf
                 End If
             Else
                 sql = ""
@@ -965,10 +976,10 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
  CUENTAH, CUENTAD, NUMCOMPROBANTE, FECCOMPROBANTE, TIPOIVA, IMPORTEEXENTA, IMPORTERETENCION, IMPORTEGRABADA, 
  IMPORTEIVA, COTIZACION1, COTIZACION2, FECGRA, IMPORTEBASEIMPO, CODCENTRO, DESDETICKET, HASTATICKET, ANULADO, ACCION, EXPORTACION, TIPODOCUMENTO, MODALIDADPAGO,TIPOTRANSACCION,LOCALES,NROTIMBRADO,CANTCUOTAS, NUMCOMPROBANTEASOC, NROTIMBRADOASOC, IMPUTAIVA, IMPUTAIRE, IMPUTAIRP_RSP, NOIMPUTA) 
  VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codEmpresa & "', @CodComprobante, @CodSucursal, 
- " & codMoneda & ", " & codCliente & ", NULL, NULL, @NumComprobante, 
- @FecComprobante, " & tipoIva & ", @ImporteExenta, @ImporteRetencion, @ImporteGrabada, 
+ @CodMoneda, @CodCliente, NULL, NULL, @NumComprobante, 
+ @FecComprobante, @TipoIva, @ImporteExenta, @ImporteRetencion, @ImporteGrabada, 
  @ImporteIva,@Cotizacion1, @Cotizacion2, GETDATE(), @ImporteBaseImpo, '" & codCentro & "', @DesdeTicket, @HastaTicket, 
- '" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & " ," & LOCAL & ", " & NROTIMBRADO & " , " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc," & imputaiva & "," & imputaire & "," & imputairp_rsp & "," & noimputa & " )" & vbCrLf
+ '" & Anulado & "',  " & Generar & ", " & exportacion & ", " & tipoDocumento & ", " & modalidadPago & ", " & tipoTransaccion & " ," & LOCAL & ", @NroTimbrado , " & CANTIDADCUOTA & ",@NumComprobanteAsoc,@NroTimbradoAsoc,@ImputaIva,@ImputaIre,@ImputaIrpRsp,@NoImputa )" & vbCrLf
             End If
 
             cmd.CommandText = sql
@@ -993,6 +1004,11 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
             AgregarTexto(cmd, "@HastaTicket", HastaTicket)
             AgregarTexto(cmd, "@NumComprobanteAsoc", NUMCOMPROBANTEASOC)
             AgregarTexto(cmd, "@NroTimbradoAsoc", NROTIMBRADOASOC)
+            AgregarNulo(cmd, "@NroTimbrado", NROTIMBRADO)
+            AgregarNulo(cmd, "@ImputaIva", imputaiva)
+            AgregarNulo(cmd, "@ImputaIre", imputaire)
+            AgregarNulo(cmd, "@ImputaIrpRsp", imputairp_rsp)
+            AgregarNulo(cmd, "@NoImputa", noimputa)
             cmd.ExecuteNonQuery()
 
 
@@ -1056,18 +1072,18 @@ VALUES('" & CodVentas & "', '" & NumVentas & "', '" & codUsuario & "', '" & codE
 
                 sql = ""
                 sql = "UPDATE CONVENTAS SET 
-CODMONEDA = " & codMoneda & ", 
-CODSUCURSAL = " & codSucursal & ", 
+CODMONEDA = @CodMoneda, 
+CODSUCURSAL = @CodSucursal, 
 CODUSUARIO = " & codUsuario & ", 
-CODCLIENTE = " & codCliente & ",  
+CODCLIENTE = @CodCliente,  
 CUENTAH = @CuentaH, CUENTAD = @CuentaD, 
-CODCOMPROBANTE = " & codComprobante & ", 
+CODCOMPROBANTE = @CodComprobante, 
 CODCENTRO = " & codCentro & ", 
 NUMCOMPROBANTE = @NumComprobante, 
 DESDETICKET = @DesdeTicket, 
 HASTATICKET = @HastaTicket, 
 FECCOMPROBANTE = @FecComprobante, 
-TIPOIVA = " & tipoIva & ", 
+TIPOIVA = @TipoIva, 
 IMPORTEEXENTA = @ImporteExenta, 
 IMPORTERETENCION = @ImporteRetencion, 
 IMPORTEGRABADA = @ImporteGrabada, 
@@ -1083,23 +1099,23 @@ TIPODOCUMENTO = " & tipoDocumento & ",
 MODALIDADPAGO = " & modalidadPago & ", 
 TIPOTRANSACCION = " & tipoTransaccion & " ,
 LOCALES = " & LOCAL & ", 
- IMPUTAIVA = " & imputaiva & ",  IMPUTAIRE = " & imputaire & ",  IMPUTAIRP_RSP = " & imputairp_rsp & ",  NOIMPUTA = " & noimputa & ",  NUMCOMPROBANTEASOC  = @NumComprobanteAsoc,  NROTIMBRADOASOC   = @NroTimbradoAsoc,  NROTIMBRADO = " & NROTIMBRADO & "  ,CANTCUOTAS=  " & CANTIDADCUOTA & "
+ IMPUTAIVA = @ImputaIva,  IMPUTAIRE = @ImputaIre,  IMPUTAIRP_RSP = @ImputaIrpRsp,  NOIMPUTA = @NoImputa,  NUMCOMPROBANTEASOC  = @NumComprobanteAsoc,  NROTIMBRADOASOC   = @NroTimbradoAsoc,  NROTIMBRADO = @NroTimbrado  ,CANTCUOTAS=  " & CANTIDADCUOTA & "
  WHERE CODCONVENTAS = " & Codigo_de_Ventas & ""
 
             Else
                 sql = ""
                 sql = "UPDATE CONVENTAS SET 
-CODMONEDA = " & codMoneda & ", 
-CODSUCURSAL = " & codSucursal & ", 
+CODMONEDA = @CodMoneda, 
+CODSUCURSAL = @CodSucursal, 
 CODUSUARIO = " & codUsuario & ", 
-CODCLIENTE = " & codCliente & ",  
-CODCOMPROBANTE = " & codComprobante & ", 
+CODCLIENTE = @CodCliente,  
+CODCOMPROBANTE = @CodComprobante, 
 CODCENTRO = " & codCentro & ", 
 NUMCOMPROBANTE = @NumComprobante, 
 DESDETICKET = @DesdeTicket, 
 HASTATICKET = @HastaTicket, 
 FECCOMPROBANTE = @FecComprobante, 
-TIPOIVA = " & tipoIva & ", 
+TIPOIVA = @TipoIva, 
 IMPORTEEXENTA = @ImporteExenta, 
 IMPORTERETENCION = @ImporteRetencion, 
 IMPORTEGRABADA = @ImporteGrabada, 
@@ -1114,13 +1130,18 @@ EXPORTACION = " & exportacion & ",
 TIPODOCUMENTO = " & tipoDocumento & ", 
 MODALIDADPAGO = " & modalidadPago & ", 
 TIPOTRANSACCION = " & tipoTransaccion & " , 
- IMPUTAIVA = " & imputaiva & ",  IMPUTAIRE = " & imputaire & ",  IMPUTAIRP_RSP = " & imputairp_rsp & ",  NOIMPUTA = " & noimputa & ",  NUMCOMPROBANTEASOC  = @NumComprobanteAsoc,  NROTIMBRADOASOC   = @NroTimbradoAsoc, LOCALES = " & LOCAL & ", 
-NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "  
+ IMPUTAIVA = @ImputaIva,  IMPUTAIRE = @ImputaIre,  IMPUTAIRP_RSP = @ImputaIrpRsp,  NOIMPUTA = @NoImputa,  NUMCOMPROBANTEASOC  = @NumComprobanteAsoc,  NROTIMBRADOASOC   = @NroTimbradoAsoc, LOCALES = " & LOCAL & ", 
+NROTIMBRADO = @NroTimbrado ,CANTCUOTAS=  " & CANTIDADCUOTA & "  
  WHERE CODCONVENTAS = " & Codigo_de_Ventas & ""
 
             End If
 
             cmd.CommandText = sql
+            AgregarTexto(cmd, "@CodComprobante", codComprobante)
+            AgregarTexto(cmd, "@CodSucursal", codSucursal)
+            AgregarTexto(cmd, "@CodMoneda", codMoneda)
+            AgregarTexto(cmd, "@CodCliente", codCliente)
+            AgregarTexto(cmd, "@TipoIva", tipoIva)
             AgregarCuenta(cmd, "@CuentaH", cuentaH)
             AgregarCuenta(cmd, "@CuentaD", cuentaD)
             AgregarTexto(cmd, "@NumComprobante", numComprobante)
@@ -1136,6 +1157,11 @@ NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "
             AgregarTexto(cmd, "@ImporteBaseImpo", Reemplazar(importeBaseImpo, ",", "."))
             AgregarTexto(cmd, "@NumComprobanteAsoc", NUMCOMPROBANTEASOC)
             AgregarTexto(cmd, "@NroTimbradoAsoc", NROTIMBRADOASOC)
+            AgregarNulo(cmd, "@NroTimbrado", NROTIMBRADO)
+            AgregarNulo(cmd, "@ImputaIva", imputaiva)
+            AgregarNulo(cmd, "@ImputaIre", imputaire)
+            AgregarNulo(cmd, "@ImputaIrpRsp", imputairp_rsp)
+            AgregarNulo(cmd, "@NoImputa", noimputa)
             cmd.ExecuteNonQuery()
 
             If ModificarDetalleMC(detalle_Multicuenta, Codigo_de_Ventas, myTrans, cnn, cmd) = True Then
@@ -1231,6 +1257,13 @@ NROTIMBRADO = " & NROTIMBRADO & " ,CANTCUOTAS=  " & CANTIDADCUOTA & "
     ''' </summary>
     Private Shared Sub AgregarCuenta(ByVal comando As SqlClient.SqlCommand, ByVal nombre As String, ByVal valor As String)
         comando.Parameters.AddWithValue(nombre, If(Val(valor) = 0, DBNull.Value, CObj(valor)))
+    End Sub
+    ''' <summary>
+    ''' A value that the callers give as the word NULL when there is none (the stamp number, the
+    ''' tax imputation flags): a NULL then, else the text.
+    ''' </summary>
+    Private Shared Sub AgregarNulo(ByVal comando As SqlClient.SqlCommand, ByVal nombre As String, ByVal valor As String)
+        comando.Parameters.AddWithValue(nombre, If(valor = "NULL", DBNull.Value, CObj(valor)))
     End Sub
     ''' <summary>
     ''' The VAT lines (MagicIVA) of one sale of the company, with their rate, coefficient and

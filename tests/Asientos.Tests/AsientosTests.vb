@@ -105,6 +105,33 @@ Public Class AsientosTests
         Assert.Equal({"3", caja & " 300 0", ventas & " 0 300"}, {C(f, "txtNumAsiento").Text}.Concat(Vista(f)))
     End Sub
 
+    ''' <summary>A line refused with a message stays in the line editors, to be corrected.</summary>
+    <Fact>
+    Public Sub LineaRechazadaQuedaEnLosEditores()
+        Dim caja As Long = NuevaCuenta(E, "CAJA")
+        Dim f = Asentar("15/03/2024")
+        Linea(f, caja, "100", "50")
+        Assert.Equal("No puede cargar valores en la columna Deudora y la Acreedora al mismo tiempo", Aviso(f))
+        Assert.Equal({"100", "50"}, Textos(f, "txtAsiento3", "txtAsiento4"))
+    End Sub
+
+    ''' <summary>
+    ''' The Asientos window (which no menu entry opens) with no quotation for its date: an account
+    ''' left after typing shows no balances instead of dividing by the quotation 0.
+    ''' </summary>
+    <Fact>
+    Public Sub CuentaSinCotizacionNoMuestraSaldos()
+        Dim caja As Long = NuevaCuenta(E, "CAJA")
+        Dim f As New Contabilidad.Asientos
+        f.Show()
+        CType(C(f, "cmdGrabar"), Control).Enabled = True
+        C(f, "TxtMoneda1").Text = "0"
+        C(f, "TxtConta1").SetText(CStr(caja))
+        Escribir(f, "TxtConta1", C(f, "TxtConta1").Text)
+        Assert.Equal({"CAJA", ""}, Textos(f, "Label9", "TxtMoneda5"))
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub AsientoDescuadradoOFueraDelPeriodoRechazado()
         Dim caja As Long = NuevaCuenta(E, "CAJA"), ventas As Long = NuevaCuenta(E, "VENTAS")

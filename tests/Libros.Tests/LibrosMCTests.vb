@@ -195,6 +195,21 @@ Public Class VentasMCTests
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
+    ''' <summary>A sale marked void with no amounts, whose void the user then declines, is not saved unvoided without its amounts.</summary>
+    <Fact>
+    Public Sub UnaAnulacionRechazadaSinImportesNoSeGraba()
+        Dim f As Form = AbrirVentas()
+        Ctl(Of Button)(f, "cmdNuevo").PerformClick()
+        Escribir(f, "TextBox2", "1")
+        Ctl(Of TextBox)(f, "TextBox3").Text = "001-001-0000001"
+        Escribir(f, "TextBox4", "C1")
+        Escribir(f, "TextBox6", "15/03/2024")
+        Ctl(Of CheckBox)(f, "CheckBox1").Checked = True
+        ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick(), DialogResult.No)
+        Assert.Equal("Ingrese Moneda, Centro de costo e Importes para Grabar", Aviso(f))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
     ''' <summary>Fills the generation form for March and clicks Generar (answering Yes); returns its notice.</summary>
     Private Function Generar() As String
         Dim f As Form = Abrir(Of Contabilidad.GeneracionLibroVentasMC)()
@@ -236,6 +251,27 @@ Public Class VentasMCTests
         Assert.True(Ctl(Of Control)(f, "TextBox17").Focus())
         Assert.Equal("162.500", Ctl(Of Control)(f, "TxtMoneda6").Text)
         Assert.Empty(Dialogos)
+    End Sub
+
+    ''' <summary>The full InsertarMIVA and ModificarMC keep the stamp number (timbrado) as the text given, its leading zero too.</summary>
+    <Fact>
+    Public Sub InsertarMIVAYModificarMCGuardanElTimbradoComoSeEscribe()
+        Dim cod As String = Nothing
+        ConDialogos(Sub() cod = New SentLibroVentasMultiCuentas.LibroVentasMC().InsertarMIVA(0, e.Usuario, e.Codigo, "1", CStr(e.Sucursal), CStr(e.Moneda), "1", "0", "0", "001-001-0000001", "15/03/2024", "0", "0", "0", "0", "0", "1", "1", "0", 1, "", "", 0, "", "", 0,
+                    New DataTable, New DataTable, 0, 1, 1, 1, 0, "07654321", 0, "NULL", "NULL", "NULL", "NULL", "", "")(0))
+        Assert.Equal("07654321", CStr(Valor("SELECT NROTIMBRADO FROM CONVENTAS WHERE CODCONVENTAS = @p0", cod)))
+        Assert.True(New SentLibroVentasMultiCuentas.LibroVentasMC().ModificarMC(CLng(cod), e.Usuario, e.Codigo, "1", CStr(e.Sucursal), CStr(e.Moneda), "1", "0", "0", "001-001-0000001", "15/03/2024", "0", "0", "0", "0", "0", "1", "1", "0", 1, "", "", 0, "", "", 0,
+                    New DataTable, New DataTable, 0, 1, 1, 1, 0, "01234567", 0, "NULL", "NULL", "NULL", "NULL", "", ""))
+        Assert.Equal("01234567", CStr(Valor("SELECT NROTIMBRADO FROM CONVENTAS WHERE CODCONVENTAS = @p0", cod)))
+    End Sub
+
+    ''' <summary>DsRecorrerDescripcionMIVAMC with no sale given returns no VAT lines and shows no error.</summary>
+    <Fact>
+    Public Sub LasLineasDeIvaSinVentaNoDanError()
+        Dim ds As DataSet = Nothing
+        ConDialogos(Sub() ds = New SentLibroVentasMultiCuentas.LibroVentasMC().DsRecorrerDescripcionMIVAMC())
+        Assert.Empty(Dialogos)
+        Assert.Equal(0, ds.Tables(0).Rows.Count)
     End Sub
 
     ''' <summary>

@@ -216,6 +216,23 @@ Public Class SistemaTests
     End Sub
 
     <Fact>
+    Public Sub ElUsuarioModificadoSinTocarLaContrasenaLaConserva()
+        Dim f = Abrir(Of Contabilidad.Usuario)("UsuarioToolStripMenuItem1", "Usuario")
+        Clic(f, "cmdNuevo")
+        C(f, "TextBox2").Text = "ANA"
+        C(f, "TextBox3").Text = "clave"
+        Escribir(f, "TextBox4", "clave")
+        C(f, "comboNivel").SelectedIndex = 1
+        Clic(f, "cmdGrabar")
+        Dim codigo As Long = CLng(Texto(f, "TextBox1"))
+        Clic(f, "cmdModificar")
+        C(f, "TextBox2").Text = "ANA PEREZ"
+        Clic(f, "cmdGrabar")
+        Assert.Equal("Registro Modificado", Aviso(f))
+        Assert.Equal({"ANA PEREZ|clave|2"}, Lista("SELECT DESUSUARIO, PASSUSUARIO, NIVELCUENTA FROM USUARIO WHERE CODUSUARIO = @p0", codigo))
+    End Sub
+
+    <Fact>
     Public Sub ElAsistenteDeEmpresasCreaLaEmpresaConSuSucursalMonedasYTablas()
         ' The session's user logs in first: the wizard copies that user, with the password typed.
         Dim acceso As New Contabilidad.Acceso
@@ -326,6 +343,32 @@ Public Class SistemaTests
         Clic(f, "CmdGrabar1")
         Assert.Equal("Se grabaron correctamento los datos", Aviso(f))
         Assert.Empty(Lista("SELECT LINEA FROM DETADECUACION WHERE CODADECUACION = @p0 UNION ALL SELECT LINEA FROM DET2ADECUACION WHERE CODADECUACION = @p0", codigo))
+    End Sub
+
+    ''' <summary>
+    ''' An account inserted before another and the insert button pressed again: the pending line
+    ''' goes, the question comes again (answered Sí) and the new line takes the account typed.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaCuentaInsertadaDosVecesAntesDeOtraQuedaUnaVezYLasDemasSeConservan()
+        Dim caja As Long = NuevaCuenta(E, "CAJA"), banco As Long = NuevaCuenta(E, "BANCO"), valores As Long = NuevaCuenta(E, "VALORES")
+        Dim codigo As Long = Siguiente("CODADECUACION", "ADECUACION")
+        Ejecutar("INSERT INTO ADECUACION (CODADECUACION, COLADECUACION, CODEMPRESA, CODUSUARIO, DESADECUACION) VALUES (@p0, 1, @p1, @p2, 'BALANCE')", codigo, E.Codigo, E.Usuario)
+        Ejecutar("INSERT INTO DETADECUACION (CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) VALUES (@p0, 1, 1, 'ACTIVO', '+')", codigo)
+        Ejecutar("INSERT INTO DET2ADECUACION (CODADECUACION, SUBLINEA, LINEA, COLADECUACION, CUENTA, DESCRIPCION, ACCION, SIMBOLO) VALUES (@p0, 1, 1, 1, @p1, 'CAJA', 'Actual', '+'), (@p0, 2, 1, 1, @p2, 'BANCO', 'Actual', '+')", codigo, caja, banco)
+        Dim f As Form = Modelo(Nothing)
+        Fila(f, "dgAdecuacion", 0)
+        Fila(f, "dgAdecuacion2", 0)
+        Clic(f, "CmdAbrir2")
+        Clic(f, "CmdAbrir2")
+        Assert.Equal({"|", caja & "|CAJA", banco & "|BANCO"}, Grilla(f, "dgAdecuacion2", "Cuenta", "Descripcion"))
+        C(f, "TxtConta1").SetText(CStr(valores))
+        Escribir(f, "TxtConta1", C(f, "TxtConta1").Text)
+        C(f, "TextBox4").Text = "+"
+        C(f, "txtFocus2").Text = "linea"
+        Enfocar(f, "txtFocus2")
+        Clic(f, "CmdGrabar1")
+        Assert.Equal({"1|" & valores & "|VALORES", "2|" & caja & "|CAJA", "3|" & banco & "|BANCO"}, Lista("SELECT SUBLINEA, CUENTA, DESCRIPCION FROM DET2ADECUACION WHERE CODADECUACION = @p0 ORDER BY SUBLINEA", codigo))
     End Sub
 
     ''' <summary>Closes the model form and opens it again, on the company's only model with its saved lines.</summary>
