@@ -371,6 +371,28 @@ Public Class SistemaTests
         Assert.Equal({"1|" & valores & "|VALORES", "2|" & caja & "|CAJA", "3|" & banco & "|BANCO"}, Lista("SELECT SUBLINEA, CUENTA, DESCRIPCION FROM DET2ADECUACION WHERE CODADECUACION = @p0 ORDER BY SUBLINEA", codigo))
     End Sub
 
+    ''' <summary>The first line deleted with its account, the next line's first account changed: that account, not the one after it, takes the change.</summary>
+    <Fact>
+    Public Sub TrasBorrarUnaLineaElCambioDeUnaCuentaDeLaSiguienteQuedaEnEsaCuenta()
+        Dim caja As Long = NuevaCuenta(E, "CAJA"), banco As Long = NuevaCuenta(E, "BANCO"), valores As Long = NuevaCuenta(E, "VALORES")
+        Dim codigo As Long = Siguiente("CODADECUACION", "ADECUACION")
+        Ejecutar("INSERT INTO ADECUACION (CODADECUACION, COLADECUACION, CODEMPRESA, CODUSUARIO, DESADECUACION) VALUES (@p0, 1, @p1, @p2, 'BALANCE')", codigo, E.Codigo, E.Usuario)
+        Ejecutar("INSERT INTO DETADECUACION (CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) VALUES (@p0, 1, 1, 'ACTIVO', '+'), (@p0, 2, 1, 'PASIVO', '+')", codigo)
+        Ejecutar("INSERT INTO DET2ADECUACION (CODADECUACION, SUBLINEA, LINEA, COLADECUACION, CUENTA, DESCRIPCION, ACCION, SIMBOLO) VALUES (@p0, 1, 1, 1, @p1, 'CAJA', 'Actual', '+'), " &
+                 "(@p0, 2, 2, 1, @p2, 'BANCO', 'Actual', '+'), (@p0, 3, 2, 1, @p3, 'VALORES', 'Actual', '+')", codigo, caja, banco, valores)
+        Dim f As Form = Modelo(Nothing)
+        Fila(f, "dgAdecuacion", 0)
+        Clic(f, "Borrar2")
+        Fila(f, "dgAdecuacion", 0)
+        Fila(f, "dgAdecuacion2", 0)
+        C(f, "TextBox4").Text = "-"
+        C(f, "txtFocus2").Text = "linea"
+        Enfocar(f, "txtFocus2")
+        Clic(f, "CmdGrabar1")
+        Assert.Equal({"1|PASIVO"}, Lista("SELECT LINEA, DESCRIPCION FROM DETADECUACION WHERE CODADECUACION = @p0", codigo))
+        Assert.Equal({"1|" & banco & "|BANCO|-", "2|" & valores & "|VALORES|+"}, Lista("SELECT SUBLINEA, CUENTA, DESCRIPCION, SIMBOLO FROM DET2ADECUACION WHERE CODADECUACION = @p0 ORDER BY SUBLINEA", codigo))
+    End Sub
+
     ''' <summary>Closes the model form and opens it again, on the company's only model with its saved lines.</summary>
     Private Function Modelo(ByVal f As Form) As Form
         If f IsNot Nothing Then f.Close()
