@@ -186,11 +186,10 @@ Partial Public Class ABMDetAdecuacion
     End Sub
 
     Private Sub CmdAbrir2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdAbrir2.Click
-        ' State 3 is the insert-before mode. Cancelling it removes the pending line from both the
-        ' view and detalle before the normal handling below; the pending line sits at detalle
+        ' State 3 is the insert-before mode. Cancelling it removes the pending line from detalle
+        ' and reloads the view before the normal handling below; the pending line sits at detalle
         ' index LineaDet2 - 1, the line it was inserted before one row below it.
         If EstadoDetalle2 = 3 Then
-            detAdecuacion2.Rows.RemoveAt(LineaCod2)
             detalle.Rows.RemoveAt(LineaDet2 - 1)
             'Reordeno
             For i As Integer = 0 To detalle.Rows.Count - 1
