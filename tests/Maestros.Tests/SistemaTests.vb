@@ -295,8 +295,7 @@ Public Class SistemaTests
     <Fact>
     Public Sub ElModeloDeInformeGrabaSusLineasYCuentasLasCambiaYBorra()
         Dim cuenta As Long = NuevaCuenta(E, "CAJA")
-        Dim codigo As Long = Siguiente("CODADECUACION", "ADECUACION")
-        Ejecutar("INSERT INTO ADECUACION (CODADECUACION, COLADECUACION, CODEMPRESA, CODUSUARIO, DESADECUACION) VALUES (@p0, 1, @p1, @p2, 'BALANCE')", codigo, E.Codigo, E.Usuario)
+        Dim codigo As Long = NuevoBalance()
         Dim f As Form = Modelo(Nothing)
         C(f, "TextBox1").Text = "ACTIVO"
         C(f, "TextBox2").Text = "+"
@@ -352,8 +351,7 @@ Public Class SistemaTests
     <Fact>
     Public Sub UnaCuentaInsertadaDosVecesAntesDeOtraQuedaUnaVezYLasDemasSeConservan()
         Dim caja As Long = NuevaCuenta(E, "CAJA"), banco As Long = NuevaCuenta(E, "BANCO"), valores As Long = NuevaCuenta(E, "VALORES")
-        Dim codigo As Long = Siguiente("CODADECUACION", "ADECUACION")
-        Ejecutar("INSERT INTO ADECUACION (CODADECUACION, COLADECUACION, CODEMPRESA, CODUSUARIO, DESADECUACION) VALUES (@p0, 1, @p1, @p2, 'BALANCE')", codigo, E.Codigo, E.Usuario)
+        Dim codigo As Long = NuevoBalance()
         Ejecutar("INSERT INTO DETADECUACION (CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) VALUES (@p0, 1, 1, 'ACTIVO', '+')", codigo)
         Ejecutar("INSERT INTO DET2ADECUACION (CODADECUACION, SUBLINEA, LINEA, COLADECUACION, CUENTA, DESCRIPCION, ACCION, SIMBOLO) VALUES (@p0, 1, 1, 1, @p1, 'CAJA', 'Actual', '+'), (@p0, 2, 1, 1, @p2, 'BANCO', 'Actual', '+')", codigo, caja, banco)
         Dim f As Form = Modelo(Nothing)
@@ -375,8 +373,7 @@ Public Class SistemaTests
     <Fact>
     Public Sub TrasBorrarUnaLineaElCambioDeUnaCuentaDeLaSiguienteQuedaEnEsaCuenta()
         Dim caja As Long = NuevaCuenta(E, "CAJA"), banco As Long = NuevaCuenta(E, "BANCO"), valores As Long = NuevaCuenta(E, "VALORES")
-        Dim codigo As Long = Siguiente("CODADECUACION", "ADECUACION")
-        Ejecutar("INSERT INTO ADECUACION (CODADECUACION, COLADECUACION, CODEMPRESA, CODUSUARIO, DESADECUACION) VALUES (@p0, 1, @p1, @p2, 'BALANCE')", codigo, E.Codigo, E.Usuario)
+        Dim codigo As Long = NuevoBalance()
         Ejecutar("INSERT INTO DETADECUACION (CODADECUACION, LINEA, COLADECUACION, DESCRIPCION, SIMBOLO) VALUES (@p0, 1, 1, 'ACTIVO', '+'), (@p0, 2, 1, 'PASIVO', '+')", codigo)
         Ejecutar("INSERT INTO DET2ADECUACION (CODADECUACION, SUBLINEA, LINEA, COLADECUACION, CUENTA, DESCRIPCION, ACCION, SIMBOLO) VALUES (@p0, 1, 1, 1, @p1, 'CAJA', 'Actual', '+'), " &
                  "(@p0, 2, 2, 1, @p2, 'BANCO', 'Actual', '+'), (@p0, 3, 2, 1, @p3, 'VALORES', 'Actual', '+')", codigo, caja, banco, valores)
@@ -392,6 +389,13 @@ Public Class SistemaTests
         Assert.Equal({"1|PASIVO"}, Lista("SELECT LINEA, DESCRIPCION FROM DETADECUACION WHERE CODADECUACION = @p0", codigo))
         Assert.Equal({"1|" & banco & "|BANCO|-", "2|" & valores & "|VALORES|+"}, Lista("SELECT SUBLINEA, CUENTA, DESCRIPCION, SIMBOLO FROM DET2ADECUACION WHERE CODADECUACION = @p0 ORDER BY SUBLINEA", codigo))
     End Sub
+
+    ''' <summary>A new report model BALANCE of the company, with one column; returns its code.</summary>
+    Private Function NuevoBalance() As Long
+        Dim codigo As Long = Siguiente("CODADECUACION", "ADECUACION")
+        Ejecutar("INSERT INTO ADECUACION (CODADECUACION, COLADECUACION, CODEMPRESA, CODUSUARIO, DESADECUACION) VALUES (@p0, 1, @p1, @p2, 'BALANCE')", codigo, E.Codigo, E.Usuario)
+        Return codigo
+    End Function
 
     ''' <summary>Closes the model form and opens it again, on the company's only model with its saved lines.</summary>
     Private Function Modelo(ByVal f As Form) As Form
