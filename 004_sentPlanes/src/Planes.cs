@@ -55,7 +55,7 @@ namespace sentPlanes
                     sql = "INSERT INTO PLANES(CODPLANCUENTAMOD, CODMODELO, NUMPLANCUENTAMOD, DESPLANCUENTAMOD, TIPOCUENTAMOD, " +
                           "ASENTABLEMOD, NIVELCUENTAMOD, SUBCUENTAMOD, USUGRA, FECGRA,CODPLANCUENTA, NUMPLANCUENTA) " +
                           " VALUES ('" + codPlanes + "', '" + codmodelo + "', @numplancuentamod, @desplancuentamod, 0," +
-                          "'" + asentablemod + "', '" + nivelcuentamod + "', '" + subcuentamod + "', '" + usugra + "', '" + strFecha + "', NULL , NULL )";
+                          "'" + asentablemod + "', '" + nivelcuentamod + "', '" + subcuentamod + "', '" + usugra + "', GETDATE(), NULL , NULL )";
                 else
                     sql = "INSERT INTO PLANES(CODPLANCUENTAMOD, CODMODELO, NUMPLANCUENTAMOD, DESPLANCUENTAMOD, TIPOCUENTAMOD, " +
                           "ASENTABLEMOD, NIVELCUENTAMOD, SUBCUENTAMOD, USUGRA, FECGRA, DESSUBCUENTAMOD, CODPLANCUENTA, NUMPLANCUENTA) " +
