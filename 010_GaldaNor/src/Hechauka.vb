@@ -38,6 +38,7 @@ Partial Public Class Hechauka
         sql = sql & " SET @TIPOINFORMACION = 911 " & vbCrLf
         sql = sql & " SET @CODIGOFORMULARIO = 211 " & vbCrLf
         sql = sql & " SET @CODEMPRESA = " & codempresa & " " & vbCrLf
+        sql = sql & " SET @CODCLIENTEGENERAL = (SELECT ISNULL(CLIENTE,0) FROM VENTASCONFIG WHERE CODEMPRESA = @CODEMPRESA) " & vbCrLf
 
 
         sql = sql & " SELECT 1 AS TIPO, " & vbCrLf
