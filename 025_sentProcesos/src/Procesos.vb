@@ -256,6 +256,7 @@ Public Class Procesos
                         cmd2.CommandText = sql
                         cmd2.ExecuteNonQuery()
                     Catch ex As Exception
+                        tx.Rollback("RenumerarAsientos")
                         Return False
                     End Try
                 End While
@@ -274,7 +275,7 @@ Public Class Procesos
                 End Try
                 Return False
             Finally
-                tx.Commit()
+                If Not (tx.Connection Is Nothing) Then tx.Commit()
             End Try
         Catch ex As SqlException
             MsgBox(ex.ToString)
