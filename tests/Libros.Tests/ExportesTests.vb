@@ -83,6 +83,19 @@ Public Class ExportesTests
         Assert.Empty(Directory.GetFiles(carpeta))
     End Sub
 
+    ''' <summary>A sales return of the period to the general client of VENTASCONFIG goes in the 211 as consolidated amounts, not under that client's name.</summary>
+    <Fact>
+    Public Sub ElHechauka211ConsolidaLaDevolucionDelClienteGeneral()
+        Dim cliente As Long = Siguiente("CODCLIENTE", "CLIENTES"), comprobante As Long = Siguiente("CODCOMPROBANTE", "TIPOCOMPROBANTE")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, CODEMPRESA, NUMCLIENTE, APELLIDO, NOMBRE, RUC, CLIENTEEXENTO) VALUES (@p0, @p1, '0', 'CLIENTE', 'OCASIONAL', '44444401-7', 0)", cliente, e.Codigo)
+        Ejecutar("INSERT INTO VENTASCONFIG (CODCONFIG, CODEMPRESA, CLIENTE, RANGOTICKET) VALUES (@p0, @p1, @p2, 0)", Siguiente("CODCONFIG", "VENTASCONFIG"), e.Codigo, cliente)
+        Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, CODEMPRESA, NUMTIPOCOMPRO, DESCOMPROBANTE) VALUES (@p0, @p1, 'NC', 'NOTA DE CREDITO')", comprobante, e.Codigo)
+        Ejecutar("INSERT INTO DEVOLUCION (CODDEVOLUCION, CODCLIENTE, CODCOMPROBANTE, CODEMPRESA, CODMONEDA, CODSUCURSAL, COTIZACION1, ESTADO, FECHADEVOLUCION, TOTALEXENTA) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 1, 0, @p6, 50000)",
+                 Siguiente("CODDEVOLUCION", "DEVOLUCION"), cliente, comprobante, e.Codigo, e.Moneda, e.Sucursal, #3/22/2024#)
+        Dim f As Form = Cargar211()
+        Assert.Equal({"Importes Consolidados"}, CType(Ctl(Of DataGrid)(f, "DataGrid1").DataSource, DataTable).Select("TIPO = 2").Select(Function(r) CStr(r("NOMBRE"))))
+    End Sub
+
     <Fact>
     Public Sub LaCOAEscribeLasComprasYLasVentasDelPeriodoEnElArchivoElegido()
         Compra()
