@@ -27,9 +27,9 @@ Partial Public Class Generar
         ' Each filter applies only when both of its bounds are given. One empty date or a zero
         ' sale number drops that filter.
         If Desde_Fecha <> "" And Hasta_Fecha <> "" Then
-            ' Style 103 reads the stored date text as dd/mm/yyyy. The @Desde/@HastaFecha strings
-            ' are cast by the server itself.
-            sql &= " AND CONVERT(DATETIME, CV.FECCOMPROBANTE, 103) BETWEEN (CAST(@DesdeFecha  AS DATETIME)) AND (CAST(@HastaFecha  AS DATETIME))   "
+            ' Style 103 reads the stored date and the @Desde/@HastaFecha strings as dd/mm/yyyy,
+            ' whatever the server's language.
+            sql &= " AND CONVERT(DATETIME, CV.FECCOMPROBANTE, 103) BETWEEN CONVERT(DATETIME, @DesdeFecha, 103) AND CONVERT(DATETIME, @HastaFecha, 103)   "
         End If
         If Desde_N <> 0 And Hasta_N <> 0 Then
             sql &= " AND CAST(CV.NUMVENTA AS NUMERIC(10)) between " & Desde_N & " AND " & Hasta_N & vbTab
@@ -63,7 +63,7 @@ Partial Public Class Generar
             ' deleted entries disagree.
             sql = " select distinct(CV.CODASIENTO)  from conventas CV WHERE CV.CODEMPRESA = " & EmpCodigo & " AND  CV.CODASIENTO IS NOT NULL AND CV.CODIVA IS NOT NULL  "
             If Desde_Fecha <> "" And Hasta_Fecha <> "" Then
-                sql &= " AND CONVERT(DATETIME, CV.FECCOMPROBANTE, 103) BETWEEN (CAST(@DesdeFecha  AS DATETIME)) AND (CAST(@HastaFecha  AS DATETIME))   "
+                sql &= " AND CONVERT(DATETIME, CV.FECCOMPROBANTE, 103) BETWEEN CONVERT(DATETIME, @DesdeFecha, 103) AND CONVERT(DATETIME, @HastaFecha, 103)   "
             End If
             If Desde_N <> 0 And Hasta_N <> 0 Then
                 sql &= " AND CV.NUMVENTA between " & Desde_N & " AND " & Hasta_N & vbTab
@@ -118,7 +118,7 @@ Partial Public Class Generar
             "  from conventas CV where CV.CODEMPRESA = " & EmpCodigo & " AND CV.CODASIENTO IS NOT NULL AND CV.CODIVA IS NULL AND CV.CUENTAD IS NOT NULL "
 
         If Desde_Fecha <> "" And Hasta_Fecha <> "" Then
-            sql &= " AND CONVERT(DATETIME, CV.FECCOMPROBANTE, 103) BETWEEN (CAST(@DesdeFecha  AS DATETIME)) AND (CAST(@HastaFecha  AS DATETIME))   "
+            sql &= " AND CONVERT(DATETIME, CV.FECCOMPROBANTE, 103) BETWEEN CONVERT(DATETIME, @DesdeFecha, 103) AND CONVERT(DATETIME, @HastaFecha, 103)   "
         End If
         If Desde_N <> 0 And Hasta_N <> 0 Then
             sql &= " AND CAST(CV.NUMVENTA AS NUMERIC(10)) between " & Desde_N & " AND " & Hasta_N & vbTab
@@ -145,7 +145,7 @@ Partial Public Class Generar
             sql = ""
             sql = " select distinct(CV.CODASIENTO)  from conventas CV WHERE CV.CODEMPRESA = " & EmpCodigo & " AND  CV.CODASIENTO IS NOT NULL AND CV.CODIVA IS NULL AND CV.CUENTAD IS NOT NULL "
             If Desde_Fecha <> "" And Hasta_Fecha <> "" Then
-                sql &= " AND CONVERT(DATETIME, CV.FECCOMPROBANTE, 103) BETWEEN (CAST(@DesdeFecha  AS DATETIME)) AND (CAST(@HastaFecha  AS DATETIME))   "
+                sql &= " AND CONVERT(DATETIME, CV.FECCOMPROBANTE, 103) BETWEEN CONVERT(DATETIME, @DesdeFecha, 103) AND CONVERT(DATETIME, @HastaFecha, 103)   "
             End If
             If Desde_N <> 0 And Hasta_N <> 0 Then
                 sql &= " AND CV.NUMVENTA between " & Desde_N & " AND " & Hasta_N & vbTab
