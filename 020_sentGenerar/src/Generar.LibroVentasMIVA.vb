@@ -331,6 +331,8 @@ Partial Public Class Generar
             If CanAsientos = 0 Then
                 resultado(Actual) = CStr(-1)
             End If
+            ' Ids of the entries saved so far, by entry number.
+            Dim Guardados(CanAsientos) As Long
 
             While Actual <= CanAsientos
 
@@ -359,12 +361,21 @@ Partial Public Class Generar
                 ID_ASIENTO = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, Codigo_Centro_De_Costos, SucCodigo, CodAsientoProceso, EmpCodigo, Fecha_Asiento, Cotizacion1, Cotizacion2, 0, 1, 0, detAsiento2)(0)
 
                 If ID_ASIENTO = 0 Then
+                    ' GrabarAsiento and UpdateVentas commit on their own connections, so the
+                    ' rollback cannot undo the entries saved before this one: they are reverted
+                    ' as the reversal does (sales unlinked, entry deleted) and not returned.
+                    For k As Long = 1 To Actual - 1
+                        UpdateVentas(k, "NULL", 0)
+                        sentAsientos.EliminarAsiento(Guardados(k), UsuCodigo, EmpCodigo, 3)
+                        resultado(k) = Nothing
+                    Next
                     MiTransaccion.Rollback("GenerarAsientosLibroVentas")
                     Return resultado
                 End If
 
                 ' Stamps the sales records of entry Actual with the saved id.
                 UpdateVentas(Actual, ID_ASIENTO, 0)
+                Guardados(Actual) = ID_ASIENTO
 
                 ' Returns the entry's NUMASIENTO, looked up by its id, rather than the id itself.
                 resultado(Actual) = sentFuncion.Descripcion_Tabla("NUMASIENTO", "ASIENTOS", "CODASIENTO", ID_ASIENTO, EmpCodigo)
