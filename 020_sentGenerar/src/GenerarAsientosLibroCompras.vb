@@ -722,6 +722,8 @@ Partial Public Class Generar
             If generarUNO = True Then
                 Fecha_Asiento = sFechaComprobante
             End If
+            ' Codes of the entries saved so far, by entry number.
+            Dim Guardados(CanAsientos) As Long
 
             Do Until AsientoUno > CanAsientos
                 Dim CodigoNuevo As Long
@@ -755,16 +757,23 @@ Partial Public Class Generar
                             0, 1, 0, _
                             detAsiento2)(0)
 
-                ' A single failed save rolls back every entry of this run. The array returned can
-                ' still hold numbers of entries saved before the failure, even though they were
-                ' rolled back.
+                ' A single failed save undoes every entry of this run. GrabarAsiento and
+                ' UpdateBoletas commit on their own connections, so tran cannot undo the entries
+                ' saved before this one: they are reverted as the reversal does (vouchers unlinked,
+                ' entry deleted) and not returned.
                 If Asiento = 0 Then
+                    For k As Long = 1 To AsientoUno - 1
+                        UpdateBoletas(k, "NULL", 0, 0)
+                        sentAsientos.EliminarAsiento(Guardados(k), UsuCodigo, EmpCodigo, 3)
+                        MatrizFinal(k) = Nothing
+                    Next
                     tran.Rollback("GenerarAsientosLibroCompras")
                     GenerarAsientosLibroComprasMIvaMCuenta = MatrizFinal
                     Exit Function
                 Else
                     'acutalizo el campo ASIENTO_ comprobantes
                     UpdateBoletas(AsientoUno, Asiento, 0, 0)
+                    Guardados(AsientoUno) = Asiento
                 End If
                 ' This stores the entry's visible number, looked up by its code, rather than the
                 ' code itself.
