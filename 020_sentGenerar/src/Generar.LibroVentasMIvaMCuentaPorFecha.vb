@@ -404,6 +404,9 @@ Partial Public Class Generar
                 dr.Close()
                 cnn.Close()
             End Try
+        Catch ex As SqlException
+            MsgBox(ex.ToString)
+            a(1) = -1 'Error en la generacion de asientos
         Finally
             cnn.Close()
         End Try
