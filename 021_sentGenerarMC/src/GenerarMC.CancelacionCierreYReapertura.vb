@@ -203,7 +203,7 @@ Partial Public Class GenerarMC
                         MakeDataSet(CanAsientos, "1010101001", "Juan Perez", 0, ImporteH, Comentario_Asiento2, dtrCuentasHaber("codplancuenta"), 0, 1)
                     End If
                 End While
-                Saldo = TotalActivo - TotalPasivo
+                Saldo = TotalRes - TotalDebe
                 If Saldo <> 0 Then
                     CanAsientos = 1
                     MakeDataSet(CanAsientos, "1010101001", "Juan Perez", Saldo, 0, Comentario_Asiento2, codCuenta, 0, 1)

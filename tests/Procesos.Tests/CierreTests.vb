@@ -82,4 +82,13 @@ Public Class CierreTests
         Assert.Equal({"4", "5"}, {CStr(cierre.Rows(0)(1)), n(1)})
         Assert.Equal({"201 200000 0", "301 1000000 0", "302 300000 0", "101 0 1500000"}, Lineas(cierre.Rows(1)(0)))
     End Sub
+
+    <Fact>
+    Public Sub ElCierreMultiCuentaSinCancelacionSaldaContraLaCuentaDeResultado()
+        Dim n() As String = New sentGenerarMC.GenerarMC().GenerarAsientoCierre(e.Usuario, e.Codigo, e.Sucursal, "01/01/2024", "31/12/2024", "31/12/2024",
+            "ASIENTO DE CANCELACION DEL EJERCICIO", "ASIENTO DE CIERRE DEL EJERCICIO", e.Centro, e.Moneda, "1", "1", "1", "2", "4", "5", "6", "3")
+        ' Assets 1.500.000 credited against 1.200.000 of liabilities and equity: the result account takes the 300.000.
+        Assert.Equal("4", n(1))
+        Assert.Equal({"201 200000 0", "301 1000000 0", "101 0 1500000", "302 300000 0"}, Lineas(Generados(2).Rows(0)(0)))
+    End Sub
 End Class
