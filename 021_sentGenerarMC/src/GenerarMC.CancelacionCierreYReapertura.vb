@@ -14,7 +14,8 @@ Partial Public Class GenerarMC
     ''' Builds one entry that cancels the period's income and expense balances. Income accounts take
     ''' their credit balance as a debit, and expense and result accounts take their debit balance as
     ''' a credit. For example, an income account with debe 100 and haber 500 has saldo 400 and gets
-    ''' a 400 debit, which leaves it at zero.
+    ''' a 400 debit, which leaves it at zero. The difference is credited to the CUENTAVENTA account
+    ''' so the entry balances.
     ''' </summary>
     Public Function GenerarAsientoCancelacion(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal SucCodigo As Long, ByVal fecini As String, ByVal fecfin As String, ByVal Fecha_Asiento As String, ByVal Comentario_Asiento As String, ByVal Comentario_Asiento2 As String, ByVal Codigo_Centro_De_Costos As Long, ByVal Codigo_De_Moneda As Long, ByVal Cotizacion1 As String, ByVal Cotizacion2 As String, ByVal Activo As String, ByVal Pasivo As String, ByVal Ingresos As String, ByVal Egresos As String, ByVal Resultados As String, ByVal Patrimonio As String) As String()
         Dim codCuenta, codASiento, numAsiento, fila1 As Long
@@ -85,6 +86,10 @@ Partial Public Class GenerarMC
                     End If
                 End While
                 Saldo = TotalActivo - TotalPasivo
+                If Saldo <> 0 Then
+                    CanAsientos = 1
+                    MakeDataSet(CanAsientos, "1010101001", "Juan Perez", 0, Saldo, Comentario_Asiento, codCuenta, 0, 1)
+                End If
             Catch ex As Exception
 
             End Try

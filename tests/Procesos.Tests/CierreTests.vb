@@ -84,6 +84,13 @@ Public Class CierreTests
     End Sub
 
     <Fact>
+    Public Sub LaCancelacionMultiCuentaAcreditaLaDiferenciaALaCuentaDeVentas()
+        Call New sentGenerarMC.GenerarMC().GenerarAsientoCancelacion(e.Usuario, e.Codigo, e.Sucursal, "01/01/2024", "31/12/2024", "31/12/2024",
+            "ASIENTO DE CANCELACION DEL EJERCICIO", "ASIENTO DE CIERRE DEL EJERCICIO", e.Centro, e.Moneda, "1", "1", "1", "2", "4", "5", "6", "3")
+        Assert.Equal({"401 500000 0", "501 0 200000", "302 0 300000"}, Lineas(Generados(2).Rows(0)(0)))
+    End Sub
+
+    <Fact>
     Public Sub ElCierreMultiCuentaSinCancelacionSaldaContraLaCuentaDeResultado()
         Dim n() As String = New sentGenerarMC.GenerarMC().GenerarAsientoCierre(e.Usuario, e.Codigo, e.Sucursal, "01/01/2024", "31/12/2024", "31/12/2024",
             "ASIENTO DE CANCELACION DEL EJERCICIO", "ASIENTO DE CIERRE DEL EJERCICIO", e.Centro, e.Moneda, "1", "1", "1", "2", "4", "5", "6", "3")
