@@ -9,10 +9,11 @@ Partial Public Class Informes
     ''' <summary>
     ''' Fills the "Detalle" and "Cabecera" tables of the data set read from Direccion. For each
     ''' month in the range it lists vouchers by expense type, then a month summary grouped by
-    ''' expense category, with amounts divided by FactorCambio.
+    ''' expense category, with amounts divided by FactorCambio (1 when none is given).
     ''' </summary>
     Function InfLibroCompra2(Direccion As String, EmpCodigo As Long, EmpDescripcion As String, SucCodigo As Long, SucDescripcion As String, Fecha_Desde As String, Fecha_Hasta As String, Nulo As Integer, Libro As String, Folio As String, NumeroDePagina As Boolean, Filtro_No_Generar As Int32, Mostrar_Marca_No_Generar As Boolean, Desde_Centro_De_Costos As Long, Hasta_Centro_De_Costos As Long, Desde_Sucursal As Long, Hasta_Sucursal As Long, Tamano_Titulo As String, Optional FactorCambio As Integer = 0, Optional MonInforme As Integer = 1, Optional MonPrincipal As Integer = 0, Optional MonSecundaria As Integer = 0) As DataSet
 
+        If FactorCambio = 0 Then FactorCambio = 1
         _dataSet.Dispose()
         _dataSet = New DataSet
         ' The XML file at Direccion supplies the tables. It must define "Detalle" and "Cabecera",

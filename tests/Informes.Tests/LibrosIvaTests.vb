@@ -504,4 +504,27 @@ Public Class LibrosIvaTests
         Dim importes = filas.Where(Function(r) Not IsDBNull(r("Numero4"))).Select(Function(r) String.Join(" ", Dec(r("Numero1")).ToString("0"), Dec(r("Numero2")).ToString("0"), Dec(r("Numero4")).ToString("0")))
         Assert.Equal({"1000000 100000 1100000", "1000000 100000 1100000", "500000 50000 550000", "500000 50000 550000"}, importes.ToArray())
     End Sub
+
+    ''' <summary>The purchase book by expense type of TalnoTec's Informes with no factor given shows the amounts as they are.</summary>
+    <Fact>
+    Public Sub LibroComprasTipoDeGasto_sin_factor_muestra_los_importes()
+        Dim tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO"), alquiler As Long = Siguiente("CODTIPOGASTODET", "TIPOGASTODET"), proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
+        Ejecutar("INSERT INTO TIPOGASTO (CODTIPOGASTO, CODEMPRESA, NUMTIPOGASTO, DESTIPOGASTO) VALUES (@p0, @p1, '1', 'ADMINISTRATIVOS')", tipo, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '1', 'ALQUILERES')", alquiler, e.Codigo, tipo)
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'INMOBILIARIA', 'SUR', '80000001-1')", proveedor, e.Codigo)
+        Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODTIPOGASTODET, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ACCION, IMPORTEBASEIMPO, IMPORTEIVA, IMPORTEEXENTA) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, @p0, @p7, 1, 1, 0, 1000000, 100000, 0)",
+                 Siguiente("CODCONCOMPRA", "CONCOMPRAS"), e.Codigo, e.Sucursal, e.Centro, proveedor, alquiler, e.Moneda, #3/5/2024#)
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
+        Dim ds As DataSet
+        Using m As New Mensajes
+            ds = New TalnoTec.Informes().InfLibroCompra2(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, "", "", True, 1, False, 0, 0, 0, 0, "14")
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+
+        ' Taxed, VAT and total of the voucher and of the month's summary.
+        Assert.Equal({"1000000 100000 1100000", "1000000 100000 1100000"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Where(Function(r) Not IsDBNull(r("Numero4"))).Select(
+                     Function(r) String.Join(" ", Dec(r("Numero1")).ToString("0"), Dec(r("Numero2")).ToString("0"), Dec(r("Numero4")).ToString("0"))).ToArray())
+    End Sub
 End Class
