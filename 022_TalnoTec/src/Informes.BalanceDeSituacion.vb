@@ -72,6 +72,7 @@ Partial Public Class Informes
 
         Dim GrupoCuenta As Integer
         Dim co As New BD.ABD
+        If FactorCambio = 0 Then FactorCambio = 1
 
         ' There are two connections because _reader stays open on the first one while each
         ' account's detail query runs.
@@ -264,10 +265,8 @@ Partial Public Class Informes
                                     chau = "hola"
                                 End If
 
-                                ' FactorCambio defaults to 0, so callers must pass a nonzero
-                                ' divisor. With 0 the division throws, the empty Catch around this
-                                ' loop swallows the exception, and the account gets no row. For
-                                ' example, 1234567.891 / 1000 = 1234.567891.
+                                ' FactorCambio is 1 when none is given. For example,
+                                ' 1234567.891 / 1000 = 1234.567891.
                                 DebCuenta = _detailReader("SumasDebe") / FactorCambio
                                 HabCuenta = _detailReader("SumasHaber") / FactorCambio
 
@@ -421,7 +420,7 @@ Bloque1:
 
                             Loop
                         Catch ex As Exception
-
+                            Throw
                         Finally
                             ' The reader must be closed before the next account's detail command
                             ' can open one on the same connection.
