@@ -527,4 +527,27 @@ Public Class LibrosIvaTests
         Assert.Equal({"1000000 100000 1100000", "1000000 100000 1100000"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Where(Function(r) Not IsDBNull(r("Numero4"))).Select(
                      Function(r) String.Join(" ", Dec(r("Numero1")).ToString("0"), Dec(r("Numero2")).ToString("0"), Dec(r("Numero4")).ToString("0"))).ToArray())
     End Sub
+
+    ''' <summary>The purchase book with VAT of TalnoTec's Informes with no factor given: 100000 at 10%.</summary>
+    <Fact>
+    Public Sub LibroComprasConIva_sin_factor_muestra_los_importes()
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO"), gasto As Long = Siguiente("CODTIPOGASTODET", "TIPOGASTODET")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTO (CODTIPOGASTO, CODEMPRESA, NUMTIPOGASTO, DESTIPOGASTO) VALUES (@p0, @p1, '1', 'COMPRAS')", tipo, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '1', 'MERCADERIAS')", gasto, e.Codigo, tipo)
+        Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, CODIVA, CODTIPOGASTODET, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p0, '002-001-0000010', @p9, 1, 1, 0, 0, 110000, 10000, 100000)",
+                 Siguiente("CODCONCOMPRA", "CONCOMPRAS"), e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, iva10, gasto, #3/12/2024#)
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
+        Dim ds As DataSet
+        Using m As New Mensajes
+            ds = New TalnoTec.Informes().InfLibroCompra2MIVA(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, "", "", True, 1, False, 0, 0, 0, 0, "14", 0)
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+
+        Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).First(Function(f) Not IsDBNull(f("Numero4")))
+        Assert.Equal({100000D, 10000D, 110000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero4"))})
+    End Sub
 End Class
