@@ -353,6 +353,15 @@ Public Class InformesContablesTests
         Assert.Equal({"1010101 1400", "2010101 400"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
     End Sub
 
+    ''' <summary>The Cuadro de Resultado of TalnoTec's Informes with no factor given shows January's sales.</summary>
+    <Fact>
+    Public Sub CuadroDeResultado_de_TalnoTec_sin_factor_muestra_los_saldos()
+        Dim ds As DataSet = New TalnoTec.Informes().InfCuandroResultado(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024",
+                 "1", "2", "4", "5", "6", "3", "", "", "1", "5", 0, 0, 0, 0, "14")
+
+        Assert.Equal({"4010101 1000"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
+    End Sub
+
     ''' <summary>
     ''' The PNUD balance classes a result account by the whole result group code (61), though the
     ''' expense code (5) is shorter: its credit of 700 is the exercise's result.
