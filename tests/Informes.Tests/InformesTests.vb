@@ -362,6 +362,12 @@ Public Class InformesContablesTests
         Assert.Equal({"4010101 1000"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
     End Sub
 
+    ''' <summary>The balance of an account that the Resolución 173 reports add up, with no factor given: cash's 1400 of January.</summary>
+    <Fact>
+    Public Sub Saldo_sin_factor_da_el_saldo_de_la_cuenta()
+        Assert.Equal(1400D, New TalnoTec.Informes().Saldo("1010101", e.Codigo, e.Sucursal, "01/01/2024", "31/01/2024", "1", "2", "3", "4", "5", "6", "", "", 0, 0, 0, 0)(1))
+    End Sub
+
     ''' <summary>
     ''' The PNUD balance classes a result account by the whole result group code (61), though the
     ''' expense code (5) is shorter: its credit of 700 is the exercise's result.
