@@ -227,11 +227,9 @@ Partial Public Class Informes
                         ' Numero3 is the budget left over for the month range, that is, budget
                         ' minus executed.
                         reg("Numero3") = (reg("numero1") - reg("numero2"))
-                        ' A budget of zero for the range makes this a Decimal division by zero.
-                        ' The exception lands in the empty Catch, so no further detail rows and no
-                        ' Cabecera row are added. Example: executed 150 against a budget of 600
-                        ' gives 25.
-                        PorcentajeMes = ((SaldoMes * 100) / total1)
+                        ' A budget of zero for the range gives 0. Example: executed 150 against a
+                        ' budget of 600 gives 25.
+                        PorcentajeMes = If(total1 = 0, 0D, (SaldoMes * 100) / total1)
                         reg("Numero7") = PorcentajeMes
 
                         'acumulado para el año 
@@ -241,10 +239,9 @@ Partial Public Class Informes
                         reg("Numero6") = (reg("numero4") - reg("numero5"))
 
                         ' This is the executed year-to-date total as a percentage of the annual
-                        ' budget. A zero annual budget throws here as well, with the same effect
-                        ' as a zero range budget.
-                        sdA = (EjecutadoAcum * 100) / (SumMes1 + SumMes2 + SumMes3 + SumMes4 + SumMes5 + SumMes6 + _
-                                          SumMes7 + SumMes8 + SumMes9 + SumMes10 + SumMes11 + SumMes12)
+                        ' budget. A zero annual budget gives 0 as well.
+                        sdA = If(reg("numero4") = 0, 0D, (EjecutadoAcum * 100) / (SumMes1 + SumMes2 + SumMes3 + SumMes4 + SumMes5 + SumMes6 + _
+                                          SumMes7 + SumMes8 + SumMes9 + SumMes10 + SumMes11 + SumMes12))
                         reg("Numero8") = sdA
 
                         ds.Tables("Detalle").Rows.Add(reg)
@@ -579,9 +576,8 @@ Partial Public Class Informes
 
 
                 reg("Numero3") = (reg("numero1") - reg("numero2"))
-                ' The same zero-budget rule applies here. With an empty result set, total1 is
-                ' still 0, so this line throws before the header row is built.
-                PorcentajeMes = ((SaldoMes * 100) / total1)
+                ' The same zero-budget rule applies here.
+                PorcentajeMes = If(total1 = 0, 0D, (SaldoMes * 100) / total1)
                 reg("Numero7") = PorcentajeMes
 
                 'acumulado para el año 
@@ -590,12 +586,16 @@ Partial Public Class Informes
                 reg("Numero5") = EjecutadoAcum
                 reg("Numero6") = (reg("numero4") - reg("numero5"))
 
-                sdA = (EjecutadoAcum * 100) / (SumMes1 + SumMes2 + SumMes3 + SumMes4 + SumMes5 + SumMes6 + _
-                                  SumMes7 + SumMes8 + SumMes9 + SumMes10 + SumMes11 + SumMes12)
+                sdA = If(reg("numero4") = 0, 0D, (EjecutadoAcum * 100) / (SumMes1 + SumMes2 + SumMes3 + SumMes4 + SumMes5 + SumMes6 + _
+                                  SumMes7 + SumMes8 + SumMes9 + SumMes10 + SumMes11 + SumMes12))
                 reg("Numero8") = sdA
 
-                ds.Tables("Detalle").Rows.Add(reg)
-                i = i + 1
+                ' With an empty result set no account was read, so no row is added and the header
+                ' counts 0 rows.
+                If IndCuenta = 1 Then
+                    ds.Tables("Detalle").Rows.Add(reg)
+                    i = i + 1
+                End If
 
                 'cabecera
 

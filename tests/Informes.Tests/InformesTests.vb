@@ -382,6 +382,27 @@ Public Class InformesContablesTests
         Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).Single(Function(f) CStr(f("Campo2")) = "6101001")
         Assert.Equal(700D, Dec(r("Numero6")))
     End Sub
+
+    ''' <summary>
+    ''' Budget execution for January: sales budgeted 1000 in January, expenses budgeted only in
+    ''' February. Both accounts are listed, the expenses with a January budget of 0, and the header follows.
+    ''' </summary>
+    <Fact>
+    Public Sub EjecucionPresupuestaria_lista_la_cuenta_sin_presupuesto_en_el_rango()
+        Dim gastos As Long = Cuenta("5010101", "GASTOS")
+        For Each p() As Object In {New Object() {ventas, 1000D, 0D}, New Object() {gastos, 0D, 500D}}
+            Ejecutar("INSERT INTO PRESUPUESTO (CODPRESUPUESTO, CODANHO, CODEMPRESA, CODMONEDA, CODPLANCUENTA, CODSUCURSAL, COTIZACION1, COTIZACION2, MES1, MES2, MES3, MES4, MES5, MES6, MES7, MES8, MES9, MES10, MES11, MES12) " &
+                     "VALUES (@p0, 2024, @p1, @p2, @p0, @p3, 1, 1, @p4, @p5, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)", p(0), e.Codigo, e.Moneda, e.Sucursal, p(1), p(2))
+        Next
+        Using m As New Mensajes
+            Dim ds As DataSet = New Contabilidad.Informes().InfEjecucion(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024", 1, 1, "4", "5",
+                     "ENERO", "ENERO", 0, 0, 0, 0, "14", 0, CInt(e.Moneda), "GUARANIES", CInt(e.Moneda), CInt(e.Moneda))
+
+            Assert.Empty(m.Textos)
+            Assert.Equal({"4010101 1000 1000", "5010101 0 0"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1")) & " " & Dec(r("Numero1")).ToString("0") & " " & Dec(r("Numero2")).ToString("0")).ToArray())
+            Assert.Equal(2D, Dec(ds.Tables("Cabecera").Rows.Cast(Of DataRow).Single()("Numero1")))
+        End Using
+    End Sub
 End Class
 
 ''' <summary>
