@@ -616,9 +616,9 @@ Partial Public Class Informes
                 reg("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(reg)
             Catch sqlex As Exception
-
+                MsgBox(sqlex.ToString)
             Finally
-                ' This also runs after an exception swallowed by the Catch. The dataset is then
+                ' This also runs after an exception shown by the Catch. The dataset is then
                 ' returned holding whatever rows were added up to that point.
                 dar.Close()
                 cnn.Close()
