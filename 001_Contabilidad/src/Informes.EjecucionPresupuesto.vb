@@ -624,7 +624,7 @@ Partial Public Class Informes
                 cnn.Close()
             End Try
         Finally
-
+            cnn.Close()
         End Try
 
 
