@@ -24,6 +24,7 @@ Partial Public Class Informes
         Dim reg As DataRow
         Dim ds As New DataSet
         Dim i As Long
+        Dim tempCotizacion2 As Decimal
         Dim objBD As New BD.ABD
 
         Dim factorformat As String = " "
@@ -125,10 +126,8 @@ Partial Public Class Informes
 
                     tempCODMONEDA = dar.Item("CODMONEDA")
                     Dim codmonedaPresup As Integer = dar.Item("codpresmon")
-                    ' The rates are stored as Integer, so a fractional rate is rounded to a whole
-                    ' number (halves to even) before it is used as a divisor.
-                    Dim cotiz1presup As Integer = dar.Item("cotpres1")
-                    Dim cotiz2presup As Integer = dar.Item("cotpres2")
+                    Dim cotiz1presup As Decimal = dar.Item("cotpres1")
+                    Dim cotiz2presup As Decimal = dar.Item("cotpres2")
                     ' Only the first row sets up the current account and its budget for the range.
                     ' After that, changes of account are handled by the control break.
                     If IndCuenta = 0 Then

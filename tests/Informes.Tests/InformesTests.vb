@@ -403,6 +403,19 @@ Public Class InformesContablesTests
             Assert.Equal(2D, Dec(ds.Tables("Cabecera").Rows.Cast(Of DataRow).Single()("Numero1")))
         End Using
     End Sub
+
+    ''' <summary>Sales budgeted 100 in January in a third currency at rates 3 and 1,5: 100 × 3 / 1,5 = 200 in the company's currency.</summary>
+    <Fact>
+    Public Sub EjecucionPresupuestaria_convierte_el_presupuesto_con_la_cotizacion_con_decimales()
+        Dim euro As Long = Siguiente("CODMONEDA", "MONEDA")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '3', 'EURO', 'E', 2, 3)", euro, e.Codigo)
+        Ejecutar("INSERT INTO PRESUPUESTO (CODPRESUPUESTO, CODANHO, CODEMPRESA, CODMONEDA, CODPLANCUENTA, CODSUCURSAL, COTIZACION1, COTIZACION2, MES1, MES2, MES3, MES4, MES5, MES6, MES7, MES8, MES9, MES10, MES11, MES12) " &
+                 "VALUES (@p0, 2024, @p1, @p2, @p0, @p3, 3, 1.5, 100, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)", ventas, e.Codigo, euro, e.Sucursal)
+        Dim ds As DataSet = New Contabilidad.Informes().InfEjecucion(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024", 1, 1, "4", "5",
+                 "ENERO", "ENERO", 0, 0, 0, 0, "14", 0, CInt(e.Moneda), "GUARANIES", CInt(e.Moneda), CInt(e.Moneda))
+
+        Assert.Equal(200D, Dec(ds.Tables("Detalle").Rows.Cast(Of DataRow).Single()("Numero1")))
+    End Sub
 End Class
 
 ''' <summary>
