@@ -24,6 +24,7 @@ Partial Public Class Informes
         Dim reg As DataRow
         Dim ds As New DataSet
         Dim i As Long
+        Dim tempCotizacion2 As Decimal
         Dim objBD As New BD.ABD
 
         Dim factorformat As String = " "
@@ -125,10 +126,8 @@ Partial Public Class Informes
 
                     tempCODMONEDA = dar.Item("CODMONEDA")
                     Dim codmonedaPresup As Integer = dar.Item("codpresmon")
-                    ' The rates are stored as Integer, so a fractional rate is rounded to a whole
-                    ' number (halves to even) before it is used as a divisor.
-                    Dim cotiz1presup As Integer = dar.Item("cotpres1")
-                    Dim cotiz2presup As Integer = dar.Item("cotpres2")
+                    Dim cotiz1presup As Decimal = dar.Item("cotpres1")
+                    Dim cotiz2presup As Decimal = dar.Item("cotpres2")
                     ' Only the first row sets up the current account and its budget for the range.
                     ' After that, changes of account are handled by the control break.
                     If IndCuenta = 0 Then
@@ -227,11 +226,9 @@ Partial Public Class Informes
                         ' Numero3 is the budget left over for the month range, that is, budget
                         ' minus executed.
                         reg("Numero3") = (reg("numero1") - reg("numero2"))
-                        ' A budget of zero for the range makes this a Decimal division by zero.
-                        ' The exception lands in the empty Catch, so no further detail rows and no
-                        ' Cabecera row are added. Example: executed 150 against a budget of 600
-                        ' gives 25.
-                        PorcentajeMes = ((SaldoMes * 100) / total1)
+                        ' A budget of zero for the range gives 0. Example: executed 150 against a
+                        ' budget of 600 gives 25.
+                        PorcentajeMes = If(total1 = 0, 0D, (SaldoMes * 100) / total1)
                         reg("Numero7") = PorcentajeMes
 
                         'acumulado para el año 
@@ -241,10 +238,9 @@ Partial Public Class Informes
                         reg("Numero6") = (reg("numero4") - reg("numero5"))
 
                         ' This is the executed year-to-date total as a percentage of the annual
-                        ' budget. A zero annual budget throws here as well, with the same effect
-                        ' as a zero range budget.
-                        sdA = (EjecutadoAcum * 100) / (SumMes1 + SumMes2 + SumMes3 + SumMes4 + SumMes5 + SumMes6 + _
-                                          SumMes7 + SumMes8 + SumMes9 + SumMes10 + SumMes11 + SumMes12)
+                        ' budget. A zero annual budget gives 0 as well.
+                        sdA = If(reg("numero4") = 0, 0D, (EjecutadoAcum * 100) / (SumMes1 + SumMes2 + SumMes3 + SumMes4 + SumMes5 + SumMes6 + _
+                                          SumMes7 + SumMes8 + SumMes9 + SumMes10 + SumMes11 + SumMes12))
                         reg("Numero8") = sdA
 
                         ds.Tables("Detalle").Rows.Add(reg)
@@ -579,9 +575,8 @@ Partial Public Class Informes
 
 
                 reg("Numero3") = (reg("numero1") - reg("numero2"))
-                ' The same zero-budget rule applies here. With an empty result set, total1 is
-                ' still 0, so this line throws before the header row is built.
-                PorcentajeMes = ((SaldoMes * 100) / total1)
+                ' The same zero-budget rule applies here.
+                PorcentajeMes = If(total1 = 0, 0D, (SaldoMes * 100) / total1)
                 reg("Numero7") = PorcentajeMes
 
                 'acumulado para el año 
@@ -590,12 +585,16 @@ Partial Public Class Informes
                 reg("Numero5") = EjecutadoAcum
                 reg("Numero6") = (reg("numero4") - reg("numero5"))
 
-                sdA = (EjecutadoAcum * 100) / (SumMes1 + SumMes2 + SumMes3 + SumMes4 + SumMes5 + SumMes6 + _
-                                  SumMes7 + SumMes8 + SumMes9 + SumMes10 + SumMes11 + SumMes12)
+                sdA = If(reg("numero4") = 0, 0D, (EjecutadoAcum * 100) / (SumMes1 + SumMes2 + SumMes3 + SumMes4 + SumMes5 + SumMes6 + _
+                                  SumMes7 + SumMes8 + SumMes9 + SumMes10 + SumMes11 + SumMes12))
                 reg("Numero8") = sdA
 
-                ds.Tables("Detalle").Rows.Add(reg)
-                i = i + 1
+                ' With an empty result set no account was read, so no row is added and the header
+                ' counts 0 rows.
+                If IndCuenta = 1 Then
+                    ds.Tables("Detalle").Rows.Add(reg)
+                    i = i + 1
+                End If
 
                 'cabecera
 
@@ -616,15 +615,15 @@ Partial Public Class Informes
                 reg("Numero1") = i
                 ds.Tables("Cabecera").Rows.Add(reg)
             Catch sqlex As Exception
-
+                MsgBox(sqlex.ToString)
             Finally
-                ' This also runs after an exception swallowed by the Catch. The dataset is then
+                ' This also runs after an exception shown by the Catch. The dataset is then
                 ' returned holding whatever rows were added up to that point.
                 dar.Close()
                 cnn.Close()
             End Try
         Finally
-
+            cnn.Close()
         End Try
 
 

@@ -344,6 +344,30 @@ Public Class InformesContablesTests
         Assert.Equal({"1010101 1400", "2010101 400"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
     End Sub
 
+    ''' <summary>The Balance General of TalnoTec's Informes with no factor given shows the balances as they are.</summary>
+    <Fact>
+    Public Sub BalanceGeneral_de_TalnoTec_sin_factor_muestra_los_saldos()
+        Dim ds As DataSet = New TalnoTec.Informes().InfBalandeDeSituacion(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024",
+                 "1", "2", "4", "5", "6", "3", "", "", "1", "5", 0, 0, 0, 0, "14")
+
+        Assert.Equal({"1010101 1400", "2010101 400"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
+    End Sub
+
+    ''' <summary>The Cuadro de Resultado of TalnoTec's Informes with no factor given shows January's sales.</summary>
+    <Fact>
+    Public Sub CuadroDeResultado_de_TalnoTec_sin_factor_muestra_los_saldos()
+        Dim ds As DataSet = New TalnoTec.Informes().InfCuandroResultado(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024",
+                 "1", "2", "4", "5", "6", "3", "", "", "1", "5", 0, 0, 0, 0, "14")
+
+        Assert.Equal({"4010101 1000"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
+    End Sub
+
+    ''' <summary>The balance of an account that the Resolución 173 reports add up, with no factor given: cash's 1400 of January.</summary>
+    <Fact>
+    Public Sub Saldo_sin_factor_da_el_saldo_de_la_cuenta()
+        Assert.Equal(1400D, New TalnoTec.Informes().Saldo("1010101", e.Codigo, e.Sucursal, "01/01/2024", "31/01/2024", "1", "2", "3", "4", "5", "6", "", "", 0, 0, 0, 0)(1))
+    End Sub
+
     ''' <summary>
     ''' The PNUD balance classes a result account by the whole result group code (61), though the
     ''' expense code (5) is shorter: its credit of 700 is the exercise's result.
@@ -357,6 +381,40 @@ Public Class InformesContablesTests
 
         Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).Single(Function(f) CStr(f("Campo2")) = "6101001")
         Assert.Equal(700D, Dec(r("Numero6")))
+    End Sub
+
+    ''' <summary>
+    ''' Budget execution for January: sales budgeted 1000 in January, expenses budgeted only in
+    ''' February. Both accounts are listed, the expenses with a January budget of 0, and the header follows.
+    ''' </summary>
+    <Fact>
+    Public Sub EjecucionPresupuestaria_lista_la_cuenta_sin_presupuesto_en_el_rango()
+        Dim gastos As Long = Cuenta("5010101", "GASTOS")
+        For Each p() As Object In {New Object() {ventas, 1000D, 0D}, New Object() {gastos, 0D, 500D}}
+            Ejecutar("INSERT INTO PRESUPUESTO (CODPRESUPUESTO, CODANHO, CODEMPRESA, CODMONEDA, CODPLANCUENTA, CODSUCURSAL, COTIZACION1, COTIZACION2, MES1, MES2, MES3, MES4, MES5, MES6, MES7, MES8, MES9, MES10, MES11, MES12) " &
+                     "VALUES (@p0, 2024, @p1, @p2, @p0, @p3, 1, 1, @p4, @p5, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)", p(0), e.Codigo, e.Moneda, e.Sucursal, p(1), p(2))
+        Next
+        Using m As New Mensajes
+            Dim ds As DataSet = New Contabilidad.Informes().InfEjecucion(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024", 1, 1, "4", "5",
+                     "ENERO", "ENERO", 0, 0, 0, 0, "14", 0, CInt(e.Moneda), "GUARANIES", CInt(e.Moneda), CInt(e.Moneda))
+
+            Assert.Empty(m.Textos)
+            Assert.Equal({"4010101 1000 1000", "5010101 0 0"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1")) & " " & Dec(r("Numero1")).ToString("0") & " " & Dec(r("Numero2")).ToString("0")).ToArray())
+            Assert.Equal(2D, Dec(ds.Tables("Cabecera").Rows.Cast(Of DataRow).Single()("Numero1")))
+        End Using
+    End Sub
+
+    ''' <summary>Sales budgeted 100 in January in a third currency at rates 3 and 1,5: 100 × 3 / 1,5 = 200 in the company's currency.</summary>
+    <Fact>
+    Public Sub EjecucionPresupuestaria_convierte_el_presupuesto_con_la_cotizacion_con_decimales()
+        Dim euro As Long = Siguiente("CODMONEDA", "MONEDA")
+        Ejecutar("INSERT INTO MONEDA (CODMONEDA, CODEMPRESA, NUMMONEDA, DESMONEDA, SIMBOLO, DECIMALES, PRIORIDAD) VALUES (@p0, @p1, '3', 'EURO', 'E', 2, 3)", euro, e.Codigo)
+        Ejecutar("INSERT INTO PRESUPUESTO (CODPRESUPUESTO, CODANHO, CODEMPRESA, CODMONEDA, CODPLANCUENTA, CODSUCURSAL, COTIZACION1, COTIZACION2, MES1, MES2, MES3, MES4, MES5, MES6, MES7, MES8, MES9, MES10, MES11, MES12) " &
+                 "VALUES (@p0, 2024, @p1, @p2, @p0, @p3, 3, 1.5, 100, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)", ventas, e.Codigo, euro, e.Sucursal)
+        Dim ds As DataSet = New Contabilidad.Informes().InfEjecucion(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024", 1, 1, "4", "5",
+                 "ENERO", "ENERO", 0, 0, 0, 0, "14", 0, CInt(e.Moneda), "GUARANIES", CInt(e.Moneda), CInt(e.Moneda))
+
+        Assert.Equal(200D, Dec(ds.Tables("Detalle").Rows.Cast(Of DataRow).Single()("Numero1")))
     End Sub
 End Class
 
