@@ -25,6 +25,11 @@ Public Class InformesContablesTests
         Return t.Rows.Cast(Of DataRow).Single(Function(r) CStr(r("Campo1")) = cuenta)
     End Function
 
+    ''' <summary>Each detail row as its account number and its balance (Numero4), e.g. "1010101 1400".</summary>
+    Private Shared Function CuentasYSaldos(ByVal t As DataTable) As String()
+        Return t.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray()
+    End Function
+
     <Fact>
     Public Sub LibroMayor_arrastra_el_saldo_anterior_al_rango()
         Dim frm As Contabilidad.RangoLibroMayor = Abrir(Of Contabilidad.RangoLibroMayor)()
@@ -112,7 +117,7 @@ Public Class InformesContablesTests
         frm.Close()
 
         ' Assets debit minus credit, liabilities credit minus debit; sales are not in the balance.
-        Assert.Equal({"1010101 1400", "2010101 400"}, detalle.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
+        Assert.Equal({"1010101 1400", "2010101 400"}, CuentasYSaldos(detalle))
     End Sub
 
     <Fact>
@@ -341,7 +346,7 @@ Public Class InformesContablesTests
         Dim ds As DataSet = New Contabilidad.Informes().InfBalandeDeSituacion(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024",
                  "1", "2", "4", "5", "6", "3", "", "", "1", "5", 0, 0, 0, 0, "14")
 
-        Assert.Equal({"1010101 1400", "2010101 400"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
+        Assert.Equal({"1010101 1400", "2010101 400"}, CuentasYSaldos(ds.Tables("Detalle")))
     End Sub
 
     ''' <summary>The Balance General of TalnoTec's Informes with no factor given shows the balances as they are.</summary>
@@ -350,7 +355,7 @@ Public Class InformesContablesTests
         Dim ds As DataSet = New TalnoTec.Informes().InfBalandeDeSituacion(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024",
                  "1", "2", "4", "5", "6", "3", "", "", "1", "5", 0, 0, 0, 0, "14")
 
-        Assert.Equal({"1010101 1400", "2010101 400"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
+        Assert.Equal({"1010101 1400", "2010101 400"}, CuentasYSaldos(ds.Tables("Detalle")))
     End Sub
 
     ''' <summary>The Cuadro de Resultado of TalnoTec's Informes with no factor given shows January's sales.</summary>
@@ -359,7 +364,7 @@ Public Class InformesContablesTests
         Dim ds As DataSet = New TalnoTec.Informes().InfCuandroResultado(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024",
                  "1", "2", "4", "5", "6", "3", "", "", "1", "5", 0, 0, 0, 0, "14")
 
-        Assert.Equal({"4010101 1000"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo2")) & " " & Dec(r("Numero4")).ToString("0")).ToArray())
+        Assert.Equal({"4010101 1000"}, CuentasYSaldos(ds.Tables("Detalle")))
     End Sub
 
     ''' <summary>The balance of an account that the Resolución 173 reports add up, with no factor given: cash's 1400 of January.</summary>

@@ -212,9 +212,8 @@ Public Class InicioTests
         End Using
     End Sub
 
-    ''' <summary>ElriVo > Usuario > Usuario clicked by a user of level 2 who holds the module Usuario.</summary>
-    <Fact>
-    Public Sub Menu_Usuario_abre_el_formulario_al_usuario_de_nivel_2_con_el_modulo()
+    ''' <summary>A session of a new company's user of level 2 who holds the module Usuario.</summary>
+    Private Shared Sub SesionDeNivel2ConElModuloUsuario()
         Dim e As Empresa = NuevaEmpresa()
         Dim sistema As Long = Siguiente("CODSISTEMAS", "SISTEMAS"), modulo As Long = Siguiente("CODMODULO", "MODULOS")
         Ejecutar("INSERT INTO SISTEMAS (CODSISTEMAS, CODEMPRESA, NUMSISTEMAS, DESSISTEMAS) VALUES (@p0, @p1, '1', 'CONTABILIDAD')", sistema, e.Codigo)
@@ -222,6 +221,12 @@ Public Class InicioTests
         Ejecutar("INSERT INTO MODULOUSUARIO (CODUSUARIO, CODMODULO, CODEMPRESA, [SELECT]) VALUES (@p0, @p1, @p2, 1)", e.Usuario, modulo, e.Codigo)
         Sesion(e.Codigo, e.Sucursal, e.Usuario, 2)
         Llamar("CargarConfiguraciones")
+    End Sub
+
+    ''' <summary>ElriVo > Usuario > Usuario clicked by a user of level 2 who holds the module Usuario.</summary>
+    <Fact>
+    Public Sub Menu_Usuario_abre_el_formulario_al_usuario_de_nivel_2_con_el_modulo()
+        SesionDeNivel2ConElModuloUsuario()
         Using m As New Mensajes
             Dim mdi As New Contabilidad.MDIContabilidad2
             mdi.Show()
@@ -237,13 +242,7 @@ Public Class InicioTests
     ''' <summary>The same entry of the old main window (MenuUsuario2), clicked by a user of level 2 who holds the module Usuario.</summary>
     <Fact>
     Public Sub Menu_Usuario_de_la_ventana_anterior_abre_el_formulario_al_usuario_de_nivel_2_con_el_modulo()
-        Dim e As Empresa = NuevaEmpresa()
-        Dim sistema As Long = Siguiente("CODSISTEMAS", "SISTEMAS"), modulo As Long = Siguiente("CODMODULO", "MODULOS")
-        Ejecutar("INSERT INTO SISTEMAS (CODSISTEMAS, CODEMPRESA, NUMSISTEMAS, DESSISTEMAS) VALUES (@p0, @p1, '1', 'CONTABILIDAD')", sistema, e.Codigo)
-        Ejecutar("INSERT INTO MODULOS (CODMODULO, CODEMPRESA, CODSISTEMAS, DESMODULO) VALUES (@p0, @p1, @p2, 'Usuario')", modulo, e.Codigo, sistema)
-        Ejecutar("INSERT INTO MODULOUSUARIO (CODUSUARIO, CODMODULO, CODEMPRESA, [SELECT]) VALUES (@p0, @p1, @p2, 1)", e.Usuario, modulo, e.Codigo)
-        Sesion(e.Codigo, e.Sucursal, e.Usuario, 2)
-        Llamar("CargarConfiguraciones")
+        SesionDeNivel2ConElModuloUsuario()
         Using m As New Mensajes
             Dim mdi As New Contabilidad.MDIContabilidad
             mdi.Show()
