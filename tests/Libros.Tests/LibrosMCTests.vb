@@ -152,10 +152,11 @@ Public Class VentasMCTests
         Assert.Equal({codIva, codIva5}, iva.Rows.Cast(Of DataRow).Select(Function(r) CLng(r(0))).ToArray())
         Assert.Equal({110000D, 10000D, 52500D, 2500D}, {CDec(iva.Rows(0)(1)), CDec(iva.Rows(0)(2)), CDec(iva.Rows(1)(1)), CDec(iva.Rows(1)(2))})
 
-        ' Found again by its code, as the search does.
+        ' Found again by its code, as the search does, with its branch (code and number differ) named.
         Dim g As Form = Abrir(Of Contabilidad.LibroVentasMulticuentas)()
         Llamar(g, "AsignarDataBindsBuscar", CLng(cod))
         Assert.Equal("001-001-0000001", Ctl(Of TextBox)(g, "TextBox3").Text.Trim())
+        Assert.Equal("CASA CENTRAL", Ctl(Of Control)(g, "Label40").Text.Trim())
         Assert.Equal("162.500", Ctl(Of Control)(g, "TxtMoneda4").Text)
         Assert.Equal(3, CType(Ctl(Of DataGrid)(g, "dgDetalle").DataSource, DataTable).Rows.Count)
 
