@@ -47,8 +47,8 @@ Partial Public Class AsistenteEmpresas
         ProgressBar1.PerformStep()
         ProgressBar1.PerformStep()
         ProgressBar1.PerformStep()
-        ' These checks run after twelve steps. On a blank field the bar stays partly filled and
-        ' the button stays enabled.
+        ' These checks run after twelve steps. On a blank field, or a rate that is not a number,
+        ' the bar stays partly filled and the button stays enabled.
         If empTextBox1.Text.Trim = "" Then
             Call Mensaje("Debe completar la descripción de la empresa")
             Exit Sub
@@ -59,6 +59,10 @@ Partial Public Class AsistenteEmpresas
         End If
         If sucTextBox2.Text.Trim = "" Then
             Call Mensaje("Debe completar la descripción de la sucursal")
+            Exit Sub
+        End If
+        If Not Decimal.TryParse(mon1TextBox4.Text, Nothing) Or Not Decimal.TryParse(mon1TextBox5.Text, Nothing) Or Not Decimal.TryParse(mon2TextBox4.Text, Nothing) Or Not Decimal.TryParse(mon2TextBox5.Text, Nothing) Then
+            Call Mensaje("Las cotizaciones de las monedas deben ser números")
             Exit Sub
         End If
         ProgressBar1.PerformStep()
@@ -128,8 +132,8 @@ Partial Public Class AsistenteEmpresas
         ProgressBar1.PerformStep()
         Dim codigoMoneda2 As Long = monedasent.Insertar(1, codigoUsuario, codigoEmpresa, mon2TextBox1.Text.Trim, mon2TextBox2.Text.Trim, 0, 2, mon2TextBox3.Text.Trim)
         ProgressBar1.PerformStep()
-        ' Convert.ToDecimal throws on empty or non-numeric text. By this point the company, user,
-        ' places and currencies are already saved. A rate of zero is never stored; it becomes 1.
+        ' The rates were checked as numbers before anything was saved. A rate of zero is never
+        ' stored; it becomes 1.
         If Convert.ToDecimal(mon1TextBox5.Text) = 0 Then
             mon1TextBox5.Text = 1
         End If

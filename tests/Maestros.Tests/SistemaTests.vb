@@ -234,6 +234,38 @@ Public Class SistemaTests
 
     <Fact>
     Public Sub ElAsistenteDeEmpresasCreaLaEmpresaConSuSucursalMonedasYTablas()
+        Dim f As Form = AsistenteHastaCentroDeCostos("7000")
+        Clic(f, "cmdFinalizar")
+        Assert.Equal("Usted ha creado satisfactoriamente una empresa nueva", Aviso(f))
+
+        Dim nueva As Long = CLng(Valor("SELECT MAX(CODEMPRESA) FROM EMPRESA"))
+        Dim usuario As Long = CLng(Valor("SELECT CODUSUARIO FROM USUARIO WHERE CODEMPRESA = @p0", nueva))
+        Assert.Equal({"NUEVA|NUEVA SA|" & usuario}, Lista("SELECT NOMFANTASIA, DESEMPRESA, CODUSUARIO FROM EMPRESA WHERE CODEMPRESA = @p0", nueva))
+        Assert.Equal({"USU" & E.Usuario & "|x|1"}, Lista("SELECT DESUSUARIO, PASSUSUARIO, NIVELCUENTA FROM USUARIO WHERE CODEMPRESA = @p0", nueva))
+        Assert.Equal({"CEN|CENTRAL"}, Lista("SELECT NUMDEPARTAMENTO, DESDEPARTAMENTO FROM DEPARTAMENTO WHERE CODEMPRESA = @p0", nueva))
+        Assert.Equal({"2|SUCURSAL NORTE|VISTA ALEGRE"}, Lista("SELECT S.NUMSUCURSAL, S.DESSUCURSAL, Z.DESZONA FROM SUCURSAL S, ZONA Z WHERE S.CODZONA = Z.CODZONA AND S.CODEMPRESA = @p0", nueva))
+        Assert.Equal({"GUARANIES|1|1", "DOLARES|7000|7100"}, Lista("SELECT M.DESMONEDA, C.FACTORCOBRO, C.FACTORVENTA FROM MONEDA M, COTIZACION C WHERE M.CODMONEDA = C.CODMONEDA AND M.CODEMPRESA = @p0 ORDER BY M.CODMONEDA", nueva))
+        Assert.Equal({"GC"}, Lista("SELECT NUMTIPOGASTODET FROM TIPOGASTODET WHERE PREDETERMINADO = 1 AND CODEMPRESA = @p0", nueva))
+        Assert.Equal({"01/01/" & Now.Year & "|31/12/" & Now.Year & "|" & Now.Month}, Lista("SELECT CONVERT(VARCHAR(10), INICIO, 103), CONVERT(VARCHAR(10), FIN, 103), MES FROM CONPARAMETRO WHERE CODEMPRESA = @p0", nueva))
+        ' Rows per table: country, department, city, zone, setting, cost centre, report types and
+        ' their columns, vouchers, expense types and details, VAT, client types, seller, collector,
+        ' account order.
+        Assert.Equal({"1|1|1|1|1|1|8|12|8|3|8|1|2|1|1|1"}, Lista("SELECT (SELECT COUNT(*) FROM PAIS WHERE CODEMPRESA = @p0), " &
+            "(SELECT COUNT(*) FROM DEPARTAMENTO WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM CIUDAD WHERE CODEMPRESA = @p0), " &
+            "(SELECT COUNT(*) FROM ZONA WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM CONFIGURACION WHERE CODEMPRESA = @p0), " &
+            "(SELECT COUNT(*) FROM CENTROCOSTO C, SUCURSAL S WHERE C.CODSUCURSAL = S.CODSUCURSAL AND C.CODEMPRESA = @p0), (SELECT COUNT(DISTINCT CODADECUACION) FROM ADECUACION WHERE CODEMPRESA = @p0), " &
+            "(SELECT COUNT(*) FROM COLUMNASADECUACION WHERE CODADECUACION IN (SELECT CODADECUACION FROM ADECUACION WHERE CODEMPRESA = @p0)), " &
+            "(SELECT COUNT(*) FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM TIPOGASTO WHERE CODEMPRESA = @p0), " &
+            "(SELECT COUNT(*) FROM TIPOGASTODET WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM IVA WHERE CODEMPRESA = @p0), " &
+            "(SELECT COUNT(*) FROM TIPOCLIENTE WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM VENDEDOR WHERE CODEMPRESA = @p0), " &
+            "(SELECT COUNT(*) FROM COBRADOR WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM ORDENPLANDECUENTAS WHERE CODEMPRESA = @p0)", nueva))
+    End Sub
+
+    ''' <summary>
+    ''' The company wizard from its menu entry, filled page by page up to its last one, Centro de
+    ''' Costos, with the given buying rate of the second currency.
+    ''' </summary>
+    Private Function AsistenteHastaCentroDeCostos(ByVal compra As String) As Form
         ' The session's user logs in first: the wizard copies that user, with the password typed.
         Dim acceso As New Contabilidad.Acceso
         acceso.Show()
@@ -262,34 +294,22 @@ Public Class SistemaTests
         Clic(f, "cmdSiguiente2")
         Assert.Equal("No puede dejar los campos en blanco, tiene que completar con datos", Aviso(f))
         Assert.Equal("Monedas", Texto(f, "Titulo"))
-        C(f, "mon2TextBox4").Text = "7000"
+        C(f, "mon2TextBox4").Text = compra
         C(f, "mon2TextBox5").Text = "7100"
         Clic(f, "cmdSiguiente2")
         Assert.Equal("Centro de Costos", Texto(f, "Titulo"))
-        Clic(f, "cmdFinalizar")
-        Assert.Equal("Usted ha creado satisfactoriamente una empresa nueva", Aviso(f))
+        Return f
+    End Function
 
-        Dim nueva As Long = CLng(Valor("SELECT MAX(CODEMPRESA) FROM EMPRESA"))
-        Dim usuario As Long = CLng(Valor("SELECT CODUSUARIO FROM USUARIO WHERE CODEMPRESA = @p0", nueva))
-        Assert.Equal({"NUEVA|NUEVA SA|" & usuario}, Lista("SELECT NOMFANTASIA, DESEMPRESA, CODUSUARIO FROM EMPRESA WHERE CODEMPRESA = @p0", nueva))
-        Assert.Equal({"USU" & E.Usuario & "|x|1"}, Lista("SELECT DESUSUARIO, PASSUSUARIO, NIVELCUENTA FROM USUARIO WHERE CODEMPRESA = @p0", nueva))
-        Assert.Equal({"CEN|CENTRAL"}, Lista("SELECT NUMDEPARTAMENTO, DESDEPARTAMENTO FROM DEPARTAMENTO WHERE CODEMPRESA = @p0", nueva))
-        Assert.Equal({"2|SUCURSAL NORTE|VISTA ALEGRE"}, Lista("SELECT S.NUMSUCURSAL, S.DESSUCURSAL, Z.DESZONA FROM SUCURSAL S, ZONA Z WHERE S.CODZONA = Z.CODZONA AND S.CODEMPRESA = @p0", nueva))
-        Assert.Equal({"GUARANIES|1|1", "DOLARES|7000|7100"}, Lista("SELECT M.DESMONEDA, C.FACTORCOBRO, C.FACTORVENTA FROM MONEDA M, COTIZACION C WHERE M.CODMONEDA = C.CODMONEDA AND M.CODEMPRESA = @p0 ORDER BY M.CODMONEDA", nueva))
-        Assert.Equal({"GC"}, Lista("SELECT NUMTIPOGASTODET FROM TIPOGASTODET WHERE PREDETERMINADO = 1 AND CODEMPRESA = @p0", nueva))
-        Assert.Equal({"01/01/" & Now.Year & "|31/12/" & Now.Year & "|" & Now.Month}, Lista("SELECT CONVERT(VARCHAR(10), INICIO, 103), CONVERT(VARCHAR(10), FIN, 103), MES FROM CONPARAMETRO WHERE CODEMPRESA = @p0", nueva))
-        ' Rows per table: country, department, city, zone, setting, cost centre, report types and
-        ' their columns, vouchers, expense types and details, VAT, client types, seller, collector,
-        ' account order.
-        Assert.Equal({"1|1|1|1|1|1|8|12|8|3|8|1|2|1|1|1"}, Lista("SELECT (SELECT COUNT(*) FROM PAIS WHERE CODEMPRESA = @p0), " &
-            "(SELECT COUNT(*) FROM DEPARTAMENTO WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM CIUDAD WHERE CODEMPRESA = @p0), " &
-            "(SELECT COUNT(*) FROM ZONA WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM CONFIGURACION WHERE CODEMPRESA = @p0), " &
-            "(SELECT COUNT(*) FROM CENTROCOSTO C, SUCURSAL S WHERE C.CODSUCURSAL = S.CODSUCURSAL AND C.CODEMPRESA = @p0), (SELECT COUNT(DISTINCT CODADECUACION) FROM ADECUACION WHERE CODEMPRESA = @p0), " &
-            "(SELECT COUNT(*) FROM COLUMNASADECUACION WHERE CODADECUACION IN (SELECT CODADECUACION FROM ADECUACION WHERE CODEMPRESA = @p0)), " &
-            "(SELECT COUNT(*) FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM TIPOGASTO WHERE CODEMPRESA = @p0), " &
-            "(SELECT COUNT(*) FROM TIPOGASTODET WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM IVA WHERE CODEMPRESA = @p0), " &
-            "(SELECT COUNT(*) FROM TIPOCLIENTE WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM VENDEDOR WHERE CODEMPRESA = @p0), " &
-            "(SELECT COUNT(*) FROM COBRADOR WHERE CODEMPRESA = @p0), (SELECT COUNT(*) FROM ORDENPLANDECUENTAS WHERE CODEMPRESA = @p0)", nueva))
+    ''' <summary>A rate that is not a number is refused before anything is saved, and Finalizar stays usable.</summary>
+    <Fact>
+    Public Sub ElAsistenteDeEmpresasRechazaLaCotizacionQueNoEsUnNumeroSinGrabarNada()
+        Dim f As Form = AsistenteHastaCentroDeCostos("7000,,5")
+        Dim empresas As Object = Valor("SELECT COUNT(*) FROM EMPRESA")
+        Clic(f, "cmdFinalizar")
+        Assert.Equal("Las cotizaciones de las monedas deben ser números", Aviso(f))
+        Assert.Equal(empresas, Valor("SELECT COUNT(*) FROM EMPRESA"))
+        Assert.True(CType(C(f, "cmdFinalizar"), Control).Enabled)
     End Sub
 
     <Fact>
