@@ -396,8 +396,9 @@ Module Principal
         ReplaceAll(Sp_Num, "Veinte Nueve", "Veintinueve")
 
         If Left(Sp_Num, 1) = "M" Then Sp_Num = "Un " & Sp_Num
-        ' A leading "Un Mil" loses its "Un ", so 1500 reads "Mil Quinientos".
-        If Left(Sp_Num, 6) = "Un Mil" Then Sp_Num = Mid(Sp_Num, 4)
+        ' A leading "Un Mil " loses its "Un ", so 1500 reads "Mil Quinientos" while 1500000 keeps
+        ' "Un Millón".
+        If Left(Sp_Num, 7) = "Un Mil " Then Sp_Num = Mid(Sp_Num, 4)
 
         ' A "y" is put between a word ending in "a" and the next capitalised word, as in "Cuarenta
         ' Cinco" to "Cuarenta y Cinco". M is skipped so "Treinta Mil" and "Treinta Millones" get

@@ -254,4 +254,11 @@ Public Class InicioTests
             mdi.Dispose()
         End Using
     End Sub
+
+    ''' <summary>An amount from one to two million in words, as NumerosEnPalabras writes it.</summary>
+    <Fact>
+    Public Sub NumerosEnPalabras_escribe_Un_Millon_en_un_importe_entre_uno_y_dos_millones()
+        Assert.Equal("Un Millón Quinientos Mil Guaranies con Cero Centavos", Llamar("NumerosEnPalabras", "1500000", "Guaranies"))
+        Assert.Equal("Mil Quinientos Guaranies con Cero Centavos", Llamar("NumerosEnPalabras", "1500", "Guaranies"))
+    End Sub
 End Class

@@ -18,9 +18,9 @@ Friend Module Programa
         campo.SetValue(Nothing, If(valor Is Nothing, Nothing, Convert.ChangeType(valor, campo.FieldType)))
     End Sub
 
-    Sub Llamar(ByVal nombre As String)
-        Principal.GetMethod(nombre, Todo).Invoke(Nothing, Nothing)
-    End Sub
+    Function Llamar(ByVal nombre As String, ByVal ParamArray argumentos() As Object) As Object
+        Return Principal.GetMethod(nombre, Todo).Invoke(Nothing, argumentos)
+    End Function
 
     ''' <summary>The form's control (or menu item) declared as Friend WithEvents nombre.</summary>
     Function Miembro(Of T)(ByVal formulario As Object, ByVal nombre As String) As T
