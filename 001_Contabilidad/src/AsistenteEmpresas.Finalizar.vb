@@ -133,14 +133,15 @@ Partial Public Class AsistenteEmpresas
         Dim codigoMoneda2 As Long = monedasent.Insertar(1, codigoUsuario, codigoEmpresa, mon2TextBox1.Text.Trim, mon2TextBox2.Text.Trim, 0, 2, mon2TextBox3.Text.Trim)
         ProgressBar1.PerformStep()
         ' The rates were checked as numbers before anything was saved. A rate of zero is never
-        ' stored; it becomes 1.
+        ' stored; it becomes 1. They are typed as the culture writes them (7.000,5) and passed as
+        ' SQL reads them (7000.5).
         If Convert.ToDecimal(mon1TextBox5.Text) = 0 Then
             mon1TextBox5.Text = 1
         End If
         If Convert.ToDecimal(mon1TextBox4.Text) = 0 Then
             mon1TextBox4.Text = 1
         End If
-        cotizacionsent.Insertar(funFecha, codigoMoneda, codigoUsuario, codigoEmpresa, mon1TextBox5.Text, mon1TextBox4.Text)
+        cotizacionsent.Insertar(funFecha, codigoMoneda, codigoUsuario, codigoEmpresa, Str(Convert.ToDecimal(mon1TextBox5.Text)), Str(Convert.ToDecimal(mon1TextBox4.Text)))
         ProgressBar1.PerformStep()
         If Convert.ToDecimal(mon2TextBox5.Text) = 0 Then
             mon2TextBox5.Text = 1
@@ -148,7 +149,7 @@ Partial Public Class AsistenteEmpresas
         If Convert.ToDecimal(mon2TextBox4.Text) = 0 Then
             mon2TextBox4.Text = 1
         End If
-        cotizacionsent.Insertar(funFecha, codigoMoneda2, codigoUsuario, codigoEmpresa, mon2TextBox5.Text, mon2TextBox4.Text)
+        cotizacionsent.Insertar(funFecha, codigoMoneda2, codigoUsuario, codigoEmpresa, Str(Convert.ToDecimal(mon2TextBox5.Text)), Str(Convert.ToDecimal(mon2TextBox4.Text)))
         ProgressBar1.PerformStep()
         configuracionsent.Insertar(1, codigoUsuario, codigoEmpresa, "2", "2", codigoMoneda, codigoMoneda2, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", 8, 8, 8, 8, 8, 8, "dd/MM/aaaa", "", "", "", "", "", "", "", "", "", "", "", "", "0", "", "", "")
         ProgressBar1.PerformStep()

@@ -234,7 +234,8 @@ Public Class SistemaTests
 
     <Fact>
     Public Sub ElAsistenteDeEmpresasCreaLaEmpresaConSuSucursalMonedasYTablas()
-        Dim f As Form = AsistenteHastaCentroDeCostos("7000")
+        ' The rate as typed here, with thousands dot and decimal comma.
+        Dim f As Form = AsistenteHastaCentroDeCostos("7.000,5")
         Clic(f, "cmdFinalizar")
         Assert.Equal("Usted ha creado satisfactoriamente una empresa nueva", Aviso(f))
 
@@ -244,7 +245,7 @@ Public Class SistemaTests
         Assert.Equal({"USU" & E.Usuario & "|x|1"}, Lista("SELECT DESUSUARIO, PASSUSUARIO, NIVELCUENTA FROM USUARIO WHERE CODEMPRESA = @p0", nueva))
         Assert.Equal({"CEN|CENTRAL"}, Lista("SELECT NUMDEPARTAMENTO, DESDEPARTAMENTO FROM DEPARTAMENTO WHERE CODEMPRESA = @p0", nueva))
         Assert.Equal({"2|SUCURSAL NORTE|VISTA ALEGRE"}, Lista("SELECT S.NUMSUCURSAL, S.DESSUCURSAL, Z.DESZONA FROM SUCURSAL S, ZONA Z WHERE S.CODZONA = Z.CODZONA AND S.CODEMPRESA = @p0", nueva))
-        Assert.Equal({"GUARANIES|1|1", "DOLARES|7000|7100"}, Lista("SELECT M.DESMONEDA, C.FACTORCOBRO, C.FACTORVENTA FROM MONEDA M, COTIZACION C WHERE M.CODMONEDA = C.CODMONEDA AND M.CODEMPRESA = @p0 ORDER BY M.CODMONEDA", nueva))
+        Assert.Equal({"GUARANIES|1|1", "DOLARES|7000.5|7100"}, Lista("SELECT M.DESMONEDA, C.FACTORCOBRO, C.FACTORVENTA FROM MONEDA M, COTIZACION C WHERE M.CODMONEDA = C.CODMONEDA AND M.CODEMPRESA = @p0 ORDER BY M.CODMONEDA", nueva))
         Assert.Equal({"GC"}, Lista("SELECT NUMTIPOGASTODET FROM TIPOGASTODET WHERE PREDETERMINADO = 1 AND CODEMPRESA = @p0", nueva))
         Assert.Equal({"01/01/" & Now.Year & "|31/12/" & Now.Year & "|" & Now.Month}, Lista("SELECT CONVERT(VARCHAR(10), INICIO, 103), CONVERT(VARCHAR(10), FIN, 103), MES FROM CONPARAMETRO WHERE CODEMPRESA = @p0", nueva))
         ' Rows per table: country, department, city, zone, setting, cost centre, report types and
