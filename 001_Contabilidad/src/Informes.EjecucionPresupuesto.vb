@@ -42,7 +42,8 @@ Partial Public Class Informes
         ' rows, one per month with postings. Every row repeats the same budget, because the budget
         ' columns use max(). The mesInf columns are each budget month multiplied by the budget's
         ' cotizacion1. debeInf and haberInf are the summed debits and credits multiplied by the
-        ' entry's cotizacion1.
+        ' entry's cotizacion1. cotizacion3 is the average cotizacion2 of the company's entries in the
+        ' date range, taken for an entry whose own cotizacion2 is 0.
         sql = "select pr.codpresupuesto, pl.numplancuenta, pl.desplancuenta, (max(pr.mes1) * max (pr.cotizacion1)) as mesInf1, " & _
               "(max(pr.mes2) * max (pr.cotizacion1)) as mesInf2, (max(pr.mes3) * max (pr.cotizacion1)) as mesInf3, " & _
               "(max(pr.mes4) * max (pr.cotizacion1)) as mesInf4, (max(pr.mes5) * max (pr.cotizacion1)) as mesInf5, " & _
@@ -55,6 +56,7 @@ Partial Public Class Informes
               " (max(pr.mes12) * max (pr.cotizacion1)) as mesInf12, " & _
               "isnull ( max(a.cotizacion1),1) as cotizacion1,isnull (max(a.cotizacion2),6260) as cotizacion2, " & _
               " isnull (max (a.codmoneda),1) as codmoneda, " & _
+              " isnull ((select avg(a3.cotizacion2) from asientos a3 where a3.codempresa = @Empresa and a3.fechaasiento between @fecini and @fecfin),0) as cotizacion3, " & _
               " isnull ( max(pr.cotizacion1),1) as cotpres1,isnull (max(pr.cotizacion2),6260) as cotpres2, " & _
               " isnull (max (pr.codmoneda),1) as codpresmon, " & _
               "(CASE when Substring(cast(pl.numplancuenta as VARCHAR(13)),1, len(@Ingresos)) = @Ingresos then 'INGRESOS' else 'GASTOS' End) as tipo, " & _
@@ -95,6 +97,7 @@ Partial Public Class Informes
             cmd.Parameters.AddWithValue("@Egresos", If(Egresos, ""))
             cmd.Parameters.AddWithValue("@fecini", If(fecini, ""))
             cmd.Parameters.AddWithValue("@fecfin", If(fecfin, ""))
+            cmd.Parameters.AddWithValue("@Empresa", EmpCodigo)
             dar = cmd.ExecuteReader
             Try
 

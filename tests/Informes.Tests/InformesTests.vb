@@ -409,6 +409,24 @@ Public Class InformesContablesTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Budget execution for January when the sales entry was saved with no second rate (0): its 1000
+    ''' in the company's currency is the amount executed.
+    ''' </summary>
+    <Fact>
+    Public Sub EjecucionPresupuestaria_lee_el_asiento_sin_segunda_cotizacion()
+        Ejecutar("UPDATE ASIENTOS SET COTIZACION2 = 0 WHERE CODEMPRESA = @p0 AND NUMASIENTO = 1", e.Codigo)
+        Ejecutar("INSERT INTO PRESUPUESTO (CODPRESUPUESTO, CODANHO, CODEMPRESA, CODMONEDA, CODPLANCUENTA, CODSUCURSAL, COTIZACION1, COTIZACION2, MES1, MES2, MES3, MES4, MES5, MES6, MES7, MES8, MES9, MES10, MES11, MES12) " &
+                 "VALUES (@p0, 2024, @p1, @p2, @p0, @p3, 1, 1, 1000, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)", ventas, e.Codigo, e.Moneda, e.Sucursal)
+        Using m As New Mensajes
+            Dim ds As DataSet = New Contabilidad.Informes().InfEjecucion(Esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/01/2024", "31/01/2024", 1, 1, "4", "5",
+                     "ENERO", "ENERO", 0, 0, 0, 0, "14", 0, CInt(e.Moneda), "GUARANIES", CInt(e.Moneda), CInt(e.Moneda))
+
+            Assert.Empty(m.Textos)
+            Assert.Equal({"4010101 1000 1000"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1")) & " " & Dec(r("Numero1")).ToString("0") & " " & Dec(r("Numero2")).ToString("0")).ToArray())
+        End Using
+    End Sub
+
     ''' <summary>Sales budgeted 100 in January in a third currency at rates 3 and 1,5: 100 × 3 / 1,5 = 200 in the company's currency.</summary>
     <Fact>
     Public Sub EjecucionPresupuestaria_convierte_el_presupuesto_con_la_cotizacion_con_decimales()
