@@ -258,6 +258,20 @@ Public Class ExportesTests
                         File.ReadAllLines(Path.Combine(carpeta, "80012345_REG_032024_V0001.txt")))
     End Sub
 
+    ''' <summary>Resolución 90 › Compras loads only the purchases that the suppliers' condition (ProveedoresH) lets through, as the 211 does: of two purchases of March, the one from the supplier left out is not loaded.</summary>
+    <Fact>
+    Public Sub LaResolucion90DeComprasAplicaLaCondicionDeProveedores()
+        Compra()
+        Compra()
+        Ejecutar("UPDATE TIPOCOMPROBANTE SET TXT = 1 WHERE CODEMPRESA = @p0", e.Codigo)
+        Global_("PROVEEDORES", " AND PR.CODEMPRESA = " & e.Codigo & " AND PR.CODPROVEEDOR <> " & CLng(Valor("SELECT MAX(CODPROVEEDOR) FROM PROVEEDOR WHERE CODEMPRESA = @p0", e.Codigo)))
+        Dim f As Form = Abrir(Of Contabilidad.RES90Compras)()
+        Escribir(f, "TextBox1", "01/03/2024")
+        Escribir(f, "TextBox2", "31/03/2024")
+        Llamar(Ctl(Of Control)(f, "cmdCargar"), "OnClick", EventArgs.Empty)
+        Assert.Equal("Se ha cargado 1 registro para exportar", Aviso(f))
+    End Sub
+
     ''' <summary>
     ''' Two assets depreciated over 10 years, each credited to its own account: one bought on
     ''' 15/03/2020 at 1.200.000 (80.000 for 2024), one on 10/06/2021 at 600.000 (25.000); the
