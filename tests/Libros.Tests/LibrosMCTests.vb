@@ -266,6 +266,20 @@ Public Class VentasMCTests
         Assert.Equal("01234567", CStr(Valor("SELECT NROTIMBRADO FROM CONVENTAS WHERE CODCONVENTAS = @p0", cod)))
     End Sub
 
+    ''' <summary>A change whose account line can't be stored (its comment is longer than its column) is rolled back and ModificarMC says so: it returns False and the sale keeps what it had.</summary>
+    <Fact>
+    Public Sub ModificarMCConUnaLineaQueNoSeGrabaDevuelveFalse()
+        Dim cod As String = Nothing
+        ConDialogos(Sub() cod = New SentLibroVentasMultiCuentas.LibroVentasMC().InsertarMIVA(0, e.Usuario, e.Codigo, "1", CStr(e.Sucursal), CStr(e.Moneda), "1", "0", "0", "001-001-0000001", "15/03/2024", "0", "0", "0", "0", "0", "1", "1", "0", 1, "", "", 0, "", "", 0,
+                    New DataTable, New DataTable, 0, 1, 1, 1, 0, "07654321", 0, "NULL", "NULL", "NULL", "NULL", "", "")(0))
+        Dim lineas As New DataTable
+        For Each columna As String In {"Codigo", "Exenta", "Gravada", "CodTipo", "Comentario"} : lineas.Columns.Add(columna) : Next
+        lineas.Rows.Add(CStr(clientes), "0", "162500", "0", New String("X"c, 100))
+        Assert.False(New SentLibroVentasMultiCuentas.LibroVentasMC().ModificarMC(CLng(cod), e.Usuario, e.Codigo, "1", CStr(e.Sucursal), CStr(e.Moneda), "1", "0", "0", "001-001-0000001", "15/03/2024", "0", "0", "0", "0", "0", "1", "1", "0", 1, "", "", 0, "", "", 0,
+                    New DataTable, lineas, 0, 1, 1, 1, 0, "01234567", 0, "NULL", "NULL", "NULL", "NULL", "", ""))
+        Assert.Equal("07654321", CStr(Valor("SELECT NROTIMBRADO FROM CONVENTAS WHERE CODCONVENTAS = @p0", cod)))
+    End Sub
+
     ''' <summary>DsRecorrerDescripcionMIVAMC with no sale given returns no VAT lines and shows no error.</summary>
     <Fact>
     Public Sub LasLineasDeIvaSinVentaNoDanError()
