@@ -79,8 +79,8 @@ Partial Public Class Generar
 
     ''' <summary>
     ''' Builds one entry per group of purchase records. The debit pass writes the net amount and one
-    ''' VAT line per tax code, and the credit pass writes the total. Everything is saved under one
-    ''' transaction, and the entry numbers are returned from index 1.
+    ''' VAT line per tax code, and the credit pass writes the total. A failed save undoes the
+    ''' entries saved before it, and the entry numbers are returned from index 1.
     ''' </summary>
     Public Function GenerarAsientosLibroComprasMIVA(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal SucCodigo As Long, ByVal Fecha_Comprobante_Desde As String, ByVal Fecha_Comprobante_Hasta As String, ByVal Numero_Comprobante_Desde As Long, ByVal Numero_Comprobante_Hasta As Long, ByVal Codigo_Proveedor As Long, ByVal Fecha_Asiento As String, ByVal Comentario_Asiento As String, ByVal Codigo_Centro_De_Costos As Long, ByVal Codigo_De_Moneda As Long, ByVal Cotizacion1 As Decimal, ByVal Cotizacion2 As Decimal, ByVal Todos As Boolean, ByVal agruparCC As Boolean, ByVal agruparTC As Boolean, ByVal agruparM As Boolean, ByVal agruparFC As Boolean, ByVal generarUNO As Boolean, ByVal Codigo_De_Comprobante As Long) As String()
         Dim dtIVA As DataTable = Nothing
@@ -294,6 +294,8 @@ Partial Public Class Generar
 
             Actual = 1
             If CanAsientos = 0 Then Resultado(CInt(Actual)) = CStr(-1)
+            ' Codes of the entries saved so far, by entry number.
+            Dim Guardados(CanAsientos) As Long
             ' Saves the entries one by one, numbered 1 to CanAsientos.
             Do Until Actual > CanAsientos
                 Dim NumAsiento As Long
@@ -308,15 +310,23 @@ Partial Public Class Generar
                 NumAsiento = sentAsientos.NuevoAsiento(EmpCodigo)
                 Dim filaGrupo As DataRow = detAsiento3.Select("Actual = " & Actual)(0)
                 CodAsiento = CLng(sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, CLng(filaGrupo("Centro")), SucCodigo, NumAsiento, EmpCodigo, CDate(Fecha_Asiento), CDec(filaGrupo("Cotizacion1")), CDec(filaGrupo("Cotizacion2")), 0, 1, 0, detAsiento2)(0))
-                ' A zero code means the entry was not saved. The whole transaction is rolled back,
-                ' and the numbers gathered so far are returned.
+                ' A zero code means the entry was not saved. GrabarAsiento and UpdateBoletas commit
+                ' on their own connections, so the rollback cannot undo the entries saved before
+                ' this one: they are reverted as the reversal does (purchases unlinked, entry
+                ' deleted) and not returned.
                 If CodAsiento = 0 Then
+                    For k As Long = 1 To Actual - 1
+                        UpdateBoletas(k, "NULL", 0, 0)
+                        sentAsientos.EliminarAsiento(Guardados(k), UsuCodigo, EmpCodigo, 3)
+                        Resultado(CInt(k)) = Nothing
+                    Next
                     transaccion.Rollback("GenerarAsientosLibroCompras")
                     Return Resultado
                 End If
                 ' Stamps the linked purchase records so that the CODASIENTO IS NULL filter leaves
                 ' them out of later runs.
                 UpdateBoletas(Actual, CStr(CodAsiento), 0, 0)
+                Guardados(Actual) = CodAsiento
                 ' The caller gets the visible entry number, not the internal code.
                 Resultado(CInt(Actual)) = sentFuncion.Descripcion_Tabla("NUMASIENTO", "ASIENTOS", "CODASIENTO", CStr(CodAsiento), EmpCodigo)
                 Actual += 1

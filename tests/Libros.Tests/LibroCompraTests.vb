@@ -314,6 +314,28 @@ Public Class LibroCompraTests
         Assert.NotEqual(Asiento("001-001-0000123"), Asiento("001-001-0000124"))
     End Sub
 
+    ''' <summary>
+    ''' When a later entry of Libro de Compras MIVA can't be saved (the two purchases of the second voucher type
+    ''' total 10.000.000.000.000 net, past the amount columns), the entry saved before it is undone: no entry
+    ''' stays, no purchase stays posted, and the form reports the error.
+    ''' </summary>
+    <Fact>
+    Public Sub UnAsientoQueNoSeGrabaDeshaceLosAsientosGrabadosAntes()
+        Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, CODEMPRESA, NUMTIPOCOMPRO, DESCOMPROBANTE, CONCOMPRAS) VALUES (@p0, @p1, '2', 'DESPACHO', 1)", Siguiente("CODCOMPROBANTE", "TIPOCOMPROBANTE"), e.Codigo)
+        For Each compra As String() In {New String() {"1", "001-001-0000123", "110000", "10000"}, New String() {"2", "001-001-0000124", "5500000000000", "500000000000"}, New String() {"2", "001-001-0000125", "5500000000000", "500000000000"}}
+            Dim f As Form = Nueva(Of Contabilidad.frmLibroCompraMIva)("LibroCompraMIVA")
+            Escribir(f, "TextBox6", compra(0))
+            Ctl(Of TextBox)(f, "TextBox7").Text = compra(1)
+            Linea(f, mercaderias, 2, "0", compra(2), compra(3), 0)
+            Linea(f, proveedores, 0, compra(2), "0", Nothing, 1)
+            ConDialogos(Sub() Ctl(Of Button)(f, "cmdGrabar").PerformClick())
+        Next
+        Assert.Equal(3, CInt(Valor("SELECT COUNT(*) FROM CONCOMPRAS WHERE CODEMPRESA = @p0 AND CODIVA IS NULL", e.Codigo)))
+        Assert.Equal("Ha ocurrido un Error al Generar los Asientos", Generar(Of Contabilidad.GeneracionLibroComprasMIVA)())
+        Assert.True(IsDBNull(Asiento("001-001-0000123")))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
     ''' <summary>The entry a purchase (by its voucher number) is posted to; DBNull while it is not.</summary>
     Private Function Asiento(ByVal comprobante As String) As Object
         Return Valor("SELECT CODASIENTO FROM CONCOMPRAS WHERE CODEMPRESA = @p0 AND NUMCOMPROBANTE = @p1", e.Codigo, comprobante)
