@@ -266,7 +266,10 @@ Partial Public Class GenerarMC
                 MakeTable2()
                 CrearDataTable(i, False, 0, 0, 0, 0, 0)
                 codAsiento_De_Salida = sentAsientos.NuevoAsiento(EmpCodigo)
-                CodigoSalida = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, detAsiento3.Rows(i - 1).Item("Centro"), SucCodigo, codAsiento_De_Salida, EmpCodigo, Fecha_Asiento, detAsiento3.Rows(i - 1).Item("Cotizacion1"), detAsiento3.Rows(i - 1).Item("Cotizacion2"), 0, 1, 0, detAsiento2)
+                ' detAsiento3 holds one row per invoice, so the entry's centre and rates come from
+                ' the first invoice linked to entry i.
+                Dim filaGrupo As DataRow = detAsiento3.Select("Actual = " & i)(0)
+                CodigoSalida = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, filaGrupo.Item("Centro"), SucCodigo, codAsiento_De_Salida, EmpCodigo, Fecha_Asiento, filaGrupo.Item("Cotizacion1"), filaGrupo.Item("Cotizacion2"), 0, 1, 0, detAsiento2)
                 CodAsiento = CodigoSalida(0)
                 ' A code of 0 from GrabarAsiento rolls back every entry saved in this run. The
                 ' array returned still holds the numbers filled before the failure.

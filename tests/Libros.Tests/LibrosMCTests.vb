@@ -290,6 +290,30 @@ Public Class VentasMCTests
     End Sub
 
     ''' <summary>
+    ''' GenerarMC's generation of the single-VAT sales, grouped by cost centre and rate: two sales of one
+    ''' centre at rate 1 and one of another centre at rate 2 give one entry per group, each in the centre
+    ''' and at the rate of its own sales.
+    ''' </summary>
+    <Fact>
+    Public Sub CadaAsientoDeLaGeneracionMultiCuentaLlevaElCentroYLaCotizacionDeSusVentas()
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVAHABER = @p0 WHERE CODEMPRESA = @p1", ivaDebito, e.Codigo)
+        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        Dim tipo As Object = Valor("SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p0", e.Codigo)
+        For Each venta As Object() In {New Object() {e.Centro, 1D}, New Object() {e.Centro, 1D}, New Object() {norte, 2D}}
+            Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, CODIVA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, CUENTAD, CUENTAH) " &
+                     "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p5, 1, @p6, 0, @p7, 0, 110000, 10000, 100000, @p8, @p9)",
+                     Siguiente("CODCONVENTAS", "CONVENTAS"), e.Codigo, venta(0), tipo, e.Moneda, venta(1), #3/15/2024#, codIva, clientes, ventasA)
+        Next
+        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentas(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, True))
+        Assert.Empty(Dialogos)
+        Dim asentadas As DataTable = Filas("SELECT V.CODCENTRO, V.COTIZACION1, A.CODCENTRO AS CENTROASIENTO, A.COTIZACION1 AS COTIZACIONASIENTO FROM CONVENTAS V INNER JOIN ASIENTOS A ON A.CODASIENTO = V.CODASIENTO WHERE V.CODEMPRESA = @p0", e.Codigo)
+        Assert.Equal(3, asentadas.Rows.Count)
+        Assert.All(asentadas.Rows.Cast(Of DataRow), Sub(r) Assert.Equal({CDec(r("CODCENTRO")), CDec(r("COTIZACION1"))}, {CDec(r("CENTROASIENTO")), CDec(r("COTIZACIONASIENTO"))}))
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    ''' <summary>
     ''' Enters a sale in the Multi IVA book as its menu entry opens it: the voucher of Cabecera with
     ''' customers as its debit account and sales A as its credit account.
     ''' </summary>
