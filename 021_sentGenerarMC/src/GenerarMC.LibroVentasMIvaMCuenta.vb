@@ -708,9 +708,9 @@ Partial Public Class GenerarMC
                 CotizacionAsiento2.Replace(".", "")
                 CotizacionAsiento2.Replace(",", ".")
 
-                ' detAsiento3 rows start at index 0 while entry numbers start at 1, hence
-                ' Contador - 1.
-                CodAsiento = sentAsientos.GrabarAsiento(mon_codigo(Contador), UsuCodigo, detAsiento3.Rows(Contador - 1)("Centro"), SucCodigo, CodigoDeAsiento, EmpCodigo, Fecha_Asiento, CotizacionAsiento1, CotizacionAsiento2, 0, 1, 0, detAsiento2)(0)
+                ' detAsiento3 holds one row per voucher, so the entry's centre comes from the first
+                ' voucher linked to entry Contador.
+                CodAsiento = sentAsientos.GrabarAsiento(mon_codigo(Contador), UsuCodigo, detAsiento3.Select("Actual = " & Contador)(0)("Centro"), SucCodigo, CodigoDeAsiento, EmpCodigo, Fecha_Asiento, CotizacionAsiento1, CotizacionAsiento2, 0, 1, 0, detAsiento2)(0)
                 '---------------------------------------------------
                 If CodAsiento = 0 Then 'si no se genero el registro OC
                     trans.Rollback("GenerarAsientosLibroVentas")

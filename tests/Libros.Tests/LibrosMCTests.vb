@@ -314,6 +314,33 @@ Public Class VentasMCTests
     End Sub
 
     ''' <summary>
+    ''' GenerarMC's generation of the multi-account sales, grouped by cost centre: the sale of CargarVenta
+    ''' and a copy of it in its centre, and a copy in another centre, give one entry per centre, each in
+    ''' the centre of its own sales.
+    ''' </summary>
+    <Fact>
+    Public Sub CadaAsientoDeLaGeneracionMultiIvaMultiCuentaLlevaElCentroDeSusVentas()
+        CargarVenta()
+        Dim primera As Object = Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        For Each centro As Object In {Valor("SELECT CODCENTRO FROM CONVENTAS WHERE CODCONVENTAS = @p0", primera), norte}
+            Dim copia As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+            Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, ANULADO, NUMVENTA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                     "SELECT @p0, CODEMPRESA, @p1, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, ANULADO, NUMVENTA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO FROM CONVENTAS WHERE CODCONVENTAS = @p2", copia, centro, primera)
+            Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, COMENTARIO, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) " &
+                     "SELECT @p0, CONLINEA, CODPLANCUENTA, COMENTARIO, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO FROM CONVENTASDETALLE WHERE CODCONVENTAS = @p1", copia, primera)
+            Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) SELECT CODMAGICIVA, @p0, CODIVA, IMPORTE, IMPUESTO FROM MAGICIVA WHERE CODCONVENTAS = @p1", copia, primera)
+        Next
+        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentasMIvaMCuenta(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, False, False, 0, 0))
+        Assert.Empty(Dialogos)
+        Dim asentadas As DataTable = Filas("SELECT V.CODCENTRO, A.CODCENTRO AS CENTROASIENTO FROM CONVENTAS V INNER JOIN ASIENTOS A ON A.CODASIENTO = V.CODASIENTO WHERE V.CODEMPRESA = @p0", e.Codigo)
+        Assert.Equal(3, asentadas.Rows.Count)
+        Assert.All(asentadas.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(CDec(r("CODCENTRO")), CDec(r("CENTROASIENTO"))))
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    ''' <summary>
     ''' Enters a sale in the Multi IVA book as its menu entry opens it: the voucher of Cabecera with
     ''' customers as its debit account and sales A as its credit account.
     ''' </summary>
