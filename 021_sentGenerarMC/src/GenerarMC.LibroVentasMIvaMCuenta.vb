@@ -121,7 +121,7 @@ Partial Public Class GenerarMC
                         If ImporteIVATotal <> 0 Then
                             For i2 As Decimal = 0 To DT.Rows.Count - 1
                                 'INSERTO EL DETALLE
-                                MakeDataSet(CanAsientos, "1010101001", "DALNOLIX & ASOCIADOS", "0", DT.Rows(i2)("Impuesto"), Comentario_Asiento, DT.Rows(i2)("CuentaHaber"), 0, 1)
+                                MakeDataSet(CanAsientos, "1010101001", "DALNOLIX & ASOCIADOS", "0", DT.Rows(i2)("Impuesto"), Comentario_Asiento, DT.Rows(i2)("CuentaDebe"), 0, 1)
                             Next
                             ImporteIVATotal = 0
                             DT = New DataTable

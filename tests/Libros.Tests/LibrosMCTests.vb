@@ -313,6 +313,22 @@ Public Class VentasMCTests
         Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
+    ''' <summary>Copies the sale primera, its lines and its VAT lines, as a sale of the given cost centre.</summary>
+    Private Shared Sub CopiarVenta(ByVal primera As Object, ByVal centro As Object)
+        Dim copia As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, ANULADO, NUMVENTA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "SELECT @p0, CODEMPRESA, @p1, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, ANULADO, NUMVENTA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO FROM CONVENTAS WHERE CODCONVENTAS = @p2", copia, centro, primera)
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, COMENTARIO, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) " &
+                 "SELECT @p0, CONLINEA, CODPLANCUENTA, COMENTARIO, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO FROM CONVENTASDETALLE WHERE CODCONVENTAS = @p1", copia, primera)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) SELECT CODMAGICIVA, @p0, CODIVA, IMPORTE, IMPUESTO FROM MAGICIVA WHERE CODCONVENTAS = @p1", copia, primera)
+    End Sub
+
+    ''' <summary>GenerarMC's generation of the multi-account sales of March, grouped by cost centre; no dialog is shown.</summary>
+    Private Sub GenerarMultiIvaMultiCuentaPorCentro()
+        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentasMIvaMCuenta(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, False, False, 0, 0))
+        Assert.Empty(Dialogos)
+    End Sub
+
     ''' <summary>
     ''' GenerarMC's generation of the multi-account sales, grouped by cost centre: the sale of CargarVenta
     ''' and a copy of it in its centre, and a copy in another centre, give one entry per centre, each in
@@ -324,20 +340,31 @@ Public Class VentasMCTests
         Dim primera As Object = Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
         Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
         Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
-        For Each centro As Object In {Valor("SELECT CODCENTRO FROM CONVENTAS WHERE CODCONVENTAS = @p0", primera), norte}
-            Dim copia As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-            Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, ANULADO, NUMVENTA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
-                     "SELECT @p0, CODEMPRESA, @p1, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, ANULADO, NUMVENTA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO FROM CONVENTAS WHERE CODCONVENTAS = @p2", copia, centro, primera)
-            Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, COMENTARIO, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) " &
-                     "SELECT @p0, CONLINEA, CODPLANCUENTA, COMENTARIO, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO FROM CONVENTASDETALLE WHERE CODCONVENTAS = @p1", copia, primera)
-            Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) SELECT CODMAGICIVA, @p0, CODIVA, IMPORTE, IMPUESTO FROM MAGICIVA WHERE CODCONVENTAS = @p1", copia, primera)
-        Next
-        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentasMIvaMCuenta(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, False, False, 0, 0))
-        Assert.Empty(Dialogos)
+        CopiarVenta(primera, Valor("SELECT CODCENTRO FROM CONVENTAS WHERE CODCONVENTAS = @p0", primera))
+        CopiarVenta(primera, norte)
+        GenerarMultiIvaMultiCuentaPorCentro()
         Dim asentadas As DataTable = Filas("SELECT V.CODCENTRO, A.CODCENTRO AS CENTROASIENTO FROM CONVENTAS V INNER JOIN ASIENTOS A ON A.CODASIENTO = V.CODASIENTO WHERE V.CODEMPRESA = @p0", e.Codigo)
         Assert.Equal(3, asentadas.Rows.Count)
         Assert.All(asentadas.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(CDec(r("CODCENTRO")), CDec(r("CENTROASIENTO"))))
         Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    ''' <summary>
+    ''' GenerarMC's generation of the multi-account sales, grouped by cost centre, credits the VAT of every
+    ''' entry to the rates' debit VAT account, as it does for the last entry: the sale of CargarVenta and a
+    ''' copy of it in another centre, with the rates' credit account set apart.
+    ''' </summary>
+    <Fact>
+    Public Sub CadaAsientoDeLaGeneracionMultiIvaMultiCuentaAcreditaElIvaALaMismaCuenta()
+        CargarVenta()
+        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        CopiarVenta(Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo), norte)
+        Ejecutar("UPDATE IVA SET CUENTAHABER = @p0 WHERE CODEMPRESA = @p1", NuevaCuenta(e, "IVA A COBRAR"), e.Codigo)
+        GenerarMultiIvaMultiCuentaPorCentro()
+        Dim lineas As DataTable = Filas("SELECT D.CODPLANCUENTA, D.IMPORTEH FROM DETASIENTO D, ASIENTOS A WHERE D.CODASIENTO = A.CODASIENTO AND A.CODEMPRESA = @p0", e.Codigo)
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal({20000D, 5000D}, {CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ivaDebito)), CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ivaDebito5))})
     End Sub
 
     ''' <summary>
