@@ -120,12 +120,13 @@ Partial Public Class GenerarMC
                         CuentaANT = dr.Item("CUENTAD")
                         CanAsientos = CanAsientos + 1
 
-                        ' For each new group, this collects the unposted invoices (no CODASIENTO,
-                        ' ACCION 0) that match the enabled grouping keys and the same filters. It
+                        ' For each new group, this collects the unposted single-VAT invoices (no
+                        ' CODASIENTO, ACCION 0, with CODIVA and CUENTAD, as the reader takes them)
+                        ' that match the enabled grouping keys and the same filters. It
                         ' records them in detAsiento3 under the entry number so UpdateVentas can
                         ' link them after saving.
                         sql = "SELECT CV.CODCONVENTAS FROM CONVENTAS CV "
-                        sql &= " WHERE CV.CODASIENTO IS NULL AND CV.ACCION = 0 and CV.CODEMPRESA = " & EmpCodigo & " "
+                        sql &= " WHERE CV.CODASIENTO IS NULL AND CV.ACCION = 0 AND CV.CODIVA IS NOT NULL AND CV.CUENTAD IS NOT NULL and CV.CODEMPRESA = " & EmpCodigo & " "
                         If agruparCC Then
                             sql &= " AND CV.CODCENTRO = " & CCTMP & " "
                         End If

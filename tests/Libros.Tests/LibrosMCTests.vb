@@ -313,6 +313,25 @@ Public Class VentasMCTests
         Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
     End Sub
 
+    ''' <summary>
+    ''' GenerarMC's generation of the single-VAT sales links to its entry only the sales it posts: the
+    ''' multi-account sale of CargarVenta, in the same centre and month as a single-VAT sale, stays unposted.
+    ''' </summary>
+    <Fact>
+    Public Sub LaGeneracionMultiCuentaDelLibroIvaDejaSinAsientoLaVentaMultiCuenta()
+        CargarVenta()
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVAHABER = @p0 WHERE CODEMPRESA = @p1", ivaDebito, e.Codigo)
+        Dim multiCuenta As Object = Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Dim unIva As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, CODIVA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, CUENTAD, CUENTAH) " &
+                 "SELECT @p0, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, 1, 1, CODCLIENTE, FECCOMPROBANTE, 0, @p1, 0, 110000, 10000, 100000, @p2, @p3 FROM CONVENTAS WHERE CODCONVENTAS = @p4",
+                 unIva, codIva, clientes, ventasA, multiCuenta)
+        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentas(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, False))
+        Assert.Empty(Dialogos)
+        Assert.False(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", unIva)))
+        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", multiCuenta)))
+    End Sub
+
     ''' <summary>Copies the sale primera, its lines and its VAT lines, as a sale of the given cost centre.</summary>
     Private Shared Sub CopiarVenta(ByVal primera As Object, ByVal centro As Object)
         Dim copia As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
