@@ -97,11 +97,12 @@ Partial Public Class GenerarMC
                 detAsiento3 = New DataTable
                 MakeTable3()
                 While dr1.Read
-                    ' A new entry starts whenever any key whose agrupar flag is on differs from
-                    ' the previous row. The keys are compared as strings, and rows with equal keys
+                    ' A new entry starts on the first row and whenever any key whose agrupar flag
+                    ' is on differs from the previous row, so with no flag set every row goes into
+                    ' a single entry. The keys are compared as strings, and rows with equal keys
                     ' are added to the current entry. CanAsientos numbers the entries from 1
                     ' upward.
-                    If CCTMP <> dr.Item("CODCENTRO") And agruparCC = True Or TCANT <> dr.Item("CODCOMPROBANTE") And agruparTC = True Or MonedaANT <> dr.Item("CODMONEDA") And agruparM = True Or Cotizacion1ANT <> dr.Item("Cotizacion1") And agruparFC = True Or Cotizacion2ANT <> dr.Item("Cotizacion2") And agruparFC = True Then
+                    If CanAsientos = 0 Or CCTMP <> dr.Item("CODCENTRO") And agruparCC = True Or TCANT <> dr.Item("CODCOMPROBANTE") And agruparTC = True Or MonedaANT <> dr.Item("CODMONEDA") And agruparM = True Or Cotizacion1ANT <> dr.Item("Cotizacion1") And agruparFC = True Or Cotizacion2ANT <> dr.Item("Cotizacion2") And agruparFC = True Then
                         If DEBEGUARANI <> 0 Then
                             Call MakeDataSet(CanAsientos, "1010101001", "Pedro Acosta", DEBEGUARANI, "0", Comentario_Asiento, CuentaANT, 0, 1)
                             DEBEGUARANI = 0
@@ -216,7 +217,7 @@ Partial Public Class GenerarMC
                 CanAsientos = 0
 
                 While dr1.Read
-                    If CCTMP <> dr.Item("CODCENTRO") And agruparCC = True Or TCANT <> dr.Item("CODCOMPROBANTE") And agruparTC = True Or MonedaANT <> dr.Item("CODMONEDA") And agruparM = True Or Cotizacion1ANT <> dr.Item("Cotizacion1") And agruparFC = True Or Cotizacion2ANT <> dr.Item("Cotizacion2") And agruparFC = True Then
+                    If CanAsientos = 0 Or CCTMP <> dr.Item("CODCENTRO") And agruparCC = True Or TCANT <> dr.Item("CODCOMPROBANTE") And agruparTC = True Or MonedaANT <> dr.Item("CODMONEDA") And agruparM = True Or Cotizacion1ANT <> dr.Item("Cotizacion1") And agruparFC = True Or Cotizacion2ANT <> dr.Item("Cotizacion2") And agruparFC = True Then
                         If HABERGUARANI <> 0 Then
                             Call MakeDataSet(CanAsientos, "1010101001", "Pedro Acosta", "0", HABERGUARANI, Comentario_Asiento, CuentaANT, 0, 1)
                             HABERGUARANI = 0

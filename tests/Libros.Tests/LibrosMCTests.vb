@@ -290,23 +290,39 @@ Public Class VentasMCTests
     End Sub
 
     ''' <summary>
+    ''' Saves a single-VAT sale of 110.000 (10.000 of VAT) in the given cost centre, at the given rate and
+    ''' date, customers debited and sales A credited; returns its code.
+    ''' </summary>
+    Private Function VentaDeUnIva(ByVal centro As Object, ByVal cotizacion As Decimal, Optional ByVal fecha As Date = #3/15/2024#) As Long
+        Dim codigo As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, CODIVA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, CUENTAD, CUENTAH) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p5, 1, @p6, 0, @p7, 0, 110000, 10000, 100000, @p8, @p9)",
+                 codigo, e.Codigo, centro, Valor("SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p0", e.Codigo), e.Moneda, cotizacion, fecha, codIva, clientes, ventasA)
+        Return codigo
+    End Function
+
+    ''' <summary>
+    ''' Runs g's generation of the single-VAT sales of the month that starts on desde, dated its last day,
+    ''' with the grouping asked and IVA DEBITO as the VAT account; no dialog is shown.
+    ''' </summary>
+    Private Sub GenerarUnIva(ByVal g As sentGenerarMC.GenerarMC, ByVal agruparCC As Boolean, ByVal agruparFC As Boolean, Optional ByVal desde As Date = #3/1/2024#)
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVAHABER = @p0 WHERE CODEMPRESA = @p1", ivaDebito, e.Codigo)
+        Dim hasta As String = desde.AddMonths(1).AddDays(-1).ToString("dd/MM/yyyy")
+        ConDialogos(Sub() g.GenerarAsientosLibroVentas(e.Usuario, e.Codigo, e.Sucursal, desde.ToString("dd/MM/yyyy"), hasta, 0, 0, 0, hasta, "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, agruparCC, False, False, agruparFC))
+        Assert.Empty(Dialogos)
+    End Sub
+
+    ''' <summary>
     ''' GenerarMC's generation of the single-VAT sales, grouped by cost centre and rate: two sales of one
     ''' centre at rate 1 and one of another centre at rate 2 give one entry per group, each in the centre
     ''' and at the rate of its own sales.
     ''' </summary>
     <Fact>
     Public Sub CadaAsientoDeLaGeneracionMultiCuentaLlevaElCentroYLaCotizacionDeSusVentas()
-        Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVAHABER = @p0 WHERE CODEMPRESA = @p1", ivaDebito, e.Codigo)
         Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
         Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
-        Dim tipo As Object = Valor("SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p0", e.Codigo)
-        For Each venta As Object() In {New Object() {e.Centro, 1D}, New Object() {e.Centro, 1D}, New Object() {norte, 2D}}
-            Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, CODIVA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, CUENTAD, CUENTAH) " &
-                     "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p5, 1, @p6, 0, @p7, 0, 110000, 10000, 100000, @p8, @p9)",
-                     Siguiente("CODCONVENTAS", "CONVENTAS"), e.Codigo, venta(0), tipo, e.Moneda, venta(1), #3/15/2024#, codIva, clientes, ventasA)
-        Next
-        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentas(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, True))
-        Assert.Empty(Dialogos)
+        VentaDeUnIva(e.Centro, 1D) : VentaDeUnIva(e.Centro, 1D) : VentaDeUnIva(norte, 2D)
+        GenerarUnIva(New sentGenerarMC.GenerarMC(), True, True)
         Dim asentadas As DataTable = Filas("SELECT V.CODCENTRO, V.COTIZACION1, A.CODCENTRO AS CENTROASIENTO, A.COTIZACION1 AS COTIZACIONASIENTO FROM CONVENTAS V INNER JOIN ASIENTOS A ON A.CODASIENTO = V.CODASIENTO WHERE V.CODEMPRESA = @p0", e.Codigo)
         Assert.Equal(3, asentadas.Rows.Count)
         Assert.All(asentadas.Rows.Cast(Of DataRow), Sub(r) Assert.Equal({CDec(r("CODCENTRO")), CDec(r("COTIZACION1"))}, {CDec(r("CENTROASIENTO")), CDec(r("COTIZACIONASIENTO"))}))
@@ -320,16 +336,23 @@ Public Class VentasMCTests
     <Fact>
     Public Sub LaGeneracionMultiCuentaDelLibroIvaDejaSinAsientoLaVentaMultiCuenta()
         CargarVenta()
-        Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVAHABER = @p0 WHERE CODEMPRESA = @p1", ivaDebito, e.Codigo)
         Dim multiCuenta As Object = Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
-        Dim unIva As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
-        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, CODIVA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, CUENTAD, CUENTAH) " &
-                 "SELECT @p0, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, 1, 1, CODCLIENTE, FECCOMPROBANTE, 0, @p1, 0, 110000, 10000, 100000, @p2, @p3 FROM CONVENTAS WHERE CODCONVENTAS = @p4",
-                 unIva, codIva, clientes, ventasA, multiCuenta)
-        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentas(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, False))
-        Assert.Empty(Dialogos)
+        Dim unIva As Long = VentaDeUnIva(Valor("SELECT CODCENTRO FROM CONVENTAS WHERE CODCONVENTAS = @p0", multiCuenta), 1D)
+        GenerarUnIva(New sentGenerarMC.GenerarMC(), True, False)
         Assert.False(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", unIva)))
         Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", multiCuenta)))
+    End Sub
+
+    ''' <summary>GenerarMC's generation of the single-VAT sales with no grouping posts the two sales of the month in one balanced entry.</summary>
+    <Fact>
+    Public Sub LaGeneracionMultiCuentaDelLibroIvaSinAgruparAsientaLasVentasEnUnAsiento()
+        Dim ventas() As Long = {VentaDeUnIva(e.Centro, 1D), VentaDeUnIva(e.Centro, 1D)}
+        GenerarUnIva(New sentGenerarMC.GenerarMC(), False, False)
+        Dim codAsiento As Object = Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", ventas(0))
+        Assert.False(IsDBNull(codAsiento))
+        Assert.Equal(codAsiento, Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", ventas(1)))
+        Dim lineas As DataTable = Filas("SELECT IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0", codAsiento)
+        Assert.Equal({220000D, 220000D}, {CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", ""))})
     End Sub
 
     ''' <summary>Copies the sale primera, its lines and its VAT lines, as a sale of the given cost centre.</summary>
