@@ -96,6 +96,7 @@ Partial Public Class GenerarMC
                 End Try
                 detAsiento3 = New DataTable
                 MakeTable3()
+                CanAsientos = 0
                 While dr1.Read
                     ' A new entry starts on the first row and whenever any key whose agrupar flag
                     ' is on differs from the previous row, so with no flag set every row goes into

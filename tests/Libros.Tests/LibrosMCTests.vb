@@ -355,6 +355,20 @@ Public Class VentasMCTests
         Assert.Equal({220000D, 220000D}, {CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", ""))})
     End Sub
 
+    ''' <summary>One GenerarMC that generates the single-VAT sales of March and then those of April saves April's entry balanced, with its sale.</summary>
+    <Fact>
+    Public Sub UnaSegundaGeneracionMultiCuentaDelLibroIvaDejaSuAsientoBalanceado()
+        VentaDeUnIva(e.Centro, 1D)
+        Dim abril As Long = VentaDeUnIva(e.Centro, 1D, #4/15/2024#)
+        Dim g As New sentGenerarMC.GenerarMC()
+        GenerarUnIva(g, True, False)
+        GenerarUnIva(g, True, False, #4/1/2024#)
+        Dim codAsiento As Object = Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", abril)
+        Assert.False(IsDBNull(codAsiento))
+        Dim lineas As DataTable = Filas("SELECT IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0", codAsiento)
+        Assert.Equal({110000D, 110000D}, {CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", ""))})
+    End Sub
+
     ''' <summary>Copies the sale primera, its lines and its VAT lines, as a sale of the given cost centre.</summary>
     Private Shared Sub CopiarVenta(ByVal primera As Object, ByVal centro As Object)
         Dim copia As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
