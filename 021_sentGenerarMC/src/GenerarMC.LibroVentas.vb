@@ -389,16 +389,16 @@ Partial Public Class GenerarMC
         Try
             dr = cmdVentas.ExecuteReader
             While dr.Read
-                Dim gVentas As New sentGenerar.Generar
+                Dim gVentas As New GenerarMC
                 CodVenta = dr.Item("NUMVENTA")
                 Numero_Comprobante_Desde = CodVenta
                 Numero_Comprobante_Hasta = CodVenta
                 If primero = True Then
-                    CodAsiento = gVentas.GenerarAsientosLibroComprasMIvaMCuenta(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Proveedor, Fecha_Asiento, Comentario_Asiento, Codigo_Centro_De_Costos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante, candecimal)(1)
+                    CodAsiento = gVentas.GenerarAsientosLibroVentasMIvaMCuenta(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Proveedor, Fecha_Asiento, Comentario_Asiento, Codigo_Centro_De_Costos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante, candecimal)(1)
                     ArregloAsientos(1) = CodAsiento
                     primero = False
                 Else
-                    CodAsiento = gVentas.GenerarAsientosLibroComprasMIvaMCuenta(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Proveedor, Fecha_Asiento, Comentario_Asiento, Codigo_Centro_De_Costos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante, candecimal)(1)
+                    CodAsiento = gVentas.GenerarAsientosLibroVentasMIvaMCuenta(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Proveedor, Fecha_Asiento, Comentario_Asiento, Codigo_Centro_De_Costos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante, candecimal)(1)
                     ArregloAsientos(2) = CodAsiento
                 End If
             End While

@@ -369,6 +369,18 @@ Public Class VentasMCTests
         Assert.Equal({110000D, 110000D}, {CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", ""))})
     End Sub
 
+    ''' <summary>GenerarMC's generation of one entry per sale posts the multi-account sale of CargarVenta in a balanced entry of its own.</summary>
+    <Fact>
+    Public Sub LaGeneracionDeUnaVentaPorAsientoAsientaLaVenta()
+        CargarVenta()
+        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().Generarunaventaunasiento(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, False, False, False, False, False, 0, 0))
+        Assert.Empty(Dialogos)
+        Dim codAsiento As Object = Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Assert.False(IsDBNull(codAsiento))
+        Dim lineas As DataTable = Filas("SELECT IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0", codAsiento)
+        Assert.Equal({162500D, 162500D}, {CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", ""))})
+    End Sub
+
     ''' <summary>Copies the sale primera, its lines and its VAT lines, as a sale of the given cost centre.</summary>
     Private Shared Sub CopiarVenta(ByVal primera As Object, ByVal centro As Object)
         Dim copia As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
