@@ -750,8 +750,9 @@ Partial Public Class Generar
                 CotizacionRS.Replace(",", ".")
 
                 ' Element 0 of the returned array is used as the saved entry's code. A value of 0
-                ' means the save did not succeed.
-                Asiento = sentAsientos.GrabarAsiento(CodMonedaMatriz(AsientoUno), UsuCodigo, detAsiento3.Rows(AsientoUno - 1)("Centro"), SucCodigo, _
+                ' means the save did not succeed. detAsiento3 holds one row per voucher, so the
+                ' entry's centre comes from the first voucher linked to entry AsientoUno.
+                Asiento = sentAsientos.GrabarAsiento(CodMonedaMatriz(AsientoUno), UsuCodigo, detAsiento3.Select("Actual = " & AsientoUno)(0)("Centro"), SucCodigo, _
                             CodigoNuevo, EmpCodigo, Fecha_Asiento, _
                             CotizacionUS, CotizacionRS, _
                             0, 1, 0, _

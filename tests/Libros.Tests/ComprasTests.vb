@@ -21,7 +21,7 @@ Public Class ComprasTests
     ''' frmLibroCompraMultiCuentas, a cash line entered by mistake deleted with the Delete key, and saves it;
     ''' returns the popup's notice.
     ''' </summary>
-    Private Function CargarCompra(ByVal fecha As String, ByVal numero As String, Optional ByVal comentario As String = "") As String
+    Private Function CargarCompra(ByVal fecha As String, ByVal numero As String, Optional ByVal comentario As String = "", Optional ByVal centro As String = "1") As String
         Dim f As Form = Abrir(Of Contabilidad.frmLibroCompraMultiCuentas)()
         Ctl(Of Button)(f, "cmdNuevo").PerformClick()
         Escribir(f, "TextBox2", "1")
@@ -29,7 +29,7 @@ Public Class ComprasTests
         Escribir(f, "TextBox4", "P1")
         Ctl(Of TextBox)(f, "TextBox6").Text = fecha
         Escribir(f, "TextBox7", "1")
-        Escribir(f, "TextBox17", "1")
+        Escribir(f, "TextBox17", centro)
         Ctl(Of TextBox)(f, "TextBox18").Text = "1"
         Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(mercaderias), "CodTipoMovimiento", "Debe", "Grabado", "100000", "Comentario", comentario})
         Linea(f, "dgCuentas", "Cuenta", {"Cuenta", CStr(caja), "CodTipoMovimiento", "Haber", "Grabado", "1"})
@@ -111,6 +111,18 @@ Public Class ComprasTests
         Assert.Equal(10000D, CDec(lineas.Compute("SUM(IMPORTED)", "CODPLANCUENTA = " & ivaCredito)))
         Assert.Empty(lineas.Select("CODPLANCUENTA = " & ivaDebito))
         Assert.Equal(110000D, CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & proveedores)))
+    End Sub
+
+    ''' <summary>Grouped by centre, two purchases of centre 1 and one of centre 2 give two entries, each in its purchases' centre.</summary>
+    <Fact>
+    Public Sub CadaAsientoDeLaGeneracionLlevaElCentroDeSusCompras()
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO, PRIORIDAD) VALUES (@p0, @p1, '2', 'ADMINISTRACION', 0)", Siguiente("CODCENTRO", "CENTROCOSTO"), e.Codigo)
+        CargarCompra("15/03/2024", "001-001-0000001")
+        CargarCompra("15/03/2024", "001-001-0000002")
+        CargarCompra("15/03/2024", "001-001-0000003", "", "2")
+        Assert.StartsWith("Asientos Generados", Generar())
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONCOMPRAS C INNER JOIN ASIENTOS A ON A.CODASIENTO = C.CODASIENTO WHERE C.CODEMPRESA = @p0 AND A.CODCENTRO <> C.CODCENTRO", e.Codigo)))
     End Sub
 
     <Fact>
