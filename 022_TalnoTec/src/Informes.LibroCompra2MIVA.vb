@@ -389,8 +389,9 @@ Partial Public Class Informes
 
                 sql = ""
                 ' Summary per expense detail type and CODIVA for the month. Because of that
-                ' grouping a detail type can give two lines, one per CODIVA. MIVA and
-                ' GRAVADAINFRECALCULADO add up the per-rate lines converted by COTIZACION1.
+                ' grouping a detail type can give two lines, one per CODIVA. MIVA10 and MIVA5 add up
+                ' the 10% and 5% VAT lines of the line's vouchers, and GRAVADAINFRECALCULADO the
+                ' per-rate lines of the type's month, converted by COTIZACION1.
                 sql = " /*Resumen de un mes*/   SELECT DISTINCT(COM.CODTIPOGASTODET),  COM.CODIVA, " &
                       "  ISNULL((SELECT RTRIM(TIG.NUMTIPOGASTODET) AS NUMTIPOGASTODET FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET), '') AS NUMTIPOGASTODET,   " &
                       " ISNULL((SELECT RTRIM(TIG.DESTIPOGASTODET) AS DESTIPOGASTODET FROM TIPOGASTODET TIG WHERE  COM.CODTIPOGASTODET = TIG.CODTIPOGASTODET),'') AS DESTIPOGASTODET,  " &
@@ -400,17 +401,12 @@ Partial Public Class Informes
                       " )), '') AS DESTIPOGASTO,  " &
                       " SUM(COM.IMPORTEBASEIMPO) AS GRAVADAS,SUM(COM.IMPORTEBASEIMPO * COM.COTIZACION1) AS GRAVADASINF, " &
                       " SUM(COM.IMPORTEIVA)  AS IMPUESTOS, SUM(COM.IMPORTEIVA * COM.COTIZACION1)  AS IMPUESTOSINF, " &
-                      " ISNULL((SELECT SUM(M.IMPUESTO*C.COTIZACION1) FROM MAGICIVA M, IVA I,CONCOMPRAS C WHERE C.CODCONCOMPRA=M.CODCONCOMPRA AND M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 10.00000) " &
-                      " AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET " &
-                      " AND CONVERT(DATETIME, CO.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND " &
-                      " (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & " AND (YEAR(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = @Anio )),0) AS MIVA10, " &
+                      " ISNULL(SUM(MI.MIVA10 * COM.COTIZACION1),0) AS MIVA10, " &
                       " ISNULL((SELECT SUM(M.IMPORTE*C.COTIZACION1/I.COHEFICIENTE) FROM MAGICIVA M, IVA I,CONCOMPRAS C WHERE C.CODCONCOMPRA=M.CODCONCOMPRA AND M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 10.00000) " &
                       " AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET " &
                       " AND CONVERT(DATETIME, CO.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND " &
                       " (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & " AND (YEAR(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = @Anio )),0) AS GRAVADAINFRECALCULADO10, " &
-                      " ISNULL((SELECT SUM(M.IMPUESTO*C.COTIZACION1) FROM MAGICIVA M, IVA I, CONCOMPRAS C WHERE C.CODCONCOMPRA=M.CODCONCOMPRA AND M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 5.00000) " &
-                      " AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET AND CONVERT(DATETIME, CO.FECCOMPROBANTE, 103) BETWEEN " &
-                      " (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & " AND (YEAR(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = @Anio)),0) AS MIVA5, " &
+                      " ISNULL(SUM(MI.MIVA5 * COM.COTIZACION1),0) AS MIVA5, " &
                       " ISNULL((SELECT SUM(M.IMPORTE*C.COTIZACION1/I.COHEFICIENTE) FROM MAGICIVA M, IVA I, CONCOMPRAS C WHERE C.CODCONCOMPRA=M.CODCONCOMPRA AND M.CODIVA = I.CODIVA AND (I.PORCENTAJEIVA = 5.00000) " &
                       " AND M.CODCONCOMPRA IN (SELECT CO.CODCONCOMPRA FROM CONCOMPRAS CO WHERE CO.CODTIPOGASTODET = COM.CODTIPOGASTODET AND CONVERT(DATETIME, CO.FECCOMPROBANTE, 103) BETWEEN " &
                       " (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND  (MONTH(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = " & Meses & " AND (YEAR(CONVERT(DATETIME, CO.FECCOMPROBANTE, 103))) = @Anio)),0) AS GRAVADAINFRECALCULADO5, " &
@@ -418,6 +414,7 @@ Partial Public Class Informes
                       " SUM((COM.IMPORTEBASEIMPO + COM.IMPORTEIVA + COM.IMPORTEEXENTA)) AS TOTAL,  " &
                       " SUM(((COM.IMPORTEBASEIMPO * COM.COTIZACION1) + (COM.IMPORTEIVA * COM.COTIZACION1) + (COM.IMPORTEEXENTA * COM.COTIZACION1))) AS TOTALINF  " &
                       " FROM CONCOMPRAS COM  " &
+                      " LEFT JOIN (SELECT M.CODCONCOMPRA, SUM(CASE WHEN I.PORCENTAJEIVA = 10.00000 THEN M.IMPUESTO ELSE 0 END) AS MIVA10, SUM(CASE WHEN I.PORCENTAJEIVA = 5.00000 THEN M.IMPUESTO ELSE 0 END) AS MIVA5 FROM MAGICIVA M, IVA I WHERE M.CODIVA = I.CODIVA GROUP BY M.CODCONCOMPRA) MI ON MI.CODCONCOMPRA = COM.CODCONCOMPRA  " &
                       " WHERE COM.CODEMPRESA = " & EmpCodigo & "  " &
                      " AND CONVERT(DATETIME, COM.FECCOMPROBANTE, 103) BETWEEN  (CAST(@FechaDesde AS DATETIME)) AND  (CAST(@FechaHasta AS DATETIME)) AND " &
                       " (MONTH(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = " & Meses & " AND (YEAR(CONVERT(DATETIME, FECCOMPROBANTE, 103))) = @Anio "
@@ -496,9 +493,9 @@ Partial Public Class Informes
                     _currencyBox.TextoSQL(_currencyBox.Text)
                     FilaD.Item("Numero2") = _currencyBox.Text / FactorCambio
                     _currencyBox.Text = 0
-                    _currencyBox.Text = _detailReader.Item("IMPUESTOSINF")
+                    _currencyBox.Text = _detailReader.Item("MIVA5")
                     _currencyBox.TextoSQL(_currencyBox.Text)
-                    FilaD.Item("Numero2") = _currencyBox.Text / FactorCambio
+                    FilaD.Item("Numero7") = _currencyBox.Text / FactorCambio
                     iva = _detailReader.Item("IMPUESTOSINF")
 
 

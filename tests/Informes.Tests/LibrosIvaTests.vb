@@ -550,4 +550,40 @@ Public Class LibrosIvaTests
         Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).First(Function(f) Not IsDBNull(f("Numero4")))
         Assert.Equal({100000D, 10000D, 110000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero4"))})
     End Sub
+
+    ''' <summary>
+    ''' The month's summary of the purchase book with VAT of TalnoTec's Informes, one expense type with a
+    ''' multi-VAT voucher (10000 at 10%, 1000 at 5%) and a 10% voucher (5000): each CODIVA line shows its
+    ''' own VAT at 10% and at 5%.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroComprasConIva_resume_el_iva_de_cada_tasa()
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO"), gasto As Long = Siguiente("CODTIPOGASTODET", "TIPOGASTODET")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTO (CODTIPOGASTO, CODEMPRESA, NUMTIPOGASTO, DESTIPOGASTO) VALUES (@p0, @p1, '1', 'COMPRAS')", tipo, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '1', 'MERCADERIAS')", gasto, e.Codigo, tipo)
+        For Each c In {New With {.Iva = CObj(DBNull.Value), .Base = 120000, .Impuesto = 11000}, New With {.Iva = CObj(iva10), .Base = 50000, .Impuesto = 5000}}
+            Dim cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+            Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, CODIVA, CODTIPOGASTODET, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                     "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                     "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p0, @p0, @p9, 1, 1, 0, 0, @p10, @p11, @p12)",
+                     cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, c.Iva, gasto, #3/12/2024#, c.Base + c.Impuesto, c.Impuesto, c.Base)
+            If IsDBNull(c.Iva) Then
+                Impuestos("CODCONCOMPRA", cc)
+            Else
+                Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 55000, 5000)", Siguiente("CODMAGICIVA", "MAGICIVA"), cc, iva10)
+            End If
+        Next
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
+        Dim ds As DataSet
+        Using m As New Mensajes
+            ds = New TalnoTec.Informes().InfLibroCompra2MIVA(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, "", "", True, 1, False, 0, 0, 0, 0, "14", 0, 1)
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+
+        ' VAT 10% and VAT 5% of the summary's lines (the rows with no detail type in Campo10).
+        Assert.Equal({"5000 0", "10000 1000"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Where(Function(r) IsDBNull(r("Campo10")) AndAlso Not IsDBNull(r("Numero4"))).Select(
+                     Function(r) Dec(r("Numero2")).ToString("0") & " " & Dec(r("Numero7")).ToString("0")).OrderBy(Function(t) t.Length).ToArray())
+    End Sub
 End Class
