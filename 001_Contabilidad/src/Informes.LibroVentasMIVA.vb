@@ -209,10 +209,11 @@ Partial Public Class Informes
                                     For fila = 0 To (nrof2) Step 1
 
                                         monto_ivaDetalle = 0
+                                        monto_iva = 0
                                         ' porcentajeiva is a String. Under Option Strict Off the
                                         ' comparison with 10 or 5 is numeric, so "10.00" matches.
                                         ' A line with any other rate writes neither Numero2 nor
-                                        ' Numero7.
+                                        ' Numero7, and adds no base to monto_letras.
                                         porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                         monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                         cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")
@@ -304,6 +305,7 @@ Partial Public Class Informes
                                     nrof2 = dato.Tables("Table").Rows.Count - 1
                                     Dim porcentajeiva As String
                                     For fila = 0 To (nrof2) Step 1
+                                        monto_iva = 0
                                         porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                         monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                         cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")
@@ -361,6 +363,7 @@ Partial Public Class Informes
                                 Dim porcentajeiva As String
 
                                 For fila = 0 To (nrof2) Step 1
+                                    monto_iva = 0
                                     porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                     monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                     cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")
@@ -439,6 +442,7 @@ Partial Public Class Informes
                                 nrof2 = dato.Tables("Table").Rows.Count - 1
                                 Dim porcentajeiva As String
                                 For fila = 0 To (nrof2) Step 1
+                                    monto_iva = 0
                                     porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                     monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                     cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")
@@ -496,6 +500,7 @@ Partial Public Class Informes
                                     Dim porcentajeiva As String
 
                                     For fila = 0 To (nrof2) Step 1
+                                        monto_iva = 0
                                         porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                         monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                         cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")
@@ -566,6 +571,7 @@ Partial Public Class Informes
                                     Dim porcentajeiva As String
 
                                     For fila = 0 To (nrof2) Step 1
+                                        monto_iva = 0
                                         porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                         monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                         cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")
@@ -642,6 +648,7 @@ Partial Public Class Informes
                                     Dim porcentajeiva As String
 
                                     For fila = 0 To (nrof2) Step 1
+                                        monto_iva = 0
                                         porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                         monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                         cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")
@@ -711,6 +718,7 @@ Partial Public Class Informes
                                     Dim porcentajeiva As String
 
                                     For fila = 0 To (nrof2) Step 1
+                                        monto_iva = 0
                                         porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                         monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                         cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")
@@ -766,6 +774,7 @@ Partial Public Class Informes
                                 Dim porcentajeiva As String
 
                                 For fila = 0 To (nrof2) Step 1
+                                    monto_iva = 0
                                     porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                     monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                     cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")
@@ -845,6 +854,7 @@ Partial Public Class Informes
                                 Dim porcentajeiva As String
 
                                 For fila = 0 To (nrof2) Step 1
+                                    monto_iva = 0
                                     porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                     monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                     cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")
@@ -899,6 +909,7 @@ Partial Public Class Informes
                                     Dim porcentajeiva As String
 
                                     For fila = 0 To (nrof2) Step 1
+                                        monto_iva = 0
                                         porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                         monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                         cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")
@@ -968,6 +979,7 @@ Partial Public Class Informes
                                     Dim porcentajeiva As String
 
                                     For fila = 0 To (nrof2) Step 1
+                                        monto_iva = 0
                                         porcentajeiva = dato.Tables("Table").Rows(fila)("PORCENTAJEIVA")
                                         monto_ivaDetalle = dato.Tables("Table").Rows(fila)("IMPORTE")
                                         cohef = dato.Tables("Table").Rows(fila)("COHEFICIENTE")

@@ -45,7 +45,7 @@ Partial Public Class Informes
         ' after the header query.
         _connection = _connectionManager.Abrir
         ' BaseGravada accumulates a voucher's taxed base and is reset inside each branch before use.
-        ' BaseLinea holds the base of the latest 5% or 10% detail line.
+        ' BaseLinea holds the base of the current detail line, 0 unless it is at 5% or 10%.
         Dim BaseGravada As Decimal = 0
         Dim BaseLinea As Decimal = 0
         Dim Importeneto As Decimal = 0
@@ -174,6 +174,7 @@ Partial Public Class Informes
                                     ' runs. BaseGravada and both tax variables stay 0, and Numero2 and
                                     ' Numero7 keep the new row's initial values.
                                     For cont = 0 To vTotalRegistros
+                                        BaseLinea = 0
                                         Importeneto = 0
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
@@ -181,8 +182,8 @@ Partial Public Class Informes
                                         vPorcentaje = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA"))
                                         ' vTipoIVA is a String, so this comparison converts it to
                                         ' a number. A detail row whose percentage is neither 10
-                                        ' nor 5 sets neither tax variable nor
-                                        ' BaseLinea.
+                                        ' nor 5 sets neither tax variable, and its BaseLinea
+                                        ' stays 0.
                                         If vTipoIVA = 10 Then
                                             ' Splits a gross detail amount into base and tax. With
                                             ' IMPORTE 110,000, COTIZACION1 1 and COHEFICIENTE 1.1,
@@ -256,6 +257,7 @@ Partial Public Class Informes
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                     For cont = 0 To vTotalRegistros
+                                        BaseLinea = 0
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
                                         vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
@@ -308,6 +310,7 @@ Partial Public Class Informes
                                 vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                 For cont = 0 To vTotalRegistros
+                                    BaseLinea = 0
                                     vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                     Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
                                     vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
@@ -375,6 +378,7 @@ Partial Public Class Informes
                                 vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                 For cont = 0 To vTotalRegistros
+                                    BaseLinea = 0
                                     vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                     Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
                                     vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
@@ -428,6 +432,7 @@ Partial Public Class Informes
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                     For cont = 0 To vTotalRegistros
+                                        BaseLinea = 0
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
                                         vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
@@ -492,6 +497,7 @@ Partial Public Class Informes
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                     For cont = 0 To vTotalRegistros
+                                        BaseLinea = 0
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
                                         vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
@@ -562,6 +568,7 @@ Partial Public Class Informes
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                     For cont = 0 To vTotalRegistros
+                                        BaseLinea = 0
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
                                         vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
@@ -625,6 +632,7 @@ Partial Public Class Informes
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                     For cont = 0 To vTotalRegistros
+                                        BaseLinea = 0
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
                                         vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
@@ -675,6 +683,7 @@ Partial Public Class Informes
                                 vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                 For cont = 0 To vTotalRegistros
+                                    BaseLinea = 0
                                     vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                     Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
                                     vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
@@ -743,6 +752,7 @@ Partial Public Class Informes
                                 vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                 For cont = 0 To vTotalRegistros
+                                    BaseLinea = 0
                                     vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                     Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
                                     vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
@@ -793,6 +803,7 @@ Partial Public Class Informes
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                     For cont = 0 To vTotalRegistros
+                                        BaseLinea = 0
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
                                         vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))
@@ -865,6 +876,7 @@ Partial Public Class Informes
                                     vTotalRegistros = dtsAuxiliar.Tables("Table").Rows.Count - 1
 
                                     For cont = 0 To vTotalRegistros
+                                        BaseLinea = 0
                                         vTipoIVA = dtsAuxiliar.Tables("Table").Rows(cont)("PORCENTAJEIVA")
                                         Importeneto = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("IMPORTE"))
                                         vCoeficiente = CDec(dtsAuxiliar.Tables("Table").Rows(cont)("COHEFICIENTE"))

@@ -586,4 +586,44 @@ Public Class LibrosIvaTests
         Assert.Equal({"5000 0", "10000 1000"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Where(Function(r) IsDBNull(r("Campo10")) AndAlso Not IsDBNull(r("Numero4"))).Select(
                      Function(r) Dec(r("Numero2")).ToString("0") & " " & Dec(r("Numero7")).ToString("0")).OrderBy(Function(t) t.Length).ToArray())
     End Sub
+
+    ''' <summary>A multi-VAT sale of March 2024 with a line of 110000 at 10% and then an exempt line of 5000 (a VAT code of 0%).</summary>
+    Private Sub VentaConLineaExenta()
+        Dim exenta As Long = Siguiente("CODIVA", "IVA"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE) VALUES (@p0, @p1, '0', 'EXENTA', 0, 1)", exenta, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, '001-001-0000001', @p7, 1, 1, 0, 0, 5000, 110000, 10000, 100000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, CrearCliente(), comprobante, e.Moneda, #3/5/2024#)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 110000, 10000)", Siguiente("CODMAGICIVA", "MAGICIVA"), cv, iva10)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 5000, 0)", Siguiente("CODMAGICIVA", "MAGICIVA"), cv, exenta)
+    End Sub
+
+    ''' <summary>The Libro de Ventas MIVA takes the taxed base of the sale's 10% line alone: 100000, and 115000 in all.</summary>
+    <Fact>
+    Public Sub LibroVentasMIVA_no_suma_la_base_a_la_linea_exenta()
+        VentaConLineaExenta()
+
+        Dim r As DataRow = Mostrar(Of Contabilidad.RangoLibroVentas)("01/03/2024", "31/03/2024", "Libro de Ventas MIVA").Single()
+
+        ' Taxed, VAT 10%, exempt, total.
+        Assert.Equal({100000D, 10000D, 5000D, 115000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero3")), Dec(r("Numero4"))})
+    End Sub
+
+    ''' <summary>The same sale in the Libro de Ventas MIVA of TalnoTec's Informes, with factor 1 in the company's currency.</summary>
+    <Fact>
+    Public Sub LibroVentasMIVA_de_TalnoTec_no_suma_la_base_a_la_linea_exenta()
+        VentaConLineaExenta()
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
+        Dim ds As DataSet
+        Using m As New Mensajes
+            ds = New TalnoTec.Informes().InfLibroVentasMIVA(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, True, 1, False, 0, 0, 0, 0, "14", 0, 1, CInt(e.Moneda), CInt(e.Moneda), CInt(e.Moneda))
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).Single()
+
+        ' Taxed, VAT 10%, exempt, total.
+        Assert.Equal({100000D, 10000D, 5000D, 115000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero3")), Dec(r("Numero4"))})
+    End Sub
 End Class
