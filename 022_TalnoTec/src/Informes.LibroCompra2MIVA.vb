@@ -246,7 +246,7 @@ Partial Public Class Informes
                                     ' poriva1 is a string, so this comparison is numeric after
                                     ' conversion; a value of "10.00000" also matches.
                                     If poriva1 = 10 Then
-                                        impuesto10 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
+                                        impuesto10 = impuesto10 + dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
                                         _currencyBox.Text = Math.Round(impuesto10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         FilaD.Item("Numero2") = _currencyBox.Text / FactorCambio
@@ -258,7 +258,7 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If poriva1 = 5 Then
-                                        impuesto5 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
+                                        impuesto5 = impuesto5 + dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
                                         _currencyBox.Text = impuesto5
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         FilaD.Item("Numero7") = _currencyBox.Text / FactorCambio
@@ -312,7 +312,7 @@ Partial Public Class Informes
                                     cohe = dsiva.Tables("Table").Rows(CInt(x)).Item("COHEFICIENTE")
                                     poriva = dsiva.Tables("Table").Rows(CInt(x)).Item("PORCENTAJEIVA")
                                     If poriva1 = 10 Then
-                                        impuesto10 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
+                                        impuesto10 = impuesto10 + dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
                                         _currencyBox.Text = Math.Round(impuesto10, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         FilaD.Item("Numero2") = _currencyBox.Text / FactorCambio
@@ -321,7 +321,7 @@ Partial Public Class Informes
                                         End If
                                     End If
                                     If poriva1 = 5 Then
-                                        impuesto5 = dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
+                                        impuesto5 = impuesto5 + dsiva.Tables("Table").Rows(CInt(x)).Item("Impuesto") * _accountReader.Item("COTIZACION1")
                                         _currencyBox.Text = Math.Round(impuesto5, candecimales)
                                         _currencyBox.TextoSQL(_currencyBox.Text)
                                         FilaD.Item("Numero7") = _currencyBox.Text / FactorCambio

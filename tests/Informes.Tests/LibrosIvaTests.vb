@@ -626,4 +626,31 @@ Public Class LibrosIvaTests
         ' Taxed, VAT 10%, exempt, total.
         Assert.Equal({100000D, 10000D, 5000D, 115000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero3")), Dec(r("Numero4"))})
     End Sub
+
+    ''' <summary>The purchase book with VAT of TalnoTec's Informes adds up a multi-VAT voucher's two lines at 10%: 110000 and 55000 give 15000 VAT.</summary>
+    <Fact>
+    Public Sub LibroComprasConIva_suma_las_lineas_de_una_misma_tasa()
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO"), gasto As Long = Siguiente("CODTIPOGASTODET", "TIPOGASTODET"), cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTO (CODTIPOGASTO, CODEMPRESA, NUMTIPOGASTO, DESTIPOGASTO) VALUES (@p0, @p1, '1', 'COMPRAS')", tipo, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '1', 'MERCADERIAS')", gasto, e.Codigo, tipo)
+        Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, CODTIPOGASTODET, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '002-001-0000010', @p8, 1, 1, 0, 0, 165000, 15000, 150000)",
+                 cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, gasto, #3/12/2024#)
+        For Each importe In {110000, 55000}
+            Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, @p3, @p4)", Siguiente("CODMAGICIVA", "MAGICIVA"), cc, iva10, importe, importe / 11)
+        Next
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
+        Dim ds As DataSet
+        Using m As New Mensajes
+            ds = New TalnoTec.Informes().InfLibroCompra2MIVA(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, "", "", True, 1, False, 0, 0, 0, 0, "14", 0, 1)
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+
+        Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).First(Function(f) Not IsDBNull(f("Numero4")))
+        ' Taxed, VAT 10%, VAT 5%, total.
+        Assert.Equal({150000D, 15000D, 0D, 165000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero7")), Dec(r("Numero4"))})
+    End Sub
 End Class
