@@ -898,13 +898,16 @@ Partial Public Class GenerarMC
                 CotizacionAsiento2.Replace(",", ".")
 
                 'Funcion Para Generar Asientos
+                ' detAsiento3 holds one row per purchase, so the entry's centre and date come from
+                ' the first purchase linked to entry c1.
+                Dim filaGrupo As DataRow = detAsiento3.Select("Actual = " & c1)(0)
                 Resultado = sentAsientos.GrabarAsiento(ArrayCodMoneda(c1),
                                              UsuCodigo,
-                                             CLng(detAsiento3.Rows(c1 - 1).Item("Centro")),
+                                             CLng(filaGrupo.Item("Centro")),
                                              SucCodigo,
                                              numNuevoAsiento,
                                              EmpCodigo,
-                                             CDate(detAsiento3.Rows(c1 - 1).Item("Fecha")),
+                                             CDate(filaGrupo.Item("Fecha")),
                                              CDec(CotizacionAsiento1),
                                              CDec(CotizacionAsiento2),
                                              0,

@@ -116,13 +116,28 @@ Public Class ComprasTests
     ''' <summary>Grouped by centre, two purchases of centre 1 and one of centre 2 give two entries, each in its purchases' centre.</summary>
     <Fact>
     Public Sub CadaAsientoDeLaGeneracionLlevaElCentroDeSusCompras()
+        TresComprasEnDosCentros()
+        Assert.StartsWith("Asientos Generados", Generar())
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONCOMPRAS C INNER JOIN ASIENTOS A ON A.CODASIENTO = C.CODASIENTO WHERE C.CODEMPRESA = @p0 AND A.CODCENTRO <> C.CODCENTRO", e.Codigo)))
+    End Sub
+
+    ''' <summary>The same purchases through GenerarMC's generation: its second entry is saved in centre 2.</summary>
+    <Fact>
+    Public Sub CadaAsientoDeLaGeneracionMultiCuentaLlevaElCentroDeSusCompras()
+        TresComprasEnDosCentros()
+        Dim r() As String = New sentGenerarMC.GenerarMC().GenerarAsientosLibroComprasMIvaMCuenta(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "COMPRAS DE MARZO", 0, e.Moneda, 1, 0, True, True, True, True, True, False, 0, 0)
+        Assert.Equal({"1", "2"}, {r(1), r(2)})
+        Assert.Equal({"1", "2"}, {CStr(Valor("SELECT C.NUMCENTRO FROM CENTROCOSTO C INNER JOIN ASIENTOS A ON A.CODCENTRO = C.CODCENTRO WHERE A.CODEMPRESA = @p0 AND A.NUMASIENTO = 1", e.Codigo)).Trim(),
+                                  CStr(Valor("SELECT C.NUMCENTRO FROM CENTROCOSTO C INNER JOIN ASIENTOS A ON A.CODCENTRO = C.CODCENTRO WHERE A.CODEMPRESA = @p0 AND A.NUMASIENTO = 2", e.Codigo)).Trim()})
+    End Sub
+
+    ''' <summary>Two purchases of centre 1 and one of centre 2, all of 15/03/2024.</summary>
+    Private Sub TresComprasEnDosCentros()
         Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO, PRIORIDAD) VALUES (@p0, @p1, '2', 'ADMINISTRACION', 0)", Siguiente("CODCENTRO", "CENTROCOSTO"), e.Codigo)
         CargarCompra("15/03/2024", "001-001-0000001")
         CargarCompra("15/03/2024", "001-001-0000002")
         CargarCompra("15/03/2024", "001-001-0000003", "", "2")
-        Assert.StartsWith("Asientos Generados", Generar())
-        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
-        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONCOMPRAS C INNER JOIN ASIENTOS A ON A.CODASIENTO = C.CODASIENTO WHERE C.CODEMPRESA = @p0 AND A.CODCENTRO <> C.CODCENTRO", e.Codigo)))
     End Sub
 
     <Fact>
