@@ -7,8 +7,8 @@ Partial Public Class GenerarMC
     'DaTaTable Detalle
 
     ''' <summary>
-    ''' Builds one entry per group in two passes: debit lines first, then credit lines. Everything
-    ''' is saved in one transaction, and the result array returns the entry numbers.
+    ''' Builds one entry per group in two passes: debit lines first, then credit lines. A failed save
+    ''' undoes the entries saved before it, and the result array returns the entry numbers.
     ''' </summary>
     Public Function GenerarAsientosLibroVentas(ByVal UsuCodigo As Long, _
                                             ByVal EmpCodigo As Long, _
@@ -255,6 +255,8 @@ Partial Public Class GenerarMC
                 ArregloAsientos(i) = -1
             End If
 
+            ' Codes of the entries saved so far, by entry number.
+            Dim Guardados(CanAsientos) As Long
             While i <= CanAsientos
                 Dim codAsiento_De_Salida As Long
                 Dim CodigoSalida() As String
@@ -274,14 +276,22 @@ Partial Public Class GenerarMC
                 Dim filaGrupo As DataRow = detAsiento3.Select("Actual = " & i)(0)
                 CodigoSalida = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, filaGrupo.Item("Centro"), SucCodigo, codAsiento_De_Salida, EmpCodigo, Fecha_Asiento, filaGrupo.Item("Cotizacion1"), filaGrupo.Item("Cotizacion2"), 0, 1, 0, detAsiento2)
                 CodAsiento = CodigoSalida(0)
-                ' A code of 0 from GrabarAsiento rolls back every entry saved in this run. The
-                ' array returned still holds the numbers filled before the failure.
+                ' A code of 0 from GrabarAsiento means the entry was not saved. GrabarAsiento and
+                ' UpdateVentas commit on their own connections, so the rollback cannot undo the
+                ' entries saved before this one: they are reverted as the reversal does (sales
+                ' unlinked, entry deleted) and not returned.
                 If CodAsiento = 0 Then
+                    For k As Long = 1 To i - 1
+                        UpdateVentas(k, "NULL", 0)
+                        sentAsientos.EliminarAsiento(Guardados(k), UsuCodigo, EmpCodigo, 3)
+                        ArregloAsientos(k) = Nothing
+                    Next
                     Transaccion.Rollback("GenerarAsientosLibroVentas")
                     Return ArregloAsientos
                 End If
 
                 UpdateVentas(i, CodAsiento, 0, 0)
+                Guardados(i) = CodAsiento
                 ' The caller receives NUMASIENTO, the entry number looked up by the new code, not
                 ' the internal CODASIENTO.
                 ArregloAsientos(i) = sentFuncion.Descripcion_Tabla("NUMASIENTO", "ASIENTOS", "CODASIENTO", CodAsiento, EmpCodigo)

@@ -9,8 +9,8 @@ Partial Public Class GenerarMC
 
     ''' <summary>
     ''' Builds journal entries from unposted VAT sales. A credit pass and a debit pass fill
-    ''' lines per entry number, then each entry is saved in one transaction. Returns entry
-    ''' numbers in slots 1 to CanAsientos. Slot 0 is never used.
+    ''' lines per entry number, then each entry is saved; a failed save undoes the entries saved
+    ''' before it. Returns entry numbers in slots 1 to CanAsientos. Slot 0 is never used.
     ''' </summary>
     Public Function GenerarAsientosLibroVentasMIvaMCuenta(ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal SucCodigo As Long, ByVal Fecha_Comprobante_Desde As String, ByVal Fecha_Comprobante_Hasta As String, ByVal Numero_Comprobante_Desde As Long, ByVal Numero_Comprobante_Hasta As Long, ByVal Codigo_Cliente As Long, ByVal Fecha_Asiento As String, ByVal Comentario_Asiento As String, ByVal Codigo_Centro_De_Costos As Long, ByVal Codigo_De_Moneda As Long, ByVal Cotizacion1 As Decimal, ByVal Cotizacion2 As Decimal, ByVal Todos As Boolean, ByVal agruparCC As Boolean, ByVal agruparTC As Boolean, ByVal agruparM As Boolean, ByVal agruparFC As Boolean, ByVal generarUNO As Boolean, ByVal Codigo_De_Comprobante As Long, ByVal CanDecimal As Integer) As String()
 
@@ -681,6 +681,8 @@ Partial Public Class GenerarMC
             If generarUNO = True Then
                 Fecha_Asiento = fecha_comprobante
             End If
+            ' Codes of the entries saved so far, by entry number.
+            Dim Guardados(CanAsientos) As Long
             While Contador <= CanAsientos
                 Dim CodigoDeAsiento As Long
                 Dim CotizacionAsiento1 As String
@@ -713,11 +715,20 @@ Partial Public Class GenerarMC
                 CodAsiento = sentAsientos.GrabarAsiento(mon_codigo(Contador), UsuCodigo, detAsiento3.Select("Actual = " & Contador)(0)("Centro"), SucCodigo, CodigoDeAsiento, EmpCodigo, Fecha_Asiento, CotizacionAsiento1, CotizacionAsiento2, 0, 1, 0, detAsiento2)(0)
                 '---------------------------------------------------
                 If CodAsiento = 0 Then 'si no se genero el registro OC
+                    ' GrabarAsiento and UpdateBoletas commit on their own connections, so the
+                    ' rollback cannot undo the entries saved before this one: they are reverted as
+                    ' the reversal does (sales unlinked, entry deleted) and not returned.
+                    For k As Long = 1 To Contador - 1
+                        UpdateVentas(k, "NULL", 0)
+                        sentAsientos.EliminarAsiento(Guardados(k), UsuCodigo, EmpCodigo, 3)
+                        arAsientos(k) = Nothing
+                    Next
                     trans.Rollback("GenerarAsientosLibroVentas")
                     Return arAsientos  'yyy salgo
                 End If
                 '--------ACTUALIZO LA NUMERACION EN EL COMPROBANTE DE ORIGEN----------
                 UpdateBoletas(Contador, CodAsiento, 0, 0)
+                Guardados(Contador) = CodAsiento
                 '-----------------------------------------------------------
 
                 arAsientos(Contador) = Descripcion_Tabla("NUMASIENTO", "ASIENTOS", "CODASIENTO", CodAsiento, EmpCodigo)

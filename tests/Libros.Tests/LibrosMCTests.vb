@@ -343,6 +343,23 @@ Public Class VentasMCTests
         Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", multiCuenta)))
     End Sub
 
+    ''' <summary>
+    ''' GenerarMC's generation of the single-VAT sales, grouped by cost centre: when the second centre's
+    ''' entry can't be saved (its two sales add up past the amount column), the first centre's entry is
+    ''' undone too and no sale stays linked.
+    ''' </summary>
+    <Fact>
+    Public Sub UnAsientoMultiCuentaQueNoSeGrabaDeshaceLosAsientosGrabadosAntes()
+        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        VentaDeUnIva(e.Centro, 1D)
+        Ejecutar("UPDATE CONVENTAS SET IMPORTEGRABADA = 5500000000000, IMPORTEIVA = 500000000000, IMPORTEBASEIMPO = 5000000000000 WHERE CODCONVENTAS IN (@p0, @p1)", VentaDeUnIva(norte, 1D), VentaDeUnIva(norte, 1D))
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVAHABER = @p0 WHERE CODEMPRESA = @p1", ivaDebito, e.Codigo)
+        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentas(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, False))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONVENTAS WHERE CODEMPRESA = @p0 AND CODASIENTO IS NOT NULL", e.Codigo)))
+    End Sub
+
     ''' <summary>GenerarMC's generation of the single-VAT sales with no grouping posts the two sales of the month in one balanced entry.</summary>
     <Fact>
     Public Sub LaGeneracionMultiCuentaDelLibroIvaSinAgruparAsientaLasVentasEnUnAsiento()
@@ -395,6 +412,25 @@ Public Class VentasMCTests
     Private Sub GenerarMultiIvaMultiCuentaPorCentro()
         ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentasMIvaMCuenta(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, False, False, 0, 0))
         Assert.Empty(Dialogos)
+    End Sub
+
+    ''' <summary>
+    ''' GenerarMC's generation of the multi-account sales, grouped by cost centre: when the entry of two
+    ''' copies in another centre can't be saved (their sum passes the amount column), the entry of
+    ''' CargarVenta's sale is undone too and no sale stays linked.
+    ''' </summary>
+    <Fact>
+    Public Sub UnAsientoMultiIvaMultiCuentaQueNoSeGrabaDeshaceLosAsientosGrabadosAntes()
+        CargarVenta()
+        Dim primera As Object = Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        CopiarVenta(primera, norte) : CopiarVenta(primera, norte)
+        Ejecutar("UPDATE CONVENTASDETALLE SET IMPORTENETOGRAVADO = IMPORTENETOGRAVADO * 50000000 WHERE CODCONVENTAS IN (SELECT CODCONVENTAS FROM CONVENTAS WHERE CODCENTRO = @p0)", norte)
+        Ejecutar("UPDATE MAGICIVA SET IMPORTE = IMPORTE * 50000000, IMPUESTO = IMPUESTO * 50000000 WHERE CODCONVENTAS IN (SELECT CODCONVENTAS FROM CONVENTAS WHERE CODCENTRO = @p0)", norte)
+        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentasMIvaMCuenta(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, False, False, 0, 0))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONVENTAS WHERE CODEMPRESA = @p0 AND CODASIENTO IS NOT NULL", e.Codigo)))
     End Sub
 
     ''' <summary>
