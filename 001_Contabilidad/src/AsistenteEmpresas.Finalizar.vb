@@ -47,8 +47,8 @@ Partial Public Class AsistenteEmpresas
         ProgressBar1.PerformStep()
         ProgressBar1.PerformStep()
         ProgressBar1.PerformStep()
-        ' These checks run after twelve steps. On a blank field the bar stays partly filled and
-        ' the button stays enabled.
+        ' These checks run after twelve steps. On a blank field, or a rate that is not a number,
+        ' the bar stays partly filled and the button stays enabled.
         If empTextBox1.Text.Trim = "" Then
             Call Mensaje("Debe completar la descripción de la empresa")
             Exit Sub
@@ -59,6 +59,10 @@ Partial Public Class AsistenteEmpresas
         End If
         If sucTextBox2.Text.Trim = "" Then
             Call Mensaje("Debe completar la descripción de la sucursal")
+            Exit Sub
+        End If
+        If Not Decimal.TryParse(mon1TextBox4.Text, Nothing) Or Not Decimal.TryParse(mon1TextBox5.Text, Nothing) Or Not Decimal.TryParse(mon2TextBox4.Text, Nothing) Or Not Decimal.TryParse(mon2TextBox5.Text, Nothing) Then
+            Call Mensaje("Las cotizaciones de las monedas deben ser números")
             Exit Sub
         End If
         ProgressBar1.PerformStep()
@@ -128,15 +132,16 @@ Partial Public Class AsistenteEmpresas
         ProgressBar1.PerformStep()
         Dim codigoMoneda2 As Long = monedasent.Insertar(1, codigoUsuario, codigoEmpresa, mon2TextBox1.Text.Trim, mon2TextBox2.Text.Trim, 0, 2, mon2TextBox3.Text.Trim)
         ProgressBar1.PerformStep()
-        ' Convert.ToDecimal throws on empty or non-numeric text. By this point the company, user,
-        ' places and currencies are already saved. A rate of zero is never stored; it becomes 1.
+        ' The rates were checked as numbers before anything was saved. A rate of zero is never
+        ' stored; it becomes 1. They are typed as the culture writes them (7.000,5) and passed as
+        ' SQL reads them (7000.5).
         If Convert.ToDecimal(mon1TextBox5.Text) = 0 Then
             mon1TextBox5.Text = 1
         End If
         If Convert.ToDecimal(mon1TextBox4.Text) = 0 Then
             mon1TextBox4.Text = 1
         End If
-        cotizacionsent.Insertar(funFecha, codigoMoneda, codigoUsuario, codigoEmpresa, mon1TextBox5.Text, mon1TextBox4.Text)
+        cotizacionsent.Insertar(funFecha, codigoMoneda, codigoUsuario, codigoEmpresa, Str(Convert.ToDecimal(mon1TextBox5.Text)), Str(Convert.ToDecimal(mon1TextBox4.Text)))
         ProgressBar1.PerformStep()
         If Convert.ToDecimal(mon2TextBox5.Text) = 0 Then
             mon2TextBox5.Text = 1
@@ -144,7 +149,7 @@ Partial Public Class AsistenteEmpresas
         If Convert.ToDecimal(mon2TextBox4.Text) = 0 Then
             mon2TextBox4.Text = 1
         End If
-        cotizacionsent.Insertar(funFecha, codigoMoneda2, codigoUsuario, codigoEmpresa, mon2TextBox5.Text, mon2TextBox4.Text)
+        cotizacionsent.Insertar(funFecha, codigoMoneda2, codigoUsuario, codigoEmpresa, Str(Convert.ToDecimal(mon2TextBox5.Text)), Str(Convert.ToDecimal(mon2TextBox4.Text)))
         ProgressBar1.PerformStep()
         configuracionsent.Insertar(1, codigoUsuario, codigoEmpresa, "2", "2", codigoMoneda, codigoMoneda2, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", 8, 8, 8, 8, 8, 8, "dd/MM/aaaa", "", "", "", "", "", "", "", "", "", "", "", "", "0", "", "", "")
         ProgressBar1.PerformStep()

@@ -7,8 +7,8 @@ Partial Public Class GenerarMC
     'DaTaTable Detalle
 
     ''' <summary>
-    ''' Builds one entry per group in two passes: debit lines first, then credit lines. Everything
-    ''' is saved in one transaction, and the result array returns the entry numbers.
+    ''' Builds one entry per group in two passes: debit lines first, then credit lines. A failed save
+    ''' undoes the entries saved before it, and the result array returns the entry numbers.
     ''' </summary>
     Public Function GenerarAsientosLibroVentas(ByVal UsuCodigo As Long, _
                                             ByVal EmpCodigo As Long, _
@@ -96,12 +96,14 @@ Partial Public Class GenerarMC
                 End Try
                 detAsiento3 = New DataTable
                 MakeTable3()
+                CanAsientos = 0
                 While dr1.Read
-                    ' A new entry starts whenever any key whose agrupar flag is on differs from
-                    ' the previous row. The keys are compared as strings, and rows with equal keys
+                    ' A new entry starts on the first row and whenever any key whose agrupar flag
+                    ' is on differs from the previous row, so with no flag set every row goes into
+                    ' a single entry. The keys are compared as strings, and rows with equal keys
                     ' are added to the current entry. CanAsientos numbers the entries from 1
                     ' upward.
-                    If CCTMP <> dr.Item("CODCENTRO") And agruparCC = True Or TCANT <> dr.Item("CODCOMPROBANTE") And agruparTC = True Or MonedaANT <> dr.Item("CODMONEDA") And agruparM = True Or Cotizacion1ANT <> dr.Item("Cotizacion1") And agruparFC = True Or Cotizacion2ANT <> dr.Item("Cotizacion2") And agruparFC = True Then
+                    If CanAsientos = 0 Or CCTMP <> dr.Item("CODCENTRO") And agruparCC = True Or TCANT <> dr.Item("CODCOMPROBANTE") And agruparTC = True Or MonedaANT <> dr.Item("CODMONEDA") And agruparM = True Or Cotizacion1ANT <> dr.Item("Cotizacion1") And agruparFC = True Or Cotizacion2ANT <> dr.Item("Cotizacion2") And agruparFC = True Then
                         If DEBEGUARANI <> 0 Then
                             Call MakeDataSet(CanAsientos, "1010101001", "Pedro Acosta", DEBEGUARANI, "0", Comentario_Asiento, CuentaANT, 0, 1)
                             DEBEGUARANI = 0
@@ -120,12 +122,13 @@ Partial Public Class GenerarMC
                         CuentaANT = dr.Item("CUENTAD")
                         CanAsientos = CanAsientos + 1
 
-                        ' For each new group, this collects the unposted invoices (no CODASIENTO,
-                        ' ACCION 0) that match the enabled grouping keys and the same filters. It
+                        ' For each new group, this collects the unposted single-VAT invoices (no
+                        ' CODASIENTO, ACCION 0, with CODIVA and CUENTAD, as the reader takes them)
+                        ' that match the enabled grouping keys and the same filters. It
                         ' records them in detAsiento3 under the entry number so UpdateVentas can
                         ' link them after saving.
                         sql = "SELECT CV.CODCONVENTAS FROM CONVENTAS CV "
-                        sql &= " WHERE CV.CODASIENTO IS NULL AND CV.ACCION = 0 and CV.CODEMPRESA = " & EmpCodigo & " "
+                        sql &= " WHERE CV.CODASIENTO IS NULL AND CV.ACCION = 0 AND CV.CODIVA IS NOT NULL AND CV.CUENTAD IS NOT NULL and CV.CODEMPRESA = " & EmpCodigo & " "
                         If agruparCC Then
                             sql &= " AND CV.CODCENTRO = " & CCTMP & " "
                         End If
@@ -215,7 +218,7 @@ Partial Public Class GenerarMC
                 CanAsientos = 0
 
                 While dr1.Read
-                    If CCTMP <> dr.Item("CODCENTRO") And agruparCC = True Or TCANT <> dr.Item("CODCOMPROBANTE") And agruparTC = True Or MonedaANT <> dr.Item("CODMONEDA") And agruparM = True Or Cotizacion1ANT <> dr.Item("Cotizacion1") And agruparFC = True Or Cotizacion2ANT <> dr.Item("Cotizacion2") And agruparFC = True Then
+                    If CanAsientos = 0 Or CCTMP <> dr.Item("CODCENTRO") And agruparCC = True Or TCANT <> dr.Item("CODCOMPROBANTE") And agruparTC = True Or MonedaANT <> dr.Item("CODMONEDA") And agruparM = True Or Cotizacion1ANT <> dr.Item("Cotizacion1") And agruparFC = True Or Cotizacion2ANT <> dr.Item("Cotizacion2") And agruparFC = True Then
                         If HABERGUARANI <> 0 Then
                             Call MakeDataSet(CanAsientos, "1010101001", "Pedro Acosta", "0", HABERGUARANI, Comentario_Asiento, CuentaANT, 0, 1)
                             HABERGUARANI = 0
@@ -252,6 +255,8 @@ Partial Public Class GenerarMC
                 ArregloAsientos(i) = -1
             End If
 
+            ' Codes of the entries saved so far, by entry number.
+            Dim Guardados(CanAsientos) As Long
             While i <= CanAsientos
                 Dim codAsiento_De_Salida As Long
                 Dim CodigoSalida() As String
@@ -266,16 +271,27 @@ Partial Public Class GenerarMC
                 MakeTable2()
                 CrearDataTable(i, False, 0, 0, 0, 0, 0)
                 codAsiento_De_Salida = sentAsientos.NuevoAsiento(EmpCodigo)
-                CodigoSalida = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, detAsiento3.Rows(i - 1).Item("Centro"), SucCodigo, codAsiento_De_Salida, EmpCodigo, Fecha_Asiento, detAsiento3.Rows(i - 1).Item("Cotizacion1"), detAsiento3.Rows(i - 1).Item("Cotizacion2"), 0, 1, 0, detAsiento2)
+                ' detAsiento3 holds one row per invoice, so the entry's centre and rates come from
+                ' the first invoice linked to entry i.
+                Dim filaGrupo As DataRow = detAsiento3.Select("Actual = " & i)(0)
+                CodigoSalida = sentAsientos.GrabarAsiento(Codigo_De_Moneda, UsuCodigo, filaGrupo.Item("Centro"), SucCodigo, codAsiento_De_Salida, EmpCodigo, Fecha_Asiento, filaGrupo.Item("Cotizacion1"), filaGrupo.Item("Cotizacion2"), 0, 1, 0, detAsiento2)
                 CodAsiento = CodigoSalida(0)
-                ' A code of 0 from GrabarAsiento rolls back every entry saved in this run. The
-                ' array returned still holds the numbers filled before the failure.
+                ' A code of 0 from GrabarAsiento means the entry was not saved. GrabarAsiento and
+                ' UpdateVentas commit on their own connections, so the rollback cannot undo the
+                ' entries saved before this one: they are reverted as the reversal does (sales
+                ' unlinked, entry deleted) and not returned.
                 If CodAsiento = 0 Then
+                    For k As Long = 1 To i - 1
+                        UpdateVentas(k, "NULL", 0)
+                        sentAsientos.EliminarAsiento(Guardados(k), UsuCodigo, EmpCodigo, 3)
+                        ArregloAsientos(k) = Nothing
+                    Next
                     Transaccion.Rollback("GenerarAsientosLibroVentas")
                     Return ArregloAsientos
                 End If
 
                 UpdateVentas(i, CodAsiento, 0, 0)
+                Guardados(i) = CodAsiento
                 ' The caller receives NUMASIENTO, the entry number looked up by the new code, not
                 ' the internal CODASIENTO.
                 ArregloAsientos(i) = sentFuncion.Descripcion_Tabla("NUMASIENTO", "ASIENTOS", "CODASIENTO", CodAsiento, EmpCodigo)
@@ -383,16 +399,16 @@ Partial Public Class GenerarMC
         Try
             dr = cmdVentas.ExecuteReader
             While dr.Read
-                Dim gVentas As New sentGenerar.Generar
+                Dim gVentas As New GenerarMC
                 CodVenta = dr.Item("NUMVENTA")
                 Numero_Comprobante_Desde = CodVenta
                 Numero_Comprobante_Hasta = CodVenta
                 If primero = True Then
-                    CodAsiento = gVentas.GenerarAsientosLibroComprasMIvaMCuenta(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Proveedor, Fecha_Asiento, Comentario_Asiento, Codigo_Centro_De_Costos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante, candecimal)(1)
+                    CodAsiento = gVentas.GenerarAsientosLibroVentasMIvaMCuenta(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Proveedor, Fecha_Asiento, Comentario_Asiento, Codigo_Centro_De_Costos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante, candecimal)(1)
                     ArregloAsientos(1) = CodAsiento
                     primero = False
                 Else
-                    CodAsiento = gVentas.GenerarAsientosLibroComprasMIvaMCuenta(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Proveedor, Fecha_Asiento, Comentario_Asiento, Codigo_Centro_De_Costos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante, candecimal)(1)
+                    CodAsiento = gVentas.GenerarAsientosLibroVentasMIvaMCuenta(UsuCodigo, EmpCodigo, SucCodigo, Fecha_Comprobante_Desde, Fecha_Comprobante_Hasta, Numero_Comprobante_Desde, Numero_Comprobante_Hasta, Codigo_Proveedor, Fecha_Asiento, Comentario_Asiento, Codigo_Centro_De_Costos, Codigo_De_Moneda, Cotizacion1, Cotizacion2, Todos, agruparCC, agruparTC, agruparM, agruparFC, generarUNO, Codigo_De_Comprobante, candecimal)(1)
                     ArregloAsientos(2) = CodAsiento
                 End If
             End While

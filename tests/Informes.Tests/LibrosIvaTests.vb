@@ -550,4 +550,127 @@ Public Class LibrosIvaTests
         Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).First(Function(f) Not IsDBNull(f("Numero4")))
         Assert.Equal({100000D, 10000D, 110000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero4"))})
     End Sub
+
+    ''' <summary>
+    ''' The month's summary of the purchase book with VAT of TalnoTec's Informes, one expense type with a
+    ''' multi-VAT voucher (10000 at 10%, 1000 at 5%) and a 10% voucher (5000): each CODIVA line shows its
+    ''' own VAT at 10% and at 5%.
+    ''' </summary>
+    <Fact>
+    Public Sub LibroComprasConIva_resume_el_iva_de_cada_tasa()
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO"), gasto As Long = Siguiente("CODTIPOGASTODET", "TIPOGASTODET")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTO (CODTIPOGASTO, CODEMPRESA, NUMTIPOGASTO, DESTIPOGASTO) VALUES (@p0, @p1, '1', 'COMPRAS')", tipo, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '1', 'MERCADERIAS')", gasto, e.Codigo, tipo)
+        For Each c In {New With {.Iva = CObj(DBNull.Value), .Base = 120000, .Impuesto = 11000}, New With {.Iva = CObj(iva10), .Base = 50000, .Impuesto = 5000}}
+            Dim cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+            Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, CODIVA, CODTIPOGASTODET, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                     "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                     "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p0, @p0, @p9, 1, 1, 0, 0, @p10, @p11, @p12)",
+                     cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, c.Iva, gasto, #3/12/2024#, c.Base + c.Impuesto, c.Impuesto, c.Base)
+            If IsDBNull(c.Iva) Then
+                Impuestos("CODCONCOMPRA", cc)
+            Else
+                Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 55000, 5000)", Siguiente("CODMAGICIVA", "MAGICIVA"), cc, iva10)
+            End If
+        Next
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
+        Dim ds As DataSet
+        Using m As New Mensajes
+            ds = New TalnoTec.Informes().InfLibroCompra2MIVA(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, "", "", True, 1, False, 0, 0, 0, 0, "14", 0, 1)
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+
+        ' VAT 10% and VAT 5% of the summary's lines (the rows with no detail type in Campo10).
+        Assert.Equal({"5000 0", "10000 1000"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Where(Function(r) IsDBNull(r("Campo10")) AndAlso Not IsDBNull(r("Numero4"))).Select(
+                     Function(r) Dec(r("Numero2")).ToString("0") & " " & Dec(r("Numero7")).ToString("0")).OrderBy(Function(t) t.Length).ToArray())
+    End Sub
+
+    ''' <summary>A multi-VAT sale of March 2024 with a line of 110000 at 10% and then an exempt line of 5000 (a VAT code of 0%).</summary>
+    Private Sub VentaConLineaExenta()
+        Dim exenta As Long = Siguiente("CODIVA", "IVA"), cv As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO IVA (CODIVA, CODEMPRESA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE) VALUES (@p0, @p1, '0', 'EXENTA', 0, 1)", exenta, e.Codigo)
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODCLIENTE, CODCOMPROBANTE, CODMONEDA, NUMVENTA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ANULADO, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, '001-001-0000001', @p7, 1, 1, 0, 0, 5000, 110000, 10000, 100000)",
+                 cv, e.Codigo, e.Sucursal, e.Centro, CrearCliente(), comprobante, e.Moneda, #3/5/2024#)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 110000, 10000)", Siguiente("CODMAGICIVA", "MAGICIVA"), cv, iva10)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 5000, 0)", Siguiente("CODMAGICIVA", "MAGICIVA"), cv, exenta)
+    End Sub
+
+    ''' <summary>The Libro de Ventas MIVA takes the taxed base of the sale's 10% line alone: 100000, and 115000 in all.</summary>
+    <Fact>
+    Public Sub LibroVentasMIVA_no_suma_la_base_a_la_linea_exenta()
+        VentaConLineaExenta()
+
+        Dim r As DataRow = Mostrar(Of Contabilidad.RangoLibroVentas)("01/03/2024", "31/03/2024", "Libro de Ventas MIVA").Single()
+
+        ' Taxed, VAT 10%, exempt, total.
+        Assert.Equal({100000D, 10000D, 5000D, 115000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero3")), Dec(r("Numero4"))})
+    End Sub
+
+    ''' <summary>The same sale in the Libro de Ventas MIVA of TalnoTec's Informes, with factor 1 in the company's currency.</summary>
+    <Fact>
+    Public Sub LibroVentasMIVA_de_TalnoTec_no_suma_la_base_a_la_linea_exenta()
+        VentaConLineaExenta()
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
+        Dim ds As DataSet
+        Using m As New Mensajes
+            ds = New TalnoTec.Informes().InfLibroVentasMIVA(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, True, 1, False, 0, 0, 0, 0, "14", 0, 1, CInt(e.Moneda), CInt(e.Moneda), CInt(e.Moneda))
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+        Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).Single()
+
+        ' Taxed, VAT 10%, exempt, total.
+        Assert.Equal({100000D, 10000D, 5000D, 115000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero3")), Dec(r("Numero4"))})
+    End Sub
+
+    ''' <summary>The purchase book with VAT of TalnoTec's Informes adds up a multi-VAT voucher's two lines at 10%: 110000 and 55000 give 15000 VAT.</summary>
+    <Fact>
+    Public Sub LibroComprasConIva_suma_las_lineas_de_una_misma_tasa()
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO"), gasto As Long = Siguiente("CODTIPOGASTODET", "TIPOGASTODET"), cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTO (CODTIPOGASTO, CODEMPRESA, NUMTIPOGASTO, DESTIPOGASTO) VALUES (@p0, @p1, '1', 'COMPRAS')", tipo, e.Codigo)
+        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '1', 'MERCADERIAS')", gasto, e.Codigo, tipo)
+        Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, CODTIPOGASTODET, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                 "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '002-001-0000010', @p8, 1, 1, 0, 0, 165000, 15000, 150000)",
+                 cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, gasto, #3/12/2024#)
+        For Each importe In {110000, 55000}
+            Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, @p3, @p4)", Siguiente("CODMAGICIVA", "MAGICIVA"), cc, iva10, importe, importe / 11)
+        Next
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
+        Dim ds As DataSet
+        Using m As New Mensajes
+            ds = New TalnoTec.Informes().InfLibroCompra2MIVA(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, "", "", True, 1, False, 0, 0, 0, 0, "14", 0, 1)
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+        End Using
+
+        Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).First(Function(f) Not IsDBNull(f("Numero4")))
+        ' Taxed, VAT 10%, VAT 5%, total.
+        Assert.Equal({150000D, 15000D, 0D, 165000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero7")), Dec(r("Numero4"))})
+    End Sub
+
+    ''' <summary>The same two vouchers in the purchase control report of TalnoTec's Informes, run for March and then with no dates.</summary>
+    <Fact>
+    Public Sub LibroComprasControl_de_TalnoTec_repetido_sin_fechas_lista_todo()
+        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
+        For Each c In {New With {.Num = "002-001-0000010", .Fecha = #3/12/2024#}, New With {.Num = "002-001-0000011", .Fecha = #4/1/2024#}}
+            Dim cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+            Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
+                     "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                     "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, @p7, @p8, 1, 1, 0, 5000, 0, 0, 0)",
+                     cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, c.Num, c.Fecha)
+        Next
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
+        Dim inf As New TalnoTec.Informes
+        inf.InfLibroCompraControl(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, 0, 0, 0, "", "", 0, True, 1, False, 0, 0, 0, 0, "14", 1, CInt(e.Moneda))
+        Dim ds As DataSet = inf.InfLibroCompraControl(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "", "", 0, 0, 0, 0, "", "", 0, True, 1, False, 0, 0, 0, 0, "14", 1, CInt(e.Moneda))
+
+        Assert.Equal({"002-001-0000010", "002-001-0000011"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1")).Trim).ToArray())
+    End Sub
 End Class

@@ -152,10 +152,11 @@ Public Class VentasMCTests
         Assert.Equal({codIva, codIva5}, iva.Rows.Cast(Of DataRow).Select(Function(r) CLng(r(0))).ToArray())
         Assert.Equal({110000D, 10000D, 52500D, 2500D}, {CDec(iva.Rows(0)(1)), CDec(iva.Rows(0)(2)), CDec(iva.Rows(1)(1)), CDec(iva.Rows(1)(2))})
 
-        ' Found again by its code, as the search does.
+        ' Found again by its code, as the search does, with its branch (code and number differ) named.
         Dim g As Form = Abrir(Of Contabilidad.LibroVentasMulticuentas)()
         Llamar(g, "AsignarDataBindsBuscar", CLng(cod))
         Assert.Equal("001-001-0000001", Ctl(Of TextBox)(g, "TextBox3").Text.Trim())
+        Assert.Equal("CASA CENTRAL", Ctl(Of Control)(g, "Label40").Text.Trim())
         Assert.Equal("162.500", Ctl(Of Control)(g, "TxtMoneda4").Text)
         Assert.Equal(3, CType(Ctl(Of DataGrid)(g, "dgDetalle").DataSource, DataTable).Rows.Count)
 
@@ -265,6 +266,20 @@ Public Class VentasMCTests
         Assert.Equal("01234567", CStr(Valor("SELECT NROTIMBRADO FROM CONVENTAS WHERE CODCONVENTAS = @p0", cod)))
     End Sub
 
+    ''' <summary>A change whose account line can't be stored (its comment is longer than its column) is rolled back and ModificarMC says so: it returns False and the sale keeps what it had.</summary>
+    <Fact>
+    Public Sub ModificarMCConUnaLineaQueNoSeGrabaDevuelveFalse()
+        Dim cod As String = Nothing
+        ConDialogos(Sub() cod = New SentLibroVentasMultiCuentas.LibroVentasMC().InsertarMIVA(0, e.Usuario, e.Codigo, "1", CStr(e.Sucursal), CStr(e.Moneda), "1", "0", "0", "001-001-0000001", "15/03/2024", "0", "0", "0", "0", "0", "1", "1", "0", 1, "", "", 0, "", "", 0,
+                    New DataTable, New DataTable, 0, 1, 1, 1, 0, "07654321", 0, "NULL", "NULL", "NULL", "NULL", "", "")(0))
+        Dim lineas As New DataTable
+        For Each columna As String In {"Codigo", "Exenta", "Gravada", "CodTipo", "Comentario"} : lineas.Columns.Add(columna) : Next
+        lineas.Rows.Add(CStr(clientes), "0", "162500", "0", New String("X"c, 100))
+        Assert.False(New SentLibroVentasMultiCuentas.LibroVentasMC().ModificarMC(CLng(cod), e.Usuario, e.Codigo, "1", CStr(e.Sucursal), CStr(e.Moneda), "1", "0", "0", "001-001-0000001", "15/03/2024", "0", "0", "0", "0", "0", "1", "1", "0", 1, "", "", 0, "", "", 0,
+                    New DataTable, lineas, 0, 1, 1, 1, 0, "01234567", 0, "NULL", "NULL", "NULL", "NULL", "", ""))
+        Assert.Equal("07654321", CStr(Valor("SELECT NROTIMBRADO FROM CONVENTAS WHERE CODCONVENTAS = @p0", cod)))
+    End Sub
+
     ''' <summary>DsRecorrerDescripcionMIVAMC with no sale given returns no VAT lines and shows no error.</summary>
     <Fact>
     Public Sub LasLineasDeIvaSinVentaNoDanError()
@@ -272,6 +287,188 @@ Public Class VentasMCTests
         ConDialogos(Sub() ds = New SentLibroVentasMultiCuentas.LibroVentasMC().DsRecorrerDescripcionMIVAMC())
         Assert.Empty(Dialogos)
         Assert.Equal(0, ds.Tables(0).Rows.Count)
+    End Sub
+
+    ''' <summary>
+    ''' Saves a single-VAT sale of 110.000 (10.000 of VAT) in the given cost centre, at the given rate and
+    ''' date, customers debited and sales A credited; returns its code.
+    ''' </summary>
+    Private Function VentaDeUnIva(ByVal centro As Object, ByVal cotizacion As Decimal, Optional ByVal fecha As Date = #3/15/2024#) As Long
+        Dim codigo As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, CODIVA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO, CUENTAD, CUENTAH) " &
+                 "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p5, 1, @p6, 0, @p7, 0, 110000, 10000, 100000, @p8, @p9)",
+                 codigo, e.Codigo, centro, Valor("SELECT CODCOMPROBANTE FROM TIPOCOMPROBANTE WHERE CODEMPRESA = @p0", e.Codigo), e.Moneda, cotizacion, fecha, codIva, clientes, ventasA)
+        Return codigo
+    End Function
+
+    ''' <summary>
+    ''' Runs g's generation of the single-VAT sales of the month that starts on desde, dated its last day,
+    ''' with the grouping asked and IVA DEBITO as the VAT account; no dialog is shown.
+    ''' </summary>
+    Private Sub GenerarUnIva(ByVal g As sentGenerarMC.GenerarMC, ByVal agruparCC As Boolean, ByVal agruparFC As Boolean, Optional ByVal desde As Date = #3/1/2024#)
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVAHABER = @p0 WHERE CODEMPRESA = @p1", ivaDebito, e.Codigo)
+        Dim hasta As String = desde.AddMonths(1).AddDays(-1).ToString("dd/MM/yyyy")
+        ConDialogos(Sub() g.GenerarAsientosLibroVentas(e.Usuario, e.Codigo, e.Sucursal, desde.ToString("dd/MM/yyyy"), hasta, 0, 0, 0, hasta, "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, agruparCC, False, False, agruparFC))
+        Assert.Empty(Dialogos)
+    End Sub
+
+    ''' <summary>
+    ''' GenerarMC's generation of the single-VAT sales, grouped by cost centre and rate: two sales of one
+    ''' centre at rate 1 and one of another centre at rate 2 give one entry per group, each in the centre
+    ''' and at the rate of its own sales.
+    ''' </summary>
+    <Fact>
+    Public Sub CadaAsientoDeLaGeneracionMultiCuentaLlevaElCentroYLaCotizacionDeSusVentas()
+        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        VentaDeUnIva(e.Centro, 1D) : VentaDeUnIva(e.Centro, 1D) : VentaDeUnIva(norte, 2D)
+        GenerarUnIva(New sentGenerarMC.GenerarMC(), True, True)
+        Dim asentadas As DataTable = Filas("SELECT V.CODCENTRO, V.COTIZACION1, A.CODCENTRO AS CENTROASIENTO, A.COTIZACION1 AS COTIZACIONASIENTO FROM CONVENTAS V INNER JOIN ASIENTOS A ON A.CODASIENTO = V.CODASIENTO WHERE V.CODEMPRESA = @p0", e.Codigo)
+        Assert.Equal(3, asentadas.Rows.Count)
+        Assert.All(asentadas.Rows.Cast(Of DataRow), Sub(r) Assert.Equal({CDec(r("CODCENTRO")), CDec(r("COTIZACION1"))}, {CDec(r("CENTROASIENTO")), CDec(r("COTIZACIONASIENTO"))}))
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    ''' <summary>
+    ''' GenerarMC's generation of the single-VAT sales links to its entry only the sales it posts: the
+    ''' multi-account sale of CargarVenta, in the same centre and month as a single-VAT sale, stays unposted.
+    ''' </summary>
+    <Fact>
+    Public Sub LaGeneracionMultiCuentaDelLibroIvaDejaSinAsientoLaVentaMultiCuenta()
+        CargarVenta()
+        Dim multiCuenta As Object = Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Dim unIva As Long = VentaDeUnIva(Valor("SELECT CODCENTRO FROM CONVENTAS WHERE CODCONVENTAS = @p0", multiCuenta), 1D)
+        GenerarUnIva(New sentGenerarMC.GenerarMC(), True, False)
+        Assert.False(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", unIva)))
+        Assert.True(IsDBNull(Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", multiCuenta)))
+    End Sub
+
+    ''' <summary>
+    ''' GenerarMC's generation of the single-VAT sales, grouped by cost centre: when the second centre's
+    ''' entry can't be saved (its two sales add up past the amount column), the first centre's entry is
+    ''' undone too and no sale stays linked.
+    ''' </summary>
+    <Fact>
+    Public Sub UnAsientoMultiCuentaQueNoSeGrabaDeshaceLosAsientosGrabadosAntes()
+        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        VentaDeUnIva(e.Centro, 1D)
+        Ejecutar("UPDATE CONVENTAS SET IMPORTEGRABADA = 5500000000000, IMPORTEIVA = 500000000000, IMPORTEBASEIMPO = 5000000000000 WHERE CODCONVENTAS IN (@p0, @p1)", VentaDeUnIva(norte, 1D), VentaDeUnIva(norte, 1D))
+        Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVAHABER = @p0 WHERE CODEMPRESA = @p1", ivaDebito, e.Codigo)
+        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentas(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, False))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONVENTAS WHERE CODEMPRESA = @p0 AND CODASIENTO IS NOT NULL", e.Codigo)))
+    End Sub
+
+    ''' <summary>GenerarMC's generation of the single-VAT sales with no grouping posts the two sales of the month in one balanced entry.</summary>
+    <Fact>
+    Public Sub LaGeneracionMultiCuentaDelLibroIvaSinAgruparAsientaLasVentasEnUnAsiento()
+        Dim ventas() As Long = {VentaDeUnIva(e.Centro, 1D), VentaDeUnIva(e.Centro, 1D)}
+        GenerarUnIva(New sentGenerarMC.GenerarMC(), False, False)
+        Dim codAsiento As Object = Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", ventas(0))
+        Assert.False(IsDBNull(codAsiento))
+        Assert.Equal(codAsiento, Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", ventas(1)))
+        Dim lineas As DataTable = Filas("SELECT IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0", codAsiento)
+        Assert.Equal({220000D, 220000D}, {CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", ""))})
+    End Sub
+
+    ''' <summary>One GenerarMC that generates the single-VAT sales of March and then those of April saves April's entry balanced, with its sale.</summary>
+    <Fact>
+    Public Sub UnaSegundaGeneracionMultiCuentaDelLibroIvaDejaSuAsientoBalanceado()
+        VentaDeUnIva(e.Centro, 1D)
+        Dim abril As Long = VentaDeUnIva(e.Centro, 1D, #4/15/2024#)
+        Dim g As New sentGenerarMC.GenerarMC()
+        GenerarUnIva(g, True, False)
+        GenerarUnIva(g, True, False, #4/1/2024#)
+        Dim codAsiento As Object = Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODCONVENTAS = @p0", abril)
+        Assert.False(IsDBNull(codAsiento))
+        Dim lineas As DataTable = Filas("SELECT IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0", codAsiento)
+        Assert.Equal({110000D, 110000D}, {CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", ""))})
+    End Sub
+
+    ''' <summary>GenerarMC's generation of one entry per sale posts the multi-account sale of CargarVenta in a balanced entry of its own.</summary>
+    <Fact>
+    Public Sub LaGeneracionDeUnaVentaPorAsientoAsientaLaVenta()
+        CargarVenta()
+        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().Generarunaventaunasiento(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, False, False, False, False, False, 0, 0))
+        Assert.Empty(Dialogos)
+        Dim codAsiento As Object = Valor("SELECT CODASIENTO FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Assert.False(IsDBNull(codAsiento))
+        Dim lineas As DataTable = Filas("SELECT IMPORTED, IMPORTEH FROM DETASIENTO WHERE CODASIENTO = @p0", codAsiento)
+        Assert.Equal({162500D, 162500D}, {CDec(lineas.Compute("SUM(IMPORTED)", "")), CDec(lineas.Compute("SUM(IMPORTEH)", ""))})
+    End Sub
+
+    ''' <summary>Copies the sale primera, its lines and its VAT lines, as a sale of the given cost centre.</summary>
+    Private Shared Sub CopiarVenta(ByVal primera As Object, ByVal centro As Object)
+        Dim copia As Long = Siguiente("CODCONVENTAS", "CONVENTAS")
+        Ejecutar("INSERT INTO CONVENTAS (CODCONVENTAS, CODEMPRESA, CODCENTRO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, ANULADO, NUMVENTA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
+                 "SELECT @p0, CODEMPRESA, @p1, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, CODCLIENTE, FECCOMPROBANTE, ACCION, ANULADO, NUMVENTA, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO FROM CONVENTAS WHERE CODCONVENTAS = @p2", copia, centro, primera)
+        Ejecutar("INSERT INTO CONVENTASDETALLE (CODCONVENTAS, CONLINEA, CODPLANCUENTA, COMENTARIO, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO) " &
+                 "SELECT @p0, CONLINEA, CODPLANCUENTA, COMENTARIO, IMPORTEEXENTO, IMPORTENETOGRAVADO, TIPOMOVIMIENTO FROM CONVENTASDETALLE WHERE CODCONVENTAS = @p1", copia, primera)
+        Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONVENTAS, CODIVA, IMPORTE, IMPUESTO) SELECT CODMAGICIVA, @p0, CODIVA, IMPORTE, IMPUESTO FROM MAGICIVA WHERE CODCONVENTAS = @p1", copia, primera)
+    End Sub
+
+    ''' <summary>GenerarMC's generation of the multi-account sales of March, grouped by cost centre; no dialog is shown.</summary>
+    Private Sub GenerarMultiIvaMultiCuentaPorCentro()
+        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentasMIvaMCuenta(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, False, False, 0, 0))
+        Assert.Empty(Dialogos)
+    End Sub
+
+    ''' <summary>
+    ''' GenerarMC's generation of the multi-account sales, grouped by cost centre: when the entry of two
+    ''' copies in another centre can't be saved (their sum passes the amount column), the entry of
+    ''' CargarVenta's sale is undone too and no sale stays linked.
+    ''' </summary>
+    <Fact>
+    Public Sub UnAsientoMultiIvaMultiCuentaQueNoSeGrabaDeshaceLosAsientosGrabadosAntes()
+        CargarVenta()
+        Dim primera As Object = Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        CopiarVenta(primera, norte) : CopiarVenta(primera, norte)
+        Ejecutar("UPDATE CONVENTASDETALLE SET IMPORTENETOGRAVADO = IMPORTENETOGRAVADO * 50000000 WHERE CODCONVENTAS IN (SELECT CODCONVENTAS FROM CONVENTAS WHERE CODCENTRO = @p0)", norte)
+        Ejecutar("UPDATE MAGICIVA SET IMPORTE = IMPORTE * 50000000, IMPUESTO = IMPUESTO * 50000000 WHERE CODCONVENTAS IN (SELECT CODCONVENTAS FROM CONVENTAS WHERE CODCENTRO = @p0)", norte)
+        ConDialogos(Sub() Call New sentGenerarMC.GenerarMC().GenerarAsientosLibroVentasMIvaMCuenta(e.Usuario, e.Codigo, e.Sucursal, "01/03/2024", "31/03/2024", 0, 0, 0, "31/03/2024", "VENTAS", e.Centro, e.Moneda, 1D, 1D, True, True, False, False, False, False, 0, 0))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM CONVENTAS WHERE CODEMPRESA = @p0 AND CODASIENTO IS NOT NULL", e.Codigo)))
+    End Sub
+
+    ''' <summary>
+    ''' GenerarMC's generation of the multi-account sales, grouped by cost centre: the sale of CargarVenta
+    ''' and a copy of it in its centre, and a copy in another centre, give one entry per centre, each in
+    ''' the centre of its own sales.
+    ''' </summary>
+    <Fact>
+    Public Sub CadaAsientoDeLaGeneracionMultiIvaMultiCuentaLlevaElCentroDeSusVentas()
+        CargarVenta()
+        Dim primera As Object = Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
+        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        CopiarVenta(primera, Valor("SELECT CODCENTRO FROM CONVENTAS WHERE CODCONVENTAS = @p0", primera))
+        CopiarVenta(primera, norte)
+        GenerarMultiIvaMultiCuentaPorCentro()
+        Dim asentadas As DataTable = Filas("SELECT V.CODCENTRO, A.CODCENTRO AS CENTROASIENTO FROM CONVENTAS V INNER JOIN ASIENTOS A ON A.CODASIENTO = V.CODASIENTO WHERE V.CODEMPRESA = @p0", e.Codigo)
+        Assert.Equal(3, asentadas.Rows.Count)
+        Assert.All(asentadas.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(CDec(r("CODCENTRO")), CDec(r("CENTROASIENTO"))))
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+    End Sub
+
+    ''' <summary>
+    ''' GenerarMC's generation of the multi-account sales, grouped by cost centre, credits the VAT of every
+    ''' entry to the rates' debit VAT account, as it does for the last entry: the sale of CargarVenta and a
+    ''' copy of it in another centre, with the rates' credit account set apart.
+    ''' </summary>
+    <Fact>
+    Public Sub CadaAsientoDeLaGeneracionMultiIvaMultiCuentaAcreditaElIvaALaMismaCuenta()
+        CargarVenta()
+        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        CopiarVenta(Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo), norte)
+        Ejecutar("UPDATE IVA SET CUENTAHABER = @p0 WHERE CODEMPRESA = @p1", NuevaCuenta(e, "IVA A COBRAR"), e.Codigo)
+        GenerarMultiIvaMultiCuentaPorCentro()
+        Dim lineas As DataTable = Filas("SELECT D.CODPLANCUENTA, D.IMPORTEH FROM DETASIENTO D, ASIENTOS A WHERE D.CODASIENTO = A.CODASIENTO AND A.CODEMPRESA = @p0", e.Codigo)
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM ASIENTOS WHERE CODEMPRESA = @p0", e.Codigo)))
+        Assert.Equal({20000D, 5000D}, {CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ivaDebito)), CDec(lineas.Compute("SUM(IMPORTEH)", "CODPLANCUENTA = " & ivaDebito5))})
     End Sub
 
     ''' <summary>
