@@ -376,6 +376,15 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub LibroComprasControl_repetido_sin_fechas_lista_todo()
+        Dim inf As New Contabilidad.Informes
+        Assert.Equal({"002-001-0000010", "002-001-0000011"}, ControlDeMarzoYSinFechas(Function(esquema, desde, hasta) inf.InfLibroCompraControl(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", desde, hasta, 0, 0, 0, 0, "", "", 0, True, 1, False, 0, 0, 0, 0, "14", 1, CInt(e.Moneda))))
+    End Sub
+
+    ''' <summary>
+    ''' Saves a voucher of March and one of April and runs informe (schema, from, to) for March and then
+    ''' with no dates; returns the voucher numbers of the second run.
+    ''' </summary>
+    Private Function ControlDeMarzoYSinFechas(ByVal informe As Func(Of String, String, String, DataSet)) As String()
         Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
         Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
         For Each c In {New With {.Num = "002-001-0000010", .Fecha = #3/12/2024#}, New With {.Num = "002-001-0000011", .Fecha = #4/1/2024#}}
@@ -386,12 +395,9 @@ Public Class LibrosIvaTests
                      cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, c.Num, c.Fecha)
         Next
         Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
-        Dim inf As New Contabilidad.Informes
-        inf.InfLibroCompraControl(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, 0, 0, 0, "", "", 0, True, 1, False, 0, 0, 0, 0, "14", 1, CInt(e.Moneda))
-        Dim ds As DataSet = inf.InfLibroCompraControl(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "", "", 0, 0, 0, 0, "", "", 0, True, 1, False, 0, 0, 0, 0, "14", 1, CInt(e.Moneda))
-
-        Assert.Equal({"002-001-0000010", "002-001-0000011"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1")).Trim).ToArray())
-    End Sub
+        informe(esquema, "01/03/2024", "31/03/2024")
+        Return informe(esquema, "", "").Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1")).Trim).ToArray()
+    End Function
 
     ''' <summary>
     ''' The Libro de Compras of the Hechauka menu in the voucher's own currency (US$, bought at 7000)
@@ -657,20 +663,7 @@ Public Class LibrosIvaTests
     ''' <summary>The same two vouchers in the purchase control report of TalnoTec's Informes, run for March and then with no dates.</summary>
     <Fact>
     Public Sub LibroComprasControl_de_TalnoTec_repetido_sin_fechas_lista_todo()
-        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR")
-        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
-        For Each c In {New With {.Num = "002-001-0000010", .Fecha = #3/12/2024#}, New With {.Num = "002-001-0000011", .Fecha = #4/1/2024#}}
-            Dim cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
-            Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
-                     "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
-                     "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p0, @p7, @p8, 1, 1, 0, 5000, 0, 0, 0)",
-                     cc, e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, c.Num, c.Fecha)
-        Next
-        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
         Dim inf As New TalnoTec.Informes
-        inf.InfLibroCompraControl(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, 0, 0, 0, "", "", 0, True, 1, False, 0, 0, 0, 0, "14", 1, CInt(e.Moneda))
-        Dim ds As DataSet = inf.InfLibroCompraControl(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "", "", 0, 0, 0, 0, "", "", 0, True, 1, False, 0, 0, 0, 0, "14", 1, CInt(e.Moneda))
-
-        Assert.Equal({"002-001-0000010", "002-001-0000011"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Campo1")).Trim).ToArray())
+        Assert.Equal({"002-001-0000010", "002-001-0000011"}, ControlDeMarzoYSinFechas(Function(esquema, desde, hasta) inf.InfLibroCompraControl(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", desde, hasta, 0, 0, 0, 0, "", "", 0, True, 1, False, 0, 0, 0, 0, "14", 1, CInt(e.Moneda))))
     End Sub
 End Class
