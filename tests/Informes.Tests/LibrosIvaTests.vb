@@ -534,24 +534,36 @@ Public Class LibrosIvaTests
                      Function(r) String.Join(" ", Dec(r("Numero1")).ToString("0"), Dec(r("Numero2")).ToString("0"), Dec(r("Numero4")).ToString("0"))).ToArray())
     End Sub
 
-    ''' <summary>The purchase book with VAT of TalnoTec's Informes with no factor given: 100000 at 10%.</summary>
-    <Fact>
-    Public Sub LibroComprasConIva_sin_factor_muestra_los_importes()
-        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO"), gasto As Long = Siguiente("CODTIPOGASTODET", "TIPOGASTODET")
+    ''' <summary>Saves the supplier DISTRIBUIDORA SA and the expense type MERCADERIAS of the type COMPRAS; gives back their codes.</summary>
+    Private Sub ProveedorYGastoMercaderias(ByRef proveedor As Long, ByRef gasto As Long)
+        proveedor = Siguiente("CODPROVEEDOR", "PROVEEDOR") : gasto = Siguiente("CODTIPOGASTODET", "TIPOGASTODET")
+        Dim tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO")
         Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
         Ejecutar("INSERT INTO TIPOGASTO (CODTIPOGASTO, CODEMPRESA, NUMTIPOGASTO, DESTIPOGASTO) VALUES (@p0, @p1, '1', 'COMPRAS')", tipo, e.Codigo)
         Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '1', 'MERCADERIAS')", gasto, e.Codigo, tipo)
+    End Sub
+
+    ''' <summary>TalnoTec's purchase book with VAT of March 2024 with the given factor; fails when it shows a message.</summary>
+    Private Function LibroCompra2MIVADeMarzo(ByVal factor As Integer) As DataSet
+        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
+        Using m As New Mensajes
+            Dim ds As DataSet = New TalnoTec.Informes().InfLibroCompra2MIVA(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, "", "", True, 1, False, 0, 0, 0, 0, "14", 0, factor)
+            Application.DoEvents()
+            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
+            Return ds
+        End Using
+    End Function
+
+    ''' <summary>The purchase book with VAT of TalnoTec's Informes with no factor given: 100000 at 10%.</summary>
+    <Fact>
+    Public Sub LibroComprasConIva_sin_factor_muestra_los_importes()
+        Dim proveedor, gasto As Long
+        ProveedorYGastoMercaderias(proveedor, gasto)
         Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, CODIVA, CODTIPOGASTODET, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
                  "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p0, '002-001-0000010', @p9, 1, 1, 0, 0, 110000, 10000, 100000)",
                  Siguiente("CODCONCOMPRA", "CONCOMPRAS"), e.Codigo, e.Sucursal, e.Centro, proveedor, comprobante, e.Moneda, iva10, gasto, #3/12/2024#)
-        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
-        Dim ds As DataSet
-        Using m As New Mensajes
-            ds = New TalnoTec.Informes().InfLibroCompra2MIVA(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, "", "", True, 1, False, 0, 0, 0, 0, "14", 0)
-            Application.DoEvents()
-            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
-        End Using
+        Dim ds As DataSet = LibroCompra2MIVADeMarzo(0)
 
         Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).First(Function(f) Not IsDBNull(f("Numero4")))
         Assert.Equal({100000D, 10000D, 110000D}, {Dec(r("Numero1")), Dec(r("Numero2")), Dec(r("Numero4"))})
@@ -564,10 +576,8 @@ Public Class LibrosIvaTests
     ''' </summary>
     <Fact>
     Public Sub LibroComprasConIva_resume_el_iva_de_cada_tasa()
-        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO"), gasto As Long = Siguiente("CODTIPOGASTODET", "TIPOGASTODET")
-        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
-        Ejecutar("INSERT INTO TIPOGASTO (CODTIPOGASTO, CODEMPRESA, NUMTIPOGASTO, DESTIPOGASTO) VALUES (@p0, @p1, '1', 'COMPRAS')", tipo, e.Codigo)
-        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '1', 'MERCADERIAS')", gasto, e.Codigo, tipo)
+        Dim proveedor, gasto As Long
+        ProveedorYGastoMercaderias(proveedor, gasto)
         For Each c In {New With {.Iva = CObj(DBNull.Value), .Base = 120000, .Impuesto = 11000}, New With {.Iva = CObj(iva10), .Base = 50000, .Impuesto = 5000}}
             Dim cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
             Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, CODIVA, CODTIPOGASTODET, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
@@ -580,13 +590,7 @@ Public Class LibrosIvaTests
                 Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, 55000, 5000)", Siguiente("CODMAGICIVA", "MAGICIVA"), cc, iva10)
             End If
         Next
-        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
-        Dim ds As DataSet
-        Using m As New Mensajes
-            ds = New TalnoTec.Informes().InfLibroCompra2MIVA(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, "", "", True, 1, False, 0, 0, 0, 0, "14", 0, 1)
-            Application.DoEvents()
-            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
-        End Using
+        Dim ds As DataSet = LibroCompra2MIVADeMarzo(1)
 
         ' VAT 10% and VAT 5% of the summary's lines (the rows with no detail type in Campo10).
         Assert.Equal({"5000 0", "10000 1000"}, ds.Tables("Detalle").Rows.Cast(Of DataRow).Where(Function(r) IsDBNull(r("Campo10")) AndAlso Not IsDBNull(r("Numero4"))).Select(
@@ -636,10 +640,8 @@ Public Class LibrosIvaTests
     ''' <summary>The purchase book with VAT of TalnoTec's Informes adds up a multi-VAT voucher's two lines at 10%: 110000 and 55000 give 15000 VAT.</summary>
     <Fact>
     Public Sub LibroComprasConIva_suma_las_lineas_de_una_misma_tasa()
-        Dim proveedor As Long = Siguiente("CODPROVEEDOR", "PROVEEDOR"), tipo As Long = Siguiente("CODTIPOGASTO", "TIPOGASTO"), gasto As Long = Siguiente("CODTIPOGASTODET", "TIPOGASTODET"), cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
-        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, CODEMPRESA, APELLIDO, NOMBRE, RUC) VALUES (@p0, @p1, 'DISTRIBUIDORA', 'SA', '80099999-2')", proveedor, e.Codigo)
-        Ejecutar("INSERT INTO TIPOGASTO (CODTIPOGASTO, CODEMPRESA, NUMTIPOGASTO, DESTIPOGASTO) VALUES (@p0, @p1, '1', 'COMPRAS')", tipo, e.Codigo)
-        Ejecutar("INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODEMPRESA, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET) VALUES (@p0, @p1, @p2, '1', 'MERCADERIAS')", gasto, e.Codigo, tipo)
+        Dim proveedor, gasto As Long, cc As Long = Siguiente("CODCONCOMPRA", "CONCOMPRAS")
+        ProveedorYGastoMercaderias(proveedor, gasto)
         Ejecutar("INSERT INTO CONCOMPRAS (CODCONCOMPRA, CODEMPRESA, CODSUCURSAL, CODCENTRO, CODPROVEEDOR, CODCOMPROBANTE, CODMONEDA, CODTIPOGASTODET, NUMCOMPRA, NUMCOMPROBANTE, FECCOMPROBANTE, " &
                  "COTIZACION1, COTIZACION2, ACCION, IMPORTEEXENTA, IMPORTEGRABADA, IMPORTEIVA, IMPORTEBASEIMPO) " &
                  "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p0, '002-001-0000010', @p8, 1, 1, 0, 0, 165000, 15000, 150000)",
@@ -647,13 +649,7 @@ Public Class LibrosIvaTests
         For Each importe In {110000, 55000}
             Ejecutar("INSERT INTO MAGICIVA (CODMAGICIVA, CODCONCOMPRA, CODIVA, IMPORTE, IMPUESTO) VALUES (@p0, @p1, @p2, @p3, @p4)", Siguiente("CODMAGICIVA", "MAGICIVA"), cc, iva10, importe, importe / 11)
         Next
-        Dim esquema As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LibrosIvaTests).Assembly.Location), "DsBalance.xsd")
-        Dim ds As DataSet
-        Using m As New Mensajes
-            ds = New TalnoTec.Informes().InfLibroCompra2MIVA(esquema, e.Codigo, "EMPRESA", e.Sucursal, "CASA CENTRAL", "01/03/2024", "31/03/2024", 0, "", "", True, 1, False, 0, 0, 0, 0, "14", 0, 1)
-            Application.DoEvents()
-            Assert.True(m.Textos.Count = 0, String.Join(vbLf, m.Textos))
-        End Using
+        Dim ds As DataSet = LibroCompra2MIVADeMarzo(1)
 
         Dim r As DataRow = ds.Tables("Detalle").Rows.Cast(Of DataRow).First(Function(f) Not IsDBNull(f("Numero4")))
         ' Taxed, VAT 10%, VAT 5%, total.

@@ -223,15 +223,14 @@ Public Class InicioTests
         Llamar("CargarConfiguraciones")
     End Sub
 
-    ''' <summary>ElriVo > Usuario > Usuario clicked by a user of level 2 who holds the module Usuario.</summary>
-    <Fact>
-    Public Sub Menu_Usuario_abre_el_formulario_al_usuario_de_nivel_2_con_el_modulo()
+    ''' <summary>For a user of level 2 who holds the module Usuario, opens the window crear makes and clicks its Usuario entry with clic: the form shows, with no message.</summary>
+    Private Sub UsuarioDeNivel2AbreElFormularioDesde(ByVal crear As Func(Of Form), ByVal clic As Action(Of Form))
         SesionDeNivel2ConElModuloUsuario()
         Using m As New Mensajes
-            Dim mdi As New Contabilidad.MDIContabilidad2
+            Dim mdi As Form = crear()
             mdi.Show()
             Application.DoEvents()
-            Miembro(Of ToolStripMenuItem)(mdi, "UsuarioToolStripMenuItem1").PerformClick()
+            clic(mdi)
             Application.DoEvents()
             Assert.True(mdi.MdiChildren.OfType(Of Contabilidad.Usuario).Single().Visible)
             Assert.Empty(m.Textos)
@@ -239,20 +238,16 @@ Public Class InicioTests
         End Using
     End Sub
 
+    ''' <summary>ElriVo > Usuario > Usuario clicked by a user of level 2 who holds the module Usuario.</summary>
+    <Fact>
+    Public Sub Menu_Usuario_abre_el_formulario_al_usuario_de_nivel_2_con_el_modulo()
+        UsuarioDeNivel2AbreElFormularioDesde(Function() New Contabilidad.MDIContabilidad2, Sub(mdi) Miembro(Of ToolStripMenuItem)(mdi, "UsuarioToolStripMenuItem1").PerformClick())
+    End Sub
+
     ''' <summary>The same entry of the old main window (MenuUsuario2), clicked by a user of level 2 who holds the module Usuario.</summary>
     <Fact>
     Public Sub Menu_Usuario_de_la_ventana_anterior_abre_el_formulario_al_usuario_de_nivel_2_con_el_modulo()
-        SesionDeNivel2ConElModuloUsuario()
-        Using m As New Mensajes
-            Dim mdi As New Contabilidad.MDIContabilidad
-            mdi.Show()
-            Application.DoEvents()
-            Miembro(Of MenuItem)(mdi, "MenuUsuario2").PerformClick()
-            Application.DoEvents()
-            Assert.True(mdi.MdiChildren.OfType(Of Contabilidad.Usuario).Single().Visible)
-            Assert.Empty(m.Textos)
-            mdi.Dispose()
-        End Using
+        UsuarioDeNivel2AbreElFormularioDesde(Function() New Contabilidad.MDIContabilidad, Sub(mdi) Miembro(Of MenuItem)(mdi, "MenuUsuario2").PerformClick())
     End Sub
 
     ''' <summary>An amount from one to two million in words, as NumerosEnPalabras writes it.</summary>

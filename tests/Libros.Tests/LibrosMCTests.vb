@@ -289,6 +289,13 @@ Public Class VentasMCTests
         Assert.Equal(0, ds.Tables(0).Rows.Count)
     End Sub
 
+    ''' <summary>Saves the cost centre 2 NORTE of the company; returns its code.</summary>
+    Private Function CentroNorte() As Long
+        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
+        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        Return norte
+    End Function
+
     ''' <summary>
     ''' Saves a single-VAT sale of 110.000 (10.000 of VAT) in the given cost centre, at the given rate and
     ''' date, customers debited and sales A credited; returns its code.
@@ -319,8 +326,7 @@ Public Class VentasMCTests
     ''' </summary>
     <Fact>
     Public Sub CadaAsientoDeLaGeneracionMultiCuentaLlevaElCentroYLaCotizacionDeSusVentas()
-        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
-        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        Dim norte As Long = CentroNorte()
         VentaDeUnIva(e.Centro, 1D) : VentaDeUnIva(e.Centro, 1D) : VentaDeUnIva(norte, 2D)
         GenerarUnIva(New sentGenerarMC.GenerarMC(), True, True)
         Dim asentadas As DataTable = Filas("SELECT V.CODCENTRO, V.COTIZACION1, A.CODCENTRO AS CENTROASIENTO, A.COTIZACION1 AS COTIZACIONASIENTO FROM CONVENTAS V INNER JOIN ASIENTOS A ON A.CODASIENTO = V.CODASIENTO WHERE V.CODEMPRESA = @p0", e.Codigo)
@@ -350,8 +356,7 @@ Public Class VentasMCTests
     ''' </summary>
     <Fact>
     Public Sub UnAsientoMultiCuentaQueNoSeGrabaDeshaceLosAsientosGrabadosAntes()
-        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
-        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        Dim norte As Long = CentroNorte()
         VentaDeUnIva(e.Centro, 1D)
         Ejecutar("UPDATE CONVENTAS SET IMPORTEGRABADA = 5500000000000, IMPORTEIVA = 500000000000, IMPORTEBASEIMPO = 5000000000000 WHERE CODCONVENTAS IN (@p0, @p1)", VentaDeUnIva(norte, 1D), VentaDeUnIva(norte, 1D))
         Ejecutar("UPDATE CONPARAMETRO SET CUENTAIVAHABER = @p0 WHERE CODEMPRESA = @p1", ivaDebito, e.Codigo)
@@ -423,8 +428,7 @@ Public Class VentasMCTests
     Public Sub UnAsientoMultiIvaMultiCuentaQueNoSeGrabaDeshaceLosAsientosGrabadosAntes()
         CargarVenta()
         Dim primera As Object = Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
-        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
-        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        Dim norte As Long = CentroNorte()
         CopiarVenta(primera, norte) : CopiarVenta(primera, norte)
         Ejecutar("UPDATE CONVENTASDETALLE SET IMPORTENETOGRAVADO = IMPORTENETOGRAVADO * 50000000 WHERE CODCONVENTAS IN (SELECT CODCONVENTAS FROM CONVENTAS WHERE CODCENTRO = @p0)", norte)
         Ejecutar("UPDATE MAGICIVA SET IMPORTE = IMPORTE * 50000000, IMPUESTO = IMPUESTO * 50000000 WHERE CODCONVENTAS IN (SELECT CODCONVENTAS FROM CONVENTAS WHERE CODCENTRO = @p0)", norte)
@@ -442,8 +446,7 @@ Public Class VentasMCTests
     Public Sub CadaAsientoDeLaGeneracionMultiIvaMultiCuentaLlevaElCentroDeSusVentas()
         CargarVenta()
         Dim primera As Object = Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo)
-        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
-        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        Dim norte As Long = CentroNorte()
         CopiarVenta(primera, Valor("SELECT CODCENTRO FROM CONVENTAS WHERE CODCONVENTAS = @p0", primera))
         CopiarVenta(primera, norte)
         GenerarMultiIvaMultiCuentaPorCentro()
@@ -461,8 +464,7 @@ Public Class VentasMCTests
     <Fact>
     Public Sub CadaAsientoDeLaGeneracionMultiIvaMultiCuentaAcreditaElIvaALaMismaCuenta()
         CargarVenta()
-        Dim norte As Long = Siguiente("CODCENTRO", "CENTROCOSTO")
-        Ejecutar("INSERT INTO CENTROCOSTO (CODCENTRO, CODEMPRESA, NUMCENTRO, DESCENTRO) VALUES (@p0, @p1, '2', 'NORTE')", norte, e.Codigo)
+        Dim norte As Long = CentroNorte()
         CopiarVenta(Valor("SELECT CODCONVENTAS FROM CONVENTAS WHERE CODEMPRESA = @p0", e.Codigo), norte)
         Ejecutar("UPDATE IVA SET CUENTAHABER = @p0 WHERE CODEMPRESA = @p1", NuevaCuenta(e, "IVA A COBRAR"), e.Codigo)
         GenerarMultiIvaMultiCuentaPorCentro()
